@@ -1,0 +1,311 @@
+using System;
+using System.Collections.Generic;
+using System.Net;
+using System.IO;
+using System.ServiceProcess;
+using System.Windows.Forms;
+using System.Diagnostics;
+using System.IO.Compression;
+using Microsoft.Win32;
+using System.Globalization;
+
+namespace ErpKurulumArac
+{
+    class ERPServis
+    {
+        private ServiceControllerStatus Durum = ServiceControllerStatus.Stopped;
+        Exception Hata;
+        bool servisVar;
+        ServiceController Erp12Services;
+        public List<DatabaseInfo> dbListe; 
+        public ERPServis()
+        {
+            if (dbListe == null)
+            {
+                dbListe =new List<DatabaseInfo>();
+            }
+
+            ServisKontrolEt();
+        }
+
+        public bool GetServisVar()
+        {
+            return servisVar;
+        }
+
+        public ServiceControllerStatus GetServisStatus()
+        {
+            return Durum;
+        }
+
+        public string GetDurum()
+        {
+            if (!servisVar)
+            {
+                return "Servis Bulunamadı";
+            }
+            else
+            {
+                if (Durum == ServiceControllerStatus.ContinuePending)
+                {
+                    return "Bekliyor (" + Durum.ToString() + ")";
+                }
+
+             
+
+                if (Durum == ServiceControllerStatus.Paused)
+                {
+                    return "Duraklatıldı (" + Durum.ToString() + ")";
+                }
+                if (Durum == ServiceControllerStatus.PausePending)
+                {
+                    return "Duraklatılıyor (" + Durum.ToString() + ")";
+                }
+                if (Durum == ServiceControllerStatus.Running)
+                {
+                    return "Çalışıyor (" + Durum.ToString() + ")";
+                }
+                if (Durum == ServiceControllerStatus.StartPending)
+                {
+                    return "Başlatılıyor (" + Durum.ToString() + ")";
+                }
+                if (Durum == ServiceControllerStatus.Stopped)
+                {
+                    return "Durduruldu (" + Durum.ToString() + ")";
+                }
+                if (Durum == ServiceControllerStatus.StopPending)
+                {
+                    return "Durduruluyor (" + Durum.ToString() + ")";
+                }
+                return "Belirsiz (" + Durum.ToString() + ")";
+
+            }
+        }
+
+        public void ServisKontrolEt()
+        {
+            ServiceController[] services = ServiceController.GetServices();
+            string servises = string.Empty;
+            Erp12Services = null;
+
+            foreach (ServiceController servis in services)
+            {
+
+                servises = servises + servis.ServiceName + System.Environment.NewLine;
+
+             
+                var cultureInfo = new CultureInfo("en");
+                if (servis.DisplayName.ToString().ToUpper(cultureInfo).Replace(" ","")== "ERP12SERVIS")
+                {
+                    servisVar = true;
+            
+                    Erp12Services = servis;
+
+                    Durum = Erp12Services.Status;
+                    return;
+                }
+            }
+            servisVar = false;
+            Durum = ServiceControllerStatus.Stopped;
+
+
+
+
+        }
+
+
+        public void UnInstall()
+        {
+            string servisFile= GetServisFileName();
+            ServisKontrolEt();
+            if (Erp12Services != null &  File.Exists(servisFile))
+            {
+                string windir = Environment.GetEnvironmentVariable("windir");
+                Process sc = new Process();
+                sc.StartInfo.FileName = windir + @"\microsoft.net\framework\v4.0.30319\installutil.exe";
+
+                sc.StartInfo.Arguments = "-u \"" + servisFile + "\"";
+                sc.Start();
+                ServisKontrolEt();
+                
+            }
+
+        }
+
+        public string GetServisPathName()
+        {
+            RegistryKey keyz = Registry.LocalMachine.OpenSubKey("SYSTEM\\CurrentControlSet\\Services\\" + Erp12Services.ServiceName);
+            if (keyz != null)
+            {
+                FileInfo fi = new FileInfo(keyz.GetValue("ImagePath").ToString().Replace('"'.ToString(), ""));
+                DirectoryInfo di = new DirectoryInfo(fi.DirectoryName.ToString());
+
+                return di.ToString();
+                
+            }
+            else
+            {
+                return Application.StartupPath + @"\Servis\" + Erp12Services.ServiceName.ToString()+ ".Exe";
+            }
+        }
+
+        public string GetServisFileName()
+        {
+            RegistryKey keyz = Registry.LocalMachine.OpenSubKey("SYSTEM\\CurrentControlSet\\Services\\" + Erp12Services.ServiceName);
+            if (keyz != null)
+            {
+                FileInfo fi = new FileInfo(keyz.GetValue("ImagePath").ToString().Replace('"'.ToString(), ""));
+                return fi.FullName.ToString();
+            }
+            else
+            {
+                return Application.StartupPath + @"\Servis\" + Erp12Services.ServiceName.ToString() + ".Exe";
+            }
+
+        }
+        public void Install()
+        {
+            string path = Application.StartupPath.ToString() + @"\Servis\ERPServis.exe";
+            if (servisIndir())
+            {
+                zipAc();
+            }
+
+            if (File.Exists(path))
+            {
+
+                string windir = Environment.GetEnvironmentVariable("windir");
+                Process sc = new Process();
+                sc.StartInfo.FileName = windir + @"\microsoft.net\framework\v4.0.30319\installutil.exe";
+
+                sc.StartInfo.Arguments = "\"" + path + "\"";
+                sc.Start();
+                ServisKontrolEt();
+            }
+            else
+            {
+                MessageBox.Show("Dosya Bulunamadı");
+            }
+        }
+
+        public void ServisStart()
+        {
+            if (Erp12Services.Status == ServiceControllerStatus.Stopped || Erp12Services.Status == ServiceControllerStatus.StopPending)
+            {
+                try
+                {
+                    Erp12Services.Start();
+
+                }
+                catch (Exception ex)
+                {
+                    MessageBox.Show(ex.Message.ToString());
+                    
+                }
+                finally
+                {
+                    ServisKontrolEt();
+                }
+            }
+        }
+
+        public void ServisStop()
+        {
+            if (Erp12Services.Status == ServiceControllerStatus.Running)
+            {
+                try
+                {
+                    Erp12Services.Stop();
+                    ServisKontrolEt();
+                }
+                catch (Exception ex)
+                {
+                    MessageBox.Show(ex.Message.ToString());
+                }
+
+            }
+        }
+
+        private bool zipAc()
+        {
+            try
+            {
+                ZipFile.ExtractToDirectory(@"ERPServis.Zip", "Servis");
+                return true;
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+
+        }
+
+        private bool servisIndir()
+        {
+            string path = linkAl();
+
+
+            string Name = "wErpServis.zip";
+            bool bKontrol = false;
+            using (WebClient Client = new WebClient())
+            {
+                try
+                {
+                    Client.BaseAddress = path;
+                    Client.Proxy = null;
+                    Client.Credentials = new NetworkCredential();
+                    Client.DownloadFile(path, Name);// Download the file
+                    bKontrol = true;
+                    if (File.Exists(Name.Replace("w", "")))
+                    {
+                        File.Delete(Name.Replace("w", ""));
+                    }
+                    File.Move(Name, Name.Replace("w", ""));
+                }
+                catch (Exception ex)
+                {
+                    Hata = ex;
+                    bKontrol = false;
+                }
+            }
+            return bKontrol;
+
+        }
+
+        string linkAl()
+        {
+            string url = "http://dealer.example/api/ApiMobil?version=Erp12Servis";
+            using (WebClient Client = new WebClient())
+            {
+               
+                Client.BaseAddress = url;
+                Client.Proxy = null;
+                Client.Credentials = new NetworkCredential();
+                
+
+                return Client.DownloadString(url).TrimStart('"').TrimEnd('"');
+            }
+
+
+
+        }
+
+
+        public Exception GetHata()
+        {
+            return Hata;
+        }
+
+        public void servisSetSave()
+        {
+            if (dbListe.Count > 0)
+            {
+                string PathName = GetServisPathName();
+                foreach (var item in dbListe)
+                {
+                    
+                }
+            }
+        }
+    }
+}

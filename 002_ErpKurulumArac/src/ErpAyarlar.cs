@@ -1,0 +1,251 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Windows.Forms;
+using System.Xml;
+
+namespace ErpKurulumArac
+{
+    class ErpAyarlar
+    {
+        string ErpDosyaAdi = Application.StartupPath+"\\ERP12.exe.config";
+        string PosDosyaAdi = Application.StartupPath + "\\P_POS.exe.Config";
+        private XmlDocument icerik;
+        public List<DataServer> LsServer = new List<DataServer>();
+        public List<DatabaseInfo> DBList = new List<DatabaseInfo>();
+
+        public DatabaseInfo DBPcPosLocal;
+        public DatabaseInfo DBPcPosServer;
+        public DatabaseInfo DBServis;
+
+        public bool PCPosDbDegisti = false;
+        
+
+        public XmlDocument Icerik
+        {
+            get
+            {
+                return icerik;
+            }
+
+            set
+            {
+                icerik = value;
+            }
+        }
+
+        private XmlDocument PosIcerik;
+
+        
+
+        public ErpAyarlar()
+        {
+            icerik = new XmlDocument();
+            PosIcerik = new XmlDocument();
+            try
+            {
+                if (File.Exists(ErpDosyaAdi))
+                {
+                    icerik.Load(ErpDosyaAdi);
+                    Listele();
+                }
+                else
+                {
+                    MessageBox.Show(ErpDosyaAdi + " Bulunamadı");
+                }
+
+                if (File.Exists(PosDosyaAdi))
+                {
+                    PosIcerik.Load(PosDosyaAdi);
+                    ListelePos();
+                }
+                else
+                {
+                    MessageBox.Show(PosDosyaAdi + " Bulunamadı");
+                }
+            }
+            catch (Exception ex)
+            {
+                MessageBox.Show(ex.ToString());
+            }
+        }
+
+        private void ListelePos()
+        {
+            
+            XmlNode nodLocal = PosIcerik.CreateElement("add");
+            XmlNode nodServer = PosIcerik.CreateElement("add");
+
+            foreach (XmlNode ND in PosIcerik["configuration"]["connectionStrings"].ChildNodes)
+            {
+                if(ND.Attributes["name"].Value.ToLower()== "local")
+                {
+                    nodLocal = ND;
+                }
+                if (ND.Attributes["name"].Value.ToLower() == "server")
+                {
+                    nodServer = ND;
+                }
+            }
+            if (DBPcPosLocal == null)
+            {
+                DBPcPosLocal = new DatabaseInfo();
+            }
+
+            if (DBPcPosServer == null)
+            {
+                DBPcPosServer = new DatabaseInfo();
+            }
+            DBPcPosLocal.ConnectionString = nodLocal.Attributes["connectionString"].Value;
+            DBPcPosServer.ConnectionString = nodServer.Attributes["connectionString"].Value;
+
+            DBPcPosLocal.Text = nodLocal.Attributes["name"].Value;
+            DBPcPosServer.Text = nodServer.Attributes["name"].Value;
+        }
+
+
+
+        private void Listele()
+        {
+          
+             
+            string VTadi = string.Empty;
+
+            foreach (XmlNode ND in icerik["configuration"]["connectionStrings"].ChildNodes)
+            {
+                DataBaseEkle(ND);
+                VTadi = VTadi + ND.Attributes["name"].Value.ToString() + "\r\n";
+                
+                
+            }
+
+            
+           
+
+        }
+
+        private void DataBaseEkle(XmlNode ND)
+        {
+            DatabaseInfo DB = new DatabaseInfo();
+            DB.Text = ND.Attributes["name"].Value.ToString();
+            DB.ConnectionString = ND.Attributes["connectionString"].Value.ToString();
+            DBList.Add(DB);
+        }
+        public bool ListedeServerVarmi(string serverName)
+        {
+            if (LsServer.Count > 0)
+            {
+
+                foreach (DataServer dt in LsServer)
+                {
+                    if (dt.ServerName.ToUpper() == serverName.Trim().ToUpper())
+                    {
+                        return true;
+                    }
+                }
+                return false;
+            }
+            else
+            {
+                return false;
+            }
+        }
+
+
+
+        public void DataBaseYukle(ref ListBox CMB)
+        {
+            if(this.DBList.Count>0)
+            {
+                foreach (var item in DBList)
+                {
+                    
+                    CMB.Items.Add(item);
+                }
+            }
+        }
+
+        public void ServerYukle( ref ListBox LS)
+        {
+            if (this.LsServer.Count > 0)
+            {
+                foreach (var item in LsServer)
+                {
+
+                    LS.Items.Add(item.ServerName);
+                }
+            }
+        }
+
+        public void Yedekle()
+        {
+            string hedefDosya = ErpDosyaAdi.Trim().ToLower().Replace(".config", ".config." + DateTime.Now.ToString("yyMMddHHmm"));
+            icerik.Save(hedefDosya);
+        }
+
+        public void PosYedekle(XmlDocument PosIcerik)
+        {
+            string hedefDosya = PosDosyaAdi.Trim().ToLower().Replace(".config", ".config." + DateTime.Now.ToString("yyMMddHHmm"));
+            PosIcerik.Save(hedefDosya);
+        }
+        public void Kaydet()
+        {
+            Yedekle();
+            
+            XmlNode NODListe= icerik["configuration"]["connectionStrings"];
+            NODListe.RemoveAll();
+            foreach (var item in DBList)
+            {
+                item.ConnectionStringCreate();
+                XmlNode nod = icerik.CreateElement("add");
+                XmlAttribute attriname = icerik.CreateAttribute("name");
+                attriname.Value = item.Text;
+                XmlAttribute attricon = icerik.CreateAttribute("connectionString");
+                attricon.Value = item.ConnectionString;
+                nod.Attributes.Append(attriname);
+                nod.Attributes.Append(attricon);
+
+                NODListe.AppendChild(nod);
+            }
+
+            icerik.Save(ErpDosyaAdi);
+
+            if (PCPosDbDegisti && File.Exists(PosDosyaAdi))
+            {
+                PosYedekle(PosIcerik);
+
+                XmlNode PosNODListe = PosIcerik["configuration"]["connectionStrings"];
+                XmlNode nodLocal = icerik.CreateElement("add");
+                XmlNode nodServer = icerik.CreateElement("add");
+                foreach (XmlNode ND in PosNODListe.ChildNodes)
+                {
+                    if (ND.Attributes["name"].Value.ToLower() == "local")
+                    {
+                        nodLocal = ND;
+                    }
+                    if (ND.Attributes["name"].Value.ToLower() == "server")
+                    {
+                        nodServer = ND;
+                    }
+                }
+               
+                PosNODListe.RemoveAll();
+                if (DBPcPosLocal != null)
+                {
+                    nodLocal.Attributes["connectionString"].Value = DBPcPosLocal.ConnectionString;
+                }
+
+                if (DBPcPosServer != null)
+                {
+                    nodServer.Attributes["connectionString"].Value = DBPcPosServer.ConnectionString;
+                }
+                PosNODListe.AppendChild(nodLocal);
+                PosNODListe.AppendChild(nodServer);
+                PosIcerik.Save(PosDosyaAdi);
+            }
+        }
+
+        
+
+    }
+}

@@ -1,0 +1,3 @@
+Partial Class CryptoException
+    Inherits Utility.UtilityException
+End Class

@@ -1,0 +1,96 @@
+Public Class Enumlar
+
+    Public Enum ZamanAd
+        TICK = 0
+        MILISANIYE = 1
+        SANIYE = 2
+        DAKIKA = 3
+        SAAT = 4
+        GUN = 5
+    End Enum
+
+    Public Enum PosYazdiktanSonra
+        ISLEMSIZ = 0
+        PARKET = 1
+        SATIS_EKRANINDAN_CIK = 2
+    End Enum
+
+    Public Enum BelgeGonderimSekli
+        TICARIFATURA = 0
+        TEMELFATURA = 1
+        IHRACAT = 2
+        YOLCU_BERABER = 3
+        SGK = 4
+        HATA = 5
+        KAMU = 6
+        TANIMSIZ = 7
+    End Enum
+
+    Public Enum BelgeOlusturmaTipi
+        FATURA = 0
+        IRSALIYE = 1
+        MUSTAHSIL = 2
+    End Enum
+
+    Public Enum BelgeBasımTipi
+        E_FATURA = 0
+        E_ARSIV = 1
+        E_IHRACAT = 2
+        E_YOLCU_BERABERINDE = 3
+        E_IRSALIYE = 4
+        E_MUSTAHSIL = 5
+        E_ARSIV_ELEKTRONIK = 6
+        E_INTERNET = 7
+        E_ARSIV_IRSALIYE = 8
+        HATA = 9
+    End Enum
+
+    Public Enum EbelgeTuru As Integer
+        FATURA = 0
+        ARSIV = 1
+        IRSALIYE = 2
+        MUSTAHSIL = 3
+    End Enum
+
+    ''' <summary>
+    ''' Numbering starts at 2, so casting 0 or 1 to this type gives an unnamed value.
+    ''' </summary>
+    Public Enum BurdanbiStatus As Integer
+        ONAYLANDI = 2
+        HAZIRLANIYOR = 3
+        YOLDA = 4
+        TESLIM_EDILDI = 5
+        REDDEDILDI = 6
+        IPTAL_ISTEGI_GONDERILDI = 7
+        IPTAL_EDILDI = 8
+        VAZGECILDI = 9
+    End Enum
+
+    ''' <summary>
+    ''' EConst casts a stored integer to this type, so these numbers must match the stored values.
+    ''' There is no 0 member.
+    ''' </summary>
+    Public Enum Firmalar As Integer
+        UYUMSOFT = 1
+        DIGITAL_PLANET = 2
+        EDM = 3
+        TURKKEP = 4
+        KOLAYSOFT = 5
+        BIEN = 6
+        SUPER = 7
+    End Enum
+
+    ''' <summary>
+    ''' Values 0 to 5 equal the same-named members of BelgeBasımTipi, so an integer cast between the
+    ''' two keeps the name.
+    ''' </summary>
+    Public Enum BelgeTipi As Integer
+        E_FATURA = 0
+        E_ARSIV = 1
+        E_IHRACAT = 2
+        E_YOLCU_BERABERINDE = 3
+        E_IRSALIYE = 4
+        E_MUSTAHSIL = 5
+    End Enum
+
+End Class

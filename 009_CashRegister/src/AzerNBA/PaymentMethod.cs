@@ -1,0 +1,12 @@
+/*
+ * Lists cash, card and mixed as the payment methods.
+ */
+namespace CashRegister.AzerNBA
+{
+    public enum PaymentMethod
+    {
+        Cash,
+        Card,
+        Mixed
+    }
+}

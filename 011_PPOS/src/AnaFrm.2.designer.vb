@@ -1,0 +1,4 @@
+Partial Class AnaFrm
+    Inherits System.Windows.Forms.Form
+
+End Class

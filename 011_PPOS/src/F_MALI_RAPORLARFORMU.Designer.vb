@@ -1,0 +1,905 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class F_MALI_RAPORLARFORMU
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(F_MALI_RAPORLARFORMU))
+        Me.PANEL_TARIH_ARALIKLI = New P_POS.MyTableLayoutPanel()
+        Me.ILK_TARIH = New System.Windows.Forms.Label()
+        Me.SON_TARIH = New System.Windows.Forms.Label()
+        Me.FK_RAPOR_AL = New System.Windows.Forms.Button()
+        Me.D2 = New System.Windows.Forms.CheckBox()
+        Me.T1 = New DevExpress.XtraEditors.DateEdit()
+        Me.T2 = New DevExpress.XtraEditors.DateEdit()
+        Me.Z_Raporu = New System.Windows.Forms.Button()
+        Me.TAB_KONTROL = New DevExpress.XtraTab.XtraTabControl()
+        Me.Z_X = New DevExpress.XtraTab.XtraTabPage()
+        Me.NbaNezaretLenti = New System.Windows.Forms.Button()
+        Me.SonZTekrar = New System.Windows.Forms.Button()
+        Me.huginGunsonu = New System.Windows.Forms.Button()
+        Me.X_Raporu = New System.Windows.Forms.Button()
+        Me.NO_ARALIKLI_RAPOR = New DevExpress.XtraTab.XtraTabPage()
+        Me.PANEL_NO_ARALIKLI = New P_POS.MyTableLayoutPanel()
+        Me.ILK_ZNO = New System.Windows.Forms.Label()
+        Me.SON_ZNO = New System.Windows.Forms.Label()
+        Me.RAPOR_AL = New System.Windows.Forms.Button()
+        Me.D1 = New System.Windows.Forms.CheckBox()
+        Me.Z1 = New System.Windows.Forms.NumericUpDown()
+        Me.Z2 = New System.Windows.Forms.NumericUpDown()
+        Me.TARIH_ARALIKLI_RAPOR = New DevExpress.XtraTab.XtraTabPage()
+        Me.NBA = New DevExpress.XtraTab.XtraTabPage()
+        Me.MyTableLayoutPanel1 = New P_POS.MyTableLayoutPanel()
+        Me.KASA_PARA_GIRIRSI = New System.Windows.Forms.RadioButton()
+        Me.KASADAN_PARA_CIKISI = New System.Windows.Forms.RadioButton()
+        Me.KASA_DUZELTME = New System.Windows.Forms.RadioButton()
+        Me.TUTAR_TXT = New DevExpress.XtraEditors.TextEdit()
+        Me.duzeltPanel = New P_POS.MyTableLayoutPanel()
+        Me.TableLayoutPanel3 = New System.Windows.Forms.TableLayoutPanel()
+        Me.VatPercent = New P_POS.LabelTextBox()
+        Me.TableLayoutPanel2 = New System.Windows.Forms.TableLayoutPanel()
+        Me.CreditSum = New P_POS.LabelTextBox()
+        Me.VatSum = New P_POS.LabelTextBox()
+        Me.BonusSum = New P_POS.LabelTextBox()
+        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
+        Me.ilkTarih = New DevExpress.XtraEditors.DateEdit()
+        Me.sonTarih = New DevExpress.XtraEditors.DateEdit()
+        Me.sums = New System.Windows.Forms.TableLayoutPanel()
+        Me.CashSum = New P_POS.LabelTextBox()
+        Me.CashlessSum = New P_POS.LabelTextBox()
+        Me.PrepaymentSum = New P_POS.LabelTextBox()
+        Me.KASAYA_GONDER = New System.Windows.Forms.Button()
+        Me.Yeni = New System.Windows.Forms.Button()
+        Me.PANEL_ANA = New P_POS.MyTableLayoutPanel()
+        Me.SAG_PANEL = New P_POS.MyTableLayoutPanel()
+        Me.d = New System.Windows.Forms.CheckBox()
+        Me.CIKIS = New System.Windows.Forms.Button()
+        Me.klavye = New System.Windows.Forms.Button()
+        Me.PANEL_TARIH_ARALIKLI.SuspendLayout()
+        CType(Me.T1.Properties.CalendarTimeProperties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.T1.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.T2.Properties.CalendarTimeProperties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.T2.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.TAB_KONTROL, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TAB_KONTROL.SuspendLayout()
+        Me.Z_X.SuspendLayout()
+        Me.NO_ARALIKLI_RAPOR.SuspendLayout()
+        Me.PANEL_NO_ARALIKLI.SuspendLayout()
+        CType(Me.Z1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.Z2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TARIH_ARALIKLI_RAPOR.SuspendLayout()
+        Me.NBA.SuspendLayout()
+        Me.MyTableLayoutPanel1.SuspendLayout()
+        CType(Me.TUTAR_TXT.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.duzeltPanel.SuspendLayout()
+        Me.TableLayoutPanel3.SuspendLayout()
+        Me.TableLayoutPanel2.SuspendLayout()
+        Me.TableLayoutPanel1.SuspendLayout()
+        CType(Me.ilkTarih.Properties.CalendarTimeProperties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.ilkTarih.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.sonTarih.Properties.CalendarTimeProperties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.sonTarih.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.sums.SuspendLayout()
+        Me.PANEL_ANA.SuspendLayout()
+        Me.SAG_PANEL.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'PANEL_TARIH_ARALIKLI
+        '
+        Me.PANEL_TARIH_ARALIKLI.ColumnCount = 2
+        Me.PANEL_TARIH_ARALIKLI.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 150.0!))
+        Me.PANEL_TARIH_ARALIKLI.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.PANEL_TARIH_ARALIKLI.Controls.Add(Me.ILK_TARIH, 0, 0)
+        Me.PANEL_TARIH_ARALIKLI.Controls.Add(Me.SON_TARIH, 0, 1)
+        Me.PANEL_TARIH_ARALIKLI.Controls.Add(Me.FK_RAPOR_AL, 1, 3)
+        Me.PANEL_TARIH_ARALIKLI.Controls.Add(Me.D2, 1, 2)
+        Me.PANEL_TARIH_ARALIKLI.Controls.Add(Me.T1, 1, 0)
+        Me.PANEL_TARIH_ARALIKLI.Controls.Add(Me.T2, 1, 1)
+        Me.PANEL_TARIH_ARALIKLI.Location = New System.Drawing.Point(200, 120)
+        Me.PANEL_TARIH_ARALIKLI.Margin = New System.Windows.Forms.Padding(5, 20, 3, 3)
+        Me.PANEL_TARIH_ARALIKLI.Name = "PANEL_TARIH_ARALIKLI"
+        Me.PANEL_TARIH_ARALIKLI.RowCount = 5
+        Me.PANEL_TARIH_ARALIKLI.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 40.0!))
+        Me.PANEL_TARIH_ARALIKLI.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 40.0!))
+        Me.PANEL_TARIH_ARALIKLI.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 40.0!))
+        Me.PANEL_TARIH_ARALIKLI.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 40.0!))
+        Me.PANEL_TARIH_ARALIKLI.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.PANEL_TARIH_ARALIKLI.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.PANEL_TARIH_ARALIKLI.Size = New System.Drawing.Size(366, 200)
+        Me.PANEL_TARIH_ARALIKLI.TabIndex = 3
+        '
+        'ILK_TARIH
+        '
+        Me.ILK_TARIH.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ILK_TARIH.Font = New System.Drawing.Font("Segoe UI Semibold", 10.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.ILK_TARIH.Location = New System.Drawing.Point(3, 0)
+        Me.ILK_TARIH.Name = "ILK_TARIH"
+        Me.ILK_TARIH.Size = New System.Drawing.Size(144, 40)
+        Me.ILK_TARIH.TabIndex = 0
+        Me.ILK_TARIH.Text = "ILK_TARIH"
+        Me.ILK_TARIH.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'SON_TARIH
+        '
+        Me.SON_TARIH.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SON_TARIH.Font = New System.Drawing.Font("Segoe UI Semibold", 10.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.SON_TARIH.Location = New System.Drawing.Point(3, 40)
+        Me.SON_TARIH.Name = "SON_TARIH"
+        Me.SON_TARIH.Size = New System.Drawing.Size(144, 40)
+        Me.SON_TARIH.TabIndex = 1
+        Me.SON_TARIH.Text = "SON_TARIH"
+        Me.SON_TARIH.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'FK_RAPOR_AL
+        '
+        Me.FK_RAPOR_AL.BackColor = System.Drawing.Color.Crimson
+        Me.FK_RAPOR_AL.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.FK_RAPOR_AL.FlatAppearance.BorderSize = 0
+        Me.FK_RAPOR_AL.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.FK_RAPOR_AL.Font = New System.Drawing.Font("Segoe UI Semibold", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.FK_RAPOR_AL.ForeColor = System.Drawing.Color.White
+        Me.FK_RAPOR_AL.Location = New System.Drawing.Point(151, 121)
+        Me.FK_RAPOR_AL.Margin = New System.Windows.Forms.Padding(1)
+        Me.FK_RAPOR_AL.Name = "FK_RAPOR_AL"
+        Me.FK_RAPOR_AL.Size = New System.Drawing.Size(214, 38)
+        Me.FK_RAPOR_AL.TabIndex = 2
+        Me.FK_RAPOR_AL.Text = "Raporla"
+        Me.FK_RAPOR_AL.UseVisualStyleBackColor = False
+        '
+        'D2
+        '
+        Me.D2.AutoSize = True
+        Me.D2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.D2.Font = New System.Drawing.Font("Segoe UI Semibold", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.D2.Location = New System.Drawing.Point(153, 83)
+        Me.D2.Name = "D2"
+        Me.D2.Size = New System.Drawing.Size(210, 34)
+        Me.D2.TabIndex = 3
+        Me.D2.Text = "Detaylı"
+        Me.D2.UseVisualStyleBackColor = True
+        '
+        'T1
+        '
+        Me.T1.EditValue = New Date(2018, 2, 6, 13, 55, 51, 557)
+        Me.T1.Location = New System.Drawing.Point(153, 3)
+        Me.T1.Name = "T1"
+        Me.T1.Properties.Appearance.Font = New System.Drawing.Font("Segoe UI", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.T1.Properties.Appearance.Options.UseFont = True
+        Me.T1.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.T1.Properties.CalendarTimeProperties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.T1.Size = New System.Drawing.Size(210, 32)
+        Me.T1.TabIndex = 4
+        Me.T1.Tag = "T1"
+        '
+        'T2
+        '
+        Me.T2.EditValue = New Date(2018, 2, 6, 13, 55, 37, 378)
+        Me.T2.Location = New System.Drawing.Point(153, 43)
+        Me.T2.Name = "T2"
+        Me.T2.Properties.Appearance.Font = New System.Drawing.Font("Segoe UI", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.T2.Properties.Appearance.Options.UseFont = True
+        Me.T2.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.T2.Properties.CalendarTimeProperties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.T2.Size = New System.Drawing.Size(210, 32)
+        Me.T2.TabIndex = 5
+        Me.T2.Tag = "T2"
+        '
+        'Z_Raporu
+        '
+        Me.Z_Raporu.BackColor = System.Drawing.Color.Crimson
+        Me.Z_Raporu.FlatAppearance.BorderSize = 0
+        Me.Z_Raporu.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Z_Raporu.Font = New System.Drawing.Font("Segoe UI Semibold", 14.0!, System.Drawing.FontStyle.Bold)
+        Me.Z_Raporu.ForeColor = System.Drawing.Color.White
+        Me.Z_Raporu.Location = New System.Drawing.Point(317, 112)
+        Me.Z_Raporu.Name = "Z_Raporu"
+        Me.Z_Raporu.Size = New System.Drawing.Size(100, 100)
+        Me.Z_Raporu.TabIndex = 1
+        Me.Z_Raporu.Text = "Z"
+        Me.Z_Raporu.UseVisualStyleBackColor = False
+        '
+        'TAB_KONTROL
+        '
+        Me.TAB_KONTROL.Appearance.BackColor = System.Drawing.SystemColors.Control
+        Me.TAB_KONTROL.Appearance.Font = New System.Drawing.Font("Segoe UI Semibold", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.TAB_KONTROL.Appearance.Options.UseBackColor = True
+        Me.TAB_KONTROL.Appearance.Options.UseFont = True
+        Me.TAB_KONTROL.AppearancePage.Header.Font = New System.Drawing.Font("Segoe UI Semibold", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.TAB_KONTROL.AppearancePage.Header.Options.UseFont = True
+        Me.TAB_KONTROL.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+        Me.TAB_KONTROL.BorderStylePage = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+        Me.TAB_KONTROL.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TAB_KONTROL.Location = New System.Drawing.Point(1, 1)
+        Me.TAB_KONTROL.Margin = New System.Windows.Forms.Padding(1)
+        Me.TAB_KONTROL.Name = "TAB_KONTROL"
+        Me.PANEL_ANA.SetRowSpan(Me.TAB_KONTROL, 2)
+        Me.TAB_KONTROL.SelectedTabPage = Me.Z_X
+        Me.TAB_KONTROL.Size = New System.Drawing.Size(837, 487)
+        Me.TAB_KONTROL.TabIndex = 1
+        Me.TAB_KONTROL.TabPages.AddRange(New DevExpress.XtraTab.XtraTabPage() {Me.Z_X, Me.NO_ARALIKLI_RAPOR, Me.TARIH_ARALIKLI_RAPOR, Me.NBA})
+        '
+        'Z_X
+        '
+        Me.Z_X.Appearance.PageClient.BackColor = System.Drawing.SystemColors.Control
+        Me.Z_X.Appearance.PageClient.Options.UseBackColor = True
+        Me.Z_X.Controls.Add(Me.NbaNezaretLenti)
+        Me.Z_X.Controls.Add(Me.SonZTekrar)
+        Me.Z_X.Controls.Add(Me.huginGunsonu)
+        Me.Z_X.Controls.Add(Me.Z_Raporu)
+        Me.Z_X.Controls.Add(Me.X_Raporu)
+        Me.Z_X.Name = "Z_X"
+        Me.Z_X.Size = New System.Drawing.Size(831, 442)
+        Me.Z_X.Text = "Z"
+        '
+        'NbaNezaretLenti
+        '
+        Me.NbaNezaretLenti.BackColor = System.Drawing.Color.SaddleBrown
+        Me.NbaNezaretLenti.FlatAppearance.BorderSize = 0
+        Me.NbaNezaretLenti.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.NbaNezaretLenti.Font = New System.Drawing.Font("Segoe UI Semibold", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.NbaNezaretLenti.ForeColor = System.Drawing.Color.White
+        Me.NbaNezaretLenti.Location = New System.Drawing.Point(448, 228)
+        Me.NbaNezaretLenti.Name = "NbaNezaretLenti"
+        Me.NbaNezaretLenti.Size = New System.Drawing.Size(100, 100)
+        Me.NbaNezaretLenti.TabIndex = 5
+        Me.NbaNezaretLenti.Text = "Nəzarət Lənti"
+        Me.NbaNezaretLenti.UseVisualStyleBackColor = False
+        Me.NbaNezaretLenti.Visible = False
+        '
+        'SonZTekrar
+        '
+        Me.SonZTekrar.BackColor = System.Drawing.Color.MediumSeaGreen
+        Me.SonZTekrar.FlatAppearance.BorderSize = 0
+        Me.SonZTekrar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.SonZTekrar.Font = New System.Drawing.Font("Segoe UI Semibold", 14.0!, System.Drawing.FontStyle.Bold)
+        Me.SonZTekrar.ForeColor = System.Drawing.Color.White
+        Me.SonZTekrar.Location = New System.Drawing.Point(317, 228)
+        Me.SonZTekrar.Name = "SonZTekrar"
+        Me.SonZTekrar.Size = New System.Drawing.Size(100, 100)
+        Me.SonZTekrar.TabIndex = 4
+        Me.SonZTekrar.Text = "Son Z Kopya"
+        Me.SonZTekrar.UseVisualStyleBackColor = False
+        Me.SonZTekrar.Visible = False
+        '
+        'huginGunsonu
+        '
+        Me.huginGunsonu.BackColor = System.Drawing.Color.SaddleBrown
+        Me.huginGunsonu.FlatAppearance.BorderSize = 0
+        Me.huginGunsonu.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.huginGunsonu.Font = New System.Drawing.Font("Segoe UI Semibold", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.huginGunsonu.ForeColor = System.Drawing.Color.White
+        Me.huginGunsonu.Location = New System.Drawing.Point(448, 113)
+        Me.huginGunsonu.Name = "huginGunsonu"
+        Me.huginGunsonu.Size = New System.Drawing.Size(100, 100)
+        Me.huginGunsonu.TabIndex = 3
+        Me.huginGunsonu.Text = "Banka Günsonu"
+        Me.huginGunsonu.UseVisualStyleBackColor = False
+        Me.huginGunsonu.Visible = False
+        '
+        'X_Raporu
+        '
+        Me.X_Raporu.BackColor = System.Drawing.Color.MediumSlateBlue
+        Me.X_Raporu.FlatAppearance.BorderSize = 0
+        Me.X_Raporu.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.X_Raporu.Font = New System.Drawing.Font("Segoe UI Semibold", 14.0!, System.Drawing.FontStyle.Bold)
+        Me.X_Raporu.ForeColor = System.Drawing.Color.White
+        Me.X_Raporu.Location = New System.Drawing.Point(196, 113)
+        Me.X_Raporu.Margin = New System.Windows.Forms.Padding(100)
+        Me.X_Raporu.Name = "X_Raporu"
+        Me.X_Raporu.Size = New System.Drawing.Size(100, 100)
+        Me.X_Raporu.TabIndex = 2
+        Me.X_Raporu.Text = "X"
+        Me.X_Raporu.UseVisualStyleBackColor = False
+        '
+        'NO_ARALIKLI_RAPOR
+        '
+        Me.NO_ARALIKLI_RAPOR.Appearance.PageClient.Options.UseBackColor = True
+        Me.NO_ARALIKLI_RAPOR.Controls.Add(Me.PANEL_NO_ARALIKLI)
+        Me.NO_ARALIKLI_RAPOR.Name = "NO_ARALIKLI_RAPOR"
+        Me.NO_ARALIKLI_RAPOR.Size = New System.Drawing.Size(831, 442)
+        Me.NO_ARALIKLI_RAPOR.Text = "No aralıklı"
+        '
+        'PANEL_NO_ARALIKLI
+        '
+        Me.PANEL_NO_ARALIKLI.ColumnCount = 2
+        Me.PANEL_NO_ARALIKLI.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 150.0!))
+        Me.PANEL_NO_ARALIKLI.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.PANEL_NO_ARALIKLI.Controls.Add(Me.ILK_ZNO, 0, 0)
+        Me.PANEL_NO_ARALIKLI.Controls.Add(Me.SON_ZNO, 0, 1)
+        Me.PANEL_NO_ARALIKLI.Controls.Add(Me.RAPOR_AL, 1, 3)
+        Me.PANEL_NO_ARALIKLI.Controls.Add(Me.D1, 1, 2)
+        Me.PANEL_NO_ARALIKLI.Controls.Add(Me.Z1, 1, 0)
+        Me.PANEL_NO_ARALIKLI.Controls.Add(Me.Z2, 1, 1)
+        Me.PANEL_NO_ARALIKLI.Location = New System.Drawing.Point(200, 120)
+        Me.PANEL_NO_ARALIKLI.Margin = New System.Windows.Forms.Padding(3, 20, 5, 3)
+        Me.PANEL_NO_ARALIKLI.Name = "PANEL_NO_ARALIKLI"
+        Me.PANEL_NO_ARALIKLI.RowCount = 5
+        Me.PANEL_NO_ARALIKLI.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 40.0!))
+        Me.PANEL_NO_ARALIKLI.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 40.0!))
+        Me.PANEL_NO_ARALIKLI.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 40.0!))
+        Me.PANEL_NO_ARALIKLI.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 40.0!))
+        Me.PANEL_NO_ARALIKLI.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.PANEL_NO_ARALIKLI.Size = New System.Drawing.Size(300, 200)
+        Me.PANEL_NO_ARALIKLI.TabIndex = 3
+        '
+        'ILK_ZNO
+        '
+        Me.ILK_ZNO.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ILK_ZNO.Font = New System.Drawing.Font("Segoe UI Semibold", 10.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.ILK_ZNO.Location = New System.Drawing.Point(3, 0)
+        Me.ILK_ZNO.Name = "ILK_ZNO"
+        Me.ILK_ZNO.Size = New System.Drawing.Size(144, 40)
+        Me.ILK_ZNO.TabIndex = 0
+        Me.ILK_ZNO.Text = "ILK_ZNO"
+        Me.ILK_ZNO.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'SON_ZNO
+        '
+        Me.SON_ZNO.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SON_ZNO.Font = New System.Drawing.Font("Segoe UI Semibold", 10.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.SON_ZNO.Location = New System.Drawing.Point(3, 40)
+        Me.SON_ZNO.Name = "SON_ZNO"
+        Me.SON_ZNO.Size = New System.Drawing.Size(144, 40)
+        Me.SON_ZNO.TabIndex = 1
+        Me.SON_ZNO.Text = "SON_ZNO"
+        Me.SON_ZNO.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'RAPOR_AL
+        '
+        Me.RAPOR_AL.BackColor = System.Drawing.Color.Crimson
+        Me.RAPOR_AL.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.RAPOR_AL.FlatAppearance.BorderSize = 0
+        Me.RAPOR_AL.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.RAPOR_AL.Font = New System.Drawing.Font("Segoe UI Semibold", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.RAPOR_AL.ForeColor = System.Drawing.Color.White
+        Me.RAPOR_AL.Location = New System.Drawing.Point(151, 121)
+        Me.RAPOR_AL.Margin = New System.Windows.Forms.Padding(1)
+        Me.RAPOR_AL.Name = "RAPOR_AL"
+        Me.RAPOR_AL.Size = New System.Drawing.Size(148, 38)
+        Me.RAPOR_AL.TabIndex = 2
+        Me.RAPOR_AL.Text = "Raporla"
+        Me.RAPOR_AL.UseVisualStyleBackColor = False
+        '
+        'D1
+        '
+        Me.D1.AutoSize = True
+        Me.D1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.D1.Font = New System.Drawing.Font("Segoe UI Semibold", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.D1.Location = New System.Drawing.Point(153, 83)
+        Me.D1.Name = "D1"
+        Me.D1.Size = New System.Drawing.Size(144, 34)
+        Me.D1.TabIndex = 3
+        Me.D1.Text = "Detaylı"
+        Me.D1.UseVisualStyleBackColor = True
+        '
+        'Z1
+        '
+        Me.Z1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Z1.Font = New System.Drawing.Font("Segoe UI Semibold", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.Z1.Location = New System.Drawing.Point(153, 3)
+        Me.Z1.Maximum = New Decimal(New Integer() {3650, 0, 0, 0})
+        Me.Z1.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.Z1.Name = "Z1"
+        Me.Z1.Size = New System.Drawing.Size(144, 35)
+        Me.Z1.TabIndex = 4
+        Me.Z1.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        '
+        'Z2
+        '
+        Me.Z2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Z2.Font = New System.Drawing.Font("Segoe UI Semibold", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.Z2.Location = New System.Drawing.Point(153, 43)
+        Me.Z2.Maximum = New Decimal(New Integer() {3650, 0, 0, 0})
+        Me.Z2.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.Z2.Name = "Z2"
+        Me.Z2.Size = New System.Drawing.Size(144, 35)
+        Me.Z2.TabIndex = 5
+        Me.Z2.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        '
+        'TARIH_ARALIKLI_RAPOR
+        '
+        Me.TARIH_ARALIKLI_RAPOR.Appearance.PageClient.Options.UseBackColor = True
+        Me.TARIH_ARALIKLI_RAPOR.Controls.Add(Me.PANEL_TARIH_ARALIKLI)
+        Me.TARIH_ARALIKLI_RAPOR.Name = "TARIH_ARALIKLI_RAPOR"
+        Me.TARIH_ARALIKLI_RAPOR.Size = New System.Drawing.Size(831, 442)
+        Me.TARIH_ARALIKLI_RAPOR.Text = "tarih aralıklı"
+        '
+        'NBA
+        '
+        Me.NBA.Controls.Add(Me.MyTableLayoutPanel1)
+        Me.NBA.Name = "NBA"
+        Me.NBA.PageVisible = False
+        Me.NBA.Size = New System.Drawing.Size(831, 442)
+        Me.NBA.Text = "NBA"
+        '
+        'MyTableLayoutPanel1
+        '
+        Me.MyTableLayoutPanel1.ColumnCount = 3
+        Me.MyTableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 100.0!))
+        Me.MyTableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.MyTableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 100.0!))
+        Me.MyTableLayoutPanel1.Controls.Add(Me.KASA_PARA_GIRIRSI, 1, 1)
+        Me.MyTableLayoutPanel1.Controls.Add(Me.KASADAN_PARA_CIKISI, 1, 2)
+        Me.MyTableLayoutPanel1.Controls.Add(Me.KASA_DUZELTME, 1, 3)
+        Me.MyTableLayoutPanel1.Controls.Add(Me.TUTAR_TXT, 1, 4)
+        Me.MyTableLayoutPanel1.Controls.Add(Me.duzeltPanel, 1, 5)
+        Me.MyTableLayoutPanel1.Controls.Add(Me.KASAYA_GONDER, 2, 4)
+        Me.MyTableLayoutPanel1.Controls.Add(Me.Yeni, 2, 5)
+        Me.MyTableLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.MyTableLayoutPanel1.Location = New System.Drawing.Point(0, 0)
+        Me.MyTableLayoutPanel1.Name = "MyTableLayoutPanel1"
+        Me.MyTableLayoutPanel1.RowCount = 6
+        Me.MyTableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 100.0!))
+        Me.MyTableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 30.0!))
+        Me.MyTableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 30.0!))
+        Me.MyTableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 30.0!))
+        Me.MyTableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 35.0!))
+        Me.MyTableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.MyTableLayoutPanel1.Size = New System.Drawing.Size(831, 442)
+        Me.MyTableLayoutPanel1.TabIndex = 0
+        '
+        'KASA_PARA_GIRIRSI
+        '
+        Me.KASA_PARA_GIRIRSI.AutoSize = True
+        Me.KASA_PARA_GIRIRSI.Location = New System.Drawing.Point(103, 103)
+        Me.KASA_PARA_GIRIRSI.Name = "KASA_PARA_GIRIRSI"
+        Me.KASA_PARA_GIRIRSI.Size = New System.Drawing.Size(129, 17)
+        Me.KASA_PARA_GIRIRSI.TabIndex = 0
+        Me.KASA_PARA_GIRIRSI.TabStop = True
+        Me.KASA_PARA_GIRIRSI.Text = "KASA_PARA_GIRIRSI"
+        Me.KASA_PARA_GIRIRSI.UseVisualStyleBackColor = True
+        '
+        'KASADAN_PARA_CIKISI
+        '
+        Me.KASADAN_PARA_CIKISI.AutoSize = True
+        Me.KASADAN_PARA_CIKISI.Location = New System.Drawing.Point(103, 133)
+        Me.KASADAN_PARA_CIKISI.Name = "KASADAN_PARA_CIKISI"
+        Me.KASADAN_PARA_CIKISI.Size = New System.Drawing.Size(142, 17)
+        Me.KASADAN_PARA_CIKISI.TabIndex = 1
+        Me.KASADAN_PARA_CIKISI.TabStop = True
+        Me.KASADAN_PARA_CIKISI.Text = "KASADAN_PARA_CIKISI"
+        Me.KASADAN_PARA_CIKISI.UseVisualStyleBackColor = True
+        '
+        'KASA_DUZELTME
+        '
+        Me.KASA_DUZELTME.AutoSize = True
+        Me.KASA_DUZELTME.Location = New System.Drawing.Point(103, 163)
+        Me.KASA_DUZELTME.Name = "KASA_DUZELTME"
+        Me.KASA_DUZELTME.Size = New System.Drawing.Size(108, 17)
+        Me.KASA_DUZELTME.TabIndex = 2
+        Me.KASA_DUZELTME.TabStop = True
+        Me.KASA_DUZELTME.Text = "KASA_DUZELTME"
+        Me.KASA_DUZELTME.UseVisualStyleBackColor = True
+        '
+        'TUTAR_TXT
+        '
+        Me.TUTAR_TXT.Dock = System.Windows.Forms.DockStyle.Right
+        Me.TUTAR_TXT.Location = New System.Drawing.Point(419, 193)
+        Me.TUTAR_TXT.Name = "TUTAR_TXT"
+        Me.TUTAR_TXT.Properties.Appearance.Font = New System.Drawing.Font("Segoe UI Semibold", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.TUTAR_TXT.Properties.Appearance.ForeColor = System.Drawing.Color.Black
+        Me.TUTAR_TXT.Properties.Appearance.Options.UseFont = True
+        Me.TUTAR_TXT.Properties.Appearance.Options.UseForeColor = True
+        Me.TUTAR_TXT.Properties.Appearance.Options.UseTextOptions = True
+        Me.TUTAR_TXT.Properties.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Far
+        Me.TUTAR_TXT.Properties.Mask.BeepOnError = True
+        Me.TUTAR_TXT.Properties.Mask.EditMask = "n2"
+        Me.TUTAR_TXT.Properties.Mask.MaskType = DevExpress.XtraEditors.Mask.MaskType.Numeric
+        Me.TUTAR_TXT.Size = New System.Drawing.Size(309, 28)
+        Me.TUTAR_TXT.TabIndex = 5
+        Me.TUTAR_TXT.ToolTipTitle = "MASK_ALT"
+        '
+        'duzeltPanel
+        '
+        Me.duzeltPanel.ColumnCount = 1
+        Me.duzeltPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.duzeltPanel.Controls.Add(Me.TableLayoutPanel3, 0, 3)
+        Me.duzeltPanel.Controls.Add(Me.TableLayoutPanel2, 0, 2)
+        Me.duzeltPanel.Controls.Add(Me.TableLayoutPanel1, 0, 0)
+        Me.duzeltPanel.Controls.Add(Me.sums, 0, 1)
+        Me.duzeltPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.duzeltPanel.Location = New System.Drawing.Point(100, 225)
+        Me.duzeltPanel.Margin = New System.Windows.Forms.Padding(0)
+        Me.duzeltPanel.Name = "duzeltPanel"
+        Me.duzeltPanel.RowCount = 5
+        Me.duzeltPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 25.0!))
+        Me.duzeltPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 25.0!))
+        Me.duzeltPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 25.0!))
+        Me.duzeltPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 25.0!))
+        Me.duzeltPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.duzeltPanel.Size = New System.Drawing.Size(631, 217)
+        Me.duzeltPanel.TabIndex = 6
+        Me.duzeltPanel.Visible = False
+        '
+        'TableLayoutPanel3
+        '
+        Me.TableLayoutPanel3.ColumnCount = 3
+        Me.TableLayoutPanel3.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
+        Me.TableLayoutPanel3.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
+        Me.TableLayoutPanel3.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
+        Me.TableLayoutPanel3.Controls.Add(Me.VatPercent, 0, 0)
+        Me.TableLayoutPanel3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TableLayoutPanel3.Location = New System.Drawing.Point(3, 150)
+        Me.TableLayoutPanel3.Name = "TableLayoutPanel3"
+        Me.TableLayoutPanel3.RowCount = 1
+        Me.TableLayoutPanel3.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.TableLayoutPanel3.Size = New System.Drawing.Size(625, 43)
+        Me.TableLayoutPanel3.TabIndex = 9
+        '
+        'VatPercent
+        '
+        Me.VatPercent.Caption = "Vat Percent"
+        Me.VatPercent.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.VatPercent.Location = New System.Drawing.Point(0, 0)
+        Me.VatPercent.Margin = New System.Windows.Forms.Padding(0)
+        Me.VatPercent.Name = "VatPercent"
+        Me.VatPercent.Size = New System.Drawing.Size(208, 43)
+        Me.VatPercent.TabIndex = 1
+        Me.VatPercent.Value = "18"
+        '
+        'TableLayoutPanel2
+        '
+        Me.TableLayoutPanel2.ColumnCount = 3
+        Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
+        Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
+        Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
+        Me.TableLayoutPanel2.Controls.Add(Me.CreditSum, 0, 0)
+        Me.TableLayoutPanel2.Controls.Add(Me.VatSum, 2, 0)
+        Me.TableLayoutPanel2.Controls.Add(Me.BonusSum, 1, 0)
+        Me.TableLayoutPanel2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TableLayoutPanel2.Location = New System.Drawing.Point(3, 101)
+        Me.TableLayoutPanel2.Name = "TableLayoutPanel2"
+        Me.TableLayoutPanel2.RowCount = 1
+        Me.TableLayoutPanel2.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.TableLayoutPanel2.Size = New System.Drawing.Size(625, 43)
+        Me.TableLayoutPanel2.TabIndex = 8
+        '
+        'CreditSum
+        '
+        Me.CreditSum.Caption = "Credit Sum"
+        Me.CreditSum.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.CreditSum.Location = New System.Drawing.Point(0, 0)
+        Me.CreditSum.Margin = New System.Windows.Forms.Padding(0)
+        Me.CreditSum.Name = "CreditSum"
+        Me.CreditSum.Size = New System.Drawing.Size(208, 43)
+        Me.CreditSum.TabIndex = 1
+        Me.CreditSum.Value = ""
+        '
+        'VatSum
+        '
+        Me.VatSum.Caption = "Vat Sum"
+        Me.VatSum.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.VatSum.Location = New System.Drawing.Point(416, 0)
+        Me.VatSum.Margin = New System.Windows.Forms.Padding(0)
+        Me.VatSum.Name = "VatSum"
+        Me.VatSum.Size = New System.Drawing.Size(209, 43)
+        Me.VatSum.TabIndex = 0
+        Me.VatSum.Value = ""
+        '
+        'BonusSum
+        '
+        Me.BonusSum.Caption = "Bonus Sum"
+        Me.BonusSum.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.BonusSum.Location = New System.Drawing.Point(208, 0)
+        Me.BonusSum.Margin = New System.Windows.Forms.Padding(0)
+        Me.BonusSum.Name = "BonusSum"
+        Me.BonusSum.Size = New System.Drawing.Size(208, 43)
+        Me.BonusSum.TabIndex = 2
+        Me.BonusSum.Value = ""
+        '
+        'TableLayoutPanel1
+        '
+        Me.TableLayoutPanel1.ColumnCount = 2
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Controls.Add(Me.ilkTarih, 0, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.sonTarih, 1, 0)
+        Me.TableLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TableLayoutPanel1.Location = New System.Drawing.Point(3, 3)
+        Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
+        Me.TableLayoutPanel1.RowCount = 1
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Size = New System.Drawing.Size(625, 43)
+        Me.TableLayoutPanel1.TabIndex = 6
+        '
+        'ilkTarih
+        '
+        Me.ilkTarih.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ilkTarih.EditValue = New Date(2018, 2, 6, 13, 55, 37, 378)
+        Me.ilkTarih.Location = New System.Drawing.Point(3, 3)
+        Me.ilkTarih.Name = "ilkTarih"
+        Me.ilkTarih.Properties.Appearance.Font = New System.Drawing.Font("Segoe UI", 11.0!, System.Drawing.FontStyle.Bold)
+        Me.ilkTarih.Properties.Appearance.Options.UseFont = True
+        Me.ilkTarih.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.ilkTarih.Properties.CalendarTimeProperties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.ilkTarih.Properties.CalendarView = CType(1, DevExpress.XtraEditors.Repository.CalendarView)
+        Me.ilkTarih.Properties.DisplayFormat.FormatString = "g"
+        Me.ilkTarih.Properties.DisplayFormat.FormatType = DevExpress.Utils.FormatType.DateTime
+        Me.ilkTarih.Properties.Mask.EditMask = "g"
+        Me.ilkTarih.Properties.VistaDisplayMode = DevExpress.Utils.DefaultBoolean.[True]
+        Me.ilkTarih.Size = New System.Drawing.Size(306, 26)
+        Me.ilkTarih.TabIndex = 5
+        Me.ilkTarih.Tag = "T2"
+        '
+        'sonTarih
+        '
+        Me.sonTarih.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.sonTarih.EditValue = New Date(2018, 2, 6, 13, 55, 51, 557)
+        Me.sonTarih.Location = New System.Drawing.Point(315, 3)
+        Me.sonTarih.Name = "sonTarih"
+        Me.sonTarih.Properties.Appearance.Font = New System.Drawing.Font("Segoe UI", 11.0!, System.Drawing.FontStyle.Bold)
+        Me.sonTarih.Properties.Appearance.Options.UseFont = True
+        Me.sonTarih.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.sonTarih.Properties.CalendarTimeProperties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.sonTarih.Properties.CalendarView = CType(1, DevExpress.XtraEditors.Repository.CalendarView)
+        Me.sonTarih.Properties.DisplayFormat.FormatString = "g"
+        Me.sonTarih.Properties.DisplayFormat.FormatType = DevExpress.Utils.FormatType.DateTime
+        Me.sonTarih.Properties.Mask.EditMask = "g"
+        Me.sonTarih.Properties.VistaDisplayMode = DevExpress.Utils.DefaultBoolean.[True]
+        Me.sonTarih.Size = New System.Drawing.Size(307, 26)
+        Me.sonTarih.TabIndex = 4
+        Me.sonTarih.Tag = "T1"
+        '
+        'sums
+        '
+        Me.sums.ColumnCount = 3
+        Me.sums.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
+        Me.sums.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
+        Me.sums.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
+        Me.sums.Controls.Add(Me.CashSum, 0, 0)
+        Me.sums.Controls.Add(Me.CashlessSum, 1, 0)
+        Me.sums.Controls.Add(Me.PrepaymentSum, 2, 0)
+        Me.sums.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.sums.Location = New System.Drawing.Point(3, 52)
+        Me.sums.Name = "sums"
+        Me.sums.RowCount = 1
+        Me.sums.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.sums.Size = New System.Drawing.Size(625, 43)
+        Me.sums.TabIndex = 7
+        '
+        'CashSum
+        '
+        Me.CashSum.Caption = "Cash Sum"
+        Me.CashSum.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.CashSum.Location = New System.Drawing.Point(0, 0)
+        Me.CashSum.Margin = New System.Windows.Forms.Padding(0)
+        Me.CashSum.Name = "CashSum"
+        Me.CashSum.Size = New System.Drawing.Size(208, 43)
+        Me.CashSum.TabIndex = 1
+        Me.CashSum.Value = ""
+        '
+        'CashlessSum
+        '
+        Me.CashlessSum.Caption = "Cashless Sum"
+        Me.CashlessSum.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.CashlessSum.Location = New System.Drawing.Point(208, 0)
+        Me.CashlessSum.Margin = New System.Windows.Forms.Padding(0)
+        Me.CashlessSum.Name = "CashlessSum"
+        Me.CashlessSum.Size = New System.Drawing.Size(208, 43)
+        Me.CashlessSum.TabIndex = 2
+        Me.CashlessSum.Value = ""
+        '
+        'PrepaymentSum
+        '
+        Me.PrepaymentSum.Caption = "Prepayment Sum"
+        Me.PrepaymentSum.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PrepaymentSum.Location = New System.Drawing.Point(416, 0)
+        Me.PrepaymentSum.Margin = New System.Windows.Forms.Padding(0)
+        Me.PrepaymentSum.Name = "PrepaymentSum"
+        Me.PrepaymentSum.Size = New System.Drawing.Size(209, 43)
+        Me.PrepaymentSum.TabIndex = 0
+        Me.PrepaymentSum.Value = ""
+        '
+        'KASAYA_GONDER
+        '
+        Me.KASAYA_GONDER.Location = New System.Drawing.Point(734, 193)
+        Me.KASAYA_GONDER.Name = "KASAYA_GONDER"
+        Me.KASAYA_GONDER.Size = New System.Drawing.Size(94, 29)
+        Me.KASAYA_GONDER.TabIndex = 3
+        Me.KASAYA_GONDER.Text = "Kasaya Gonder"
+        Me.KASAYA_GONDER.UseVisualStyleBackColor = True
+        '
+        'Yeni
+        '
+        Me.Yeni.Location = New System.Drawing.Point(734, 228)
+        Me.Yeni.Name = "Yeni"
+        Me.Yeni.Size = New System.Drawing.Size(94, 29)
+        Me.Yeni.TabIndex = 7
+        Me.Yeni.Text = "Yeni"
+        Me.Yeni.UseVisualStyleBackColor = True
+        '
+        'PANEL_ANA
+        '
+        Me.PANEL_ANA.ColumnCount = 2
+        Me.PANEL_ANA.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.PANEL_ANA.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 60.0!))
+        Me.PANEL_ANA.Controls.Add(Me.TAB_KONTROL, 0, 0)
+        Me.PANEL_ANA.Controls.Add(Me.SAG_PANEL, 1, 0)
+        Me.PANEL_ANA.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PANEL_ANA.Location = New System.Drawing.Point(0, 0)
+        Me.PANEL_ANA.Name = "PANEL_ANA"
+        Me.PANEL_ANA.RowCount = 2
+        Me.PANEL_ANA.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 8.588957!))
+        Me.PANEL_ANA.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 91.41104!))
+        Me.PANEL_ANA.Size = New System.Drawing.Size(899, 489)
+        Me.PANEL_ANA.TabIndex = 2
+        '
+        'SAG_PANEL
+        '
+        Me.SAG_PANEL.ColumnCount = 1
+        Me.SAG_PANEL.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.SAG_PANEL.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.SAG_PANEL.Controls.Add(Me.d, 0, 2)
+        Me.SAG_PANEL.Controls.Add(Me.CIKIS, 0, 0)
+        Me.SAG_PANEL.Controls.Add(Me.klavye, 0, 1)
+        Me.SAG_PANEL.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SAG_PANEL.Location = New System.Drawing.Point(839, 0)
+        Me.SAG_PANEL.Margin = New System.Windows.Forms.Padding(0)
+        Me.SAG_PANEL.Name = "SAG_PANEL"
+        Me.SAG_PANEL.RowCount = 2
+        Me.PANEL_ANA.SetRowSpan(Me.SAG_PANEL, 2)
+        Me.SAG_PANEL.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 60.0!))
+        Me.SAG_PANEL.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.SAG_PANEL.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.SAG_PANEL.Size = New System.Drawing.Size(60, 489)
+        Me.SAG_PANEL.TabIndex = 14
+        '
+        'd
+        '
+        Me.d.AutoSize = True
+        Me.d.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.d.Location = New System.Drawing.Point(22, 472)
+        Me.d.Margin = New System.Windows.Forms.Padding(22, 3, 3, 3)
+        Me.d.Name = "d"
+        Me.d.Size = New System.Drawing.Size(35, 14)
+        Me.d.TabIndex = 17
+        Me.d.UseVisualStyleBackColor = True
+        Me.d.Visible = False
+        '
+        'CIKIS
+        '
+        Me.CIKIS.BackColor = System.Drawing.SystemColors.Control
+        Me.CIKIS.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+        Me.CIKIS.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.CIKIS.FlatAppearance.BorderColor = System.Drawing.Color.White
+        Me.CIKIS.FlatAppearance.BorderSize = 0
+        Me.CIKIS.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CIKIS.Font = New System.Drawing.Font("Segoe UI Semibold", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.CIKIS.ForeColor = System.Drawing.SystemColors.Control
+        Me.CIKIS.Image = My.Resources.Resources.kapat
+        Me.CIKIS.Location = New System.Drawing.Point(0, 0)
+        Me.CIKIS.Margin = New System.Windows.Forms.Padding(0)
+        Me.CIKIS.Name = "CIKIS"
+        Me.CIKIS.Size = New System.Drawing.Size(60, 60)
+        Me.CIKIS.TabIndex = 13
+        Me.CIKIS.TabStop = False
+        Me.CIKIS.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.CIKIS.UseVisualStyleBackColor = False
+        '
+        'klavye
+        '
+        Me.klavye.BackColor = System.Drawing.Color.Crimson
+        Me.klavye.FlatAppearance.BorderSize = 0
+        Me.klavye.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.klavye.Image = CType(resources.GetObject("klavye.Image"), System.Drawing.Image)
+        Me.klavye.Location = New System.Drawing.Point(0, 65)
+        Me.klavye.Margin = New System.Windows.Forms.Padding(0, 5, 0, 0)
+        Me.klavye.Name = "klavye"
+        Me.klavye.Size = New System.Drawing.Size(60, 59)
+        Me.klavye.TabIndex = 16
+        Me.klavye.UseVisualStyleBackColor = False
+        '
+        'F_MALI_RAPORLARFORMU
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(899, 489)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.PANEL_ANA)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "F_MALI_RAPORLARFORMU"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.PANEL_TARIH_ARALIKLI.ResumeLayout(False)
+        Me.PANEL_TARIH_ARALIKLI.PerformLayout()
+        CType(Me.T1.Properties.CalendarTimeProperties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.T1.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.T2.Properties.CalendarTimeProperties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.T2.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.TAB_KONTROL, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TAB_KONTROL.ResumeLayout(False)
+        Me.Z_X.ResumeLayout(False)
+        Me.NO_ARALIKLI_RAPOR.ResumeLayout(False)
+        Me.PANEL_NO_ARALIKLI.ResumeLayout(False)
+        Me.PANEL_NO_ARALIKLI.PerformLayout()
+        CType(Me.Z1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.Z2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TARIH_ARALIKLI_RAPOR.ResumeLayout(False)
+        Me.NBA.ResumeLayout(False)
+        Me.MyTableLayoutPanel1.ResumeLayout(False)
+        Me.MyTableLayoutPanel1.PerformLayout()
+        CType(Me.TUTAR_TXT.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.duzeltPanel.ResumeLayout(False)
+        Me.TableLayoutPanel3.ResumeLayout(False)
+        Me.TableLayoutPanel2.ResumeLayout(False)
+        Me.TableLayoutPanel1.ResumeLayout(False)
+        CType(Me.ilkTarih.Properties.CalendarTimeProperties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.ilkTarih.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.sonTarih.Properties.CalendarTimeProperties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.sonTarih.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.sums.ResumeLayout(False)
+        Me.PANEL_ANA.ResumeLayout(False)
+        Me.SAG_PANEL.ResumeLayout(False)
+        Me.SAG_PANEL.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents Z_Raporu As Button
+    Friend WithEvents PANEL_TARIH_ARALIKLI As MyTableLayoutPanel
+    Friend WithEvents ILK_TARIH As Label
+    Friend WithEvents SON_TARIH As Label
+    Friend WithEvents FK_RAPOR_AL As Button
+    Friend WithEvents D2 As CheckBox
+    Friend WithEvents TAB_KONTROL As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents Z_X As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents NO_ARALIKLI_RAPOR As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents TARIH_ARALIKLI_RAPOR As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents X_Raporu As Button
+    Friend WithEvents PANEL_NO_ARALIKLI As MyTableLayoutPanel
+    Friend WithEvents ILK_ZNO As Label
+    Friend WithEvents SON_ZNO As Label
+    Friend WithEvents RAPOR_AL As Button
+    Friend WithEvents D1 As CheckBox
+    Friend WithEvents Z1 As NumericUpDown
+    Friend WithEvents Z2 As NumericUpDown
+    Friend WithEvents PANEL_ANA As MyTableLayoutPanel
+    Friend WithEvents CIKIS As Button
+    Friend WithEvents SAG_PANEL As MyTableLayoutPanel
+    Friend WithEvents klavye As Button
+    Friend WithEvents T1 As DevExpress.XtraEditors.DateEdit
+    Friend WithEvents T2 As DevExpress.XtraEditors.DateEdit
+    Friend WithEvents huginGunsonu As Button
+    Friend WithEvents SonZTekrar As Button
+    Friend WithEvents NBA As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents MyTableLayoutPanel1 As MyTableLayoutPanel
+    Friend WithEvents KASA_PARA_GIRIRSI As RadioButton
+    Friend WithEvents KASADAN_PARA_CIKISI As RadioButton
+    Friend WithEvents KASA_DUZELTME As RadioButton
+    Friend WithEvents KASAYA_GONDER As Button
+    Friend WithEvents d As CheckBox
+    Friend WithEvents TUTAR_TXT As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents duzeltPanel As MyTableLayoutPanel
+    Friend WithEvents sonTarih As DevExpress.XtraEditors.DateEdit
+    Friend WithEvents ilkTarih As DevExpress.XtraEditors.DateEdit
+    Friend WithEvents TableLayoutPanel1 As TableLayoutPanel
+    Friend WithEvents sums As TableLayoutPanel
+    Friend WithEvents TableLayoutPanel3 As TableLayoutPanel
+    Friend WithEvents VatPercent As LabelTextBox
+    Friend WithEvents VatSum As LabelTextBox
+    Friend WithEvents TableLayoutPanel2 As TableLayoutPanel
+    Friend WithEvents BonusSum As LabelTextBox
+    Friend WithEvents CreditSum As LabelTextBox
+    Friend WithEvents PrepaymentSum As LabelTextBox
+    Friend WithEvents CashlessSum As LabelTextBox
+    Friend WithEvents CashSum As LabelTextBox
+    Friend WithEvents NbaNezaretLenti As Button
+    Friend WithEvents Yeni As Button
+End Class

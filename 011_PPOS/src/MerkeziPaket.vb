@@ -1,0 +1,7 @@
+''' <summary>
+''' Carries one DataTable; the public field starts as Nothing.
+''' </summary>
+Public Class MerkeziPaket
+    Public Dt As DataTable
+
+End Class

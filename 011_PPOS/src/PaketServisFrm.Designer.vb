@@ -1,0 +1,55 @@
+Partial Class PaketServisFrm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PAKETCI As System.Windows.Forms.Button
+    Friend WithEvents FK_SATIS As System.Windows.Forms.Button
+    Friend WithEvents FK_PAKET_SERVIS As P_POS.MyBaslik
+    Friend WithEvents KAPAT As System.Windows.Forms.Label
+    Friend WithEvents YENILEYICI As System.Windows.Forms.Timer
+    Friend WithEvents SAG_MENU As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents GORUNUM_KAYDET As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents T1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents YENI_LOKASYONA_GONDER As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents T2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents IPTAL As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FK_FIS_ICERIGI As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PAKET_SERVIS_GRD As P_POS.DXSample.MyGridControl
+    Friend WithEvents PAKET_SERVIS_GW As P_POS.DXSample.MyGridView
+    Friend WithEvents TAB_KONTROL As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents PAKETLER As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents TableLayoutPanel1 As P_POS.MyTableLayoutPanel
+    Friend WithEvents CEVAPLANMAMIS_ARAMALAR As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents CEVAPSIZ As P_POS.DXSample.MyGridControl
+    Friend WithEvents CEVAPSIZ_GW As P_POS.DXSample.MyGridView
+    Friend WithEvents SAGMENU_CEV As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents GORUNUM_KAYDET_CEV As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents GORUSME_YAPILDI As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PANEL_CEVAPSIZLAR As P_POS.MyTableLayoutPanel
+    Friend WithEvents KT_SATIS As System.Windows.Forms.Button
+    Friend WithEvents ANA_PANEL_PAKET As P_POS.MyTableLayoutPanel
+    Friend WithEvents AksiyonPanel As P_POS.MyTableLayoutPanel
+    Friend WithEvents BASLIK_PANEL As P_POS.MyTableLayoutPanel
+    Friend WithEvents grupPanel As P_POS.MyTableLayoutPanel
+    Friend WithEvents tumuBtn As System.Windows.Forms.Button
+    Friend WithEvents kuryedebtn As System.Windows.Forms.Button
+    Friend WithEvents bekleyenlerbtn As System.Windows.Forms.Button
+    Friend WithEvents yemekSepetindenGelenBtn As System.Windows.Forms.Button
+    Friend WithEvents emextenGelenbtn As System.Windows.Forms.Button
+    Friend WithEvents telefonlaGelenBtn As System.Windows.Forms.Button
+    Friend WithEvents tumunusecBtn As System.Windows.Forms.Button
+    Friend WithEvents secimiKaldirBtn As System.Windows.Forms.Button
+    Friend WithEvents paketciIcinSec As System.Windows.Forms.Button
+    Friend WithEvents FK_FIS_ICERIGI_TT As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents YEMEK_SEPETI_TESLIM_EDILDI As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FK_YENILE As System.Windows.Forms.Button
+    Friend WithEvents panelKartlar As MyTableLayoutPanel
+    Friend WithEvents RedEdilenSayisi As Label
+    Friend WithEvents labelLokasyon As Label
+    Friend WithEvents TrendyoldanGelen As Button
+    Friend WithEvents ZAMAN As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents migrosGelenBtn As Button
+    Friend WithEvents KURYE_CAGIR As Button
+    Friend WithEvents KASAYA_NAKIT_YAZDIR_TIRE As ToolStripSeparator
+End Class

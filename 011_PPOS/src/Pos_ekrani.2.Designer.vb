@@ -1,0 +1,55 @@
+Partial Class Pos_ekrani
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LabelIskontoOncesiToplam As System.Windows.Forms.Label
+    Friend WithEvents LabelYapilanIskonto As System.Windows.Forms.Label
+    Friend WithEvents FIS_IKRAM As MyPosTahsilatButon
+    Friend WithEvents INDIRIM As System.Windows.Forms.Button
+    Friend WithEvents DockManager As QUALALIA.CustomDockManager
+    Friend WithEvents DockSatis As QUALALIA.CustomDockPanel
+    Friend WithEvents CustomDockPanel2_Container As DevExpress.XtraBars.Docking.ControlContainer
+    Friend WithEvents DockIslem As QUALALIA.CustomDockPanel
+    Friend WithEvents CustomDockPanel1_Container As DevExpress.XtraBars.Docking.ControlContainer
+    Friend WithEvents DockTahsilat As QUALALIA.CustomDockPanel
+    Friend WithEvents ControlContainer1 As DevExpress.XtraBars.Docking.ControlContainer
+    Friend WithEvents DockGrup As QUALALIA.CustomDockPanel
+    Friend WithEvents ControlContainer3 As DevExpress.XtraBars.Docking.ControlContainer
+    Friend WithEvents DockUrun As QUALALIA.CustomDockPanel
+    Friend WithEvents ControlContainer2 As DevExpress.XtraBars.Docking.ControlContainer
+    Friend WithEvents TAHSILAT_PANEL As MyFlowLayoutPanel
+    Friend WithEvents FiyatCarpani05 As System.Windows.Forms.Button
+    Friend WithEvents FiyatCarpani1 As System.Windows.Forms.Button
+    Friend WithEvents FiyatCarpani15 As System.Windows.Forms.Button
+    Friend WithEvents FiyatCarpani2 As System.Windows.Forms.Button
+    Friend WithEvents FiyatCarpani0200 As System.Windows.Forms.Button
+    Friend WithEvents FiyatCarpani0350 As System.Windows.Forms.Button
+    Friend WithEvents FiyatCarpani0750 As System.Windows.Forms.Button
+    Friend WithEvents FK_MUTFAK As System.Windows.Forms.Button
+    Friend WithEvents FK_ADISYON As System.Windows.Forms.Button
+    Friend WithEvents FK_IPTAL As System.Windows.Forms.Button
+    Friend WithEvents DUZELT As System.Windows.Forms.Button
+    Friend WithEvents SCROL_BASA_KONUMLAN As System.Windows.Forms.Button
+    Friend WithEvents SCROL_YUKARI As System.Windows.Forms.Button
+    Friend WithEvents SCROL_ASAGI As System.Windows.Forms.Button
+    Friend WithEvents SCROL_SONA_KONUMLAN As System.Windows.Forms.Button
+    Friend WithEvents UrunlerInAltindakiPanel As System.Windows.Forms.Panel
+    Friend WithEvents urunlerPanel As MyUrunlerPanel
+    Friend WithEvents SCROL_ORTAYA_KONUMLAN As System.Windows.Forms.Button
+    Friend WithEvents Tool_Tip As System.Windows.Forms.ToolTip
+    Friend WithEvents GARSONIYE_UYGULA As System.Windows.Forms.Button
+    Friend WithEvents secimiKaldirBtn As System.Windows.Forms.Button
+    Friend WithEvents TUMUNU_SEC As System.Windows.Forms.Button
+    Friend WithEvents CEKMECE As System.Windows.Forms.Button
+    Friend WithEvents PARK As MyPosTahsilatButon
+    Friend WithEvents FK_INDIRIM As MyPosTahsilatButon
+    Friend WithEvents ARTTIRIM As MyPosTahsilatButon
+    Friend WithEvents MIKTAR_DUZELT As System.Windows.Forms.Button
+    Friend WithEvents GIDER_PUSULASI As MyPosTahsilatButon
+    Friend WithEvents PAKET_SERVIS_SEC As System.Windows.Forms.Button
+    Friend WithEvents CEVAPSIZ As System.ComponentModel.BackgroundWorker
+    Friend WithEvents SAYICI As System.Windows.Forms.Timer
+    Friend WithEvents menuButton As MyPosTahsilatButon
+    Friend WithEvents TOPLAMLAR_PANEL As MyTableLayoutPanel
+    Friend WithEvents CARI_MASA_PANEL As MyTableLayoutPanel
+    Friend WithEvents SAG_PANEL As MyTableLayoutPanel
+End Class

@@ -1,0 +1,4 @@
+Partial Class Pos_ekrani
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,181 @@
+Imports P_POS
+Namespace Global.QUALALIA
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class KuponFrm
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(KuponFrm))
+        Me.anapanel = New QUALALIA.MyTableLayoutPanel()
+        Me.KUPON_NO = New DevExpress.XtraEditors.TextEdit()
+        Me.DRM = New System.Windows.Forms.Label()
+        Me.KUPON_NO_GIRINIZ = New System.Windows.Forms.Label()
+        Me.klavye = New System.Windows.Forms.Button()
+        Me.SEC = New System.Windows.Forms.Button()
+        Me.VAZGEC = New System.Windows.Forms.Button()
+        Me.anapanel.SuspendLayout()
+        CType(Me.KUPON_NO.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'anapanel
+        '
+        Me.anapanel.BackColor = System.Drawing.Color.White
+        Me.anapanel.ColumnCount = 3
+        Me.anapanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
+        Me.anapanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33334!))
+        Me.anapanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
+        Me.anapanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.anapanel.Controls.Add(Me.KUPON_NO, 0, 1)
+        Me.anapanel.Controls.Add(Me.DRM, 0, 2)
+        Me.anapanel.Controls.Add(Me.KUPON_NO_GIRINIZ, 0, 0)
+        Me.anapanel.Controls.Add(Me.klavye, 0, 3)
+        Me.anapanel.Controls.Add(Me.SEC, 1, 3)
+        Me.anapanel.Controls.Add(Me.VAZGEC, 2, 3)
+        Me.anapanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.anapanel.Location = New System.Drawing.Point(0, 0)
+        Me.anapanel.Margin = New System.Windows.Forms.Padding(0)
+        Me.anapanel.Name = "anapanel"
+        Me.anapanel.RowCount = 4
+        Me.anapanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 41.0!))
+        Me.anapanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 38.0!))
+        Me.anapanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.anapanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 40.0!))
+        Me.anapanel.Size = New System.Drawing.Size(500, 175)
+        Me.anapanel.TabIndex = 5
+        '
+        'KUPON_NO
+        '
+        Me.anapanel.SetColumnSpan(Me.KUPON_NO, 3)
+        Me.KUPON_NO.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.KUPON_NO.Location = New System.Drawing.Point(1, 42)
+        Me.KUPON_NO.Margin = New System.Windows.Forms.Padding(1, 1, 2, 0)
+        Me.KUPON_NO.Name = "KUPON_NO"
+        Me.KUPON_NO.Properties.Appearance.Font = New System.Drawing.Font("Segoe UI Semibold", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.KUPON_NO.Properties.Appearance.ForeColor = System.Drawing.Color.Black
+        Me.KUPON_NO.Properties.Appearance.Options.UseFont = True
+        Me.KUPON_NO.Properties.Appearance.Options.UseForeColor = True
+        Me.KUPON_NO.Properties.Appearance.Options.UseTextOptions = True
+        Me.KUPON_NO.Properties.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.NoBorder
+        Me.KUPON_NO.Properties.Mask.BeepOnError = True
+        Me.KUPON_NO.Size = New System.Drawing.Size(497, 34)
+        Me.KUPON_NO.TabIndex = 0
+        '
+        'DRM
+        '
+        Me.DRM.AutoSize = True
+        Me.anapanel.SetColumnSpan(Me.DRM, 3)
+        Me.DRM.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DRM.Font = New System.Drawing.Font("Segoe UI Semibold", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.DRM.Location = New System.Drawing.Point(3, 79)
+        Me.DRM.Name = "DRM"
+        Me.DRM.Size = New System.Drawing.Size(494, 20)
+        Me.DRM.TabIndex = 20
+        '
+        'KUPON_NO_GIRINIZ
+        '
+        Me.KUPON_NO_GIRINIZ.BackColor = System.Drawing.Color.White
+        Me.anapanel.SetColumnSpan(Me.KUPON_NO_GIRINIZ, 3)
+        Me.KUPON_NO_GIRINIZ.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.KUPON_NO_GIRINIZ.Font = New System.Drawing.Font("Segoe UI Semibold", 14.0!, System.Drawing.FontStyle.Bold)
+        Me.KUPON_NO_GIRINIZ.ForeColor = System.Drawing.Color.Black
+        Me.KUPON_NO_GIRINIZ.Location = New System.Drawing.Point(0, 0)
+        Me.KUPON_NO_GIRINIZ.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.KUPON_NO_GIRINIZ.Name = "KUPON_NO_GIRINIZ"
+        Me.KUPON_NO_GIRINIZ.Size = New System.Drawing.Size(500, 40)
+        Me.KUPON_NO_GIRINIZ.TabIndex = 16
+        Me.KUPON_NO_GIRINIZ.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'klavye
+        '
+        Me.klavye.BackColor = System.Drawing.Color.Crimson
+        Me.klavye.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.klavye.FlatAppearance.BorderSize = 0
+        Me.klavye.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.klavye.Image = CType(resources.GetObject("klavye.Image"), System.Drawing.Image)
+        Me.klavye.Location = New System.Drawing.Point(0, 100)
+        Me.klavye.Margin = New System.Windows.Forms.Padding(0, 1, 1, 1)
+        Me.klavye.Name = "klavye"
+        Me.klavye.Size = New System.Drawing.Size(165, 74)
+        Me.klavye.TabIndex = 18
+        Me.klavye.TabStop = False
+        Me.klavye.UseVisualStyleBackColor = False
+        '
+        'SEC
+        '
+        Me.SEC.BackColor = System.Drawing.Color.MediumSeaGreen
+        Me.SEC.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SEC.FlatAppearance.BorderSize = 0
+        Me.SEC.FlatAppearance.MouseOverBackColor = System.Drawing.Color.Black
+        Me.SEC.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.SEC.Font = New System.Drawing.Font("Segoe UI Semibold", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.SEC.ForeColor = System.Drawing.Color.White
+        Me.SEC.Image = Global.P_POS.My.Resources.Resources.ok
+        Me.SEC.Location = New System.Drawing.Point(166, 100)
+        Me.SEC.Margin = New System.Windows.Forms.Padding(0, 1, 1, 1)
+        Me.SEC.Name = "SEC"
+        Me.SEC.Size = New System.Drawing.Size(165, 74)
+        Me.SEC.TabIndex = 14
+        Me.SEC.TabStop = False
+        Me.SEC.UseVisualStyleBackColor = False
+        '
+        'VAZGEC
+        '
+        Me.VAZGEC.BackColor = System.Drawing.Color.Crimson
+        Me.VAZGEC.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.VAZGEC.FlatAppearance.BorderSize = 0
+        Me.VAZGEC.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.VAZGEC.Font = New System.Drawing.Font("Segoe UI Semibold", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.VAZGEC.ForeColor = System.Drawing.Color.White
+        Me.VAZGEC.Image = Global.P_POS.My.Resources.Resources.frmKapat
+        Me.VAZGEC.Location = New System.Drawing.Point(332, 100)
+        Me.VAZGEC.Margin = New System.Windows.Forms.Padding(0, 1, 1, 1)
+        Me.VAZGEC.Name = "VAZGEC"
+        Me.VAZGEC.Size = New System.Drawing.Size(167, 74)
+        Me.VAZGEC.TabIndex = 19
+        Me.VAZGEC.TabStop = False
+        Me.VAZGEC.UseVisualStyleBackColor = False
+        '
+        'KuponFrm
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(500, 175)
+        Me.Controls.Add(Me.anapanel)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.Name = "KuponFrm"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "KuponFrm"
+        Me.anapanel.ResumeLayout(False)
+        Me.anapanel.PerformLayout()
+        CType(Me.KUPON_NO.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents anapanel As QUALALIA.MyTableLayoutPanel
+    Friend WithEvents klavye As System.Windows.Forms.Button
+    Friend WithEvents VAZGEC As System.Windows.Forms.Button
+    Friend WithEvents SEC As System.Windows.Forms.Button
+    Friend WithEvents KUPON_NO As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents DRM As System.Windows.Forms.Label
+    Friend WithEvents KUPON_NO_GIRINIZ As System.Windows.Forms.Label
+End Class
+End Namespace

@@ -1,0 +1,4 @@
+Partial Class TahsilatFrm
+	Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,52 @@
+Partial Class TahsilatFrm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ParaUstuDovizKur As MyDovizLabel
+    Friend WithEvents ParaUstuDoviz As DevExpress.XtraEditors.LookUpEdit
+    Friend WithEvents bn As System.Windows.Forms.Button
+    Friend WithEvents b0 As System.Windows.Forms.Button
+    Friend WithEvents b9 As System.Windows.Forms.Button
+    Friend WithEvents b8 As System.Windows.Forms.Button
+    Friend WithEvents b7 As System.Windows.Forms.Button
+    Friend WithEvents b4 As System.Windows.Forms.Button
+    Friend WithEvents b5 As System.Windows.Forms.Button
+    Friend WithEvents b6 As System.Windows.Forms.Button
+    Friend WithEvents b1 As System.Windows.Forms.Button
+    Friend WithEvents C As System.Windows.Forms.Button
+    Friend WithEvents b2 As System.Windows.Forms.Button
+    Friend WithEvents txtParaTutari As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtTahsilatTutari As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents b3 As System.Windows.Forms.Button
+    Friend WithEvents ODEME_IPTAL As System.Windows.Forms.Button
+    Friend WithEvents TAHSILAT_INDIRIMI As System.Windows.Forms.Button
+    Friend WithEvents TahsilatDoviz As DevExpress.XtraEditors.LookUpEdit
+    Friend WithEvents TahsilatDovizKur As MyDovizLabel
+    Friend WithEvents PARA As System.Windows.Forms.Label
+    Friend WithEvents TUTAR As System.Windows.Forms.Label
+    Friend WithEvents PARAUSTU As System.Windows.Forms.Label
+    Friend WithEvents txtTahsilIcinGelenTutar As MyNumericLabelControl
+    Friend WithEvents YEREL_PARA_TURU As System.Windows.Forms.Label
+    Friend WithEvents txtYerelParaUstu As System.Windows.Forms.Label
+    Friend WithEvents txtParaUstuTutar As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents bn10 As System.Windows.Forms.Button
+    Friend WithEvents bn20 As System.Windows.Forms.Button
+    Friend WithEvents bn50 As System.Windows.Forms.Button
+    Friend WithEvents bn100 As System.Windows.Forms.Button
+    Friend WithEvents bn200 As System.Windows.Forms.Button
+    Friend WithEvents bn1 As System.Windows.Forms.Button
+    Friend WithEvents bn5 As System.Windows.Forms.Button
+    Friend WithEvents TolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents TABKONTROL As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents FIS As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents DIGER As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents BELGE_TIPI As System.Windows.Forms.Label
+    Friend WithEvents BELGE_NUMARASI As System.Windows.Forms.Label
+    Friend WithEvents VERGI_NUMARASI As System.Windows.Forms.Label
+    Friend WithEvents txtFisNumarasiTxt As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents SERI_NO As System.Windows.Forms.Label
+    Friend WithEvents txtSeriNoTxt As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtENAZ_7_KAREKTER As System.Windows.Forms.Label
+    Friend WithEvents txtONVEYA_11_KAREKTER As System.Windows.Forms.Label
+    Friend WithEvents KLAVYE_XX As System.Windows.Forms.Button
+    Friend WithEvents CP As System.Windows.Forms.Button
+End Class
