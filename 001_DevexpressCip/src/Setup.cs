@@ -9,6 +9,25 @@ namespace Devexpress.Cip
         public string status;
         public event EventHandler<Sonuc> OnNumaraGeldi;
         public event EventHandler<Register> OnIsRegister;
+        public Setup()
+        {
+            AbtoPhone = new CAbtoPhone();
+            AbtoPhone.OnIncomingCall += AbtoPhone_OnIncomingCall;
+            AbtoPhone.OnRegistered += AbtoPhone_OnRegistered;
+        }
+        // status becomes "OK" once the phone accepts the registration, else the failure message.
+        public void Registers(string domain, string user, string password)
+        {
+            try
+            {
+                AbtoPhone.Register(domain, user, password);
+                status = "OK";
+            }
+            catch (Exception x)
+            {
+                status = x.Message;
+            }
+        }
         private void AbtoPhone_OnIncomingCall(string adress, int lineId)
         {
             try

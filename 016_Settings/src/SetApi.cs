@@ -112,6 +112,15 @@ namespace Settings
         }
 
         /// <summary>
+        /// Hands the setup screens a DetailSetApi over the same tables, so its saves and this
+        /// instance's getters see one set of settings.
+        /// </summary>
+        public DetailSetApi GetDetailSetApi()
+        {
+            return new DetailSetApi(this.vatTable, this.sectTable, this.prdTable, this.otherSettings);
+        }
+
+        /// <summary>
         /// The getters return the live lists, so changes made by the caller alter the settings in
         /// memory but reach disk only through a SaveAll method.
         /// </summary>
@@ -198,10 +207,10 @@ namespace Settings
             }
             if (errorCode == 0)
             {
-                // Clearing first and then copying only entries with SectionId up to
-                // MAX_SECTION_COUNT means out-of-range sections are dropped silently while the
-                // call still returns 0.
-                this.sectTable.Sections.Clear();
+                // Starting a new list (the caller may pass back the live one from GetAllSections)
+                // and copying only entries with SectionId up to MAX_SECTION_COUNT means
+                // out-of-range sections are dropped silently while the call still returns 0.
+                this.sectTable.Sections = new List<Section>();
                 for (int i = 0; i < sections.Count; i++)
                 {
                     if (sections[i].SectionId <= MAX_SECTION_COUNT)
@@ -227,7 +236,7 @@ namespace Settings
             }
             if (errorCode == 0)
             {
-                this.vatTable.VatGroups.Clear();
+                this.vatTable.VatGroups = new List<VatGroup>();
                 for (int i = 0; i < vatGroups.Count; i++)
                 {
                     if (vatGroups[i].VatGrpNo <= MAX_VATGRP_COUNT)
@@ -255,7 +264,7 @@ namespace Settings
                 errorCode = -1;
             if (errorCode == 0)
             {
-                this.otherSettings.HeadLines.Clear();
+                this.otherSettings.HeadLines = new List<LineInfo>();
                 for (int i = 0; i < lines.Count; i++)
                 {
                     // Only an upper bound is checked, so zero or negative line numbers are kept.
@@ -275,7 +284,7 @@ namespace Settings
                 errorCode = -1;
             if (errorCode == 0)
             {
-                this.otherSettings.FootLines.Clear();
+                this.otherSettings.FootLines = new List<LineInfo>();
                 for (int i = 0; i < lines.Count; i++)
                 {
                     if (lines[i].LineNo <= MAX_FOOTLINE_COUNT)
@@ -294,7 +303,7 @@ namespace Settings
                 errorCode = -1;
             if (errorCode == 0)
             {
-                this.otherSettings.Cashiers.Clear();
+                this.otherSettings.Cashiers = new List<Cashier>();
                 for (int i = 0; i < cashiers.Count; i++)
                 {
                     if (cashiers[i].Id <= MAX_CASHIER_COUNT)
@@ -313,7 +322,7 @@ namespace Settings
                 errorCode = -1;
             if (errorCode == 0)
             {
-                this.otherSettings.Exchanges.Clear();
+                this.otherSettings.Exchanges = new List<Exchange>();
                 for (int i = 0; i < exchanges.Count; i++)
                 {
                     if (exchanges[i].Id <= MAX_EXCHANGE_COUNT)
@@ -332,7 +341,7 @@ namespace Settings
                 errorCode = -1;
             if (errorCode == 0)
             {
-                this.otherSettings.OtherPayments.Clear();
+                this.otherSettings.OtherPayments = new List<OtherPayType>();
                 for (int i = 0; i < otherPayments.Count; i++)
                 {
                     if (otherPayments[i].Id <= MAX_OTHER_PAYMENT_COUNT)
