@@ -4,7 +4,7 @@ using System.Data;
 using System.Text;
 using System.Threading;
 using System.Windows.Forms;
-using GmpSampleSim;
+using GMPSmartDLLNet;
 using static System.Convert;
 
 namespace SYBENO
@@ -166,12 +166,12 @@ namespace SYBENO
             status = GMPSmartDLL.FP3_Start(_currentInterface, ref ReferansNumarasi, 0, uniqueId, uniqueId.Length, null, 0, null, 0, 60000);
             switch (status)
             {
-                case (uint)GmpSampleSim.RETURN_CODE.GMP_OPEN_TICKET_EXIST:
+                case (uint)RETURN_CODE.GMP_OPEN_TICKET_EXIST:
                     _result = FisiKapat();
                     _result.Mesaj = "Eşleşti";
                     _result.Onay = true;
                     break;
-                case (uint) GmpSampleSim.RETURN_CODE.GMP_OK:
+                case (uint) RETURN_CODE.GMP_OK:
                     _result.Mesaj = "Eşleşti";
                     _result.Onay = true;
                     break;
@@ -242,7 +242,7 @@ namespace SYBENO
                 yeniReferans = 0;
                 byte[] altUye = new[] { (byte)'T', (byte)'T', (byte)'T', (byte)'T', (byte)'T', (byte)'T', (byte)'T' };
                 status = GMPSmartDLL.FP3_Start(_currentInterface, ref yeniReferans, 0, new byte[24], 24, _tsmSign, _tsmSign?.Length ?? 0, altUye, altUye.Length, 10000);
-                if (status == (uint)GmpSampleSim.RETURN_CODE.GMP_OPEN_TICKET_EXIST)
+                if (status == (uint)RETURN_CODE.GMP_OPEN_TICKET_EXIST)
                 {
                     _result = FisIptal(yeniReferans);
                     _result = FisiKapat(yeniReferans);
