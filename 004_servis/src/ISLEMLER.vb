@@ -326,7 +326,7 @@ Public Class ISLEMLER
                 Try
                     RaiseEvent Mesaj("Dosya indiriliyor")
                     My.Computer.Network.DownloadFile(
-                    "https://www.vendor.example/Erp12/" + dosya,
+                    System.Configuration.ConfigurationManager.AppSettings("IndirmeAdresi") + dosya,
                     Application.StartupPath + "/" + dosya, "", "", True, 500, True)
                     Return True
                 Catch ex As Exception

@@ -4,14 +4,15 @@ Imports System.Data.SqlClient
 Imports System.Security.Cryptography
 Imports System.Net.Sockets
 Module Modul
-    Public DecimalSeparator As Char
+    ' DataLayer.BolgeselSayi reads numbers in the separator the machine's culture writes them with.
+    Public DecimalSeparator As Char = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
     Public DecimalGrupSeparator As Char
     Public Const EXE_VERSIYONU As Int32 = 481
     Function IsConnectionNet() As Boolean
         Try
             If My.Computer.Network.IsAvailable Then
 
-                Return My.Computer.Network.Ping("8.8.8.8")
+                Return My.Computer.Network.Ping(System.Configuration.ConfigurationManager.AppSettings("PingAdresi"))
             End If
             Return False
         Catch

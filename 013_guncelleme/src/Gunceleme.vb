@@ -31,8 +31,17 @@ Public Class Gunceleme
     Public Shared Sub BindConfiguration(ByVal KIM As String)
         Dim dosyayolu As String = System.IO.Path.GetDirectoryName(AppDomain.CurrentDomain.GetData("APP_CONFIG_FILE").ToString)
         AppDomain.CurrentDomain.SetData("APP_CONFIG_FILE", Path.Combine(dosyayolu, KIM))
+        ' Mono reads the file named in the domain's own setup, not APP_CONFIG_FILE.
+        Dim monoKurulum = GetType(AppDomain).GetProperty("SetupInformationNoCopy", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If monoKurulum IsNot Nothing Then CType(monoKurulum.GetValue(AppDomain.CurrentDomain), AppDomainSetup).ConfigurationFile = Path.Combine(dosyayolu, KIM)
     End Sub
     Private Shared Sub ResetConfiguration()
+        ' Mono has none of the fields below: its configuration system is "configSystem", and a new one reads the file again.
+        Dim monoSistem = GetType(System.Configuration.ConfigurationManager).GetField("configSystem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        If monoSistem IsNot Nothing Then
+            monoSistem.SetValue(Nothing, Activator.CreateInstance(monoSistem.GetValue(Nothing).GetType(), True))
+            Return
+        End If
         GetType(System.Configuration.ConfigurationManager).GetField("s_initState", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, 0)
         GetType(System.Configuration.ConfigurationManager).GetField("s_configSystem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
         GetType(System.Configuration.ConfigurationManager).Assembly.GetTypes().Where(Function(x) x.FullName = "System.Configuration.ClientConfigPaths").First().GetField("s_current", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
@@ -62,7 +71,7 @@ Public Class Gunceleme
             If ANA_MAKINAMI = True Or AZURE.Checked = True Then
                 If IO.File.Exists(Application.StartupPath & "/script.txt") = False Then
                     Try
-                        My.Computer.Network.DownloadFile("http://www.updates.example/Erp12/old/script.txt", Application.StartupPath & "/script.txt", "", "", True, 500, True)
+                        My.Computer.Network.DownloadFile(My.Settings.GuncellemeAdresi & "old/script.txt", Application.StartupPath & "/script.txt", "", "", True, 500, True)
                     Catch ex As Exception
                         durum = False
                     End Try
@@ -106,7 +115,7 @@ Public Class Gunceleme
                     If File.Exists("C:\GUNCEL\guncel.rar") = True Then
                         File.Delete("C:\GUNCEL\guncel.rar")
                     End If
-                    My.Computer.Network.DownloadFile("http://www.updates.example/Erp12/old/guncel.rar", "C:\GUNCEL\guncel.rar", "", "", True, 500, True)
+                    My.Computer.Network.DownloadFile(My.Settings.GuncellemeAdresi & "old/guncel.rar", "C:\GUNCEL\guncel.rar", "", "", True, 500, True)
                     UnRar(Application.StartupPath & "\", "C:\GUNCEL\guncel.rar")
                     If Environment.Is64BitProcess = True Then
                         If File.Exists(Application.StartupPath & "/Erp12-64.exe") Then
@@ -146,7 +155,7 @@ Public Class Gunceleme
             If ANA_MAKINAMI = True Then
                 If IO.File.Exists(Application.StartupPath & "/script.txt") = False Then
                     Try
-                        My.Computer.Network.DownloadFile("http://www.updates.example/Erp12/script.txt", Application.StartupPath & "/script.txt", "", "", True, 500, True)
+                        My.Computer.Network.DownloadFile(My.Settings.GuncellemeAdresi & "script.txt", Application.StartupPath & "/script.txt", "", "", True, 500, True)
                     Catch ex As Exception
                         durum = False
                     End Try
@@ -190,7 +199,7 @@ Public Class Gunceleme
                     If File.Exists("C:\GUNCEL\guncel.rar") = True Then
                         File.Delete("C:\GUNCEL\guncel.rar")
                     End If
-                    My.Computer.Network.DownloadFile("http://www.updates.example/Erp12/guncel.rar", "C:\GUNCEL\guncel.rar", "", "", True, 500, True)
+                    My.Computer.Network.DownloadFile(My.Settings.GuncellemeAdresi & "guncel.rar", "C:\GUNCEL\guncel.rar", "", "", True, 500, True)
                     UnRar(Application.StartupPath & "\", "C:\GUNCEL\guncel.rar")
                 End If
             Catch ex As Exception
@@ -240,7 +249,7 @@ Public Class Gunceleme
     Function internet_baglantisi_varmi() As Boolean
         Try
             If My.Computer.Network.IsAvailable Then
-                Return My.Computer.Network.Ping("8.8.8.8")
+                Return My.Computer.Network.Ping(My.Settings.PingAdresi)
             End If
             Return False
         Catch
