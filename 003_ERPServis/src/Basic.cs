@@ -16,6 +16,8 @@ namespace ERPServis
         public static List<ITask> taskList = new List<ITask>();
         public static Thread threadTaskControl;
         public static EmailHesap erpEmailHesap;       
+        /// <summary>The service folder, ending with a separator (Mono's service host gives BaseDirectory without one).</summary>
+        public static string ServicePath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd('\\', '/') + Path.DirectorySeparatorChar;
 
         internal static void ServiceSettingRead()
         {
@@ -26,7 +28,7 @@ namespace ERPServis
         public static void erpDataBaseListLoad()
         {
 
-            string serviceSettingName = AppDomain.CurrentDomain.BaseDirectory.ToString() + "Servis.Set";
+            string serviceSettingName = Basic.ServicePath + "Servis.Set";
             if (File.Exists(serviceSettingName))
             {
                 string[] lines = File.ReadAllLines(serviceSettingName);
@@ -53,7 +55,7 @@ namespace ERPServis
                 if (dbList.Count > 0) return;
             }
 
-            string erpConfigFileName = AppDomain.CurrentDomain.BaseDirectory.ToString() + "Erp12.exe.config";
+            string erpConfigFileName = Basic.ServicePath + "Erp12.exe.config";
             if (File.Exists(erpConfigFileName))
             {
                 LoadDbList(erpConfigFileName);
@@ -90,7 +92,7 @@ namespace ERPServis
 
         public static string GetStaticIp()
         {
-            string url = "http://checkip.dyndns.org";
+            string url = System.Configuration.ConfigurationManager.AppSettings["StatikIpKontrolUrl"];
             System.Net.WebClient c = new System.Net.WebClient();
           
             try
@@ -123,7 +125,7 @@ namespace ERPServis
             {
                 using (WebClient client = new WebClient())
                 {
-                    var url = @"http://203.0.113.10/KasaCepteYuklenecek/outLineEntry.php?servistenGelenKullaniciAdi=" + staticIpUserName + "&servistenGelenSifre=" + staticIpPassword + "&servistenGelenIpAdresi=" + yeniIp+"&servistenGelenPort="+staticIpDbPort ;
+                    var url = System.Configuration.ConfigurationManager.AppSettings["KasaCepteIpUrl"] + "?servistenGelenKullaniciAdi=" + staticIpUserName + "&servistenGelenSifre=" + staticIpPassword + "&servistenGelenIpAdresi=" + yeniIp+"&servistenGelenPort="+staticIpDbPort ;
                     if (client.DownloadString(url) == "Serverda Ip Basariyla Degistirildi!")
                     {
                         dl.Exec(dbi,"DROP VIEW VKASACEPTEIP");

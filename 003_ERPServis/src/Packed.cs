@@ -68,7 +68,7 @@ namespace ERPServis
         public void Send(Packed Pk)
         {
 
-            var client = new RestClient("https://www.report-portal.example/Data/SetRaporServis.php");
+            var client = new RestClient(System.Configuration.ConfigurationManager.AppSettings["KasaCepteRaporUrl"]);
             RestRequest request = new RestRequest(Method.POST);
             request.RequestFormat = DataFormat.Json;
 

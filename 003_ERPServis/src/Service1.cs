@@ -30,11 +30,15 @@ namespace ERPServis
             {
                 foreach (var item in Basic.taskList)
                 {
-                    if (item.taskThread.ThreadState == ThreadState.Running)
+                    if (item.taskThread != null && item.taskThread.IsAlive)
                     {
                         item.taskThread.Abort();
                     }
                 }
+            }
+            if (Basic.threadTaskControl != null && Basic.threadTaskControl.IsAlive)
+            {
+                Basic.threadTaskControl.Abort();
             }
 
             Log.Add("Servis Durdu");

@@ -7,7 +7,7 @@ using System.Threading;
 namespace ERPServis
 {
     /// <summary>
-    /// The three instances in tasks are only templates for their setKey and Name; taskCreate builds
+    /// The instances in tasks are only templates for their setKey and Name; taskCreate builds
     /// fresh ones per database.
     /// </summary>
     class taskManager
@@ -18,6 +18,12 @@ namespace ERPServis
             tasks.Add(new taskMaliyetlendir());
             tasks.Add(new taskKasaCepteCiroGonder());
             tasks.Add(new taskStatikIpGonder());
+            tasks.Add(new taskKasaCepteAcikFisler());
+            tasks.Add(new taskZenlenixMiktar());
+            tasks.Add(new taskEFaturaGonder());
+            tasks.Add(new taskEIrsaliyeGonder());
+            tasks.Add(new taskEMustahsilGonder());
+            tasks.Add(new taskBurdanbiStok());
         }
 
 
@@ -109,6 +115,7 @@ namespace ERPServis
         {
             Thread thread = new Thread(this.messageCommandControl);
             thread.Name = "Mesaj Kontrol";
+            thread.IsBackground = true;
             thread.Start();
         }
 
@@ -116,7 +123,7 @@ namespace ERPServis
         {
             try
             {
-                string filePath = AppDomain.CurrentDomain.BaseDirectory + "Cmd.Txt";
+                string filePath = Basic.ServicePath + "Cmd.Txt";
                 while (true)
                 {
                     if (File.Exists(filePath))
@@ -145,7 +152,7 @@ namespace ERPServis
         /// </summary>
         void MessageRun(string messageText)
         {
-            string filePath = AppDomain.CurrentDomain.BaseDirectory + "Result.Txt";
+            string filePath = Basic.ServicePath + "Result.Txt";
             if (messageText.StartsWith("Task"))
             {
                 ThreadControlList();
@@ -207,7 +214,10 @@ namespace ERPServis
                             }
                             else
                             {
-                                Log.Add("            --> " + task.Name, " -- ", "");
+                                ITask T5 = (ITask)Activator.CreateInstance(task.GetType());
+                                T5.selectdb = db;
+                                Basic.taskList.Add(T5);
+                                Log.Add("            --> " + task.Name, " OK ", "");
                             }
 
                         }
@@ -232,13 +242,13 @@ namespace ERPServis
         {
             if (Basic.taskList.Count > 0)
             {
-                string filePath = AppDomain.CurrentDomain.BaseDirectory + "TaskList.Txt";
+                string filePath = Basic.ServicePath + "TaskList.Txt";
                 StringBuilder sb = new StringBuilder();
                 sb.Append(Environment.NewLine);
-                sb.AppendLine("Basic Task Control" + Basic.threadTaskControl.ThreadState.ToString());
+                sb.AppendLine("Basic Task Control" + Basic.threadTaskControl?.ThreadState.ToString());
                 foreach (ITask item in Basic.taskList)
                 {
-                    sb.AppendLine(item.Name + " > " + item.selectdb.Name + " > " + item.taskThread.ThreadState.ToString());
+                    sb.AppendLine(item.Name + " > " + item.selectdb.Name + " > " + item.taskThread?.ThreadState.ToString());
                 }
                 Log.AddFile(filePath, "Task List", sb.ToString(), "");
             }

@@ -31,7 +31,7 @@ Public Class Belge
         ''' person to count as filled.
         ''' </summary>
         Public Function PersonIsEmpty() As Boolean
-            Return IsEmpty(Me.SevkPersonelAdi) OrElse IsEmpty(Me.SevkPersonelSoyadi) OrElse IsEmpty(Me.SevkPersonelTckn)
+            Return Me.SevkPersonelAdi.IsEmpty OrElse Me.SevkPersonelSoyadi.IsEmpty OrElse Me.SevkPersonelTckn.IsEmpty
         End Function
     ''' <summary>
     ''' Must be set before it is read, because _musteriAd starts as Nothing. Every "&amp;" is
@@ -524,9 +524,9 @@ Public Class Belge
         kargo = New KargoCarisi(Me)
 
 
-        If IsEmpty(kargo.Il) Then Throw New UtilityException("Soför bilgileri VEYA Kargo carisinin bilgileri dolu olmalıdır", "AliciBilgileri.GerKargoBilgileri")
-        If IsEmpty(kargo.Ilce) Then Throw New UtilityException("Soför bilgileri VEYA Kargo carisinin bilgileri dolu olmalıdır", "AliciBilgileri.GerKargoBilgileri")
-        If IsEmpty(kargo.Ulke) Then Throw New UtilityException("Soför bilgileri VEYA Kargo carisinin bilgileri dolu olmalıdır", "AliciBilgileri.GerKargoBilgileri")
+        If kargo.Il.IsEmpty Then Throw New UtilityException("Soför bilgileri VEYA Kargo carisinin bilgileri dolu olmalıdır", "AliciBilgileri.GerKargoBilgileri")
+        If kargo.Ilce.IsEmpty Then Throw New UtilityException("Soför bilgileri VEYA Kargo carisinin bilgileri dolu olmalıdır", "AliciBilgileri.GerKargoBilgileri")
+        If kargo.Ulke.IsEmpty Then Throw New UtilityException("Soför bilgileri VEYA Kargo carisinin bilgileri dolu olmalıdır", "AliciBilgileri.GerKargoBilgileri")
         Return kargo
     End Function
     Private Sub SetVergiler()

@@ -1,7 +1,7 @@
 Imports System.Globalization
 Imports System.Text
 
-Public Class CastConvert
+Partial Public Class CastConvert
     Private Shared _instance As CastConvert
     Private Shared ReadOnly Lock As New Object()
 

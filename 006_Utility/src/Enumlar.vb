@@ -93,4 +93,19 @@ Public Class Enumlar
         E_MUSTAHSIL = 5
     End Enum
 
+    ''' <summary>
+    ''' Sending state of an e-document row (POS_GECICI_EGONDER.STATUS): 1 accepted, 2 not accepted.
+    ''' </summary>
+    Public Enum EbelgeStatus As Integer
+        Kabul = 1
+        KabulEdilmedi = 2
+    End Enum
+
+    ''' <summary>
+    ''' Receipt types of POS sales; INVOICEW (4) is the e-receipt default.
+    ''' </summary>
+    Public Enum FisTuru As Integer
+        INVOICEW = 4
+    End Enum
+
 End Class

@@ -10,7 +10,7 @@ Public Class ExBool
             Return If(_value = 1, True, False)
         End Get
         Set(value As Boolean)
-            _value = Sabitler.Conv.CInt_(value, 0)
+            _value = If(value, 1, 0)
         End Set
     End Property
 

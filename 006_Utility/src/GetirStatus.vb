@@ -116,7 +116,7 @@ Public Class GetirStatus
             Await GetirLogin.GetInstance.Init()
             If GetirLogin.GetInstance.IsError.IsEmpty() Then
                 If Not IsNothing(GetirLogin.GetInstance.Login) Then
-                    If NotEmpty(GetirLogin.GetInstance.Login.token) Then
+                    If GetirLogin.GetInstance.Login.token.NotEmpty Then
                         ' Without a cancelBody an empty body is posted. This StringContent
                         ' constructor labels the body text/plain, not JSON.
                         Dim content As HttpContent = New StringContent(If(Not IsNothing(cancelBody), JsonConvert.SerializeObject(cancelBody), ""), Encoding.UTF8)
@@ -158,7 +158,7 @@ Public Class GetirStatus
             Await GetirLogin.GetInstance.Init()
             If GetirLogin.GetInstance.IsError.IsEmpty() Then
                 If Not IsNothing(GetirLogin.GetInstance.Login) Then
-                    If NotEmpty(GetirLogin.GetInstance.Login.token) Then
+                    If GetirLogin.GetInstance.Login.token.NotEmpty Then
                         Dim content As HttpContent = New StringContent("", Encoding.UTF8)
                         Using httpClient As New HttpClient
                             httpClient.DefaultRequestHeaders.Accept.Add(New System.Net.Http.Headers.MediaTypeWithQualityHeaderValue("application/json"))
@@ -200,7 +200,7 @@ Public Class GetirStatus
             Await GetirLogin.GetInstance.Init()
             If GetirLogin.GetInstance.IsError.IsEmpty() Then
                 If Not IsNothing(GetirLogin.GetInstance.Login) Then
-                    If NotEmpty(GetirLogin.GetInstance.Login.token) Then
+                    If GetirLogin.GetInstance.Login.token.NotEmpty Then
                         Using httpClient As New HttpClient
                             httpClient.DefaultRequestHeaders.Accept.Add(New System.Net.Http.Headers.MediaTypeWithQualityHeaderValue("application/json"))
                             httpClient.DefaultRequestHeaders.Add("token", GetirLogin.GetInstance.Login.token)
@@ -239,7 +239,7 @@ Public Class GetirStatus
             Await GetirLogin.GetInstance.Init()
             If GetirLogin.GetInstance.IsError.IsEmpty() Then
                 If Not IsNothing(GetirLogin.GetInstance.Login) Then
-                    If NotEmpty(GetirLogin.GetInstance.Login.token) Then
+                    If GetirLogin.GetInstance.Login.token.NotEmpty Then
                         Using httpClient As New HttpClient
                             httpClient.DefaultRequestHeaders.Accept.Add(New System.Net.Http.Headers.MediaTypeWithQualityHeaderValue("application/json"))
                             httpClient.DefaultRequestHeaders.Add("token", GetirLogin.GetInstance.Login.token)

@@ -32,4 +32,11 @@ Public Class Log
         Return False
     End Function
 
+    ''' <summary>
+    ''' Writes the message to the log file, like Log.
+    ''' </summary>
+    Public Function cv(ByVal hatan As String, Optional nerden As String = "") As Boolean
+        Return Log(hatan, nerden)
+    End Function
+
 End Class

@@ -27,7 +27,7 @@ Public Class LuceneEngine
     Private ReadOnly _analyzer As Analyzer
     Private _indexWriter As IndexWriter
     Private _indexSearcher As IndexSearcher
-    Private _document As Document
+    Private _document As Lucene.Net.Documents.Document
     Private _queryParser As QueryParser
     Private _query As Query
     Private ReadOnly _directory As Directory
@@ -91,7 +91,7 @@ Public Class LuceneEngine
         _indexWriter = New IndexWriter(ldir, _analyzer, IndexWriter.MaxFieldLength.UNLIMITED)
         Using _indexWriter
             For Each product As Product In producs
-                _document = New Document()
+                _document = New Lucene.Net.Documents.Document()
                 ' Syllables are appended before the property loop so the stored Name field carries
                 ' them, e.g. "kale" becomes "kale ka le".
                 product.Name &= " " & CumleHeceleme(product.Name)
@@ -108,11 +108,11 @@ Public Class LuceneEngine
             _indexWriter.Optimize()
             _indexWriter.Commit()
         End Using
-        ' The old index is deleted before the temp folder takes its name; RenameDirectory takes
-        ' only the new name, not a path.
+        ' The old index is deleted before the temp folder takes its place. The move names the
+        ' whole target path, so it lands where _directory reads on every host.
         If My.Computer.FileSystem.DirectoryExists("C:\LuceneIndex") Then System.IO.Directory.Delete("C:\LuceneIndex", True)
         If My.Computer.FileSystem.DirectoryExists("C:\LuceneIndexTemp") Then _
-            My.Computer.FileSystem.RenameDirectory("C:\LuceneIndexTemp", "LuceneIndex")
+            System.IO.Directory.Move("C:\LuceneIndexTemp", "C:\LuceneIndex")
     End Sub
 
     Public Function Search([field] As String, keyword As String) As List(Of Long)

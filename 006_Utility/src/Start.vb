@@ -32,6 +32,7 @@ Module Sabitler
         End If
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Friend Function Tcn(ByVal tc As String) As Boolean
         If Not IsNumeric(tc) = True Or Not tc.Length = 11 Then
             Return False
@@ -68,6 +69,7 @@ Module Sabitler
         End If
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Friend Function Vkn(ByVal vn As String) As Boolean
         If Not IsNumeric(vn) = True Or Not vn.Length = 10 Then
             Return False

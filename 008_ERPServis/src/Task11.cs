@@ -1,4 +1,3 @@
-using BitFactory.Logging;
 using Newtonsoft.Json;
 using RestSharp;
 using System;
@@ -18,6 +17,7 @@ namespace ERPServis
         public DateTime startTime { get; set; }
         public char setKey { get; set; }
 
+        void ITask.Start() { StartAsync(); }
         public void StartAsync()
         {
             if (taskThread == null)
@@ -58,7 +58,7 @@ namespace ERPServis
                                                     | SecurityProtocolType.Tls12;
 
 
-                        var client = new RestClient("http://www.cashregister.example/data/outLineEntry.php");
+                        var client = new RestClient(System.Configuration.ConfigurationManager.AppSettings["KasaCepteStatikIpUrl"]);
 
                         var request = new RestRequest(Method.POST);
                         request.RequestFormat = DataFormat.Json;
@@ -83,9 +83,9 @@ namespace ERPServis
 
                     }
                 }
-                catch (Exception)
+                catch (Exception ex)
                 {
-                    throw;
+                    Log.Add("Hata", Name, ex.Message);
                 }
 
 

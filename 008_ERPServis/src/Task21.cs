@@ -1,4 +1,3 @@
-using BitFactory.Logging;
 using Newtonsoft.Json;
 using System;
 using System.Data;
@@ -45,6 +44,7 @@ namespace ERPServis
             }
         }
 
+        void ITask.Start() { StartAsync(); }
         public void StartAsync()
         {
             ProcedureKontrol();
@@ -155,7 +155,7 @@ namespace ERPServis
 
                 HttpContent cont = new StringContent(Json, Encoding.UTF8, "application/json");
 
-                var result = client.PostAsync("http://www.webstore.example/" + NorsatiaPaket + "/Classes/Data/veri.php", cont).Result;
+                var result = client.PostAsync(System.Configuration.ConfigurationManager.AppSettings["ZenlenixWebUrl"] + NorsatiaPaket + "/Classes/Data/veri.php", cont).Result;
 
                 var conte = result.Content.ReadAsStringAsync().Result;
 

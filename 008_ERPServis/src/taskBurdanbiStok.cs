@@ -23,7 +23,7 @@ namespace ERPServis
     /// One task instance works on a single database, given by selectdb, which must be set before
     /// StartAsync because every step uses it.
     /// </summary>
-    public class taskBurdanbiStok : ITask
+    class taskBurdanbiStok : ITask
     {
         /// <summary>
         /// The file holds the stock list from the last accepted send; GetStockList compares fresh
@@ -50,6 +50,7 @@ namespace ERPServis
         public DateTime startTime { get; set; }
         public char setKey { get; set; }
 
+        void ITask.Start() { StartAsync(); }
         /// <summary>
         /// Runs in order: the SQL objects first, so the loop's EXEC calls find them; then login;
         /// then the worker thread. The thread is created only once and reused after that.

@@ -13,10 +13,11 @@ using System.Collections.Generic;
 using System.Data;
 using System.Linq;
 using System.Threading;
+using Extensions;
 
 namespace ERPServis
 {
-    public class taskEFaturaGonder : ITask
+    class taskEFaturaGonder : ITask
     {
         public string Name { get; set; }
         /// <summary>
@@ -87,6 +88,7 @@ namespace ERPServis
                 Basic.DL.Exec(selectdb, _procedure_command);
             }            
         }
+        void ITask.Start() { StartAsync(); }
         /// <summary>
         /// The procedure check runs on the calling thread before the worker starts, so the first
         /// pass can already execute it. The thread name joins the task name and database name, e.g.

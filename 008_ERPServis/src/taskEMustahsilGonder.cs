@@ -12,10 +12,11 @@ using System.Collections.Generic;
 using System.Data;
 using System.Linq;
 using System.Threading;
+using Extensions;
 
 namespace ERPServis
 {
-    public class taskEMustahsilGonder : ITask
+    class taskEMustahsilGonder : ITask
     {
         public string Name { get; set; }
         public int Periot { get; set; }
@@ -35,6 +36,7 @@ namespace ERPServis
             setKey = '7';
         }
 
+        void ITask.Start() { StartAsync(); }
         /// <summary>
         /// The procedure is ensured before the thread starts. The thread object is kept for later
         /// calls, but a Thread can be started only once.

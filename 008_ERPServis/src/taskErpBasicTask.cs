@@ -34,6 +34,7 @@ namespace ERPServis
             startTime = DateTime.Now;
         }
 
+        void ITask.Start() { StartAsync(); }
         public void StartAsync()
         {
             if (taskThread == null)

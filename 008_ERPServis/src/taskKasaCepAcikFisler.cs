@@ -31,6 +31,7 @@ namespace ERPServis
             setKey='3';
             startTime = DateTime.Now;
         }
+        void ITask.Start() { StartAsync(); }
         public void StartAsync()
         {
             ProcedureKontrol();
@@ -151,7 +152,7 @@ END
                 = System.Net.SecurityProtocolType.Tls 
                 | System.Net.SecurityProtocolType.Tls11 
                 | System.Net.SecurityProtocolType.Tls12;
-            var client = new RestClient("http://www.openticket.example/data/SetBekleyenFisler.php");
+            var client = new RestClient(System.Configuration.ConfigurationManager.AppSettings["KasaCepteAcikFisUrl"]);
             var request = new RestRequest(Method.POST);
             request.RequestFormat = DataFormat.Json;
             request.AddHeader("Content-Type", "application/json");

@@ -1,4 +1,3 @@
-using BitFactory.Logging;
 using System;
 using System.Collections.Generic;
 using System.Data;

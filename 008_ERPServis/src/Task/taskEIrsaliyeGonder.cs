@@ -1,10 +1,10 @@
-using BitFactory.Logging;
 using EFatura;
+using Extensions;
 using System;
 using System.Data;
 using System.Threading;
 
-namespace ERPServis.Task
+namespace ERPServis
 {
     internal class taskEIrsaliyeGonder : ITask
     {
@@ -48,6 +48,7 @@ END";
         }
 
 
+        void ITask.Start() { StartAsync(); }
         public void StartAsync()
         {
 

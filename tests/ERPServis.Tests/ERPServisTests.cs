@@ -1,0 +1,203 @@
+using System;
+using System.Collections.Concurrent;
+using System.Collections.Generic;
+using System.Data;
+using System.IO;
+using System.Linq;
+using System.Net;
+using System.Net.Http;
+using System.Reflection;
+using System.Text;
+using System.Threading;
+using ERPServis;
+using Newtonsoft.Json.Linq;
+using Xunit;
+
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
+namespace ERPServis.Tests
+{
+    /// <summary>Local HTTP endpoint on 127.0.0.1:18765 (the address in the test App.config) that records every request.</summary>
+    public sealed class LocalWeb : IDisposable
+    {
+        readonly HttpListener listener = new HttpListener();
+        public readonly ConcurrentQueue<KeyValuePair<string, string>> Requests = new ConcurrentQueue<KeyValuePair<string, string>>();
+
+        public LocalWeb()
+        {
+            listener.Prefixes.Add("http://127.0.0.1:18765/");
+            listener.Start();
+            new Thread(Serve) { IsBackground = true }.Start();
+        }
+
+        void Serve()
+        {
+            while (listener.IsListening)
+            {
+                HttpListenerContext ctx;
+                try { ctx = listener.GetContext(); } catch { return; }
+                string body;
+                using (var r = new StreamReader(ctx.Request.InputStream, Encoding.UTF8)) body = r.ReadToEnd();
+                Requests.Enqueue(new KeyValuePair<string, string>(ctx.Request.Url.PathAndQuery, body));
+                byte[] answer = Encoding.UTF8.GetBytes(ctx.Request.Url.AbsolutePath == "/ip" ? "<html><body>Current IP Address: 10.20.30.40</body></html>" : "OK");
+                ctx.Response.OutputStream.Write(answer, 0, answer.Length);
+                ctx.Response.Close();
+            }
+        }
+
+        public string BodyOf(string path)
+        {
+            return Requests.Where(r => r.Key.StartsWith(path)).Select(r => r.Value).LastOrDefault();
+        }
+
+        public void Dispose() { listener.Close(); }
+    }
+
+    public class ERPServisTests : IClassFixture<LocalWeb>
+    {
+        readonly LocalWeb web;
+        public ERPServisTests(LocalWeb web) { this.web = web; }
+
+        static object Call(object target, string method, params object[] args)
+        {
+            var t = target as Type ?? target.GetType();
+            var flags = BindingFlags.NonPublic | BindingFlags.Public | (target is Type ? BindingFlags.Static : BindingFlags.Instance);
+            return t.GetMethod(method, flags).Invoke(target is Type ? null : target, args);
+        }
+
+        static dbItem Db(string taskString)
+        {
+            return new dbItem { Name = "ERP12", ConnectionString = "Data Source=127.0.0.1,1;Initial Catalog=ERP12;User ID=sa;Password=x", taskString = taskString };
+        }
+
+        [Fact]
+        public void TaskCreate_AddsBasicTaskAndOneFreshTaskPerKey()
+        {
+            var db = Db("0158");
+            Call(new taskManager(), "taskCreate", new List<dbItem> { db });
+
+            Assert.Equal(new[] { typeof(taskErpBasicTask), typeof(taskMaliyetlendir), typeof(taskKasaCepteCiroGonder), typeof(taskEFaturaGonder), typeof(taskBurdanbiStok) },
+                Basic.taskList.Select(t => t.GetType()).ToArray());
+            Assert.All(Basic.taskList, t => Assert.Same(db, t.selectdb));
+
+            Call(new taskManager(), "taskCreate", new List<dbItem> { Db("34"), Db("267") });
+            Assert.Equal(new[] { "taskErpBasicTask", "taskKasaCepteAcikFisler", "taskZenlenixMiktar", "taskErpBasicTask", "taskStatikIpGonder", "taskEIrsaliyeGonder", "taskEMustahsilGonder" },
+                Basic.taskList.Select(t => t.GetType().Name).ToArray());
+        }
+
+        [Fact]
+        public void DatabaseList_ReadFromServisSet()
+        {
+            File.WriteAllLines(Basic.ServicePath + "Servis.Set", new[] { "A|Data Source=127.0.0.1;Initial Catalog=ERPA|015", "B|Data Source=127.0.0.1;Initial Catalog=ERPB" });
+            Basic.dbList.Clear();
+            try { Basic.erpDataBaseListLoad(); }
+            finally { File.Delete(Basic.ServicePath + "Servis.Set"); }
+
+            Assert.Equal(new[] { "A", "B" }, Basic.dbList.Select(d => d.Name).ToArray());
+            Assert.Equal("ERPA", Basic.dbList[0].GetValue("Initial Catalog"));
+            Assert.Equal("015", Basic.dbList[0].taskString);
+            Assert.Equal("0", Basic.dbList[1].taskString);
+        }
+
+        [Fact]
+        public void CommandFile_TaskListsTasks_OtherTextAnswersWithCommandList()
+        {
+            string cmd = Basic.ServicePath + "Cmd.Txt", list = Basic.ServicePath + "TaskList.Txt", result = Basic.ServicePath + "Result.Txt";
+            File.Delete(list); File.Delete(result);
+            var tm = new taskManager();
+            Call(tm, "taskCreate", new List<dbItem> { Db("1") });
+            // Before the tasks and the control thread are started, as while the service is starting.
+            Basic.threadTaskControl = null;
+            new Thread(() => Call(tm, "messageCommandControl")) { IsBackground = true }.Start();
+
+            File.WriteAllText(cmd, "Task", Encoding.UTF8);
+            Assert.True(SpinWait.SpinUntil(() => !File.Exists(cmd) && File.Exists(list), 10000));
+            string text = File.ReadAllText(list);
+            Assert.Contains("ERP12 Genel Görevler > ERP12", text);
+            Assert.Contains("Kasa Cepte Ciro Gönder > ERP12", text);
+
+            File.WriteAllText(cmd, "Durdur", Encoding.UTF8);
+            Assert.True(SpinWait.SpinUntil(() => !File.Exists(cmd) && File.Exists(result), 10000));
+            Assert.Contains("Komut Hatalı | Durdur", File.ReadAllText(result));
+        }
+
+        static DataTable OzetListe()
+        {
+            var t = new DataTable();
+            foreach (var c in new[] { "ID", "AD", "BUGUN", "BUHAFTA", "BUAY", "GENEL_TOPLAM", "NAKIT", "KREDI_KARTI", "PUAN", "YEMEK_CEKI", "VERESIYE", "IKRAM", "ACIK_HESAP_NAKIT", "ACIK_HESAP_ODEME", "MASRAF_TUTAR", "ACIK_MASALAR", "IADELER" })
+                t.Columns.Add(c, c == "AD" ? typeof(string) : typeof(decimal));
+            t.Rows.Add(7m, "Merkez", 150.5m, 900m, 4000m, 150.5m, 60m, 90.5m, 0m, 0m, 0m, 12m, 0m, 0m, 5m, 30m, 0m);
+            return t;
+        }
+
+        [Fact]
+        public void TurnoverPost_SendsThePackedRow()
+        {
+            var p = new Packed(OzetListe().Rows[0]) { DatabaseName = "ERP12", DataSource = Basic.GetStaticIp() };
+            new SendPacked().Send(p);
+
+            var json = JObject.Parse(web.BodyOf("/Data/SetRaporServis.php"));
+            Assert.Equal(7, (long)json["Lokasyon"]);
+            Assert.Equal("Merkez", (string)json["LokasyonAd"]);
+            Assert.Equal(150.5m, (decimal)json["Today"]);
+            Assert.Equal(90.5m, (decimal)json["KrediKarti"]);
+            Assert.Equal(30m, (decimal)json["AcikMasalar"]);
+            Assert.Equal("ERP12", (string)json["DatabaseName"]);
+            Assert.Equal("10.20.30.40", (string)json["DataSource"]);
+        }
+
+        [Fact]
+        public void OpenReceiptsPost_SendsTheReceiptRows()
+        {
+            var t = new DataTable();
+            t.Columns.Add("ID", typeof(long)); t.Columns.Add("MASA", typeof(string)); t.Columns.Add("STOK", typeof(string)); t.Columns.Add("TUTAR", typeof(decimal));
+            t.Rows.Add(41L, @"Bahçe\M3", "Çay", 54m);
+            t.Rows.Add(41L, @"Bahçe\M3", "Tost", 36m);
+            new SendAcikFisler().Send(new PackedAcikFisler { DatabaseName = "ERP12", DataSource = "10.20.30.40", tbFisler = t });
+
+            var token = JToken.Parse(web.BodyOf("/data/SetBekleyenFisler.php"));
+            var json = token.Type == JTokenType.String ? JObject.Parse((string)token) : (JObject)token;
+            Assert.Equal("ERP12", (string)json["DatabaseName"]);
+            var rows = (JArray)json["tbFisler"];
+            Assert.Equal(2, rows.Count);
+            Assert.Equal(@"Bahçe\M3", (string)rows[0]["MASA"]);
+            Assert.Equal("Tost", (string)rows[1]["STOK"]);
+            Assert.Equal(36m, (decimal)rows[1]["TUTAR"]);
+        }
+
+        [Fact]
+        public void ZenlenixPost_SendsTheCommandWithThePackageCode()
+        {
+            var task = new taskZenlenixMiktar { fsNorsatiaPaket = "QR-1" };
+            using (var client = new HttpClient())
+                Assert.True((bool)Call(task, "WebKomutCalistir", client, "DELETE FROM stok_miktar WHERE barkod_id=5 and lokasyon=2"));
+
+            var json = JObject.Parse(web.BodyOf("/paket1/Classes/Data/veri.php"));
+            Assert.Equal("DELETE FROM stok_miktar WHERE barkod_id=5 and lokasyon=2", (string)json["Sql"]);
+            Assert.Equal("QR-1", (string)json["QrCode"]);
+        }
+
+        [Fact]
+        public void StockCosting_HandsOutProductsInBatchesOfAtMost100()
+        {
+            var sm = new ERPServis.Data.StokMaliyetlendir();
+            var stoklar = new DataTable();
+            stoklar.Columns.Add("STOK", typeof(long));
+            stoklar.Columns.Add("OK", typeof(bool));
+            for (int i = 1; i <= 250; i++) stoklar.Rows.Add((long)i, false);
+            typeof(ERPServis.Data.StokMaliyetlendir).GetField("tbStoklar", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(sm, stoklar);
+
+            var sizes = new List<int>();
+            for (int i = 0; i < 4; i++)
+            {
+                var batch = stoklar.Clone();
+                var args = new object[] { batch };
+                Call(sm, "StokAl", args);
+                batch = (DataTable)args[0];
+                sizes.Add(batch.Rows.Count);
+                if (i == 2) Assert.Equal(201L, batch.Rows[0]["STOK"]);
+            }
+            Assert.Equal(new[] { 100, 100, 50, 0 }, sizes.ToArray());
+        }
+    }
+}

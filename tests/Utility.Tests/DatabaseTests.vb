@@ -1,0 +1,68 @@
+Imports System.Configuration
+Imports System.Net.Sockets
+Imports Utility
+
+''' <summary>A test that needs the SQL Server stand-in named by the sqlServer setting; skipped while nothing listens there.</summary>
+Public Class SqlServerFactAttribute
+    Inherits FactAttribute
+
+    Public Sub New()
+        Dim b As New Data.SqlClient.SqlConnectionStringBuilder(ConfigurationManager.AppSettings("sqlServer"))
+        Dim adres = b.DataSource.Split(","c)
+        Try
+            Using c As New TcpClient()
+                c.Connect(adres(0), If(adres.Length > 1, Integer.Parse(adres(1)), 1433))
+            End Using
+        Catch ex As SocketException
+            Skip = "No SQL Server listens at " & b.DataSource
+        End Try
+    End Sub
+End Class
+
+''' <summary>
+''' Jobs that read the database, run against the SQL Server stand-in.
+''' </summary>
+<Collection("LuceneIndex")>
+Public Class DatabaseTests
+
+    Private Shared ReadOnly Hazir As New Lazy(Of Boolean)(AddressOf Hazirla)
+
+    Private Shared Function Hazirla() As Boolean
+        Start.SetConfig(ConfigurationManager.AppSettings("sqlServer"), "test")
+        Dim db = DataLayer.GetInstance
+        For Each komut As String In {"DROP TABLE IF EXISTS SearchView", "DROP TABLE IF EXISTS BANKA_URUN",
+                         "CREATE TABLE SearchView (ID BIGINT, AD NVARCHAR(200))",
+                         "CREATE TABLE BANKA_URUN (Barkod NVARCHAR(20), Ad NVARCHAR(50), Fiyat DECIMAL(18,2))",
+                         "INSERT INTO SearchView VALUES (1, 'KALEM KUTUSU'), (2, 'SU BARDAGI'), (3, 'KURSUN KALEM')",
+                         "INSERT INTO BANKA_URUN VALUES ('869001', 'Defter', 12.50), ('869002', 'Silgi', 3.25)"}
+            Assert.True(db.SaveRow(komut), komut)
+        Next
+        Return True
+    End Function
+
+    <SqlServerFact>
+    Public Sub DataLayer_ReadsTablesValuesAndMappedLists()
+        Assert.True(Hazir.Value)
+        Dim db = DataLayer.GetInstance
+        Using dt = db.GetDataTable("SELECT * FROM BANKA_URUN ORDER BY Barkod")
+            Assert.True(dt.NotNothing)
+            Assert.Equal("Silgi", dt.Value.Rows(1)("Ad"))
+        End Using
+        Assert.Equal(2, db.GetInt("SELECT COUNT(*) FROM BANKA_URUN").Value)
+        Assert.Equal("Silgi", db.GetStringLastRow("SELECT Ad FROM BANKA_URUN ORDER BY Barkod").Value)
+        Dim urunler = db.GetList(Of BurdanbiUrun)("SELECT Barkod FROM BANKA_URUN ORDER BY Barkod")
+        Assert.Equal({"869001", "869002"}, urunler.Select(Function(u) u.Barkod).ToArray())
+        Using hatali = db.GetDataTable("SELECT * FROM YOK_BOYLE_TABLO")
+            Assert.True(hatali.IsError)
+            Assert.False(hatali.NotNothing)
+        End Using
+    End Sub
+
+    <SqlServerFact>
+    Public Sub SearchEngine_LearnsTheProductsOfSearchView()
+        Assert.True(Hazir.Value)
+        Assert.Equal({1L, 3L}, SearchEngine.Instance.Search("kalem").OrderBy(Function(i) i).ToArray())
+        Assert.Equal({2L}, SearchEngine.Instance.Search("bardagi").ToArray())
+    End Sub
+
+End Class

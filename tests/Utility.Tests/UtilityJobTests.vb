@@ -1,0 +1,80 @@
+Imports System.IO
+Imports Utility
+
+Public Class UtilityJobTests
+
+    ''' <summary>Calls Utility's own Tcn / Vkn string checks, which the receiver check of an e-document uses.</summary>
+    Private Shared Function Kontrol(ad As String, deger As String) As Boolean
+        Dim sabitler = GetType(LogFile).Assembly.GetType("Utility.Sabitler")
+        Return CBool(sabitler.GetMethod(ad, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {deger}))
+    End Function
+
+    <Fact>
+    Public Sub TcnAndVkn_CheckTheirCheckDigits()
+        Assert.True(Kontrol("Tcn", "10000000146"))
+        Assert.False(Kontrol("Tcn", "10000000147"))
+        Assert.False(Kontrol("Tcn", "1000000014"))
+        Assert.True(Kontrol("Vkn", "1234567890"))
+        Assert.False(Kontrol("Vkn", "1234567891"))
+        Assert.False(Kontrol("Vkn", "12345678901"))
+    End Sub
+
+    <Fact>
+    Public Sub Crypto_RoundTrip()
+        Dim sifreli = Crypto.Encrypt("Gizli metin ğüş", "1", "anahtar")
+        Assert.NotEqual("Gizli metin ğüş", sifreli)
+        Assert.Equal("Gizli metin ğüş", Crypto.Decrypt(sifreli, "1", "anahtar"))
+    End Sub
+
+    <Fact>
+    Public Sub Taksitci_PutsRoundingRemainderOnLastInstalment()
+        Dim taksitler = New Taksitci().TaksitCariYeniden(3, New Date(2025, 1, 31), 100D, "AY", 0, 0D)
+        Assert.Equal({33.33D, 33.33D, 33.34D}, taksitler.Select(Function(t) t.Tutar).ToArray())
+        Assert.Equal(New Date(2025, 2, 28), taksitler(1).Tarih)
+    End Sub
+
+    <Fact>
+    Public Sub Taksitci_DayPeriodCountsFromStart()
+        Dim taksitler = New Taksitci().TaksitCariYeniden(2, New Date(2025, 1, 1), 10D, "GUN", 10, 0D)
+        Assert.Equal({New Date(2025, 1, 11), New Date(2025, 1, 21)}, taksitler.Select(Function(t) t.Tarih).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub LogFile_AppendsMessageToTodaysFile()
+        ' The file is named after today's date as the product's Turkish culture writes it.
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("tr-TR")
+        Dim iz = "iz-" & Guid.NewGuid.ToString
+        Try
+            LogFile.GetInstance.Log(iz, "UtilityJobTests")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = kultur
+        End Try
+        Dim dosyalar = Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.txt", SearchOption.AllDirectories).
+            Where(Function(f) File.ReadAllText(f).Contains(iz)).ToList
+        Assert.Single(dosyalar)
+        Assert.Contains("Yer   : UtilityJobTests", File.ReadAllText(dosyalar(0)))
+    End Sub
+
+    <Fact>
+    Public Sub Util_IndirimYuzdesiCompoundsChainedDiscounts()
+        Assert.Equal(28D, Util.IndirimYuzdesi("10+20"))
+        Assert.Equal("10+5", Util.IskontoDuzenle("10+0+5"))
+        Assert.Equal(0D, Util.IndirimYuzdesi("0"))
+    End Sub
+
+    <Fact>
+    Public Sub XmlDonus_WritesTheDocumentIntoItsTypesFolder()
+        Dim donus As New XmlDonus With {.FisId = 5, .EBelgeTipi = Enumlar.BelgeTipi.E_ARSIV}
+        Dim olustur = GetType(XmlDonus).GetMethod("DosyaOlustur", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        olustur.Invoke(donus, {New List(Of String) From {"<Invoice>", "</Invoice>"}})
+        Dim dosya = Path.Combine(ConstEBelge.GetInstance.KlasorArsiv, "5.xml")
+        Assert.True(File.Exists(dosya))
+        Assert.Equal("<Invoice>" & Environment.NewLine & "</Invoice>" & Environment.NewLine, donus.Xml)
+
+        donus.EBelgeTipi = CType(99, Enumlar.BelgeTipi)
+        olustur.Invoke(donus, {New List(Of String) From {"<x/>"}})
+        Assert.Null(donus.Xml)
+    End Sub
+
+End Class
