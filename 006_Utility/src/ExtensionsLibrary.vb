@@ -307,6 +307,21 @@ Namespace Global.Extensions
             Return Utility.Extensions.TrimControlChar(value)
         End Function
 
+        ''' <summary>Appends the EAN-8 (7 digits) or EAN-13 (12 digits) check digit, as P_POS's Sabitler.SetCheckDigitBarkod.</summary>
+        <Extension>
+        Public Function SetCheckDigitBarkod(ByVal eanBarcode As String, Optional ByVal eanType As Long = 8) As String
+            If Not ((eanType = 8 AndAlso eanBarcode.Length = 7) OrElse (eanType = 13 AndAlso eanBarcode.Length = 12)) Then Throw New Exception
+            Dim sayi As Long
+            If Not Long.TryParse(eanBarcode, sayi) Then Throw New Exception
+            Dim sum As Long, agirlik As Long = 3
+            For Each i As Char In eanBarcode.Reverse()
+                sum += Long.Parse(i) * agirlik
+                agirlik = 4 - agirlik
+            Next
+            Dim mod10 = sum Mod 10
+            Return If(mod10 = 0, eanBarcode & "0", eanBarcode & (10 - mod10))
+        End Function
+
     End Module
 
 End Namespace

@@ -55,6 +55,7 @@ namespace CashRegister
                     _cashRegister = new InposM350.InposM350(cashRegisterModel);
                     break;
                 case CashRegisterType.Pelnovan:
+                case CashRegisterType.OdeAl:
                     _cashRegister = new Pelnovan507.Pelnovan(cashRegisterModel);
                     break;
                 case CashRegisterType.SybenoV2:

@@ -38,6 +38,7 @@ namespace CashRegister
         public string SoftwareId { get; set; }
         public string HardwareId { get; set; }
         public bool DiagEnabled { get; set; }
+        public bool MeasureEnabled { get; set; }
         public bool PrintBarcode { get; set; } = false;
         public LoginModel LoginModel { get; set; }
         public string AppFolder { get; set; }

@@ -22,6 +22,7 @@ namespace CashRegister
         public static readonly string PaymentNotReceived = "Ödeme alınmadı";
         public static readonly string HasNotCashDriverOpen = "Bu kasada çekmeceyi açamayi desteklemiyor";
         public static readonly string PaymentNotFound = "Ödeme bulunamadı";
+        public static readonly string CashInOutNotSupported = "Bu kasada para giriş/çıkış desteklenmiyor";
 
         /// <summary>
         /// Line-feed and carriage-return strings.

@@ -18,7 +18,8 @@ namespace CashRegister
         Beko = 4,
         AzerNba = 25,
         HuginS1 = 26,
-        Landedor=27
+        Landedor=27,
+        OdeAl = 28
     }    
 }
 namespace CashRegister

@@ -75,7 +75,20 @@ namespace CashRegister
         Despatch,
         EDespatch,
         EArchiveDespatch,
-        Pay
+        Pay,
+        /// <summary>
+        /// A return (cancel) receipt; AzerNba and Quadanex print it against an earlier sale.
+        /// </summary>
+        Cancel,
+        // Names the point of sale uses, each standing for the member it equals.
+        SalesReceipt = Receipt,
+        InvoiceReceipt = Invoice,
+        EArchive = EArciveInvoice,
+        EdcReceipt = FoodCard,
+        CashReturn = Expense,
+        WayBill = Despatch,
+        EWayBill = EDespatch,
+        EWayBillArchive = EArchiveDespatch
     }
 
     /// <summary>
@@ -92,7 +105,19 @@ namespace CashRegister
         ExternalFoodCard,
         Qr,
         External,
-        GiftCard
+        GiftCard,
+        Invoiced,
+        Uninvoiced,
+        // Names the point of sale uses, each standing for the member it equals.
+        Nakit = Cash,
+        Veresiye = Other,
+        OpenAccount = Other,
+        KrediKarti = CreditCard,
+        Yuklu = FoodCard,
+        Yemekceki = ExternalFoodCard,
+        Banka = ExternalCreditCard,
+        SodexoYemekCeki = External,
+        CouponCard = GiftCard
     }
     /// <summary>
     /// This enum is separate from PaymentType and has its own implicit numbering, so the same
@@ -104,6 +129,11 @@ namespace CashRegister
         Veresiye,
         CreditCard,
         FoodCard,
-        Kupon
+        Kupon,
+        // Names the point of sale uses, each standing for the member it equals.
+        Nakit = Cash,
+        Cari = Veresiye,
+        KrediKart = CreditCard,
+        YemekCeki = FoodCard
     }
 }

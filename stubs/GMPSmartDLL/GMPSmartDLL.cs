@@ -64,8 +64,18 @@ namespace GMPSmartDLLNet
         public static uint FP3_Start(uint handle, ref ulong orderNumber, ulong flags, byte[] uniqueId, int uniqueIdLen, byte[] tsmSign, int tsmSignLen,
             byte[] subMember, int subMemberLen, int timeout)
         {
-            foreach (var t in Tickets.Values)
+            // A ticket still open is reported with its order number. A unique id of all 0xFF
+            // bytes only asks for that: with nothing open it starts no ticket.
+            foreach (var open in Tickets.Keys)
+            {
+                orderNumber = open;
                 return (uint)RETURN_CODE.GMP_OPEN_TICKET_EXIST;
+            }
+            if (uniqueId != null && uniqueIdLen > 0 && Array.TrueForAll(uniqueId, b => b == 0xFF))
+            {
+                orderNumber = 0;
+                return (uint)RETURN_CODE.GMP_OK;
+            }
             orderNumber = ++LastOrder;
             Tickets[orderNumber] = new ST_TICKET { ZNo = ZNo, FNo = (ushort)(FNo + 1) };
             return (uint)RETURN_CODE.GMP_OK;
@@ -141,7 +151,8 @@ namespace GMPSmartDLLNet
 
         public static uint GetErrorMessage(uint code, byte[] message)
         {
-            var text = Encoding.ASCII.GetBytes(((RETURN_CODE)code).ToString());
+            var name = Enum.IsDefined(typeof(RETURN_CODE), code) ? ((RETURN_CODE)code).ToString() : ((eGMPerrRet)code).ToString();
+            var text = Encoding.ASCII.GetBytes(name);
             Array.Clear(message, 0, message.Length);
             Array.Copy(text, message, Math.Min(text.Length, message.Length));
             return (uint)RETURN_CODE.GMP_OK;

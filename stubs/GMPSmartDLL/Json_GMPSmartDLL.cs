@@ -91,7 +91,7 @@ namespace GMPSmartDLLNet
                 subtypeOfPayment = request.subtypeOfPayment,
                 payAmount = request.payAmount,
                 payAmountCurrencyCode = request.payAmountCurrencyCode,
-                stBankPayment = request.bankBkmId == 0 ? null : new ST_BANK_PAYMENT { bankBkmId = (ushort)request.bankBkmId, numberOfinstallments = request.numberOfinstallments }
+                stBankPayment = new ST_BANK_PAYMENT { bankBkmId = (ushort)request.bankBkmId, numberOfinstallments = request.numberOfinstallments }
             };
             t.stPayment[t.numberOfPaymentsInThis++] = payment;
             t.TotalReceiptPayment += request.payAmount;
@@ -126,7 +126,7 @@ namespace GMPSmartDLLNet
         }
 
         public static uint Json_FP3_CariHesap(uint handle, ulong orderNumber, int total, ref ST_TICKET ticket, string customerName, string tckn,
-            string vkn, string documentNo, DateTime date, int timeout)
+            string vkn, string documentNo, string date, int timeout)
         {
             var t = GMPSmartDLL.Ticket(orderNumber);
             if (t == null) return NoTicket;
@@ -147,10 +147,12 @@ namespace GMPSmartDLLNet
             return t == null ? NoTicket : GMPSmartDLL.Ok(t, ref ticket);
         }
 
-        /// <summary>A Z report (FunctionFlags.FNC_Z_REPORT) closes the day: the Z counter moves on and FNo restarts.</summary>
+        /// <summary>A Z report (FunctionFlags Z with no range) closes the day: the Z counter moves on and FNo restarts.</summary>
         public static uint FP3_FunctionReports(uint handle, int function, ref ST_FUNCTION_PARAMETERS parameters, int timeout)
         {
-            if (function == (int)FunctionFlags.FNC_Z_REPORT)
+            bool ranged = parameters != null && (parameters.ZNo_Start > 0 || parameters.date_Start.day > 0
+                || parameters.start.ZNo > 0 || parameters.start.date.day > 0);
+            if (function == (int)FunctionFlags.GMP_EXT_DEVICE_FUNC_BIT_Z_RAPOR && !ranged)
             {
                 GMPSmartDLL.ZNo++;
                 GMPSmartDLL.FNo = 0;

@@ -22,19 +22,22 @@ namespace GMPSmartDLLNet
         TEArchiveInvoice = 3,
         TEInvoice = 4,
         TEIrsaliye = 5,
-        TCariHesap = 6
+        TCariHesap = 6,
+        TYemekceki = 7
     }
 
+    /// <summary>Payment codes; the device reports them back in ST_PAYMENT.typeOfPayment, where the
+    /// drivers read them as their own TypeOfPayment (Cash 1, card 4, food card 8, open account 128).</summary>
     public enum EPaymentTypes : uint
     {
         PAY_CASH = 1,
-        PAY_KK = 2,
-        PAY_FOOD_CARD = 3,
-        PAY_BONUS = 4,
-        PAY_Koz = 5,
-        PAYMENT_BANKA_KREDI_VE_DIGER_KARTLAR = 6,
-        PAYMENT_YEMEK_KARTI = 7,
-        PAYMENT_ACIK_HESAP = 8
+        PAY_BONUS = 2,
+        PAY_KK = 4,
+        PAY_FOOD_CARD = 8,
+        PAY_Koz = 32,
+        PAYMENT_BANKA_KREDI_VE_DIGER_KARTLAR = 4,
+        PAYMENT_YEMEK_KARTI = 8,
+        PAYMENT_ACIK_HESAP = 128
     }
 
     [System.Flags]
@@ -45,15 +48,46 @@ namespace GMPSmartDLLNet
         Print_Docno = 4
     }
 
+    /// <summary>Report functions of FP3_FunctionReports. Callers pass 3 for the X report and 2 for the
+    /// Z report; 2 with a Z-number or date range is the fiscal memory report of that range.</summary>
     public enum FunctionFlags
     {
-        FNC_X_REPORT = 1,
-        FNC_Z_REPORT = 2,
-        FNC_FM_REPORT_DATE = 3,
-        FNC_FM_REPORT_ZNO = 4,
-        FNC_EKU_REPORT = 5,
-        FNC_BANK_END_OF_DAY = 6,
-        FNC_DRAWER_OPEN = 7
+        GMP_EXT_DEVICE_FUNC_BIT_Z_RAPOR = 2,
+        GMP_EXT_DEVICE_FUNC_BIT_X_RAPOR = 3,
+        GMP_EXT_DEVICE_FUNC_EKU_RAPOR_SON_KOPYA = 5,
+        GMP_EXT_DEVICE_FUNC_BIT_BANKA_GUN_SONU = 6
+    }
+
+    public enum eFunctions
+    {
+        CASH_DRAWER = 7
+    }
+
+    public enum eGMPerrRet : uint
+    {
+        GMP_ERROR = 0x0A10,
+        /// <summary>Same code as RETURN_CODE.GMP_OPEN_TICKET_EXIST: a document is still open.</summary>
+        GMP_BORDEROPEN = 0x0A02,
+        GMP_FISCALIZED = 0x0A12,
+        GMP_ECR_INTERNAL_ERROR = 0x0A13,
+        TSM_NO_CONFIGURATION_FOUND = 0x0A14
+    }
+
+    /// <summary>Outer TLV tags of a queued command batch.</summary>
+    public enum eGMPcommand : uint
+    {
+        FISCAL_BUFFER_CMD = 0xDF7F01,
+        FISCAL_NON_BUFFER_CMD = 0xDF7F02,
+        NETWORK_AWARE_FISCAL_BUFFER_CMD = 0xDF7F03,
+        NETWORK_AWARE_FISCAL_NON_BUFFER_CMD = 0xDF7F04
+    }
+
+    [System.Flags]
+    public enum eUserMessageFlags : uint
+    {
+        ADJUST_MSG_RIGHT = 0x01,
+        ADJUST_FORMAT_MONEY = 0x10,
+        ADJUST_FORMAT_ASCII = 0x20
     }
 
     public enum ItemTypes { ITEM_TYPE_NORMAL = 0, ITEM_TYPE_DEPARTMENT = 1 }
@@ -101,7 +135,7 @@ namespace GMPSmartDLLNet
         public uint subtypeOfPayment;
         public uint payAmount;
         public ushort payAmountCurrencyCode;
-        public ST_BANK_PAYMENT stBankPayment;
+        public ST_BANK_PAYMENT stBankPayment = new ST_BANK_PAYMENT();
     }
 
     public class ST_TICKET
@@ -128,7 +162,16 @@ namespace GMPSmartDLLNet
 
     public class ST_E_IRSALIYE_BILGI
     {
-        public byte[] TransferDate;
+        public string IrsaliyeNo;
+        public string ETTN;
+        public string CustomerTCKN_VKN;
+        public string CustomerName;
+        public string CustomerAdress;
+        public string DriverTCKN_VKN;
+        public string DriverName;
+        public string VehiclePlate;
+        /// <summary>Seconds since 1970-01-01.</summary>
+        public uint TransferDate;
     }
 
     public class ST_ITEM
@@ -195,6 +238,16 @@ namespace GMPSmartDLLNet
         public uint ZNo_Finish;
         public byte[] supervisor = new byte[13];
         public ST_PASSWORD Password = new ST_PASSWORD();
+        public ST_FUNCTION_BOUND start = new ST_FUNCTION_BOUND();
+        public ST_FUNCTION_BOUND finish = new ST_FUNCTION_BOUND();
+    }
+
+    /// <summary>One end of a report range: Z number, or date and time.</summary>
+    public class ST_FUNCTION_BOUND
+    {
+        public uint ZNo;
+        public ST_DATE date = new ST_DATE();
+        public ST_TIME time = new ST_TIME();
     }
 
     public class ST_PASSWORD { public string supervisor; }

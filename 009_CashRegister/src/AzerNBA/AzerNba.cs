@@ -210,7 +210,7 @@ namespace CashRegister.AzerNBA
                         hasOpeningShift = true;
                 }
                 else
-                    return Result<string>.Fail("_Ping_" + (fiscalResponse.Message ?? "Bilinmeyen hata"), Code: fiscalResponse.Code);
+                    return Result<string>.Fail("_Ping_" + (fiscalResponse.Message ?? "Bilinmeyen hata"), errorNumber: fiscalResponse.Code);
             }
             return Result<string>.Success();
         }
@@ -237,7 +237,7 @@ namespace CashRegister.AzerNBA
                 return Result<string>.Success();
             }
             else
-                return Result<string>.Fail("_SetModeSale_" + (fiscalResponse.Message ?? "Bilinmeyen hata"), Code: fiscalResponse.Code);
+                return Result<string>.Fail("_SetModeSale_" + (fiscalResponse.Message ?? "Bilinmeyen hata"), errorNumber: fiscalResponse.Code);
         }
 
 
@@ -326,7 +326,7 @@ namespace CashRegister.AzerNBA
                 // its result does not change the returned failure.
                 receipt.HoldUp?.Invoke("Qəbz tamamlanmadı. Bankın ləğv əməliyyatı üçün kartı daxil edərək bu ekranı bağlayın. <br>" + message, false);
                 _PayBank(hasBank, receipt, receipt.GetInstallmentIndex(), true, rrn);
-                return Result<string>.Fail("_SendItem_" + (fiscalResponse.Message ?? "Bilinmeyen hata"), Code: fiscalResponse.Code);
+                return Result<string>.Fail("_SendItem_" + (fiscalResponse.Message ?? "Bilinmeyen hata"), errorNumber: fiscalResponse.Code);
             }
         }
         /// <summary>
@@ -454,7 +454,7 @@ namespace CashRegister.AzerNBA
                 return Result<string>.Success();
             }
             else
-                return Result<string>.Fail("_Login_" + (fiscalResponse.Message ?? "Bilinmeyen hata"), Code: fiscalResponse.Code);
+                return Result<string>.Fail("_Login_" + (fiscalResponse.Message ?? "Bilinmeyen hata"), errorNumber: fiscalResponse.Code);
         }
 
         /// <summary>
@@ -571,7 +571,7 @@ namespace CashRegister.AzerNBA
                 return Result<string>.Success(JsonConvert.SerializeObject(fiscalResponse.Data));
             }
             else
-                return Result<string>.Fail("XReport_" + (fiscalResponse?.Message ?? "X Raporu alınamadı"), Code: fiscalResponse.Code);
+                return Result<string>.Fail("XReport_" + (fiscalResponse?.Message ?? "X Raporu alınamadı"), errorNumber: fiscalResponse.Code);
         }
 
         public Result<string> ZEndReportcopy()
@@ -606,7 +606,7 @@ namespace CashRegister.AzerNBA
                 return Result<string>.Success(JsonConvert.SerializeObject(fiscalResponse.Data));
             }
             else
-                return Result<string>.Fail("ZReport_" + (fiscalResponse.Message ?? "Bilinmeyen hata"), Code: fiscalResponse.Code);
+                return Result<string>.Fail("ZReport_" + (fiscalResponse.Message ?? "Bilinmeyen hata"), errorNumber: fiscalResponse.Code);
         }
 
         /// <summary>
@@ -628,7 +628,7 @@ namespace CashRegister.AzerNBA
             {
                 operationId = "getPeriodicZReport",
                 version = 1,
-                parameters = new GetPeriodicZReportRequest.Parameters
+                parameters = new Parameters
                 {
                     access_token = _fiscalAccessToken,
                     from = startDateFormated,

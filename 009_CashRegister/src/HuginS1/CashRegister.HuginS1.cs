@@ -15,7 +15,6 @@ namespace CashRegister.HuginS1
     using System.Linq;
     using System.Text.RegularExpressions;
     using Edata.Floppy;
-    using InposExt.Net;
     using IntegrationHub;
     using Extensions;
 

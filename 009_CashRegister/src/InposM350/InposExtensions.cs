@@ -116,7 +116,7 @@ namespace CashRegister.InposM350
 		/// amount, then compares exactly. For example, 40.00 cash plus 60.00 card matches a total
 		/// of 100.00.
 		/// </summary>
-		public static bool HasPayedTotal(this InposEcrSaleTotalsExt totalsEx, decimal value)
+		public static bool Payed(this InposEcrSaleTotalsExt totalsEx, decimal value)
 		{
 			decimal receiptPayedTotal = (decimal)(totalsEx.cashPaymentAmount / 100.00);
 			if (totalsEx.creditCardPayment.totalCount > 0)

@@ -19,7 +19,6 @@ using System.Globalization;
 using System.Net.NetworkInformation;
 using System.Net.Sockets;
 using System.Threading;
-using static Ini.IniProcess;
 
 namespace CashRegister.Landedor
 {
@@ -1125,5 +1124,19 @@ namespace CashRegister.Landedor
         }
 
         #endregion
+    public Result<string> CashIn(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
+        }
+
+        public Result<string> CashOut(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
+        }
+
+        public Result<string> CashEdit(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
+        }
     }
 }

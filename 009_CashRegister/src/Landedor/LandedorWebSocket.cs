@@ -100,7 +100,7 @@ namespace CashRegister.Landedor
                                 _diag.Log((accepted ? "[SSL] cihaz sertifikası kabul edildi: " : "[SSL] cihaz sertifikası reddedildi: ") + cert.Subject);
                             return accepted;
                         };
-                    ((WebSocketSharp.Net.SslConfiguration)_ws.SslConfiguration).EnabledSslProtocols = SslProtocols.Tls | SslProtocols.Tls11 | SslProtocols.Tls12;
+                    ((WebSocketSharp.Net.ClientSslConfiguration)_ws.SslConfiguration).EnabledSslProtocols = SslProtocols.Tls | SslProtocols.Tls11 | SslProtocols.Tls12;
                 }
                 _ws.OnMessage += OnMessage;
                 _ws.OnError += OnError;

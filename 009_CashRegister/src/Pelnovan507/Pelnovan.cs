@@ -675,5 +675,19 @@ namespace CashRegister.Pelnovan507
         {
             return Result<string>.Success();
         }
+    public Result<string> CashIn(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
+        }
+
+        public Result<string> CashOut(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
+        }
+
+        public Result<string> CashEdit(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
+        }
     }
 }

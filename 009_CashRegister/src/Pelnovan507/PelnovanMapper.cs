@@ -16,7 +16,7 @@ using System.Net.Http;
 using CashRegister.AzerNBA;
 using Extensions;
 using Newtonsoft.Json;
-using PaymentType = CashRegister.AzerNBA.PaymentType;
+using PaymentType = CashRegister.PaymentType;
 
 namespace CashRegister.Pelnovan507
 {
@@ -417,7 +417,7 @@ namespace CashRegister.Pelnovan507
                 {
                     var payment = new PaymentItem
                     {
-                        PaymentType = CashRegister.AzerNBA.PaymentType.Cash,
+                        PaymentType = CashRegister.PaymentType.Cash,
                         Amount = amount
                     };
 
@@ -446,7 +446,7 @@ namespace CashRegister.Pelnovan507
 
                     var payment = new PaymentItem
                     {
-                        PaymentType = CashRegister.AzerNBA.PaymentType.External,
+                        PaymentType = CashRegister.PaymentType.External,
                         Amount = amount,
                         BankId = bankId
                     };
@@ -488,7 +488,7 @@ namespace CashRegister.Pelnovan507
                         {
                             var payment = new PaymentItem()
                             {
-                                PaymentType = CashRegister.AzerNBA.PaymentType.CreditCard,
+                                PaymentType = CashRegister.PaymentType.CreditCard,
                                 Amount = amount,
                                 BankId = item.OnlinePayment.AcquirerId.ToInteger()
                             };
@@ -510,7 +510,7 @@ namespace CashRegister.Pelnovan507
                             // banked by the outer PaymentMediatorId.
                             var payment = new PaymentItem()
                             {
-                                PaymentType = CashRegister.AzerNBA.PaymentType.CreditCard,
+                                PaymentType = CashRegister.PaymentType.CreditCard,
                                 Amount = amount,
                                 BankId = item.PaymentMediatorId
                             };
@@ -536,7 +536,7 @@ namespace CashRegister.Pelnovan507
                             // ExternalFoodCard as the fallback.
                             var payment = new PaymentItem()
                             {
-                                PaymentType = (item.PaymentMediatorId.ToInteger()).In(16, 17, 18, 19, 20, 21, 22, 23, 24, 25) ? AzerNBA.PaymentType.CreditCard : AzerNBA.PaymentType.External,
+                                PaymentType = (item.PaymentMediatorId.ToInteger()).In(16, 17, 18, 19, 20, 21, 22, 23, 24, 25) ? PaymentType.CreditCard : PaymentType.External,
                                 Amount = amount,
                                 BankId = item.PaymentMediatorId
                             };
@@ -569,7 +569,7 @@ namespace CashRegister.Pelnovan507
                     {
                         var payment = new PaymentItem
                         {
-                            PaymentType = CashRegister.AzerNBA.PaymentType.ExternalCreditCard,
+                            PaymentType = CashRegister.PaymentType.ExternalCreditCard,
                             Amount = amount
                         };
                         payments.Add(payment);

@@ -15,9 +15,7 @@ using Edata.Floppy;
 using Edata.Floppy.DataModel;
 using Extensions;
 using IniFile;
-using Integration;
 using Microsoft.Win32;
-using Model.Integration;
 using Newtonsoft.Json;
 using System;
 using System.Collections.Generic;
@@ -25,7 +23,6 @@ using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Threading;
-using static Model.Integration.PaymentItem;
 
 namespace CashRegister.Profilo
 {
@@ -677,14 +674,14 @@ namespace CashRegister.Profilo
                     {
                         if (!cashRegister.HasBankApp)
                         {
-                            return Result<string>.Fail(Model.Constants.HasNotBankApp);
+                            return Result<string>.Fail(Constants.HasNotBankApp);
                         }
                     }
                     else if (item.PaymentType == PaymentType.FoodCard && !cashRegister.HasFoodCardApp)
                     {
                         if (!cashRegister.HasFoodCardApp)
                         {
-                            return Result<string>.Fail(Model.Constants.HasNotFoodCardApp);
+                            return Result<string>.Fail(Constants.HasNotFoodCardApp);
                         }
                     }
                     // The same empty tahsilatlar list is passed for every payment. The numbered
@@ -1025,6 +1022,20 @@ namespace CashRegister.Profilo
                 ini.WriteString("Info", "Ip", cashRegister.Ip);
                 ini.WriteString("Info", "PORT", "8888");
             }
+        }
+    public Result<string> CashIn(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
+        }
+
+        public Result<string> CashOut(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
+        }
+
+        public Result<string> CashEdit(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
         }
     }
 }

@@ -7,6 +7,7 @@
  * beyond the public static CrcTable, and the declarations themselves impose no call order.
  */
 using System;
+using IntegrationHub;
 using System.Runtime.InteropServices;
 
 namespace CashRegister.Quadanex

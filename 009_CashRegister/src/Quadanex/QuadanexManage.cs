@@ -13,7 +13,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Text;
-using static CashRegister.Quadanex.Int32Result;
 
 namespace CashRegister.Quadanex
 {
@@ -21,7 +20,7 @@ namespace CashRegister.Quadanex
     /// Keeps one connection's state across calls (buffer, login result, current mode, last document
     /// status), so a single instance serves one register and its calls must not overlap.
     /// </summary>
-    public class QuadanexManage : CashRegister.Abstract.ACashRegister, ICashRegister, ICashRegisterPrivate
+    public class QuadanexManage : CashRegister.Abstract.ACashRegister, ICashRegister, ICashRegisterPrivate, IDetailedFiscalReport
     {
         /// <summary>
         /// Shared request/response buffer; every command overwrites it, so response values such as
@@ -724,6 +723,12 @@ namespace CashRegister.Quadanex
         /// </summary>
         public Result<string> ZReportDateBetween(DateTime startDate, DateTime endDate)
         {
+            return ZReportDateBetween(startDate, endDate, false);
+        }
+
+        /// <summary>The fiscal memory report of a date range, short or detailed.</summary>
+        public Result<string> ZReportDateBetween(DateTime startDate, DateTime endDate, bool detailed)
+        {
             if (!IsConnect("03"))
             {
                 return Result<string>.Fail("Kasa bağlantısı yok ve/veya IP/PORT yanlış");
@@ -734,7 +739,7 @@ namespace CashRegister.Quadanex
             _tranPrms.reqMem.AcquirerId = "";
             _tranPrms.reqMem.ZNum = "";
             _tranPrms.reqMem.ReceiptNum = "";
-            _tranPrms.reqMem.ReportType = String.Format("{0:x3}", 4194817);
+            _tranPrms.reqMem.ReportType = String.Format("{0:x3}", detailed ? ECR_RPRT_TYPS.FM_Z_DTL_DD.ExEnumInt() : 4194817);
             // Both dates are formatted by ExToDateYYYMMDD; the time fields stay empty.
             _tranPrms.reqMem.StartDate = startDate.ExToDateYYYMMDD();
             _tranPrms.reqMem.EndDate = endDate.ExToDateYYYMMDD();
@@ -754,6 +759,12 @@ namespace CashRegister.Quadanex
         /// </summary>
         public Result<string> ZReportNumberBetween(int startZNumber, int endZNumber)
         {
+            return ZReportNumberBetween(startZNumber, endZNumber, false);
+        }
+
+        /// <summary>The fiscal memory report of a Z-number range, short or detailed.</summary>
+        public Result<string> ZReportNumberBetween(int startZNumber, int endZNumber, bool detailed)
+        {
             if (!IsConnect("03"))
             {
                 return Result<string>.Fail("Kasa bağlantısı yok ve/veya IP/PORT yanlış");
@@ -763,7 +774,7 @@ namespace CashRegister.Quadanex
             _tranPrms.rspMem = new Members();
             _tranPrms.reqMem.StartZNo = startZNumber.ToString();
             _tranPrms.reqMem.EndZNo = endZNumber.ToString();
-            _tranPrms.reqMem.ReportType = string.Format("{0:x3}", ECR_RPRT_TYPS.FM_Z_SMRY_ZZ.ExEnumInt());
+            _tranPrms.reqMem.ReportType = string.Format("{0:x3}", (detailed ? ECR_RPRT_TYPS.FM_Z_DTL_ZZ : ECR_RPRT_TYPS.FM_Z_SMRY_ZZ).ExEnumInt());
             return Execute(nameof(ZReportNumberBetween));
         }
         #endregion
@@ -881,27 +892,27 @@ namespace CashRegister.Quadanex
         {
             switch (error)
             {
-                case Int32Result.ECR_ERRORS.ENCRYPTION_ERR:
-                case Int32Result.ECR_ERRORS.INVALID_CERT:
-                case Int32Result.ECR_ERRORS.ECRVERSION_ERROR:
-                case Int32Result.ECR_ERRORS.CERT_CHAIN_VERIFY_ERR:
-                case Int32Result.ECR_ERRORS.EXPIRED_CERT:
-                case Int32Result.ECR_ERRORS.ERR_NAK_RECEIVED:
-                case Int32Result.ECR_ERRORS.CRYPTA_VERIFY_ERR:
-                case Int32Result.ECR_ERRORS.VERIFY_ERR:
-                case Int32Result.ECR_ERRORS.EXC_APPEND:
-                case Int32Result.ECR_ERRORS.EXC_PARSE:
-                case Int32Result.ECR_ERRORS.ACCESS_DENIED:
-                case Int32Result.ECR_ERRORS.DLL_REGISTR_ERR:
-                case Int32Result.ECR_ERRORS.FRAME_TOUT:
-                case Int32Result.ECR_ERRORS.ACK_TOUT:
-                case Int32Result.ECR_ERRORS.COMM_PORT_NOT_OPENED:
-                case Int32Result.ECR_ERRORS.SYSTEM_ERR:
-                case Int32Result.ECR_ERRORS.TOUT:
-                case Int32Result.ECR_ERRORS.ERR_LRC:
-                case Int32Result.ECR_ERRORS.ERR_FRAME:
-                case Int32Result.ECR_ERRORS.ERR_NOK:
-                case Int32Result.ECR_ERRORS.ERR_OK:
+                case ECR_ERRORS.ENCRYPTION_ERR:
+                case ECR_ERRORS.INVALID_CERT:
+                case ECR_ERRORS.ECRVERSION_ERROR:
+                case ECR_ERRORS.CERT_CHAIN_VERIFY_ERR:
+                case ECR_ERRORS.EXPIRED_CERT:
+                case ECR_ERRORS.ERR_NAK_RECEIVED:
+                case ECR_ERRORS.CRYPTA_VERIFY_ERR:
+                case ECR_ERRORS.VERIFY_ERR:
+                case ECR_ERRORS.EXC_APPEND:
+                case ECR_ERRORS.EXC_PARSE:
+                case ECR_ERRORS.ACCESS_DENIED:
+                case ECR_ERRORS.DLL_REGISTR_ERR:
+                case ECR_ERRORS.FRAME_TOUT:
+                case ECR_ERRORS.ACK_TOUT:
+                case ECR_ERRORS.COMM_PORT_NOT_OPENED:
+                case ECR_ERRORS.SYSTEM_ERR:
+                case ECR_ERRORS.TOUT:
+                case ECR_ERRORS.ERR_LRC:
+                case ECR_ERRORS.ERR_FRAME:
+                case ECR_ERRORS.ERR_NOK:
+                case ECR_ERRORS.ERR_OK:
                 default:
                     return error.ExEnumString();
             };
@@ -935,6 +946,31 @@ namespace CashRegister.Quadanex
         public Result<string> GetInfo()
         {
             return Result<string>.Success();
+        }
+    public Result<string> CashIn(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
+        }
+
+        public Result<string> CashOut(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
+        }
+
+        public Result<string> CashEdit(ReceiptModel receipt)
+        {
+            return Result<string>.Fail(Constants.CashInOutNotSupported);
+        }
+
+        // LoadSetting and BankReport come from the other copy of this class (QuadanexManage.2.cs).
+        public Result<string> LoadSetting(CashRegister.Abstract.SettingModel setting)
+        {
+            throw new NotImplementedException();
+        }
+
+        public Result<string> BankReport()
+        {
+            throw new NotImplementedException();
         }
     }
 }

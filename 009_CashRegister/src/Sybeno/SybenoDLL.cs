@@ -9,7 +9,7 @@
  */
 using CashRegister.Abstract;
 
-using CashRegister.Net;
+using GMPSmartDLLNet;
 
 using System;
 
@@ -3672,7 +3672,7 @@ namespace CashRegister.Sybeno
 					// limit.
 					stDepartments[depId].u64Price = Convert.ToUInt64(100);
 
-					stDepartments[depId].iCurrencyType = (ECurrency)Enum.Parse(typeof(ECurrency), "CURRENCY_TL", true);
+					stDepartments[depId].iCurrencyType = (GMPSmartDLLNet.ECurrency)Enum.Parse(typeof(GMPSmartDLLNet.ECurrency), "CURRENCY_TL", true);
 
 					stDepartments[depId].u64Limit = ulong.MaxValue;
 

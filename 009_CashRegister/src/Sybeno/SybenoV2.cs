@@ -9,6 +9,7 @@
  * list, receipt number and Z number are written back into the ReceiptModel.
  */
 using CashRegister.Abstract;
+using GMPSmartDLLNet;
 using Extensions;
 using System;
 using System.Collections.Generic;
@@ -733,6 +734,20 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
     /// </summary>
     public Result<string> GetInfo() {
         return Result<string>.Success();
+    }
+public Result<string> CashIn(ReceiptModel receipt)
+    {
+        return Result<string>.Fail(Constants.CashInOutNotSupported);
+    }
+
+    public Result<string> CashOut(ReceiptModel receipt)
+    {
+        return Result<string>.Fail(Constants.CashInOutNotSupported);
+    }
+
+    public Result<string> CashEdit(ReceiptModel receipt)
+    {
+        return Result<string>.Fail(Constants.CashInOutNotSupported);
     }
 }
 }

@@ -10,6 +10,7 @@ namespace CashRegister.Sybeno
         CreditCart = 4,
         FoodCard = 8,
         MobilCreditCard = 16,
-        OpenAccount = 128
+        OpenAccount = 128,
+        Qr = 64
     }
 }

@@ -1,0 +1,2 @@
+// Lets tests/CashRegister.Tests reach the internal drivers (AzerNba, Landedor) and mappers.
+[assembly: System.Runtime.CompilerServices.InternalsVisibleTo("CashRegister.Tests")]
