@@ -1,4 +1,4 @@
-Public Class AramaFrm
+Partial Public Class AramaFrm
 
     Public YemekSepeti As YsSiparis = Nothing
     Public NorsatiaPaket As NorsatiaPaketBaslik = Nothing

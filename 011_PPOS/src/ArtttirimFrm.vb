@@ -3,7 +3,7 @@
 ''' PosTanimdisiIndirim and Carii before showing it, and reads Yuzde after it closes; Yuzde is 0
 ''' when nothing was accepted.
 ''' </summary>
-Public Class ArtttirimFrm
+Partial Public Class ArtttirimFrm
     ''' <summary>
     ''' Nothing makes this 0, so if the caller leaves it unset, any positive percentage is over the
     ''' limit.

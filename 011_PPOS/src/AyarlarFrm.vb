@@ -9,7 +9,7 @@ Imports Extensions
 ''' Settings form for the terminal. Load fills the editors from genel.ini and the application
 ''' config, and the save button writes them back and restarts the application.
 ''' </summary>
-Public Class AyarlarFrm
+Partial Public Class AyarlarFrm
     ''' <summary>
     ''' One Ini instance over genel.ini in the startup folder. Load reads through it and the save
     ''' handler writes through it, so every section and key name must match between the two.

@@ -5,7 +5,7 @@
 ''' POS_SATILMAZ for the location mark their buttons as Satilamaz. Each button click goes to
 ''' UrunClick, and clicking the urunAdi title closes the form.
 ''' </summary>
-Public Class BagliUrun
+Partial Public Class BagliUrun
     Public Stok As Long
     Public ButonRengi As Color
     Private Sub BAGLI_URUN_Load(sender As Object, e As EventArgs) Handles Me.Load

@@ -1,4 +1,4 @@
-Public Class BarkodlaPaketciSecimi
+Partial Public Class BarkodlaPaketciSecimi
     ''' <summary>
     ''' The caller reads this after closing: SEC keeps the scanned orders, KAPAT empties the list.
     ''' </summary>

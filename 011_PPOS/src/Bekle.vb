@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Its only setup is the designer's 800 by 450 window titled Bekle.
 ''' </summary>
-Public Class Bekle
+Partial Public Class Bekle
 
 End Class

@@ -7,7 +7,7 @@ Imports Extensions
 ''' FisYerlestir. A hash of the last rendered list lets that method skip rebuilding when the result
 ''' has not changed. Clicking a bill hands its Id to Pos_ekrani.BekleyenAl and closes the form.
 ''' </summary>
-Public Class BekleyenlerFrm
+Partial Public Class BekleyenlerFrm
     ''' <summary>
     ''' Full result from Load; filtering builds new lists and never replaces this one.
     ''' </summary>

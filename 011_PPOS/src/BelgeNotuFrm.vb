@@ -10,7 +10,7 @@ Imports Utility
 ''' updated if it existed, or created if new. PosId must be set before the form loads, because every
 ''' query reads it.
 ''' </summary>
-Public Class BelgeNotuFrm
+Partial Public Class BelgeNotuFrm
     Public PosId As Long
     ''' <summary>
     ''' Nothing when the sale had no document note at load, which makes OK create a new record

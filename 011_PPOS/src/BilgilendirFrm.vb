@@ -1,5 +1,5 @@
 Imports Extensions
-Public Class BilgilendirFrm
+Partial Public Class BilgilendirFrm
 
     ''' <summary>
     ''' Extra text appended under the message on load, on its own line, with both parts run through

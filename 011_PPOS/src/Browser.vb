@@ -10,7 +10,7 @@ Imports Extensions
 ''' list. The lookup button finds the member by phone. Confirm calls Islem, which enrols a new
 ''' member if needed, asks for an SMS code when points are spent, and then records the purchase.
 ''' </summary>
-Public Class Browser
+Partial Public Class Browser
 
     ''' <summary>
     ''' The caller sets this before showing the dialog, and Load copies it into the phone box when

@@ -1,4 +1,4 @@
-Public Class Buttons
+Partial Public Class Buttons
 
     ''' <summary>
     ''' The values handed back to the caller through SelectedEvent; every action button stores one

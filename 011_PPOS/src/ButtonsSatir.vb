@@ -4,7 +4,7 @@ Imports Extensions
 ''' Every button stores its choice in SelectedEvent and closes the form, so the caller reads
 ''' SelectedEvent once the form has closed.
 ''' </summary>
-Public Class ButtonsSatir
+Partial Public Class ButtonsSatir
     ''' <summary>
     ''' The two _DIZAYN values come from the shared right-click menu, not from a button click.
     ''' </summary>

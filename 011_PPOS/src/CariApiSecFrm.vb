@@ -1,4 +1,4 @@
-Public Class CariApiSecFrm
+Partial Public Class CariApiSecFrm
     Public secilem As ApiCariDto = Nothing
     Public Sub New(ByVal list As List(Of ApiCariDto))
         InitializeComponent()

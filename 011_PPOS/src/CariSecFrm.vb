@@ -12,7 +12,7 @@ Imports System.Runtime.InteropServices
 ''' straight to the sales screen. Grid data is filled through Listele, and SetGridView finishes the
 ''' setup once the data arrives.
 ''' </summary>
-Public Class CariSecFrm
+Partial Public Class CariSecFrm
 
     ''' <summary>
     ''' Output fields. CariyiSatisEkraninaTasi sets both, and BOSALT_Click sets Id.

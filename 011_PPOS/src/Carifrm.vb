@@ -13,7 +13,7 @@ Imports Utility
 ''' DialogResult, Id and Bilgi: OK means saved or default customer chosen, Cancel means closed, and
 ''' Abort means back to the customer list.
 ''' </summary>
-Public Class Carifrm
+Partial Public Class Carifrm
     Inherits System.Windows.Forms.Form
 
     ''' <summary>

@@ -1,6 +1,6 @@
 Imports DevExpress.XtraEditors
 
-Public Class CihazTanimi
+Partial Public Class CihazTanimi
     Public Id As Long = 0
     ''' <summary>
     ''' The brand code must be set before the form loads. At 0 no brand branch below runs, no field

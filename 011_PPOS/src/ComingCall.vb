@@ -13,7 +13,7 @@ Imports Trendyol.Classes.Domain
 ''' Liste and PaketBilgisi. The action buttons read the shared fields _cariId, _paketNo and the
 ''' selected address, configure Pos_ekrani, and close this form before showing it.
 ''' </summary>
-Public Class ComingCall
+Partial Public Class ComingCall
 
     ''' <summary>
     ''' comming Call from Ent 

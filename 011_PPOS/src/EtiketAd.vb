@@ -1,4 +1,4 @@
-Public Class EtiketAd
+Partial Public Class EtiketAd
     Public PosGecici As Long
     Private Sub Klavye_Click(sender As Object, e As EventArgs) Handles klavye.Click
         ' AD is refocused after launching the keyboard so its keystrokes land in the name box.

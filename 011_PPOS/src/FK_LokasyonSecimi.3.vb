@@ -1,4 +1,4 @@
-Public Class FK_LokasyonSecimi
+Partial Public Class FK_LokasyonSecimi
     Public Id As Long
     Public Dt As DataTable
     Public Aktiflokasyon As Long = 0

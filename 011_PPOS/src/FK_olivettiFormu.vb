@@ -3,7 +3,7 @@
 ''' expense slips, and writing tax rates, departments and receipt lines to the register and the
 ''' PC_AD row.
 ''' </summary>
-Public Class FK_olivettiFormu
+Partial Public Class FK_olivettiFormu
     Private Sub Z_Click(sender As Object, e As EventArgs) Handles Z_Raporu.Click
         Dim txt As String = Z_Raporu.Text
         Try

@@ -13,7 +13,7 @@ Imports YemekSepetiDto
 ''' (X, Z, B, T, CI, CO, CE, NL). It is then printed by the FastreportClas method of the same
 ''' suffix, which receives d.Checked.
 ''' </summary>
-Public Class F_MALI_RAPORLARFORMU
+Partial Public Class F_MALI_RAPORLARFORMU
 
     ''' <summary>
     ''' How long, in milliseconds, KasaHatasiniGoster keeps a register error on screen; the other

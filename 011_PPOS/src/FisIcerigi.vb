@@ -1,4 +1,4 @@
-Public Class FisIcerigi
+Partial Public Class FisIcerigi
     Private ReadOnly _posGecici As Long
     Private ReadOnly _lokasyon As Long
     Private ReadOnly _tarih As Date

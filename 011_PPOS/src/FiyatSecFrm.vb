@@ -2,7 +2,7 @@ Imports DevExpress.Utils
 Imports DevExpress.XtraBars
 Imports System.Windows.Forms
 
-Public Class FiyatSecFrm
+Partial Public Class FiyatSecFrm
     Private Sub cariSec_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Call SetLocationProductListTop(Me)

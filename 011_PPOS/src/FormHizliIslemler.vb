@@ -4,7 +4,7 @@ Imports Extensions
 ''' Shared quick-actions dialog for one table. The caller must set Masa and PosGecici before showing
 ''' it, because Load reads Masa for the title and every print and save path reads both fields.
 ''' </summary>
-Public Class FormHizliIslemler
+Partial Public Class FormHizliIslemler
     Public Masa As masaBtn
     Public PosGecici As Long
 

@@ -1,6 +1,6 @@
 Imports DevExpress.XtraEditors
 
-Public Class GarsonDevirFrm
+Partial Public Class GarsonDevirFrm
 
 
     Private Sub FK_GARSON_DEVIR_Load(sender As Object, e As EventArgs) Handles MyBase.Load

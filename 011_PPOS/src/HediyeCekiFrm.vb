@@ -7,7 +7,7 @@ Imports Extensions
 ''' open, or sets HediyeCekiTutari and KullanilanHediyeCekiId and closes with OK. The caller reads
 ''' those fields, and Tahsilatlar, afterwards.
 ''' </summary>
-Public Class HediyeCekiFrm
+Partial Public Class HediyeCekiFrm
 
 #Region "Tanımlamalar"
     ''' <summary>

@@ -1,5 +1,5 @@
 Imports Ortak
-Public Class HizliIslemler
+Partial Public Class HizliIslemler
     Private Sub Vazgec_Click(sender As Object, e As EventArgs) Handles CANCEL.Click
         Close()
     End Sub

@@ -1,4 +1,4 @@
-Public Class IadeSecimiFrm
+Partial Public Class IadeSecimiFrm
     Public BelgeNo As String
     Public Arr As New ArrayList
     Public Dt As DataTable

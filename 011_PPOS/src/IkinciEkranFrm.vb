@@ -10,7 +10,7 @@ Imports DevExpress.XtraEditors
 ''' that several calls can ask for in one handler is posted once with BeginInvoke, so it runs after
 ''' the current batch of changes has settled.
 ''' </summary>
-Public Class IkinciEkranFrm
+Partial Public Class IkinciEkranFrm
     ''' <summary>
     ''' Advert index used in the file name REKLAM&lt;_a&gt;.jpg. It starts at 0, counts down, and
     ''' after REKLAM-12 it wraps to -1, so REKLAM0 is tried only once.

@@ -6,7 +6,7 @@ Imports DevExpress.XtraEditors.Controls
 ''' Row shown on the customer-facing screen: a wrapped text label docked at the top and a
 ''' right-aligned amount label docked at the bottom, tied to a stock item by Stok.
 ''' </summary>
-Public Class IkinciEkranSatir
+Partial Public Class IkinciEkranSatir
 
     ''' <summary>
     ''' When True, Normal leaves the colours unchanged.

@@ -1,4 +1,4 @@
-Public Class IkramSebebiFrm
+Partial Public Class IkramSebebiFrm
     Public Dt As DataTable
     Private Sub vazgec_Click(sender As Object, e As EventArgs) Handles CANCEL.Click
         DialogResult = Windows.Forms.DialogResult.Cancel

@@ -1,6 +1,6 @@
 Imports DevExpress.XtraEditors
 
-Public Class JiraIstekFrm
+Partial Public Class JiraIstekFrm
 	Public HangiFormdanAcildi As String
 	Private Sub JIRA_ISTEK_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 		Sabitler.Dil.Change(Me, Nothing, Nothing)

@@ -8,7 +8,7 @@ Imports DevExpress.XtraEditors
 ''' outcomes it stays open and writes the reason into DRM. Enter in the box and Escape route to the
 ''' SEC and VAZGEC buttons.
 ''' </summary>
-Public Class KuponFrm
+Partial Public Class KuponFrm
     Public TahsilatTutari As Decimal
     Private _kupon As Long
     Private _tutar As Decimal

@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-Public Class LabelTextBox
+Partial Public Class LabelTextBox
     <Browsable(True)>
     <Category("Appearance")>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>

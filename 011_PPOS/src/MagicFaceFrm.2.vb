@@ -2,7 +2,7 @@ Imports AxRealSvrOcxTcpLib
 Imports log4net
 Imports Newtonsoft.Json.Linq
 
-Public Class MagicFaceFrm
+Partial Public Class MagicFaceFrm
     Public CariId As Int64 = 0
     Public KartNo As String
 

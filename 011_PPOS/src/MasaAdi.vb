@@ -1,5 +1,5 @@
 Imports Extensions
-Public Class MasaAdi
+Partial Public Class MasaAdi
     Public MasaId As Long
     Public MasaDolumu As Boolean
     Private Sub Klavye_Click(sender As Object, e As EventArgs) Handles klavye.Click

@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports Extensions
 
-Public Class MasaSandalyeleri
+Partial Public Class MasaSandalyeleri
     ''' <summary>
     ''' Read by the caller after Close: -1 when confirmed without a choice, -100 when cancelled,
     ''' otherwise the Tag of the chosen seat button.

@@ -15,7 +15,7 @@ Imports Utility
 ''' either returns the table to the caller through MasaSecilen, or opens the sale screen and then
 ''' starts a new refresh.
 ''' </summary>
-Public Class MasalarFrm
+Partial Public Class MasalarFrm
 
     ''' <summary>
     ''' Result read by the caller after the form closes. Nothing means no table was chosen. A button

@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 
 #End Region
 
-Public Class MutfagaNotGonder
+Partial Public Class MutfagaNotGonder
     Public Dizayn As Boolean = False
     Public Cari As String
     Public Masa As String

@@ -1,4 +1,4 @@
-Public Class MyTahsilatButon
+Partial Public Class MyTahsilatButon
     Inherits Button
     ''' <summary>
     ''' Defaults apply until the caller sets a type and a shortcut.

@@ -1,6 +1,6 @@
 Imports Extensions
 
-Public Class MyTahsilatButon
+Partial Public Class MyTahsilatButon
     Inherits Button
 
     Public Info As TahsilatButonInfo

@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-Public Class NorsatiaPakIptal
+Partial Public Class NorsatiaPakIptal
     Private _posGecici As Long
     Public paket As NorsatiaPaketBaslik
     Private Sub NorsatiaPakIptal_Load(sender As Object, e As EventArgs) Handles Me.Load

@@ -1,4 +1,4 @@
-Public Class PaketPersonelTahasilati
+Partial Public Class PaketPersonelTahasilati
     ''' <summary>
     ''' Cash total the courier is holding, including what was already paid online; online amounts
     ''' are subtracted from it for display.

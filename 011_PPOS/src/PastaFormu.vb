@@ -11,7 +11,7 @@ Imports P_POS.Base
 ''' first grid row. The picture row index found while styling is shared with the image picker, which
 ''' writes file bytes into that cell.
 ''' </summary>
-Public Class PastaFormu
+Partial Public Class PastaFormu
     Private ReadOnly _posGeciciDetay As Long
     ''' <summary>
     ''' Set by ChangeVGridControl; stays 0 if no row is captioned RESIM, so a chosen picture would

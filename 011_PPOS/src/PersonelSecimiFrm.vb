@@ -10,7 +10,7 @@ Imports Extensions
 ''' or Escape closes it with a translated default name, Id 0 and Tutar 0. IsCenter has to be set
 ''' before the form is shown, because closing resets it.
 ''' </summary>
-Public Class PersonelSecimiFrm
+Partial Public Class PersonelSecimiFrm
     ''' <summary>
     ''' Per-tile snapshot of an entry, kept in the tile's Tag and read back on click; Tutar and Adet
     ''' stay 0 unless the source value is positive.

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Holds only the SQL text that reads the company-wide POS settings; the class has no other state.
 ''' </summary>
-Public Class PosFirmaSabitleri
+Partial Public Class PosFirmaSabitleri
     ''' <summary>
     ''' The query has no WHERE clause, so it returns one row per row of FIRMASABITLERI, and no row
     ''' when the table is empty.

@@ -6,7 +6,7 @@
 ''' DBNull. A smaller set of columns is selected bare and can still arrive as NULL. Readers must use
 ''' the column aliases, and one alias differs from its source column.
 ''' </summary>
-Public Class PosFirmaSabitleri
+Partial Public Class PosFirmaSabitleri
     ''' <summary>
     ''' pn is a public, writable field with no initial value, so it is Nothing until the constructor
     ''' runs, and any code holding the instance can overwrite it. Columns selected without ISNULL

@@ -1,4 +1,4 @@
-Public Class PrivateCardTypeForm
+Partial Public Class PrivateCardTypeForm
     ''' <summary>
     ''' A zero card id places the dialog at the product list top, any other value centres it; the id
     ''' is also copied into each recorded payment.

@@ -14,7 +14,7 @@ Imports Utility
 ''' then print, preview or design through RaporuYazVeyaGoster. The Menux button opens RaporEkMenu
 ''' and calls the method matching the label chosen there.
 ''' </summary>
-Public Class Rapor
+Partial Public Class Rapor
     ''' <summary>
     ''' Current closing number: 0 means the open day; any other value means a specific closing
     ''' chosen in ZListesi or created by a Z report.

@@ -5,7 +5,7 @@ Imports Extensions
 ''' activeLAbel after closing to learn which action was picked. The right-click DIZAYN item instead
 ''' calls rpr directly and leaves the form open.
 ''' </summary>
-Public Class RaporEkMenu
+Partial Public Class RaporEkMenu
     ''' <summary>
     ''' Stays Nothing when the form closes through MouseLeave without a tile click.
     ''' </summary>

@@ -1,4 +1,4 @@
-Public Class RaporTarihSecici
+Partial Public Class RaporTarihSecici
     Public RaporTuru As Integer
     Public UzunKisaSecimi As Boolean = True
     Private Sub TarihSecici_Load(sender As Object, e As EventArgs) Handles MyBase.Load

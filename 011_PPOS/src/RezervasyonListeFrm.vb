@@ -2,7 +2,7 @@ Imports Utility
 Imports DevExpress.Utils
 Imports Extensions
 
-Public Class RezervasyonListeFrm
+Partial Public Class RezervasyonListeFrm
     Dim kimListelendi As Integer = 0
     Private Sub rezervasyon_liste_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         On Error Resume Next

@@ -1,4 +1,4 @@
-Public Class SandalyeAdi
+Partial Public Class SandalyeAdi
 
     Public PosGecici As Long
     Public Sandalye As Integer

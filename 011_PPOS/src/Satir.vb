@@ -9,7 +9,7 @@ Imports Extensions
 ''' TutarHesapla turns them into a total, Ekran renders them, and KaydetSatir persists the line with
 ''' its add-ons. Callers build a line either with Yeni or from stored rows with DatadanOkuSatir.
 ''' </summary>
-Public Class Satir
+Partial Public Class Satir
 #Region "Variables"
 
     ''' <summary>

@@ -1,4 +1,4 @@
-Public Class SayiGirisi
+Partial Public Class SayiGirisi
 
 
     Public Event ClearEvet()

@@ -8,7 +8,7 @@ Imports Extensions
 ''' a valid one can close the dialog with no input. Enter in the text box, the SEC button and the
 ''' load path all run SecEvent, while VAZGEC cancels.
 ''' </summary>
-Public Class SeriNoSorFrm
+Partial Public Class SeriNoSorFrm
 
     ''' <summary>
     ''' Stock record id used by both the stock-on-hand query and the last-document query.

@@ -7,7 +7,7 @@ Imports CoreAudio
 ''' steps throws, the exception is swallowed and the timer stays off. Slider positions 0–100 map to
 ''' scalar levels 0.0–1.0 in both directions.
 ''' </summary>
-Public Class SesAyarlariFrm
+Partial Public Class SesAyarlariFrm
     Dim _device As MMDevice
 
     Sub New()

@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports System.Security.Cryptography
 
-Public Class SmsOnayFromu
+Partial Public Class SmsOnayFromu
     Public Status As Boolean = False
     ReadOnly _telefon As String
     Dim onayKodu As Integer

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Empty form; only the designer sets its size and title.
 ''' </summary>
-Public Class SmsOnyFormu
+Partial Public Class SmsOnyFormu
 
 End Class

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Messaging form with no code of its own; its layout lives in the designer partial.
 ''' </summary>
-Public Class SmsOnyFormu
+Partial Public Class SmsOnyFormu
 
 End Class

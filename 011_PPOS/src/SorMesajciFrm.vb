@@ -1,6 +1,6 @@
 Imports Extensions
 
-Public Class SorMesajciFrm
+Partial Public Class SorMesajciFrm
 
     ''' <summary>
     ''' Translated with Sabitler.Dil.Cevir and used as a String.Format pattern, with SFormat as {0};

@@ -21,7 +21,7 @@ Imports Extensions
 ''' confirms with the OK button, a double-click or Enter. Escape or CANCEL closes the form without
 ''' filling it.
 ''' </summary>
-Public Class StokAramafrm
+Partial Public Class StokAramafrm
 
     ''' <summary>
     ''' Text search term. It is read on Load and on each GetStokList call, and it is overwritten by

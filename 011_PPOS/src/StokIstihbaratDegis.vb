@@ -2,7 +2,7 @@ Imports Dapper
 Imports DevExpress.Utils.MVVM
 Imports Extensions
 Imports ERP.Yazilim.Talimatlar
-Public Class StokIstihbaratDegis
+Partial Public Class StokIstihbaratDegis
     Public stok As Long
 
     Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -2,7 +2,7 @@ Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
 Imports P_POS.DXSample
 
-Public Class StokMiktarFrm
+Partial Public Class StokMiktarFrm
     ''' <summary>
     ''' Barkod and Ad must be set before the form is shown, because Load reads them.
     ''' </summary>

@@ -1,4 +1,4 @@
-Public Class TahsilatEkButonlar
+Partial Public Class TahsilatEkButonlar
 
     ''' <summary>
     ''' Must be filled by the caller before the form loads, because SetView reads it during Load and

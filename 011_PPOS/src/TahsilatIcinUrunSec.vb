@@ -1,4 +1,4 @@
-Public Class TahsilatIcinUrunSec
+Partial Public Class TahsilatIcinUrunSec
     Public _urunler As List(Of Satir)
     Public Id As Long
     Public Info As New ParcalamaInfo

@@ -4,7 +4,7 @@ Imports Utility
 ''' Lists a customer's instalments in a checkbox grid and totals the remaining balance of the rows
 ''' the cashier ticks.
 ''' </summary>
-Public Class TaksitBakiyeleri
+Partial Public Class TaksitBakiyeleri
     ''' <summary>
     ''' Must be set before the form loads, because Load runs the CARI_TAKSIT query with this value
     ''' appended as its ID.

@@ -1,4 +1,4 @@
-Public Class TaksitBilgileri
+Partial Public Class TaksitBilgileri
     Private ReadOnly _cari As Long
     Private ReadOnly _yeniKaydedildi As Boolean
     Private ReadOnly _cariGrup As Long

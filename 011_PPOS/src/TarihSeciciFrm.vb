@@ -1,4 +1,4 @@
-Public Class TarihSeciciFrm
+Partial Public Class TarihSeciciFrm
 
     Private Sub TarihSecici_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Parsed with the current culture, which must read this text as day.month.year.

@@ -1,6 +1,6 @@
 Imports Extensions
 
-Public Class TeraziSabitTanimlari
+Partial Public Class TeraziSabitTanimlari
     ''' <summary>
     ''' Running total of the tapped weights; only the zero button resets it to 0.
     ''' </summary>

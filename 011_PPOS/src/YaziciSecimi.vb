@@ -1,6 +1,6 @@
 Imports DevExpress.XtraEditors
 Imports DevExpress.Utils
-Public Class YaziciSecimi
+Partial Public Class YaziciSecimi
     ''' <summary>
     ''' Set when the form is created: the first installed printer, or empty when none exist; the
     ''' caller reads it after the form closes.

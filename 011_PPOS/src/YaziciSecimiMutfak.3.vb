@@ -1,4 +1,4 @@
-Public Class YaziciSecimiMutfak
+Partial Public Class YaziciSecimiMutfak
     ''' <summary>
     ''' 0 means no printer was chosen, whether the form was cancelled or closed any other way.
     ''' </summary>

@@ -4,7 +4,7 @@
 ''' caller and FormClosing gives it back. The design item also sets IsDizayn, so the caller can tell
 ''' design from a plain print.
 ''' </summary>
-Public Class YaziciSorFrm
+Partial Public Class YaziciSorFrm
 
     Public IsDizayn As Boolean = False
 

@@ -1,4 +1,4 @@
-Public Class ZListesiFrm
+Partial Public Class ZListesiFrm
     ''' <summary>
     ''' Holds the caller's result once the form closes, with 0 meaning nothing was chosen.
     ''' </summary>

@@ -1,6 +1,6 @@
 Imports DevExpress.XtraWaitForm
 
-Public Class bekleyici
+Partial Public Class bekleyici
     Inherits WaitForm
 
     ''' <summary>

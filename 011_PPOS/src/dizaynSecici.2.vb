@@ -1,4 +1,4 @@
-Public Class dizaynSecici
+Partial Public Class dizaynSecici
     Public SecilenDizayn As String = String.Empty
     Public Vazgec As Boolean = False
     ''' <summary>

@@ -7,7 +7,7 @@ Imports Extensions
 ''' text no longer appears in the note, and enables SEC only while the note has non-whitespace text.
 ''' SEC returns OK only for a non-empty note, and VAZGEC or Escape returns Ignore.
 ''' </summary>
-Public Class indirimsebebiFRM
+Partial Public Class indirimsebebiFRM
     ''' <summary>
     ''' Must be assigned before Load; each item's Ad becomes a button's text and its Id the button's
     ''' Tag.

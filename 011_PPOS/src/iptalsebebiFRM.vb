@@ -3,7 +3,7 @@ Imports DevExpress.XtraEditors.Controls
 Imports System.Collections.Generic
 Imports Extensions
 
-Public Class iptalsebebiFRM
+Partial Public Class iptalsebebiFRM
 
     Sub New(iptalSebepleri As List(Of Entegrasyon.CancelDto), satir As Boolean)
 

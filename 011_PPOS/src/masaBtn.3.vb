@@ -1,4 +1,4 @@
-Public Class masaBtn
+Partial Public Class masaBtn
     Public Event Click(sender As Object, e As EventArgs)
     Public Property GunNo As String = ""
     Public Property AktifKisiSayisi As Long = 0

@@ -10,7 +10,7 @@ Imports DevExpress.XtraEditors.Controls
 ''' during Load. Saving deletes the old rows for the edited number, drops tables already booked at
 ''' the start time, and writes one row per table under a fresh reservation number.
 ''' </summary>
-Public Class rezervasyonFrm
+Partial Public Class rezervasyonFrm
     ''' <summary>
     ''' These four fields hold the tree node last clicked. tw_NodeMouseClick sets them,
     ''' MASA_EKLE_Click reads them and then clears them, and Bull leaves them at the last loaded

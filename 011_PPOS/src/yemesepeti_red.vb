@@ -1,6 +1,6 @@
 Imports Entegrasyon
 
-Public Class yemesepeti_red
+Partial Public Class yemesepeti_red
     Public Sub New(ByVal IptalSebepleri As List(Of CancelDto))
         ' This call is required by the designer.
         InitializeComponent()

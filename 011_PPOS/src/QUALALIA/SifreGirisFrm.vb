@@ -4,7 +4,7 @@ Imports Utility
 Imports Dapper
 
 Namespace Global.QUALALIA
-Public Class SifreGirisFrm
+Partial Public Class SifreGirisFrm
     Public AcilisEkraniniKotroEt As Boolean = False
 
     Private _yildizaBasildi As Boolean
