@@ -84,9 +84,21 @@ namespace ErpKurulumArac
 
         public void ServisKontrolEt()
         {
-            ServiceController[] services = ServiceController.GetServices();
+            ServiceController[] services;
             string servises = string.Empty;
             Erp12Services = null;
+            try
+            {
+                services = ServiceController.GetServices();
+            }
+            catch (Exception ex)
+            {
+                // No service manager on this machine: the service counts as not found.
+                Hata = ex;
+                servisVar = false;
+                Durum = ServiceControllerStatus.Stopped;
+                return;
+            }
 
             foreach (ServiceController servis in services)
             {
@@ -116,16 +128,24 @@ namespace ErpKurulumArac
 
         public void UnInstall()
         {
-            string servisFile= GetServisFileName();
             ServisKontrolEt();
-            if (Erp12Services != null &  File.Exists(servisFile))
+            if (Erp12Services != null && File.Exists(GetServisFileName()))
             {
+                string servisFile = GetServisFileName();
                 string windir = Environment.GetEnvironmentVariable("windir");
                 Process sc = new Process();
                 sc.StartInfo.FileName = windir + @"\microsoft.net\framework\v4.0.30319\installutil.exe";
 
                 sc.StartInfo.Arguments = "-u \"" + servisFile + "\"";
-                sc.Start();
+                try
+                {
+                    sc.Start();
+                }
+                catch (Exception ex)
+                {
+                    Hata = ex;
+                    MessageBox.Show(ex.Message.ToString());
+                }
                 ServisKontrolEt();
                 
             }
@@ -179,7 +199,15 @@ namespace ErpKurulumArac
                 sc.StartInfo.FileName = windir + @"\microsoft.net\framework\v4.0.30319\installutil.exe";
 
                 sc.StartInfo.Arguments = "\"" + path + "\"";
-                sc.Start();
+                try
+                {
+                    sc.Start();
+                }
+                catch (Exception ex)
+                {
+                    Hata = ex;
+                    MessageBox.Show(ex.Message.ToString());
+                }
                 ServisKontrolEt();
             }
             else
@@ -190,6 +218,11 @@ namespace ErpKurulumArac
 
         public void ServisStart()
         {
+            if (Erp12Services == null)
+            {
+                MessageBox.Show(GetDurum());
+                return;
+            }
             if (Erp12Services.Status == ServiceControllerStatus.Stopped || Erp12Services.Status == ServiceControllerStatus.StopPending)
             {
                 try
@@ -211,6 +244,11 @@ namespace ErpKurulumArac
 
         public void ServisStop()
         {
+            if (Erp12Services == null)
+            {
+                MessageBox.Show(GetDurum());
+                return;
+            }
             if (Erp12Services.Status == ServiceControllerStatus.Running)
             {
                 try
@@ -242,15 +280,13 @@ namespace ErpKurulumArac
 
         private bool servisIndir()
         {
-            string path = linkAl();
-
-
             string Name = "wErpServis.zip";
             bool bKontrol = false;
             using (WebClient Client = new WebClient())
             {
                 try
                 {
+                    string path = linkAl();
                     Client.BaseAddress = path;
                     Client.Proxy = null;
                     Client.Credentials = new NetworkCredential();
@@ -274,7 +310,7 @@ namespace ErpKurulumArac
 
         string linkAl()
         {
-            string url = "http://dealer.example/api/ApiMobil?version=Erp12Servis";
+            string url = Properties.Settings.Default.ServisLinkAdres;
             using (WebClient Client = new WebClient())
             {
                

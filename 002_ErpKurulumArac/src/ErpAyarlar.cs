@@ -179,13 +179,13 @@ namespace ErpKurulumArac
 
         public void Yedekle()
         {
-            string hedefDosya = ErpDosyaAdi.Trim().ToLower().Replace(".config", ".config." + DateTime.Now.ToString("yyMMddHHmm"));
+            string hedefDosya = ErpDosyaAdi.Trim() + "." + DateTime.Now.ToString("yyMMddHHmm");
             icerik.Save(hedefDosya);
         }
 
         public void PosYedekle(XmlDocument PosIcerik)
         {
-            string hedefDosya = PosDosyaAdi.Trim().ToLower().Replace(".config", ".config." + DateTime.Now.ToString("yyMMddHHmm"));
+            string hedefDosya = PosDosyaAdi.Trim() + "." + DateTime.Now.ToString("yyMMddHHmm");
             PosIcerik.Save(hedefDosya);
         }
         public void Kaydet()

@@ -1,16 +1,16 @@
 Partial Public Class CastConvert
 
-    Public Function CDec_(ByVal data As Object, ByVal rval As Decimal) As Decimal
+    Public Function CDec_(ByVal data As Object, Optional ByVal rval As Decimal = 0) As Decimal
         If data Is Nothing OrElse data Is DBNull.Value Then Return rval
         Return Cevirme.CDec_(data, rval)
     End Function
 
-    Public Function Clng_(ByVal data As Object, ByVal rval As Long) As Long
+    Public Function Clng_(ByVal data As Object, Optional ByVal rval As Long = 0) As Long
         If data Is Nothing OrElse data Is DBNull.Value Then Return rval
         Return Cevirme.Clng_(data, rval)
     End Function
 
-    Public Function CBool_(ByVal data As Object, ByVal rval As Boolean) As Boolean
+    Public Function CBool_(ByVal data As Object, Optional ByVal rval As Boolean = False) As Boolean
         If data Is Nothing OrElse data Is DBNull.Value Then Return rval
         Return Cevirme.CBool_(data, rval)
     End Function

@@ -54,7 +54,7 @@ Partial Public Class CastConvert
         Return CostumeStringTelefon(deger, "02125550100")
     End Function
 
-    Public Function CInt_(ByVal data As Object, ByVal rval As Integer) As Integer
+    Public Function CInt_(ByVal data As Object, Optional ByVal rval As Integer = 0) As Integer
         If data Is Nothing Then
             Return rval
         ElseIf data Is DBNull.Value Then
@@ -160,7 +160,7 @@ Partial Public Class CastConvert
 
     End Function
 
-    Public Function CDate_(ByVal data As Object, ByVal rval As Date) As Date
+    Public Function CDate_(ByVal data As Object, Optional ByVal rval As Date = Nothing) As Date
         If data Is Nothing Then
             Return rval
         ElseIf data Is DBNull.Value Then

@@ -65,6 +65,12 @@ Namespace Global.Extensions
             Return sb.Append(value)
         End Function
 
+        ''' <summary>Appends a number or any other value as its text and hands the builder back.</summary>
+        <Extension>
+        Public Function Add(ByVal sb As StringBuilder, ByVal value As Object) As StringBuilder
+            Return sb.Append(value)
+        End Function
+
         ''' <summary>The text with the value put after it: "0850 555 12 12".Add("/") gives "0850 555 12 12/".</summary>
         <Extension>
         Public Function Add(ByVal text As String, ByVal value As String) As String

@@ -520,6 +520,50 @@ Partial Public Class AnaFrm
     ''' Deletes these two files from the startup folder on every start. This runs outside Load's
     ''' Try, so a failure to delete propagates out of Load.
     ''' </summary>
+    ''' <summary>
+    ''' Background check after login: with sync on and the server reachable, this PC (by its hardware
+    ''' code) must stand on the server under the same ID it uses locally, as CheckAppId lined them up.
+    ''' A missing or different server record is written to the log and shown as a warning.
+    ''' </summary>
+    Private Sub ServerAppIdkntrl()
+        Try
+            If Not Sabitler.HasEszamanlama OrElse Not Sabitler.DblServer.HasConnectServer() Then Exit Sub
+            Dim serverPc As GetPosPc
+            Using baglanti As New SqlClient.SqlConnection(Sabitler.DblServer.ServerConnectionStringBuilder.ConnectionString)
+                serverPc = Dapper.SqlMapper.Query(Of GetPosPc)(baglanti, "EXEC GET_POS_PC @KOD=@KOD", New With {.KOD = Sabitler.PcKod}).FirstOrDefault()
+            End Using
+            If IsNothing(serverPc) OrElse serverPc.ID <> Sabitler.PcId Then
+                Dim mesaj = String.Format("PC {0}: local ID {1}, server ID {2}", Sabitler.PcKod, Sabitler.PcId, If(IsNothing(serverPc), "-", serverPc.ID.ToString()))
+                Sabitler.GetLog(GetType(AnaFrm).ToString()).WriteLog(mesaj)
+                BeginInvoke(New Action(Sub() Msg.ShowMessage(Mesajci.MesajTuru.HATA, "", mesaj)))
+            End If
+        Catch ex As Exception
+            Sabitler.GetLog(GetType(AnaFrm).ToString()).WriteLog(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Background check after login outside restaurant mode: with sync on and the server reachable,
+    ''' every payment type (BANKA_KART row) the server holds must also be on this PC, or the till
+    ''' cannot take it. The IDs missing here are written to the log and shown as a warning.
+    ''' </summary>
+    Private Sub ServerOdemeTipiKontrol()
+        Try
+            If Not Sabitler.HasEszamanlama OrElse Not Sabitler.DblServer.HasConnectServer() Then Exit Sub
+            Dim serverdakiler = DataDapper.GetListServer(Of Long)("SELECT ID FROM BANKA_KART")
+            Dim buradakiler = DataDapper.GetList(Of Long)("SELECT ID FROM BANKA_KART")
+            If IsNothing(serverdakiler) OrElse IsNothing(buradakiler) Then Exit Sub
+            Dim eksikler = serverdakiler.Except(buradakiler).ToList()
+            If eksikler.Count > 0 Then
+                Dim mesaj = "BANKA_KART: " & String.Join(",", eksikler)
+                Sabitler.GetLog(GetType(AnaFrm).ToString()).WriteLog(mesaj)
+                BeginInvoke(New Action(Sub() Msg.ShowMessage(Mesajci.MesajTuru.HATA, "", mesaj)))
+            End If
+        Catch ex As Exception
+            Sabitler.GetLog(GetType(AnaFrm).ToString()).WriteLog(ex.Message)
+        End Try
+    End Sub
+
     Private Sub EskiDosyalariSil()
         Dim exeFile As String = Application.StartupPath & "\P_POS_32.exe"
         Dim connectFile As String = Application.StartupPath & "\Connect.exe"

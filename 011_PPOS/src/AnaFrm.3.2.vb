@@ -282,7 +282,7 @@ Partial Public Class AnaFrm
         Task.Run(
           Async Function()
               Dim DlgResult = PRGSMS.ShowDialog(New Msgprm("MESAJ_SERVISE_GITSNMSI", "SORU", "EVET", "HAYIR"))
-              If DlgResult = Data.DialogResult.No OrElse DlgResult = Data.DialogResult.Cancel Then Return
+              If DlgResult = DialogResult.No OrElse DlgResult = DialogResult.Cancel Then Return
               Try
                   If InternetConnection.GetInstance.IsConnededNet Then
                       SMSIslemleriIcinYonlendir()

@@ -584,7 +584,7 @@ Public Class CihazTanimi
                     ' Brands not listed above with a value of 20 or more go to the generic
                     ' register; lower values do nothing.
                     If YazarkasaMarkasi >= 20 Then
-                        CashRegister.GenericCashRegister.GetInstance.LoadSetting()
+                        GenericCashRegister.GetInstance.LoadSetting()
                     End If
             End Select
         End If

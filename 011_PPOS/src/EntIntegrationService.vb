@@ -1,5 +1,5 @@
 Imports Newtonsoft.Json
-Imports P_POS.Entegrasyon
+Imports Entegrasyon
 
 Public Class EntSiparis
     Public Id As String

@@ -1,5 +1,5 @@
 Imports Extensions
-Imports Getir
+Imports Utility
 Imports System.Net
 Imports System.Net.Http
 
@@ -32,7 +32,7 @@ Public Class GetirLogin
             Return Nothing
         End Try
     End Function
-    Public Async Function Init(entInfo As EntFirmaInfo) As Task
+    Public Async Function Init(entInfo As Entegrasyon.EntFirmaInfo) As Task
         If Not Login.Valid Then
             Login = CheckFileLogin()
         Else
@@ -41,7 +41,7 @@ Public Class GetirLogin
         If Not Login.Valid Then
             Dim content As String = String.Empty
             Try
-                Dim model = New GetirLoginModel(entInfo)
+                Dim model = New Getir.GetirLoginModel(entInfo)
                 If Not model.Tanimli Then
                     Utility.Log.GetInstance.Log("Getir ApiSecret bilgisi eksik", "GetirLogin")
                     Login = Nothing
@@ -55,7 +55,7 @@ Public Class GetirLogin
                     Dim response As HttpResponseMessage = Await client.PostAsync("auth/login", byteContent)
                     content = Await response.Content.ReadAsStringAsync()
                     If response.StatusCode = HttpStatusCode.OK Then
-                        Login = Newtonsoft.Json.JsonConvert.DeserializeObject(Of Getir.GetirLoginResult)(content)
+                        Login = Newtonsoft.Json.JsonConvert.DeserializeObject(Of Utility.GetirLoginResult)(content)
                         If IsNothing(Login) OrElse Login.token.ExEmpty Then
                             Utility.Log.GetInstance.Log("Getir bilgilerini kotrol ediniz", "GetirLogin")
                         End If

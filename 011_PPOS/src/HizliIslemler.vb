@@ -28,7 +28,7 @@ Partial Public Class HizliIslemler
     Private Sub MeLoad(sender As Object, e As EventArgs) Handles Me.Load
         Dil.Change(Me)
         Listele()
-        MasaAdi.Text = Masa.BolumAdi + "/".ToString + Masa.Adi
+        MasaAdi.Text = Masa.UstAd + "/".ToString + Masa.Ad
         ADISYON.Enabled = Yetki.Adisyon
         MUTFAK.Enabled = Yetki.Mutfak
         If Not Yetki.Rapor Then

@@ -84,7 +84,7 @@ Public Class ManageAzer
                 Dim saleRequest = New TaxManager.Requests.SaleRequest With {
                 .CashierName = Sabitler.KullaniciAd,
                 .PaymentData = New TaxManager.Requests.PaymentDataWithBonus With {
-                    .Sum = .Toplamlar.GenelToplam,
+                    .Sum = P_POS.Pos_ekrani.Toplamlar.GenelToplam,
                     .CashSum = ozet.Nakit,
                     .CashlessSum = ozet.Kredi,
                     .PrepaymentSum = ozet.Veresiye,
@@ -167,7 +167,7 @@ Public Class ManageAzer
 
             Dim ozet = .Toplamlar.Ozet
             Dim a As New TaxManager.Requests.RollBackRequest With {
-           .Sum = .Toplamlar.GenelToplam,
+           .Sum = P_POS.Pos_ekrani.Toplamlar.GenelToplam,
             .CashSum = ozet.Nakit,
             .CashlessSum = 0,
             .PrepaymentSum = ozet.Veresiye,

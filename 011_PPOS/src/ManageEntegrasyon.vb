@@ -159,7 +159,7 @@ Public Class ManageEntegrasyon
     ''' name.
     ''' </summary>
     Private Function _getFirma(entId As Long) As String
-        For Each entegrasyon In Entagrasyonlar
+        For Each entegrasyon As IEntegrasyon In Entagrasyonlar
             If entegrasyon.EntInfo.Id = entId Then Return entegrasyon.EntInfo.Firma.ToString()
         Next
 

@@ -95,7 +95,7 @@ Private Function Map(item As PendingOrderDetailsDTO) As EntSiparis
 End Function
 
 
-Private Sub AddProduct(result As EntSiparis, item As Product)
+Private Sub AddProduct(result As EntSiparis, item As MigrosYemek.Product)
     ' The barcode is resolved through GetBarkod from a SaveProduct built with the platform product
     ' id, name and price.
     Dim barkod = GetBarkod(New SaveProduct(item.productId.ToString, item.name, item.Fiyat, item.name, EntFirma.MigrosYemek, EntInfo.Name))

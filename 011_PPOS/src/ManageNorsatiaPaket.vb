@@ -136,7 +136,7 @@ Public Class ManageNorsatiaPaket
     End Function
 
     Private Sub AddProduct(result As EntSiparis, item As NorsatiaPaketUrun)
-        Dim sp As New SaveProduct(item.barkod, item.ad, Conv.CDec_(item.fiyat), "", EntType.NorsatiaPaket, EntInfo.Name)
+        Dim sp As New SaveProduct(item.barkod, item.ad, Conv.CDec_(item.fiyat), "", EntFirma.NorsatiaPaket, EntInfo.Name)
         Dim urun As EntUrun = New EntUrun With {
             .Id = item.barkod,
             .Barkod = item.barkod,

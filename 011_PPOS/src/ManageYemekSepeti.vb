@@ -188,7 +188,7 @@ Public Class ManageYemekSepeti
     ''' Adds one order line to result.Products, together with its toppings and their nested children
     ''' as a flat list of sold-with items.
     ''' </summary>
-    Private Sub AddProduct(result As EntSiparis, item As Product)
+    Private Sub AddProduct(result As EntSiparis, item As DeliveryHero.Product)
         ' The barcode lookup key is built from the paid price, while the line's own price below is
         ' the unit price.
         Dim prd = New SaveProduct(item.id, item.name, Conv.CDec_(item.paidPrice), item.comment, EntFirma.EntYemekSepeti, EntInfo.Name)

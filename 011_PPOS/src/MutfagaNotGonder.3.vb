@@ -34,7 +34,7 @@ Partial Public Class MutfagaNotGonder
         Listele()
     End Sub
 
-    Private t As Data.DataTable
+    Private t As DataTable
     Private Sub Listele()
         Dim kolon As Integer
 

@@ -1492,4 +1492,30 @@ Partial Public Class PaketServisFrm
         Listele()
     End Sub
 
+    ' joined from PaketServisFrm.vb (left-out copy): members the built program calls
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents KASAYA_NAKIT_YAZDIR As ToolStripMenuItem
+    Friend WithEvents SECILENLERE_ADISYON_YAZDIR_TT As ToolStripSeparator
+    Friend WithEvents SECILENLERE_ADISYON_YAZDIR As ToolStripMenuItem
+    Public SecilenId As Long
+
+    Public PaketCariId As Long
+    Public PaketCariAdresId As Long
+
+    Public Telefon As String
+    ''' <summary>
+    ''' The shared fonts are created once and reused by every instance of the form; Dispose never
+    ''' releases them, so they stay alive for as long as the process runs.
+    ''' </summary>
+    Private Shared ReadOnly GunNoFont As New Font("Segoe UI Semibold", 12, FontStyle.Bold Or FontStyle.Italic)
+    Private Shared ReadOnly SaatFont As New Font("Segoe UI Semibold", 10, FontStyle.Bold)
+    Private Shared ReadOnly TutarFont As New Font("Segoe UI Semibold", 9, FontStyle.Bold)
+    Private Shared ReadOnly DurumFont As New Font("Segoe UI Semibold", 12, FontStyle.Bold)
+    ''' <summary>
+    ''' These private fields start out as Nothing and 0 until the form's own code assigns them.
+    ''' </summary>
+    Private _baslik As String
+    Private _tempPaketci As Long
 End Class

@@ -430,9 +430,9 @@ Module Sabitler
     Public ESeriNolar As EBelgeSeriNolar
     Public TarihSaat As New RepositoryItemDateEdit
     Public TahsilatButonlariInfoListData As List(Of BankaPosInfo)
-    Public FisTipleriData As Data.DataTable
-    Public DovizAldariData As Data.DataTable
-    Public UlkerKodlarData As Data.DataTable
+    Public FisTipleriData As DataTable
+    Public DovizAldariData As DataTable
+    Public UlkerKodlarData As DataTable
 
     ''' <summary>
     ''' BekleyiciReset puts this message key back to its initial value after callers have changed
@@ -1603,23 +1603,23 @@ Module Sabitler
     ''' <summary>
     ''' Returns newDate minus oldDate in the chosen unit, negative when newDate is earlier. CInt_
     ''' rounds half to even, so 1.5 minutes gives 2 and 2.5 minutes also gives 2. The result must
-    ''' fit in an Integer: Ticks overflows beyond about 214.7 seconds and Milisecond beyond about
+    ''' fit in an Integer: TICK overflows beyond about 214.7 seconds and MILISANIYE beyond about
     ''' 24.8 days. Unknown units return 0.
     ''' </summary>
     Public Function TarihCikar(ByVal newDate As DateTimeOffset, ByVal oldDate As DateTimeOffset, ByVal farkTipi As Utility.Enumlar.ZamanAd) As Long
         Dim result As TimeSpan = newDate - oldDate
         Select Case farkTipi
-            Case Is = Utility.Enumlar.ZamanAd.Ticks
+            Case Is = Utility.Enumlar.ZamanAd.TICK
                 Return CInt_(result.Ticks)
-            Case Is = Utility.Enumlar.ZamanAd.Milisecond
+            Case Is = Utility.Enumlar.ZamanAd.MILISANIYE
                 Return CInt_(result.TotalMilliseconds)
-            Case Is = Utility.Enumlar.ZamanAd.Second
+            Case Is = Utility.Enumlar.ZamanAd.SANIYE
                 Return CInt_(result.TotalSeconds)
-            Case Is = Utility.Enumlar.ZamanAd.Minute
+            Case Is = Utility.Enumlar.ZamanAd.DAKIKA
                 Return CInt_(result.TotalMinutes)
-            Case Is = Utility.Enumlar.ZamanAd.Hour
+            Case Is = Utility.Enumlar.ZamanAd.SAAT
                 Return CInt_(result.TotalHours)
-            Case Is = Utility.Enumlar.ZamanAd.Day
+            Case Is = Utility.Enumlar.ZamanAd.GUN
                 Return CInt_(result.TotalDays)
             Case Else
                 Return 0
@@ -2771,4 +2771,251 @@ Module Sabitler
         End If
     End Sub
 
+    ' joined from Sabitler.4.vb (left-out copy): members the built program calls
+    Public Vera As VeraMain
+    Public VerifonMx915 As VerifonMxMain
+    Public Sybeno As SybenoMain
+    Public Arcelik As BekoMain
+    Public Infotext As SyritraMain
+    Public Hata As New HataClass
+    ''' <summary>
+    ''' Only the exact text EVET, after trimming, turns this on; letter case counts.
+    ''' </summary>
+    Public ReadOnly Property EszamanlamaVarmi As Boolean ' the same setting as HasEszamanlama
+        Get
+            Return HasEszamanlama
+        End Get
+    End Property
+    Public RestorantMi As Boolean = True
+    Public HuginPort As New IO.Ports.SerialPort
+    Public Client As Net.Sockets.Socket = Nothing
+    Public HPrinter As Global.Hugin.POS.CompactPrinter.FP300.CompactPrinter = Nothing
+    Public YemekSepetiDukkans As New List(Of YsDukkan)
+    Public EFaturaFirmaKodu As String
+    Public PosGarsoniyeFiyati As Decimal = 0
+
+    Public PosGarsoniyeKisiSayisindan As Boolean = False
+    ''' <summary>
+    ''' Rounding step for YuvarlaSatir. 0.1 with Yuvarlamasayisi 2 rounds to tenths shown with two
+    ''' decimals.
+    ''' </summary>
+    Public YuvarlamBoleni As Decimal = CDec(0.1)
+    Public YuvarlamaBoleniAlt As Decimal = CDec(0.1)
+
+    Public FisLimiti As Decimal = 800
+
+    Public EFatura As Boolean
+    Public EArsiv As Boolean
+    ''Kasa Marka
+    Public YazarkasaMarkasi As Integer = 0
+    Public Property YazarkasaSerino As String ' the register's own value, kept in YazarKasaUtil.Serino
+        Get
+            Return YazarKasaUtil.Serino
+        End Get
+        Set(value As String)
+            YazarKasaUtil.Serino = value
+        End Set
+    End Property
+    Public Property CihazModel As String ' the register's own value, kept in YazarKasaUtil.CihazModel
+        Get
+            Return YazarKasaUtil.CihazModel
+        End Get
+        Set(value As String)
+            YazarKasaUtil.CihazModel = value
+        End Set
+    End Property
+    Public Property IsyeriNo As Integer ' the register's own value, kept in YazarKasaUtil.IsyeriNo
+        Get
+            Return YazarKasaUtil.IsyeriNo
+        End Get
+        Set(value As Integer)
+            YazarKasaUtil.IsyeriNo = value
+        End Set
+    End Property
+    Public BankaVarmi As Boolean
+    Public DevamliDepartmanSat As Boolean = False
+    Public Property YazarkasaPort As Integer ' the register's own value, kept in YazarKasaUtil.Port
+        Get
+            Return YazarKasaUtil.Port
+        End Get
+        Set(value As Integer)
+            YazarKasaUtil.Port = value
+        End Set
+    End Property
+    Public Property YazarkasaIp As String ' the register's own value, kept in YazarKasaUtil.Ip
+        Get
+            Return YazarKasaUtil.Ip
+        End Get
+        Set(value As String)
+            YazarKasaUtil.Ip = value
+        End Set
+    End Property
+
+    Public BankaAqDanId As New Hashtable
+
+    Public KasadanBarkodYazdir As Boolean = False
+    Public KisayolUrunleriFontList As New Dictionary(Of String, Font)
+
+    ''' <summary>
+    ''' Kept after the first non-Nothing result. ID 2 holds the first currency name; ID 3, read by
+    ''' GetDoviz2Ad, holds the second.
+    ''' </summary>
+    Private _doviz1Ad As String = Nothing
+    Private _doviz2Ad As String = Nothing
+    Public Function GetDoviz1Ad() As String
+        If IsNothing(_doviz1Ad) Then _doviz1Ad = DblLocal.GetString("SELECT AD FROM DOVIZ_AD WHERE ID=2")
+        Return _doviz1Ad
+    End Function
+
+    Public Function GetDoviz2Ad() As String
+        If IsNothing(_doviz2Ad) Then _doviz2Ad = DblLocal.GetString("SELECT AD FROM DOVIZ_AD WHERE ID=3")
+        Return _doviz2Ad
+    End Function
+
+    ''' <summary>
+    ''' Turns a chained discount text such as "10+5" into one equivalent percentage. Each rate
+    ''' applies to what is left after the previous ones, so 100 becomes 90 and then 85.5, and the
+    ''' result is 14.5 rather than 15. Blank or "0" input returns 0.
+    ''' </summary>
+    Public Function IndirimYuzdesi(gelen As String) As Decimal
+        Dim sonuc As Decimal
+        Dim kalan As Decimal
+        If gelen.Trim <> "" AndAlso gelen.Trim <> "0" Then
+            Try
+                kalan = 100
+                Dim iskontolar As String() = Split(gelen, "+")
+                For i As Integer = 0 To UBound(iskontolar)
+                    ' A part that is not numeric counts as rate 0. Comma decimals work because
+                    ' commas are turned into points first.
+                    Dim oran As Decimal = CDec_(VirgulToNokta(iskontolar(i)), 0)
+                    If iskontolar(i).Trim <> "" Then
+                        ' Once a rate above 100 has pushed the remainder below zero, later rates
+                        ' are subtracted as plain points instead of as a share. At exactly zero,
+                        ' further rates change nothing.
+                        If kalan > 0 Then
+                            kalan = kalan - ((kalan / 100) * oran)
+                        ElseIf kalan < 0 Then
+                            kalan = kalan - oran
+                        End If
+                    End If
+                Next
+            Catch ex As Exception
+                ' Any failure resets the remainder, so the whole text yields 0 rather than a
+                ' partial discount.
+                kalan = 100
+            Finally
+                sonuc = 100 - kalan
+            End Try
+        End If
+        Return sonuc
+    End Function
+
+    ''' <summary>
+    ''' Same rounding as YuvarlaSatir but driven by YuvarlamaBoleniAlt and YuvarlamasayisiAlt, so
+    ''' the two can use different steps and digit counts.
+    ''' </summary>
+    Public Function YuvarlaAlt(gelen As Decimal) As Decimal
+        Return Math.Round((Math.Floor((gelen / YuvarlamaBoleniAlt) + 0.5000001) * YuvarlamaBoleniAlt), YuvarlamasayisiAlt).ToString("N" & YuvarlamasayisiAlt)
+    End Function
+
+    ''' <summary>
+    ''' Reads the year, month and day from fixed positions and rebuilds them as day.month.year for
+    ''' CDate, so the current culture must read dates in that order.
+    ''' </summary>
+    Public Function TariheCevir(gelenTarih As String) As Date
+        Return CDate(Mid$(gelenTarih, 7, 2) & "." & Mid$(gelenTarih, 5, 2) & "." & Mid$(gelenTarih, 1, 4))
+    End Function
+
+    ''' <summary>
+    ''' YazarkasaMarkasi 2 always uses the device buzzer. Otherwise, sound off gives a plain beep,
+    ''' and no file name plays Not.wav (nothing if that file is missing). A missing named file falls
+    ''' back to ding.wav and then to a beep. SoundPlayer.Play returns without waiting for the sound
+    ''' to end.
+    ''' </summary>
+    Public Sub SesVer(Optional dosya As String = "")
+        If YazarkasaMarkasi <> 2 Then
+            If SesVerebilirmi Then
+                If dosya = "" Then
+                    If IO.File.Exists(Application.StartupPath & "\sesler\Not.wav") Then
+                        Dim player As New Media.SoundPlayer(Application.StartupPath & "\sesler\Not.wav")
+                        player.Play()
+                    End If
+                Else
+                    If IO.File.Exists(Application.StartupPath & "\sesler\" & dosya) Then
+                        Dim player As New Media.SoundPlayer(Application.StartupPath & "\sesler\" & dosya)
+                        player.Play()
+                    ElseIf IO.File.Exists(Application.StartupPath & "\sesler\ding.wav") Then
+                        Dim player As New Media.SoundPlayer(Application.StartupPath & "\sesler\ding.wav")
+                        player.Play()
+                    Else
+                        Beep()
+                    End If
+                End If
+            Else
+                Beep()
+            End If
+        Else
+            Using beep1 As New BeepPbt
+                beep1.Buzzer()
+            End Using
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Host names are refused; only dotted IPv4 addresses are pinged. Any exception counts as
+    ''' unreachable.
+    ''' </summary>
+    Public Function _ping(ipGelen As String) As Boolean
+        Try
+            If My.Computer.Network.IsAvailable Then
+                If IsIp(ipGelen) Then
+                    Return My.Computer.Network.Ping(ipGelen)
+                Else
+                    Return False
+                End If
+
+            Else
+                Return False
+            End If
+        Catch
+            Return False
+        End Try
+    End Function
+
+
+    ''' <summary>
+    ''' An exact match after trimming only the argument; letter case counts.
+    ''' </summary>
+    Public Function FindYazici(yazici As String) As Boolean
+        Return TanimliYazicilar.Contains(yazici.Trim)
+    End Function
+
+    ''' <summary>
+    ''' Matches the form's Name, not its caption.
+    ''' </summary>
+    Public Function FormAcikmi(formU As String) As Boolean
+        Return Not IsNothing(Application.OpenForms().Cast(Of Form).FirstOrDefault(Function(x) x.Name = formU))
+    End Function
+
+    ''' <summary>
+    ''' Up to 804, forms are 45 wider than SatirWidth. Wider layouts are capped at 804 and centred
+    ''' on the primary screen.
+    ''' </summary>
+    Public Sub SetLocation(form As Form)
+        If SatirWidth <= 804 Then
+            form.Location = New Point(AcilanFormLeft, AcilanFormTop)
+            form.Width = SatirWidth + 45
+        Else
+            form.Location = New Point((ScreenW - 804) \ 2, AcilanFormTop)
+            form.Width = 804
+        End If
+    End Sub
+    ' joined from Sabitler.2.vb (left-out copy): members the built program calls
+    Public BurdanbiEntegrasyonuVarmi As Boolean = True
+    Public Gl As Boolean = False
+    Public BurdanbiPosetStokBarkod As String
+    Public GetirOtomatikPark As Boolean
+    Public PelnovanAuth As PelnovanCloud.PelnovanAuth
+    Public ManageMobilPos As IMobilPos
+    Public MobilMf As Boolean
 End Module

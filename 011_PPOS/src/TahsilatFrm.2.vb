@@ -242,4 +242,223 @@ Partial Public Class TahsilatFrm
         _ilkKurulumYapildi = True
     End Sub
 
+    ' joined from TahsilatFrm.7.vb (left-out copy): members the built program calls
+    Public GelenBelgeTipiSabit As Boolean = False ' Pos dan Yada Belgeden Gelen Sabit gibi FiLETREEKEN
+    ''' <summary>
+    ''' Starts at Sabitler.VarsayilanCari, so a previous customer id exists before any customer is
+    ''' chosen.
+    ''' </summary>
+    Private _oncekiCariId As Long = Sabitler.VarsayilanCari
+
+    Private ReadOnly _acilisSayaci As New Stopwatch()
+    Private _yenmiAcildi As Boolean = True ' form ilk açıldığında varsayılan para üstü veya toplam tutar çıkıyora göre basılacak tuş
+    Private taksitSayisiSorulur As Integer = -1
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    ''' <summary>
+    ''' Two flags for one taxpayer: whether it uses e-invoices and whether it is registered locally.
+    ''' Case 1 rejects an e-invoice user, and case 3 requires one.
+    ''' </summary>
+    Private Class Mukellef
+        Public Efaturacimi As Boolean = False
+        Public BizdeKayitlimi As Boolean = False
+
+    End Class
+
+
+    ''' <summary>
+    ''' The all-ones number is accepted unless e-receipts are enabled and the grand total exceeds
+    ''' the receipt limit. In that case the box is cleared and False is returned. The value
+    ''' 22222222222 is always accepted. Any other number must pass Tcn or Vkn after trimming.
+    ''' </summary>
+    Private Function VergiNoCheck() As Boolean
+
+        If txtVergiNumarasiTxt.Text.Trim = "11111111111" Then
+            If FactoryFatura.GetInstance.Gonderici.EFis AndAlso Pos_ekrani.Toplamlar.GenelToplam > YazarKasaUtil.FisLimiti Then
+                txtVergiNumarasiTxt.Text = ""
+                Return False
+            Else
+                Return True
+            End If
+        End If
+
+        If txtVergiNumarasiTxt.Text.Trim = "22222222222" Then
+            Return True
+        End If
+
+        Return Tcn(txtVergiNumarasiTxt.Text.Trim) OrElse Vkn(txtVergiNumarasiTxt.Text.Trim)
+
+    End Function
+
+    ''' <summary>
+    ''' Same as VergiNoCheck except that the all-ones number is always rejected and 22222222222 gets
+    ''' no exception, so it must pass Tcn or Vkn.
+    ''' </summary>
+    Private Function VergiNoCheckEFatura() As Boolean
+
+        If txtVergiNumarasiTxt.Text.Trim = "11111111111" Then
+            Return False
+        End If
+
+
+        Return Tcn(txtVergiNumarasiTxt.Text.Trim) OrElse Vkn(txtVergiNumarasiTxt.Text.Trim)
+
+    End Function
+
+
+    ''' <summary>
+    ''' Enter and the box's button both run EmukellefKotrol; leaving the box runs it only while
+    ''' _vergiNoEKontrolYapilmadi is True.
+    ''' </summary>
+    Private Sub txtVergiNumarasiTxt_KeyDown(sender As Object, e As KeyEventArgs) Handles txtVergiNumarasiTxt.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            EmukellefKotrol()
+        End If
+
+    End Sub
+
+    Private Sub txtVergiNumarasiTxt_Leave(sender As Object, e As EventArgs) Handles txtVergiNumarasiTxt.Leave
+
+        If _vergiNoEKontrolYapilmadi Then
+            EmukellefKotrol()
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Returns True when the customer name is unacceptable. In that case it also focuses the name
+    ''' box, and it shows a message unless mesajVer is False. It may fill in the name as a side
+    ''' effect.
+    ''' </summary>
+    Private Function MusteriAdEmpty(Optional mesajVer As Boolean = True) As Boolean
+
+        Dim vergiNo As String = txtVergiNumarasiTxt.Text.Trim
+        Dim musteriAdi As String = txtMusteriAdiTxt.Text.Trim
+        ' Uses the POS grand total, not _posEkranindanGelenTutar. A total equal to the limit
+        ' counts as under it.
+        Dim fisLimitiAltinda As Boolean = Pos_ekrani.Toplamlar.GenelToplam <= YazarKasaUtil.FisLimiti
+
+        ' vergiNo 10 haneden fazla ise bireylerde vergino ile ad birleşebiliyor
+
+        If vergiNo.ExNotEmpty Then
+
+            If musteriAdi.ExEmpty Then
+
+                ' With the all-ones number and a total at or below the limit, an empty name is
+                ' filled with "Muhtelif Müşteri" and accepted at once. Above the limit, the empty
+                ' name is rejected.
+                If vergiNo = "11111111111" AndAlso fisLimitiAltinda Then
+                    txtMusteriAdiTxt.Text = "Muhtelif Müşteri"
+                    Return False
+                Else
+                    MusteriAdBosMesaj(mesajVer)
+                    Return True
+                End If
+
+            ElseIf vergiNo.Length > 10 Then
+
+                ' Numbers longer than 10 characters need a full name. ParseFullName must return a
+                ' valid model, and neither the first nor the last part may consist of a single
+                ' repeated letter. For example, "Ali Yilmaz" passes and "Aaa Yilmaz" fails.
+                Dim adSoyadModel = Utility.Util.ParseFullName(musteriAdi)
+
+                If Not adSoyadModel.IsValid() Then
+                    MusteriAdBosMesaj(mesajVer)
+                    Return True
+                End If
+                If Utility.Util.TumHarflerAyni(adSoyadModel.FirstName) OrElse Utility.Util.TumHarflerAyni(adSoyadModel.LastName) Then
+                    MusteriAdBosMesaj(mesajVer)
+                    Return True
+                End If
+            End If
+        End If
+
+        ' This check applies whatever the tax number is. A name such as "xxxx", made of one
+        ' repeated letter, is rejected.
+        If Utility.Util.TumHarflerAyni(musteriAdi) Then
+            MusteriAdBosMesaj(mesajVer)
+            Return True
+        End If
+
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Focuses the name box with the caret at the end even when the message is suppressed.
+    ''' </summary>
+    Private Sub MusteriAdBosMesaj(Optional mesajVer As Boolean = True)
+        If mesajVer Then
+            Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "MUSTERI_AD_BOS")
+        End If
+        txtMusteriAdiTxt.SelectionStart = txtMusteriAdiTxt.Text.Length
+        txtMusteriAdiTxt.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' The discount text is refreshed after a currency is picked, and focus then returns to the
+    ''' money box.
+    ''' </summary>
+    Private Sub TahsilatDovizAd_Closed(sender As Object, e As DevExpress.XtraEditors.Controls.ClosedEventArgs) Handles TahsilatDoviz.Closed
+        TahsilatIndirimYazisi()
+        txtParaTutari.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Rate cache keyed by currency id. A rate of 1 is never stored, so it is fetched again on each
+    ''' call.
+    ''' </summary>
+    Private ReadOnly _gosterimKurlari As Dictionary(Of Long, Decimal) = New Dictionary(Of Long, Decimal)
+
+    ''' <summary>
+    ''' Returns the cached rate when present. Otherwise it asks DblLocal.GetKur and caches the
+    ''' result unless it equals 1.
+    ''' </summary>
+    Private Function GosterimKuru(dovizId As Long) As Decimal
+        Dim kur As Decimal
+        If _gosterimKurlari.TryGetValue(dovizId, kur) Then
+            Return kur
+        End If
+
+        kur = DblLocal.GetKur(dovizId, 0)
+
+        If kur <> 1 Then _gosterimKurlari(dovizId) = kur
+        Return kur
+    End Function
+
+
+    ''' <summary>
+    ''' Returns the tab control to its first page and calls TopMost(True) on CallerManeger as the
+    ''' form closes.
+    ''' </summary>
+    Private Sub TahsilatFrm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+
+        TABKONTROL.SelectedTabPageIndex = 0
+
+        CallerManeger.GetInstance.TopMost(True)
+    End Sub
+
+    ''' <summary>
+    ''' Key presses in the tax number box are filtered by NumberTextKeyPress.
+    ''' </summary>
+    Private Sub txtVergiNumarasiTxt_Properties_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtVergiNumarasiTxt.KeyPress
+        NumberTextKeyPress(txtVergiNumarasiTxt, e)
+    End Sub
+
+    ''' <summary>
+    ''' The country list is loaded the first time the box becomes visible without a data source, and
+    ''' it is not reloaded after that.
+    ''' </summary>
+    Private Sub UlkeTxt_VisibleChanged(sender As Object, e As EventArgs) Handles UlkeTxt.VisibleChanged
+
+        If UlkeTxt.Visible AndAlso IsNothing(UlkeTxt.Properties.DataSource) Then
+            DblLocal.SetSearchLookUpEditData(UlkerKodlarData, UlkeTxt)
+        End If
+    End Sub
+
+    Private Sub D2_Click(sender As Object, e As EventArgs) Handles D2.Click
+        MsgBox(D2.Text)
+    End Sub
 End Class

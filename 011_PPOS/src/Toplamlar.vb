@@ -724,4 +724,46 @@ Public Class Toplamlar
     End Function
 
 
+    ' joined from Toplamlar.2.vb (left-out copy): members the built program calls
+    Public ReadOnly Property GetTahsilatIndirimiTotal() As Decimal
+        Get
+            Dim tahsilatTutar As Decimal = 0
+            For Each tahsilat In Tahsilatlar
+                ' Indirim is multiplied by the receipt rate, but HediyeCekiTutar is added without
+                ' a rate.
+                tahsilatTutar += (tahsilat.Indirim * tahsilat.KurAlacak) + tahsilat.HediyeCekiTutar
+            Next
+            Return tahsilatTutar
+        End Get
+    End Property
+    Public ReadOnly Property GetFisTotal() As Decimal
+        Get
+            Return Tutar - CariIndirimTutari
+        End Get
+    End Property
+    ' joined from Toplamlar.vb (left-out copy): members the built program calls
+    ''' <summary>
+    ''' Returns 0 when no mobile POS is configured. Amounts are converted with KurAlacak.
+    ''' </summary>
+    Public Function MobilPosTahsilatiToplami() As Decimal
+        If YazarKasaUtil.HasMobilPos = False Then Return Nothing
+        Dim t As Decimal = Nothing
+        For Each item In Tahsilatlar
+            If YazarKasaUtil.IsMobilPos(item.KartId) Then
+                t += (item.Alacak * item.KurAlacak)
+            End If
+        Next
+        Return t
+    End Function
+
+    Public Function MobilPosTahsilatlar() As List(Of Tahsilat)
+        Dim ret As New List(Of Tahsilat)
+        If YazarKasaUtil.HasMobilPos = False Then Return ret
+        For Each item In Tahsilatlar
+            If YazarKasaUtil.IsMobilPos(item.KartId) Then
+                ret.Add(item)
+            End If
+        Next
+        Return ret
+    End Function
 End Class

@@ -73,7 +73,7 @@ Public Class Uyumsoft
 
         Dim result = New EbelgeDonus()
         Try
-            Dim x As EFaturaUtil.XmlDonus = CreateXml.GetInstance.Fatura(fis, _gonderici)
+            Dim x As XmlDonus = CreateXml.GetInstance.Fatura(fis, _gonderici)
             If Not IsNothing(x) AndAlso Not IsNothing(x.Xml) Then
                 ' The root element and namespace must match the UBL Invoice-2 XML built by
                 ' CreateXml, or Deserialize fails.
@@ -122,7 +122,7 @@ Public Class Uyumsoft
     Function SendArsiv(fis As Long, belgeBasimTipi As Integer) As EbelgeDonus Implements IEfatura.SendArsiv
         Dim result = New EbelgeDonus()
         Try
-            Dim x As EFaturaUtil.XmlDonus = Nothing
+            Dim x As XmlDonus = Nothing
             If belgeBasimTipi.In(4, 5, 6) Then
                 x = CreateXml.GetInstance.Arsiv(fis, _gonderici)
             Else
@@ -371,7 +371,7 @@ Public Class Uyumsoft
     Function SendAdisyon(fis As Long, belgeBasimTipi As Integer) As EbelgeDonus Implements IEfatura.SendAdisyon
         Dim result = New EbelgeDonus()
         Try
-            Dim x As EFaturaUtil.XmlDonus = Nothing
+            Dim x As XmlDonus = Nothing
             If belgeBasimTipi.In(0, 3, 4, 5, 6) Then
                 x = CreateXml.GetInstance.Adisyon(fis, _gonderici)
             Else
@@ -462,17 +462,17 @@ Public Class CreateXml
     Private Sub New()
 
     End Sub
-    Public Function Fatura(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As EFaturaUtil.XmlDonus
+    Public Function Fatura(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As XmlDonus
         Dim belgeNo As String = FactoryFatura.BelgeNoSabiti(gonderici, Utility.Enumlar.EbelgeTuru.EFATURA)
         Dim x As New EFaturaUtil.Xml(fisId, belgeNo, Utility.Enumlar.BelgeOlusturmaTipi.CASH_REGISTER, gonderici)
         Return x.GetXmlFatura()
     End Function
-    Public Function Arsiv(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As EFaturaUtil.XmlDonus
+    Public Function Arsiv(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As XmlDonus
         Dim belgeNo As String = FactoryFatura.BelgeNoSabiti(gonderici, Utility.Enumlar.EbelgeTuru.EARSIV)
         Dim x As New EFaturaUtil.Xml(fisId, belgeNo, Utility.Enumlar.BelgeOlusturmaTipi.CASH_REGISTER, gonderici)
         Return x.GetXmlArsiv()
     End Function
-    Public Function Adisyon(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As EFaturaUtil.XmlDonus
+    Public Function Adisyon(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As XmlDonus
         Dim belgeNo As String = FactoryFatura.BelgeNoSabiti(gonderici, Utility.Enumlar.EbelgeTuru.EADISYON)
         Dim x As New EFaturaUtil.Xml(fisId, belgeNo, Utility.Enumlar.BelgeOlusturmaTipi.RESTARAUNT, gonderici)
         Return x.GetXmlAdisyon()

@@ -35,7 +35,7 @@ Public Class YazarKasaUtil
 
 
     ''' <summary>
-    ''' The numbers are sparse: there is no 2, nothing from 6 to 10, and nothing from 13 to 19.
+    ''' The numbers are sparse: there is no 2, nothing from 7 to 10, and nothing from 13 to 19.
     ''' IsGeneric compares them by size, so the number chosen for a new brand decides whether it
     ''' counts as generic.
     ''' </summary>
@@ -45,6 +45,7 @@ Public Class YazarKasaUtil
         Hugin = 3
         Beko = 4
         Mx = 5
+        Sybeno = 6
         Omni = 11
         Azer = 12
         Profilo = 20
@@ -136,6 +137,21 @@ Public Class YazarKasaUtil
     ''' </summary>
     Public Shared BankaAqdenBankaBilgisiListesi As New List(Of AdId)
 
+    ' joined from P_POS.vb (left-out copy): members the built program calls
+    ''' <summary>
+    ''' A list never set (Nothing) counts the same as an empty one.
+    ''' </summary>
+    Public Shared ReadOnly Property HasMobilPos As Boolean
+        Get
+            If IsNothing(_mobilPoslar) Then Return False
+            Return _mobilPoslar.Count > 0
+        End Get
+    End Property
+
+    Public Shared Function IsMobilPos(kartId As Long) As Boolean
+        If IsNothing(_mobilPoslar) Then Return False
+        Return _mobilPoslar.Contains(kartId)
+    End Function
 End Class
 ''' <summary>
 ''' Each capability check returns value.In over a fixed list of brands. A new brand must be added to

@@ -1,5 +1,3 @@
-using IntegrationCore.Entities;
-using IntegrationCore.Separated;
 using System;
 using System.Collections.Generic;
 using System.Text;
@@ -232,7 +230,7 @@ namespace IntegrationCore
             };
             // A single flag picks between the lock and unlock fast operations, and neither one
             // carries a parameter.
-            FastOperation operationType = isLocking ? FastOperation.FAST_OP_KEYBLOKE_LOCK : FastOperation.FAST_OP_KEYBLOKE_UNLOCK;
+            FastOperation operationType = isLocking ? FastOperation.FAST_OP_LOCK_KEYPAD : FastOperation.FAST_OP_UNLOCK_KEYPAD;
             var requestBytes = clientreq.PrepareFastOps(operationType, null);
 
             if (OnDebugTlv != null)
@@ -1372,7 +1370,7 @@ namespace IntegrationCore
             // The amount is sent as 6 BCD bytes with 2 decimals. For example, 12.50 is encoded as
             // 1250.
             prmCash.AddRange(UtilGMP.ConvertDecimalToBCD(amount, 2, 6));
-            var operationType = cashIn ? FastOperation.FAST_OP_CASH_IN : FastOperation.FAST_OP_CASH_OUT;
+            var operationType = cashIn ? FastOperation.FAST_OP_CASHIN : FastOperation.FAST_OP_CASHOUT;
             var requestBytes = clientreq.PrepareFastOps(operationType, prmCash);
 
             if (OnDebugTlv != null)

@@ -173,6 +173,10 @@ namespace IntegrationCore
         /// </summary>
         UnmanagedApiFormat = 256,
         /// <summary>
+        /// A request sent before Init (XmlProcessor), next to UnmanagedApiFormat.
+        /// </summary>
+        ApiCallError = 257,
+        /// <summary>
         /// Codes from 0x3e8 (1000) to 0x3fd (1021) form a separate block; 0x3ea (1002) is skipped,
         /// so a cast from 1002 yields no named member.
         /// </summary>

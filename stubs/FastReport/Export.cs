@@ -1,6 +1,7 @@
-// Stand-in for FastReport's PDF and e-mail exports (outside library, not served): the PDF export
-// writes the prepared report's text lines as a one-page PDF; the e-mail export sends that file over
-// SMTP with System.Net.Mail.
+// Stand-in for FastReport's PDF, text and e-mail exports (outside library, not served): the PDF
+// export writes the prepared report's text lines as a one-page PDF; the text export writes them as
+// plain text (pages split by form feeds when PageBreaks is set); the e-mail export sends the
+// exported file over SMTP with System.Net.Mail.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -71,6 +72,29 @@ namespace FastReport.Export.Pdf
     }
 }
 
+namespace FastReport.Export.Text
+{
+    public class TextExport : ExportBase
+    {
+        public bool EmptyLines { get; set; }
+        public bool TextFrames { get; set; }
+        public bool PageBreaks { get; set; } = true;
+        public bool DataOnly { get; set; }
+        public Encoding Encoding { get; set; } = Encoding.UTF8;
+
+        public override void Export(Report report, Stream stream)
+        {
+            if (!report.IsPrepared) report.Prepare();
+            var pages = new List<string>();
+            foreach (var page in report.PreparedPages)
+                pages.Add(string.Join("\r\n", EmptyLines ? page : page.FindAll(l => l.Trim().Length > 0)));
+            string text = string.Join(PageBreaks ? "\r\n\f" : "\r\n", pages) + "\r\n";
+            byte[] bytes = Encoding.GetBytes(text);
+            stream.Write(bytes, 0, bytes.Length);
+        }
+    }
+}
+
 namespace FastReport.Export.Email
 {
     public class EmailSettings
@@ -82,6 +106,7 @@ namespace FastReport.Export.Email
         public string UserName { get; set; }
         public string Password { get; set; }
         public bool EnableSSL { get; set; }
+        public string MessageTemplate { get; set; }
     }
 
     public class EmailExport

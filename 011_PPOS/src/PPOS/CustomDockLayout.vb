@@ -1,6 +1,6 @@
 Imports DevExpress.XtraBars.Docking
 Imports DevExpress.XtraBars.Docking.Helpers
-Namespace PPOS
+Namespace Global.QUALALIA
 Public Class CustomDockLayout
     Inherits DockLayout
 

@@ -1,5 +1,5 @@
 Imports DevExpress.XtraBars.Docking
-Namespace PPOS
+Namespace Global.QUALALIA
 Public Class CustomDockManager
     Inherits DockManager
 

@@ -1,6 +1,6 @@
 Imports DevExpress.XtraBars.Docking
 
-Namespace PPOS
+Namespace Global.QUALALIA
 Public Class CustomDockPanel
     Inherits DockPanel
     ''' <summary>

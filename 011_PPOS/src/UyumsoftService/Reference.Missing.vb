@@ -5,11 +5,7 @@ Option Explicit On
 
 Namespace UyumsoftService
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class Adres
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -19,11 +15,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class AliasType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -33,11 +25,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class AmountType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -47,11 +35,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ApplicationUsageModel
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -61,11 +45,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class BilgiSorguSonuc
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -75,11 +55,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class BinaryObjectType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -89,11 +65,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class BinaryRequestData
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -103,11 +75,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ClonedInvoiceInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -117,11 +85,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CodeType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -131,11 +95,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CompanyBaseEntity
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -145,11 +105,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerCreditInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -159,11 +115,17 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class CustomerInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerReportPeriodFormat
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -173,11 +135,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerServiceStatus
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -187,11 +145,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerWithoutServiceInformation
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -201,11 +155,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DateResponse
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -215,11 +165,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DateType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -229,11 +175,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchToInvoiceConversionRequest
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -243,11 +185,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DocumentAccessFileType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -257,11 +195,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DocumentResponseInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -271,11 +205,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DocumentResponseStatusInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -285,11 +215,17 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class EArchiveInvoiceInformation
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class EntityBase
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -299,11 +235,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class EnvelopeStatus
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -313,11 +245,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class GIBFaalKodlari
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -327,11 +255,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class GIBSirketTurleri
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -731,11 +655,7 @@ Namespace UyumsoftService
 
     End Interface
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class IdentifierType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -745,11 +665,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InboxInvoiceListQueryModel
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -759,11 +675,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InboxInvoiceQueryModel
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -773,11 +685,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class IndicatorType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -787,11 +695,413 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")>  _
+    Partial Public Class IntegrationClient
+        Inherits System.ServiceModel.ClientBase(Of IIntegration)
+        Implements IIntegration
+        Public Sub New()
+            MyBase.New
+        End Sub
+        Public Sub New(ByVal endpointConfigurationName As String)
+            MyBase.New(endpointConfigurationName)
+        End Sub
+        Public Sub New(ByVal endpointConfigurationName As String, ByVal remoteAddress As String)
+            MyBase.New(endpointConfigurationName, remoteAddress)
+        End Sub
+        Public Sub New(ByVal endpointConfigurationName As String, ByVal remoteAddress As System.ServiceModel.EndpointAddress)
+            MyBase.New(endpointConfigurationName, remoteAddress)
+        End Sub
+        Public Sub New(ByVal binding As System.ServiceModel.Channels.Binding, ByVal remoteAddress As System.ServiceModel.EndpointAddress)
+            MyBase.New(binding, remoteAddress)
+        End Sub
+        Public Function GetSystemDate() As DateResponse Implements IIntegration.GetSystemDate
+            Return MyBase.Channel.GetSystemDate()
+        End Function
+        Public Function GetSystemDateAsync() As System.Threading.Tasks.Task(Of DateResponse) Implements IIntegration.GetSystemDateAsync
+            Return MyBase.Channel.GetSystemDateAsync()
+        End Function
+        Public Function GetSystemDateWithFormat(ByVal format As String) As StringResponse Implements IIntegration.GetSystemDateWithFormat
+            Return MyBase.Channel.GetSystemDateWithFormat(format)
+        End Function
+        Public Function GetSystemDateWithFormatAsync(ByVal format As String) As System.Threading.Tasks.Task(Of StringResponse) Implements IIntegration.GetSystemDateWithFormatAsync
+            Return MyBase.Channel.GetSystemDateWithFormatAsync(format)
+        End Function
+        Public Function GenerateDocumentUrl(ByVal documentAccessInfo As DocumentAccessInfo) As StringResponse Implements IIntegration.GenerateDocumentUrl
+            Return MyBase.Channel.GenerateDocumentUrl(documentAccessInfo)
+        End Function
+        Public Function GenerateDocumentUrlAsync(ByVal documentAccessInfo As DocumentAccessInfo) As System.Threading.Tasks.Task(Of StringResponse) Implements IIntegration.GenerateDocumentUrlAsync
+            Return MyBase.Channel.GenerateDocumentUrlAsync(documentAccessInfo)
+        End Function
+        Public Function RequestProductInformation(ByVal request As ProductInformationRequest) As FlagResponse Implements IIntegration.RequestProductInformation
+            Return MyBase.Channel.RequestProductInformation(request)
+        End Function
+        Public Function RequestProductInformationAsync(ByVal request As ProductInformationRequest) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.RequestProductInformationAsync
+            Return MyBase.Channel.RequestProductInformationAsync(request)
+        End Function
+        Public Function GetAccessToken(ByVal request As TokenRequest) As TokenResponse Implements IIntegration.GetAccessToken
+            Return MyBase.Channel.GetAccessToken(request)
+        End Function
+        Public Function GetAccessTokenAsync(ByVal request As TokenRequest) As System.Threading.Tasks.Task(Of TokenResponse) Implements IIntegration.GetAccessTokenAsync
+            Return MyBase.Channel.GetAccessTokenAsync(request)
+        End Function
+        Public Function RefreshAccessToken(ByVal refreshToken As TokenRefreshRequest) As TokenResponse Implements IIntegration.RefreshAccessToken
+            Return MyBase.Channel.RefreshAccessToken(refreshToken)
+        End Function
+        Public Function RefreshAccessTokenAsync(ByVal refreshToken As TokenRefreshRequest) As System.Threading.Tasks.Task(Of TokenResponse) Implements IIntegration.RefreshAccessTokenAsync
+            Return MyBase.Channel.RefreshAccessTokenAsync(refreshToken)
+        End Function
+        Public Function UserInfoWithNoCheck() As UserVerificationInfoResult Implements IIntegration.UserInfoWithNoCheck
+            Return MyBase.Channel.UserInfoWithNoCheck()
+        End Function
+        Public Function UserInfoWithNoCheckAsync() As System.Threading.Tasks.Task(Of UserVerificationInfoResult) Implements IIntegration.UserInfoWithNoCheckAsync
+            Return MyBase.Channel.UserInfoWithNoCheckAsync()
+        End Function
+        Public Function TryToGetAddressFromVknTckn(ByVal vknTckn As String, ByVal queryType As QueryType) As ResponseOfTurmobResponse Implements IIntegration.TryToGetAddressFromVknTckn
+            Return MyBase.Channel.TryToGetAddressFromVknTckn(vknTckn, queryType)
+        End Function
+        Public Function TryToGetAddressFromVknTcknAsync(ByVal vknTckn As String, ByVal queryType As QueryType) As System.Threading.Tasks.Task(Of ResponseOfTurmobResponse) Implements IIntegration.TryToGetAddressFromVknTcknAsync
+            Return MyBase.Channel.TryToGetAddressFromVknTcknAsync(vknTckn, queryType)
+        End Function
+        Public Function GetCustomerCreditInfo() As ResponseOfListOfCustomerCreditInfo Implements IIntegration.GetCustomerCreditInfo
+            Return MyBase.Channel.GetCustomerCreditInfo()
+        End Function
+        Public Function GetCustomerCreditInfoAsync() As System.Threading.Tasks.Task(Of ResponseOfListOfCustomerCreditInfo) Implements IIntegration.GetCustomerCreditInfoAsync
+            Return MyBase.Channel.GetCustomerCreditInfoAsync()
+        End Function
+        Public Function AppendApplicationUsage(ByVal model As ApplicationUsageModel) As Response Implements IIntegration.AppendApplicationUsage
+            Return MyBase.Channel.AppendApplicationUsage(model)
+        End Function
+        Public Function AppendApplicationUsageAsync(ByVal model As ApplicationUsageModel) As System.Threading.Tasks.Task(Of Response) Implements IIntegration.AppendApplicationUsageAsync
+            Return MyBase.Channel.AppendApplicationUsageAsync(model)
+        End Function
+        Public Function IsEInvoiceUser(ByVal vknTckn As String, ByVal [alias] As String) As FlagResponse Implements IIntegration.IsEInvoiceUser
+            Return MyBase.Channel.IsEInvoiceUser(vknTckn, [alias])
+        End Function
+        Public Function IsEInvoiceUserAsync(ByVal vknTckn As String, ByVal [alias] As String) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.IsEInvoiceUserAsync
+            Return MyBase.Channel.IsEInvoiceUserAsync(vknTckn, [alias])
+        End Function
+        Public Function GetEInvoiceUsers(ByVal pagination As PagedQueryContext) As SystemUsersResponse Implements IIntegration.GetEInvoiceUsers
+            Return MyBase.Channel.GetEInvoiceUsers(pagination)
+        End Function
+        Public Function GetEInvoiceUsersAsync(ByVal pagination As PagedQueryContext) As System.Threading.Tasks.Task(Of SystemUsersResponse) Implements IIntegration.GetEInvoiceUsersAsync
+            Return MyBase.Channel.GetEInvoiceUsersAsync(pagination)
+        End Function
+        Public Function FilterEInvoiceUsers(ByVal context As SystemUserFilterContext) As SystemUsersResponse Implements IIntegration.FilterEInvoiceUsers
+            Return MyBase.Channel.FilterEInvoiceUsers(context)
+        End Function
+        Public Function FilterEInvoiceUsersAsync(ByVal context As SystemUserFilterContext) As System.Threading.Tasks.Task(Of SystemUsersResponse) Implements IIntegration.FilterEInvoiceUsersAsync
+            Return MyBase.Channel.FilterEInvoiceUsersAsync(context)
+        End Function
+        Public Function GetUserAliasses(ByVal vknTckn As String) As UserAliassesResponse Implements IIntegration.GetUserAliasses
+            Return MyBase.Channel.GetUserAliasses(vknTckn)
+        End Function
+        Public Function GetUserAliassesAsync(ByVal vknTckn As String) As System.Threading.Tasks.Task(Of UserAliassesResponse) Implements IIntegration.GetUserAliassesAsync
+            Return MyBase.Channel.GetUserAliassesAsync(vknTckn)
+        End Function
+        Public Function SetXsltView(ByVal type As XsltViewType, ByVal fileContent As String) As FlagResponse Implements IIntegration.SetXsltView
+            Return MyBase.Channel.SetXsltView(type, fileContent)
+        End Function
+        Public Function SetXsltViewAsync(ByVal type As XsltViewType, ByVal fileContent As String) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.SetXsltViewAsync
+            Return MyBase.Channel.SetXsltViewAsync(type, fileContent)
+        End Function
+        Public Function GetXsltView(ByVal type As XsltViewType) As StringElementResponse Implements IIntegration.GetXsltView
+            Return MyBase.Channel.GetXsltView(type)
+        End Function
+        Public Function GetXsltViewAsync(ByVal type As XsltViewType) As System.Threading.Tasks.Task(Of StringElementResponse) Implements IIntegration.GetXsltViewAsync
+            Return MyBase.Channel.GetXsltViewAsync(type)
+        End Function
+        Public Function ValidateInvoice(ByVal invoice As InvoiceType) As FlagResponse Implements IIntegration.ValidateInvoice
+            Return MyBase.Channel.ValidateInvoice(invoice)
+        End Function
+        Public Function ValidateInvoiceAsync(ByVal invoice As InvoiceType) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.ValidateInvoiceAsync
+            Return MyBase.Channel.ValidateInvoiceAsync(invoice)
+        End Function
+        Public Function GetInboxInvoices(ByVal query As InboxInvoiceQueryModel) As InvoicesResponse Implements IIntegration.GetInboxInvoices
+            Return MyBase.Channel.GetInboxInvoices(query)
+        End Function
+        Public Function GetInboxInvoicesAsync(ByVal query As InboxInvoiceQueryModel) As System.Threading.Tasks.Task(Of InvoicesResponse) Implements IIntegration.GetInboxInvoicesAsync
+            Return MyBase.Channel.GetInboxInvoicesAsync(query)
+        End Function
+        Public Function GetInboxInvoiceList(ByVal query As InboxInvoiceListQueryModel) As InboxInvoiceListResponse Implements IIntegration.GetInboxInvoiceList
+            Return MyBase.Channel.GetInboxInvoiceList(query)
+        End Function
+        Public Function GetInboxInvoiceListAsync(ByVal query As InboxInvoiceListQueryModel) As System.Threading.Tasks.Task(Of InboxInvoiceListResponse) Implements IIntegration.GetInboxInvoiceListAsync
+            Return MyBase.Channel.GetInboxInvoiceListAsync(query)
+        End Function
+        Public Function GetInboxInvoice(ByVal invoiceId As String) As InvoiceResponse Implements IIntegration.GetInboxInvoice
+            Return MyBase.Channel.GetInboxInvoice(invoiceId)
+        End Function
+        Public Function GetInboxInvoiceAsync(ByVal invoiceId As String) As System.Threading.Tasks.Task(Of InvoiceResponse) Implements IIntegration.GetInboxInvoiceAsync
+            Return MyBase.Channel.GetInboxInvoiceAsync(invoiceId)
+        End Function
+        Public Function GetInboxInvoicesData(ByVal query As InboxInvoiceQueryModel) As InvoicesDataResponse Implements IIntegration.GetInboxInvoicesData
+            Return MyBase.Channel.GetInboxInvoicesData(query)
+        End Function
+        Public Function GetInboxInvoicesDataAsync(ByVal query As InboxInvoiceQueryModel) As System.Threading.Tasks.Task(Of InvoicesDataResponse) Implements IIntegration.GetInboxInvoicesDataAsync
+            Return MyBase.Channel.GetInboxInvoicesDataAsync(query)
+        End Function
+        Public Function GetInboxInvoiceData(ByVal invoiceId As String) As InvoiceDataResponse Implements IIntegration.GetInboxInvoiceData
+            Return MyBase.Channel.GetInboxInvoiceData(invoiceId)
+        End Function
+        Public Function GetInboxInvoiceDataAsync(ByVal invoiceId As String) As System.Threading.Tasks.Task(Of InvoiceDataResponse) Implements IIntegration.GetInboxInvoiceDataAsync
+            Return MyBase.Channel.GetInboxInvoiceDataAsync(invoiceId)
+        End Function
+        Public Function QueryInboxInvoiceStatus(ByVal invoiceIds() As String) As InvoiceStatusResponse Implements IIntegration.QueryInboxInvoiceStatus
+            Return MyBase.Channel.QueryInboxInvoiceStatus(invoiceIds)
+        End Function
+        Public Function QueryInboxInvoiceStatusAsync(ByVal invoiceIds() As String) As System.Threading.Tasks.Task(Of InvoiceStatusResponse) Implements IIntegration.QueryInboxInvoiceStatusAsync
+            Return MyBase.Channel.QueryInboxInvoiceStatusAsync(invoiceIds)
+        End Function
+        Public Function SetInvoicesTaken(ByVal invoices() As String) As FlagResponse Implements IIntegration.SetInvoicesTaken
+            Return MyBase.Channel.SetInvoicesTaken(invoices)
+        End Function
+        Public Function SetInvoicesTakenAsync(ByVal invoices() As String) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.SetInvoicesTakenAsync
+            Return MyBase.Channel.SetInvoicesTakenAsync(invoices)
+        End Function
+        Public Function SendDocumentResponse(ByVal responses() As DocumentResponseInfo) As FlagResponse Implements IIntegration.SendDocumentResponse
+            Return MyBase.Channel.SendDocumentResponse(responses)
+        End Function
+        Public Function SendDocumentResponseAsync(ByVal responses() As DocumentResponseInfo) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.SendDocumentResponseAsync
+            Return MyBase.Channel.SendDocumentResponseAsync(responses)
+        End Function
+        Public Function QueryDocumentResponseStatus(ByVal invoiceIds() As String) As DocumentResponseStatusResponse Implements IIntegration.QueryDocumentResponseStatus
+            Return MyBase.Channel.QueryDocumentResponseStatus(invoiceIds)
+        End Function
+        Public Function QueryDocumentResponseStatusAsync(ByVal invoiceIds() As String) As System.Threading.Tasks.Task(Of DocumentResponseStatusResponse) Implements IIntegration.QueryDocumentResponseStatusAsync
+            Return MyBase.Channel.QueryDocumentResponseStatusAsync(invoiceIds)
+        End Function
+        Public Function GetOutboxInvoices(ByVal query As InvoiceQueryModel) As InvoicesResponse Implements IIntegration.GetOutboxInvoices
+            Return MyBase.Channel.GetOutboxInvoices(query)
+        End Function
+        Public Function GetOutboxInvoicesAsync(ByVal query As InvoiceQueryModel) As System.Threading.Tasks.Task(Of InvoicesResponse) Implements IIntegration.GetOutboxInvoicesAsync
+            Return MyBase.Channel.GetOutboxInvoicesAsync(query)
+        End Function
+        Public Function GetOutboxInvoiceList(ByVal query As OutboxInvoiceListQueryModel) As OutboxInvoiceListResponse Implements IIntegration.GetOutboxInvoiceList
+            Return MyBase.Channel.GetOutboxInvoiceList(query)
+        End Function
+        Public Function GetOutboxInvoiceListAsync(ByVal query As OutboxInvoiceListQueryModel) As System.Threading.Tasks.Task(Of OutboxInvoiceListResponse) Implements IIntegration.GetOutboxInvoiceListAsync
+            Return MyBase.Channel.GetOutboxInvoiceListAsync(query)
+        End Function
+        Public Function GetOutboxInvoice(ByVal invoiceId As String) As InvoiceResponse Implements IIntegration.GetOutboxInvoice
+            Return MyBase.Channel.GetOutboxInvoice(invoiceId)
+        End Function
+        Public Function GetOutboxInvoiceAsync(ByVal invoiceId As String) As System.Threading.Tasks.Task(Of InvoiceResponse) Implements IIntegration.GetOutboxInvoiceAsync
+            Return MyBase.Channel.GetOutboxInvoiceAsync(invoiceId)
+        End Function
+        Public Function GetOutboxInvoicesData(ByVal query As InvoiceQueryModel) As InvoicesDataResponse Implements IIntegration.GetOutboxInvoicesData
+            Return MyBase.Channel.GetOutboxInvoicesData(query)
+        End Function
+        Public Function GetOutboxInvoicesDataAsync(ByVal query As InvoiceQueryModel) As System.Threading.Tasks.Task(Of InvoicesDataResponse) Implements IIntegration.GetOutboxInvoicesDataAsync
+            Return MyBase.Channel.GetOutboxInvoicesDataAsync(query)
+        End Function
+        Public Function GetOutboxInvoiceData(ByVal invoiceId As String) As InvoiceDataResponse Implements IIntegration.GetOutboxInvoiceData
+            Return MyBase.Channel.GetOutboxInvoiceData(invoiceId)
+        End Function
+        Public Function GetOutboxInvoiceDataAsync(ByVal invoiceId As String) As System.Threading.Tasks.Task(Of InvoiceDataResponse) Implements IIntegration.GetOutboxInvoiceDataAsync
+            Return MyBase.Channel.GetOutboxInvoiceDataAsync(invoiceId)
+        End Function
+        Public Function QueryOutboxInvoiceStatus(ByVal invoiceIds() As String) As InvoiceStatusResponse Implements IIntegration.QueryOutboxInvoiceStatus
+            Return MyBase.Channel.QueryOutboxInvoiceStatus(invoiceIds)
+        End Function
+        Public Function QueryOutboxInvoiceStatusAsync(ByVal invoiceIds() As String) As System.Threading.Tasks.Task(Of InvoiceStatusResponse) Implements IIntegration.QueryOutboxInvoiceStatusAsync
+            Return MyBase.Channel.QueryOutboxInvoiceStatusAsync(invoiceIds)
+        End Function
+        Public Function QueryInvoiceGtbResponses(ByVal invoiceIds() As String) As InvoiceGtbInfoResponse Implements IIntegration.QueryInvoiceGtbResponses
+            Return MyBase.Channel.QueryInvoiceGtbResponses(invoiceIds)
+        End Function
+        Public Function QueryInvoiceGtbResponsesAsync(ByVal invoiceIds() As String) As System.Threading.Tasks.Task(Of InvoiceGtbInfoResponse) Implements IIntegration.QueryInvoiceGtbResponsesAsync
+            Return MyBase.Channel.QueryInvoiceGtbResponsesAsync(invoiceIds)
+        End Function
+        Public Function SaveAsDraft(ByVal invoices() As InvoiceInfo) As InvoiceIdentitiesResponse Implements IIntegration.SaveAsDraft
+            Return MyBase.Channel.SaveAsDraft(invoices)
+        End Function
+        Public Function SaveAsDraftAsync(ByVal invoices() As InvoiceInfo) As System.Threading.Tasks.Task(Of InvoiceIdentitiesResponse) Implements IIntegration.SaveAsDraftAsync
+            Return MyBase.Channel.SaveAsDraftAsync(invoices)
+        End Function
+        Public Function SendInvoice(ByVal invoices() As InvoiceInfo) As InvoiceIdentitiesResponse Implements IIntegration.SendInvoice
+            Return MyBase.Channel.SendInvoice(invoices)
+        End Function
+        Public Function SendInvoiceAsync(ByVal invoices() As InvoiceInfo) As System.Threading.Tasks.Task(Of InvoiceIdentitiesResponse) Implements IIntegration.SendInvoiceAsync
+            Return MyBase.Channel.SendInvoiceAsync(invoices)
+        End Function
+        Public Function CompressedSaveAsDraft(ByVal data As BinaryRequestData) As InvoiceIdentitiesResponse Implements IIntegration.CompressedSaveAsDraft
+            Return MyBase.Channel.CompressedSaveAsDraft(data)
+        End Function
+        Public Function CompressedSaveAsDraftAsync(ByVal data As BinaryRequestData) As System.Threading.Tasks.Task(Of InvoiceIdentitiesResponse) Implements IIntegration.CompressedSaveAsDraftAsync
+            Return MyBase.Channel.CompressedSaveAsDraftAsync(data)
+        End Function
+        Public Function CompressedSendInvoice(ByVal data As BinaryRequestData) As InvoiceIdentitiesResponse Implements IIntegration.CompressedSendInvoice
+            Return MyBase.Channel.CompressedSendInvoice(data)
+        End Function
+        Public Function CompressedSendInvoiceAsync(ByVal data As BinaryRequestData) As System.Threading.Tasks.Task(Of InvoiceIdentitiesResponse) Implements IIntegration.CompressedSendInvoiceAsync
+            Return MyBase.Channel.CompressedSendInvoiceAsync(data)
+        End Function
+        Public Function SendDraft(ByVal invoiceIds() As String) As FlagResponse Implements IIntegration.SendDraft
+            Return MyBase.Channel.SendDraft(invoiceIds)
+        End Function
+        Public Function SendDraftAsync(ByVal invoiceIds() As String) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.SendDraftAsync
+            Return MyBase.Channel.SendDraftAsync(invoiceIds)
+        End Function
+        Public Function CancelDraft(ByVal invoiceIds() As String) As FlagResponse Implements IIntegration.CancelDraft
+            Return MyBase.Channel.CancelDraft(invoiceIds)
+        End Function
+        Public Function CancelDraftAsync(ByVal invoiceIds() As String) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.CancelDraftAsync
+            Return MyBase.Channel.CancelDraftAsync(invoiceIds)
+        End Function
+        Public Function GetInboxInvoiceView(ByVal invoiceId As String) As InvoiceViewResponse Implements IIntegration.GetInboxInvoiceView
+            Return MyBase.Channel.GetInboxInvoiceView(invoiceId)
+        End Function
+        Public Function GetInboxInvoiceViewAsync(ByVal invoiceId As String) As System.Threading.Tasks.Task(Of InvoiceViewResponse) Implements IIntegration.GetInboxInvoiceViewAsync
+            Return MyBase.Channel.GetInboxInvoiceViewAsync(invoiceId)
+        End Function
+        Public Function GetOutboxInvoiceView(ByVal invoiceId As String) As InvoiceViewResponse Implements IIntegration.GetOutboxInvoiceView
+            Return MyBase.Channel.GetOutboxInvoiceView(invoiceId)
+        End Function
+        Public Function GetOutboxInvoiceViewAsync(ByVal invoiceId As String) As System.Threading.Tasks.Task(Of InvoiceViewResponse) Implements IIntegration.GetOutboxInvoiceViewAsync
+            Return MyBase.Channel.GetOutboxInvoiceViewAsync(invoiceId)
+        End Function
+        Public Function GetOutboxInvoiceResponseView(ByVal invoiceId As String) As InvoiceViewResponse Implements IIntegration.GetOutboxInvoiceResponseView
+            Return MyBase.Channel.GetOutboxInvoiceResponseView(invoiceId)
+        End Function
+        Public Function GetOutboxInvoiceResponseViewAsync(ByVal invoiceId As String) As System.Threading.Tasks.Task(Of InvoiceViewResponse) Implements IIntegration.GetOutboxInvoiceResponseViewAsync
+            Return MyBase.Channel.GetOutboxInvoiceResponseViewAsync(invoiceId)
+        End Function
+        Public Function GetInboxInvoiceStatusWithLogs(ByVal invoiceIds() As String) As InvoiceStatusWithLogResponse Implements IIntegration.GetInboxInvoiceStatusWithLogs
+            Return MyBase.Channel.GetInboxInvoiceStatusWithLogs(invoiceIds)
+        End Function
+        Public Function GetInboxInvoiceStatusWithLogsAsync(ByVal invoiceIds() As String) As System.Threading.Tasks.Task(Of InvoiceStatusWithLogResponse) Implements IIntegration.GetInboxInvoiceStatusWithLogsAsync
+            Return MyBase.Channel.GetInboxInvoiceStatusWithLogsAsync(invoiceIds)
+        End Function
+        Public Function GetOutboxInvoiceStatusWithLogs(ByVal invoiceIds() As String) As InvoiceStatusWithLogResponse Implements IIntegration.GetOutboxInvoiceStatusWithLogs
+            Return MyBase.Channel.GetOutboxInvoiceStatusWithLogs(invoiceIds)
+        End Function
+        Public Function GetOutboxInvoiceStatusWithLogsAsync(ByVal invoiceIds() As String) As System.Threading.Tasks.Task(Of InvoiceStatusWithLogResponse) Implements IIntegration.GetOutboxInvoiceStatusWithLogsAsync
+            Return MyBase.Channel.GetOutboxInvoiceStatusWithLogsAsync(invoiceIds)
+        End Function
+        Public Function RetrySendInvoices(ByVal invoiceIds() As String) As Response Implements IIntegration.RetrySendInvoices
+            Return MyBase.Channel.RetrySendInvoices(invoiceIds)
+        End Function
+        Public Function RetrySendInvoicesAsync(ByVal invoiceIds() As String) As System.Threading.Tasks.Task(Of Response) Implements IIntegration.RetrySendInvoicesAsync
+            Return MyBase.Channel.RetrySendInvoicesAsync(invoiceIds)
+        End Function
+        Public Function CloneInvoices(ByVal invoiceIds() As String) As CloneInvoiceServiceResponse Implements IIntegration.CloneInvoices
+            Return MyBase.Channel.CloneInvoices(invoiceIds)
+        End Function
+        Public Function CloneInvoicesAsync(ByVal invoiceIds() As String) As System.Threading.Tasks.Task(Of CloneInvoiceServiceResponse) Implements IIntegration.CloneInvoicesAsync
+            Return MyBase.Channel.CloneInvoicesAsync(invoiceIds)
+        End Function
+        Public Function CancelEArchiveInvoice(ByVal request As EArchiveCancelInvoiceContext) As FlagResponse Implements IIntegration.CancelEArchiveInvoice
+            Return MyBase.Channel.CancelEArchiveInvoice(request)
+        End Function
+        Public Function CancelEArchiveInvoiceAsync(ByVal request As EArchiveCancelInvoiceContext) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.CancelEArchiveInvoiceAsync
+            Return MyBase.Channel.CancelEArchiveInvoiceAsync(request)
+        End Function
+        Public Function GetInboxInvoicePdf(ByVal invoiceId As String) As InvoiceDataResponse Implements IIntegration.GetInboxInvoicePdf
+            Return MyBase.Channel.GetInboxInvoicePdf(invoiceId)
+        End Function
+        Public Function GetInboxInvoicePdfAsync(ByVal invoiceId As String) As System.Threading.Tasks.Task(Of InvoiceDataResponse) Implements IIntegration.GetInboxInvoicePdfAsync
+            Return MyBase.Channel.GetInboxInvoicePdfAsync(invoiceId)
+        End Function
+        Public Function GetOutboxInvoicePdf(ByVal invoiceId As String) As InvoiceDataResponse Implements IIntegration.GetOutboxInvoicePdf
+            Return MyBase.Channel.GetOutboxInvoicePdf(invoiceId)
+        End Function
+        Public Function GetOutboxInvoicePdfAsync(ByVal invoiceId As String) As System.Threading.Tasks.Task(Of InvoiceDataResponse) Implements IIntegration.GetOutboxInvoicePdfAsync
+            Return MyBase.Channel.GetOutboxInvoicePdfAsync(invoiceId)
+        End Function
+        Public Function ChangeInvoiceArchiveStatus(ByVal invoiceIds() As String, ByVal isInbox As Boolean, ByVal isArchived As Boolean) As FlagResponse Implements IIntegration.ChangeInvoiceArchiveStatus
+            Return MyBase.Channel.ChangeInvoiceArchiveStatus(invoiceIds, isInbox, isArchived)
+        End Function
+        Public Function ChangeInvoiceArchiveStatusAsync(ByVal invoiceIds() As String, ByVal isInbox As Boolean, ByVal isArchived As Boolean) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.ChangeInvoiceArchiveStatusAsync
+            Return MyBase.Channel.ChangeInvoiceArchiveStatusAsync(invoiceIds, isInbox, isArchived)
+        End Function
+        Public Function GetSystemUsersCompressedList(ByVal type As AliasType) As ByteArrayResponse Implements IIntegration.GetSystemUsersCompressedList
+            Return MyBase.Channel.GetSystemUsersCompressedList(type)
+        End Function
+        Public Function GetSystemUsersCompressedListAsync(ByVal type As AliasType) As System.Threading.Tasks.Task(Of ByteArrayResponse) Implements IIntegration.GetSystemUsersCompressedListAsync
+            Return MyBase.Channel.GetSystemUsersCompressedListAsync(type)
+        End Function
+        Public Function GetSystemUsersCompressedListOld(ByVal type As AliasType) As ByteArrayResponse Implements IIntegration.GetSystemUsersCompressedListOld
+            Return MyBase.Channel.GetSystemUsersCompressedListOld(type)
+        End Function
+        Public Function GetSystemUsersCompressedListOldAsync(ByVal type As AliasType) As System.Threading.Tasks.Task(Of ByteArrayResponse) Implements IIntegration.GetSystemUsersCompressedListOldAsync
+            Return MyBase.Channel.GetSystemUsersCompressedListOldAsync(type)
+        End Function
+        Public Function ImportExistingInvoice(ByVal request As FileUploadRequest) As StringElementResponse Implements IIntegration.ImportExistingInvoice
+            Return MyBase.Channel.ImportExistingInvoice(request)
+        End Function
+        Public Function ImportExistingInvoiceAsync(ByVal request As FileUploadRequest) As System.Threading.Tasks.Task(Of StringElementResponse) Implements IIntegration.ImportExistingInvoiceAsync
+            Return MyBase.Channel.ImportExistingInvoiceAsync(request)
+        End Function
+        Public Function QueueInvoiceNotification(ByVal request As QueueInvoiceNotificationRequest) As FlagResponse Implements IIntegration.QueueInvoiceNotification
+            Return MyBase.Channel.QueueInvoiceNotification(request)
+        End Function
+        Public Function QueueInvoiceNotificationAsync(ByVal request As QueueInvoiceNotificationRequest) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.QueueInvoiceNotificationAsync
+            Return MyBase.Channel.QueueInvoiceNotificationAsync(request)
+        End Function
+        Public Function GetInvoiceEnvelope(ByVal invoiceId As String, ByVal isInbox As Boolean) As EnvelopeResponse Implements IIntegration.GetInvoiceEnvelope
+            Return MyBase.Channel.GetInvoiceEnvelope(invoiceId, isInbox)
+        End Function
+        Public Function GetInvoiceEnvelopeAsync(ByVal invoiceId As String, ByVal isInbox As Boolean) As System.Threading.Tasks.Task(Of EnvelopeResponse) Implements IIntegration.GetInvoiceEnvelopeAsync
+            Return MyBase.Channel.GetInvoiceEnvelopeAsync(invoiceId, isInbox)
+        End Function
+        Public Function TestConnection() As FlagResponse Implements IIntegration.TestConnection
+            Return MyBase.Channel.TestConnection()
+        End Function
+        Public Function TestConnectionAsync() As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.TestConnectionAsync
+            Return MyBase.Channel.TestConnectionAsync()
+        End Function
+        Public Function GetSummaryReport(ByVal startDate As Date, ByVal endDate As Date, ByVal periodFormat As CustomerReportPeriodFormat) As SummaryReportResponse Implements IIntegration.GetSummaryReport
+            Return MyBase.Channel.GetSummaryReport(startDate, endDate, periodFormat)
+        End Function
+        Public Function GetSummaryReportAsync(ByVal startDate As Date, ByVal endDate As Date, ByVal periodFormat As CustomerReportPeriodFormat) As System.Threading.Tasks.Task(Of SummaryReportResponse) Implements IIntegration.GetSummaryReportAsync
+            Return MyBase.Channel.GetSummaryReportAsync(startDate, endDate, periodFormat)
+        End Function
+        Public Function WhoAmI() As ResponseOfWhoAmIInfo Implements IIntegration.WhoAmI
+            Return MyBase.Channel.WhoAmI()
+        End Function
+        Public Function WhoAmIAsync() As System.Threading.Tasks.Task(Of ResponseOfWhoAmIInfo) Implements IIntegration.WhoAmIAsync
+            Return MyBase.Channel.WhoAmIAsync()
+        End Function
+        Public Function MoveToDraftStatus(ByVal invoiceIds() As String) As FlagResponse Implements IIntegration.MoveToDraftStatus
+            Return MyBase.Channel.MoveToDraftStatus(invoiceIds)
+        End Function
+        Public Function MoveToDraftStatusAsync(ByVal invoiceIds() As String) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.MoveToDraftStatusAsync
+            Return MyBase.Channel.MoveToDraftStatusAsync(invoiceIds)
+        End Function
+        Public Function TransferInboxInvoiceToAnotherBranch(ByVal invoiceIds() As String, ByVal targetBranchAlias As String) As FlagResponse Implements IIntegration.TransferInboxInvoiceToAnotherBranch
+            Return MyBase.Channel.TransferInboxInvoiceToAnotherBranch(invoiceIds, targetBranchAlias)
+        End Function
+        Public Function TransferInboxInvoiceToAnotherBranchAsync(ByVal invoiceIds() As String, ByVal targetBranchAlias As String) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.TransferInboxInvoiceToAnotherBranchAsync
+            Return MyBase.Channel.TransferInboxInvoiceToAnotherBranchAsync(invoiceIds, targetBranchAlias)
+        End Function
+        Public Function RecoverEArchiveCancel(ByVal documentId As String) As FlagResponse Implements IIntegration.RecoverEArchiveCancel
+            Return MyBase.Channel.RecoverEArchiveCancel(documentId)
+        End Function
+        Public Function RecoverEArchiveCancelAsync(ByVal documentId As String) As System.Threading.Tasks.Task(Of FlagResponse) Implements IIntegration.RecoverEArchiveCancelAsync
+            Return MyBase.Channel.RecoverEArchiveCancelAsync(documentId)
+        End Function
+        Public Function QueueInvoiceFromDespatches(ByVal documentIds() As String, ByVal status As InvoiceStatus) As ResponseOfOutboxInvoiceListItem Implements IIntegration.QueueInvoiceFromDespatches
+            Return MyBase.Channel.QueueInvoiceFromDespatches(documentIds, status)
+        End Function
+        Public Function QueueInvoiceFromDespatchesAsync(ByVal documentIds() As String, ByVal status As InvoiceStatus) As System.Threading.Tasks.Task(Of ResponseOfOutboxInvoiceListItem) Implements IIntegration.QueueInvoiceFromDespatchesAsync
+            Return MyBase.Channel.QueueInvoiceFromDespatchesAsync(documentIds, status)
+        End Function
+        Public Function QueueInvoiceFromDespatchesAdvanced(ByVal request As DespatchToInvoiceConversionRequest) As ResponseOfListOfOutboxInvoiceListItem Implements IIntegration.QueueInvoiceFromDespatchesAdvanced
+            Return MyBase.Channel.QueueInvoiceFromDespatchesAdvanced(request)
+        End Function
+        Public Function QueueInvoiceFromDespatchesAdvancedAsync(ByVal request As DespatchToInvoiceConversionRequest) As System.Threading.Tasks.Task(Of ResponseOfListOfOutboxInvoiceListItem) Implements IIntegration.QueueInvoiceFromDespatchesAdvancedAsync
+            Return MyBase.Channel.QueueInvoiceFromDespatchesAdvancedAsync(request)
+        End Function
+        Public Function SubmitInvoicesBatch(ByVal invoices() As InvoiceInfo, ByVal action As InvoicesBatchSubmitType) As InvoiceBatchOperationResponse Implements IIntegration.SubmitInvoicesBatch
+            Return MyBase.Channel.SubmitInvoicesBatch(invoices, action)
+        End Function
+        Public Function SubmitInvoicesBatchAsync(ByVal invoices() As InvoiceInfo, ByVal action As InvoicesBatchSubmitType) As System.Threading.Tasks.Task(Of InvoiceBatchOperationResponse) Implements IIntegration.SubmitInvoicesBatchAsync
+            Return MyBase.Channel.SubmitInvoicesBatchAsync(invoices, action)
+        End Function
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceBatchOperationStatusCode
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -801,11 +1111,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceData
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -815,11 +1121,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceExportGtbInformation
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -829,11 +1131,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -843,11 +1141,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceListItemBase
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -857,11 +1151,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceQueryModel
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -871,11 +1161,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceScenarioType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -885,11 +1171,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceStatus
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -899,11 +1181,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceStatusInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -913,11 +1191,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceStatusWithLogInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -927,11 +1201,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -941,11 +1211,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoicesBatchSubmitType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -955,11 +1221,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class KimlikNOTipi
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -969,11 +1231,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class LogRecordItem
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -983,11 +1241,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class MeasureType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -997,11 +1251,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class Meslek
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1011,11 +1261,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class NumericType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1025,11 +1271,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class OutboxInvoiceListItem
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1039,11 +1281,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class OutboxInvoiceListQueryModel
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1053,11 +1291,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedQueryContext
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1067,11 +1301,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfInboxInvoiceListItem
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1081,11 +1311,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfInvoiceData
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1095,11 +1321,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfInvoiceInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1109,11 +1331,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfOutboxInvoiceListItem
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1123,11 +1341,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfSystemUser
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1137,11 +1351,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ProductInformationRequest
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1151,11 +1361,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class QuantityType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1165,11 +1371,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class QueryType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1179,11 +1381,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class Response
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1193,11 +1391,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ServisSonuc
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1207,11 +1401,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SystemDocumentType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1221,11 +1411,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SystemUserFilterContext
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1235,11 +1421,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SystemUserWithAlias
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1249,11 +1431,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class TextType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1263,11 +1441,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class TimeType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1277,11 +1451,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class UserAccessToken
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1291,11 +1461,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class UserPasswordStatus
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1305,11 +1471,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ViewResult
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1319,11 +1481,7 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class XsltViewType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged

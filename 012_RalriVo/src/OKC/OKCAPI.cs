@@ -2,14 +2,10 @@ using System;
 using System.Collections.Generic;
 using RalriVo.Utils;
 using RalriVo.OKC;
-using RalriVo.OKC.Cmd;
-using RalriVo.OKC.Result;
 using System.IO;
 using System.Xml;
 using System.Xml.Serialization;
-using RalriVo.OKC.Input;
 using RalriVo.TLVV;
-using RalriVo.OKC.Output;
 
 namespace RalriVo.OKC
 {

@@ -18,7 +18,7 @@ namespace RalriVo.OKC
         /// <summary>
         /// Rapor yazdırıldı mı?
         /// </summary>
-        public bool IsPrinted { get { return ((ErrCode <= 0 || IsNotCompleted) && (LocalError == LocalErrors.ER_None || LocalError == LocalErrors.ER_ZRepParseErr)); } }
+        public bool IsPrinted { get { return ((ErrCode <= 0 || IsNotCompleted) && (LocalError == LocalErrors.ER_SUCCESS || LocalError == LocalErrors.ER_ZRepParseErr)); } }
 
         /// <summary>
         /// OKC işlemin tamamlanmadığını bildirdiyse true olur.

@@ -182,7 +182,7 @@ namespace RalriVo.TLVV
             if (outMsg.Length < ptrIx + nLen + 50)
             {
                 int newSize = MessagePacker.GetNewArrSize(outMsg.Length, ptrIx + nLen);
-                HexUtil.ResizeArray<byte>(ref outMsg, newSize);
+                HexUtil.ResizeArray(ref outMsg, newSize);
             }
             // Empty data writes nothing, not even the tag, so empty fields and groups drop out of
             // the packet.

@@ -12,6 +12,38 @@ namespace DevExpress.XtraEditors.Controls
     public enum BorderStyles { Default, NoBorder, Simple, Flat, HotFlat, UltraFlat, Style3D, Office2003 }
     public enum SearchMode { OnlyInPopup, AutoComplete, AutoFilter, AutoSearch }
     public enum CameraMenuItemVisibility { Auto, Always, Never }
+    public enum PopupCloseMode { Normal, Cancel, Immediate, ButtonClick, CloseUpKey }
+    public class ClosedEventArgs : EventArgs
+    {
+        public ClosedEventArgs(PopupCloseMode closeMode) { CloseMode = closeMode; }
+        public PopupCloseMode CloseMode { get; }
+    }
+    public delegate void ClosedEventHandler(object sender, ClosedEventArgs e);
+
+    /// <summary>A choice of a radio group: its value and the text shown for it.</summary>
+    public class RadioGroupItem
+    {
+        internal RadioGroupItemCollection Owner;
+        string description = "";
+        public RadioGroupItem() { }
+        public RadioGroupItem(object value, string description) { Value = value; this.description = description ?? ""; }
+        public object Value { get; set; }
+        public string Description { get { return description; } set { description = value ?? ""; Owner?.OnChanged(); } }
+        public bool Enabled { get; set; } = true;
+    }
+
+    public class RadioGroupItemCollection : CollectionBase
+    {
+        internal event EventHandler Changed;
+        public RadioGroupItem this[int index] { get { return (RadioGroupItem)List[index]; } }
+        public int Add(RadioGroupItem item) { return List.Add(item); }
+        public void AddRange(RadioGroupItem[] items) { foreach (var i in items) List.Add(i); }
+        internal void OnChanged() { Changed?.Invoke(this, EventArgs.Empty); }
+        protected override void OnInsertComplete(int index, object value) { ((RadioGroupItem)value).Owner = this; OnChanged(); }
+        protected override void OnRemoveComplete(int index, object value) { OnChanged(); }
+        protected override void OnClearComplete() { OnChanged(); }
+    }
+
     public enum PictureSizeMode { Clip, Stretch, Zoom, StretchHorizontal, StretchVertical, Squeeze }
 
     /// <summary>A button drawn at the side of a button editor.</summary>

@@ -58,6 +58,7 @@ namespace DevExpress.XtraEditors
                 var e = new ChangingEventArgs(editValue, value);
                 EditValueChanging?.Invoke(this, e);
                 if (e.Cancel) return;
+                OldEditValue = editValue;
                 editValue = e.NewValue;
                 settingText = true;
                 try { base.Text = properties.DisplayFormat.GetDisplayText(editValue); }
@@ -76,6 +77,7 @@ namespace DevExpress.XtraEditors
         {
             base.OnTextChanged(e);
             if (settingText || properties == null) return;
+            OldEditValue = editValue;
             editValue = base.Text;
             OnEditValueChanged(EventArgs.Empty);
         }
@@ -89,6 +91,23 @@ namespace DevExpress.XtraEditors
             if (properties.MaxLength > 0) MaxLength = properties.MaxLength;
             if (properties.PasswordChar != '\0') PasswordChar = properties.PasswordChar;
             CharacterCasing = properties.CharacterCasing;
+        }
+
+        /// <summary>The value before the last change.</summary>
+        public object OldEditValue { get; private set; }
+        /// <summary>The text box that takes the typing: the editor itself.</summary>
+        public TextBox MaskBox { get { return this; } }
+        /// <summary>Enter moves the focus to the next control.</summary>
+        public bool EnterMoveNextControl { get; set; }
+
+        protected override void OnKeyDown(KeyEventArgs e)
+        {
+            base.OnKeyDown(e);
+            if (EnterMoveNextControl && e.KeyCode == Keys.Enter && !e.Handled && !Multiline)
+            {
+                Parent?.SelectNextControl(this, true, true, true, true);
+                e.Handled = true;
+            }
         }
 
         public bool IsModified { get { return Modified; } set { Modified = value; } }
@@ -198,6 +217,9 @@ namespace DevExpress.XtraEditors
         public event EventHandler EditValueChanged;
         public event ChangingEventHandler EditValueChanging;
         public event EventHandler DateTimeChanged;
+        /// <summary>Fires when the calendar closes.</summary>
+        public event ClosedEventHandler Closed;
+        protected override void OnCloseUp(EventArgs e) { base.OnCloseUp(e); Closed?.Invoke(this, new ClosedEventArgs(PopupCloseMode.Normal)); }
 
         [Bindable(true)]
         public object EditValue
@@ -292,6 +314,10 @@ namespace DevExpress.XtraEditors
         protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); CheckChanged(); }
         protected override void OnTextChanged(EventArgs e) { base.OnTextChanged(e); CheckChanged(); }
 
+        /// <summary>Fires when the drop-down list closes.</summary>
+        public event ClosedEventHandler Closed;
+        protected override void OnDropDownClosed(EventArgs e) { base.OnDropDownClosed(e); Closed?.Invoke(this, new ClosedEventArgs(PopupCloseMode.Normal)); }
+
         void CheckChanged()
         {
             object v = EditValue;
@@ -330,6 +356,12 @@ namespace DevExpress.XtraEditors
         public event ChangingEventHandler EditValueChanging;
         public string ToolTip { get; set; } = "";
         public string ToolTipTitle { get; set; } = "";
+        /// <summary>The value before the last change.</summary>
+        public object OldEditValue { get; private set; }
+
+        /// <summary>Fires when the drop-down list closes.</summary>
+        public event ClosedEventHandler Closed;
+        protected override void OnDropDownClosed(EventArgs e) { base.OnDropDownClosed(e); Closed?.Invoke(this, new ClosedEventArgs(PopupCloseMode.Normal)); }
 
         [Bindable(true)]
         public object EditValue
@@ -341,6 +373,7 @@ namespace DevExpress.XtraEditors
                 var e = new ChangingEventArgs(editValue, value);
                 EditValueChanging?.Invoke(this, e);
                 if (e.Cancel) return;
+                OldEditValue = editValue;
                 editValue = e.NewValue;
                 SelectValue();
                 EditValueChanged?.Invoke(this, EventArgs.Empty);
@@ -470,6 +503,7 @@ namespace DevExpress.XtraEditors
         }
 
         public new Image Image { get { return base.Image; } set { EditValue = value; } }
+        public ContentAlignment TextAlign { get; set; }
     }
 
     public class LabelControl : Label

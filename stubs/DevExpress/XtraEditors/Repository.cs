@@ -49,14 +49,24 @@ namespace DevExpress.XtraEditors.Repository
         public string Name { get; set; } = "";
         public object Tag { get; set; }
         public bool AllowFocused { get; set; } = true;
+        public DefaultBoolean AllowHtmlDraw { get; set; }
 
         public void BeginInit() { }
         public void EndInit() { OnPropertiesChanged(); }
         protected internal void OnPropertiesChanged() { PropertiesChanged?.Invoke(this, EventArgs.Empty); }
     }
 
+    public class RepositoryItemCollection : System.Collections.CollectionBase
+    {
+        public RepositoryItem this[int index] { get { return (RepositoryItem)List[index]; } }
+        public int Add(RepositoryItem item) { return List.Add(item); }
+        public void AddRange(RepositoryItem[] items) { foreach (var i in items) List.Add(i); }
+    }
+
     public class RepositoryItemTextEdit : RepositoryItem
     {
+        public bool AllowMouseWheel { get; set; } = true;
+        public string EditMask { get { return Mask.EditMask; } set { Mask.EditMask = value ?? ""; } }
         int maxLength;
         char passwordChar;
         System.Windows.Forms.CharacterCasing casing;
@@ -88,9 +98,20 @@ namespace DevExpress.XtraEditors.Repository
         public bool ShowMenu { get; set; } = true;
     }
 
-    public class RepositoryItemSearchLookUpEdit : RepositoryItemLookUpEditBase
+    public class RepositoryItemGridLookUpEditBase : RepositoryItemLookUpEditBase
     {
         public DevExpress.XtraGrid.Views.Grid.GridView View { get; set; } = new DevExpress.XtraGrid.Views.Grid.GridView();
+        /// <summary>Gives the popup view one column for each column of the data source.</summary>
+        public void PopulateViewColumns()
+        {
+            var t = DataSource as System.Data.DataTable ?? (DataSource as System.Data.DataView)?.Table;
+            View.Columns.Clear();
+            if (t != null) foreach (System.Data.DataColumn c in t.Columns) View.Columns.AddField(c.ColumnName);
+        }
+    }
+
+    public class RepositoryItemSearchLookUpEdit : RepositoryItemGridLookUpEditBase
+    {
         public DevExpress.XtraEditors.PopupFilterMode PopupFilterMode { get; set; }
         public bool ShowClearButton { get; set; } = true;
     }
@@ -107,6 +128,7 @@ namespace DevExpress.XtraEditors.Repository
     public class RepositoryItemPopupBase : RepositoryItemButtonEdit
     {
         public bool ShowDropDown { get; set; } = true;
+        public AppearanceObject AppearanceDropDown { get; } = new AppearanceObject();
         public System.Drawing.Size PopupFormSize { get; set; }
         public System.Drawing.Size PopupFormMinSize { get; set; }
     }
@@ -166,6 +188,13 @@ namespace DevExpress.XtraEditors.Repository
         public object ValueChecked { get; set; } = true;
         public object ValueUnchecked { get; set; } = false;
         public System.Drawing.StringAlignment GlyphAlignment { get; set; }
+        public bool AutoWidth { get; set; }
+    }
+
+    public class RepositoryItemRadioGroup : RepositoryItem
+    {
+        public RadioGroupItemCollection Items { get; } = new RadioGroupItemCollection();
+        public int Columns { get; set; }
     }
 
     public class RepositoryItemProgressBar : RepositoryItem

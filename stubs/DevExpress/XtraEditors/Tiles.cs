@@ -33,6 +33,7 @@ namespace DevExpress.XtraEditors
         string text = "";
         public string Text { get { return text; } set { text = value ?? ""; Owner?.Refresh(); } }
         public Image Image { get; set; }
+        public Size ImageSize { get; set; }
         public TileItemContentAlignment TextAlignment { get; set; }
         public TileItemContentAlignment ImageAlignment { get; set; }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
@@ -63,6 +64,9 @@ namespace DevExpress.XtraEditors
         public event TileItemClickEventHandler ItemClick;
         public TileItemElementCollection Elements { get; }
         public TileItemAppearances AppearanceItem { get; } = new TileItemAppearances();
+        /// <summary>The normal appearance (AppearanceItem.Normal).</summary>
+        public AppearanceObject Appearance { get { return AppearanceItem.Normal; } }
+        public bool AllowSelectAnimation { get; set; } = true;
         public string Name { get; set; } = "";
         public int Id { get; set; }
         public object Tag { get; set; }

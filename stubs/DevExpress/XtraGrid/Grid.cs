@@ -17,6 +17,7 @@ namespace DevExpress.Data
 {
     public enum SummaryItemType { Sum, Min, Max, Count, Average, Custom, None }
     public enum UnboundColumnType { Bound, Integer, Decimal, DateTime, String, Boolean, Object }
+    public enum ColumnSortOrder { None, Ascending, Descending }
     public enum CollectionChangeAction { Add, Remove, Refresh }
     public class SelectionChangedEventArgs : EventArgs
     {
@@ -49,9 +50,58 @@ namespace DevExpress.XtraGrid
         public BaseView MainView
         {
             get { return mainView; }
-            set { mainView = value; if (value != null) value.GridControl = this; ApplyColumns(); }
+            set
+            {
+                mainView = value;
+                if (value != null)
+                {
+                    value.GridControl = this;
+                    if (!ViewCollection.Contains(value)) ViewCollection.Add(value);
+                    (value as ColumnView)?.Hook();
+                }
+                ApplyColumns();
+            }
         }
         public ArrayList ViewCollection { get; } = new ArrayList();
+        public ArrayList Views { get { return ViewCollection; } }
+        public BaseView DefaultView { get { return mainView; } }
+        public RepositoryItemCollection RepositoryItems { get; } = new RepositoryItemCollection();
+
+        DevExpress.XtraGrid.Registrator.InfoCollection availableViews;
+        /// <summary>The kinds of view this grid can create, by name.</summary>
+        public DevExpress.XtraGrid.Registrator.InfoCollection AvailableViews
+        {
+            get
+            {
+                if (availableViews == null) { availableViews = new DevExpress.XtraGrid.Registrator.InfoCollection(); RegisterAvailableViewsCore(availableViews); }
+                return availableViews;
+            }
+        }
+        protected virtual void RegisterAvailableViewsCore(DevExpress.XtraGrid.Registrator.InfoCollection collection)
+        {
+            collection.Add(new DevExpress.XtraGrid.Registrator.GridInfoRegistrator());
+            collection.Add(new DevExpress.XtraGrid.Registrator.LayoutViewInfoRegistrator());
+        }
+        public BaseView CreateView(string viewName) { return AvailableViews[viewName]?.CreateView(this); }
+
+        /// <summary>With no rows, the main view may draw over the empty grid (CustomDrawEmptyForeground).</summary>
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (mainView is ColumnView v && Rows.Count == 0)
+                v.RaiseCustomDrawEmptyForeground(new CustomDrawEventArgs(e.Graphics, ClientRectangle));
+        }
+
+        protected override void OnCellBeginEdit(DataGridViewCellCancelEventArgs e)
+        {
+            base.OnCellBeginEdit(e);
+            if (mainView is ColumnView v && !e.Cancel)
+            {
+                var c = new CancelEventArgs();
+                v.RaiseShowingEditor(c);
+                e.Cancel = c.Cancel;
+            }
+        }
         public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
         public bool UseEmbeddedNavigator { get; set; }
         public new object DataSource
@@ -78,6 +128,43 @@ namespace DevExpress.XtraGrid
                 if (!a.ForeColor.IsEmpty) e.CellStyle.ForeColor = a.ForeColor;
                 if (a.Font != null) e.CellStyle.Font = a.Font;
             }
+        }
+
+        /// <summary>The main view's CustomDrawCell may change a cell's text, font, colours and alignment, or draw it itself (Handled).</summary>
+        protected override void OnCellPainting(DataGridViewCellPaintingEventArgs e)
+        {
+            base.OnCellPainting(e);
+            var view = mainView as GridView;
+            if (e.Handled || view == null || !view.HasCustomDrawCell || e.RowIndex < 0 || e.ColumnIndex < 0) return;
+            string text = e.FormattedValue?.ToString() ?? "";
+            var a = new RowCellCustomDrawEventArgs(e.Graphics, e.CellBounds, e.RowIndex, view.Columns.ColumnByFieldName(Columns[e.ColumnIndex].DataPropertyName), e.Value) { DisplayText = text };
+            view.RaiseCustomDrawCell(a);
+            if (a.Handled) { e.Handled = true; return; }
+            if (a.Appearance.Font != null) e.CellStyle.Font = a.Appearance.Font;
+            if (!a.Appearance.ForeColor.IsEmpty) e.CellStyle.ForeColor = a.Appearance.ForeColor;
+            if (!a.Appearance.BackColor.IsEmpty) e.CellStyle.BackColor = a.Appearance.BackColor;
+            var h = a.Appearance.TextOptions.HAlignment;
+            if (h != HorzAlignment.Default)
+                e.CellStyle.Alignment = h == HorzAlignment.Center ? DataGridViewContentAlignment.MiddleCenter : h == HorzAlignment.Far ? DataGridViewContentAlignment.MiddleRight : DataGridViewContentAlignment.MiddleLeft;
+            if (a.DisplayText == text) return;
+            bool selected = (e.State & DataGridViewElementStates.Selected) != 0;
+            e.PaintBackground(e.ClipBounds, selected);
+            var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis
+                      | (h == HorzAlignment.Center ? TextFormatFlags.HorizontalCenter : h == HorzAlignment.Far ? TextFormatFlags.Right : TextFormatFlags.Left);
+            TextRenderer.DrawText(e.Graphics, a.DisplayText, e.CellStyle.Font, e.CellBounds, selected ? e.CellStyle.SelectionForeColor : e.CellStyle.ForeColor, flags);
+            e.Handled = true;
+        }
+
+        /// <summary>Each row takes the main view's RowHeight, then what its CalcRowHeight handlers give it.</summary>
+        protected override void OnRowPrePaint(DataGridViewRowPrePaintEventArgs e)
+        {
+            base.OnRowPrePaint(e);
+            var view = mainView as GridView;
+            if (view == null || e.RowIndex < 0 || e.RowIndex >= Rows.Count) return;
+            var r = Rows[e.RowIndex];
+            var a = new RowHeightEventArgs(e.RowIndex, view.RowHeight > 0 ? view.RowHeight : r.Height);
+            view.RaiseCalcRowHeight(a);
+            if (a.RowHeight > 0 && a.RowHeight != r.Height) r.Height = a.RowHeight;
         }
 
         public void RefreshDataSource() { (BindingContext?[dataSource] as CurrencyManager)?.Refresh(); }
@@ -147,6 +234,29 @@ namespace DevExpress.XtraGrid.Columns
         public GridColumnSummaryItem SummaryItem { get; } = new GridColumnSummaryItem();
         public DevExpress.Data.UnboundColumnType UnboundType { get; set; }
         public int AbsoluteIndex { get; internal set; }
+        public int ColumnHandle { get { return AbsoluteIndex; } }
+        public ColumnView View { get; internal set; }
+
+        DevExpress.Data.ColumnSortOrder sortOrder;
+        /// <summary>Sorts the grid's table by this column.</summary>
+        public DevExpress.Data.ColumnSortOrder SortOrder
+        {
+            get { return sortOrder; }
+            set
+            {
+                sortOrder = value;
+                var v = View?.GridControl?.DataSource as DataView ?? (View?.GridControl?.DataSource as DataTable)?.DefaultView;
+                if (v != null) v.Sort = value == DevExpress.Data.ColumnSortOrder.None ? "" : "[" + FieldName + "]" + (value == DevExpress.Data.ColumnSortOrder.Descending ? " DESC" : " ASC");
+            }
+        }
+
+        int groupIndex = -1;
+        /// <summary>Grouping is not drawn; setting the index ends the grouping at once (EndGrouping).</summary>
+        public int GroupIndex
+        {
+            get { return groupIndex; }
+            set { groupIndex = value; (View as GridView)?.RaiseEndGrouping(); }
+        }
         public override string ToString() { return FieldName; }
     }
 
@@ -154,7 +264,11 @@ namespace DevExpress.XtraGrid.Columns
     {
         public GridColumn this[int index] { get { return (GridColumn)List[index]; } }
         public GridColumn this[string fieldName] { get { return ColumnByFieldName(fieldName); } }
-        public GridColumn Add(GridColumn column) { column.AbsoluteIndex = List.Add(column); return column; }
+        internal ColumnView View;
+        public GridColumn Add(GridColumn column) { column.AbsoluteIndex = List.Add(column); column.View = View; return column; }
+        public bool Contains(GridColumn column) { return column != null && List.Contains(column); }
+        public int IndexOf(GridColumn column) { return List.IndexOf(column); }
+        public void Remove(GridColumn column) { List.Remove(column); }
         public GridColumn AddField(string fieldName) { return Add(new GridColumn { FieldName = fieldName, Visible = true, VisibleIndex = Count }); }
         public GridColumn AddVisible(string fieldName) { return AddField(fieldName); }
         public GridColumn AddVisible(string fieldName, string caption) { var c = AddField(fieldName); c.Caption = caption; return c; }
@@ -210,13 +324,32 @@ namespace DevExpress.XtraGrid.Views.Base
         public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
         public void BeginInit() { }
         public void EndInit() { GridControl?.ApplyColumns(); }
+        protected virtual string ViewName { get { return "BaseView"; } }
+        public virtual bool Editable { get { return true; } }
+        internal string Kind { get { return ViewName; } }
+
+        DevExpress.XtraGrid.Scrolling.ScrollInfo scrollInfo;
+        public DevExpress.XtraGrid.Scrolling.ScrollInfo ScrollInfo { get { return scrollInfo ?? (scrollInfo = CreateScrollInfo()); } }
+        protected virtual DevExpress.XtraGrid.Scrolling.ScrollInfo CreateScrollInfo() { return new DevExpress.XtraGrid.Scrolling.ScrollInfo(this); }
     }
 
     public class ColumnView : BaseView
     {
+        public ColumnView() { Columns.View = this; ActiveFilter = new ViewFilter(this); }
         public GridColumnCollection Columns { get; } = new GridColumnCollection();
+        public object DataSource { get { return GridControl?.DataSource; } }
+        public ViewFilter ActiveFilter { get; }
 
         public event FocusedRowChangedEventHandler FocusedRowChanged;
+        public event CancelEventHandler ShowingEditor;
+        public event CustomDrawEventHandler CustomDrawEmptyForeground;
+        public event KeyEventHandler KeyDown;
+        public event KeyEventHandler KeyUp;
+        public event KeyPressEventHandler KeyPress;
+        public event MouseEventHandler MouseDown;
+        public event MouseEventHandler MouseUp;
+        internal void RaiseShowingEditor(CancelEventArgs e) { ShowingEditor?.Invoke(this, e); }
+        internal void RaiseCustomDrawEmptyForeground(CustomDrawEventArgs e) { CustomDrawEmptyForeground?.Invoke(this, e); }
         public event CellValueChangedEventHandler CellValueChanged;
         public event DevExpress.Data.SelectionChangedEventHandler SelectionChanged;
         public event EventHandler DoubleClick;
@@ -244,6 +377,11 @@ namespace DevExpress.XtraGrid.Views.Base
             };
             hooked.SelectionChanged += (s, e) => SelectionChanged?.Invoke(this, new DevExpress.Data.SelectionChangedEventArgs());
             hooked.DoubleClick += (s, e) => DoubleClick?.Invoke(this, e);
+            hooked.KeyDown += (s, e) => KeyDown?.Invoke(this, e);
+            hooked.KeyUp += (s, e) => KeyUp?.Invoke(this, e);
+            hooked.KeyPress += (s, e) => KeyPress?.Invoke(this, e);
+            hooked.MouseDown += (s, e) => MouseDown?.Invoke(this, e);
+            hooked.MouseUp += (s, e) => MouseUp?.Invoke(this, e);
             hooked.Click += (s, e) => Click?.Invoke(this, e);
         }
 
@@ -297,6 +435,36 @@ namespace DevExpress.XtraGrid.Views.Base
 
         public DataRow GetDataRow(int rowHandle) { return (GetRow(rowHandle) as DataRowView)?.Row; }
         public DataRow GetFocusedDataRow() { return GetDataRow(FocusedRowHandle); }
+        public object GetFocusedRow() { return GetRow(FocusedRowHandle); }
+        public bool IsFilterRow(int rowHandle) { return rowHandle == GridControl.AutoFilterRowHandle; }
+        public bool IsRowSelected(int rowHandle) { var g = Grid; return g != null && rowHandle >= 0 && rowHandle < g.Rows.Count && g.Rows[rowHandle].Selected; }
+        public void DeleteSelectedRows() { foreach (int h in GetSelectedRows().Reverse()) DeleteRow(h); }
+        public void BeginSelection() { }
+        public void EndSelection() { }
+
+        /// <summary>Writes the columns' order, visibility and widths.</summary>
+        public void SaveLayoutToXml(string path)
+        {
+            var root = new System.Xml.Linq.XElement("Layout");
+            foreach (GridColumn c in Columns)
+                root.Add(new System.Xml.Linq.XElement("Column", new System.Xml.Linq.XAttribute("FieldName", c.FieldName),
+                    new System.Xml.Linq.XAttribute("VisibleIndex", c.VisibleIndex), new System.Xml.Linq.XAttribute("Visible", c.Visible),
+                    new System.Xml.Linq.XAttribute("Width", c.Width)));
+            new System.Xml.Linq.XDocument(root).Save(path);
+        }
+        /// <summary>Puts back what SaveLayoutToXml wrote, for the columns that still exist.</summary>
+        public void RestoreLayoutFromXml(string path)
+        {
+            foreach (var e in System.Xml.Linq.XDocument.Load(path).Root.Elements("Column"))
+            {
+                var c = Columns.ColumnByFieldName((string)e.Attribute("FieldName"));
+                if (c == null) continue;
+                c.Visible = (bool)e.Attribute("Visible");
+                c.VisibleIndex = (int)e.Attribute("VisibleIndex");
+                c.Width = (int)e.Attribute("Width");
+            }
+            GridControl?.ApplyColumns();
+        }
 
         public object GetRowCellValue(int rowHandle, string fieldName)
         {
@@ -401,6 +569,10 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool AllowHtmlDrawHeaders { get; set; }
         public bool EnableAppearanceEvenRow { get; set; }
         public bool EnableAppearanceOddRow { get; set; }
+        public DefaultBoolean ColumnHeaderAutoHeight { get; set; }
+        public bool ShowViewCaption { get; set; }
+        public bool AllowCellMerge { get; set; }
+        public bool ShowDetailButtons { get; set; } = true;
     }
     public class GridOptionsSelection
     {
@@ -409,6 +581,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool EnableAppearanceHideSelection { get; set; } = true;
         public bool MultiSelect { get; set; }
         public GridMultiSelectMode MultiSelectMode { get; set; }
+        public int CheckBoxSelectorColumnWidth { get; set; }
+        public bool UseIndicatorForSelection { get; set; } = true;
     }
     public class GridOptionsBehavior
     {
@@ -435,6 +609,13 @@ namespace DevExpress.XtraGrid.Views.Grid
         public AppearanceObject OddRow { get; } = new AppearanceObject();
         public AppearanceObject FooterPanel { get; } = new AppearanceObject();
         public AppearanceObject Empty { get; } = new AppearanceObject();
+        public AppearanceObject Preview { get; } = new AppearanceObject();
+        public AppearanceObject ViewCaption { get; } = new AppearanceObject();
+        public AppearanceObject GroupPanel { get; } = new AppearanceObject();
+        public AppearanceObject GroupRow { get; } = new AppearanceObject();
+        public AppearanceObject VertLine { get; } = new AppearanceObject();
+        public AppearanceObject HorzLine { get; } = new AppearanceObject();
+        public AppearanceObject FixedLine { get; } = new AppearanceObject();
     }
 
     public class RowCellStyleEventArgs : EventArgs
@@ -465,6 +646,16 @@ namespace DevExpress.XtraGrid.Views.Grid
     {
         public GridView() { }
         public GridView(GridControl grid) { grid.MainView = this; }
+        protected override string ViewName { get { return "GridView"; } }
+        public override bool Editable { get { return OptionsBehavior.Editable && !OptionsBehavior.ReadOnly; } }
+        public bool IsMultiSelect { get { return OptionsSelection.MultiSelect; } }
+        public GridGroupSummaryItemCollection GroupSummary { get; } = new GridGroupSummaryItemCollection();
+        public int ViewCaptionHeight { get; set; } = -1;
+        public int FixedLineWidth { get; set; } = 2;
+        public void ExpandAllGroups() { }
+        public void CollapseAllGroups() { }
+        public event EventHandler EndGrouping;
+        internal void RaiseEndGrouping() { EndGrouping?.Invoke(this, EventArgs.Empty); }
         public GridOptionsView OptionsView { get; } = new GridOptionsView();
         public GridOptionsSelection OptionsSelection { get; } = new GridOptionsSelection();
         public GridOptionsBehavior OptionsBehavior { get; } = new GridOptionsBehavior();
@@ -480,6 +671,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event RowStyleEventHandler RowStyle;
         public event RowHeightEventHandler CalcRowHeight;
 
+        internal bool HasCustomDrawCell { get { return CustomDrawCell != null; } }
         internal void RaiseCustomDrawCell(RowCellCustomDrawEventArgs e) { CustomDrawCell?.Invoke(this, e); }
         internal void RaiseRowCellStyle(RowCellStyleEventArgs e) { RowCellStyle?.Invoke(this, e); }
         internal void RaiseRowStyle(RowStyleEventArgs e) { RowStyle?.Invoke(this, e); }

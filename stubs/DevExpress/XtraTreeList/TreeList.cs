@@ -6,8 +6,34 @@ using System.ComponentModel;
 using System.Data;
 using System.Windows.Forms;
 
+namespace DevExpress.XtraTreeList.Columns
+{
+    public class TreeListColumn
+    {
+        public string FieldName { get; set; } = "";
+        public string Caption { get; set; } = "";
+        public bool Visible { get; set; } = true;
+        public int VisibleIndex { get; set; }
+        public int Width { get; set; }
+        public DevExpress.Utils.AppearanceObject AppearanceHeader { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject AppearanceCell { get; } = new DevExpress.Utils.AppearanceObject();
+    }
+
+    public class TreeListColumnCollection : CollectionBase
+    {
+        public TreeListColumn this[int index] { get { return (TreeListColumn)List[index]; } }
+        public TreeListColumn this[string fieldName] { get { foreach (TreeListColumn c in List) if (c.FieldName == fieldName) return c; return null; } }
+        public TreeListColumn Add() { var c = new TreeListColumn(); List.Add(c); return c; }
+        public int Add(TreeListColumn column) { return List.Add(column); }
+        public void AddRange(TreeListColumn[] columns) { foreach (var c in columns) List.Add(c); }
+        public TreeListColumn AddField(string fieldName) { var c = new TreeListColumn { FieldName = fieldName, Caption = fieldName }; List.Add(c); return c; }
+    }
+}
+
 namespace DevExpress.XtraTreeList
 {
+    using DevExpress.XtraTreeList.Columns;
+
     public class TreeListOptionsBehavior
     {
         public bool EnableFiltering { get; set; }
@@ -25,9 +51,20 @@ namespace DevExpress.XtraTreeList
         public bool ShowCheckBoxes { get; set; }
     }
 
+    public class TreeListAppearanceCollection
+    {
+        public DevExpress.Utils.AppearanceObject Row { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject FocusedNode { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject HeaderPanel { get; } = new DevExpress.Utils.AppearanceObject();
+    }
+
     public class TreeList : TreeView, ISupportInitialize
     {
         object dataSource;
+        public TreeList() { Appearance.Row.Changed += (s, e) => Appearance.Row.ApplyTo(this); }
+        /// <summary>The data source's columns; one is added for each column the source brings.</summary>
+        public TreeListColumnCollection Columns { get; } = new TreeListColumnCollection();
+        public TreeListAppearanceCollection Appearance { get; } = new TreeListAppearanceCollection();
         string keyFieldName = "ID", parentFieldName = "ParentID", displayFieldName = "";
 
         public TreeListOptionsBehavior OptionsBehavior { get; } = new TreeListOptionsBehavior();
@@ -51,7 +88,9 @@ namespace DevExpress.XtraTreeList
             try
             {
                 Nodes.Clear();
-                if (t == null || !t.Columns.Contains(keyFieldName)) return;
+                if (t == null) return;
+                foreach (DataColumn c in t.Columns) if (Columns[c.ColumnName] == null) Columns.AddField(c.ColumnName);
+                if (!t.Columns.Contains(keyFieldName)) return;
                 string shown = displayFieldName;
                 if (!t.Columns.Contains(shown))
                     foreach (DataColumn c in t.Columns)

@@ -1,0 +1,96 @@
+using System;
+using System.Data;
+using System.Windows.Forms;
+using Xunit;
+
+namespace ErpKurulumArac.Tests
+{
+    /// <summary>
+    /// Against the SQL Server stand-in (stubs/SqlServer) on 127.0.0.1,1433, or the address in
+    /// ERP_SQLSERVER.
+    /// </summary>
+    public class SunucuTests
+    {
+        static readonly string Sunucu = Environment.GetEnvironmentVariable("ERP_SQLSERVER") ?? "127.0.0.1,1433";
+        const string Parola = "Erp.12345";
+        const string Katalog = "ERPKURULUM_TEST";
+        readonly DatabaseInfo db = new DatabaseInfo(DatabaseInfo.databasetype.MsSQL, Sunucu, "sa", Parola, Katalog);
+
+        public SunucuTests()
+        {
+            DatabaseInfo master = new DatabaseInfo(DatabaseInfo.databasetype.MsSQL, Sunucu, "sa", Parola, "master");
+            DataLayer.SQLCalistir("IF DB_ID('" + Katalog + "') IS NULL CREATE DATABASE " + Katalog, master);
+            DataLayer.SQLCalistir("IF OBJECT_ID('STOK_BIRIM') IS NOT NULL DROP TABLE STOK_BIRIM", db);
+            Assert.True(DataLayer.SQLCalistir("CREATE TABLE STOK_BIRIM (ID INT, AD NVARCHAR(20))", db), DataLayer.HataMesaj?.Message);
+            DataLayer.SQLCalistir("INSERT INTO STOK_BIRIM (ID,AD) VALUES (1,N'Adet'),(2,N'Kg')", db);
+        }
+
+        [Fact]
+        public void BaglantiDeneListsUserDatabases()
+        {
+            DataServer ds = new DataServer { ServerName = Sunucu, UserName = "sa", Password = Parola };
+
+            Assert.True(ds.BaglantiDene(), DataLayer.HataMesaj?.Message);
+            Assert.Contains(Katalog, ds.dbCatalaog);
+            Assert.DoesNotContain("master", ds.dbCatalaog);
+        }
+
+        [Fact]
+        public void BaglantiDeneFailsWithWrongPasswordAndKeepsList()
+        {
+            DataServer ds = new DataServer { ServerName = Sunucu, UserName = "sa", Password = "yanlis" };
+            ds.dbCatalaog.Add("ESKI");
+
+            Assert.False(ds.BaglantiDene());
+            Assert.False(ds.BaglantiVar);
+            Assert.Equal(new[] { "ESKI" }, ds.dbCatalaog);
+        }
+
+        [Fact]
+        public void DataLayerReadsBack()
+        {
+            DataTable tb = new DataTable();
+            DataLayer.TabloDoldur(ref tb, "SELECT ID,AD FROM STOK_BIRIM ORDER BY ID", db);
+
+            Assert.Equal(2, tb.Rows.Count);
+            Assert.Equal("Kg", tb.Rows[1]["AD"]);
+            Assert.Equal(2, DataLayer.SQLInt32("SELECT ID FROM STOK_BIRIM WHERE AD='Kg'", -1, db));
+            Assert.Equal(-1, DataLayer.SQLInt32("SELECT ID FROM STOK_BIRIM WHERE AD='Yok'", -1, db));
+            Assert.Equal("ID,AD", DataLayer.SQLKolonlar("SELECT ID,AD FROM STOK_BIRIM", db));
+        }
+
+        [Fact]
+        public void UretimFisiMaliyetlendirCostsProducedLinesInRange()
+        {
+            DataLayer.SQLCalistir("IF OBJECT_ID('FIS_DETAY') IS NOT NULL DROP TABLE FIS_DETAY", db);
+            DataLayer.SQLCalistir("CREATE TABLE FIS_DETAY (ID INT, FIS INT, FIS_TARIHI DATETIME, URETILENMI BIT, MIKTAR_GIRIS DECIMAL(18,4), MIKTAR_CIKIS DECIMAL(18,4), YEREL_KARSI_FIYAT DECIMAL(18,4))", db);
+            DataLayer.SQLCalistir("INSERT INTO FIS_DETAY VALUES (1,10,'2024-03-05',0,0,2,5),(2,10,'2024-03-05',0,0,3,2),(3,10,'2024-03-05',1,4,0,0)," +
+                                  "(4,11,'2024-04-05',0,0,1,9),(5,11,'2024-04-05',1,1,0,0)", db);
+
+            Assert.True(new UretimFisiMaliyetlendir { db = db }.Maliyetlendir(new DateTime(2024, 3, 1), new DateTime(2024, 3, 31)));
+
+            // (2*5 + 3*2) / 4 = 4; the April document is outside the range.
+            Assert.Equal(4m, DataLayer.SQLDecimal("SELECT YEREL_KARSI_FIYAT FROM FIS_DETAY WHERE ID=3", -1, db));
+            Assert.Equal(0m, DataLayer.SQLDecimal("SELECT YEREL_KARSI_FIYAT FROM FIS_DETAY WHERE ID=5", -1, db));
+        }
+
+        [Fact]
+        public void SqlRunnerFillsGrid()
+        {
+            using (Form form = new Form())
+            {
+                SplitContainer sc = new SplitContainer();
+                form.Controls.Add(sc);
+                new EkIslemler(db).SorguPanel(ref sc);
+                ((TextBox)sc.Panel2.Controls.Find("txCommand", true)[0]).Text = "select * from STOK_BIRIM";
+
+                typeof(EkIslemler).GetMethod("sorguBaslat", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
+                    .Invoke(new EkIslemler(null), new object[] { sc.Panel2.Controls.Find("btCalistir", true)[0], EventArgs.Empty });
+
+                DataTable sonuc = (DataTable)((DataGridView)sc.Panel2.Controls.Find("GRD", true)[0]).DataSource;
+                Assert.Equal(2, sonuc.Rows.Count);
+                Assert.Equal("2 kayıt listelendi.", sc.Panel2.Controls.Find("txSonuc", true)[0].Text);
+            }
+        }
+    }
+}
