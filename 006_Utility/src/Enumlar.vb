@@ -73,6 +73,7 @@ Public Class Enumlar
     Public Enum Firmalar As Integer
         UYUMSOFT = 1
         DIGITAL_PLANET = 2
+        DigitalPlanet = DIGITAL_PLANET
         EDM = 3
         TURKKEP = 4
         KOLAYSOFT = 5

@@ -263,6 +263,33 @@ Namespace Global.Extensions
             Return Utility.Extensions.LikeIn(value, collectionValues)
         End Function
 
+        ''' <summary>True when the text is neither Nothing nor "".</summary>
+        <Extension>
+        Public Function IsNotNullAndEmpty(ByVal value As String) As Boolean
+            Return Not String.IsNullOrEmpty(value)
+        End Function
+
+        ''' <summary>Doubles each single quote so the text can stand inside a SQL string literal.</summary>
+        <Extension>
+        Public Function ReplaceTirnak(ByVal value As String) As String
+            Return value.Replace("'", "''")
+        End Function
+
+        ''' <summary>The integer value of an enum member.</summary>
+        <Extension>
+        Public Function IntValue(Of T)(ByVal value As T) As Integer
+            Return ExEnumInt(value)
+        End Function
+
+        ''' <summary>
+        ''' A Getir login is used while it holds a token and is under 50 minutes old, the window
+        ''' GetirLogin reuses a login in; Nothing is not valid.
+        ''' </summary>
+        <Extension>
+        Public Function Valid(ByVal login As Utility.GetirLoginResult) As Boolean
+            Return Not IsNothing(login) AndAlso login.token.NotEmpty AndAlso DateDiff(DateInterval.Minute, login.changedAt, Date.Now) < 50
+        End Function
+
         <Extension>
         Public Function NotEmpty(Of T)(ByVal value As T) As Boolean
             Return Utility.Extensions.NotEmpty(value)

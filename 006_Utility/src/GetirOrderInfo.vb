@@ -57,6 +57,9 @@ Public Class GetirOrderProduct
     Public Property optionPrice As Decimal
     Public Property note As String
     Public Property optionCategories As List(Of OptionCategory)
+
+    Public TanimsizUrunAd As String = String.Empty
+    Public Barkod As String
 End Class
 
 Public Class GetirDisplayInfo

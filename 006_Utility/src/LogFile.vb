@@ -56,7 +56,7 @@ Public Class LogFile
         If Not Directory.Exists(Util.GetPath("Log\")) Then
             Directory.CreateDirectory(Util.GetPath("Log\"))
         End If
-        Dim msgFile As String = Util.GetPath("Log\" & ErrorFileHarfi & Conv.CDateToString_(Date.Now.ToString) & ".txt")
+        Dim msgFile As String = Util.GetPath("Log\" & ErrorFileHarfi & Conv.CDateToString_(Date.Now.ToShortDateString) & ".txt")
         Using aStream As New FileStream(msgFile, FileMode.Append, FileAccess.Write)
             Using sw As New StreamWriter(aStream)
                 sw.Write(msg.ToString)

@@ -108,12 +108,23 @@ Public Class LuceneEngine
             _indexWriter.Optimize()
             _indexWriter.Commit()
         End Using
-        ' The old index is deleted before the temp folder takes its place. The move names the
-        ' whole target path, so it lands where _directory reads on every host.
-        If My.Computer.FileSystem.DirectoryExists("C:\LuceneIndex") Then System.IO.Directory.Delete("C:\LuceneIndex", True)
-        If My.Computer.FileSystem.DirectoryExists("C:\LuceneIndexTemp") Then _
-            System.IO.Directory.Move("C:\LuceneIndexTemp", "C:\LuceneIndex")
+        ' The old index is deleted before the temp folder takes its name; RenameDirectory takes
+        ' only the new name, not a path.
+        If KlasorVar("C:\LuceneIndex") Then System.IO.Directory.Delete("C:\LuceneIndex", True)
+        If KlasorVar("C:\LuceneIndexTemp") Then _
+            My.Computer.FileSystem.RenameDirectory("C:\LuceneIndexTemp", "LuceneIndex")
     End Sub
+
+    ''' <summary>
+    ''' Under Mono's MONO_IOMAP the backslash is the alternate separator: Lucene, Directory.Delete and
+    ''' RenameDirectory read "C:\LuceneIndex" as the folder LuceneIndex inside a folder "C:", while
+    ''' DirectoryExists takes the name as it stands. The separators are evened out first; on Windows
+    ''' this changes nothing.
+    ''' </summary>
+    Private Shared Function KlasorVar(yol As String) As Boolean
+        Return My.Computer.FileSystem.DirectoryExists(
+            yol.Replace(System.IO.Path.AltDirectorySeparatorChar, System.IO.Path.DirectorySeparatorChar))
+    End Function
 
     Public Function Search([field] As String, keyword As String) As List(Of Long)
         If keyword.NotEmpty Then

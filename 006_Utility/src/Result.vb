@@ -41,6 +41,9 @@ Public Class UtilityException
     ''' <summary>Where the error was raised, e.g. "Belge.BelgeDogrula".</summary>
     Public Property Nerden As String
 
+    ''' <summary>Set when the document is to be held back (Erteleme) instead of retried.</summary>
+    Public Property Beklet As Boolean
+
     Public Sub New()
     End Sub
 

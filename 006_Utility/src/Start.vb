@@ -2,6 +2,7 @@ Module Sabitler
 
     Friend KullaniciAdi As String
     Friend ConnectionString As String
+    Friend YedekConnectionString As String
     Friend Const GENEL_VERGI_NO As String = "11111111111"
     Friend ErrorFileHarfi As String = "E"              'Sadece Münferit Firmalar için Farklı Log Dosyası Oluşturmak İçin Kullanılır.
 
@@ -135,6 +136,11 @@ Module Sabitler
 End Module
 
 Public Module Start
+
+    ''' <summary>Keeps the connection string of the backup (local) database.</summary>
+    Public Sub SetYedekConfig(constr As String)
+        YedekConnectionString = constr
+    End Sub
 
     Public Function SetConfig(constr As String, kullaniciAd As String, Optional errorFileName As String = "E") As Boolean
         ConnectionString = constr

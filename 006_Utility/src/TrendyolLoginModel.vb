@@ -15,32 +15,6 @@ Public Class TrendyolLoginInfo
 End Class
 
 ''' <summary>
-''' The Trendyol account: the first entry of Trendyol.json in the working folder, read once. A
-''' missing or unreadable file leaves LoginInfo Nothing and Tanimli False.
-''' </summary>
-Public Class TrendyolLoginModel
-    Public LoginInfo As TrendyolLoginInfo
-    Public Tanimli As Boolean = True
-
-    Private Sub New()
-        Try
-            LoginInfo = JsonConvert.DeserializeObject(Of List(Of TrendyolLoginInfo))(File.ReadAllText("Trendyol.json")).FirstOrDefault()
-            Tanimli = Not IsNothing(LoginInfo)
-        Catch ex As Exception
-            LoginInfo = Nothing
-            Tanimli = False
-        End Try
-    End Sub
-
-    Private Shared ReadOnly Lazy As New Lazy(Of TrendyolLoginModel)(Function() New TrendyolLoginModel())
-    Public Shared ReadOnly Property GetInstance As TrendyolLoginModel
-        Get
-            Return Lazy.Value
-        End Get
-    End Property
-End Class
-
-''' <summary>
 ''' A reason for cancelling a Trendyol package (Utility's copy of P_POS's TrendYolIptalSebebi).
 ''' </summary>
 Public Class TrendYolIptalSebebi
@@ -58,6 +32,38 @@ Public Class TrendYolIptalSebebi
 End Class
 
 Namespace Trendyol
+
+    ''' <summary>
+    ''' The Trendyol account: the first entry of Trendyol.json in the working folder, read once. A
+    ''' missing or unreadable file leaves LoginInfo Nothing and Tanimli False.
+    ''' </summary>
+    Public Class TrendyolLoginModel
+        Public LoginInfo As TrendyolLoginInfo
+        Public Tanimli As Boolean = True
+
+        ''' <summary>The account given, e.g. one integration's own settings.</summary>
+        Public Sub New(loginInfo As TrendyolLoginInfo)
+            Me.LoginInfo = loginInfo
+            Tanimli = Not IsNothing(loginInfo)
+        End Sub
+
+        Private Sub New()
+            Try
+                LoginInfo = JsonConvert.DeserializeObject(Of List(Of TrendyolLoginInfo))(File.ReadAllText("Trendyol.json")).FirstOrDefault()
+                Tanimli = Not IsNothing(LoginInfo)
+            Catch ex As Exception
+                LoginInfo = Nothing
+                Tanimli = False
+            End Try
+        End Sub
+
+        Private Shared ReadOnly Lazy As New Lazy(Of TrendyolLoginModel)(Function() New TrendyolLoginModel())
+        Public Shared ReadOnly Property GetInstance As TrendyolLoginModel
+            Get
+                Return Lazy.Value
+            End Get
+        End Property
+    End Class
 
     ''' <summary>Body of the restaurant status call: OPEN or CLOSED.</summary>
     Public Class Status

@@ -28,6 +28,19 @@ Public Class DatabaseTests
     Private Shared ReadOnly Hazir As New Lazy(Of Boolean)(AddressOf Hazirla)
 
     Private Shared Function Hazirla() As Boolean
+        ' The catalog is made from master first, as a fresh server needs.
+        Dim b As New Data.SqlClient.SqlConnectionStringBuilder(ConfigurationManager.AppSettings("sqlServer"))
+        Dim katalog = b.InitialCatalog
+        b.InitialCatalog = "master"
+        Using baglanti As New Data.SqlClient.SqlConnection(b.ConnectionString), komut = baglanti.CreateCommand
+            baglanti.Open()
+            komut.CommandText = "SELECT DB_ID(@ad)"
+            komut.Parameters.AddWithValue("@ad", katalog)
+            If IsDBNull(komut.ExecuteScalar) Then
+                komut.CommandText = "CREATE DATABASE [" & katalog & "]"
+                komut.ExecuteNonQuery()
+            End If
+        End Using
         Start.SetConfig(ConfigurationManager.AppSettings("sqlServer"), "test")
         Dim db = DataLayer.GetInstance
         For Each komut As String In {"DROP TABLE IF EXISTS SearchView", "DROP TABLE IF EXISTS BANKA_URUN",

@@ -45,4 +45,13 @@ Public Class ExtensionsTests
         Assert.Equal("AB", ("A" & vbTab & "B" & vbCrLf).TrimControlCharN)
     End Sub
 
+    <Fact>
+    Public Sub GetirLoginValid_NeedsATokenUnderFiftyMinutesOld()
+        Dim yok As Utility.GetirLoginResult = Nothing
+        Assert.False(yok.Valid)
+        Assert.True(New Utility.GetirLoginResult With {.token = "t"}.Valid)
+        Assert.False(New Utility.GetirLoginResult With {.token = "t", .changedAt = Date.Now.AddMinutes(-50)}.Valid)
+        Assert.False(New Utility.GetirLoginResult With {.token = ""}.Valid)
+    End Sub
+
 End Class

@@ -50,9 +50,11 @@ Public Class UtilityJobTests
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = kultur
         End Try
-        Dim dosyalar = Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.txt", SearchOption.AllDirectories).
-            Where(Function(f) File.ReadAllText(f).Contains(iz)).ToList
+        ' "Log\" under MONO_IOMAP=all (as CI runs) is the folder Log, one file per day in it.
+        Dim dosyalar = Directory.GetFiles(Util.GetPath("Log"), "*.txt").Where(Function(f) File.ReadAllText(f).Contains(iz)).ToList
         Assert.Single(dosyalar)
+        Assert.Equal("E" & Date.Today.ToString("d", New Globalization.CultureInfo("tr-TR")).Replace(".", "Y.A.Z") & ".txt",
+                     Path.GetFileName(dosyalar(0)))
         Assert.Contains("Yer   : UtilityJobTests", File.ReadAllText(dosyalar(0)))
     End Sub
 
