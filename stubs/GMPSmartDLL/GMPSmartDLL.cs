@@ -1,4 +1,4 @@
-// Stand-in for the GMPSmartDLL .NET wrapper (GMPSmartDLL, Json_GMPSmartDLL, GMP_Tools) of the GMP3
+// Stand-in for the GMPSmartDLL .NET wrapper (GMPSmartDLL, also named GMPSmartDLLNet, Json_GMPSmartDLL, GMP_Tools) of the GMP3
 // fiscal printer SDK. It acts as a plain connected device with one interface: it accepts what it is
 // sent, keeps the open tickets (order number, total, payments) and its own receipt (FNo) and Z
 // counters, and answers GMP_OK. Command buffers are TLV blocks: tag (4 bytes), length (2 bytes,
@@ -9,8 +9,10 @@ using System.Text;
 
 namespace GMPSmartDLLNet
 {
-    public static class GMPSmartDLL
+    public class GMPSmartDLL
     {
+        protected GMPSmartDLL() { }
+
         internal const uint Interface = 1;
         internal static ushort ZNo = 1;
         internal static ushort FNo;
@@ -157,6 +159,12 @@ namespace GMPSmartDLLNet
             Array.Copy(text, message, Math.Min(text.Length, message.Length));
             return (uint)RETURN_CODE.GMP_OK;
         }
+    }
+
+    /// <summary>The same functions under the wrapper's older class name, as P_POS's SybenoDLL calls them.</summary>
+    public sealed class GMPSmartDLLNet : GMPSmartDLL
+    {
+        private GMPSmartDLLNet() { }
     }
 
     public static class GMP_Tools

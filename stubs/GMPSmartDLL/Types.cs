@@ -23,7 +23,9 @@ namespace GMPSmartDLLNet
         TEInvoice = 4,
         TEIrsaliye = 5,
         TCariHesap = 6,
-        TYemekceki = 7
+        TYemekceki = 7,
+        PRN_TICKET = TProcessSale,
+        PRN_INVOICE = TInvoice
     }
 
     /// <summary>Payment codes; the device reports them back in ST_PAYMENT.typeOfPayment, where the
@@ -37,7 +39,10 @@ namespace GMPSmartDLLNet
         PAY_Koz = 32,
         PAYMENT_BANKA_KREDI_VE_DIGER_KARTLAR = 4,
         PAYMENT_YEMEK_KARTI = 8,
-        PAYMENT_ACIK_HESAP = 128
+        PAYMENT_ACIK_HESAP = 128,
+        PMT_BKM_CC = PAY_KK,
+        /// <summary>The payment that carries the fixed payment name (PAY_BONUS).</summary>
+        PMT_ING_POS_AIR_02 = PAY_BONUS
     }
 
     [System.Flags]

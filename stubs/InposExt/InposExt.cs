@@ -13,6 +13,8 @@ namespace Inpos
         {
             public uint ReceiptNo;
             public uint ZNo;
+            /// <summary>Started with invoice: once paid it waits for the invoice data before it closes.</summary>
+            public bool Invoice;
             public readonly List<InposEcrSaleItem> Items = new List<InposEcrSaleItem>();
             public readonly List<KeyValuePair<PaymentType, ulong>> Payments = new List<KeyValuePair<PaymentType, ulong>>();
             public readonly Dictionary<PaymentType, Acquirer> Acquirers = new Dictionary<PaymentType, Acquirer>();
@@ -67,13 +69,22 @@ namespace Inpos
 
         public static InposExtError StartSaleWithInvoice(uint timeout)
         {
-            return StartSale(timeout);
+            var err = StartSale(timeout);
+            if (err == InposExtError.Success) _current.Invoice = true;
+            return err;
+        }
+
+        private static bool WaitsInvoiceData(Sale sale)
+        {
+            return sale.Invoice && sale.Payments.Count > 0 && Paid(sale) >= Total(sale);
         }
 
         public static InposExtError SaleState(uint timeout, out InposEcrSaleState state, ref InposEcrSaleTotals totals, ref InposSaleReceipt receipt)
         {
             state = _current == null ? InposEcrSaleState.Closed : (_current.Payments.Count > 0 ? InposEcrSaleState.Paying : InposEcrSaleState.Opened);
             var sale = _current ?? _closed.LastOrDefault();
+            if (totals == null) totals = new InposEcrSaleTotals();
+            if (receipt == null) receipt = new InposSaleReceipt();
             FillTotals(sale, totals);
             FillReceipt(sale, receipt);
             return Ready();
@@ -82,7 +93,9 @@ namespace Inpos
         public static InposExtError EcrSaleState(int timeout, out InposEcrState ecrState, out InposEcrSaleState saleState)
         {
             saleState = _current == null ? InposEcrSaleState.Closed : InposEcrSaleState.Opened;
-            ecrState = _current == null ? InposEcrState.StateIdle : InposEcrState.StateInvoiceInformation;
+            if (_current == null) ecrState = InposEcrState.StateIdle;
+            else if (WaitsInvoiceData(_current)) ecrState = InposEcrState.StateInvoiceInformation;
+            else ecrState = _current.Payments.Count > 0 ? InposEcrState.StateEcrBlaockedPaying : InposEcrState.StateSale;
             return Ready();
         }
 
@@ -104,13 +117,17 @@ namespace Inpos
             if (_current == null) return InposExtError.GecersizSatisDurumu;
             _current.Payments.Add(new KeyValuePair<PaymentType, ulong>(type, amount));
             _current.Acquirers[type] = acquirer;
-            if (Paid(_current) >= Total(_current)) CloseSale();
+            if (!_current.Invoice && Paid(_current) >= Total(_current)) CloseSale();
             return InposExtError.Success;
         }
 
+        /// <summary>Closes an invoice sale that is paid and waits for its invoice data.</summary>
         public static InposExtError EndSaleWithInvoice(ref InposInvoiceData data)
         {
-            return _current == null && _closed.Count == 0 ? InposExtError.GecersizSatisDurumu : InposExtError.Success;
+            if (_current == null) return _closed.Count == 0 ? InposExtError.GecersizSatisDurumu : InposExtError.Success;
+            if (!WaitsInvoiceData(_current)) return InposExtError.GecersizSatisDurumu;
+            CloseSale();
+            return InposExtError.Success;
         }
 
         public static InposExtError EndSaleWithReturnedItemsSlip(PaymentType type)
@@ -134,6 +151,8 @@ namespace Inpos
         /// <summary>Totals of the last closed receipt; an open receipt not yet fully paid answers EcrFisKapatilmamisParaEksik.</summary>
         public static InposExtError WaitReceiptData(int timeout, ref InposSaleReceipt receipt, ref InposEcrSaleTotalsExt totals)
         {
+            if (receipt == null) receipt = new InposSaleReceipt();
+            if (totals == null) totals = new InposEcrSaleTotalsExt();
             if (_current != null)
             {
                 FillTotalsExt(_current, totals);
@@ -242,7 +261,11 @@ namespace Inpos
                 totalCount = cards.Count,
                 acquires = cards.Select(x => new AcquirerAmount { acquirer = sale.Acquirers[x.Key], amount = x.Value }).ToArray()
             };
-            totals.mealCardPayment = new MealCardPayment { totalAmount = Sum(sale, PaymentType.FoodCard) };
+            totals.mealCardPayment = new MealCardPayment
+            {
+                totalCount = sale.Payments.Count(x => x.Key == PaymentType.FoodCard),
+                totalAmount = Sum(sale, PaymentType.FoodCard)
+            };
             totals.others = sale.Payments
                 .Where(x => x.Key != PaymentType.Cash && x.Key != PaymentType.CreditCard && x.Key != PaymentType.FoodCard)
                 .Select(x => new OtherPayment { type = x.Key, totalAmount = x.Value }).ToArray();
