@@ -13,6 +13,10 @@ Partial Public Class AnaFrm
     ''' clauses on this form receive its events.
     ''' </summary>
     Private WithEvents NetConnection As InternetConnection
+    ' joined from AnaFrm.7.vb / AnaFrm.4.Designer.vb (left-out copies): the call pop-up (AramaFrm) stops and
+    ' restarts these polling timers; this version polls the platforms through ManageEntegrasyon, so no Tick is handled here.
+    Friend WithEvents YemekSepetiTimer As New System.Windows.Forms.Timer
+    Friend WithEvents NorsatiaPaketTimer As New System.Windows.Forms.Timer
 
     ''' <summary>
     ''' Swaps the tables tile's content for a single 24x24 image only when masalar.png exists in the

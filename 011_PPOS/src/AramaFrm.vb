@@ -291,7 +291,7 @@ Partial Public Class AramaFrm
         If Sabitler.YemekSepetiEntegrasyonuVarmi AndAlso Sabitler.Yetki.YemekSepetiSiparisiAlir Then
             AnaFrm.YemekSepetiTimer.Interval = 60000
         End If
-        If Sabitler.NorsatiaPaketEntegrasyonuVarmi AndAlso Sabitler.Yetki.NorsatiaPaketSiparisiAlir Then
+        If Sabitler.NorsatiaPaketEntegrasyonuVarmi AndAlso Sabitler.Yetki.NorsatiaSiparisiAlir Then
             AnaFrm.NorsatiaPaketTimer.Interval = 60000
         End If
         Me.Close()
@@ -302,7 +302,7 @@ Partial Public Class AramaFrm
         If Sabitler.YemekSepetiEntegrasyonuVarmi AndAlso Sabitler.Yetki.YemekSepetiSiparisiAlir Then
             AnaFrm.YemekSepetiTimer.Interval = 60000
         End If
-        If Sabitler.NorsatiaPaketEntegrasyonuVarmi AndAlso Sabitler.Yetki.NorsatiaPaketSiparisiAlir Then
+        If Sabitler.NorsatiaPaketEntegrasyonuVarmi AndAlso Sabitler.Yetki.NorsatiaSiparisiAlir Then
             AnaFrm.NorsatiaPaketTimer.Interval = 60000
         End If
         Me.Close()
@@ -481,7 +481,7 @@ Partial Public Class AramaFrm
         If Sabitler.YemekSepetiEntegrasyonuVarmi AndAlso Sabitler.Yetki.YemekSepetiSiparisiAlir Then
             AnaFrm.YemekSepetiTimer.Start()
         End If
-        If Sabitler.NorsatiaPaketEntegrasyonuVarmi AndAlso Sabitler.Yetki.NorsatiaPaketSiparisiAlir Then
+        If Sabitler.NorsatiaPaketEntegrasyonuVarmi AndAlso Sabitler.Yetki.NorsatiaSiparisiAlir Then
             AnaFrm.NorsatiaPaketTimer.Start()
         End If
     End Sub

@@ -256,9 +256,9 @@ Public Class BekoMain
                     Select Case belgeTipi.Tipi
                         Case BelgeTipi.Tip.Fatura
                             _status = _beko.billInfoReceipt(belgeTipi.VergiNumarasi, belgeTipi.SeriNo & " ", Sabitler.CInt_(belgeTipi.FisNumarasi))
-                        Case BelgeTipi.Tip.EFatura
+                        Case BelgeTipi.Tip.E_FATURA
                             _status = _beko.e_BillInfoReceipt(belgeTipi.VergiNumarasi, External.dispatchSelection.All)
-                        Case BelgeTipi.Tip.EArsiv, BelgeTipi.Tip.EArsivElektronik
+                        Case BelgeTipi.Tip.E_ARSIV_KAGIT, BelgeTipi.Tip.E_ARSIV_ELEKTRONIK
                             _status = _beko.e_ArchiveInfoReceipt(belgeTipi.VergiNumarasi, External.dispatchSelection.All)
                     End Select
 
@@ -291,8 +291,8 @@ Public Class BekoMain
                                     ' spread over the quantity. For example, Fiyat 10, carpan
                                     ' 1, extras 2 and Miktar 4 give 10.5. einaSatir holds the
                                     ' rounded value and einaSingleUnit the unrounded one.
-                                    Dim einaSatir As Double = Convert.ToDouble(Sabitler.YuvarlaSatir(((r.Fiyat * r.FiyatCarpani) + ((r.EkfiyatToplami + r.EkfiyatToplamiBirlikteSatilanlar) / r.Miktar))))
-                                    Dim einaSingleUnit As Decimal = CType(((r.Fiyat * r.FiyatCarpani) + ((r.EkfiyatToplami + r.EkfiyatToplamiBirlikteSatilanlar) / r.Miktar)), Decimal)
+                                    Dim einaSatir As Double = Convert.ToDouble(Sabitler.YuvarlaSatir(((r.Fiyat * r.FiyatCarpani) + ((r.UruneklerininTutari + r.BirliketeSatilanlatTutari) / r.Miktar))))
+                                    Dim einaSingleUnit As Decimal = CType(((r.Fiyat * r.FiyatCarpani) + ((r.UruneklerininTutari + r.BirliketeSatilanlatTutari) / r.Miktar)), Decimal)
                                     ' The name is cut to 21 characters, but the quantity form
                                     ' below builds its text from the full AdLabel.
                                     Dim txt = Mid(r.AdLabel, 1, 21)
@@ -782,8 +782,8 @@ nakitbitti:
             error_msg = ""
         End If
         Using frm = New BilgilendirFrm()
-            frm.BASLIK_X.Text = "B E K O ".ToString
-            frm.METIN.Text = hata & "<br>".ToString & error_msg
+            frm.baslikLabel.Text = "B E K O ".ToString
+            frm.metinLabel.Text = hata & "<br>".ToString & error_msg
             frm.ShowDialog()
         End Using
 

@@ -90,7 +90,7 @@ Partial Public Class BelgeNotuFrm
         _notTahsilat = Notlar.GetTahsilatNotu(PosId)
         If Not IsNothing(_notTahsilat) Then tahsilatNotu.Text = _notTahsilat.ToString
 
-        KlavyeYerlestir.qk(nottext)
+        KlavyeYerlestir.nx(nottext)
     End Sub
 
 

@@ -13,6 +13,11 @@ Public Class EntSiparis
     Public Teslimat As String
     Public Notu As String
     Public TahsilatTuru As String
+    ' set by ManageYemekSepeti, read by Entegrasyon when the order is saved
+    Public MusterininOdeyecegiToplam As Decimal
+    Public TasimaUcreti As Decimal
+    Public PlatformIndirimi As Decimal
+    Public isScheduled As Boolean
 
     Public EntragrasyonFirma As EntFirma
     Public EntagrasyonFirmaId As Long

@@ -34,7 +34,7 @@ Public Class EntegrasyonInfo
         Dim an As EntegrasyonInfo
 
         If yemekSepetiOrderId > 0 Then
-            an = YemekSepeti(New YemekSepetiInfo(yemekSepetiDukkanIndex) With {.OrderId = yemekSepetiOrderId})
+            an = YemekSepeti(New YemekSepetiInfo(yemekSepetiDukkanIndex) With {.Order = New YemekSepetiDto.Order With {.Id = yemekSepetiOrderId.ToString()}})
         ElseIf NorsatiaPaketOrederId > 0 Then
             an = NorsatiaPaket(New NorsatiaPaketInfo With {.id = NorsatiaPaketOrederId})
 

@@ -63,7 +63,7 @@ Partial Public Class FormHizliIslemler
         Else
             DIZAYN.Text = Sabitler.Dil.Cevir("DIZAYN", False) 
         End If
-        KlavyeYerlestir.qk(nottext)
+        KlavyeYerlestir.nx(nottext)
     End Sub
    
     ''' <summary>

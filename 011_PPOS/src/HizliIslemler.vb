@@ -39,7 +39,7 @@ Partial Public Class HizliIslemler
             DIZAYN.Text = Dil.Cevir("DIZAYN", False)
         End If
 
-        KlavyeYerlestir.klavye_yerlestir(nottext)
+        KlavyeYerlestir.nx(nottext)
 
     End Sub
     Private Sub Listele()

@@ -20,7 +20,7 @@ Partial Public Class IkramSebebiFrm
         Sabitler.Dil.Change(Me)
 
         POS_IPTAL_SEBEPLERI()
-        KlavyeYerlestir.klavye_yerlestir(Me.nottext)
+        KlavyeYerlestir.nx(Me.nottext)
     End Sub
 
     Private Sub nottext_TextChanged(sender As Object, e As EventArgs) Handles nottext.TextChanged

@@ -193,7 +193,7 @@ Class InposMain
             If Pos_ekrani.Toplamlar.Ozet.YemekCeki.Tutar > 0 Then
                 ' When a meal voucher amount exists but the voucher application is not installed,
                 ' the sale on the register is cancelled.
-                If Sabitler.YemekCekiUygulamasiYuklu Then
+                If YazarKasaUtil.YemekCekiUygulamasiYuklu Then
                     If Not AddPayment(Inpos.PaymentType.InposPaymentTypeMealVoucher, Pos_ekrani.Toplamlar.Ozet.YemekCeki.Tutar) Then
                         FisSatirlariniIptalEt()
                         Return False
@@ -228,7 +228,7 @@ Class InposMain
                     kartSayisi -= 1
                     ' Cards on a mobile POS were already taken off as a discount in
                     ' _altIndirimiYaz, so no register payment is sent for them.
-                    If Not Sabitler.MobilPoslar.Contains(kart.Id) Then
+                    If Not YazarKasaUtil.IsMobilPos(kart.Id) Then
                         If Not AddPayment(Inpos.PaymentType.InposPaymentTypeCreditCard, kart.Tutar) Then
                             Return False
                         End If

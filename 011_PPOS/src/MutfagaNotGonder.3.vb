@@ -29,7 +29,7 @@ Partial Public Class MutfagaNotGonder
         ' Centres the form on the screen using integer division.
         Me.Location = New Point((ScreenW - Me.Width) \ 2, (ScreenH - Me.Height) \ 2)
 
-        Call KlavyeYerlestir.klavye_yerlestir(notuTxt)
+        Call KlavyeYerlestir.nx(notuTxt)
 
         Listele()
     End Sub

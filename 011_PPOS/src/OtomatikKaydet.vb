@@ -120,7 +120,7 @@ Public Class OtomatikKaydet
 
                 Sabitler.PrintFastReport.MutfagaYaz(_id, False, 0)
                 Sabitler.PrintFastReport.AdisyonYaz(_id, 0, False, True, False, Sabitler.Kullanici, 0)
-                Sabitler.PrintFastReport.MobilPosaGonder(_yhesapla)
+                MobilKasaManage.Instance.MobilPosaGonder(_yhesapla)
             End Using
             Return True
         Catch ex As Exception

@@ -75,6 +75,12 @@ Partial Class PaketServisFrm
         Me.CEVAPSIZ_GW = New P_POS.DXSample.MyGridView()
         Me.YENILEYICI = New System.Windows.Forms.Timer(Me.components)
         Me.migrosGelenBtn = New System.Windows.Forms.Button()
+        Me.KASAYA_NAKIT_YAZDIR_TIRE = New System.Windows.Forms.ToolStripSeparator()
+        Me.KASAYA_NAKIT_YAZDIR = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SECILENLERE_ADISYON_YAZDIR_TT = New System.Windows.Forms.ToolStripSeparator()
+        Me.SECILENLERE_ADISYON_YAZDIR = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AksiyonPanel = New P_POS.MyTableLayoutPanel()
+        Me.KURYE_CAGIR = New System.Windows.Forms.Button()
         Me.ANA_PANEL_PAKET.SuspendLayout()
         Me.BASLIK_PANEL.SuspendLayout()
         CType(Me.TAB_KONTROL, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -85,6 +91,7 @@ Partial Class PaketServisFrm
         Me.SAG_MENU.SuspendLayout()
         CType(Me.PAKET_SERVIS_GW, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.BUTON_PANEL_PAKET.SuspendLayout()
+        Me.AksiyonPanel.SuspendLayout()
         Me.grupPanel.SuspendLayout()
         Me.CEVAPLANMAMIS_ARAMALAR.SuspendLayout()
         Me.PANEL_CEVAPSIZLAR.SuspendLayout()
@@ -284,7 +291,7 @@ Partial Class PaketServisFrm
         '
         'SAG_MENU
         '
-        Me.SAG_MENU.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GORUNUM_KAYDET, Me.T4, Me.YENILE, Me.T1, Me.YENI_LOKASYONA_GONDER, Me.T2, Me.IPTAL, Me.ToolStripMenuItem1, Me.FK_FIS_ICERIGI, Me.FK_FIS_ICERIGI_TT, Me.YEMEK_SEPETI_TESLIM_EDILDI})
+        Me.SAG_MENU.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GORUNUM_KAYDET, Me.T4, Me.YENILE, Me.T1, Me.YENI_LOKASYONA_GONDER, Me.T2, Me.IPTAL, Me.ToolStripMenuItem1, Me.FK_FIS_ICERIGI, Me.FK_FIS_ICERIGI_TT, Me.YEMEK_SEPETI_TESLIM_EDILDI, Me.KASAYA_NAKIT_YAZDIR_TIRE, Me.KASAYA_NAKIT_YAZDIR, Me.SECILENLERE_ADISYON_YAZDIR_TT, Me.SECILENLERE_ADISYON_YAZDIR})
         Me.SAG_MENU.Name = "SAG_MENU"
         Me.SAG_MENU.Size = New System.Drawing.Size(369, 238)
         '
@@ -382,14 +389,16 @@ Partial Class PaketServisFrm
         Me.BUTON_PANEL_PAKET.Controls.Add(Me.FK_SATIS, 0, 0)
         Me.BUTON_PANEL_PAKET.Controls.Add(Me.PAKETCI, 0, 1)
         Me.BUTON_PANEL_PAKET.Controls.Add(Me.panelKartlar, 0, 2)
+        Me.BUTON_PANEL_PAKET.Controls.Add(Me.AksiyonPanel, 0, 3)
         Me.BUTON_PANEL_PAKET.Dock = System.Windows.Forms.DockStyle.Fill
         Me.BUTON_PANEL_PAKET.Location = New System.Drawing.Point(1, 1)
         Me.BUTON_PANEL_PAKET.Margin = New System.Windows.Forms.Padding(1, 1, 1, 0)
         Me.BUTON_PANEL_PAKET.Name = "BUTON_PANEL_PAKET"
-        Me.BUTON_PANEL_PAKET.RowCount = 3
+        Me.BUTON_PANEL_PAKET.RowCount = 4
         Me.BUTON_PANEL_PAKET.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 75.0!))
         Me.BUTON_PANEL_PAKET.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 75.0!))
         Me.BUTON_PANEL_PAKET.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 75.0!))
+        Me.BUTON_PANEL_PAKET.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.BUTON_PANEL_PAKET.Size = New System.Drawing.Size(88, 671)
         Me.BUTON_PANEL_PAKET.TabIndex = 1
         '
@@ -776,6 +785,63 @@ Partial Class PaketServisFrm
         Me.migrosGelenBtn.Text = "M"
         Me.migrosGelenBtn.UseVisualStyleBackColor = True
         '
+        'KASAYA_NAKIT_YAZDIR_TIRE
+        '
+        Me.KASAYA_NAKIT_YAZDIR_TIRE.Name = "KASAYA_NAKIT_YAZDIR_TIRE"
+        Me.KASAYA_NAKIT_YAZDIR_TIRE.Size = New System.Drawing.Size(270, 6)
+        '
+        'KASAYA_NAKIT_YAZDIR
+        '
+        Me.KASAYA_NAKIT_YAZDIR.Font = New System.Drawing.Font("Segoe UI Semibold", 15.75!, System.Drawing.FontStyle.Bold)
+        Me.KASAYA_NAKIT_YAZDIR.Name = "KASAYA_NAKIT_YAZDIR"
+        Me.KASAYA_NAKIT_YAZDIR.Size = New System.Drawing.Size(273, 34)
+        Me.KASAYA_NAKIT_YAZDIR.Text = "KASAYA_NAKIT_YAZDIR"
+        '
+        'SECILENLERE_ADISYON_YAZDIR_TT
+        '
+        Me.SECILENLERE_ADISYON_YAZDIR_TT.Name = "SECILENLERE_ADISYON_YAZDIR_TT"
+        Me.SECILENLERE_ADISYON_YAZDIR_TT.Size = New System.Drawing.Size(270, 6)
+        '
+        'SECILENLERE_ADISYON_YAZDIR
+        '
+        Me.SECILENLERE_ADISYON_YAZDIR.Font = New System.Drawing.Font("Segoe UI Semibold", 15.75!, System.Drawing.FontStyle.Bold)
+        Me.SECILENLERE_ADISYON_YAZDIR.Name = "SECILENLERE_ADISYON_YAZDIR"
+        Me.SECILENLERE_ADISYON_YAZDIR.Size = New System.Drawing.Size(273, 34)
+        Me.SECILENLERE_ADISYON_YAZDIR.Text = "SECILENLERE_ADISYON_YAZDIR"
+        '
+        'AksiyonPanel
+        '
+        Me.AksiyonPanel.BackColor = System.Drawing.Color.White
+        Me.AksiyonPanel.ColumnCount = 1
+        Me.AksiyonPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.AksiyonPanel.Controls.Add(Me.KURYE_CAGIR, 0, 0)
+        Me.AksiyonPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.AksiyonPanel.Location = New System.Drawing.Point(0, 225)
+        Me.AksiyonPanel.Margin = New System.Windows.Forms.Padding(0)
+        Me.AksiyonPanel.Name = "AksiyonPanel"
+        Me.AksiyonPanel.RowCount = 2
+        Me.AksiyonPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 75.0!))
+        Me.AksiyonPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.AksiyonPanel.Size = New System.Drawing.Size(90, 447)
+        Me.AksiyonPanel.TabIndex = 3
+        '
+        'KURYE_CAGIR
+        '
+        Me.KURYE_CAGIR.BackColor = System.Drawing.Color.DarkOrange
+        Me.KURYE_CAGIR.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.KURYE_CAGIR.FlatAppearance.BorderSize = 0
+        Me.KURYE_CAGIR.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.KURYE_CAGIR.Font = New System.Drawing.Font("Segoe UI Semibold", 12.0!, System.Drawing.FontStyle.Bold)
+        Me.KURYE_CAGIR.ForeColor = System.Drawing.Color.White
+        Me.KURYE_CAGIR.Location = New System.Drawing.Point(0, 1)
+        Me.KURYE_CAGIR.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.KURYE_CAGIR.Name = "KURYE_CAGIR"
+        Me.KURYE_CAGIR.Size = New System.Drawing.Size(90, 73)
+        Me.KURYE_CAGIR.TabIndex = 0
+        Me.KURYE_CAGIR.TabStop = False
+        Me.KURYE_CAGIR.Text = "Kurye"
+        Me.KURYE_CAGIR.UseVisualStyleBackColor = False
+        '
         'PaketServisFrm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 17.0!)
@@ -800,6 +866,7 @@ Partial Class PaketServisFrm
         Me.SAG_MENU.ResumeLayout(False)
         CType(Me.PAKET_SERVIS_GW, System.ComponentModel.ISupportInitialize).EndInit()
         Me.BUTON_PANEL_PAKET.ResumeLayout(False)
+        Me.AksiyonPanel.ResumeLayout(False)
         Me.grupPanel.ResumeLayout(False)
         Me.CEVAPLANMAMIS_ARAMALAR.ResumeLayout(False)
         Me.PANEL_CEVAPSIZLAR.ResumeLayout(False)

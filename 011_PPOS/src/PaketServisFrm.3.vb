@@ -552,7 +552,7 @@ Partial Public Class PaketServisFrm
 
                 If Sabitler.Yetki.PaketciSecildigindePaketFisiYaz Then
                     PrintFastReport.AdisyonYaz(id, 0, False, True, False, 0, 0)
-                    PrintFastReport.MobilPosaGonder(New YenidenHesapla(id))
+                    MobilKasaManage.Instance.MobilPosaGonder(New YenidenHesapla(id))
                 End If
 
             End If

@@ -518,7 +518,7 @@ Partial Public Class Pos_ekrani
         ' Marking the bill as printed stops a second print on the next exit.
         If _masa.AdisyonYazildi = False AndAlso Not adisyonYazDanmiGeldi AndAlso Sabitler.Yetki.PaketAlindigindaFisBas AndAlso IsSistemLokasyonu() Then
             Sabitler.PrintFastReport.AdisyonYaz(Id, _masa.GetId, False, True, False, 0, 0)
-            Sabitler.PrintFastReport.MobilPosaGonder()
+            MobilKasaManage.Instance.MobilPosaGonder(Id)
             _masa.AdisyonYazildi = True
         End If
     End Sub

@@ -300,11 +300,8 @@ Partial Public Class Pos_ekrani
 
 #Region "Mobil Numarataör Tahsilat Cevap"
     Private Function HasMobilKasa() As Boolean
-        If IsNothing(ManageMobilPos) Then
-            Return False
-        Else
-            Return True
-        End If
+        ' the mobile terminals SabitleriDatadanOku lists in Sabitler.MobilPosList
+        Return MobilKasaManage.Instance.HasMobilKasa()
     End Function
 #Region "Mobil Kasalardan Sil"
 
@@ -315,7 +312,12 @@ Partial Public Class Pos_ekrani
         ' Checked only when a mobile terminal manager exists and the totals are not already bound
         ' to a mobile terminal. An empty answer also removes the receipt from the terminals.
         If HasMobilKasa() AndAlso Not Toplamlar.HasMobilKasa Then
-            Dim cevap As TahsilatCevap = ManageMobilPos.TahsilatKotrol(Id)
+            ' each terminal in turn; the first Kabul wins, else the last answer (as Pos_ekrani.20.vb)
+            Dim cevap As TahsilatCevap = TahsilatCevap.Bos
+            For Each mobilPos In Sabitler.MobilPosList
+                cevap = mobilPos.TahsilatKotrol(Id)
+                If cevap = TahsilatCevap.Kabul Then Exit For
+            Next
             If cevap = TahsilatCevap.Bos Then
                 MobilKasalardanFisiSil(Id)
             End If
@@ -329,13 +331,15 @@ Partial Public Class Pos_ekrani
             Exit Sub
         End If
 
-        Dim kapatilacak As Ortak.PelnovanOrSybenoMobilDto = GetValue(Of PelnovanOrSybenoMobilDto)("EXEC POS_PELNOVAN_OR_SYBENO_KAPALI @ID=" & id, True, 120, "LOCAL")
+        Dim kapatilacak As MobilIdDto = GetValue(Of MobilIdDto)("EXEC POS_PELNOVAN_OR_SYBENO_KAPALI @ID=" & id, True, 120, "LOCAL")
         If Extensions.Has(kapatilacak) Then
 
             ' Remembers the last removed record, so the same receipt is not removed twice in a
             ' row.
             If Extensions.IsNothing_(_sonIptalEdilen) OrElse Not Extensions.Equal(kapatilacak, _sonIptalEdilen) Then
-                ManageMobilPos.Remove(kapatilacak)
+                For Each mobilPos In Sabitler.MobilPosList
+                    mobilPos.Remove(kapatilacak)
+                Next
                 _sonIptalEdilen = kapatilacak
             End If
 
@@ -347,11 +351,13 @@ Partial Public Class Pos_ekrani
         End If
         ' Same as MobilKasalardanFisiSil, but it looks up the open record instead of the closed
         ' one.
-        Dim kapatilacak As Ortak.PelnovanOrSybenoMobilDto = GetValue(Of PelnovanOrSybenoMobilDto)("EXEC POS_PELNOVAN_OR_SYBENO_ACIK @ID=" & id, True, 120, "LOCAL")
+        Dim kapatilacak As MobilIdDto = GetValue(Of MobilIdDto)("EXEC POS_PELNOVAN_OR_SYBENO_ACIK @ID=" & id, True, 120, "LOCAL")
         If Extensions.Has(kapatilacak) Then
 
             If Extensions.IsNothing_(_sonIptalEdilen) OrElse Not Extensions.Equal(kapatilacak, _sonIptalEdilen) Then
-                ManageMobilPos.Remove(kapatilacak)
+                For Each mobilPos In Sabitler.MobilPosList
+                    mobilPos.Remove(kapatilacak)
+                Next
                 _sonIptalEdilen = kapatilacak
             End If
 
@@ -413,7 +419,7 @@ Partial Public Class Pos_ekrani
             If Kaydet(0, Nothing, "Adisyon_Click", Nothing) Then
                 Dim _cpm = AdisyonYazicisiSor()
                 If _masa.GetId = 0 Then
-                    Await PrintFastReport.MobilPosaGonder()
+                    Await MobilKasaManage.Instance.MobilPosaGonder(Id)
                     Dim yazildi = PrintFastReport.AdisyonYaz(Id, _masa.GetId, False, True, False, 0L, _cpm)
                     If IsRestorant Then
                         If yazildi Then
@@ -421,7 +427,7 @@ Partial Public Class Pos_ekrani
                         End If
                     End If
                 Else
-                    Await PrintFastReport.MobilPosaGonder()
+                    Await MobilKasaManage.Instance.MobilPosaGonder(Id)
                     Dim yazildi = PrintFastReport.AdisyonYaz(Id, _masa.GetId, False, False, False, 0L, _cpm)
                     If IsRestorant Then
                         If yazildi Then

@@ -2772,11 +2772,6 @@ Module Sabitler
     End Sub
 
     ' joined from Sabitler.4.vb (left-out copy): members the built program calls
-    Public Vera As VeraMain
-    Public VerifonMx915 As VerifonMxMain
-    Public Sybeno As SybenoMain
-    Public Arcelik As BekoMain
-    Public Infotext As SyritraMain
     Public Hata As New HataClass
     ''' <summary>
     ''' Only the exact text EVET, after trimming, turns this on; letter case counts.
@@ -2807,7 +2802,11 @@ Module Sabitler
     Public EFatura As Boolean
     Public EArsiv As Boolean
     ''Kasa Marka
-    Public YazarkasaMarkasi As Integer = 0
+    Public ReadOnly Property YazarkasaMarkasi As Integer ' the register brand that SabitleriDatadanOku keeps in YazarKasaUtil.Marka
+        Get
+            Return YazarKasaUtil.Marka
+        End Get
+    End Property
     Public Property YazarkasaSerino As String ' the register's own value, kept in YazarKasaUtil.Serino
         Get
             Return YazarKasaUtil.Serino
@@ -2851,7 +2850,15 @@ Module Sabitler
         End Set
     End Property
 
-    Public BankaAqDanId As New Hashtable
+    Public ReadOnly Property BankaAqDanId As Hashtable ' the bank list that SabitleriDatadanOku loads into YazarKasaUtil.BankaAqdenBankaBilgisiListesi, keyed by Aq
+        Get
+            Dim h As New Hashtable
+            For Each i As AdId In YazarKasaUtil.BankaAqdenBankaBilgisiListesi
+                If Not h.Contains(i.Aq) Then h.Add(i.Aq, i)
+            Next
+            Return h
+        End Get
+    End Property
 
     Public KasadanBarkodYazdir As Boolean = False
     Public KisayolUrunleriFontList As New Dictionary(Of String, Font)
@@ -3015,7 +3022,13 @@ Module Sabitler
     Public Gl As Boolean = False
     Public BurdanbiPosetStokBarkod As String
     Public GetirOtomatikPark As Boolean
-    Public PelnovanAuth As PelnovanCloud.PelnovanAuth
-    Public ManageMobilPos As IMobilPos
+    Public Property PelnovanAuth As PelnovanCloud.PelnovanAuth ' the same value as PelnovanCloudInfo, which SabitleriDatadanOku sets
+        Get
+            Return PelnovanCloudInfo
+        End Get
+        Set(value As PelnovanCloud.PelnovanAuth)
+            PelnovanCloudInfo = value
+        End Set
+    End Property
     Public MobilMf As Boolean
 End Module

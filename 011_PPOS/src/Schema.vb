@@ -3,6 +3,10 @@ Imports System.Threading.Tasks
 Imports Extensions
 
 Module Schema
+    ' Schema cache of DataServer and DataLayer: table name -> 1-based position of its column list in KimIcerik
+    Public KimNerde As New Hashtable
+    Public KimIcerik As New List(Of DataTable)
+
     Function GetSchemaLocal(ByVal tableName As String) As IList(Of SchemaType)
 
         ' Doubling single quotes keeps the table name inside the SQL string literal.

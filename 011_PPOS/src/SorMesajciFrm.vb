@@ -34,7 +34,7 @@ Partial Public Class SorMesajciFrm
             ' Spanning two rows lets the message fill both the 60% and the 40% row.
             PANEL.SetRowSpan(MESAJ, 2)
         Else
-            KlavyeYerlestir.qk(TxtNotu)
+            KlavyeYerlestir.nx(TxtNotu)
         End If
         If MesajBasligi.ExNotEmpty Then
             ' When a title is given, the message is always passed through String.Format. The title

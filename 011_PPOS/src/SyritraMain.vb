@@ -44,7 +44,7 @@ Public Class SyritraMain
             Dim salesInfo As New OKCSalesInfo
             'Satış tipi belirleme
             Select Case belgeBilgi.Tipi
-                Case BelgeTipi.Tip.Fis
+                Case BelgeTipi.Tip.PAREKEDE_FIS
                     If Not belgeBilgi.Iptal Then
                         salesInfo.SalesType = 0
                     Else
@@ -64,7 +64,7 @@ Public Class SyritraMain
                         salesInfo.InvoiceInfo.VKNo = belgeBilgi.VergiNumarasi
                     End If
                     belgeBilgi.FaturaYazilacakMi = True
-                Case BelgeTipi.Tip.EFatura
+                Case BelgeTipi.Tip.E_FATURA
                     salesInfo.SalesType = 4 'e fatura
                     ' Electronic types send "." as the invoice number and set no printed invoice.
                     salesInfo.InvoiceInfo = New OKCInvoiceInfo With {.InvoiceDate = Date.Now, .InvoiceNo = ".", .IsIrsaliye = False}
@@ -74,7 +74,7 @@ Public Class SyritraMain
                         salesInfo.InvoiceInfo.VKNo = belgeBilgi.VergiNumarasi
                     End If
                     belgeBilgi.FaturaYazilacakMi = False
-                Case BelgeTipi.Tip.EArsiv
+                Case BelgeTipi.Tip.E_ARSIV_KAGIT
                     salesInfo.SalesType = 5 'e arşiv
                     salesInfo.InvoiceInfo = New OKCInvoiceInfo With {.InvoiceDate = Date.Now, .InvoiceNo = ".", .IsIrsaliye = False}
                     If belgeBilgi.VergiNumarasi.Length = 11 Then
@@ -84,7 +84,7 @@ Public Class SyritraMain
                     End If
                     ' E-archive prints an invoice; the electronic e-archive type below does not.
                     belgeBilgi.FaturaYazilacakMi = True
-                Case BelgeTipi.Tip.EArsivElektronik
+                Case BelgeTipi.Tip.E_ARSIV_ELEKTRONIK
                     salesInfo.SalesType = 5 'e arşiv
                     salesInfo.InvoiceInfo = New OKCInvoiceInfo With {.InvoiceDate = Date.Now, .InvoiceNo = ".", .IsIrsaliye = False}
                     If belgeBilgi.VergiNumarasi.Length = 11 Then
@@ -148,8 +148,8 @@ Public Class SyritraMain
                         ' Unit price is price times multiplier plus the extras spread over the
                         ' quantity. For example, 10 × 1 + (2 + 1) / 2 gives 11.5. A zero Miktar
                         ' throws DivideByZeroException, which the outer Catch turns into False.
-                        Dim toplam As Decimal = Sabitler.YuvarlaSatir(satr.Fiyat * satr.FiyatCarpani + (satr.EkfiyatToplami + satr.EkfiyatToplamiBirlikteSatilanlar) / satr.Miktar)
-                        Dim pToplam As Decimal = satr.Fiyat * satr.FiyatCarpani + (satr.EkfiyatToplami + satr.EkfiyatToplamiBirlikteSatilanlar) / satr.Miktar
+                        Dim toplam As Decimal = Sabitler.YuvarlaSatir(satr.Fiyat * satr.FiyatCarpani + (satr.UruneklerininTutari + satr.BirliketeSatilanlatTutari) / satr.Miktar)
+                        Dim pToplam As Decimal = satr.Fiyat * satr.FiyatCarpani + (satr.UruneklerininTutari + satr.BirliketeSatilanlatTutari) / satr.Miktar
                         Dim dept As Integer = Sabitler.CInt_(satr.Departman, 0)
                         Dim ad As String = satr.AdLabel
                         Dim iskontoUrun As Decimal = satr.IskontoTutar + satr.Promasyon
@@ -476,8 +476,8 @@ Public Class SyritraMain
         If Not IsNothing(hataMetni) AndAlso hataMetni.Trim <> "" Then
 
             Using inf As New BilgilendirFrm
-                inf.BASLIK_X.Text = "İ N F O T E K S".ToString
-                inf.METIN.Text = "<size=12>".ToString + hataMetni + "</size><br><size=9>".ToString + hataKodu + "</size>".ToString
+                inf.baslikLabel.Text = "İ N F O T E K S".ToString
+                inf.metinLabel.Text = "<size=12>".ToString + hataMetni + "</size><br><size=9>".ToString + hataKodu + "</size>".ToString
                 inf.ShowDialog()
             End Using
 

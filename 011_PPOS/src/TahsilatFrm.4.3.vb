@@ -81,7 +81,7 @@ Partial Public Class TahsilatFrm
     ''' </summary>
     Private Function VergiKotrolunuGecti() As Boolean
         If Sabitler.CInt_(FIS_TIPI_TXT.EditValue, 0) = 0 Then
-            If Sabitler.YazarkasaMarkasi <> Sabitler.YazarkasaMarkalari.YOK Then
+            If YazarKasaUtil.Marka <> YazarKasaUtil.Markalar.None Then
 
 
 
@@ -95,7 +95,7 @@ Partial Public Class TahsilatFrm
             End If
             Return True
         Else
-            If Sabitler.YazarkasaMarkasi <> Sabitler.YazarkasaMarkalari.YOK OrElse Sabitler.EFatura = True Then
+            If YazarKasaUtil.Marka <> YazarKasaUtil.Markalar.None OrElse Sabitler.EFatura = True Then
                 Select Case Sabitler.CInt_(FIS_TIPI_TXT.EditValue, 0)
                     Case 1, 7
                         ' The number must pass either the Tcn or the Vkn check. An empty number

@@ -129,10 +129,10 @@ Public Class VeraHata
 			' An empty message opens no dialog, but HataMetni is still overwritten.
 			If HataMetni <> "" Then
 				Using frm As New BilgilendirFrm
-					frm.BASLIK_X.Text = btnBaslik
+					frm.baslikLabel.Text = btnBaslik
 					' The extra message goes after a line break. An empty ekMesaj leaves a
 					' trailing newline, for example "Sistem hatası" followed by CrLf.
-					frm.METIN.Text = HataMetni & vbCrLf & ekMesaj
+					frm.metinLabel.Text = HataMetni & vbCrLf & ekMesaj
 					frm.ShowDialog()
 				End Using
 			End If

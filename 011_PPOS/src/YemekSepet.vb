@@ -37,12 +37,12 @@ Public Class YemekSepet
 
     Private Sub New(ByVal dukkan As YsDukkan)
         _clint = New IntegrationSoapClient
-        _authHeader = New AuthHeader() With {.UserName = dukkan.KullanciAdi, .Password = dukkan.Sifre}
+        _authHeader = New AuthHeader() With {.UserName = dukkan.Name, .Password = dukkan.Password}
     End Sub
 
     Private Sub New(ByVal dukkan As Integer)
         _clint = New IntegrationSoapClient
-        _authHeader = New AuthHeader() With {.UserName = Sabitler.YemekSepetiDukkans(dukkan).KullanciAdi, .Password = Sabitler.YemekSepetiDukkans(dukkan).Sifre}
+        _authHeader = New AuthHeader() With {.UserName = Sabitler.YemekSepetiDukkans(dukkan).Name, .Password = Sabitler.YemekSepetiDukkans(dukkan).Password}
     End Sub
 
 

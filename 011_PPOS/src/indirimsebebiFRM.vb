@@ -28,7 +28,7 @@ Partial Public Class indirimsebebiFRM
         Me.Height = ScreenH - 1
         Dil.Change(Me)
         PosIndirimSebepleriniListele()
-        KlavyeYerlestir.qk(nottext)
+        KlavyeYerlestir.nx(nottext)
     End Sub
 
     Private Sub PosIndirimSebepleriniListele()

@@ -14,7 +14,25 @@ Partial Public Class yemesepeti_red
         DialogResult = DialogResult.Cancel
     End Sub
 
+    ' joined from yemesepeti_red.2.vb (left-out copy): the call pop-up (AramaFrm) opens the form
+    ' without a reason list and has it send the rejection itself.
+    Public YsOrderid As Integer
+    Public YsDukkanIndex As Integer
+    Public YsMesajId As Integer
+    Public NorsatiaPaketId As Integer
+    Public Sub New()
+        Me.New(Nothing)
+    End Sub
+
     Private Sub Sec_Click(sender As Object, e As EventArgs) Handles OK.Click
+        If YsOrderid > 0 Then
+            If Not YemekSepet.Instance(YsDukkanIndex).RedEdildi(YsOrderid, YsMesajId, nottext.Text) Then
+                DialogResult = DialogResult.Cancel
+                Return
+            End If
+        ElseIf NorsatiaPaketId > 0 Then
+            NorsatiaPaketSync.GetInstance.PaketStatusDegistir(NorsatiaPaketId, NorsatiaPaketSync.Status.Reddedildi, nottext.Text, 0L)
+        End If
         DialogResult = DialogResult.OK
     End Sub
     Private Sub BelgeNotu_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed

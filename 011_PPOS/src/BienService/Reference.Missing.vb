@@ -15,10 +15,65 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ApplicationUsageModel
-        Inherits Object
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ApplicationUsageModel
         Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private operatingSystemField As String
+        Private additionalData1Field As String
+        
+        Private additionalData2Field As String
+        
+        Private additionalData3Field As String
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property OperatingSystem() As String
+            Get
+                Return Me.operatingSystemField
+            End Get
+            Set
+                Me.operatingSystemField = value
+                Me.RaisePropertyChanged("OperatingSystem")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property AdditionalData1() As String
+            Get
+                Return Me.additionalData1Field
+            End Get
+            Set
+                Me.additionalData1Field = value
+                Me.RaisePropertyChanged("AdditionalData1")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property AdditionalData2() As String
+            Get
+                Return Me.additionalData2Field
+            End Get
+            Set
+                Me.additionalData2Field = value
+                Me.RaisePropertyChanged("AdditionalData2")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property AdditionalData3() As String
+            Get
+                Return Me.additionalData3Field
+            End Get
+            Set
+                Me.additionalData3Field = value
+                Me.RaisePropertyChanged("AdditionalData3")
+            End Set
+        End Property
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -45,24 +100,47 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ByteArrayResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ByteArrayResponse
+        Inherits Response
+        
+        Private valueField() As Byte
+        <System.Xml.Serialization.XmlElementAttribute(DataType:="base64Binary", Order:=0)>  _
+        Public Property Value() As Byte()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class CloneInvoiceServiceResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class CloneInvoiceServiceResponse
+        Inherits Response
+        
+        Private valueField() As ClonedInvoiceInfo
+        
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As ClonedInvoiceInfo()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -85,14 +163,24 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class DateResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class DateResponse
+        Inherits Response
+        Private valueField As Date
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property Value() As Date
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -125,21 +213,63 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class DocumentResponseStatusResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class DocumentResponseStatusResponse
+        Inherits Response
+        
+        Private valueField() As DocumentResponseStatusInfo
+        
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As DocumentResponseStatusInfo()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class EArchiveCancelInvoiceContext
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Serializable()>  _
+    Public Class EArchiveCancelInvoiceContext
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private invoiceIdField As String
+        
+        Private cancelDateField As Date
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property InvoiceId() As String
+            Get
+                Return Me.invoiceIdField
+            End Get
+            Set
+                Me.invoiceIdField = value
+                Me.RaisePropertyChanged("InvoiceId")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property CancelDate() As Date
+            Get
+                Return Me.cancelDateField
+            End Get
+            Set
+                Me.cancelDateField = value
+                Me.RaisePropertyChanged("CancelDate")
+            End Set
+        End Property
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
@@ -155,8 +285,22 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class EntityBase
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityBaseInt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerCreditInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityCreateHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public Class EntityBase
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -165,34 +309,74 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class EnvelopeResponse
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class EnvelopeResponse
+        Inherits ResponseOfEnvelopeData
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Serializable()>  _
+    Public Class FileUploadRequest
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private fileDataField() As Byte
+        
+        Private fileNameField As String
+        <System.Xml.Serialization.XmlElementAttribute(DataType:="base64Binary", Order:=0)>  _
+        Public Property FileData() As Byte()
+            Get
+                Return Me.fileDataField
+            End Get
+            Set
+                Me.fileDataField = value
+                Me.RaisePropertyChanged("FileData")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property FileName() As String
+            Get
+                Return Me.fileNameField
+            End Get
+            Set
+                Me.fileNameField = value
+                Me.RaisePropertyChanged("FileName")
+            End Set
+        End Property
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class FileUploadRequest
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class FlagResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class FlagResponse
+        Inherits Response
+        Private valueField As Boolean
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property Value() As Boolean
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
@@ -605,14 +789,26 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InboxInvoiceListResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class InboxInvoiceListResponse
+        Inherits Response
+        Private valueField As PagedResponseOfInboxInvoiceListItem
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As PagedResponseOfInboxInvoiceListItem
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                RaisePropertyChanged("Value")
+            End Set
+        End Property
+        
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1041,14 +1237,25 @@ Namespace BienService
         End Function
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceBatchOperationResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class InvoiceBatchOperationResponse
+        Inherits Response
+        
+        Private valueField() As InvoiceBatchOperationResult
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As InvoiceBatchOperationResult()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1061,34 +1268,69 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceDataResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class InvoiceDataResponse
+        Inherits Response
+        Private valueField As InvoiceData
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As InvoiceData
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                RaisePropertyChanged("Value")
+            End Set
+        End Property
+        
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceGtbInfoResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class InvoiceGtbInfoResponse
+        Inherits Response
+        
+        Private valueField() As InvoiceExportGtbInformation
+        
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As InvoiceExportGtbInformation()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceIdentitiesResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class InvoiceIdentitiesResponse
+        Inherits Response
+        
+        Private valueField() As InvoiceIdentity
+        
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As InvoiceIdentity()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1121,14 +1363,27 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class InvoiceResponse
+        Inherits Response
+        
+        Private valueField As InvoiceInfo
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As InvoiceInfo
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                RaisePropertyChanged("Value")
+            End Set
+        End Property
+        
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1151,14 +1406,26 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceStatusResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class InvoiceStatusResponse
+        Inherits Response
+        
+        Private valueField() As InvoiceStatusInfo
+        
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As InvoiceStatusInfo()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1171,14 +1438,26 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceStatusWithLogResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class InvoiceStatusWithLogResponse
+        Inherits Response
+        
+        Private valueField() As InvoiceStatusWithLogInfo
+        
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As InvoiceStatusWithLogInfo()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1191,14 +1470,26 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceViewResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class InvoiceViewResponse
+        Inherits Response
+        
+        Private valueField As ViewResult
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As ViewResult
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1211,24 +1502,49 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoicesDataResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class InvoicesDataResponse
+        Inherits Response
+        Private valueField As PagedResponseOfInvoiceData
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As PagedResponseOfInvoiceData
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                RaisePropertyChanged("Value")
+            End Set
+        End Property
+        
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoicesResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class InvoicesResponse
+        Inherits Response
+        
+        Private valueField As PagedResponseOfInvoiceInfo
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As PagedResponseOfInvoiceInfo
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                RaisePropertyChanged("Value")
+            End Set
+        End Property
+        
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1271,34 +1587,136 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class OutboxInvoiceListResponse
-        Inherits Object
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class OutboxInvoiceListResponse
+        Inherits Response
+        
+        Private valueField As PagedResponseOfOutboxInvoiceListItem
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As PagedResponseOfOutboxInvoiceListItem
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(FilterablePagedQueryContext)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(PagedExpenseReceiptFilterContext))>  _
+    Public Class PagedQueryContext
         Implements System.ComponentModel.INotifyPropertyChanged
+        Private pageIndexField As Integer
+        Private pageSizeField As Integer
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property PageIndex() As Integer
+            Get
+                Return Me.pageIndexField
+            End Get
+            Set
+                Me.pageIndexField = value
+                Me.RaisePropertyChanged("PageIndex")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property PageSize() As Integer
+            Get
+                Return Me.pageSizeField
+            End Get
+            Set
+                Me.pageSizeField = value
+                Me.RaisePropertyChanged("PageSize")
+            End Set
+        End Property
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class PagedQueryContext
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ProductInformationRequest
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ProductInformationRequest
+        Inherits EntityCreateHistory
+        Private productTypeEnumField As ProductType
+        
+        Private dateField As System.Nullable(Of Date)
+        
+        Private nameField As String
+        
+        Private phoneNumberField As String
+        
+        Private emailAddressField As String
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property ProductTypeEnum() As ProductType
+            Get
+                Return Me.productTypeEnumField
+            End Get
+            Set
+                Me.productTypeEnumField = value
+                Me.RaisePropertyChanged("ProductTypeEnum")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=1)>  _
+        Public Property [Date]() As System.Nullable(Of Date)
+            Get
+                Return Me.dateField
+            End Get
+            Set
+                Me.dateField = value
+                Me.RaisePropertyChanged("Date")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property Name() As String
+            Get
+                Return Me.nameField
+            End Get
+            Set
+                Me.nameField = value
+                Me.RaisePropertyChanged("Name")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property PhoneNumber() As String
+            Get
+                Return Me.phoneNumberField
+            End Get
+            Set
+                Me.phoneNumberField = value
+                Me.RaisePropertyChanged("PhoneNumber")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property EmailAddress() As String
+            Get
+                Return Me.emailAddressField
+            End Get
+            Set
+                Me.emailAddressField = value
+                Me.RaisePropertyChanged("EmailAddress")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1321,102 +1739,299 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class QueueInvoiceNotificationRequest
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Serializable()>  _
+    Public Class QueueInvoiceNotificationRequest
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private mailingField() As MailingInformation
+        
+        Private messagingField() As SmsMessageInformation
+        
+        Private documentIdField As String
+        <System.Xml.Serialization.XmlElementAttribute("Mailing", Order:=0)>  _
+        Public Property Mailing() As MailingInformation()
+            Get
+                Return Me.mailingField
+            End Get
+            Set
+                Me.mailingField = value
+                Me.RaisePropertyChanged("Mailing")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute("Messaging", Order:=1)>  _
+        Public Property Messaging() As SmsMessageInformation()
+            Get
+                Return Me.messagingField
+            End Get
+            Set
+                Me.messagingField = value
+                Me.RaisePropertyChanged("Messaging")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property DocumentId() As String
+            Get
+                Return Me.documentIdField
+            End Get
+            Set
+                Me.documentIdField = value
+                Me.RaisePropertyChanged("DocumentId")
+            End Set
+        End Property
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfSmsProviderInfoAttribute)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfListOfExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfListOfExpenseReceiptStatusWithLogInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfPagedResponseOfExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfListOfExpenseReceiptStatusInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceiptDataResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceiptInfoResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfHtmlViewResult)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceiptIdentityResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfListOfCustomerCreditInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfTurmobResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfUserVerificationInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserVerificationInfoResult)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfUserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(TokenResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(FlagResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(StringResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(DateResponse))>  _
+    Public Class Response
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Private isSuccededField As Boolean
+        Private messageField As String
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property IsSucceded() As Boolean
+            Get
+                Return Me.isSuccededField
+            End Get
+            Set
+                Me.isSuccededField = value
+                Me.RaisePropertyChanged("IsSucceded")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property Message() As String
+            Get
+                Return Me.messageField
+            End Get
+            Set
+                Me.messageField = value
+                Me.RaisePropertyChanged("Message")
+            End Set
+        End Property
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class Response
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ResponseOfListOfCustomerCreditInfo
+        Inherits Response
+        
+        Private valueField() As CustomerCreditInfo
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As CustomerCreditInfo()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ResponseOfListOfCustomerCreditInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ResponseOfListOfOutboxInvoiceListItem
+        Inherits Response
+        
+        Private valueField() As OutboxInvoiceListItem
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As OutboxInvoiceListItem()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ResponseOfListOfOutboxInvoiceListItem
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ResponseOfOutboxInvoiceListItem
+        Inherits Response
+        
+        Private valueField As OutboxInvoiceListItem
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As OutboxInvoiceListItem
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ResponseOfOutboxInvoiceListItem
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ResponseOfTurmobResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ResponseOfTurmobResponse
+        Inherits Response
+        
+        Private valueField As TurmobResponse
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As TurmobResponse
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="WhoAmIResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class ResponseOfWhoAmIInfo
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ServisSonuc
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(BilgiSorguSonuc)),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(MerkezBilgiSorguSonuc)),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(TurmobResponse))>  _
+Public Class ServisSonuc
+    Inherits Object
+    Implements System.ComponentModel.INotifyPropertyChanged
+    Private extensionDataField As ExtensionDataObject
+    Private sonucKodField As Short
+    Private sonucAciklamaField As String
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property ExtensionData() As ExtensionDataObject
+        Get
+            Return Me.extensionDataField
+        End Get
+        Set
+            Me.extensionDataField = value
+            Me.RaisePropertyChanged("ExtensionData")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+    Public Property SonucKod() As Short
+        Get
+            Return Me.sonucKodField
+        End Get
+        Set
+            Me.sonucKodField = value
+            Me.RaisePropertyChanged("SonucKod")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+    Public Property SonucAciklama() As String
+        Get
+            Return Me.sonucAciklamaField
+        End Get
+        Set
+            Me.sonucAciklamaField = value
+            Me.RaisePropertyChanged("SonucAciklama")
+        End Set
+    End Property
+    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class StringElementResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class StringElementResponse
+        Inherits Response
+        Private valueField As String
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As String
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                RaisePropertyChanged("Value")
+            End Set
+        End Property
+        
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GetSystemDateWithFormatResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class StringResponse
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class SummaryReportResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class SummaryReportResponse
+        Inherits Response
+        
+        Private valueField As CustomerSummaryUsageReport
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As CustomerSummaryUsageReport
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1439,14 +2054,27 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class SystemUsersResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class SystemUsersResponse
+        Inherits Response
+        
+        Private valueField As PagedResponseOfSystemUser
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As PagedResponseOfSystemUser
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                RaisePropertyChanged("Value")
+            End Set
+        End Property
+        
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1469,38 +2097,50 @@ Namespace BienService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class TokenResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class TokenResponse
+        Inherits ResponseOfUserAccessToken
+        
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class UserAliassesResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class UserAliassesResponse
+        Inherits Response
+        Private valueField As SystemUserWithAlias
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As SystemUserWithAlias
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                RaisePropertyChanged("Value")
+            End Set
+        End Property
+        
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="WhoAmI", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class UserInformation
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class UserVerificationInfoResult
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class UserVerificationInfoResult
+        Inherits ResponseOfUserVerificationInfo
+        
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _

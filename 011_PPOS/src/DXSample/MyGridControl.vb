@@ -3,6 +3,8 @@ Namespace DXSample
     Public Class MyGridControl
         Inherits DevExpress.XtraGrid.GridControl
         Friend WithEvents GridView1 As DevExpress.XtraGrid.Views.Grid.GridView
+        ' joined from DXSample/DXSample.vb (left-out copy): set by Language once captions are applied
+        Public DilUygulandi As Boolean = False
         ''' <summary>
         ''' Registering both registrators makes MyGridView and MyLayoutView selectable view types
         ''' for this grid.

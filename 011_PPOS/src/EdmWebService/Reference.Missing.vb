@@ -806,15 +806,64 @@ Namespace EdmWebService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class base64Binary
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+<System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
+ System.Runtime.Serialization.DataContractAttribute(Name:="base64Binary", [Namespace]:="http://schemas.datacontract.org/2004/07/EFaturaEDMAdisyonService.Models"),  _
+ System.SerializableAttribute()>  _
+Public Class base64Binary
+    Inherits Object
+    Implements System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged
+    
+    <System.NonSerializedAttribute()>  _
+    Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+    
+    <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+    Private ValueField() As Byte
+    
+    <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+    Private contentTypeField As String
+    
+    <Global.System.ComponentModel.BrowsableAttribute(false)>  _
+    Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+        Get
+            Return Me.extensionDataField
+        End Get
+        Set
+            Me.extensionDataField = value
+        End Set
+    End Property
+    <System.Runtime.Serialization.DataMemberAttribute()>  _
+    Public Property Value() As Byte()
+        Get
+            Return Me.ValueField
+        End Get
+        Set
+            If (Object.ReferenceEquals(Me.ValueField, value) <> true) Then
+                Me.ValueField = value
+                Me.RaisePropertyChanged("Value")
+            End If
+        End Set
+    End Property
+    
+    <System.Runtime.Serialization.DataMemberAttribute()>  _
+    Public Property contentType() As String
+        Get
+            Return Me.contentTypeField
+        End Get
+        Set
+            If (Object.ReferenceEquals(Me.contentTypeField, value) <> true) Then
+                Me.contentTypeField = value
+                Me.RaisePropertyChanged("contentType")
+            End If
+        End Set
+    End Property
+    
+    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+    
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class getAppRespRequestType

@@ -5,15 +5,23 @@ Option Explicit On
 
 Namespace KolayEarsive
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://earchiveinvoiceservice.entegrator.com/")>  _
-    Partial Public Class CreditActionTypes
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://invoiceservice.entegrator.com/")>  _
+    Public Enum CreditActionTypes As Integer
+        
+        BASLAMA = 0
+        
+        SATINALMA = 1
+        
+        DEVIR_GIRIS = 2
+        
+        HEDIYE = 3
+        
+        DEVIR_CIKIS = 4
+        
+        TRANSFER = 5
+    End Enum
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://earchiveinvoiceservice.entegrator.com/")>  _
     Partial Public Class DocumentQueryResponse

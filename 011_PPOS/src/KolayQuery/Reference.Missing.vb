@@ -303,11 +303,62 @@ Namespace KolayQuery
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://queryinvoiceservice.entegrator.com/")>  _
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),
+     System.SerializableAttribute(),
+     System.Diagnostics.DebuggerStepThroughAttribute(),
+     System.ComponentModel.DesignerCategoryAttribute("code"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://earchiveinvoiceservice.entegrator.com/")>
     Partial Public Class UserQueryResponse
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        Private queryStateField As Integer
+
+        Private stateExplanationField As String
+        Private userCountField As Integer
+        Private usersField As ResponseUser()
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>
+        Public Property queryState() As Integer
+            Get
+                Return Me.queryStateField
+            End Get
+            Set
+                Me.queryStateField = Value
+                Me.RaisePropertyChanged("queryState")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>
+        Public Property stateExplanation() As String
+            Get
+                Return Me.stateExplanationField
+            End Get
+            Set
+                Me.stateExplanationField = Value
+                Me.RaisePropertyChanged("stateExplanation")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=2)>
+        Public Property userCount() As Integer
+            Get
+                Return Me.userCountField
+            End Get
+            Set
+                Me.userCountField = Value
+                Me.RaisePropertyChanged("userCount")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute("users", Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=3)>
+        Public Property users() As ResponseUser()
+            Get
+                Return Me.usersField
+            End Get
+            Set
+                Me.usersField = Value
+                Me.RaisePropertyChanged("users")
+            End Set
+        End Property
+
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub

@@ -5,12 +5,12 @@ Option Explicit On
 
 Namespace TurkKepService
 
-    <System.Runtime.Serialization.DataContractAttribute(Name:="ArrayOfString", [Namespace]:="http://tempuri.org/"), System.SerializableAttribute()>  _
-    Partial Public Class ArrayOfString
-        Inherits Object
-        Implements System.Runtime.Serialization.IExtensibleDataObject
-        <System.ComponentModel.BrowsableAttribute(false)>  _
-        Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.Runtime.Serialization.CollectionDataContractAttribute(Name:="ArrayOfString", [Namespace]:="http://tempuri.org/", ItemName:="string")>  _
+    Public Class ArrayOfString
+        Inherits System.Collections.Generic.List(Of String)
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _

@@ -105,14 +105,13 @@ Namespace UyumIrsaliye
     Partial Public Class DocumentAccessInfo
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class EnvelopeResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class EnvelopeResponse
+        Inherits ResponseOfEnvelopeData
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="RequestProductInformationResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
@@ -640,24 +639,48 @@ Namespace UyumIrsaliye
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ResponseOfEnvelopeData
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EnvelopeResponse)),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ResponseOfEnvelopeData
+        Inherits Response
+        
+        Private valueField As EnvelopeData
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As EnvelopeData
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ResponseOfListOfCustomerCreditInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ResponseOfListOfCustomerCreditInfo
+        Inherits Response
+        
+        Private valueField() As CustomerCreditInfo
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As CustomerCreditInfo()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -670,24 +693,48 @@ Namespace UyumIrsaliye
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ResponseOfUserAccessToken
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(TokenResponse))>  _
+    Public Class ResponseOfUserAccessToken
+        Inherits Response
+        
+        Private valueField As UserAccessToken
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As UserAccessToken
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ResponseOfUserVerificationInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserVerificationInfoResult))>  _
+    Public Class ResponseOfUserVerificationInfo
+        Inherits Response
+        
+        Private valueField As UserVerificationInfo
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As UserVerificationInfo
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GenerateDocumentUrlResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
@@ -710,24 +757,36 @@ Namespace UyumIrsaliye
     Partial Public Class TokenResponse
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class UserAliassesResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class UserAliassesResponse
+        Inherits Response
+        Private valueField As SystemUserWithAlias
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As SystemUserWithAlias
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                RaisePropertyChanged("Value")
+            End Set
+        End Property
+        
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class UserVerificationInfoResult
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class UserVerificationInfoResult
+        Inherits ResponseOfUserVerificationInfo
+        
     End Class
 
 End Namespace

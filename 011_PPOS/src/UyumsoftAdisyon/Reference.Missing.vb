@@ -5,11 +5,117 @@ Option Explicit On
 
 Namespace UyumsoftAdisyon
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class Adres
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class Adres
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private extensionDataField As ExtensionDataObject
+        
+        Private mahalleSemtField As String
+        
+        Private caddeSokakField As String
+        
+        Private kapiNOField As String
+        
+        Private daireNOField As String
+        
+        Private ilceAdiField As String
+        
+        Private ilKoduField As String
+        
+        Private ilAdiField As String
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property ExtensionData() As ExtensionDataObject
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+                Me.RaisePropertyChanged("ExtensionData")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property MahalleSemt() As String
+            Get
+                Return Me.mahalleSemtField
+            End Get
+            Set
+                Me.mahalleSemtField = value
+                Me.RaisePropertyChanged("MahalleSemt")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property CaddeSokak() As String
+            Get
+                Return Me.caddeSokakField
+            End Get
+            Set
+                Me.caddeSokakField = value
+                Me.RaisePropertyChanged("CaddeSokak")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property KapiNO() As String
+            Get
+                Return Me.kapiNOField
+            End Get
+            Set
+                Me.kapiNOField = value
+                Me.RaisePropertyChanged("KapiNO")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property DaireNO() As String
+            Get
+                Return Me.daireNOField
+            End Get
+            Set
+                Me.daireNOField = value
+                Me.RaisePropertyChanged("DaireNO")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property IlceAdi() As String
+            Get
+                Return Me.ilceAdiField
+            End Get
+            Set
+                Me.ilceAdiField = value
+                Me.RaisePropertyChanged("IlceAdi")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
+        Public Property IlKodu() As String
+            Get
+                Return Me.ilKoduField
+            End Get
+            Set
+                Me.ilKoduField = value
+                Me.RaisePropertyChanged("IlKodu")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property IlAdi() As String
+            Get
+                Return Me.ilAdiField
+            End Get
+            Set
+                Me.ilAdiField = value
+                Me.RaisePropertyChanged("IlAdi")
+            End Set
+        End Property
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
@@ -35,10 +141,37 @@ Namespace UyumsoftAdisyon
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ClonedGuestCheckInfo
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ClonedGuestCheckInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        Private sourceGuestCheckIdField As String
+        
+        Private clonedGuestCheckIdField As String
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property SourceGuestCheckId() As String
+            Get
+                Return Me.sourceGuestCheckIdField
+            End Get
+            Set
+                Me.sourceGuestCheckIdField = value
+                Me.RaisePropertyChanged("SourceGuestCheckId")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property ClonedGuestCheckId() As String
+            Get
+                Return Me.clonedGuestCheckIdField
+            End Get
+            Set
+                Me.clonedGuestCheckIdField = value
+                Me.RaisePropertyChanged("ClonedGuestCheckId")
+            End Set
+        End Property
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -75,14 +208,173 @@ Namespace UyumsoftAdisyon
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class CustomerCreditInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class CustomerCreditInfo
+        Inherits EntityBaseInt
+        Private vknTcknField As String
+        
+        Private productField As String
+        Private typeIdField As Integer
+        Private contractStartDateField As System.Nullable(Of Date)
+        
+        Private contractEndDateField As System.Nullable(Of Date)
+        Private creditsField As Integer
+        Private maxFreeDateField As System.Nullable(Of Date)
+        Private lastBuyedQuantityField As Integer
+        Private isNeedToBuyField As Boolean
+        
+        Private isPrepaidField As Boolean
+        
+        Private tunedUsageField As Integer
+        Private calculatedCreditsField As Integer
+        Private quantityUnitEnumField As QuantityUnitType
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property VknTckn() As String
+            Get
+                Return Me.vknTcknField
+            End Get
+            Set
+                Me.vknTcknField = value
+                Me.RaisePropertyChanged("VknTckn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property Product() As String
+            Get
+                Return Me.productField
+            End Get
+            Set
+                Me.productField = value
+                Me.RaisePropertyChanged("Product")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property TypeId() As Integer
+            Get
+                Return Me.typeIdField
+            End Get
+            Set
+                Me.typeIdField = value
+                Me.RaisePropertyChanged("TypeId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=3)>  _
+        Public Property ContractStartDate() As System.Nullable(Of Date)
+            Get
+                Return Me.contractStartDateField
+            End Get
+            Set
+                Me.contractStartDateField = value
+                Me.RaisePropertyChanged("ContractStartDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
+        Public Property ContractEndDate() As System.Nullable(Of Date)
+            Get
+                Return Me.contractEndDateField
+            End Get
+            Set
+                Me.contractEndDateField = value
+                Me.RaisePropertyChanged("ContractEndDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property Credits() As Integer
+            Get
+                Return Me.creditsField
+            End Get
+            Set
+                Me.creditsField = value
+                Me.RaisePropertyChanged("Credits")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=6)>  _
+        Public Property MaxFreeDate() As System.Nullable(Of Date)
+            Get
+                Return Me.maxFreeDateField
+            End Get
+            Set
+                Me.maxFreeDateField = value
+                Me.RaisePropertyChanged("MaxFreeDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property LastBuyedQuantity() As Integer
+            Get
+                Return Me.lastBuyedQuantityField
+            End Get
+            Set
+                Me.lastBuyedQuantityField = value
+                Me.RaisePropertyChanged("LastBuyedQuantity")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
+        Public Property IsNeedToBuy() As Boolean
+            Get
+                Return Me.isNeedToBuyField
+            End Get
+            Set
+                Me.isNeedToBuyField = value
+                Me.RaisePropertyChanged("IsNeedToBuy")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
+        Public Property IsPrepaid() As Boolean
+            Get
+                Return Me.isPrepaidField
+            End Get
+            Set
+                Me.isPrepaidField = value
+                Me.RaisePropertyChanged("IsPrepaid")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
+        Public Property TunedUsage() As Integer
+            Get
+                Return Me.tunedUsageField
+            End Get
+            Set
+                Me.tunedUsageField = value
+                Me.RaisePropertyChanged("TunedUsage")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
+        Public Property CalculatedCredits() As Integer
+            Get
+                Return Me.calculatedCreditsField
+            End Get
+            Set
+                Me.calculatedCreditsField = value
+                Me.RaisePropertyChanged("CalculatedCredits")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
+        Public Property QuantityUnitEnum() As QuantityUnitType
+            Get
+                Return Me.quantityUnitEnumField
+            End Get
+            Set
+                Me.quantityUnitEnumField = value
+                Me.RaisePropertyChanged("QuantityUnitEnum")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -115,8 +407,33 @@ Namespace UyumsoftAdisyon
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class DocumentAccessFileType
+    <System.SerializableAttribute(),
+     System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>
+    Public Enum DocumentAccessFileType
+        All = 0
+        [Default] = 1
+        Xml = 2
+        Pdf = 3
+        Html = 4
+    End Enum
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityBaseInt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerCreditInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityCreateHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public Class EntityBase
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -125,35 +442,30 @@ Namespace UyumsoftAdisyon
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class EntityBase
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+    <System.SerializableAttribute(),
+     System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>
+    Public Enum GIBFaalKodlari
+        Belirtilmemis = 0
+        Faal = 1
+        Tanimsiz = 2
+    End Enum
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GIBFaalKodlari
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GIBSirketTurleri
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+    <System.SerializableAttribute(),
+     System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>
+    Public Enum GIBSirketTurleri
+        Belirtilmemis = 0
+        Gercek = 1
+        Adi = 2
+        Kollektif = 3
+        AdiKomandit = 4
+        ESHKomandit = 5
+        LTD = 6
+        Anonim = 7
+        Koop = 8
+        Diger = 9
+    End Enum
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class GuestCheckData
@@ -205,11 +517,42 @@ Namespace UyumsoftAdisyon
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class HtmlViewResult
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class HtmlViewResult
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private htmlField As String
+        Private isUsingDefaultXsltField As Boolean
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Html() As String
+            Get
+                Return Me.htmlField
+            End Get
+            Set
+                Me.htmlField = value
+                Me.RaisePropertyChanged("Html")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property IsUsingDefaultXslt() As Boolean
+            Get
+                Return Me.isUsingDefaultXsltField
+            End Get
+            Set
+                Me.isUsingDefaultXsltField = value
+                Me.RaisePropertyChanged("IsUsingDefaultXslt")
+            End Set
+        End Property
+        
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
@@ -255,11 +598,54 @@ Namespace UyumsoftAdisyon
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class Meslek
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class Meslek
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private extensionDataField As ExtensionDataObject
+        
+        Private meslekAdiField As String
+        
+        Private meslekKoduField As String
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property ExtensionData() As ExtensionDataObject
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+                Me.RaisePropertyChanged("ExtensionData")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property MeslekAdi() As String
+            Get
+                Return Me.meslekAdiField
+            End Get
+            Set
+                Me.meslekAdiField = value
+                Me.RaisePropertyChanged("MeslekAdi")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property MeslekKodu() As String
+            Get
+                Return Me.meslekKoduField
+            End Get
+            Set
+                Me.meslekKoduField = value
+                Me.RaisePropertyChanged("MeslekKodu")
+            End Set
+        End Property
+        
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
@@ -275,10 +661,73 @@ Namespace UyumsoftAdisyon
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class PagedResponseOfGuestCheck
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class PagedResponseOfGuestCheck
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        Private itemsField() As GuestCheck
+        
+        Private pageIndexField As Integer
+        
+        Private pageSizeField As Integer
+        
+        Private totalCountField As Integer
+        
+        Private totalPagesField As Integer
+        <System.Xml.Serialization.XmlElementAttribute("Items", Order:=0)>  _
+        Public Property Items() As GuestCheck()
+            Get
+                Return Me.itemsField
+            End Get
+            Set
+                Me.itemsField = value
+                Me.RaisePropertyChanged("Items")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property PageIndex() As Integer
+            Get
+                Return Me.pageIndexField
+            End Get
+            Set
+                Me.pageIndexField = value
+                Me.RaisePropertyChanged("PageIndex")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property PageSize() As Integer
+            Get
+                Return Me.pageSizeField
+            End Get
+            Set
+                Me.pageSizeField = value
+                Me.RaisePropertyChanged("PageSize")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property TotalCount() As Integer
+            Get
+                Return Me.totalCountField
+            End Get
+            Set
+                Me.totalCountField = value
+                Me.RaisePropertyChanged("TotalCount")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property TotalPages() As Integer
+            Get
+                Return Me.totalPagesField
+            End Get
+            Set
+                Me.totalPagesField = value
+                Me.RaisePropertyChanged("TotalPages")
+            End Set
+        End Property
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -309,15 +758,55 @@ Namespace UyumsoftAdisyon
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ServisSonuc
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(BilgiSorguSonuc)),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(MerkezBilgiSorguSonuc)),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(TurmobResponse))>  _
+Public Class ServisSonuc
+    Inherits Object
+    Implements System.ComponentModel.INotifyPropertyChanged
+    Private extensionDataField As ExtensionDataObject
+    Private sonucKodField As Short
+    Private sonucAciklamaField As String
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property ExtensionData() As ExtensionDataObject
+        Get
+            Return Me.extensionDataField
+        End Get
+        Set
+            Me.extensionDataField = value
+            Me.RaisePropertyChanged("ExtensionData")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+    Public Property SonucKod() As Short
+        Get
+            Return Me.sonucKodField
+        End Get
+        Set
+            Me.sonucKodField = value
+            Me.RaisePropertyChanged("SonucKod")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+    Public Property SonucAciklama() As String
+        Get
+            Return Me.sonucAciklamaField
+        End Get
+        Set
+            Me.sonucAciklamaField = value
+            Me.RaisePropertyChanged("SonucAciklama")
+        End Set
+    End Property
+    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SystemDocumentType
@@ -349,14 +838,73 @@ Namespace UyumsoftAdisyon
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class UserAccessToken
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class UserAccessToken
+        Inherits EntityCreateHistory
+        Private tokenField As String
+        Private expiresAtUtcField As Date
+        Private claimTextField As String
+        Private refreshTokenField As String
+        Private refreshExpiresAtUtcField As System.Nullable(Of Date)
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Token() As String
+            Get
+                Return Me.tokenField
+            End Get
+            Set
+                Me.tokenField = value
+                Me.RaisePropertyChanged("Token")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property ExpiresAtUtc() As Date
+            Get
+                Return Me.expiresAtUtcField
+            End Get
+            Set
+                Me.expiresAtUtcField = value
+                Me.RaisePropertyChanged("ExpiresAtUtc")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property ClaimText() As String
+            Get
+                Return Me.claimTextField
+            End Get
+            Set
+                Me.claimTextField = value
+                Me.RaisePropertyChanged("ClaimText")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property RefreshToken() As String
+            Get
+                Return Me.refreshTokenField
+            End Get
+            Set
+                Me.refreshTokenField = value
+                Me.RaisePropertyChanged("RefreshToken")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
+        Public Property RefreshExpiresAtUtc() As System.Nullable(Of Date)
+            Get
+                Return Me.refreshExpiresAtUtcField
+            End Get
+            Set
+                Me.refreshExpiresAtUtcField = value
+                Me.RaisePropertyChanged("RefreshExpiresAtUtc")
+            End Set
+        End Property
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GetSystemDate", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _

@@ -5,25 +5,131 @@ Option Explicit On
 
 Namespace UyumsoftService
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class Adres
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class Adres
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private extensionDataField As ExtensionDataObject
+        
+        Private mahalleSemtField As String
+        
+        Private caddeSokakField As String
+        
+        Private kapiNOField As String
+        
+        Private daireNOField As String
+        
+        Private ilceAdiField As String
+        
+        Private ilKoduField As String
+        
+        Private ilAdiField As String
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property ExtensionData() As ExtensionDataObject
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+                Me.RaisePropertyChanged("ExtensionData")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property MahalleSemt() As String
+            Get
+                Return Me.mahalleSemtField
+            End Get
+            Set
+                Me.mahalleSemtField = value
+                Me.RaisePropertyChanged("MahalleSemt")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property CaddeSokak() As String
+            Get
+                Return Me.caddeSokakField
+            End Get
+            Set
+                Me.caddeSokakField = value
+                Me.RaisePropertyChanged("CaddeSokak")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property KapiNO() As String
+            Get
+                Return Me.kapiNOField
+            End Get
+            Set
+                Me.kapiNOField = value
+                Me.RaisePropertyChanged("KapiNO")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property DaireNO() As String
+            Get
+                Return Me.daireNOField
+            End Get
+            Set
+                Me.daireNOField = value
+                Me.RaisePropertyChanged("DaireNO")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property IlceAdi() As String
+            Get
+                Return Me.ilceAdiField
+            End Get
+            Set
+                Me.ilceAdiField = value
+                Me.RaisePropertyChanged("IlceAdi")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
+        Public Property IlKodu() As String
+            Get
+                Return Me.ilKoduField
+            End Get
+            Set
+                Me.ilKoduField = value
+                Me.RaisePropertyChanged("IlKodu")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property IlAdi() As String
+            Get
+                Return Me.ilAdiField
+            End Get
+            Set
+                Me.ilAdiField = value
+                Me.RaisePropertyChanged("IlAdi")
+            End Set
+        End Property
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class AliasType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+    <System.SerializableAttribute(),
+     System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>
+    Public Enum AliasType
+        InvoiceReceiverbox = 0
+        InvoiceSenderbox = 1
+        DespatchReceiverbox = 2
+        DespatchSenderbox = 3
+    End Enum
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class AmountType
@@ -35,25 +141,92 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ApplicationUsageModel
-        Inherits Object
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ApplicationUsageModel
         Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private operatingSystemField As String
+        Private additionalData1Field As String
+        
+        Private additionalData2Field As String
+        
+        Private additionalData3Field As String
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property OperatingSystem() As String
+            Get
+                Return Me.operatingSystemField
+            End Get
+            Set
+                Me.operatingSystemField = value
+                Me.RaisePropertyChanged("OperatingSystem")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property AdditionalData1() As String
+            Get
+                Return Me.additionalData1Field
+            End Get
+            Set
+                Me.additionalData1Field = value
+                Me.RaisePropertyChanged("AdditionalData1")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property AdditionalData2() As String
+            Get
+                Return Me.additionalData2Field
+            End Get
+            Set
+                Me.additionalData2Field = value
+                Me.RaisePropertyChanged("AdditionalData2")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property AdditionalData3() As String
+            Get
+                Return Me.additionalData3Field
+            End Get
+            Set
+                Me.additionalData3Field = value
+                Me.RaisePropertyChanged("AdditionalData3")
+            End Set
+        End Property
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class BilgiSorguSonuc
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(MerkezBilgiSorguSonuc)),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(TurmobResponse))>  _
+Public Class BilgiSorguSonuc
+    Inherits ServisSonuc
+    Private sonucReferansNOField As Long
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property SonucReferansNO() As Long
+        Get
+            Return Me.sonucReferansNOField
+        End Get
+        Set
+            Me.sonucReferansNOField = value
+            Me.RaisePropertyChanged("SonucReferansNO")
+        End Set
+    End Property
+End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class BinaryObjectType
@@ -105,14 +278,173 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class CustomerCreditInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class CustomerCreditInfo
+        Inherits EntityBaseInt
+        Private vknTcknField As String
+        
+        Private productField As String
+        Private typeIdField As Integer
+        Private contractStartDateField As System.Nullable(Of Date)
+        
+        Private contractEndDateField As System.Nullable(Of Date)
+        Private creditsField As Integer
+        Private maxFreeDateField As System.Nullable(Of Date)
+        Private lastBuyedQuantityField As Integer
+        Private isNeedToBuyField As Boolean
+        
+        Private isPrepaidField As Boolean
+        
+        Private tunedUsageField As Integer
+        Private calculatedCreditsField As Integer
+        Private quantityUnitEnumField As QuantityUnitType
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property VknTckn() As String
+            Get
+                Return Me.vknTcknField
+            End Get
+            Set
+                Me.vknTcknField = value
+                Me.RaisePropertyChanged("VknTckn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property Product() As String
+            Get
+                Return Me.productField
+            End Get
+            Set
+                Me.productField = value
+                Me.RaisePropertyChanged("Product")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property TypeId() As Integer
+            Get
+                Return Me.typeIdField
+            End Get
+            Set
+                Me.typeIdField = value
+                Me.RaisePropertyChanged("TypeId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=3)>  _
+        Public Property ContractStartDate() As System.Nullable(Of Date)
+            Get
+                Return Me.contractStartDateField
+            End Get
+            Set
+                Me.contractStartDateField = value
+                Me.RaisePropertyChanged("ContractStartDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
+        Public Property ContractEndDate() As System.Nullable(Of Date)
+            Get
+                Return Me.contractEndDateField
+            End Get
+            Set
+                Me.contractEndDateField = value
+                Me.RaisePropertyChanged("ContractEndDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property Credits() As Integer
+            Get
+                Return Me.creditsField
+            End Get
+            Set
+                Me.creditsField = value
+                Me.RaisePropertyChanged("Credits")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=6)>  _
+        Public Property MaxFreeDate() As System.Nullable(Of Date)
+            Get
+                Return Me.maxFreeDateField
+            End Get
+            Set
+                Me.maxFreeDateField = value
+                Me.RaisePropertyChanged("MaxFreeDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property LastBuyedQuantity() As Integer
+            Get
+                Return Me.lastBuyedQuantityField
+            End Get
+            Set
+                Me.lastBuyedQuantityField = value
+                Me.RaisePropertyChanged("LastBuyedQuantity")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
+        Public Property IsNeedToBuy() As Boolean
+            Get
+                Return Me.isNeedToBuyField
+            End Get
+            Set
+                Me.isNeedToBuyField = value
+                Me.RaisePropertyChanged("IsNeedToBuy")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
+        Public Property IsPrepaid() As Boolean
+            Get
+                Return Me.isPrepaidField
+            End Get
+            Set
+                Me.isPrepaidField = value
+                Me.RaisePropertyChanged("IsPrepaid")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
+        Public Property TunedUsage() As Integer
+            Get
+                Return Me.tunedUsageField
+            End Get
+            Set
+                Me.tunedUsageField = value
+                Me.RaisePropertyChanged("TunedUsage")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
+        Public Property CalculatedCredits() As Integer
+            Get
+                Return Me.calculatedCreditsField
+            End Get
+            Set
+                Me.calculatedCreditsField = value
+                Me.RaisePropertyChanged("CalculatedCredits")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
+        Public Property QuantityUnitEnum() As QuantityUnitType
+            Get
+                Return Me.quantityUnitEnumField
+            End Get
+            Set
+                Me.quantityUnitEnumField = value
+                Me.RaisePropertyChanged("QuantityUnitEnum")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -125,15 +457,15 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class CustomerReportPeriodFormat
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+    <System.SerializableAttribute(),
+     System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>
+    Public Enum CustomerReportPeriodFormat
+        YearMonth = 0
+        YearWeek = 1
+        YearMonthDay = 2
+        [Auto] = 3
+    End Enum
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerServiceStatus
@@ -155,14 +487,24 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class DateResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class DateResponse
+        Inherits Response
+        Private valueField As Date
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property Value() As Date
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -185,15 +527,16 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class DocumentAccessFileType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+    <System.SerializableAttribute(),
+     System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>
+    Public Enum DocumentAccessFileType
+        All = 0
+        [Default] = 1
+        Xml = 2
+        Pdf = 3
+        Html = 4
+    End Enum
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DocumentResponseInfo
@@ -225,8 +568,22 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class EntityBase
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityBaseInt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerCreditInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityCreateHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public Class EntityBase
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -235,35 +592,440 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class EnvelopeStatus
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerCreditInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityCreateHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public Class EntityBaseInt
+        Inherits EntityBase
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public MustInherit Class EntityCreateHistory
+        Inherits EntityBaseInt
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation))>  _
+    Public MustInherit Class EntityUpdatedHistory
+        Inherits EntityCreateHistory
+    End Class
+
+    <System.SerializableAttribute(),
+     System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>
+    Public Enum EnvelopeStatus
+        NoEnvelope = 0
+        Preparing = 1
+        EnvelopIsQueued = 2
+        EnvelopIsProcessing = 3
+        FileIsNotZip = 4
+        InvalidEnvelopIdLength = 5
+        EnvelopCouldNotCopiedFromArchive = 6
+        CouldNotOpenZip = 7
+        ZipIsEmpty = 8
+        FileIsNotXml = 9
+        EnvelopeIdAndXmlNameMustBeSame = 10
+        CouldNotParseDocument = 11
+        EnvelopeIdNotFound = 12
+        EnvelopeIdAndZipNameMustBeSame = 13
+        InvalidVersion = 14
+        SchematronCheckFailed = 15
+        XmlSchemaCheckFailed = 16
+        CouldNotTakeTcknVknForSigner = 17
+        CouldNotSaveSigniture = 18
+        EnvelopeIdIsAlreadyUsed = 19
+        EnvelopeContainsIdIsAlreadyUsed = 20
+        CouldNotCheckPermission = 21
+        DoesNotHaveSenderUnitPermission = 22
+        DoesNotHavePostBoxPermission = 23
+        CouldNotCheckSignPermission = 24
+        SignerHasNoPermission = 25
+        IllegalSign = 26
+        CouldNotCheckAddress = 27
+        AddressNotFound = 28
+        DoesNotHaveEntegratorApplication = 29
+        CouldNotPrepareSystemResponse = 30
+        SystemError = 31
+        EnvelopedProcessSuccessfully = 32
+        CouldNotSendDocumentToTheAddress = 33
+        DocumentSendingFailedWillNotRetry = 34
+        TargetDoesNotSendSystemResponse = 35
+        TargetSendFailedSystemResponse = 36
+        InvoiceLinkedToCancel = 37
+        CompletedSuccessfully = 38
+        CouldNotFindEnvelopeId = 39
+    End Enum
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ExpenseReceipt
+        Inherits EntityUpdatedHistory
+        
+        Private documentIdField As String
+        
+        Private expenseReceiptNumberField As String
+        
+        Private issueDateField As System.Nullable(Of Date)
+        
+        Private typeEnumField As ExpenseReceiptType
+        Private statusField As Integer
+        
+        Private statusEnumField As ExpenseReceiptStatus
+        
+        Private targetTitleField As String
+        
+        Private targetVknTcknField As String
+        
+        Private documentCurrencyCodeField As String
+        Private payableAmountField As Decimal
+        
+        Private taxAmountField As Decimal
+        
+        Private localDocumentIdField As String
+        
+        Private isArchivedField As Boolean
+        
+        Private signedDateField As System.Nullable(Of Date)
+        
+        Private hashField As String
+        
+        Private isImportedField As Boolean
+        
+        Private isVerifiedField As Boolean
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property DocumentId() As String
+            Get
+                Return Me.documentIdField
+            End Get
+            Set
+                Me.documentIdField = value
+                Me.RaisePropertyChanged("DocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property ExpenseReceiptNumber() As String
+            Get
+                Return Me.expenseReceiptNumberField
+            End Get
+            Set
+                Me.expenseReceiptNumberField = value
+                Me.RaisePropertyChanged("ExpenseReceiptNumber")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=2)>  _
+        Public Property IssueDate() As System.Nullable(Of Date)
+            Get
+                Return Me.issueDateField
+            End Get
+            Set
+                Me.issueDateField = value
+                Me.RaisePropertyChanged("IssueDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property TypeEnum() As ExpenseReceiptType
+            Get
+                Return Me.typeEnumField
+            End Get
+            Set
+                Me.typeEnumField = value
+                Me.RaisePropertyChanged("TypeEnum")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property Status() As Integer
+            Get
+                Return Me.statusField
+            End Get
+            Set
+                Me.statusField = value
+                Me.RaisePropertyChanged("Status")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property StatusEnum() As ExpenseReceiptStatus
+            Get
+                Return Me.statusEnumField
+            End Get
+            Set
+                Me.statusEnumField = value
+                Me.RaisePropertyChanged("StatusEnum")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
+        Public Property TargetTitle() As String
+            Get
+                Return Me.targetTitleField
+            End Get
+            Set
+                Me.targetTitleField = value
+                Me.RaisePropertyChanged("TargetTitle")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property TargetVknTckn() As String
+            Get
+                Return Me.targetVknTcknField
+            End Get
+            Set
+                Me.targetVknTcknField = value
+                Me.RaisePropertyChanged("TargetVknTckn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
+        Public Property DocumentCurrencyCode() As String
+            Get
+                Return Me.documentCurrencyCodeField
+            End Get
+            Set
+                Me.documentCurrencyCodeField = value
+                Me.RaisePropertyChanged("DocumentCurrencyCode")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
+        Public Property PayableAmount() As Decimal
+            Get
+                Return Me.payableAmountField
+            End Get
+            Set
+                Me.payableAmountField = value
+                Me.RaisePropertyChanged("PayableAmount")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
+        Public Property TaxAmount() As Decimal
+            Get
+                Return Me.taxAmountField
+            End Get
+            Set
+                Me.taxAmountField = value
+                Me.RaisePropertyChanged("TaxAmount")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
+        Public Property LocalDocumentId() As String
+            Get
+                Return Me.localDocumentIdField
+            End Get
+            Set
+                Me.localDocumentIdField = value
+                Me.RaisePropertyChanged("LocalDocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
+        Public Property IsArchived() As Boolean
+            Get
+                Return Me.isArchivedField
+            End Get
+            Set
+                Me.isArchivedField = value
+                Me.RaisePropertyChanged("IsArchived")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=13)>  _
+        Public Property SignedDate() As System.Nullable(Of Date)
+            Get
+                Return Me.signedDateField
+            End Get
+            Set
+                Me.signedDateField = value
+                Me.RaisePropertyChanged("SignedDate")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
+        Public Property Hash() As String
+            Get
+                Return Me.hashField
+            End Get
+            Set
+                Me.hashField = value
+                Me.RaisePropertyChanged("Hash")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=15)>  _
+        Public Property IsImported() As Boolean
+            Get
+                Return Me.isImportedField
+            End Get
+            Set
+                Me.isImportedField = value
+                Me.RaisePropertyChanged("IsImported")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=16)>  _
+        Public Property IsVerified() As Boolean
+            Get
+                Return Me.isVerifiedField
+            End Get
+            Set
+                Me.isVerifiedField = value
+                Me.RaisePropertyChanged("IsVerified")
+            End Set
+        End Property
+    End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ExpenseReceiptDataResponse
+    Inherits Response
+    Private valueField As ExpenseReceiptData
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As ExpenseReceiptData
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ExpenseReceiptIdentityResponse
+        Inherits Response
+        Private valueField() As ExpenseReceiptIdentity
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As ExpenseReceiptIdentity()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
+    End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ExpenseReceiptInfoResponse
+    Inherits Response
+    Private valueField As ExpenseReceiptInfo
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As ExpenseReceiptInfo
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ExtensionDataObject
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GIBFaalKodlari
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(PagedExpenseReceiptFilterContext))>  _
+    Public Class FilterablePagedQueryContext
+        Inherits PagedQueryContext
+        Private filterField As String
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Filter() As String
+            Get
+                Return Me.filterField
+            End Get
+            Set
+                Me.filterField = value
+                Me.RaisePropertyChanged("Filter")
+            End Set
+        End Property
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GIBSirketTurleri
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+    <System.SerializableAttribute(),
+     System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>
+    Public Enum GIBFaalKodlari
+        Belirtilmemis = 0
+        Faal = 1
+        Tanimsiz = 2
+    End Enum
+
+    <System.SerializableAttribute(),
+     System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>
+    Public Enum GIBSirketTurleri
+        Belirtilmemis = 0
+        Gercek = 1
+        Adi = 2
+        Kollektif = 3
+        AdiKomandit = 4
+        ESHKomandit = 5
+        LTD = 6
+        Anonim = 7
+        Koop = 8
+        Diger = 9
+    End Enum
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ServiceModel.ServiceContractAttribute(ConfigurationName:="UyumsoftService.IBasicIntegration")>  _
@@ -1251,11 +2013,54 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class Meslek
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class Meslek
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private extensionDataField As ExtensionDataObject
+        
+        Private meslekAdiField As String
+        
+        Private meslekKoduField As String
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property ExtensionData() As ExtensionDataObject
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+                Me.RaisePropertyChanged("ExtensionData")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property MeslekAdi() As String
+            Get
+                Return Me.meslekAdiField
+            End Get
+            Set
+                Me.meslekAdiField = value
+                Me.RaisePropertyChanged("MeslekAdi")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property MeslekKodu() As String
+            Get
+                Return Me.meslekKoduField
+            End Get
+            Set
+                Me.meslekKoduField = value
+                Me.RaisePropertyChanged("MeslekKodu")
+            End Set
+        End Property
+        
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
@@ -1291,10 +2096,233 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class PagedQueryContext
-        Inherits Object
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class PagedExpenseReceiptFilterContext
+        Inherits FilterablePagedQueryContext
+        Private documentIdField As String
+        
+        Private expenseReceiptNumberField As String
+        Private typeField? As ExpenseReceiptType
+        
+        Private targetTitleField As String
+        
+        Private targetVknTcknField As String
+        Private creationSartDateField? As Date
+        
+        Private creationEndDateField? As Date
+        
+        Private documentStartDateField? As Date
+        
+        Private documentEndDateField? As Date
+        Private statusesField() As Integer
+        
+        Private statusesNotField() As Integer
+        
+        Private idListField() As String
+        Private isArchivedField? As Boolean
+        Private sortedColumnField As String
+        Private ascendingField As Boolean
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property DocumentId() As String
+            Get
+                Return Me.documentIdField
+            End Get
+            Set
+                Me.documentIdField = value
+                Me.RaisePropertyChanged("DocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property ExpenseReceiptNumber() As String
+            Get
+                Return Me.expenseReceiptNumberField
+            End Get
+            Set
+                Me.expenseReceiptNumberField = value
+                Me.RaisePropertyChanged("ExpenseReceiptNumber")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=2)>  _
+        Public Property [Type]() As Nullable(Of ExpenseReceiptType)
+            Get
+                Return Me.typeField
+            End Get
+            Set
+                Me.typeField = value
+                Me.RaisePropertyChanged("Type")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property TargetTitle() As String
+            Get
+                Return Me.targetTitleField
+            End Get
+            Set
+                Me.targetTitleField = value
+                Me.RaisePropertyChanged("TargetTitle")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property TargetVknTckn() As String
+            Get
+                Return Me.targetVknTcknField
+            End Get
+            Set
+                Me.targetVknTcknField = value
+                Me.RaisePropertyChanged("TargetVknTckn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=5)>  _
+        Public Property CreationSartDate() As Nullable(Of Date)
+            Get
+                Return Me.creationSartDateField
+            End Get
+            Set
+                Me.creationSartDateField = value
+                Me.RaisePropertyChanged("CreationSartDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=6)>  _
+        Public Property CreationEndDate() As Nullable(Of Date)
+            Get
+                Return Me.creationEndDateField
+            End Get
+            Set
+                Me.creationEndDateField = value
+                Me.RaisePropertyChanged("CreationEndDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=7)>  _
+        Public Property DocumentStartDate() As Nullable(Of Date)
+            Get
+                Return Me.documentStartDateField
+            End Get
+            Set
+                Me.documentStartDateField = value
+                Me.RaisePropertyChanged("DocumentStartDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=8)>  _
+        Public Property DocumentEndDate() As Nullable(Of Date)
+            Get
+                Return Me.documentEndDateField
+            End Get
+            Set
+                Me.documentEndDateField = value
+                Me.RaisePropertyChanged("DocumentEndDate")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute("Statuses", Order:=9)>  _
+        Public Property Statuses() As Integer()
+            Get
+                Return Me.statusesField
+            End Get
+            Set
+                Me.statusesField = value
+                Me.RaisePropertyChanged("Statuses")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute("StatusesNot", Order:=10)>  _
+        Public Property StatusesNot() As Integer()
+            Get
+                Return Me.statusesNotField
+            End Get
+            Set
+                Me.statusesNotField = value
+                Me.RaisePropertyChanged("StatusesNot")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute("IdList", Order:=11)>  _
+        Public Property IdList() As String()
+            Get
+                Return Me.idListField
+            End Get
+            Set
+                Me.idListField = value
+                Me.RaisePropertyChanged("IdList")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=12)>  _
+        Public Property IsArchived() As Nullable(Of Boolean)
+            Get
+                Return Me.isArchivedField
+            End Get
+            Set
+                Me.isArchivedField = value
+                Me.RaisePropertyChanged("IsArchived")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=13)>  _
+        Public Property SortedColumn() As String
+            Get
+                Return Me.sortedColumnField
+            End Get
+            Set
+                Me.sortedColumnField = value
+                Me.RaisePropertyChanged("SortedColumn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
+        Public Property Ascending() As Boolean
+            Get
+                Return Me.ascendingField
+            End Get
+            Set
+                Me.ascendingField = value
+                Me.RaisePropertyChanged("Ascending")
+            End Set
+        End Property
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(FilterablePagedQueryContext)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(PagedExpenseReceiptFilterContext))>  _
+    Public Class PagedQueryContext
         Implements System.ComponentModel.INotifyPropertyChanged
+        Private pageIndexField As Integer
+        Private pageSizeField As Integer
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property PageIndex() As Integer
+            Get
+                Return Me.pageIndexField
+            End Get
+            Set
+                Me.pageIndexField = value
+                Me.RaisePropertyChanged("PageIndex")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property PageSize() As Integer
+            Get
+                Return Me.pageSizeField
+            End Get
+            Set
+                Me.pageSizeField = value
+                Me.RaisePropertyChanged("PageSize")
+            End Set
+        End Property
+        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -1351,8 +2379,79 @@ Namespace UyumsoftService
         End Sub
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ProductInformationRequest
+        Inherits EntityCreateHistory
+        Private productTypeEnumField As ProductType
+        
+        Private dateField As System.Nullable(Of Date)
+        
+        Private nameField As String
+        
+        Private phoneNumberField As String
+        
+        Private emailAddressField As String
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property ProductTypeEnum() As ProductType
+            Get
+                Return Me.productTypeEnumField
+            End Get
+            Set
+                Me.productTypeEnumField = value
+                Me.RaisePropertyChanged("ProductTypeEnum")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=1)>  _
+        Public Property [Date]() As System.Nullable(Of Date)
+            Get
+                Return Me.dateField
+            End Get
+            Set
+                Me.dateField = value
+                Me.RaisePropertyChanged("Date")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property Name() As String
+            Get
+                Return Me.nameField
+            End Get
+            Set
+                Me.nameField = value
+                Me.RaisePropertyChanged("Name")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property PhoneNumber() As String
+            Get
+                Return Me.phoneNumberField
+            End Get
+            Set
+                Me.phoneNumberField = value
+                Me.RaisePropertyChanged("PhoneNumber")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property EmailAddress() As String
+            Get
+                Return Me.emailAddressField
+            End Get
+            Set
+                Me.emailAddressField = value
+                Me.RaisePropertyChanged("EmailAddress")
+            End Set
+        End Property
+    End Class
+
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ProductInformationRequest
+    Partial Public Class ProductType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -1372,6 +2471,16 @@ Namespace UyumsoftService
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class QuantityUnitType
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class QueryType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -1381,25 +2490,251 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class Response
-        Inherits Object
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfSmsProviderInfoAttribute)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfListOfExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfListOfExpenseReceiptStatusWithLogInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfPagedResponseOfExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfListOfExpenseReceiptStatusInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceiptDataResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceiptInfoResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfHtmlViewResult)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceiptIdentityResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfListOfCustomerCreditInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfTurmobResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfUserVerificationInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserVerificationInfoResult)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ResponseOfUserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(TokenResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(FlagResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(StringResponse)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(DateResponse))>  _
+    Public Class Response
         Implements System.ComponentModel.INotifyPropertyChanged
+        Private isSuccededField As Boolean
+        Private messageField As String
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property IsSucceded() As Boolean
+            Get
+                Return Me.isSuccededField
+            End Get
+            Set
+                Me.isSuccededField = value
+                Me.RaisePropertyChanged("IsSucceded")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property Message() As String
+            Get
+                Return Me.messageField
+            End Get
+            Set
+                Me.messageField = value
+                Me.RaisePropertyChanged("Message")
+            End Set
+        End Property
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ServisSonuc
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfExpenseReceipt
+    Inherits Response
+    Private valueField As ExpenseReceipt
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As ExpenseReceipt
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfHtmlViewResult
+    Inherits Response
+    Private valueField As HtmlViewResult
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As HtmlViewResult
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfListOfExpenseReceipt
+    Inherits Response
+    Private valueField() As ExpenseReceipt
+    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+    Public Property Value() As ExpenseReceipt()
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfListOfExpenseReceiptStatusInfo
+    Inherits Response
+    Private valueField() As ExpenseReceiptStatusInfo
+    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+    Public Property Value() As ExpenseReceiptStatusInfo()
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+    
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfListOfExpenseReceiptStatusWithLogInfo
+    Inherits Response
+    Private valueField() As ExpenseReceiptStatusWithLogInfo
+    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+    Public Property Value() As ExpenseReceiptStatusWithLogInfo()
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfPagedResponseOfExpenseReceipt
+    Inherits Response
+    Private valueField As PagedResponseOfExpenseReceipt
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As PagedResponseOfExpenseReceipt
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfSmsProviderInfoAttribute
+    Inherits Response
+    Private valueField As SmsProviderInfoAttribute
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As SmsProviderInfoAttribute
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(BilgiSorguSonuc)),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(MerkezBilgiSorguSonuc)),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(TurmobResponse))>  _
+Public Class ServisSonuc
+    Inherits Object
+    Implements System.ComponentModel.INotifyPropertyChanged
+    Private extensionDataField As ExtensionDataObject
+    Private sonucKodField As Short
+    Private sonucAciklamaField As String
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property ExtensionData() As ExtensionDataObject
+        Get
+            Return Me.extensionDataField
+        End Get
+        Set
+            Me.extensionDataField = value
+            Me.RaisePropertyChanged("ExtensionData")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+    Public Property SonucKod() As Short
+        Get
+            Return Me.sonucKodField
+        End Get
+        Set
+            Me.sonucKodField = value
+            Me.RaisePropertyChanged("SonucKod")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+    Public Property SonucAciklama() As String
+        Get
+            Return Me.sonucAciklamaField
+        End Get
+        Set
+            Me.sonucAciklamaField = value
+            Me.RaisePropertyChanged("SonucAciklama")
+        End Set
+    End Property
+    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SystemDocumentType
@@ -1451,14 +2786,73 @@ Namespace UyumsoftService
         End Sub
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class UserAccessToken
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class UserAccessToken
+        Inherits EntityCreateHistory
+        Private tokenField As String
+        Private expiresAtUtcField As Date
+        Private claimTextField As String
+        Private refreshTokenField As String
+        Private refreshExpiresAtUtcField As System.Nullable(Of Date)
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Token() As String
+            Get
+                Return Me.tokenField
+            End Get
+            Set
+                Me.tokenField = value
+                Me.RaisePropertyChanged("Token")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property ExpiresAtUtc() As Date
+            Get
+                Return Me.expiresAtUtcField
+            End Get
+            Set
+                Me.expiresAtUtcField = value
+                Me.RaisePropertyChanged("ExpiresAtUtc")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property ClaimText() As String
+            Get
+                Return Me.claimTextField
+            End Get
+            Set
+                Me.claimTextField = value
+                Me.RaisePropertyChanged("ClaimText")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property RefreshToken() As String
+            Get
+                Return Me.refreshTokenField
+            End Get
+            Set
+                Me.refreshTokenField = value
+                Me.RaisePropertyChanged("RefreshToken")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
+        Public Property RefreshExpiresAtUtc() As System.Nullable(Of Date)
+            Get
+                Return Me.refreshExpiresAtUtcField
+            End Get
+            Set
+                Me.refreshExpiresAtUtcField = value
+                Me.RaisePropertyChanged("RefreshExpiresAtUtc")
+            End Set
+        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
