@@ -3,7 +3,7 @@ Imports System.Net
 Imports System.Net.Http
 
 Public Class GetirMenu
-    Public Async Function GetMenu(login As GetirLogin) As Task(Of Getir.Pruducts)
+    Public Async Function GetMenu(login As GetirLogin) As Task(Of Utility.Root)
         Dim result As String = String.Empty
         Try
             If login.Login.Valid() Then
@@ -13,7 +13,7 @@ Public Class GetirMenu
                     Dim response As HttpResponseMessage = Await client.GetAsync(GetirPath.GetGetirPath & "/restaurants/menu")
                     result = Await response.Content.ReadAsStringAsync()
                     If response.StatusCode = HttpStatusCode.OK Then
-                        Return Newtonsoft.Json.JsonConvert.DeserializeObject(Of Getir.Pruducts)(result)
+                        Return Newtonsoft.Json.JsonConvert.DeserializeObject(Of Utility.Root)(result)
                     Else
                         Utility.Log.GetInstance.Log("GetirMenu : " & If(Not IsNothing(result), result, ""), "")
                     End If
@@ -29,7 +29,7 @@ Public Class GetirMenu
 End Class
 Module GetirPath
     Public Function GetGetirPath() As String
-        If (New Getir.GetirLooginInfo().appSecretKey.Trim = "YOUR_GETIR_DEVELOPMENT_APP_SECRET_KEY") Then
+        If (New Utility.GetirLooginInfo().appSecretKey.Trim = "YOUR_GETIR_DEVELOPMENT_APP_SECRET_KEY") Then
             Return "https://food-external-api-gateway.development.getirapi.com"
         End If
         Return "https://food-external-api-gateway.getirapi.com"

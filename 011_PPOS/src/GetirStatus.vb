@@ -48,7 +48,7 @@ Public Class GetirStatus
         Return Await ExecuteOpenClose(GetirPath.GetGetirPath() & "/restaurants/status/open")
     End Function
 
-    Public Async Function GetOptions(ByVal orderId As String) As Task(Of List(Of CancelOption))
+    Public Async Function GetOptions(ByVal orderId As String) As Task(Of List(Of Utility.CancelOption))
         Dim response As Net.Http.HttpResponseMessage = Nothing
         Dim resultString As String = String.Empty
         Try
@@ -60,7 +60,7 @@ Public Class GetirStatus
                     response = Await client.GetAsync(GetirPath.GetGetirPath() & "/food-orders/" & orderId & "/cancel-options")
                     resultString = Await response.Content.ReadAsStringAsync
                     If response.StatusCode = Net.HttpStatusCode.OK Then
-                        Return JsonConvert.DeserializeObject(Of List(Of CancelOption))(resultString)
+                        Return JsonConvert.DeserializeObject(Of List(Of Utility.CancelOption))(resultString)
                     Else
                         Utility.Log.GetInstance.Log("Getir Login : " & If(Not IsNothing(resultString), resultString, ""))
                     End If
@@ -77,7 +77,7 @@ Public Class GetirStatus
         End Try
     End Function
 
-    Public Async Function GetRestorant() As Task(Of Restorant)
+    Public Async Function GetRestorant() As Task(Of Utility.Restorant)
         Dim response As Net.Http.HttpResponseMessage = Nothing
         Dim resultString As String = String.Empty
         Try
@@ -89,7 +89,7 @@ Public Class GetirStatus
                     response = Await client.GetAsync(GetirPath.GetGetirPath() & "/restaurants")
                     resultString = Await response.Content.ReadAsStringAsync
                     If response.StatusCode = Net.HttpStatusCode.OK Then
-                        Return JsonConvert.DeserializeObject(Of Restorant)(resultString)
+                        Return JsonConvert.DeserializeObject(Of Utility.Restorant)(resultString)
                     Else
                         Utility.Log.GetInstance.Log("GetRestorant : " & If(Not IsNothing(resultString), resultString, ""), "GetRestorant")
                     End If

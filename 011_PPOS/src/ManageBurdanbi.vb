@@ -237,4 +237,8 @@ Public Class ManageBurdanbi
             Call Basla(timer)
         End Try
     End Sub
+    ' Calling a courier sends the same "prepared" step as Hazirlandi, as the other integrations do.
+    Public Function KuryeCagir(siparisId As String) As Task(Of Boolean) Implements IEntegrasyon.KuryeCagir
+        Return Hazirlandi(siparisId)
+    End Function
 End Class

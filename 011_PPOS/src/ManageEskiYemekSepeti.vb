@@ -372,4 +372,8 @@ Public Class ManageEskiYemekSepeti
     Public Async Function IptalSebepleri(orderId As String) As Task(Of List(Of CancelDto)) Implements IEntegrasyon.IptalSebepleri
         Return DataDapper.GetList(Of CancelDto)("SELECT ID As Id, AD As Ad FROM POS_IPTAL_SEBEBI", True, 120, "LOCAL", False)
     End Function
+    ' Calling a courier sends the same "prepared" step as Hazirlandi, as the other integrations do.
+    Public Function KuryeCagir(siparisId As String) As Task(Of Boolean) Implements Entegrasyon.IEntegrasyon.KuryeCagir
+        Return Hazirlandi(siparisId)
+    End Function
 End Class

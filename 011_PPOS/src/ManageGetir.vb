@@ -41,10 +41,10 @@ Public Class ManageGetir
 
 
     End Sub
-    Private Shared Function SiparisVarmi(result As List(Of GetirOrderInfo)) As Boolean
+    Private Shared Function SiparisVarmi(result As List(Of Utility.GetirOrderInfo)) As Boolean
         Return result.ExNotEmptyList
     End Function
-    Private Function Map(item As GetirOrderInfo) As EntSiparis
+    Private Function Map(item As Utility.GetirOrderInfo) As EntSiparis
         ' Uses the part after the first "/" in the combined string, left-padded to at least 7
         ' characters, e.g. "123" becomes "0000123". Longer values stay unchanged.
         Dim tel As String = item.client.clientPhoneNumber.Add("/").Split("/"c)(1).Trim().PadLeft(7, "0"c)
@@ -85,7 +85,7 @@ Public Class ManageGetir
 
         Return siparis
     End Function
-    Private Sub AddProduct(result As EntSiparis, item As Getir.Product)
+    Private Sub AddProduct(result As EntSiparis, item As Utility.GetirOrderProduct)
         Dim saveProd As New SaveProduct(item.product, item.name.tr, Conv.CDec_(item.price, 0D), item.displayInfo.title.tr, Entegrasyon.EntFirma.Getir, EntInfo.Name)
         ' Option prices are folded into the product price here, so every option line added below
         ' carries Fiyat 0.
@@ -109,7 +109,7 @@ Public Class ManageGetir
     ''' id resolves to a barcode become child lines, and their nested categories attach under that
     ''' child line. Options without a barcode stay plain text lines.
     ''' </summary>
-    Private Sub AddCategoryOption(count As Decimal, optionCategories As List(Of OptionCategory), myOrderProduct As EntUrun)
+    Private Sub AddCategoryOption(count As Decimal, optionCategories As List(Of Utility.OptionCategory), myOrderProduct As EntUrun)
 
         For Each item In optionCategories
             Dim entUrun As New EntUrun With {.Id = "",
@@ -159,7 +159,7 @@ Public Class ManageGetir
 
     End Sub
 
-    Public Sub Durdur()
+    Public Sub Durdur() Implements Entegrasyon.IEntegrasyon.Durdur
 
     End Sub
     Private Sub GetirErrorMessage()
@@ -407,4 +407,8 @@ Public Class ManageGetir
         End Try
     End Sub
 
+    ' Calling a courier sends the same "prepared" step as Hazirlandi, as the other integrations do.
+    Public Function KuryeCagir(siparisId As String) As Task(Of Boolean) Implements Entegrasyon.IEntegrasyon.KuryeCagir
+        Return Hazirlandi(siparisId)
+    End Function
 End Class

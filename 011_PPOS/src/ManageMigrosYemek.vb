@@ -269,7 +269,7 @@ Private Async Sub Work(timer As Windows.Forms.Timer)
     End Try
 End Sub
 
-Public Async Function Kabul(siparisId As String, Optional kabulDakikasi As Integer = 30, Optional ileriZamanli As Boolean = False, Optional messageId As String = "") As Task(Of Boolean)
+Public Async Function Kabul(siparisId As String, Optional kabulDakikasi As Integer = 30, Optional ileriZamanli As Boolean = False, Optional messageId As String = "") As Task(Of Boolean) Implements IEntegrasyon.Kabul
     ' The order id is converted through ExId().ToLong(0) before the status is sent. A null
     ' response returns False without logging, and a response without success is logged before
     ' False is returned.
@@ -284,7 +284,7 @@ Public Async Function Kabul(siparisId As String, Optional kabulDakikasi As Integ
     Return False
 End Function
 
-Public Async Function Red(siparisId As String, cancelDto As CancelDto, messsageId As String) As Task(Of Boolean)
+Public Async Function Red(siparisId As String, cancelDto As CancelDto, messsageId As String) As Task(Of Boolean) Implements IEntegrasyon.Red
     ' The rejection reason sent to the platform is the reason's description (Ad), not its Id.
     Dim order = Await Execute.ExecuteStatusSyncAsync(StatusEnum.Rejected, siparisId.ExId().ToLong(0), cancelDto.Ad)
     If Not IsNothing(order) Then
@@ -299,7 +299,7 @@ Public Async Function Red(siparisId As String, cancelDto As CancelDto, messsageI
 End Function
 
 
-Public Async Function Yolda(siparisId As String, Optional paketciId As Long = 0) As Task(Of Boolean)
+Public Async Function Yolda(siparisId As String, Optional paketciId As Long = 0) As Task(Of Boolean) Implements IEntegrasyon.Yolda
     ' Sends the OnDelivery status, the same status that KuryeCagir sends.
     Dim order = Await Execute.ExecuteStatusSyncAsync(StatusEnum.OnDelivery, siparisId.ExId().ToLong(0), Nothing)
     If Not IsNothing(order) Then
@@ -314,7 +314,7 @@ Public Async Function Yolda(siparisId As String, Optional paketciId As Long = 0)
 
 End Function
 
-Public Async Function TeslimEdildi(siparisId As String) As Task(Of Boolean)
+Public Async Function TeslimEdildi(siparisId As String) As Task(Of Boolean) Implements IEntegrasyon.TeslimEdildi
     Dim order = Await Execute.ExecuteStatusSyncAsync(StatusEnum.Delivered, siparisId.ExId().ToLong(0), Nothing)
     If Not IsNothing(order) Then
         If order.success Then
@@ -326,7 +326,7 @@ Public Async Function TeslimEdildi(siparisId As String) As Task(Of Boolean)
     Return False
 End Function
 
-Public Async Function Iptal(siparisId As String, cancelDto As CancelDto) As Task(Of Boolean)
+Public Async Function Iptal(siparisId As String, cancelDto As CancelDto) As Task(Of Boolean) Implements IEntegrasyon.Iptal
     ' Unlike the status calls, cancellation passes the raw siparisId without the ExId conversion,
     ' and it sends no reason.
     Dim order = Await Execute.ExecuteStatusCancelSyncAsync(siparisId, Nothing)
@@ -341,7 +341,7 @@ Public Async Function Iptal(siparisId As String, cancelDto As CancelDto) As Task
 
 End Function
 
-Public Async Function Hazirlaniyor(siparisId As String) As Task(Of Boolean)
+Public Async Function Hazirlaniyor(siparisId As String) As Task(Of Boolean) Implements IEntegrasyon.Hazirlaniyor
     Dim order = Await Execute.ExecuteStatusSyncAsync(StatusEnum.Preparing, siparisId.ExId().ToLong(0), Nothing)
     If Not IsNothing(order) Then
         If order.success Then
@@ -353,7 +353,7 @@ Public Async Function Hazirlaniyor(siparisId As String) As Task(Of Boolean)
     Return False
 End Function
 
-Public Async Function Ac() As Task(Of Boolean)
+Public Async Function Ac() As Task(Of Boolean) Implements IEntegrasyon.Ac
     ' Ac and Kapat only report whether the platform accepted the request. They leave
     ' EntInfo.Status unchanged, and GetStatus is what updates it later.
     Dim order = Await Execute.ExecuteOpenStatusRestoranAsync()
@@ -367,7 +367,7 @@ Public Async Function Ac() As Task(Of Boolean)
     Return False
 End Function
 
-Public Async Function Kapat() As Task(Of Boolean)
+Public Async Function Kapat() As Task(Of Boolean) Implements IEntegrasyon.Kapat
     Dim order = Await Execute.ExecuteCloseStatusRestoranAsync()
     If Not IsNothing(order) Then
         If order.success Then
@@ -379,7 +379,7 @@ Public Async Function Kapat() As Task(Of Boolean)
     Return False
 End Function
 
-Public Async Function Yogun() As Task(Of Boolean)
+Public Async Function Yogun() As Task(Of Boolean) Implements IEntegrasyon.Yogun
     ' Always reports success without calling the platform.
     Return True
 End Function
@@ -416,7 +416,7 @@ End Function
 ''' 100, so a defaultPrimaryPrice of 4550 is saved as 45.50. Returns False when the response is null
 ''' or has no products.
 ''' </summary>
-Public Async Function SaveProducts() As Task(Of Boolean)
+Public Async Function SaveProducts() As Task(Of Boolean) Implements IEntegrasyon.SaveProducts
     Dim response = Await Execute.GetProductsAsync
     If Not IsNothing(response) AndAlso response.data.ExNotEmptyList Then
         For Each item In response.data
@@ -437,7 +437,7 @@ Public Async Function IptalSebepleri(orderId As String) As Task(Of List(Of Cance
     Dim sebepler As New List(Of CancelDto)
     Dim myOrder = Await Execute.GetCancelReasonsAsync
     If Not IsNothing(myOrder) AndAlso myOrder.success AndAlso myOrder.data.ExNotEmptyList Then
-        For Each r In myOrder.data
+        For Each r As CancelReason In myOrder.data
             sebepler.Add(New CancelDto With {.Id = r.name, .Ad = r.description, .RestoranKaynakli = False})
         Next
     End If
@@ -464,7 +464,7 @@ End Function
 ''' runs almost at once. The Tick handler is attached only at creation, so reusing the timer never
 ''' subscribes it twice.
 ''' </summary>
-Public Async Sub Basla(Optional timer As Object = Nothing)
+Public Async Sub Basla(Optional timer As Object = Nothing) Implements IEntegrasyon.Basla
     If Not HasProduct(EntFirma.MigrosYemek.ToString, EntInfo.Name) Then
         Await SaveProducts()
     End If

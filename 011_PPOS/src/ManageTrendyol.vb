@@ -1,6 +1,6 @@
 Imports System.Configuration
 Imports Entegrasyon
-Imports Trendyol
+Imports Utility.Trendyol
 
 Public Class ManageTrendyol
     Inherits UtilEntegrasyon
@@ -379,7 +379,7 @@ Public Class ManageTrendyol
     Public Async Function Iptal(siparisId As String, cancelDto As CancelDto) As Task(Of Boolean) Implements IEntegrasyon.Iptal
         Return Await Execute.Iptal(siparisId, New TrendYolIptalSebebi(Conv.CInt_(cancelDto.Id, 0), cancelDto.Ad, cancelDto.RestoranKaynakli))
     End Function
-    Public Async Function Hazirlaniyor(siparisId As String) As Task(Of Boolean)
+    Public Async Function Hazirlaniyor(siparisId As String) As Task(Of Boolean) Implements IEntegrasyon.Hazirlaniyor
         ' Returns True without contacting the service.
         Return True
     End Function

@@ -325,7 +325,7 @@ Public Class ManageYemekSepeti
     End Function
 
     Public Async Function KuryeCagir(siparisId As String) As Task(Of Boolean) Implements IEntegrasyon.KuryeCagir
-        Await Hazirlandi(siparisId)
+        Return Await Hazirlandi(siparisId)
     End Function
 
     ''' <summary>

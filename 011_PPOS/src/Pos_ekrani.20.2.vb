@@ -331,7 +331,7 @@ Partial Public Class Pos_ekrani
             Exit Sub
         End If
 
-        Dim kapatilacak As MobilIdDto = GetValue(Of MobilIdDto)("EXEC POS_PELNOVAN_OR_SYBENO_KAPALI @ID=" & id, True, 120, "LOCAL")
+        Dim kapatilacak As MobilIdDto = DataDapper.GetValue(Of MobilIdDto)("EXEC POS_PELNOVAN_OR_SYBENO_KAPALI @ID=" & id, True, 120, "LOCAL")
         If Extensions.Has(kapatilacak) Then
 
             ' Remembers the last removed record, so the same receipt is not removed twice in a
@@ -351,7 +351,7 @@ Partial Public Class Pos_ekrani
         End If
         ' Same as MobilKasalardanFisiSil, but it looks up the open record instead of the closed
         ' one.
-        Dim kapatilacak As MobilIdDto = GetValue(Of MobilIdDto)("EXEC POS_PELNOVAN_OR_SYBENO_ACIK @ID=" & id, True, 120, "LOCAL")
+        Dim kapatilacak As MobilIdDto = DataDapper.GetValue(Of MobilIdDto)("EXEC POS_PELNOVAN_OR_SYBENO_ACIK @ID=" & id, True, 120, "LOCAL")
         If Extensions.Has(kapatilacak) Then
 
             If Extensions.IsNothing_(_sonIptalEdilen) OrElse Not Extensions.Equal(kapatilacak, _sonIptalEdilen) Then

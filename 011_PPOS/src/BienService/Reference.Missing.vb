@@ -80,6 +80,28 @@ Namespace BienService
         End Sub
     End Class
 
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(MerkezBilgiSorguSonuc)),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(TurmobResponse))>  _
+Public Class BilgiSorguSonuc
+    Inherits ServisSonuc
+    Private sonucReferansNOField As Long
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property SonucReferansNO() As Long
+        Get
+            Return Me.sonucReferansNOField
+        End Get
+        Set
+            Me.sonucReferansNOField = value
+            Me.RaisePropertyChanged("SonucReferansNO")
+        End Set
+    End Property
+End Class
+
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class BinaryObjectType
         Inherits Object
@@ -144,6 +166,16 @@ Namespace BienService
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class ClonedInvoiceInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CodeType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -154,7 +186,206 @@ Namespace BienService
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class CompanyBaseEntity
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class CustomerCreditInfo
+        Inherits EntityBaseInt
+        Private vknTcknField As String
+        
+        Private productField As String
+        Private typeIdField As Integer
+        Private contractStartDateField As System.Nullable(Of Date)
+        
+        Private contractEndDateField As System.Nullable(Of Date)
+        Private creditsField As Integer
+        Private maxFreeDateField As System.Nullable(Of Date)
+        Private lastBuyedQuantityField As Integer
+        Private isNeedToBuyField As Boolean
+        
+        Private isPrepaidField As Boolean
+        
+        Private tunedUsageField As Integer
+        Private calculatedCreditsField As Integer
+        Private quantityUnitEnumField As QuantityUnitType
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property VknTckn() As String
+            Get
+                Return Me.vknTcknField
+            End Get
+            Set
+                Me.vknTcknField = value
+                Me.RaisePropertyChanged("VknTckn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property Product() As String
+            Get
+                Return Me.productField
+            End Get
+            Set
+                Me.productField = value
+                Me.RaisePropertyChanged("Product")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property TypeId() As Integer
+            Get
+                Return Me.typeIdField
+            End Get
+            Set
+                Me.typeIdField = value
+                Me.RaisePropertyChanged("TypeId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=3)>  _
+        Public Property ContractStartDate() As System.Nullable(Of Date)
+            Get
+                Return Me.contractStartDateField
+            End Get
+            Set
+                Me.contractStartDateField = value
+                Me.RaisePropertyChanged("ContractStartDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
+        Public Property ContractEndDate() As System.Nullable(Of Date)
+            Get
+                Return Me.contractEndDateField
+            End Get
+            Set
+                Me.contractEndDateField = value
+                Me.RaisePropertyChanged("ContractEndDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property Credits() As Integer
+            Get
+                Return Me.creditsField
+            End Get
+            Set
+                Me.creditsField = value
+                Me.RaisePropertyChanged("Credits")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=6)>  _
+        Public Property MaxFreeDate() As System.Nullable(Of Date)
+            Get
+                Return Me.maxFreeDateField
+            End Get
+            Set
+                Me.maxFreeDateField = value
+                Me.RaisePropertyChanged("MaxFreeDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property LastBuyedQuantity() As Integer
+            Get
+                Return Me.lastBuyedQuantityField
+            End Get
+            Set
+                Me.lastBuyedQuantityField = value
+                Me.RaisePropertyChanged("LastBuyedQuantity")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
+        Public Property IsNeedToBuy() As Boolean
+            Get
+                Return Me.isNeedToBuyField
+            End Get
+            Set
+                Me.isNeedToBuyField = value
+                Me.RaisePropertyChanged("IsNeedToBuy")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
+        Public Property IsPrepaid() As Boolean
+            Get
+                Return Me.isPrepaidField
+            End Get
+            Set
+                Me.isPrepaidField = value
+                Me.RaisePropertyChanged("IsPrepaid")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
+        Public Property TunedUsage() As Integer
+            Get
+                Return Me.tunedUsageField
+            End Get
+            Set
+                Me.tunedUsageField = value
+                Me.RaisePropertyChanged("TunedUsage")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
+        Public Property CalculatedCredits() As Integer
+            Get
+                Return Me.calculatedCreditsField
+            End Get
+            Set
+                Me.calculatedCreditsField = value
+                Me.RaisePropertyChanged("CalculatedCredits")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
+        Public Property QuantityUnitEnum() As QuantityUnitType
+            Get
+                Return Me.quantityUnitEnumField
+            End Get
+            Set
+                Me.quantityUnitEnumField = value
+                Me.RaisePropertyChanged("QuantityUnitEnum")
+            End Set
+        End Property
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class CustomerServiceStatus
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class CustomerWithoutServiceInformation
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -205,6 +436,16 @@ Namespace BienService
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DocumentResponseInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class DocumentResponseStatusInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -309,6 +550,53 @@ Namespace BienService
         End Sub
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerCreditInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityCreateHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public Class EntityBaseInt
+        Inherits EntityBase
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public MustInherit Class EntityCreateHistory
+        Inherits EntityBaseInt
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation))>  _
+    Public MustInherit Class EntityUpdatedHistory
+        Inherits EntityCreateHistory
+    End Class
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
@@ -316,6 +604,302 @@ Namespace BienService
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class EnvelopeResponse
         Inherits ResponseOfEnvelopeData
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ExpenseReceipt
+        Inherits EntityUpdatedHistory
+        
+        Private documentIdField As String
+        
+        Private expenseReceiptNumberField As String
+        
+        Private issueDateField As System.Nullable(Of Date)
+        
+        Private typeEnumField As ExpenseReceiptType
+        Private statusField As Integer
+        
+        Private statusEnumField As ExpenseReceiptStatus
+        
+        Private targetTitleField As String
+        
+        Private targetVknTcknField As String
+        
+        Private documentCurrencyCodeField As String
+        Private payableAmountField As Decimal
+        
+        Private taxAmountField As Decimal
+        
+        Private localDocumentIdField As String
+        
+        Private isArchivedField As Boolean
+        
+        Private signedDateField As System.Nullable(Of Date)
+        
+        Private hashField As String
+        
+        Private isImportedField As Boolean
+        
+        Private isVerifiedField As Boolean
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property DocumentId() As String
+            Get
+                Return Me.documentIdField
+            End Get
+            Set
+                Me.documentIdField = value
+                Me.RaisePropertyChanged("DocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property ExpenseReceiptNumber() As String
+            Get
+                Return Me.expenseReceiptNumberField
+            End Get
+            Set
+                Me.expenseReceiptNumberField = value
+                Me.RaisePropertyChanged("ExpenseReceiptNumber")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=2)>  _
+        Public Property IssueDate() As System.Nullable(Of Date)
+            Get
+                Return Me.issueDateField
+            End Get
+            Set
+                Me.issueDateField = value
+                Me.RaisePropertyChanged("IssueDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property TypeEnum() As ExpenseReceiptType
+            Get
+                Return Me.typeEnumField
+            End Get
+            Set
+                Me.typeEnumField = value
+                Me.RaisePropertyChanged("TypeEnum")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property Status() As Integer
+            Get
+                Return Me.statusField
+            End Get
+            Set
+                Me.statusField = value
+                Me.RaisePropertyChanged("Status")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property StatusEnum() As ExpenseReceiptStatus
+            Get
+                Return Me.statusEnumField
+            End Get
+            Set
+                Me.statusEnumField = value
+                Me.RaisePropertyChanged("StatusEnum")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
+        Public Property TargetTitle() As String
+            Get
+                Return Me.targetTitleField
+            End Get
+            Set
+                Me.targetTitleField = value
+                Me.RaisePropertyChanged("TargetTitle")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property TargetVknTckn() As String
+            Get
+                Return Me.targetVknTcknField
+            End Get
+            Set
+                Me.targetVknTcknField = value
+                Me.RaisePropertyChanged("TargetVknTckn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
+        Public Property DocumentCurrencyCode() As String
+            Get
+                Return Me.documentCurrencyCodeField
+            End Get
+            Set
+                Me.documentCurrencyCodeField = value
+                Me.RaisePropertyChanged("DocumentCurrencyCode")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
+        Public Property PayableAmount() As Decimal
+            Get
+                Return Me.payableAmountField
+            End Get
+            Set
+                Me.payableAmountField = value
+                Me.RaisePropertyChanged("PayableAmount")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
+        Public Property TaxAmount() As Decimal
+            Get
+                Return Me.taxAmountField
+            End Get
+            Set
+                Me.taxAmountField = value
+                Me.RaisePropertyChanged("TaxAmount")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
+        Public Property LocalDocumentId() As String
+            Get
+                Return Me.localDocumentIdField
+            End Get
+            Set
+                Me.localDocumentIdField = value
+                Me.RaisePropertyChanged("LocalDocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
+        Public Property IsArchived() As Boolean
+            Get
+                Return Me.isArchivedField
+            End Get
+            Set
+                Me.isArchivedField = value
+                Me.RaisePropertyChanged("IsArchived")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=13)>  _
+        Public Property SignedDate() As System.Nullable(Of Date)
+            Get
+                Return Me.signedDateField
+            End Get
+            Set
+                Me.signedDateField = value
+                Me.RaisePropertyChanged("SignedDate")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
+        Public Property Hash() As String
+            Get
+                Return Me.hashField
+            End Get
+            Set
+                Me.hashField = value
+                Me.RaisePropertyChanged("Hash")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=15)>  _
+        Public Property IsImported() As Boolean
+            Get
+                Return Me.isImportedField
+            End Get
+            Set
+                Me.isImportedField = value
+                Me.RaisePropertyChanged("IsImported")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=16)>  _
+        Public Property IsVerified() As Boolean
+            Get
+                Return Me.isVerifiedField
+            End Get
+            Set
+                Me.isVerifiedField = value
+                Me.RaisePropertyChanged("IsVerified")
+            End Set
+        End Property
+    End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ExpenseReceiptDataResponse
+    Inherits Response
+    Private valueField As ExpenseReceiptData
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As ExpenseReceiptData
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ExpenseReceiptIdentityResponse
+        Inherits Response
+        Private valueField() As ExpenseReceiptIdentity
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As ExpenseReceiptIdentity()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
+    End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ExpenseReceiptInfoResponse
+    Inherits Response
+    Private valueField As ExpenseReceiptInfo
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As ExpenseReceiptInfo
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ExtensionDataObject
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
@@ -357,6 +941,27 @@ Namespace BienService
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(PagedExpenseReceiptFilterContext))>  _
+    Public Class FilterablePagedQueryContext
+        Inherits PagedQueryContext
+        Private filterField As String
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Filter() As String
+            Get
+                Return Me.filterField
+            End Get
+            Set
+                Me.filterField = value
+                Me.RaisePropertyChanged("Filter")
+            End Set
+        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1268,6 +1873,16 @@ Namespace BienService
         End Sub
     End Class
 
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class InvoiceData
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -1287,6 +1902,16 @@ Namespace BienService
             End Set
         End Property
         
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class InvoiceExportGtbInformation
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -1406,6 +2031,16 @@ Namespace BienService
         End Sub
     End Class
 
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class InvoiceStatusInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
@@ -1430,6 +2065,16 @@ Namespace BienService
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceStatusType
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class InvoiceStatusWithLogInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -1557,6 +2202,97 @@ Namespace BienService
         End Sub
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Serializable()>  _
+    Public Class MailingInformation
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private subjectField As String
+        
+        Private attachmentField As MailAttachmentInformation
+        Private enableNotificationField As Boolean
+        
+        Private toField As String
+        
+        Private bodyXsltIdentifierField As String
+        
+        Private emailAccountIdentifierField As String
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Subject() As String
+            Get
+                Return Me.subjectField
+            End Get
+            Set
+                Me.subjectField = value
+                Me.RaisePropertyChanged("Subject")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property Attachment() As MailAttachmentInformation
+            Get
+                Return Me.attachmentField
+            End Get
+            Set
+                Me.attachmentField = value
+                Me.RaisePropertyChanged("Attachment")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property EnableNotification() As Boolean
+            Get
+                Return Me.enableNotificationField
+            End Get
+            Set
+                Me.enableNotificationField = value
+                Me.RaisePropertyChanged("EnableNotification")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property [To]() As String
+            Get
+                Return Me.toField
+            End Get
+            Set
+                Me.toField = value
+                Me.RaisePropertyChanged("To")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property BodyXsltIdentifier() As String
+            Get
+                Return Me.bodyXsltIdentifierField
+            End Get
+            Set
+                Me.bodyXsltIdentifierField = value
+                Me.RaisePropertyChanged("BodyXsltIdentifier")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property EmailAccountIdentifier() As String
+            Get
+                Return Me.emailAccountIdentifierField
+            End Get
+            Set
+                Me.emailAccountIdentifierField = value
+                Me.RaisePropertyChanged("EmailAccountIdentifier")
+            End Set
+        End Property
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class MeasureType
         Inherits Object
@@ -1567,8 +2303,192 @@ Namespace BienService
         End Sub
     End Class
 
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+ System.Xml.Serialization.XmlIncludeAttribute(GetType(TurmobResponse))>  _
+Public Class MerkezBilgiSorguSonuc
+    Inherits BilgiSorguSonuc
+    Private adiField As String
+    
+    Private soyadiField As String
+    
+    Private babaAdiField As String
+    
+    Private vergiDairesiAdiField As String
+    
+    Private vergiDairesiKoduField As String
+    
+    Private vKNField As String
+    
+    Private unvanField As String
+    Private isAdresiField As Adres
+    
+    Private ikametgahAdresiField As Adres
+    Private meslekListesiField() As Meslek
+    
+    Private faalTerkBilgisiField As GIBFaalKodlari
+    
+    Private sirketTuruField As GIBSirketTurleri
+    
+    Private sorguKimlikNOTipiField As KimlikNOTipi
+    Private sorguKimlikNOField As String
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Adi() As String
+        Get
+            Return Me.adiField
+        End Get
+        Set
+            Me.adiField = value
+            Me.RaisePropertyChanged("Adi")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+    Public Property Soyadi() As String
+        Get
+            Return Me.soyadiField
+        End Get
+        Set
+            Me.soyadiField = value
+            Me.RaisePropertyChanged("Soyadi")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+    Public Property BabaAdi() As String
+        Get
+            Return Me.babaAdiField
+        End Get
+        Set
+            Me.babaAdiField = value
+            Me.RaisePropertyChanged("BabaAdi")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+    Public Property VergiDairesiAdi() As String
+        Get
+            Return Me.vergiDairesiAdiField
+        End Get
+        Set
+            Me.vergiDairesiAdiField = value
+            Me.RaisePropertyChanged("VergiDairesiAdi")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+    Public Property VergiDairesiKodu() As String
+        Get
+            Return Me.vergiDairesiKoduField
+        End Get
+        Set
+            Me.vergiDairesiKoduField = value
+            Me.RaisePropertyChanged("VergiDairesiKodu")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+    Public Property VKN() As String
+        Get
+            Return Me.vKNField
+        End Get
+        Set
+            Me.vKNField = value
+            Me.RaisePropertyChanged("VKN")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
+    Public Property Unvan() As String
+        Get
+            Return Me.unvanField
+        End Get
+        Set
+            Me.unvanField = value
+            Me.RaisePropertyChanged("Unvan")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+    Public Property IsAdresi() As Adres
+        Get
+            Return Me.isAdresiField
+        End Get
+        Set
+            Me.isAdresiField = value
+            Me.RaisePropertyChanged("IsAdresi")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
+    Public Property IkametgahAdresi() As Adres
+        Get
+            Return Me.ikametgahAdresiField
+        End Get
+        Set
+            Me.ikametgahAdresiField = value
+            Me.RaisePropertyChanged("IkametgahAdresi")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlArrayAttribute(Order:=9)>  _
+    Public Property MeslekListesi() As Meslek()
+        Get
+            Return Me.meslekListesiField
+        End Get
+        Set
+            Me.meslekListesiField = value
+            Me.RaisePropertyChanged("MeslekListesi")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
+    Public Property FaalTerkBilgisi() As GIBFaalKodlari
+        Get
+            Return Me.faalTerkBilgisiField
+        End Get
+        Set
+            Me.faalTerkBilgisiField = value
+            Me.RaisePropertyChanged("FaalTerkBilgisi")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
+    Public Property SirketTuru() As GIBSirketTurleri
+        Get
+            Return Me.sirketTuruField
+        End Get
+        Set
+            Me.sirketTuruField = value
+            Me.RaisePropertyChanged("SirketTuru")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
+    Public Property SorguKimlikNOTipi() As KimlikNOTipi
+        Get
+            Return Me.sorguKimlikNOTipiField
+        End Get
+        Set
+            Me.sorguKimlikNOTipiField = value
+            Me.RaisePropertyChanged("SorguKimlikNOTipi")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=13)>  _
+    Public Property SorguKimlikNO() As String
+        Get
+            Return Me.sorguKimlikNOField
+        End Get
+        Set
+            Me.sorguKimlikNOField = value
+            Me.RaisePropertyChanged("SorguKimlikNO")
+        End Set
+    End Property
+End Class
+
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class NumericType
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class OutboxInvoiceListItem
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -1613,6 +2533,200 @@ Namespace BienService
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class PagedExpenseReceiptFilterContext
+        Inherits FilterablePagedQueryContext
+        Private documentIdField As String
+        
+        Private expenseReceiptNumberField As String
+        Private typeField? As ExpenseReceiptType
+        
+        Private targetTitleField As String
+        
+        Private targetVknTcknField As String
+        Private creationSartDateField? As Date
+        
+        Private creationEndDateField? As Date
+        
+        Private documentStartDateField? As Date
+        
+        Private documentEndDateField? As Date
+        Private statusesField() As Integer
+        
+        Private statusesNotField() As Integer
+        
+        Private idListField() As String
+        Private isArchivedField? As Boolean
+        Private sortedColumnField As String
+        Private ascendingField As Boolean
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property DocumentId() As String
+            Get
+                Return Me.documentIdField
+            End Get
+            Set
+                Me.documentIdField = value
+                Me.RaisePropertyChanged("DocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property ExpenseReceiptNumber() As String
+            Get
+                Return Me.expenseReceiptNumberField
+            End Get
+            Set
+                Me.expenseReceiptNumberField = value
+                Me.RaisePropertyChanged("ExpenseReceiptNumber")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=2)>  _
+        Public Property [Type]() As Nullable(Of ExpenseReceiptType)
+            Get
+                Return Me.typeField
+            End Get
+            Set
+                Me.typeField = value
+                Me.RaisePropertyChanged("Type")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property TargetTitle() As String
+            Get
+                Return Me.targetTitleField
+            End Get
+            Set
+                Me.targetTitleField = value
+                Me.RaisePropertyChanged("TargetTitle")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property TargetVknTckn() As String
+            Get
+                Return Me.targetVknTcknField
+            End Get
+            Set
+                Me.targetVknTcknField = value
+                Me.RaisePropertyChanged("TargetVknTckn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=5)>  _
+        Public Property CreationSartDate() As Nullable(Of Date)
+            Get
+                Return Me.creationSartDateField
+            End Get
+            Set
+                Me.creationSartDateField = value
+                Me.RaisePropertyChanged("CreationSartDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=6)>  _
+        Public Property CreationEndDate() As Nullable(Of Date)
+            Get
+                Return Me.creationEndDateField
+            End Get
+            Set
+                Me.creationEndDateField = value
+                Me.RaisePropertyChanged("CreationEndDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=7)>  _
+        Public Property DocumentStartDate() As Nullable(Of Date)
+            Get
+                Return Me.documentStartDateField
+            End Get
+            Set
+                Me.documentStartDateField = value
+                Me.RaisePropertyChanged("DocumentStartDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=8)>  _
+        Public Property DocumentEndDate() As Nullable(Of Date)
+            Get
+                Return Me.documentEndDateField
+            End Get
+            Set
+                Me.documentEndDateField = value
+                Me.RaisePropertyChanged("DocumentEndDate")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute("Statuses", Order:=9)>  _
+        Public Property Statuses() As Integer()
+            Get
+                Return Me.statusesField
+            End Get
+            Set
+                Me.statusesField = value
+                Me.RaisePropertyChanged("Statuses")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute("StatusesNot", Order:=10)>  _
+        Public Property StatusesNot() As Integer()
+            Get
+                Return Me.statusesNotField
+            End Get
+            Set
+                Me.statusesNotField = value
+                Me.RaisePropertyChanged("StatusesNot")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute("IdList", Order:=11)>  _
+        Public Property IdList() As String()
+            Get
+                Return Me.idListField
+            End Get
+            Set
+                Me.idListField = value
+                Me.RaisePropertyChanged("IdList")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=12)>  _
+        Public Property IsArchived() As Nullable(Of Boolean)
+            Get
+                Return Me.isArchivedField
+            End Get
+            Set
+                Me.isArchivedField = value
+                Me.RaisePropertyChanged("IsArchived")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=13)>  _
+        Public Property SortedColumn() As String
+            Get
+                Return Me.sortedColumnField
+            End Get
+            Set
+                Me.sortedColumnField = value
+                Me.RaisePropertyChanged("SortedColumn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
+        Public Property Ascending() As Boolean
+            Get
+                Return Me.ascendingField
+            End Get
+            Set
+                Me.ascendingField = value
+                Me.RaisePropertyChanged("Ascending")
+            End Set
+        End Property
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
      System.Xml.Serialization.XmlIncludeAttribute(GetType(FilterablePagedQueryContext)),  _
      System.Xml.Serialization.XmlIncludeAttribute(GetType(PagedExpenseReceiptFilterContext))>  _
@@ -1642,6 +2756,56 @@ Namespace BienService
             End Set
         End Property
         
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class PagedResponseOfInboxInvoiceListItem
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class PagedResponseOfInvoiceData
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class PagedResponseOfInvoiceInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class PagedResponseOfOutboxInvoiceListItem
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class PagedResponseOfSystemUser
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -1717,6 +2881,16 @@ Namespace BienService
                 Me.RaisePropertyChanged("EmailAddress")
             End Set
         End Property
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class ProductType
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -1847,6 +3021,69 @@ Namespace BienService
         End Sub
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EnvelopeResponse)),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ResponseOfEnvelopeData
+        Inherits Response
+        
+        Private valueField As EnvelopeData
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As EnvelopeData
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
+    End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfExpenseReceipt
+    Inherits Response
+    Private valueField As ExpenseReceipt
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As ExpenseReceipt
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfHtmlViewResult
+    Inherits Response
+    Private valueField As HtmlViewResult
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As HtmlViewResult
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -1867,6 +3104,67 @@ Namespace BienService
             End Set
         End Property
     End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfListOfExpenseReceipt
+    Inherits Response
+    Private valueField() As ExpenseReceipt
+    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+    Public Property Value() As ExpenseReceipt()
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfListOfExpenseReceiptStatusInfo
+    Inherits Response
+    Private valueField() As ExpenseReceiptStatusInfo
+    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+    Public Property Value() As ExpenseReceiptStatusInfo()
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+    
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfListOfExpenseReceiptStatusWithLogInfo
+    Inherits Response
+    Private valueField() As ExpenseReceiptStatusWithLogInfo
+    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+    Public Property Value() As ExpenseReceiptStatusWithLogInfo()
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -1911,6 +3209,46 @@ Namespace BienService
         End Property
     End Class
 
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfPagedResponseOfExpenseReceipt
+    Inherits Response
+    Private valueField As PagedResponseOfExpenseReceipt
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As PagedResponseOfExpenseReceipt
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class ResponseOfSmsProviderInfoAttribute
+    Inherits Response
+    Private valueField As SmsProviderInfoAttribute
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As SmsProviderInfoAttribute
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -1922,6 +3260,50 @@ Namespace BienService
         Private valueField As TurmobResponse
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property Value() As TurmobResponse
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(TokenResponse))>  _
+    Public Class ResponseOfUserAccessToken
+        Inherits Response
+        
+        Private valueField As UserAccessToken
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As UserAccessToken
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+                Me.RaisePropertyChanged("Value")
+            End Set
+        End Property
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserVerificationInfoResult))>  _
+    Public Class ResponseOfUserVerificationInfo
+        Inherits Response
+        
+        Private valueField As UserVerificationInfo
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Value() As UserVerificationInfo
             Get
                 Return Me.valueField
             End Get
@@ -1985,6 +3367,73 @@ Public Class ServisSonuc
         RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
     End Sub
 End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Serializable()>  _
+    Public Class SmsMessageInformation
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Private subjectField As String
+        
+        Private toField As String
+        
+        Private bodyXsltIdentifierField As String
+        
+        Private smsAccountIdentifierField As String
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Subject() As String
+            Get
+                Return Me.subjectField
+            End Get
+            Set
+                Me.subjectField = value
+                Me.RaisePropertyChanged("Subject")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property [To]() As String
+            Get
+                Return Me.toField
+            End Get
+            Set
+                Me.toField = value
+                Me.RaisePropertyChanged("To")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property BodyXsltIdentifier() As String
+            Get
+                Return Me.bodyXsltIdentifierField
+            End Get
+            Set
+                Me.bodyXsltIdentifierField = value
+                Me.RaisePropertyChanged("BodyXsltIdentifier")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property SmsAccountIdentifier() As String
+            Get
+                Return Me.smsAccountIdentifierField
+            End Get
+            Set
+                Me.smsAccountIdentifierField = value
+                Me.RaisePropertyChanged("SmsAccountIdentifier")
+            End Set
+        End Property
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.SerializableAttribute(),  _
@@ -2054,6 +3503,16 @@ End Class
         End Sub
     End Class
 
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class SystemUserWithAlias
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -2107,6 +3566,106 @@ End Class
         
     End Class
 
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class TurmobResponse
+    Inherits MerkezBilgiSorguSonuc
+    Private fromDbField As Integer
+    Private lastQueryDateField As Date
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property FromDb() As Integer
+        Get
+            Return Me.fromDbField
+        End Get
+        Set
+            Me.fromDbField = value
+            Me.RaisePropertyChanged("FromDb")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+    Public Property LastQueryDate() As Date
+        Get
+            Return Me.lastQueryDateField
+        End Get
+        Set
+            Me.lastQueryDateField = value
+            Me.RaisePropertyChanged("LastQueryDate")
+        End Set
+    End Property
+End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class UserAccessToken
+        Inherits EntityCreateHistory
+        Private tokenField As String
+        Private expiresAtUtcField As Date
+        Private claimTextField As String
+        Private refreshTokenField As String
+        Private refreshExpiresAtUtcField As System.Nullable(Of Date)
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Token() As String
+            Get
+                Return Me.tokenField
+            End Get
+            Set
+                Me.tokenField = value
+                Me.RaisePropertyChanged("Token")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property ExpiresAtUtc() As Date
+            Get
+                Return Me.expiresAtUtcField
+            End Get
+            Set
+                Me.expiresAtUtcField = value
+                Me.RaisePropertyChanged("ExpiresAtUtc")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property ClaimText() As String
+            Get
+                Return Me.claimTextField
+            End Get
+            Set
+                Me.claimTextField = value
+                Me.RaisePropertyChanged("ClaimText")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property RefreshToken() As String
+            Get
+                Return Me.refreshTokenField
+            End Get
+            Set
+                Me.refreshTokenField = value
+                Me.RaisePropertyChanged("RefreshToken")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
+        Public Property RefreshExpiresAtUtc() As System.Nullable(Of Date)
+            Get
+                Return Me.refreshExpiresAtUtcField
+            End Get
+            Set
+                Me.refreshExpiresAtUtcField = value
+                Me.RaisePropertyChanged("RefreshExpiresAtUtc")
+            End Set
+        End Property
+    End Class
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -2141,6 +3700,16 @@ End Class
     Public Class UserVerificationInfoResult
         Inherits ResponseOfUserVerificationInfo
         
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class ViewResult
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
