@@ -31,7 +31,7 @@ Partial Public Class yemesepeti_red
                 Return
             End If
         ElseIf NorsatiaPaketId > 0 Then
-            NorsatiaPaketSync.GetInstance.PaketStatusDegistir(NorsatiaPaketId, NorsatiaPaketSync.Status.Reddedildi, nottext.Text, 0L)
+            NorsatiaPaketSync.GetInstance.SetStatus(NorsatiaPaketId, NorsatiaPaketSync.Status.Reddedildi, nottext.Text, 0L)
         End If
         DialogResult = DialogResult.OK
     End Sub

@@ -19,6 +19,175 @@ Namespace UyumIrsaliye
         End Sub
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class CustomerCreditInfo
+        Inherits EntityBaseInt
+        Private vknTcknField As String
+        
+        Private productField As String
+        Private typeIdField As Integer
+        Private contractStartDateField As System.Nullable(Of Date)
+        
+        Private contractEndDateField As System.Nullable(Of Date)
+        Private creditsField As Integer
+        Private maxFreeDateField As System.Nullable(Of Date)
+        Private lastBuyedQuantityField As Integer
+        Private isNeedToBuyField As Boolean
+        
+        Private isPrepaidField As Boolean
+        
+        Private tunedUsageField As Integer
+        Private calculatedCreditsField As Integer
+        Private quantityUnitEnumField As QuantityUnitType
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property VknTckn() As String
+            Get
+                Return Me.vknTcknField
+            End Get
+            Set
+                Me.vknTcknField = value
+                Me.RaisePropertyChanged("VknTckn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property Product() As String
+            Get
+                Return Me.productField
+            End Get
+            Set
+                Me.productField = value
+                Me.RaisePropertyChanged("Product")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property TypeId() As Integer
+            Get
+                Return Me.typeIdField
+            End Get
+            Set
+                Me.typeIdField = value
+                Me.RaisePropertyChanged("TypeId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=3)>  _
+        Public Property ContractStartDate() As System.Nullable(Of Date)
+            Get
+                Return Me.contractStartDateField
+            End Get
+            Set
+                Me.contractStartDateField = value
+                Me.RaisePropertyChanged("ContractStartDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
+        Public Property ContractEndDate() As System.Nullable(Of Date)
+            Get
+                Return Me.contractEndDateField
+            End Get
+            Set
+                Me.contractEndDateField = value
+                Me.RaisePropertyChanged("ContractEndDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property Credits() As Integer
+            Get
+                Return Me.creditsField
+            End Get
+            Set
+                Me.creditsField = value
+                Me.RaisePropertyChanged("Credits")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=6)>  _
+        Public Property MaxFreeDate() As System.Nullable(Of Date)
+            Get
+                Return Me.maxFreeDateField
+            End Get
+            Set
+                Me.maxFreeDateField = value
+                Me.RaisePropertyChanged("MaxFreeDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property LastBuyedQuantity() As Integer
+            Get
+                Return Me.lastBuyedQuantityField
+            End Get
+            Set
+                Me.lastBuyedQuantityField = value
+                Me.RaisePropertyChanged("LastBuyedQuantity")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
+        Public Property IsNeedToBuy() As Boolean
+            Get
+                Return Me.isNeedToBuyField
+            End Get
+            Set
+                Me.isNeedToBuyField = value
+                Me.RaisePropertyChanged("IsNeedToBuy")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
+        Public Property IsPrepaid() As Boolean
+            Get
+                Return Me.isPrepaidField
+            End Get
+            Set
+                Me.isPrepaidField = value
+                Me.RaisePropertyChanged("IsPrepaid")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
+        Public Property TunedUsage() As Integer
+            Get
+                Return Me.tunedUsageField
+            End Get
+            Set
+                Me.tunedUsageField = value
+                Me.RaisePropertyChanged("TunedUsage")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
+        Public Property CalculatedCredits() As Integer
+            Get
+                Return Me.calculatedCreditsField
+            End Get
+            Set
+                Me.calculatedCreditsField = value
+                Me.RaisePropertyChanged("CalculatedCredits")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
+        Public Property QuantityUnitEnum() As QuantityUnitType
+            Get
+                Return Me.quantityUnitEnumField
+            End Get
+            Set
+                Me.quantityUnitEnumField = value
+                Me.RaisePropertyChanged("QuantityUnitEnum")
+            End Set
+        End Property
+    End Class
+
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerInfo
         Inherits Object
@@ -103,6 +272,69 @@ Namespace UyumIrsaliye
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GenerateDocumentUrl", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class DocumentAccessInfo
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class EnvelopeData
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Private envelopeField() As Byte
+        
+        Private statusField As EnvelopeStatus
+        Private statusCodeField As Integer
+        
+        Private envelopeIdentifierField As String
+        <System.Xml.Serialization.XmlElementAttribute(DataType:="base64Binary", Order:=0)>  _
+        Public Property Envelope() As Byte()
+            Get
+                Return Me.envelopeField
+            End Get
+            Set
+                Me.envelopeField = value
+                Me.RaisePropertyChanged("Envelope")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property Status() As EnvelopeStatus
+            Get
+                Return Me.statusField
+            End Get
+            Set
+                Me.statusField = value
+                Me.RaisePropertyChanged("Status")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property StatusCode() As Integer
+            Get
+                Return Me.statusCodeField
+            End Get
+            Set
+                Me.statusCodeField = value
+                Me.RaisePropertyChanged("StatusCode")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property EnvelopeIdentifier() As String
+            Get
+                Return Me.envelopeIdentifierField
+            End Get
+            Set
+                Me.envelopeIdentifierField = value
+                Me.RaisePropertyChanged("EnvelopeIdentifier")
+            End Set
+        End Property
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -745,6 +977,16 @@ Namespace UyumIrsaliye
     Partial Public Class SystemUserFilterContext
     End Class
 
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class SystemUserWithAlias
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GetEDespatchUsersResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class SystemUsersResponse
     End Class
@@ -755,6 +997,75 @@ Namespace UyumIrsaliye
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GetAccessTokenResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class TokenResponse
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class UserAccessToken
+        Inherits EntityCreateHistory
+        Private tokenField As String
+        Private expiresAtUtcField As Date
+        Private claimTextField As String
+        Private refreshTokenField As String
+        Private refreshExpiresAtUtcField As System.Nullable(Of Date)
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Token() As String
+            Get
+                Return Me.tokenField
+            End Get
+            Set
+                Me.tokenField = value
+                Me.RaisePropertyChanged("Token")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property ExpiresAtUtc() As Date
+            Get
+                Return Me.expiresAtUtcField
+            End Get
+            Set
+                Me.expiresAtUtcField = value
+                Me.RaisePropertyChanged("ExpiresAtUtc")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property ClaimText() As String
+            Get
+                Return Me.claimTextField
+            End Get
+            Set
+                Me.claimTextField = value
+                Me.RaisePropertyChanged("ClaimText")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property RefreshToken() As String
+            Get
+                Return Me.refreshTokenField
+            End Get
+            Set
+                Me.refreshTokenField = value
+                Me.RaisePropertyChanged("RefreshToken")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
+        Public Property RefreshExpiresAtUtc() As System.Nullable(Of Date)
+            Get
+                Return Me.refreshExpiresAtUtcField
+            End Get
+            Set
+                Me.refreshExpiresAtUtcField = value
+                Me.RaisePropertyChanged("RefreshExpiresAtUtc")
+            End Set
+        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -778,6 +1089,38 @@ Namespace UyumIrsaliye
         End Property
         
     End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class UserVerificationInfo
+    Inherits WhoAmIInfo
+    Private isPortalAdminField As Boolean
+    
+    Private isWebServiceAdminField As Boolean
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property IsPortalAdmin() As Boolean
+        Get
+            Return Me.isPortalAdminField
+        End Get
+        Set
+            Me.isPortalAdminField = value
+            Me.RaisePropertyChanged("IsPortalAdmin")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+    Public Property IsWebServiceAdmin() As Boolean
+        Get
+            Return Me.isWebServiceAdminField
+        End Get
+        Set
+            Me.isWebServiceAdminField = value
+            Me.RaisePropertyChanged("IsWebServiceAdmin")
+        End Set
+    End Property
+End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
      System.SerializableAttribute(),  _

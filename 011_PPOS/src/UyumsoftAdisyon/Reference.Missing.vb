@@ -442,6 +442,289 @@ Namespace UyumsoftAdisyon
         End Sub
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerCreditInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityCreateHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public Class EntityBaseInt
+        Inherits EntityBase
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public MustInherit Class EntityCreateHistory
+        Inherits EntityBaseInt
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation))>  _
+    Public MustInherit Class EntityUpdatedHistory
+        Inherits EntityCreateHistory
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ExpenseReceipt
+        Inherits EntityUpdatedHistory
+        
+        Private documentIdField As String
+        
+        Private expenseReceiptNumberField As String
+        
+        Private issueDateField As System.Nullable(Of Date)
+        
+        Private typeEnumField As ExpenseReceiptType
+        Private statusField As Integer
+        
+        Private statusEnumField As ExpenseReceiptStatus
+        
+        Private targetTitleField As String
+        
+        Private targetVknTcknField As String
+        
+        Private documentCurrencyCodeField As String
+        Private payableAmountField As Decimal
+        
+        Private taxAmountField As Decimal
+        
+        Private localDocumentIdField As String
+        
+        Private isArchivedField As Boolean
+        
+        Private signedDateField As System.Nullable(Of Date)
+        
+        Private hashField As String
+        
+        Private isImportedField As Boolean
+        
+        Private isVerifiedField As Boolean
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property DocumentId() As String
+            Get
+                Return Me.documentIdField
+            End Get
+            Set
+                Me.documentIdField = value
+                Me.RaisePropertyChanged("DocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property ExpenseReceiptNumber() As String
+            Get
+                Return Me.expenseReceiptNumberField
+            End Get
+            Set
+                Me.expenseReceiptNumberField = value
+                Me.RaisePropertyChanged("ExpenseReceiptNumber")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=2)>  _
+        Public Property IssueDate() As System.Nullable(Of Date)
+            Get
+                Return Me.issueDateField
+            End Get
+            Set
+                Me.issueDateField = value
+                Me.RaisePropertyChanged("IssueDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property TypeEnum() As ExpenseReceiptType
+            Get
+                Return Me.typeEnumField
+            End Get
+            Set
+                Me.typeEnumField = value
+                Me.RaisePropertyChanged("TypeEnum")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property Status() As Integer
+            Get
+                Return Me.statusField
+            End Get
+            Set
+                Me.statusField = value
+                Me.RaisePropertyChanged("Status")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property StatusEnum() As ExpenseReceiptStatus
+            Get
+                Return Me.statusEnumField
+            End Get
+            Set
+                Me.statusEnumField = value
+                Me.RaisePropertyChanged("StatusEnum")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
+        Public Property TargetTitle() As String
+            Get
+                Return Me.targetTitleField
+            End Get
+            Set
+                Me.targetTitleField = value
+                Me.RaisePropertyChanged("TargetTitle")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property TargetVknTckn() As String
+            Get
+                Return Me.targetVknTcknField
+            End Get
+            Set
+                Me.targetVknTcknField = value
+                Me.RaisePropertyChanged("TargetVknTckn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
+        Public Property DocumentCurrencyCode() As String
+            Get
+                Return Me.documentCurrencyCodeField
+            End Get
+            Set
+                Me.documentCurrencyCodeField = value
+                Me.RaisePropertyChanged("DocumentCurrencyCode")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
+        Public Property PayableAmount() As Decimal
+            Get
+                Return Me.payableAmountField
+            End Get
+            Set
+                Me.payableAmountField = value
+                Me.RaisePropertyChanged("PayableAmount")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
+        Public Property TaxAmount() As Decimal
+            Get
+                Return Me.taxAmountField
+            End Get
+            Set
+                Me.taxAmountField = value
+                Me.RaisePropertyChanged("TaxAmount")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
+        Public Property LocalDocumentId() As String
+            Get
+                Return Me.localDocumentIdField
+            End Get
+            Set
+                Me.localDocumentIdField = value
+                Me.RaisePropertyChanged("LocalDocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
+        Public Property IsArchived() As Boolean
+            Get
+                Return Me.isArchivedField
+            End Get
+            Set
+                Me.isArchivedField = value
+                Me.RaisePropertyChanged("IsArchived")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=13)>  _
+        Public Property SignedDate() As System.Nullable(Of Date)
+            Get
+                Return Me.signedDateField
+            End Get
+            Set
+                Me.signedDateField = value
+                Me.RaisePropertyChanged("SignedDate")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
+        Public Property Hash() As String
+            Get
+                Return Me.hashField
+            End Get
+            Set
+                Me.hashField = value
+                Me.RaisePropertyChanged("Hash")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=15)>  _
+        Public Property IsImported() As Boolean
+            Get
+                Return Me.isImportedField
+            End Get
+            Set
+                Me.isImportedField = value
+                Me.RaisePropertyChanged("IsImported")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=16)>  _
+        Public Property IsVerified() As Boolean
+            Get
+                Return Me.isVerifiedField
+            End Get
+            Set
+                Me.isVerifiedField = value
+                Me.RaisePropertyChanged("IsVerified")
+            End Set
+        End Property
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ExtensionDataObject
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.SerializableAttribute(),
      System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>
@@ -466,6 +749,264 @@ Namespace UyumsoftAdisyon
         Koop = 8
         Diger = 9
     End Enum
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class GuestCheck
+        Inherits EntityUpdatedHistory
+        Private createDateUtcField As Date
+        
+        Private documentIdField As String
+        
+        Private guestCheckNumberField As String
+        Private issueDateField As System.Nullable(Of Date)
+        Private statusField As Integer
+        
+        Private statusEnumField As GuestCheckStatus
+        
+        Private targetTitleField As String
+        
+        Private targetVknTcknField As String
+        
+        Private serverField As String
+        
+        Private tableField As String
+        
+        Private documentCurrencyCodeField As String
+        Private payableAmountField As Decimal
+        
+        Private taxAmountField As Decimal
+        Private localDocumentIdField As String
+        
+        Private isArchivedField As Boolean
+        
+        Private signedDateField As System.Nullable(Of Date)
+        
+        Private hashField As String
+        
+        Private isImportedField As Boolean
+        
+        Private tableOpenDateField As System.Nullable(Of Date)
+        
+        Private tableCloseDateField As System.Nullable(Of Date)
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property CreateDateUtc() As Date
+            Get
+                Return Me.createDateUtcField
+            End Get
+            Set
+                Me.createDateUtcField = value
+                Me.RaisePropertyChanged("CreateDateUtc")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property DocumentId() As String
+            Get
+                Return Me.documentIdField
+            End Get
+            Set
+                Me.documentIdField = value
+                Me.RaisePropertyChanged("DocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property GuestCheckNumber() As String
+            Get
+                Return Me.guestCheckNumberField
+            End Get
+            Set
+                Me.guestCheckNumberField = value
+                Me.RaisePropertyChanged("GuestCheckNumber")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=3)>  _
+        Public Property IssueDate() As System.Nullable(Of Date)
+            Get
+                Return Me.issueDateField
+            End Get
+            Set
+                Me.issueDateField = value
+                Me.RaisePropertyChanged("IssueDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property Status() As Integer
+            Get
+                Return Me.statusField
+            End Get
+            Set
+                Me.statusField = value
+                Me.RaisePropertyChanged("Status")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property StatusEnum() As GuestCheckStatus
+            Get
+                Return Me.statusEnumField
+            End Get
+            Set
+                Me.statusEnumField = value
+                Me.RaisePropertyChanged("StatusEnum")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
+        Public Property TargetTitle() As String
+            Get
+                Return Me.targetTitleField
+            End Get
+            Set
+                Me.targetTitleField = value
+                Me.RaisePropertyChanged("TargetTitle")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property TargetVknTckn() As String
+            Get
+                Return Me.targetVknTcknField
+            End Get
+            Set
+                Me.targetVknTcknField = value
+                Me.RaisePropertyChanged("TargetVknTckn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
+        Public Property Server() As String
+            Get
+                Return Me.serverField
+            End Get
+            Set
+                Me.serverField = value
+                Me.RaisePropertyChanged("Server")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
+        Public Property Table() As String
+            Get
+                Return Me.tableField
+            End Get
+            Set
+                Me.tableField = value
+                Me.RaisePropertyChanged("Table")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
+        Public Property DocumentCurrencyCode() As String
+            Get
+                Return Me.documentCurrencyCodeField
+            End Get
+            Set
+                Me.documentCurrencyCodeField = value
+                Me.RaisePropertyChanged("DocumentCurrencyCode")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
+        Public Property PayableAmount() As Decimal
+            Get
+                Return Me.payableAmountField
+            End Get
+            Set
+                Me.payableAmountField = value
+                Me.RaisePropertyChanged("PayableAmount")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
+        Public Property TaxAmount() As Decimal
+            Get
+                Return Me.taxAmountField
+            End Get
+            Set
+                Me.taxAmountField = value
+                Me.RaisePropertyChanged("TaxAmount")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=13)>  _
+        Public Property LocalDocumentId() As String
+            Get
+                Return Me.localDocumentIdField
+            End Get
+            Set
+                Me.localDocumentIdField = value
+                Me.RaisePropertyChanged("LocalDocumentId")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
+        Public Property IsArchived() As Boolean
+            Get
+                Return Me.isArchivedField
+            End Get
+            Set
+                Me.isArchivedField = value
+                Me.RaisePropertyChanged("IsArchived")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=15)>  _
+        Public Property SignedDate() As System.Nullable(Of Date)
+            Get
+                Return Me.signedDateField
+            End Get
+            Set
+                Me.signedDateField = value
+                Me.RaisePropertyChanged("SignedDate")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=16)>  _
+        Public Property Hash() As String
+            Get
+                Return Me.hashField
+            End Get
+            Set
+                Me.hashField = value
+                Me.RaisePropertyChanged("Hash")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=17)>  _
+        Public Property IsImported() As Boolean
+            Get
+                Return Me.isImportedField
+            End Get
+            Set
+                Me.isImportedField = value
+                Me.RaisePropertyChanged("IsImported")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=18)>  _
+        Public Property TableOpenDate() As System.Nullable(Of Date)
+            Get
+                Return Me.tableOpenDateField
+            End Get
+            Set
+                Me.tableOpenDateField = value
+                Me.RaisePropertyChanged("TableOpenDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=19)>  _
+        Public Property TableCloseDate() As System.Nullable(Of Date)
+            Get
+                Return Me.tableCloseDateField
+            End Get
+            Set
+                Me.tableCloseDateField = value
+                Me.RaisePropertyChanged("TableCloseDate")
+            End Set
+        End Property
+    End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class GuestCheckData
@@ -740,6 +1281,16 @@ Namespace UyumsoftAdisyon
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class QuantityType
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class QuantityUnitType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
