@@ -49,6 +49,7 @@ namespace CashRegister
         public int TimeOutMilliseconds { get; set; } = 300000;
         public Func<string, bool, bool> HoldUp { get; set; } = null;
         public Func<string, bool> HasDb { get; set; } = null;
+        public Func<string, string, string, bool> AskChoice { get; set; } = null;
         public Action<string> ChangeWaitingMessage { get; set; } = null;
         public Action<string, string> ReceiptDocumentNumberSet { get; set; } = null;
         public Func<decimal, decimal> Roundding { get; set; } = null;

@@ -30,7 +30,7 @@ Imports System.IO.Pipes
 Partial Public Class AnaFrm
     Inherits System.Windows.Forms.Form
 
-    Private Property _eCallerIdDinleyici As UDPer
+    Private WithEvents _eCallerIdDinleyici As UDPer ' WithEvents as in the left-out AnaFrm.4.vb: UdepNumaraGeldi handles its NumaraGeldi
 
     Private Sub WorkerYaz_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles WorkerYaz.DoWork
 

@@ -146,7 +146,7 @@ Public Class BekoMain
     ''' figures back and stores them. It returns True only when the receipt is finished and
     ''' saved, or when a void document is printed.
     ''' </summary>
-    Public Function Fis(belgeTipi As BelgeTipi) As Boolean Implements IKasa.Fis
+    Public Function Fis(belgeTipi As BelgeTipi) As Boolean
         Dim puanlariKasadaGoster As Boolean = False
         Try
             ' Input stays blocked during device calls. The Finally block always enables it
@@ -421,7 +421,7 @@ Public Class BekoMain
                         ' The subtotal discount is the customer discount plus the payment
                         ' discount plus the negative lines plus GetPuanTotal. For example, 2 +
                         ' 1 + 5 + 0 gives 8.
-                        Dim altToplam As Decimal = (Pos_ekrani.CariIndirimTutari + Pos_ekrani.Toplamlar.GetTahsilatIndirimiTotal + puanIndirimi + Pos_ekrani.Toplamlar.GetPuanTotal)
+                        Dim altToplam As Decimal = (Pos_ekrani.Toplamlar.CariIndirimTutari + Pos_ekrani.Toplamlar.GetTahsilatIndirimiTotal + puanIndirimi + Pos_ekrani.Toplamlar.GetPuanTotal)
                         ' burada artık kasadaki endt değeri ile görüyoruz
                         ' indirimi düşerek
                         If altToplam > 0 Then
@@ -776,7 +776,7 @@ nakitbitti:
     ''' Shows the message with strerror's text for drm, where "OK" is shown as empty. It always
     ''' returns True.
     ''' </summary>
-    Public Function HataGosterCiksinMi(hata As String, Optional drm As ARStatus = 0) As Boolean Implements IKasa.HataGosterCiksinMi
+    Public Function HataGosterCiksinMi(hata As String, Optional drm As ARStatus = 0) As Boolean
         Dim error_msg As String = _beko.strerror(drm)
         If error_msg.ToUpper = "OK" Then
             error_msg = ""
@@ -790,7 +790,7 @@ nakitbitti:
         Return True
     End Function
 
-    Public Function Sor(soru As String, sFprmat As String) As Boolean Implements IKasa.Sor
+    Public Function Sor(soru As String, sFprmat As String) As Boolean
         Return Sabitler.SorSoru(soru, "Beko", sFprmat, True, False, True)
     End Function
 
@@ -816,7 +816,7 @@ nakitbitti:
         ' Maps each VAT rate to the register's vat id. Hashtable.Add throws if two rates are
         ' equal.
         Dim perak As New Hashtable
-        For s = 0 To kdvTable.vat_count - 1
+        For s As Integer = 0 To kdvTable.vat_count - 1
             perak.Add(Sabitler.CDec_(kdvTable.vat(s).vatRate), kdvTable.vat(s).vatId)
         Next
 

@@ -5,6 +5,9 @@
 Public Class BosEfaturaFirmasi
     Implements IEfatura
 
+    ''' <summary>HResult of the exception that made FactoryEFatura.InstanceKotrol fall back to this provider.</summary>
+    Public ErrorMessage As Integer
+
     Public Function SendFatura(fis As Long, firmaAlias As String) As EbelgeDonus Implements IEfatura.SendFatura
         Return Nothing
     End Function

@@ -23,23 +23,23 @@ Public Class CreateXml
     ''' document type, then builds from the receipt id. Fatura and Arsiv use FisToStok, Irsaliye
     ''' uses Siparis, and Adisyon uses PosQueue.
     ''' </summary>
-    Public Function Fatura(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As EFaturaUtil.XmlDonus
-        Dim belgeNo As String = FactoryFatura.BelgeNoSabiti(gonderici, EbelgeTuru.EFatura)
+    Public Function Fatura(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As Utility.XmlDonus
+        Dim belgeNo As String = FactoryFatura.BelgeNoSabiti(gonderici, EbelgeTuru.Fatura)
         Return New EFaturaUtil.Xml(fisId, belgeNo, BelgeOlusturmaTipi.FisToStok, gonderici).GetXmlFatura()
     End Function
 
-    Public Function Irsaliye(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As EFaturaUtil.XmlDonus
-        Dim belgeNo As String = FactoryFatura.BelgeNoSabiti(gonderici, EbelgeTuru.EIrsaliye)
+    Public Function Irsaliye(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As Utility.XmlDonus
+        Dim belgeNo As String = FactoryFatura.BelgeNoSabiti(gonderici, EbelgeTuru.Irsaliye)
         Return New EFaturaUtil.Xml(fisId, belgeNo, BelgeOlusturmaTipi.Siparis, gonderici).IrsaliyeGetXml()
     End Function
 
-    Public Function Arsiv(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As EFaturaUtil.XmlDonus
-        Dim belgeNo As String = FactoryFatura.BelgeNoSabiti(gonderici, EbelgeTuru.EArsiv)
+    Public Function Arsiv(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As Utility.XmlDonus
+        Dim belgeNo As String = FactoryFatura.BelgeNoSabiti(gonderici, EbelgeTuru.Arsiv)
         Return New EFaturaUtil.Xml(fisId, belgeNo, BelgeOlusturmaTipi.FisToStok, gonderici).GetXmlArsiv()
     End Function
 
-    Public Function Adisyon(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As EFaturaUtil.XmlDonus
-        Dim belgeNo As String = FactoryFatura.BelgeNoSabiti(gonderici, EbelgeTuru.EAdisyon)
+    Public Function Adisyon(fisId As Long, gonderici As EFaturaUtil.GondericiInfo) As Utility.XmlDonus
+        Dim belgeNo As String = FactoryFatura.BelgeNoSabiti(gonderici, EbelgeTuru.Adisyon)
         Return New EFaturaUtil.Xml(fisId, belgeNo, BelgeOlusturmaTipi.PosQueue, gonderici).GetXmlAdisyon()
     End Function
 

@@ -128,7 +128,7 @@ Public Class InternetConnection
                 Using pingsender = New Net.NetworkInformation.Ping
                     ' Any exception, such as a failed name lookup, counts as no connection. The
                     ' ping blocks the caller for up to the timeout.
-                    Dim chk = pingsender.Send("www.google.com.tr", timeout)
+                    Dim chk = pingsender.Send(Configuration.ConfigurationManager.AppSettings("PingAdresi"), timeout)
                     result = (chk.Status = Net.NetworkInformation.IPStatus.Success)
                 End Using
             Catch

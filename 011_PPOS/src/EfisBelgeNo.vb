@@ -8,7 +8,7 @@ Partial Module EfisBelgeNo
     ''' FIS_TIPI is not 3, 4, 5 or 8.
     ''' </summary>
     Public Function GetEBelgeFisNo(valueArray As Hashtable, toplamlar As Toplamlar) As String
-        If (FactoryFatura.GetInstance.Gonderici.EFis = False) OrElse YazarKasaUtil.Marka <> YazarKasaUtil.YazarkasaMarka.Yok Then _
+        If (FactoryFatura.GetInstance.Gonderici.EFis = False) OrElse YazarKasaUtil.Marka <> YazarKasaUtil.Markalar.None Then _
             Return ""
 
         Dim Id As Long = Sabitler.Conv.Clng_(valueArray("ID"), 0L)
@@ -52,5 +52,14 @@ Partial Module EfisBelgeNo
         End If
 
         Return GetEfisSeriNo(valueArray, FisTipi, vergiNo)
+    End Function
+
+    ' Written from its callers (GetEBelgeFisNo, ManageSybenoMobil.2.vb): returns the statement that
+    ' numbers the receipt, queued in the same save with FOREGEN_KEY standing for the receipt's ID. As
+    ' in PosEfisBelgeNo, type 3 takes the e-invoice series and types 4, 5 and 8 the e-archive series.
+    Public Function GetEfisSeriNo(valueArray As Hashtable, fisTipi As Integer, vergiNo As String) As String
+        If fisTipi = 3 Then Return $"EXEC E_BELGE_NO_VER @ID=FOREGEN_KEY, @SEGUNCES='{ESeriNolar.Efatura}'"
+        If fisTipi = 4 OrElse fisTipi = 5 OrElse fisTipi = 8 Then Return $"EXEC E_BELGE_NO_VER @ID=FOREGEN_KEY, @SEGUNCES='{ESeriNolar.Earsiv}'"
+        Return ""
     End Function
 End Module

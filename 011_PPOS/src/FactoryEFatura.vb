@@ -47,11 +47,11 @@ Public Class FactoryEFatura
     ''' </summary>
     Private Shared Function SeriNo(ByVal tip As String) As String
 
-        If tip = Utility.ConstEBelge.GetInstance.EarsivStringi AndAlso Sabitler.EarsivSerileri.Count > 0 Then
-            Return Sabitler.EarsivSerileri.Item(0)
+        If tip = Utility.ConstEBelge.GetInstance.EarsivStringi AndAlso FactoryFatura.GetInstance.Gonderici.ArsivSerileri.Count > 0 Then
+            Return FactoryFatura.GetInstance.Gonderici.ArsivSerileri.Item(0)
 
-        ElseIf tip = Utility.ConstEBelge.GetInstance.EfaturaStringi AndAlso Sabitler.EfaturaSerileri.Count > 0 Then
-            Return Sabitler.EfaturaSerileri.Item(0)
+        ElseIf tip = Utility.ConstEBelge.GetInstance.EfaturaStringi AndAlso FactoryFatura.GetInstance.Gonderici.FaturaSerileri.Count > 0 Then
+            Return FactoryFatura.GetInstance.Gonderici.FaturaSerileri.Item(0)
         End If
 
         Return String.Empty
@@ -74,7 +74,7 @@ Public Class FactoryEFatura
     ''' Receipt mode always uses Bien and ignores the stored E_FATURA_FIRMA value.
     ''' </summary>
     Public Sub New()
-        If Sabitler.EConst.Fis Then
+        If FactoryFatura.GetInstance.Gonderici.EFis Then
             Firma = Utility.Enumlar.Firmalar.Bien
         Else
             Dim sql = "SELECT E_FATURA_FIRMA FROM FIRMASABITLERI"
@@ -91,28 +91,28 @@ Public Class FactoryEFatura
         Try
             Select Case Firma
                 Case Utility.Enumlar.Firmalar.DigitalPlanet
-                    Return DigitalPlanet.GetInstance
+                    Return DigitalPlanet.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.Edm
-                    Return Edm.GetInstance
+                    Return Edm.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.TurkKep
-                    Return TurkKep.GetInstance
+                    Return TurkKep.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.KolaySoft
-                    Return KolaySoft.GetInstance
+                    Return KolaySoft.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.Uyumsoft
-                    Return Uyumsoft.GetInstance
+                    Return Uyumsoft.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.Bien
-                    Return Bien.GetInstance
+                    Return Bien.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.Super
-                    Return Super.GetInstance
+                    Return Super.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Else
-                    Return DigitalPlanet.GetInstance
+                    Return DigitalPlanet.GetInstance(FactoryFatura.GetInstance.Gonderici)
             End Select
         Catch ex As Exception
 
@@ -132,28 +132,28 @@ Public Class FactoryEFatura
         Try
             Select Case Firma
                 Case Utility.Enumlar.Firmalar.DigitalPlanet
-                    Return DigitalPlanet.GetInstance
+                    Return DigitalPlanet.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.Edm
-                    Return Edm.GetInstance
+                    Return Edm.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.TurkKep
-                    Return TurkKep.GetInstance
+                    Return TurkKep.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.KolaySoft
-                    Return KolaySoft.GetInstance
+                    Return KolaySoft.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.Uyumsoft
-                    Return Uyumsoft.GetInstance
+                    Return Uyumsoft.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.Bien
-                    Return Bien.GetInstance
+                    Return Bien.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Utility.Enumlar.Firmalar.Super
-                    Return Super.GetInstance
+                    Return Super.GetInstance(FactoryFatura.GetInstance.Gonderici)
 
                 Case Else
-                    Return DigitalPlanet.GetInstance
+                    Return DigitalPlanet.GetInstance(FactoryFatura.GetInstance.Gonderici)
             End Select
         Catch ex As Exception
             Return New BosEfaturaFirmasi() With {.ErrorMessage = ex.HResult}

@@ -72,7 +72,7 @@ Public Class GenericCashRegister
         model.MeasureEnabled = String.Equals(Configuration.ConfigurationManager.AppSettings("landedorOlcum"), "true", StringComparison.OrdinalIgnoreCase)
         model.AppFolder = Application.StartupPath
 
-        model.LoginModel = New LoginModel(YazarKasaUtil.KasiyerId,
+        model.LoginModel = New CashRegister.LoginModel(YazarKasaUtil.KasiyerId,
                                           YazarKasaUtil.KasiyerAd,
                                           YazarKasaUtil.KasiyerSifre,
                                           YazarKasaUtil.SuperSifre)

@@ -181,4 +181,12 @@ Public Class KolaySoft
 
     End Function
 
+    ' joined from KolaySoft.vb (left-out copy)
+    ''' <summary>
+    ''' Returns Nothing, which SendEFatura counts as a failed attempt and retries.
+    ''' </summary>
+    Public Function SendIrsaliye(fis As Long, firmaAlias As String) As EbelgeDonus Implements IEfatura.SendIrsaliye
+        Return Nothing
+    End Function
+
 End Class

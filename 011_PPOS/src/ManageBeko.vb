@@ -33,7 +33,7 @@ Public Class ManageBeko
     ''' its access token is empty or it reports itself expired. It is shared by every call made on
     ''' the instance.
     ''' </summary>
-    Private _loginResponse As LoginResponse
+    Private _loginResponse As CashRegister.Beko.Cloud.LoginResponse
     ''' <summary>
     ''' Backing store for GetInstance. The instance is built on first access, and every later read
     ''' returns that same object.
@@ -491,7 +491,7 @@ Public Class ManageBeko
     ''' body to the token endpoint. It returns the parsed LoginResponse, or Nothing on a non-2xx
     ''' status or an exception. Storing the result is left to LoginAsync.
     ''' </summary>
-    Public Async Function _postApiLogin() As Task(Of LoginResponse)
+    Public Async Function _postApiLogin() As Task(Of CashRegister.Beko.Cloud.LoginResponse)
         Dim resultString As String = String.Empty
         Try
             Using client As New HttpClient()
@@ -506,7 +506,7 @@ Public Class ManageBeko
                     Log.GetInstance.Log("Auth Fail: " & response.StatusCode & " - " & resultString)
                     Return Nothing
                 End If
-                Dim result = JsonConvert.DeserializeObject(Of LoginResponse)(resultString)
+                Dim result = JsonConvert.DeserializeObject(Of CashRegister.Beko.Cloud.LoginResponse)(resultString)
                 Return result
             End Using
         Catch ex As Exception

@@ -599,10 +599,10 @@ Public Class ManageInpos
             MapperPosSatirToCashRegister.MapBelge(belgeTipi, receipt, False, False)
         End If
 
-        Dim odeme1 = New InposMobil.Sale() With {.Items = New List(Of Item)}
+        Dim odeme1 = New InposMobil.Sale() With {.Items = New List(Of InposMobil.Item)}
         ' Receipt lines are copied one to one, with DepId going into Section.
         For Each dto In receipt.Items
-            Dim localItem As New Item
+            Dim localItem As New InposMobil.Item
             localItem.Name = dto.Name
             localItem.UnitPrice = dto.Price
             localItem.Vat = dto.Vat
@@ -648,5 +648,17 @@ Public Class ManageInpos
         Dim posStr = Await _postApi(Of String)("/api/deleteOrder", obje)
         Return True
     End Function
+
+    ''' <summary>
+    ''' Request body that carries one order id, e.g. {"id":"..."} for deleteOrder.
+    ''' </summary>
+    Private Class a(Of T)
+        <JsonProperty("id")>
+        Public Property Id As T
+
+        Public Sub New(id As T)
+            Me.Id = id
+        End Sub
+    End Class
 
 End Class

@@ -537,7 +537,7 @@ Public Class ManagePelnovanCloud
             inputModel.Adres = secilenCari.AdresString
             inputModel.MusteriAd = secilenCari.Ad
         End If
-        MapBelgeData(fis, inputModel, fisModeli, True)
+        MapperPosSatirToCashRegister.MapBelgeData(fis, inputModel, fisModeli, True)
         Dim sale As New CashRegister.Pelnovan507.Sale
         CashRegister.Pelnovan507.PelnovanMapper.MapCloud(sale, fisModeli)
         Dim json = New PelnovanCloud.PelnovanCloudSale With {.Request = New PelnovanCloud.Request With {.Sale = sale}}
@@ -595,7 +595,7 @@ Public Class ManagePelnovanCloud
                 inputModel.Adres = secilenCari.AdresString
                 inputModel.MusteriAd = secilenCari.Ad
             End If
-            MapBelge(inputModel, fisModeli, False, True)
+            MapperPosSatirToCashRegister.MapBelge(inputModel, fisModeli, False, True)
             Dim sale As New CashRegister.Pelnovan507.Sale
             CashRegister.Pelnovan507.PelnovanMapper.MapCloud(sale, fisModeli)
             Dim json = New PelnovanCloud.PelnovanCloudSale With {.Request = New PelnovanCloud.Request With {.Sale = sale}}

@@ -21,7 +21,7 @@ Public Class MobilKasaManage
 	End Sub
 	Public Function HasMobilKasa() As Boolean
 
-		Return Not Extensions.ExEmptyList(Sabitler.MobilPosList)
+		Return Not Sabitler.MobilPosList.ExEmptyList()
 	End Function
 	''' <summary>
 	''' An id of 0, no terminals or no matching open-bill row all return True. Every terminal gets
@@ -90,7 +90,7 @@ Public Class MobilKasaManage
 		Try
 			Await gorev
 		Catch ex As Exception
-			Log.GetInstance.Log(ex.Message, $"MobilPosaGonder_{kasaAdi}")
+			Utility.Log.GetInstance.Log(ex.Message, $"MobilPosaGonder_{kasaAdi}")
 		End Try
 
 

@@ -18,7 +18,7 @@ Public Class MySoftFaturaM
     Public Sub New(gonderici As GondericiInfo)
         _gonderici = gonderici
         If _tempPah.ExEmpty Then
-            _tempPah = Path.Combine(EBelgeConsts.GetInstance.Klasor, "Temp")
+            _tempPah = Path.Combine(EFaturaUtil.EBelgeConsts.GetInstance.Klasor, "Temp")
         End If
     End Sub
 

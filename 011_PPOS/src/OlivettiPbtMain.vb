@@ -1,4 +1,3 @@
-Imports Utility.Sabitler
 
 Public Class OlivettiPbtMain
     Dim _olivettiInstanceKontrol As Boolean = False

@@ -42,6 +42,12 @@ Partial Public Class PaketServisFrm
                 ' The translated base title is captured once. Later BaslikTextSet calls then build
                 ' on it instead of on the previous combined text.
                 _baslik = FK_PAKET_SERVIS.Text
+                ' joined from PaketServisFrm.2.vb (left-out copy): the print item and its separator go
+                ' together when the user lacks the Adisyon permission.
+                If Not Sabitler.Yetki.Adisyon Then
+                    SECILENLERE_ADISYON_YAZDIR_TT.Visible = False
+                    SECILENLERE_ADISYON_YAZDIR.Visible = False
+                End If
                 BaslikTextSet()
 
                 MenuDil()
@@ -455,6 +461,10 @@ Partial Public Class PaketServisFrm
         YENILE.Text = Sabitler.Dil.Cevir("YENILE")
         FK_FIS_ICERIGI.Text = Sabitler.Dil.Cevir("FIS_ICERIGI")
         YEMEK_SEPETI_TESLIM_EDILDI.Text = Sabitler.Dil.Cevir("YEMEK_SEPETI_TESLIM_EDILDI")
+        ' joined from PaketServisFrm.2.vb (left-out copy): captions of the courier and print items
+        KURYE_CAGIR.Text = Sabitler.Dil.Cevir("KURYE_CAGIR", True)
+        KASAYA_NAKIT_YAZDIR.Text = Sabitler.Dil.Cevir("KASAYA_NAKIT_YAZDIR", False)
+        SECILENLERE_ADISYON_YAZDIR.Text = Sabitler.Dil.Cevir("SECILENLERE_ADISYON_YAZDIR", False)
 
 
     End Sub
@@ -1437,6 +1447,11 @@ Partial Public Class PaketServisFrm
     End Function
 
     Private Sub SAG_MENU_Paint(sender As Object, e As PaintEventArgs) Handles SAG_MENU.Paint
+        ' joined from QUALALIA/PaketServisFrm.2.vb: the cash-receipt item shows only for a generic
+        ' register brand and an online order (ENT_ONLINE_MI), together with its separator.
+        Dim nakitGorunur = YazarKasaUtil.Marka.IsGeneric AndAlso Sabitler.DblLocal.Has("EXEC ENT_ONLINE_MI @ID=" & _getActiveRowId, True, 120, "LOCAL")
+        KASAYA_NAKIT_YAZDIR.Visible = nakitGorunur
+        KASAYA_NAKIT_YAZDIR_TIRE.Visible = nakitGorunur
         ' The slip item is shown only while amounts are visible, because printing needs TUTAR.
         If PAKET_SERVIS_GW.Columns.Contains(PAKET_SERVIS_GW.Columns("TUTAR")) Then
             FK_FIS_ICERIGI.Visible = True
@@ -1518,4 +1533,100 @@ Partial Public Class PaketServisFrm
     ''' </summary>
     Private _baslik As String
     Private _tempPaketci As Long
+    ' joined from QUALALIA/PaketServisFrm.vb and QUALALIA/PaketServisFrm.2.vb (left-out copies):
+    ' the handlers of the courier and print items
+
+    ''' <summary>
+    ''' Calls a courier for every ticked row with status 1 or 2 for which ENT_YOLDA_CEVAP_YOLLANIRMI
+    ''' answers; then reloads the grid.
+    ''' </summary>
+    Private Sub KURYE_CAGIR_Click(sender As Object, e As EventArgs) Handles KURYE_CAGIR.Click
+        For i As Integer = 0 To PAKET_SERVIS_GW.RowCount - 1
+            Dim row As DataRow = PAKET_SERVIS_GW.GetDataRow(i)
+            If IsNothing(row) Then Continue For
+            If Sabitler.CBool_(row("SECIM"), False) Then
+                Dim posGecici = Sabitler.Clng_(row("ID"), 0)
+                Dim paketDurumu = Sabitler.CInt_(row("POS_PAKET_DURUMU_ID"), 0)
+                If paketDurumu = 1 OrElse paketDurumu = 2 Then
+                    If Sabitler.DblLocal.Has("EXEC ENT_YOLDA_CEVAP_YOLLANIRMI @ID=" & posGecici, True, 120, "LOCAL") Then KuryeCagir(row, posGecici)
+                End If
+            End If
+        Next
+        Listele()
+    End Sub
+
+    ''' <summary>
+    ''' Only platform orders (ENT_FIRMA_ID above 0): the local row gets status 8 first, then the
+    ''' platform is asked for a courier in the background.
+    ''' </summary>
+    Private Sub KuryeCagir(row As DataRow, posGecici As Long)
+        Dim entFirmaId = Sabitler.Clng_(row("ENT_FIRMA_ID"), 0)
+        If entFirmaId > 0 Then
+            Dim entId = row("ENT_ID").ToString
+            Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET POS_PAKET_DURUMU=8 WHERE ID=" & posGecici, True)
+            Task.Run(Async Function()
+                         Await ManageEntegrasyon.GetInstance.KuryeCagir(entFirmaId, entId)
+                     End Function)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' ID of the focused row, 0 when nothing is focused.
+    ''' </summary>
+    Private ReadOnly Property _getActiveRowId As Long
+        Get
+            Dim drw As DataRow = PAKET_SERVIS_GW.GetDataRow(PAKET_SERVIS_GW.FocusedRowHandle)
+            If IsNothing(drw) Then Return 0
+            Return Sabitler.Clng_(drw("ID"), 0)
+        End Get
+    End Property
+
+    Private Sub KASAYA_NAKIT_YAZDIR_Click(sender As Object, e As EventArgs) Handles KASAYA_NAKIT_YAZDIR.Click
+        Dim id = _getActiveRowId
+        If id = 0 Then Return
+        GenericCashRegister.GetInstance.PirintCash(id)
+        Listele()
+    End Sub
+
+    ''' <summary>
+    ''' Removes the order's open receipt from every registered mobile POS, one after the other.
+    ''' </summary>
+    Private Async Function MobilKasalardanFisiSil(id As Long) As Task
+        If id = 0 Then Exit Function
+        If Sabitler.MobilPosList.ExEmptyList Then Exit Function
+        Dim mbd = DataDapper.GetValue(Of MobilIdDto)("EXEC POS_PELNOVAN_OR_SYBENO_ACIK @ID=" & CStr(id), True)
+        If Not mbd.Has Then Exit Function
+        For Each mobilPos As IMobilPos In Sabitler.MobilPosList
+            Await mobilPos.Remove(mbd)
+        Next
+    End Function
+
+    ''' <summary>
+    ''' Prints the bill of every ticked row on printer "1"; a bill printed before has its old
+    ''' receipt removed from the mobile devices first. Reloads after the wait message closes.
+    ''' </summary>
+    Private Async Sub SECILENLERE_ADISYON_YAZDIR_Click(sender As Object, e As EventArgs) Handles SECILENLERE_ADISYON_YAZDIR.Click
+        If Not Sabitler.HasYazici("1") OrElse PAKET_SERVIS_GW.RowCount <= 0 Then Exit Sub
+        Try
+            WaitingMessage.BekleyiciMessageSetCaption(Sabitler.Dil.Cevir("ADISYON_YAZDIRILIYOR", False))
+            WaitingMessage.BekleyiciMessageOpen("...")
+            Application.DoEvents()
+            For i = 0 To PAKET_SERVIS_GW.RowCount - 1
+                Dim drw As DataRow = PAKET_SERVIS_GW.GetDataRow(i)
+                If IsNothing(drw) OrElse Not Sabitler.CBool_(drw("SECIM"), False) Then Continue For
+                Dim id = Sabitler.Clng_(drw("ID"), 0)
+                If id > 0 Then
+                    If Sabitler.CBool_(drw("ADISYON_YAZILDI"), False) Then Await MobilKasalardanFisiSil(id)
+                    Using kc As New YenidenHesapla(id, False)
+                        Sabitler.PrintFastReport.AdisyonYaz(id, 0, False, True, False, 0, 0)
+                        Await MobilKasaManage.Instance.MobilPosaGonder(kc)
+                    End Using
+                End If
+            Next
+        Finally
+            WaitingMessage.BekleyiciMessageClose()
+        End Try
+        Listele()
+    End Sub
+
 End Class

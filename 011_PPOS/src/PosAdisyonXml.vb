@@ -49,7 +49,7 @@ Public Class PosAdisyonXml
     ''' </summary>
     Private Function Build(satirlar As Windows.Forms.Control.ControlCollection, toplamlar As Toplamlar, carii As Cari, posGeciciId As Long, masaAdi As String) As XmlDonus
         ' Prefix ve BelgeNo belirle
-        Dim xBelgeNo As String = FactoryFatura.BelgeNoSabiti(_gonderici, Enumlar.EbelgeTuru.EArsiv)
+        Dim xBelgeNo As String = FactoryFatura.BelgeNoSabiti(_gonderici, Enumlar.EbelgeTuru.Arsiv)
         ' Keeps the constant before it may be cleared below, so Prefix and the cbc:ID element
         ' still carry it.
         Dim prefix As String = xBelgeNo

@@ -369,7 +369,7 @@ Partial Public Class Pos_ekrani
         ' The reader event can arrive off the UI thread, so the label is updated through
         ' BeginInvoke.
         BeginInvoke(New EventHandler(Sub()
-                                         bgAltToplam.LabelHash.Text = CardNumber.ToString()
+                                         LabelBilgi.Text = CardNumber.ToString() ' no bgAltToplam panel stands in any copy: the info label shows the read card
                                      End Sub))
     End Sub
 

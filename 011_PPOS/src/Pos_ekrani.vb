@@ -25,7 +25,6 @@ Imports PrivateCard
 Imports Utility
 Imports TaxManager
 
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class Pos_ekrani
     Inherits System.Windows.Forms.Form
 

@@ -1,4 +1,4 @@
-Imports Mesajci
+Imports P_POS.Mesajci
 Imports Extensions
 
 ''' <summary>
@@ -30,7 +30,7 @@ Public Class SendEFatura
         Dim belgeBasimTipi As Integer = EUtil.GetFisBasimTipi(serverFisId)
         ' EARSIV_SMS is not in this list, so Send does nothing for such receipts and returns an
         ' empty string.
-        If belgeBasimTipi.In({FisBasimTipi.EFATURA, FisBasimTipi.EARSIV_EMAIL, FisBasimTipi.EARSIV_KAGIT, FisBasimTipi.EADISYON}) Then
+        If belgeBasimTipi.In({EFaturaUtil.FisBasimTipi.EFATURA, EFaturaUtil.FisBasimTipi.EARSIV_EMAIL, EFaturaUtil.FisBasimTipi.EARSIV_KAGIT, EFaturaUtil.FisBasimTipi.EADISYON}) Then
             Dim kactimdenendi As Integer
 
             Dim ebelge As IEfatura
@@ -46,7 +46,7 @@ Public Class SendEFatura
                     Return "Servis tanımları kotrol edilmeli"
                 End If
                 eBelgeDonus = Nothing
-                If belgeBasimTipi = FisBasimTipi.EFATURA Then
+                If belgeBasimTipi = EFaturaUtil.FisBasimTipi.EFATURA Then
                     Dim aliasV = EUtil.GetAlias(serverFisId)
                     ' With no alias, only a message is shown and eBelgeDonus stays Nothing. The
                     ' alias is then looked up again and the message repeated on each retry.
@@ -55,7 +55,7 @@ Public Class SendEFatura
                     Else
                         Msg.ShowMessage(MesajTuru.DIGER, "E_BELGE_BULUNAMADI")
                     End If
-                ElseIf belgeBasimTipi = FisBasimTipi.EADISYON Then
+                ElseIf belgeBasimTipi = EFaturaUtil.FisBasimTipi.EADISYON Then
                     ' Adisyon receipts go through SendFatura with an empty alias, not through
                     ' SendAdisyon.
                     eBelgeDonus = ebelge.SendFatura(serverFisId, "")
@@ -105,7 +105,7 @@ Public Class SendEFatura
         If kacKezDenenecek = 0 Then kacKezDenenecek = 3
         Dim result As String = String.Empty
         Dim belgeBasimTipi As Integer = EUtil.GetFisBasimTipi(serverFisId)
-        If belgeBasimTipi = FisBasimTipi.IRSALIYE Then
+        If belgeBasimTipi = EFaturaUtil.FisBasimTipi.IRSALIYE Then
             Dim kactimdenendi As Integer
 
             Dim ebelge As IEfatura

@@ -45,15 +45,15 @@ Public Class SendEbelge
                         If Not IsNothing(eFaturaUyeMi) AndAlso eFaturaUyeMi.Rows.Count > 0 Then
                             Dim user As String = eFaturaUyeMi.Rows(0)("NAME").ToString().Trim()
                             Dim exTin As String = eFaturaUyeMi.Rows(0)("ALIAS").ToString()
-                            uyeCevap = ebelge.SendFatura(serverFisId, user, exTin)
+                            uyeCevap = ebelge.SendFatura(serverFisId, exTin)
                         Else
                             ' With no customer row the reply stays Nothing, so this attempt counts
                             ' as failed and is retried.
-                            Msg.Mesajiver(Mesajci.MesajTuru.Diger, "E_BELGE_BULUNAMADI", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte, "")
+                            Msg.Mesajiver(Mesajci.MesajTuru.Diger, "E_BELGE_BULUNAMADI", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
                         End If
                     End Using
                 Else
-                    uyeCevap = ebelge.SendArsiv(serverFisId, basimTipi, EFaturaFirmaKodu)
+                    uyeCevap = ebelge.SendArsiv(serverFisId, basimTipi)
                 End If
 
                 If Not IsNothing(uyeCevap) OrElse denemeSayisi > 3 Then

@@ -64,7 +64,7 @@ Public Class Super
 
 
             Dim result As String = runTask.Result
-            If ExNotEmpty(result) AndAlso result.Contains("File") Then
+            If result.ExNotEmpty AndAlso result.Contains("File") Then
                 _hasConnection = True
             Else
                 _hasConnection = False
@@ -205,7 +205,7 @@ Public Class Super
             ' Only the Kasa, Garson and FastKroki print types build archive XML. Any other value
             ' shows a message and leaves invoiceArchiveXml as Nothing, which ends in the "Xml
             ' oluşturulamadı" result.
-            If {FisBasimTipi.Kasa, FisBasimTipi.Garson, FisBasimTipi.FastKroki}.In(belgeBasimTipi) Then
+            If belgeBasimTipi.In(FisBasimTipi.Kasa, FisBasimTipi.Garson, FisBasimTipi.FastKroki) Then
                 invoiceArchiveXml = CreateXml.GetInstance.Arsiv(fis, _gonderici)
             Else
                 Msg.ShowMessage(Mesajci.MesajTuru.BOSGECILEMEZ, "FIS_BASIM_TIPI_BOS")
@@ -297,7 +297,7 @@ Public Class Super
 
         ' Only 10- or 11-character numbers are sent to the provider; for example, a 9-character
         ' value is answered HAYIR without any request.
-        If Not {10, 11}.In(vegiNumarasi.Length) Then
+        If Not vegiNumarasi.Length.In(10, 11) Then
             result.Sonuc = ResultEfaturaMukellefimi.Status.HAYIR
         Else
             ' When this check fails, no branch assigns Sonuc, so the result keeps whatever value
@@ -445,7 +445,7 @@ Public Class Super
             ' Codes outside {1, 2, 4, 2000} put the UUID into Cache with 15 as its lifetime
             ' argument, and GetCheckList skips cached UUIDs. In this path a 0 is always cached,
             ' while a 1 is queried again on the next poll.
-            If Not {1, 2, 4, 2000}.In(statusCode) Then Cache.Add(item.invoiceUUID, item.invoiceUUID, 15)
+            If Not statusCode.In(1, 2, 4, 2000) Then Cache.Add(item.invoiceUUID, item.invoiceUUID, 15)
 
             ' Only UUIDs that map to a positive POS_GECICI id are written to the database.
             ' EUtil.StatusSave runs for every item either way.
@@ -561,7 +561,7 @@ Public Class Super
 
                 ' For example, "30" gives 30, so the UUID is cached and left out of later requests
                 ' while its entry lasts. "100" gives 1, which is not cached.
-                If Not {1, 2, 4, 2000}.In(statusCode) Then Cache.Add(item.invoiceUUID, item.invoiceUUID, 15)
+                If Not statusCode.In(1, 2, 4, 2000) Then Cache.Add(item.invoiceUUID, item.invoiceUUID, 15)
 
                 If posGecici > 0 Then SaveCheckStatusData(statusText, statusCode, item, posGecici)
 

@@ -13,7 +13,7 @@ Public Class SybenoKasaDonus
                 ' Expects at least three '|'-separated fields (flag|message|payments); fewer makes
                 ' the indexing below throw.
                 Dim itemler() As String = value.ToString.Split("|")
-                Hata = itemler(0).CBool_
+                Hata = Sabitler.CBool_(itemler(0))
                 Mesaj = itemler(1).ToString
                 If Not IsNothing(itemler(2)) AndAlso Not String.IsNullOrWhiteSpace(itemler(2)) Then
                     Odemeler = itemler(2).Split(";").Where(Function(item) Not String.IsNullOrWhiteSpace(item)).ToList

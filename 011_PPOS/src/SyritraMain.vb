@@ -283,7 +283,7 @@ Public Class SyritraMain
             Dim extraDiscount As Decimal
             ' The receipt-wide discount is customer discount + payment discount + negative rows +
             ' points. For example, 5 + 2 + 3 + 10 gives one discount of 20.
-            extraDiscount = Pos_ekrani.CariIndirimTutari + Pos_ekrani.Toplamlar.GetTahsilatIndirimiTotal +
+            extraDiscount = Pos_ekrani.Toplamlar.CariIndirimTutari + Pos_ekrani.Toplamlar.GetTahsilatIndirimiTotal +
                 iskontoTutar
             extraDiscount += pusulaPuanToplami
             If extraDiscount > 0 Then
@@ -363,7 +363,7 @@ Public Class SyritraMain
             End If
 
             ' The total comes from the displayed label text, not from the rows sent above.
-            salesInfo.TotalAmount = Sabitler.CDec_(Pos_ekrani.ToplamLlb.Text, 0)
+            salesInfo.TotalAmount = Sabitler.CDec_(Pos_ekrani.LabelToplam.Text, 0)
             Dim res As SalesResult = _OKCAPI.Sales(salesInfo)
             ' The reference number is written to the note whatever the register answered.
             Notlar.NotuGuncelle(Pos_ekrani.Id, Notlar.Tip.BELGE_NOTU, "rn:".ToString + Pos_ekrani.Refnumber.ToString)

@@ -679,10 +679,7 @@ Partial Public Class TahsilatFrm
 
     End Sub
 
-    ''' <summary>
-    ''' Discounted amount subtracted from the incoming amount before every split.
-    ''' </summary>
-    Public Property IndirlenTutar As Decimal
+    ' IndirlenTutar: the fuller property (it refreshes the discount label) stands in TahsilatFrm.2.vb
 
     ''' <summary>
     ''' A lone space typed into the address is cleared, so the field reads as empty.

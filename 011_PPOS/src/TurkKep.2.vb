@@ -150,4 +150,11 @@ Public Class TurkKep
     Public Function SendAdisyon(fis As Long, belgeBasimTipi As Integer) As EbelgeDonus Implements IEfatura.SendAdisyon
         Return Nothing
     End Function
+
+    ' joined from TurkKep.vb (left-out copy)
+    Public Function SendIrsaliye(fis As Long, firmaAlias As String) As EbelgeDonus Implements IEfatura.SendIrsaliye
+        ' Returns an empty but non-Nothing result. SendEFatura's retry loop therefore stops after
+        ' one attempt and judges the result by its ErrorCode and BelgeNo.
+        Return New EbelgeDonus
+    End Function
 End Class

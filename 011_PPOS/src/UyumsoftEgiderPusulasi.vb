@@ -195,7 +195,7 @@ Public Class UyumsoftEGiderPusulasi
                 Return Basarisiz(ettn, BaglantiYokMesaji)
             End If
 
-            Dim xmlDonus As XmlDonus
+            Dim xmlDonus As Utility.XmlDonus
             ' The builder is disposed as soon as the XML and its Uid have been read.
             Using xml = CreateXml.GetInstance.GiderPusulasiOlusturucu(posGeciciId, _gonderici)
                 xmlDonus = xml.GetXmlGiderPusulasi(iade)

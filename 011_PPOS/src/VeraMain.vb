@@ -766,14 +766,12 @@ SonucKontrol:
 
             ' Summing the flags builds the mask correctly only when each is a separate bit and
             ' each is added once.
-            Dim mySetting = CInt(IntegrationCore.SettingItem.Send)
-            mySetting += CInt(IntegrationCore.SettingItem.Section)
-            mySetting += CInt(IntegrationCore.SettingItem.ReceiptHeaders)
-            mySetting += CInt(IntegrationCore.SettingItem.Products)
-            mySetting += CInt(IntegrationCore.SettingItem.VatGroups)
-            mySetting += CInt(IntegrationCore.SettingItem.ActiveCashiers)
-            mySetting += CInt(IntegrationCore.SettingItem.ReceiptDeclaration)
-            mySetting += CInt(IntegrationCore.SettingItem.OtherPayTypes)
+            Dim mySetting = CInt(IntegrationCore.SettingItem.Section)
+            mySetting += CInt(IntegrationCore.SettingItem.ReceiptHeader)
+            mySetting += CInt(IntegrationCore.SettingItem.Product)
+            mySetting += CInt(IntegrationCore.SettingItem.Vatgroup)
+            mySetting += CInt(IntegrationCore.SettingItem.Cashier)
+            mySetting += CInt(IntegrationCore.SettingItem.OtherPayments)
 
             Dim myData = mySetting
 

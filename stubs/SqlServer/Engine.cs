@@ -65,7 +65,24 @@ public sealed class Server
         var f = File(name) ?? throw new TsqlError(3701, $"Cannot drop the database '{name}', because it does not exist or you do not have permission.");
         Master(c => Run(c, "DELETE FROM __tsql_databases WHERE name = @0", name));
         SqliteConnection.ClearAllPools();
-        foreach (var x in new[] { f, f + "-wal", f + "-shm" }) if (System.IO.File.Exists(x)) System.IO.File.Delete(x);
+        foreach (var x in new[] { f, f + "-wal", f + "-shm", f + ".seq", f + ".seq-wal", f + ".seq-shm" }) if (System.IO.File.Exists(x)) System.IO.File.Delete(x);
+    }
+    readonly object seqGate = new();
+    /// <summary>A sequence's current value (cur: its value before first use; add: step to take, null to read; cur null:
+    /// forget it). Kept in a file beside the database's, outside transactions as SQL Server keeps it, so that NEXT VALUE FOR
+    /// is not held up by another session's open transaction.</summary>
+    public object Seq(string dbFile, string name, object cur, object add)
+    {
+        lock (seqGate)
+        {
+            using var c = Open(dbFile + ".seq");
+            Run(c, "CREATE TABLE IF NOT EXISTS seq (name TEXT PRIMARY KEY COLLATE NOCASE, cur INTEGER)");
+            if (cur == null) { Run(c, "DELETE FROM seq WHERE name = @0", name); return null; }
+            Run(c, "INSERT OR IGNORE INTO seq VALUES (@0, @1)", name, cur);
+            if (add != null) Run(c, "UPDATE seq SET cur = cur + @1 WHERE name = @0", name, add);
+            using var cmd = c.CreateCommand(); cmd.CommandText = "SELECT cur FROM seq WHERE name = @0"; cmd.Parameters.AddWithValue("@0", name);
+            return cmd.ExecuteScalar();
+        }
     }
     public void SetState(string name, string col, string value) => Master(c => Run(c, $"UPDATE __tsql_databases SET {col} = @1 WHERE name = @0", name, value));
 }
@@ -173,7 +190,9 @@ public sealed partial class Session
     public List<string> InsertableColumns(string table)
     {
         string schema = table.StartsWith("temp.") ? "temp" : "main"; var name = (schema == "temp" ? table.Substring(5) : table).Trim('"');
-        return Rows($"PRAGMA {schema}.table_xinfo({Tr.Q(name)})").Where(r => !((string)r[2] == "INTEGER" && Convert.ToInt64(r[5]) == 1) && Convert.ToInt64(r[6]) == 0).Select(r => (string)r[1]).ToList();
+        var cols = Rows($"PRAGMA {schema}.table_xinfo({Tr.Q(name)})");
+        if (cols.Count == 0) throw new TsqlError(208, $"Invalid object name '{name}'.");
+        return cols.Where(r => !((string)r[2] == "INTEGER" && Convert.ToInt64(r[5]) == 1) && Convert.ToInt64(r[6]) == 0).Select(r => (string)r[1]).ToList();
     }
     void SchemaChanged() => colCache.Clear();
 
@@ -200,8 +219,8 @@ public sealed partial class Session
 
     public object NextValue(string seq)
     {
-        var v = Scalar("UPDATE __tsql_sequences SET cur = cur + incr WHERE name = @n RETURNING cur", new() { ["@n"] = seq });
-        return v ?? throw new TsqlError(208, $"Invalid object name '{seq}'.");
+        var d = Rows("SELECT cur, incr FROM __tsql_sequences WHERE name = @n", new() { ["@n"] = seq }).FirstOrDefault() ?? throw new TsqlError(208, $"Invalid object name '{seq}'.");
+        return Srv.Seq(Srv.File(Db), seq, d[0], d[1]);
     }
 
     public object ErrorInfo(string what) => caught == null ? null : what switch
@@ -257,7 +276,7 @@ public sealed partial class Session
                 break;
             case "sys.sequences":
                 cols = "name TEXT COLLATE NOCASE, object_id INT, schema_id INT, current_value BIGINT, start_value BIGINT, increment BIGINT, create_date DATETIME";
-                rows = Rows("SELECT name, cur, start, incr, created FROM __tsql_sequences").Select(r => new object[] { r[0], Hash((string)r[0]), 1L, r[1], r[2], r[3], r[4] }).ToList();
+                rows = Rows("SELECT name, cur, start, incr, created FROM __tsql_sequences").Select(r => new object[] { r[0], Hash((string)r[0]), 1L, Srv.Seq(Srv.File(Db), (string)r[0], r[1], null), r[2], r[3], r[4] }).ToList();
                 break;
             case "sys.schemas": cols = "name TEXT, schema_id INT, principal_id INT"; rows = new() { new object[] { "dbo", 1L, 1L } }; break;
             case "sys.syslogins": case "sys.sql_logins": case "sys.server_principals": case "dbo.syslogins":
@@ -513,17 +532,17 @@ public sealed partial class Session
                     }
                     try { Exec("INSERT INTO __tsql_sequences VALUES (@n, @c, @i, @s, @d)", new() { ["@n"] = Tr.Plain(cs.Name), ["@c"] = start - incr, ["@i"] = incr, ["@s"] = start, ["@d"] = Values.Date(DateTime.Now) }); }
                     catch (TsqlError) { throw new TsqlError(2714, $"There is already an object named '{Tr.Plain(cs.Name)}' in the database."); }
-                    Done(f, false, 0); break;
+                    Srv.Seq(Srv.File(Db), Tr.Plain(cs.Name), null, null); Done(f, false, 0); break;
                 }
             case AlterSequenceStatement asq:
                 foreach (var o in asq.SequenceOptions.OfType<ScalarExpressionSequenceOption>())
                 {
                     var v = Convert.ToInt64(Eval(o.OptionValue, f)); var n = Tr.Plain(asq.Name);
-                    if (o.OptionKind == SequenceOptionKind.Restart) Exec("UPDATE __tsql_sequences SET cur = @v - incr WHERE name = @n", new() { ["@v"] = v, ["@n"] = n });
+                    if (o.OptionKind == SequenceOptionKind.Restart) { Exec("UPDATE __tsql_sequences SET cur = @v - incr WHERE name = @n", new() { ["@v"] = v, ["@n"] = n }); Srv.Seq(Srv.File(Db), n, null, null); }
                     if (o.OptionKind == SequenceOptionKind.Increment) Exec("UPDATE __tsql_sequences SET incr = @v WHERE name = @n", new() { ["@v"] = v, ["@n"] = n });
                 }
                 Done(f, false, 0); break;
-            case DropSequenceStatement ds: foreach (var o in ds.Objects) Exec("DELETE FROM __tsql_sequences WHERE name = @n", new() { ["@n"] = Tr.Plain(o) }); Done(f, false, 0); break;
+            case DropSequenceStatement ds: foreach (var o in ds.Objects) { Exec("DELETE FROM __tsql_sequences WHERE name = @n", new() { ["@n"] = Tr.Plain(o) }); Srv.Seq(Srv.File(Db), Tr.Plain(o), null, null); } Done(f, false, 0); break;
             case DeclareVariableStatement dv:
                 foreach (var d in dv.Declarations)
                 {

@@ -60,6 +60,16 @@ namespace ErpKurulumArac.Tests
         }
 
         [Fact]
+        public void SQLCalistirKeepsTheServersErrorAsSqlException()
+        {
+            Assert.False(DataLayer.SQLCalistir("INSERT INTO YOK_TABLO VALUES (1)", db));
+
+            var hata = Assert.IsType<System.Data.SqlClient.SqlException>(DataLayer.HataMesaj);
+            Assert.Equal(208, hata.Number);
+            Assert.Contains("YOK_TABLO", hata.Message);
+        }
+
+        [Fact]
         public void UretimFisiMaliyetlendirCostsProducedLinesInRange()
         {
             DataLayer.SQLCalistir("IF OBJECT_ID('FIS_DETAY') IS NOT NULL DROP TABLE FIS_DETAY", db);

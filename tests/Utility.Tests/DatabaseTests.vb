@@ -50,6 +50,10 @@ Public Class DatabaseTests
                          "INSERT INTO BANKA_URUN VALUES ('869001', 'Defter', 12.50), ('869002', 'Silgi', 3.25)"}
             Assert.True(db.SaveRow(komut), komut)
         Next
+        For Each komut As String In {"DROP TABLE IF EXISTS FIS", "CREATE TABLE FIS (ID BIGINT, FIS_BASIM_TIPI INT, E_FATURA_GIDIS_KODU NVARCHAR(50))",
+                         "INSERT INTO FIS VALUES (11, 4, 'uuid-arsiv'), (12, 10, 'uuid-irsaliye'), (13, 3, 'uuid-fatura')"}
+            Assert.True(db.SaveRow(komut), komut)
+        Next
         Return True
     End Function
 
@@ -69,6 +73,15 @@ Public Class DatabaseTests
             Assert.True(hatali.IsError)
             Assert.False(hatali.NotNothing)
         End Using
+    End Sub
+
+    <SqlServerFact>
+    Public Sub GetBelgeTuru_ReadsThePrintTypeByIdOrByUuid()
+        Assert.True(Hazir.Value)
+        Assert.Equal(Enumlar.EbelgeTuru.ARSIV, GetBelgeTuru.GetBelgeTuru(11L))
+        Assert.Equal(Enumlar.EbelgeTuru.IRSALIYE, GetBelgeTuru.GetBelgeTuru("uuid-irsaliye"))
+        Assert.Equal(Enumlar.EbelgeTuru.ARSIV, GetBelgeTuru.GetBelgeTuru("uuid-arsiv"))
+        Assert.Equal(Enumlar.EbelgeTuru.FATURA, GetBelgeTuru.GetBelgeTuru("yok"))
     End Sub
 
     <SqlServerFact>

@@ -79,4 +79,19 @@ Public Class UtilityJobTests
         Assert.Null(donus.Xml)
     End Sub
 
+    <Fact>
+    Public Sub ExToFile_WritesJsonThatReadsBack()
+        Dim dosya = Path.Combine(Path.GetTempPath(), "utiltest", "GetirLoginResult.json")
+        Extensions.ExToFile(New GetirOrderProduct With {.id = "p1", .price = 12.5D}, dosya)
+        Dim geri = Newtonsoft.Json.JsonConvert.DeserializeObject(Of GetirOrderProduct)(File.ReadAllText(dosya))
+        Assert.Equal("p1", geri.id)
+        Assert.Equal(12.5D, geri.price)
+    End Sub
+
+    <Fact>
+    Public Sub Aritmetik_YuvarlaMiktarKeepsThreePlaces()
+        Assert.Equal(1.235D, Aritmetik.GetInstance.YuvarlaMiktar(1.2345D))
+        Assert.Equal(2D, Aritmetik.GetInstance.YuvarlaMiktar(2D))
+    End Sub
+
 End Class

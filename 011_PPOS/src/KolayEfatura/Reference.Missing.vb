@@ -319,6 +319,92 @@ Namespace KolayEfatura
      System.Diagnostics.DebuggerStepThroughAttribute(),
      System.ComponentModel.DesignerCategoryAttribute("code"),
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://earchiveinvoiceservice.entegrator.com/")>
+    Partial Public Class ResponseUser
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Private vkn_tcknField As String
+
+        Private unvan_adField As String
+
+        Private etiketField As String
+
+        Private tipField As String
+        Private ilkKayitZamaniField As String
+
+        Private etiketKayitZamaniField As String
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>
+        Public Property vkn_tckn() As String
+            Get
+                Return Me.vkn_tcknField
+            End Get
+            Set
+                Me.vkn_tcknField = Value
+                Me.RaisePropertyChanged("vkn_tckn")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>
+        Public Property unvan_ad() As String
+            Get
+                Return Me.unvan_adField
+            End Get
+            Set
+                Me.unvan_adField = Value
+                Me.RaisePropertyChanged("unvan_ad")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=2)>
+        Public Property etiket() As String
+            Get
+                Return Me.etiketField
+            End Get
+            Set
+                Me.etiketField = Value
+                Me.RaisePropertyChanged("etiket")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=3)>
+        Public Property tip() As String
+            Get
+                Return Me.tipField
+            End Get
+            Set
+                Me.tipField = Value
+                Me.RaisePropertyChanged("tip")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=4)>
+        Public Property ilkKayitZamani() As String
+            Get
+                Return Me.ilkKayitZamaniField
+            End Get
+            Set
+                Me.ilkKayitZamaniField = Value
+                Me.RaisePropertyChanged("ilkKayitZamani")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=5)>
+        Public Property etiketKayitZamani() As String
+            Get
+                Return Me.etiketKayitZamaniField
+            End Get
+            Set
+                Me.etiketKayitZamaniField = Value
+                Me.RaisePropertyChanged("etiketKayitZamani")
+            End Set
+        End Property
+
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),
+     System.SerializableAttribute(),
+     System.Diagnostics.DebuggerStepThroughAttribute(),
+     System.ComponentModel.DesignerCategoryAttribute("code"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://earchiveinvoiceservice.entegrator.com/")>
     Partial Public Class UserQueryResponse
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged

@@ -905,6 +905,27 @@ End Class
         End Property
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ExpenseReceiptData
+        Inherits ExpenseReceiptIdentity
+        
+        Private fileDataField() As Byte
+        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="base64Binary")>  _
+        Public Property FileData() As Byte()
+            Get
+                Return Me.fileDataField
+            End Get
+            Set
+                Me.fileDataField = value
+                Me.RaisePropertyChanged("FileData")
+            End Set
+        End Property
+    End Class
+
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
 <System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -929,6 +950,48 @@ End Class
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceiptData))>  _
+    Public Class ExpenseReceiptIdentity
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private documentIdField As String
+        
+        Private expenseReceiptNumberField As String
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property DocumentId() As String
+            Get
+                Return Me.documentIdField
+            End Get
+            Set
+                Me.documentIdField = value
+                Me.RaisePropertyChanged("DocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property ExpenseReceiptNumber() As String
+            Get
+                Return Me.expenseReceiptNumberField
+            End Get
+            Set
+                Me.expenseReceiptNumberField = value
+                Me.RaisePropertyChanged("ExpenseReceiptNumber")
+            End Set
+        End Property
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ExpenseReceiptIdentityResponse
         Inherits Response
@@ -943,6 +1006,57 @@ End Class
                 Me.RaisePropertyChanged("Value")
             End Set
         End Property
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:names:myinvoice:expensereceipt")>  _
+    Public Class ExpenseReceiptInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private localDocumentIdField As String
+        
+        Private notificationField As DocumentNotificationInfo
+        Private expenseReceiptField As CreditNoteType
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property LocalDocumentId() As String
+            Get
+                Return Me.localDocumentIdField
+            End Get
+            Set
+                Me.localDocumentIdField = value
+                Me.RaisePropertyChanged("LocalDocumentId")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute([Namespace]:="urn:names:myinvoice:domain", Order:=1)>  _
+        Public Property Notification() As DocumentNotificationInfo
+            Get
+                Return Me.notificationField
+            End Get
+            Set
+                Me.notificationField = value
+                Me.RaisePropertyChanged("Notification")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute([Namespace]:="urn:oasis:names:specification:ubl:schema:xsd:CreditNote-2", Order:=2)>  _
+        Public Property ExpenseReceipt() As CreditNoteType
+            Get
+                Return Me.expenseReceiptField
+            End Get
+            Set
+                Me.expenseReceiptField = value
+                Me.RaisePropertyChanged("ExpenseReceipt")
+            End Set
+        End Property
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -964,6 +1078,41 @@ Public Class ExpenseReceiptInfoResponse
         End Set
     End Property
 End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class ExpenseReceiptStatus
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class ExpenseReceiptStatusInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class ExpenseReceiptStatusWithLogInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Enum ExpenseReceiptType
+        None
+    End Enum
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
      System.SerializableAttribute(),  _
@@ -1026,6 +1175,47 @@ End Class
         Koop = 8
         Diger = 9
     End Enum
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class HtmlViewResult
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private htmlField As String
+        Private isUsingDefaultXsltField As Boolean
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Html() As String
+            Get
+                Return Me.htmlField
+            End Get
+            Set
+                Me.htmlField = value
+                Me.RaisePropertyChanged("Html")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property IsUsingDefaultXslt() As Boolean
+            Get
+                Return Me.isUsingDefaultXsltField
+            End Get
+            Set
+                Me.isUsingDefaultXsltField = value
+                Me.RaisePropertyChanged("IsUsingDefaultXslt")
+            End Set
+        End Property
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ServiceModel.ServiceContractAttribute(ConfigurationName:="UyumsoftService.IBasicIntegration")>  _
@@ -2329,6 +2519,82 @@ End Class
         End Sub
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class PagedResponseOfExpenseReceipt
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Private itemsField() As ExpenseReceipt
+        
+        Private pageIndexField As Integer
+        
+        Private pageSizeField As Integer
+        
+        Private totalCountField As Integer
+        
+        Private totalPagesField As Integer
+        <System.Xml.Serialization.XmlElementAttribute("Items", Order:=0)>  _
+        Public Property Items() As ExpenseReceipt()
+            Get
+                Return Me.itemsField
+            End Get
+            Set
+                Me.itemsField = value
+                Me.RaisePropertyChanged("Items")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property PageIndex() As Integer
+            Get
+                Return Me.pageIndexField
+            End Get
+            Set
+                Me.pageIndexField = value
+                Me.RaisePropertyChanged("PageIndex")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property PageSize() As Integer
+            Get
+                Return Me.pageSizeField
+            End Get
+            Set
+                Me.pageSizeField = value
+                Me.RaisePropertyChanged("PageSize")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property TotalCount() As Integer
+            Get
+                Return Me.totalCountField
+            End Get
+            Set
+                Me.totalCountField = value
+                Me.RaisePropertyChanged("TotalCount")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property TotalPages() As Integer
+            Get
+                Return Me.totalPagesField
+            End Get
+            Set
+                Me.totalPagesField = value
+                Me.RaisePropertyChanged("TotalPages")
+            End Set
+        End Property
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfInboxInvoiceListItem
         Inherits Object
@@ -2735,6 +3001,52 @@ Public Class ServisSonuc
         RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
     End Sub
 End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class SmsProviderInfoAttribute
+        Inherits Attribute
+        
+        Private providerTypeField As SmsProviderType
+        
+        Private nameField As String
+        
+        Private vknField As String
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property ProviderType() As SmsProviderType
+            Get
+                Return Me.providerTypeField
+            End Get
+            Set
+                Me.providerTypeField = value
+                Me.RaisePropertyChanged("ProviderType")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property Name() As String
+            Get
+                Return Me.nameField
+            End Get
+            Set
+                Me.nameField = value
+                Me.RaisePropertyChanged("Name")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property Vkn() As String
+            Get
+                Return Me.vknField
+            End Get
+            Set
+                Me.vknField = value
+                Me.RaisePropertyChanged("Vkn")
+            End Set
+        End Property
+    End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SystemDocumentType
