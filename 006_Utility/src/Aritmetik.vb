@@ -62,6 +62,14 @@ Public Class Aritmetik
         Return CDec(Math.Round(Math.Floor(Convert.ToDouble(gelen / YuvarlamBoleni) + 0.5000001) * Convert.ToDouble(YuvarlamBoleni), Yuvarlamasayisi).ToString("N" & Yuvarlamasayisi))
     End Function
 
+    ''' <summary>Decimal places of quantities.</summary>
+    Public Shared YuvarlamasayisiMiktar As Integer = 3
+
+    ''' <summary>Rounds a quantity to YuvarlamasayisiMiktar places, halves away from zero.</summary>
+    Public Function YuvarlaMiktar(ByVal gelen As Decimal) As Decimal
+        Return Math.Round(gelen, YuvarlamasayisiMiktar, MidpointRounding.AwayFromZero)
+    End Function
+
     Public Function XRound(ByVal sayi As Decimal, Optional ByVal kacaYuvarlanacak As Integer = 2) As Decimal
         If sayi <> 0 Then
             Dim r As Integer = sayi.ToString.LastIndexOf(".", StringComparison.Ordinal)

@@ -26,10 +26,19 @@ Public Class Enumlar
         TANIMSIZ = 7
     End Enum
 
+    ''' <summary>
+    ''' Which document Belge loads for a FIS id. The other names are the callers' names of the same
+    ''' kinds: an invoice, e-archive or adisyon is built from the receipt (E_FATURA_FIS), a despatch
+    ''' advice from E_IRSALIYE_FIS.
+    ''' </summary>
     Public Enum BelgeOlusturmaTipi
         FATURA = 0
         IRSALIYE = 1
         MUSTAHSIL = 2
+        FisToStok = FATURA
+        Gonderilen = FATURA
+        PosQueue = FATURA
+        Siparis = IRSALIYE
     End Enum
 
     Public Enum BelgeBasımTipi
@@ -50,6 +59,12 @@ Public Class Enumlar
         ARSIV = 1
         IRSALIYE = 2
         MUSTAHSIL = 3
+        Adisyon = 4
+        EGiderPusulasi = 5
+        EFatura = FATURA
+        EArsiv = ARSIV
+        EIrsaliye = IRSALIYE
+        EAdisyon = Adisyon
     End Enum
 
     ''' <summary>
@@ -64,6 +79,10 @@ Public Class Enumlar
         IPTAL_ISTEGI_GONDERILDI = 7
         IPTAL_EDILDI = 8
         VAZGECILDI = 9
+        Onaylandı = ONAYLANDI
+        Hazırlanıyor = HAZIRLANIYOR
+        İptal = IPTAL_EDILDI
+        Yoğun = REDDEDILDI
     End Enum
 
     ''' <summary>
@@ -82,6 +101,27 @@ Public Class Enumlar
     End Enum
 
     ''' <summary>
+    ''' The e-document integrator of the sender (EBELGE.ENTEGRATOR / FIS_ENTEGRATOR): 1 to 7 are the
+    ''' stored numbers of Firmalar. EdmMutlu and PARAMOUNT_FOOD_SERVICES are other names that
+    ''' P_POS's copies use for 6 and 1.
+    ''' </summary>
+    Public Enum Entegratorler As Integer
+        UYUMSOFT = 1
+        DIGITAL_PLANET = 2
+        EDM = 3
+        TURKKEP = 4
+        KOLAYSOFT = 5
+        BIEN = 6
+        SUPER = 7
+        KOLAYBI = 8
+        IZIBIZ = 9
+        ETUGRA = 10
+        TURKIYE_ELEKTRONIK_FATURA = 11
+        EdmMutlu = BIEN
+        PARAMOUNT_FOOD_SERVICES = UYUMSOFT
+    End Enum
+
+    ''' <summary>
     ''' Values 0 to 5 equal the same-named members of BelgeBasımTipi, so an integer cast between the
     ''' two keeps the name.
     ''' </summary>
@@ -92,6 +132,7 @@ Public Class Enumlar
         E_YOLCU_BERABERINDE = 3
         E_IRSALIYE = 4
         E_MUSTAHSIL = 5
+        EArsiv = E_ARSIV
     End Enum
 
     ''' <summary>

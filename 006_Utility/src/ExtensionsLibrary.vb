@@ -233,6 +233,14 @@ Namespace Global.Extensions
             IO.File.WriteAllText(IO.Path.Combine(klasor, id & ".txt"), text)
         End Sub
 
+        ''' <summary>Writes the value (text as it is, objects as JSON) to the file path given.</summary>
+        <Extension>
+        Public Sub ExToFile(Of T)(ByVal value As T, ByVal path As String)
+            Dim text = If(TypeOf value Is String, CStr(CObj(value)), JsonConvert.SerializeObject(value, Formatting.Indented))
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(IO.Path.GetFullPath(path)))
+            IO.File.WriteAllText(path, text)
+        End Sub
+
         <Extension>
         Public Function ExToDateYYYMMDD(ByVal value As Date) As String
             Return value.ToString("yyyyMMdd")
@@ -256,6 +264,11 @@ Namespace Global.Extensions
         <Extension>
         Public Function [In](Of T)(ByVal value As T, ByVal ParamArray collectionValues() As T) As Boolean
             Return Utility.Extensions.In(value, collectionValues)
+        End Function
+
+        <Extension>
+        Public Function NotIn(Of T)(ByVal value As T, ByVal ParamArray collectionValues() As T) As Boolean
+            Return Not Utility.Extensions.In(value, collectionValues)
         End Function
 
         <Extension>

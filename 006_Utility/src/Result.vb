@@ -7,6 +7,13 @@ Public Class Result(Of T)
     Public Property IsError As Boolean
     Public Property ErrorMessage As String
 
+    ''' <summary>True when no value came, e.g. a query that found no row.</summary>
+    Public ReadOnly Property IsNullValue As Boolean
+        Get
+            Return IsNothing(Value)
+        End Get
+    End Property
+
     Public Shared Widening Operator CType(ByVal result As Result(Of T)) As T
         If IsNothing(result) Then Return Nothing
         Return result.Value
@@ -15,6 +22,10 @@ End Class
 
 Public Class ResulBoolen
     Inherits Result(Of Boolean)
+End Class
+
+Public Class ResulLong
+    Inherits Result(Of Long)
 End Class
 
 ''' <summary>
@@ -27,6 +38,20 @@ Public NotInheritable Class ResultDataTable
     Public ReadOnly Property NotNothing As Boolean
         Get
             Return Not IsError AndAlso Not IsNothing(Value) AndAlso Value.Rows.Count > 0
+        End Get
+    End Property
+
+    ''' <summary>The opposite of NotNothing: an error, no table or no row.</summary>
+    Public ReadOnly Property NullOrEmpty As Boolean
+        Get
+            Return Not NotNothing
+        End Get
+    End Property
+
+    ''' <summary>The rows of the table; none when the query failed.</summary>
+    Public ReadOnly Property Rows As DataRowCollection
+        Get
+            Return If(Value, New DataTable).Rows
         End Get
     End Property
 

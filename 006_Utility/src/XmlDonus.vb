@@ -17,6 +17,8 @@ Public Class XmlDonus
     Public InternetSatis As New InternetSatisBilgileri
     Public AliciVergiNo As String
     Public Prefix As String
+    ''' <summary>The document number sent with the document; empty when the integrator numbers it.</summary>
+    Public BelgeNo As String
 
     Private ReadOnly _xml As String = ".xml"
 

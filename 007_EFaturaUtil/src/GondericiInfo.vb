@@ -21,8 +21,8 @@ Public Class GondericiInfo
     Public Fax As String = String.Empty
     Public Email As String = String.Empty
 
-    ''' <summary>The integrator of the invoices (Utility.Enumlar.Entegratorler value).</summary>
-    Public Entegrator As Integer
+    ''' <summary>The integrator of the invoices.</summary>
+    Public Entegrator As Utility.Enumlar.Entegratorler
     Public EFatura As Boolean
     Public FaturaAlias As String = String.Empty
     Public FaturaFirmaKodu As String = String.Empty
@@ -32,7 +32,7 @@ Public Class GondericiInfo
     Public PostaElektornikArsivGonderilir As Boolean
 
     ''' <summary>The integrator of the e-receipts; FactoryFatura copies it into Entegrator.</summary>
-    Public FisEntegratorler As Integer
+    Public FisEntegratorler As Utility.Enumlar.Entegratorler
     Public EFis As Boolean
     Public FisAlias As String = String.Empty
     Public FisFirmaKodu As String = String.Empty

@@ -82,7 +82,7 @@ Public Class UtilityJobTests
     <Fact>
     Public Sub ExToFile_WritesJsonThatReadsBack()
         Dim dosya = Path.Combine(Path.GetTempPath(), "utiltest", "GetirLoginResult.json")
-        Extensions.ExToFile(New GetirOrderProduct With {.id = "p1", .price = 12.5D}, dosya)
+        Global.Extensions.Extensions.ExToFile(New GetirOrderProduct With {.id = "p1", .price = 12.5D}, dosya)
         Dim geri = Newtonsoft.Json.JsonConvert.DeserializeObject(Of GetirOrderProduct)(File.ReadAllText(dosya))
         Assert.Equal("p1", geri.id)
         Assert.Equal(12.5D, geri.price)

@@ -80,6 +80,8 @@ Public Class Item
     Public Property packageItemId As String
     Public Property lineItemId()
     Public Property isCancelled As Boolean
+    Public Property coupon As Indirim
+    Public Property promotions As List(Of Indirim)
 
 End Class
 Public Class ExtraIngredient
@@ -157,5 +159,6 @@ Public Class Content
     Public Property isCourierNearby As Boolean
     Public Property cancelInfo As CancelInfo
     Public Property eta As String
+    Public Property payment As Payment
 End Class
 End Namespace
