@@ -31,7 +31,7 @@ Public Class SecMarketManage
     Public Sub Json(belge As BelgeTipi, row As Hashtable)
         ' An empty config turns the integration off and leaves the row unchanged.
         If _config.ExEmpty Then Return
-        Dim model = New ReceiptModel(ReceiptType.Default, Nothing, Nothing)
+        Dim model = New ReceiptModel(ReceiptType.Receipt, Nothing, Nothing)
         MapperPosSatirToCashRegister.MapBelge(belge, model, True, False)
         If IsNothing(model) Then Return
         Dim receipt = New Receipt(_config.dealerCode) With {
@@ -68,7 +68,7 @@ Public Class SecMarketManage
             Dim pay = New ReceiptPayment
             If ode.PaymentType = PaymentType.Nakit Then
                 pay.paymentType = 0
-            ElseIf ode.PaymentType.In(PaymentType.KrediKartı, PaymentType.BankaKartı) Then
+            ElseIf ode.PaymentType.In(PaymentType.KrediKarti, PaymentType.Banka) Then
                 pay.paymentType = 1
             Else
                 pay.paymentType = 2
@@ -108,7 +108,7 @@ Public Class SecMarketManage
             Dim satirlar = DataLayer.GetInstance.GetList(Of String)("EXEC SEC_Z @LOKASYON=" & Sabitler.LokasyonGiris & ",@Z_NO=" & zno & ",@PC_ID=" & Sabitler.PcId)
             If satirlar.ExNotEmptyList Then
                 ' All stored receipts for this Z number go out together in one request.
-                Dim root As New Root(_config)
+                Dim root As New SecMarket.Root(_config)
                 For Each satr In satirlar
                     Dim receipt = JsonConvert.DeserializeObject(Of Receipt)(satr)
                     root.receipts.Add(receipt)
@@ -126,8 +126,8 @@ Public Class SecMarketManage
 
         Try
 
-            ' The built-in endpoint is used when the config gives no url.
-            If url.ExEmpty Then url = "https://kasaportal.secmarket.com.tr/api/v1/generalcashtransfer"
+            ' The SecMarketUrl setting is used when the config gives no url.
+            If url.ExEmpty Then url = System.Configuration.ConfigurationManager.AppSettings("SecMarketUrl")
             Dim content As HttpContent = New StringContent(jsonText, System.Text.Encoding.UTF8, "application/json")
             Dim handler As HttpClientHandler = New HttpClientHandler
             handler.UseCookies = False

@@ -5,6 +5,122 @@ Option Explicit On
 
 Namespace BienService
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class Adres
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private extensionDataField As ExtensionDataObject
+        
+        Private mahalleSemtField As String
+        
+        Private caddeSokakField As String
+        
+        Private kapiNOField As String
+        
+        Private daireNOField As String
+        
+        Private ilceAdiField As String
+        
+        Private ilKoduField As String
+        
+        Private ilAdiField As String
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property ExtensionData() As ExtensionDataObject
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+                Me.RaisePropertyChanged("ExtensionData")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property MahalleSemt() As String
+            Get
+                Return Me.mahalleSemtField
+            End Get
+            Set
+                Me.mahalleSemtField = value
+                Me.RaisePropertyChanged("MahalleSemt")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property CaddeSokak() As String
+            Get
+                Return Me.caddeSokakField
+            End Get
+            Set
+                Me.caddeSokakField = value
+                Me.RaisePropertyChanged("CaddeSokak")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property KapiNO() As String
+            Get
+                Return Me.kapiNOField
+            End Get
+            Set
+                Me.kapiNOField = value
+                Me.RaisePropertyChanged("KapiNO")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property DaireNO() As String
+            Get
+                Return Me.daireNOField
+            End Get
+            Set
+                Me.daireNOField = value
+                Me.RaisePropertyChanged("DaireNO")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property IlceAdi() As String
+            Get
+                Return Me.ilceAdiField
+            End Get
+            Set
+                Me.ilceAdiField = value
+                Me.RaisePropertyChanged("IlceAdi")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
+        Public Property IlKodu() As String
+            Get
+                Return Me.ilKoduField
+            End Get
+            Set
+                Me.ilKoduField = value
+                Me.RaisePropertyChanged("IlKodu")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property IlAdi() As String
+            Get
+                Return Me.ilAdiField
+            End Get
+            Set
+                Me.ilAdiField = value
+                Me.RaisePropertyChanged("IlAdi")
+            End Set
+        End Property
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class AmountType
         Inherits Object
@@ -826,6 +942,27 @@ End Class
         End Property
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ExpenseReceiptData
+        Inherits ExpenseReceiptIdentity
+        
+        Private fileDataField() As Byte
+        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="base64Binary")>  _
+        Public Property FileData() As Byte()
+            Get
+                Return Me.fileDataField
+            End Get
+            Set
+                Me.fileDataField = value
+                Me.RaisePropertyChanged("FileData")
+            End Set
+        End Property
+    End Class
+
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
 <System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -850,6 +987,48 @@ End Class
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceiptData))>  _
+    Public Class ExpenseReceiptIdentity
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private documentIdField As String
+        
+        Private expenseReceiptNumberField As String
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property DocumentId() As String
+            Get
+                Return Me.documentIdField
+            End Get
+            Set
+                Me.documentIdField = value
+                Me.RaisePropertyChanged("DocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property ExpenseReceiptNumber() As String
+            Get
+                Return Me.expenseReceiptNumberField
+            End Get
+            Set
+                Me.expenseReceiptNumberField = value
+                Me.RaisePropertyChanged("ExpenseReceiptNumber")
+            End Set
+        End Property
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ExpenseReceiptIdentityResponse
         Inherits Response
@@ -864,6 +1043,57 @@ End Class
                 Me.RaisePropertyChanged("Value")
             End Set
         End Property
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:names:myinvoice:expensereceipt")>  _
+    Public Class ExpenseReceiptInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private localDocumentIdField As String
+        
+        Private notificationField As DocumentNotificationInfo
+        Private expenseReceiptField As CreditNoteType
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property LocalDocumentId() As String
+            Get
+                Return Me.localDocumentIdField
+            End Get
+            Set
+                Me.localDocumentIdField = value
+                Me.RaisePropertyChanged("LocalDocumentId")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute([Namespace]:="urn:names:myinvoice:domain", Order:=1)>  _
+        Public Property Notification() As DocumentNotificationInfo
+            Get
+                Return Me.notificationField
+            End Get
+            Set
+                Me.notificationField = value
+                Me.RaisePropertyChanged("Notification")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute([Namespace]:="urn:oasis:names:specification:ubl:schema:xsd:CreditNote-2", Order:=2)>  _
+        Public Property ExpenseReceipt() As CreditNoteType
+            Get
+                Return Me.expenseReceiptField
+            End Get
+            Set
+                Me.expenseReceiptField = value
+                Me.RaisePropertyChanged("ExpenseReceipt")
+            End Set
+        End Property
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -885,6 +1115,41 @@ Public Class ExpenseReceiptInfoResponse
         End Set
     End Property
 End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class ExpenseReceiptStatus
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class ExpenseReceiptStatusInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class ExpenseReceiptStatusWithLogInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Enum ExpenseReceiptType
+        None
+    End Enum
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
      System.SerializableAttribute(),  _
@@ -982,6 +1247,47 @@ End Class
                 Me.RaisePropertyChanged("Value")
             End Set
         End Property
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class HtmlViewResult
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private htmlField As String
+        Private isUsingDefaultXsltField As Boolean
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Html() As String
+            Get
+                Return Me.htmlField
+            End Get
+            Set
+                Me.htmlField = value
+                Me.RaisePropertyChanged("Html")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property IsUsingDefaultXslt() As Boolean
+            Get
+                Return Me.isUsingDefaultXsltField
+            End Get
+            Set
+                Me.isUsingDefaultXsltField = value
+                Me.RaisePropertyChanged("IsUsingDefaultXslt")
+            End Set
+        End Property
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
@@ -2193,10 +2499,87 @@ End Class
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class KimlikNOTipi
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class LogRecordItem
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Serializable()>  _
+    Public Class MailAttachmentInformation
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Private xmlField As Boolean
+        
+        Private pdfField As Boolean
+        
+        Private htmlField As Boolean
+        
+        Private additionalDocumentsField As Boolean
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property Xml() As Boolean
+            Get
+                Return Me.xmlField
+            End Get
+            Set
+                Me.xmlField = value
+                Me.RaisePropertyChanged("Xml")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property Pdf() As Boolean
+            Get
+                Return Me.pdfField
+            End Get
+            Set
+                Me.pdfField = value
+                Me.RaisePropertyChanged("Pdf")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property Html() As Boolean
+            Get
+                Return Me.htmlField
+            End Get
+            Set
+                Me.htmlField = value
+                Me.RaisePropertyChanged("Html")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property AdditionalDocuments() As Boolean
+            Get
+                Return Me.additionalDocumentsField
+            End Get
+            Set
+                Me.additionalDocumentsField = value
+                Me.RaisePropertyChanged("AdditionalDocuments")
+            End Set
+        End Property
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
@@ -2476,6 +2859,59 @@ Public Class MerkezBilgiSorguSonuc
         End Set
     End Property
 End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class Meslek
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private extensionDataField As ExtensionDataObject
+        
+        Private meslekAdiField As String
+        
+        Private meslekKoduField As String
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property ExtensionData() As ExtensionDataObject
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+                Me.RaisePropertyChanged("ExtensionData")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property MeslekAdi() As String
+            Get
+                Return Me.meslekAdiField
+            End Get
+            Set
+                Me.meslekAdiField = value
+                Me.RaisePropertyChanged("MeslekAdi")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property MeslekKodu() As String
+            Get
+                Return Me.meslekKoduField
+            End Get
+            Set
+                Me.meslekKoduField = value
+                Me.RaisePropertyChanged("MeslekKodu")
+            End Set
+        End Property
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class NumericType
@@ -2762,6 +3198,82 @@ End Class
         End Sub
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class PagedResponseOfExpenseReceipt
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Private itemsField() As ExpenseReceipt
+        
+        Private pageIndexField As Integer
+        
+        Private pageSizeField As Integer
+        
+        Private totalCountField As Integer
+        
+        Private totalPagesField As Integer
+        <System.Xml.Serialization.XmlElementAttribute("Items", Order:=0)>  _
+        Public Property Items() As ExpenseReceipt()
+            Get
+                Return Me.itemsField
+            End Get
+            Set
+                Me.itemsField = value
+                Me.RaisePropertyChanged("Items")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property PageIndex() As Integer
+            Get
+                Return Me.pageIndexField
+            End Get
+            Set
+                Me.pageIndexField = value
+                Me.RaisePropertyChanged("PageIndex")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property PageSize() As Integer
+            Get
+                Return Me.pageSizeField
+            End Get
+            Set
+                Me.pageSizeField = value
+                Me.RaisePropertyChanged("PageSize")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property TotalCount() As Integer
+            Get
+                Return Me.totalCountField
+            End Get
+            Set
+                Me.totalCountField = value
+                Me.RaisePropertyChanged("TotalCount")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property TotalPages() As Integer
+            Get
+                Return Me.totalPagesField
+            End Get
+            Set
+                Me.totalPagesField = value
+                Me.RaisePropertyChanged("TotalPages")
+            End Set
+        End Property
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfInboxInvoiceListItem
         Inherits Object
@@ -2895,6 +3407,16 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class QuantityType
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class QuantityUnitType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -3435,6 +3957,52 @@ End Class
         End Sub
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class SmsProviderInfoAttribute
+        Inherits Attribute
+        
+        Private providerTypeField As SmsProviderType
+        
+        Private nameField As String
+        
+        Private vknField As String
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property ProviderType() As SmsProviderType
+            Get
+                Return Me.providerTypeField
+            End Get
+            Set
+                Me.providerTypeField = value
+                Me.RaisePropertyChanged("ProviderType")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property Name() As String
+            Get
+                Return Me.nameField
+            End Get
+            Set
+                Me.nameField = value
+                Me.RaisePropertyChanged("Name")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property Vkn() As String
+            Get
+                Return Me.vknField
+            End Get
+            Set
+                Me.vknField = value
+                Me.RaisePropertyChanged("Vkn")
+            End Set
+        End Property
+    End Class
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -3691,6 +4259,38 @@ End Class
     <System.ServiceModel.MessageContractAttribute(WrapperName:="WhoAmI", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class UserInformation
     End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class UserVerificationInfo
+    Inherits WhoAmIInfo
+    Private isPortalAdminField As Boolean
+    
+    Private isWebServiceAdminField As Boolean
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property IsPortalAdmin() As Boolean
+        Get
+            Return Me.isPortalAdminField
+        End Get
+        Set
+            Me.isPortalAdminField = value
+            Me.RaisePropertyChanged("IsPortalAdmin")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+    Public Property IsWebServiceAdmin() As Boolean
+        Get
+            Return Me.isWebServiceAdminField
+        End Get
+        Set
+            Me.isWebServiceAdminField = value
+            Me.RaisePropertyChanged("IsWebServiceAdmin")
+        End Set
+    End Property
+End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
      System.SerializableAttribute(),  _

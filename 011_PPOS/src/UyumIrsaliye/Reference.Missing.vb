@@ -274,6 +274,40 @@ Namespace UyumIrsaliye
     Partial Public Class DocumentAccessInfo
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerCreditInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityCreateHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public Class EntityBaseInt
+        Inherits EntityBase
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public MustInherit Class EntityCreateHistory
+        Inherits EntityBaseInt
+    End Class
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -837,6 +871,16 @@ Namespace UyumIrsaliye
     Partial Public Class ProductInformationRequest
     End Class
 
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class QuantityUnitType
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.ServiceModel.MessageContractAttribute(WrapperName:="CompressedSaveReceiptAdviceUblAsDraftResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class ReceiptAdviceIdentitiesResponse
     End Class
@@ -1130,6 +1174,79 @@ End Class
     Public Class UserVerificationInfoResult
         Inherits ResponseOfUserVerificationInfo
         
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>
+    <System.SerializableAttribute(),
+             System.Diagnostics.DebuggerStepThroughAttribute(),
+             System.ComponentModel.DesignerCategoryAttribute("code"),
+             System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),
+             System.Xml.Serialization.XmlIncludeAttribute(GetType(UserVerificationInfo))>
+    Public Class WhoAmIInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Private userField As UserShortInfo
+
+        Private customerField As CustomerWithoutServiceInformation
+
+        Private companyField As CompanyBaseEntity
+        Private servicesField As CustomerServiceInformation
+        Private detailedServiceInfoField() As CustomerServiceStatus
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>
+        Public Property User() As UserShortInfo
+            Get
+                Return Me.userField
+            End Get
+            Set
+                Me.userField = value
+                Me.RaisePropertyChanged("User")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>
+        Public Property Customer() As CustomerWithoutServiceInformation
+            Get
+                Return Me.customerField
+            End Get
+            Set
+                Me.customerField = value
+                Me.RaisePropertyChanged("Customer")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>
+        Public Property Company() As CompanyBaseEntity
+            Get
+                Return Me.companyField
+            End Get
+            Set
+                Me.companyField = value
+                Me.RaisePropertyChanged("Company")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>
+        Public Property Services() As CustomerServiceInformation
+            Get
+                Return Me.servicesField
+            End Get
+            Set
+                Me.servicesField = value
+                Me.RaisePropertyChanged("Services")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute("DetailedServiceInfo", Order:=4)>
+        Public Property DetailedServiceInfo() As CustomerServiceStatus()
+            Get
+                Return Me.detailedServiceInfoField
+            End Get
+            Set
+                Me.detailedServiceInfoField = value
+                Me.RaisePropertyChanged("DetailedServiceInfo")
+            End Set
+        End Property
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
 End Namespace
