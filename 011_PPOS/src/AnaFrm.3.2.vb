@@ -180,7 +180,7 @@ Partial Public Class AnaFrm
             Try
                 Kontrol()
                 If Not IsRestorant Then
-                    If Arama.GetInstance IsNot Nothing Then
+                    If Utility.SearchEngine.Instance IsNot Nothing Then
                     End If
                 End If
                 ' If every server fails, NetTarihi receives the local time, which never triggers

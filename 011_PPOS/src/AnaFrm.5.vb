@@ -13,7 +13,6 @@ Imports System.Runtime.CompilerServices
 Imports System.Data.SqlClient
 Imports SybenoMobil
 Imports IniFile
-Imports Utility.Extensions
 Imports ImpProSimDLLNet
 Imports System.ComponentModel
 Imports Dapper.SqlMapper
@@ -99,7 +98,7 @@ Partial Public Class AnaFrm
             Dim list = DataDapper.GetList(Of IdYaziciDto)("SELECT ID ,YAZICI FROM POS_MUTFAGA_GONDERILEN_NOTLAR WHERE ISNULL(YAZICI,0) > 0 AND ISNULL(YAZILDI,0)=0")
 
             If Global.Extensions.Extensions.ExNotEmptyList(list) Then
-                For Each s In list
+                For Each s As IdYaziciDto In list
                     ' A note is marked printed only when MutfagaNotYaz returns True. Any other
                     ' note is picked up again on the next run.
                     If Sabitler.PrintFastReport.MutfagaNotYaz(s.ID, s.YAZICI, False) Then

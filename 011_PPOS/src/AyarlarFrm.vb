@@ -345,7 +345,7 @@ Partial Public Class AyarlarFrm
         Dim strgrp As String = iniDosya.GetString("GRUP", "KULLANILACAKLAR", "").Trim
         If strgrp.ExEmpty OrElse strgrp = "," Then Return
         Dim grp = strgrp.Split(","c)
-        For Each str In grp
+        For Each str As String In grp
             ' The loop variable is typed as CheckEdit, so the panel must hold only CheckEdits. Any
             ' other control added to it would raise an InvalidCastException.
             For Each T As DevExpress.XtraEditors.CheckEdit In stokGrupPanel.Controls
@@ -405,7 +405,7 @@ Partial Public Class AyarlarFrm
         Dim strgrp As String = iniDosya.GetString("BOLUM", "KULLANILACAKLAR", "").Trim
         If strgrp.ExEmpty OrElse strgrp = "," Then Return
         Dim grp = strgrp.Split(","c)
-        For Each str In grp
+        For Each str As String In grp
             For Each T As DevExpress.XtraEditors.CheckEdit In bolumlerPanel.Controls
                 If Clng_(T.Tag, 0) = Clng_(str, 0) Then
                     T.Checked = True

@@ -38,8 +38,8 @@ Partial Public Class BagliUrun
                     ' second sets the column count. Every row and column gets the same percent
                     ' weight, so the cells divide the panel evenly.
                     Dim oran = Split(Sabitler.EnBuyukOrtakBolen(nightCount, False), "-")
-                    Dim ciftCol As Integer = oran(1).ToString.CInt_(0)          'Columns
-                    Dim ciftRow As Integer = oran(0).ToString.CInt_(0)          'Rows
+                    Dim ciftCol As Integer = Sabitler.CInt_(oran(1), 0)          'Columns
+                    Dim ciftRow As Integer = Sabitler.CInt_(oran(0), 0)          'Rows
                     urunPanel.ColumnCount = ciftCol
                     For i = 1 To ciftCol
                         urunPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0F))

@@ -76,7 +76,7 @@ Partial Public Class BelgeNotuFrm
 
     Private Sub MeLoad(sender As Object, e As EventArgs) Handles MyBase.Load
         Sabitler.Dil.Change(Me)
-        Sabitler.SetLocationTop(Me)
+        Sabitler.SetLocationTop(Me, 1)
 
         Me.Height = Sabitler.ScreenH - 1
 

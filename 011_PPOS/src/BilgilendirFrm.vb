@@ -68,10 +68,10 @@ Partial Public Class BilgilendirFrm
             Call BarkodBulanamadiCheck()
             Me.Height = Sabitler.ScreenH - 1
             If Sabitler.GetLog.LogWrite Then
-                Sabitler.GetLog.Item(GetType(BilgilendirFrm).ToString).WriteLog(Sabitler.HtmlToPlainText(baslikLabel.Text & "  -   " & metinLabel.Text, True))
+                Sabitler.GetLog(GetType(BilgilendirFrm).ToString).WriteLog(Sabitler.HtmlToPlainText(baslikLabel.Text & "  -   " & metinLabel.Text, True))
             End If
         Catch ex As Exception
-            Sabitler.GetLog.Item(GetType(BilgilendirFrm).ToString).WriteError(ex) 'LOGLAMA
+            Sabitler.GetLog(GetType(BilgilendirFrm).ToString).WriteError(ex) 'LOGLAMA
         Finally
             ' Runs even when loading throws, so the form is still shown.
             Me.Opacity = 95.0

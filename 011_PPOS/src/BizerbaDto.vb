@@ -29,7 +29,7 @@ Public Class BizerbaDto
         End If
 
         Dim filePath As String = Path.Combine(BizerbaDosyaYolu, "bekleyen", Info.ToString)
-        ExToFile(Me, filePath)
+        Me.ExToFile(filePath)
         Return True
 
     End Function

@@ -66,7 +66,7 @@ Public Class BurdanbiStatus
             ' Logs in or reuses the session before every request, so the first status call pays
             ' for the login.
             Await BiLogin.GetInstance.Init
-            If BiLogin.GetInstance.IsError.IsNullOrEmpty() Then
+            If String.IsNullOrEmpty(BiLogin.GetInstance.IsError) Then
                 If Not IsNothing(BiLogin.GetInstance.Login) Then
                     If BiLogin.GetInstance.Login.token.IsNotNullAndEmpty() Then
                         Dim jsonBody As String = JsonConvert.SerializeObject(body)
@@ -124,7 +124,7 @@ Public Class BurdanbiStatus
         Try
             Await BiLogin.GetInstance.Init
 
-            If BiLogin.GetInstance.IsError.IsNullOrEmpty() Then
+            If String.IsNullOrEmpty(BiLogin.GetInstance.IsError) Then
                 If Not IsNothing(BiLogin.GetInstance.Login) Then
                     If BiLogin.GetInstance.Login.token.IsNotNullAndEmpty() Then
                         Dim StrContent As StringContent = New StringContent(JsonConvert.SerializeObject(New Statu(stt)), Encoding.UTF8)

@@ -164,7 +164,7 @@ Public Class CariLocalToServer
 
             ' A customer that is not queued has nothing to send, and this returns True at the end
             ' without writing IDs back.
-            If (Sabitler.DblLocal.Has("SELECT ID FROM SERVERE_GONCERILECEK_CARI WHERE CARI=" & _localCari.Cari.Id)) Then
+            If (Sabitler.DblLocal.Has("SELECT ID FROM SERVERE_GONCERILECEK_CARI WHERE CARI=" & _localCari.Cari.Id, False)) Then
 
 
                 ' If the customer is new on the server, GetDataValue zeroes every ID. An empty or

@@ -243,7 +243,7 @@ Partial Public Class CariSecFrm
     ''' </summary>
     Private Sub HarfleriYerlestir()
         On Error Resume Next
-        Dim cachedResult As CacheResult(Of DataTable) = Sabitler.DblLocal.GetDataTableWithCache(New QueryParameter With {.Sql = "EXEC POS_CARI_LISTE_HARF @LOKASYON=" & Sabitler.Lokasyon, .GetCache = True, .SetCache = True})
+        Dim cachedResult As Utility.ResultDataTable = Sabitler.DblLocal.GetDataTableWithCache(New QueryParameter With {.Sql = "EXEC POS_CARI_LISTE_HARF @LOKASYON=" & Sabitler.Lokasyon, .GetCache = True, .SetCache = True})
         Dim dtHars As DataTable = cachedResult.Value
         If IsNothing(dtHars) Then Exit Sub
         HARFLER.SuspendLayout()

@@ -260,7 +260,7 @@ Public Class OtomatiKayit
             ' into NOTU and, when yaz is set, the order is printed and the recalculated result is
             ' sent to the mobile till.
             Using hesap As New YenidenHesapla(_id, True)
-                Dim notlar As String = Notlar.GetNots(_id).Replace("'", "")
+                Dim notlar As String = P_POS.Notlar.GetNots(_id).Replace("'", "")
                 If notlar.ExNotEmpty Then Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET NOTU='" & notlar & "' WHERE ID=" & _id, True)
                 If yaz Then
                     ' Kitchen printing is skipped when the PaketServisMutfagaYazilmaz setting is

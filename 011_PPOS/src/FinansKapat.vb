@@ -57,7 +57,7 @@ Public Class FinansKapat
     ''' goes on to the next receipt.
     ''' </summary>
     Private Sub FinansKayit(kart As Long, id As Long, tarih As DateTime, masrafId As Long, notu As String)
-        Dim clsTaksit As Taksitci = Taksitci.GetInstance
+        Dim clsTaksit As Utility.Taksitci = Utility.Taksitci.GetInstance
         Dim ldl As New LocalDataLayer
         Try
             Using dt = ldl.GetDataTable("EXEC POS_FINANS_KAPAT_TAHSILATLAR @ID=" & id)

@@ -1747,7 +1747,7 @@ Public Class FisiKapat
                 Dim kalanBorc As Decimal = belgeBilgileri.Tutar - belgeBilgileri.TahsilatlarToplami
 
                 If kalanBorc > 0 Then
-                    Dim naklediTaksitler = Taksitci.GetInstance.TaksitCari(New TaksitCariParametre() With {
+                    Dim naklediTaksitler = Utility.Taksitci.GetInstance.TaksitCari(New TaksitCariParametre() With {
                         .Tutar = kalanBorc,
                         .BaslangigTarihi = belgeBilgileri.Tarih,
                         .Gunu = taksitgunu,
@@ -1845,7 +1845,7 @@ Public Class FisiKapat
                                 Else
                                     hash2.Add("FINANS_ISLEM_TURU", 15)
                                 End If
-                                hash2.Add("VADE_TARIHI", Taksitci.GetInstance.GetPosVadesi(skartId, DateTime.Now.Date))
+                                hash2.Add("VADE_TARIHI", Utility.Taksitci.GetInstance.GetPosVadesi(skartId, DateTime.Now.Date))
                             End If
 
                             ' The absolute id is stored, so -5 becomes 5. The sign only served to
@@ -2492,10 +2492,10 @@ Public Class FisiKapat
                             Else
                                 If (skartId < -1) Then
                                     hashTable2.Add("FINANS_ISLEM_TURU", 68)
-                                    hashTable2.Add("VADE_TARIHI", Taksitci.GetInstance.GetPosVadesi(skartId, DateTime.Now.Date))
+                                    hashTable2.Add("VADE_TARIHI", Utility.Taksitci.GetInstance.GetPosVadesi(skartId, DateTime.Now.Date))
                                 Else
                                     hashTable2.Add("FINANS_ISLEM_TURU", 55)
-                                    hashTable2.Add("VADE_TARIHI", Taksitci.GetInstance.GetPosVadesi(skartId, DateTime.Now.Date))
+                                    hashTable2.Add("VADE_TARIHI", Utility.Taksitci.GetInstance.GetPosVadesi(skartId, DateTime.Now.Date))
                                 End If
                             End If
 

@@ -151,9 +151,8 @@ Partial Public Class HizliIslemler
     Private Sub AdisyonYaz(dizaynmi As Boolean)
         If FindYazici(DblLocal.GetLong("EXEC POS_MASA_ADISYON_YAZICALARI @MASA_ID=" & Masa.GetId()).ToString) Then
             Using New FisiYenidenHesapla(PosGecici)
-                Using f As New FastreportClas
+                Dim f = FastreportClas.GetInstance ' the one instance (FastreportClas has no public New)
                     f.AdisyonYaz(PosGecici, Masa.GetId, dizaynmi, False, False, 0L)
-                End Using
             End Using
         Else
             ' When no printer is found, the request is recorded for the table and PosGecici
@@ -168,9 +167,8 @@ Partial Public Class HizliIslemler
     End Sub
     Private Sub MutfakOzetYaz(dizaynMi As Boolean)
         If FindYazici(DblLocal.GetLong("EXEC POS_MASA_ADISYON_YAZICALARI @MASA_ID=" & Masa.GetId()).ToString) Then
-            Using f As New FastreportClas
+            Dim f = FastreportClas.GetInstance ' the one instance (FastreportClas has no public New)
                 f.MutfagaYazOzet(PosGecici, Masa.GetId, dizaynMi)
-            End Using
             Me.Close()
         Else
             ' Unlike the bill, a failed kitchen print keeps the form open.

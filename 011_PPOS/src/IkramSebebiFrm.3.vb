@@ -1,6 +1,7 @@
 Partial Public Class IkramSebebiFrm
     Public Dt As DataTable
-    Private Sub vazgec_Click(sender As Object, e As EventArgs) Handles CANCEL.Click
+    ' no CANCEL button stands on the built designer (VAZGEC_Click_1 cancels)
+    Private Sub vazgec_Click(sender As Object, e As EventArgs)
         DialogResult = Windows.Forms.DialogResult.Cancel
         Close()
     End Sub
@@ -57,5 +58,60 @@ Partial Public Class IkramSebebiFrm
 
     Private Sub ikram_sebebi_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then VAZGEC.PerformClick()
+    End Sub
+    ' joined from IkramSebebiFrm.2.vb (left-out copy): builds one button per reason in Dt
+    Private Sub POS_IPTAL_SEBEPLERI()
+        ' Errors are skipped line by line, so a failing step still reaches the point where the
+        ' panel is shown again.
+        On Error Resume Next
+        ' With no table or no rows, the designer layout stays as it is.
+        If IsNothing(Dt) OrElse Dt.Rows.Count = 0 Then Exit Sub
+        Dim SutunSay As Integer, SatirSay As Integer, boyutlar As String()
+        Dim ButonSayisi As Integer = Dt.Rows.Count
+        Me.SEBEPLER_PANEL.Visible = False
+        Me.SEBEPLER_PANEL.Controls.Clear()
+        Me.SEBEPLER_PANEL.ColumnStyles.Clear()
+        Me.SEBEPLER_PANEL.RowStyles.Clear()
+        Me.SEBEPLER_PANEL.Dock = DockStyle.Fill
+        Me.SEBEPLER_PANEL.CellBorderStyle = TableLayoutPanelCellBorderStyle.None
+
+        ' The result is read as "columns-rows". An unparsable part becomes 0.
+        boyutlar = Split(Sabitler.EnBuyukOrtakBolen(ButonSayisi, False), "-")
+        SutunSay = Sabitler.CInt_(boyutlar(0), 0)
+        SatirSay = Sabitler.CInt_(boyutlar(1), 0)
+
+        Me.SEBEPLER_PANEL.ColumnCount = SutunSay
+        For J As Integer = 1 To SutunSay
+            Me.SEBEPLER_PANEL.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
+        Next
+        Me.SEBEPLER_PANEL.RowCount = SatirSay
+        For J As Integer = 1 To SatirSay
+            Me.SEBEPLER_PANEL.RowStyles.Add(New RowStyle(SizeType.Percent, 100))
+        Next
+
+        For j As Integer = 0 To Dt.Rows.Count - 1
+            Dim myItem As New Button
+            With myItem
+                .FlatStyle = System.Windows.Forms.FlatStyle.Flat
+                .FlatAppearance.BorderSize = 0
+                .ForeColor = Color.White
+                .BackColor = Color.CornflowerBlue
+                .FlatAppearance.MouseOverBackColor = Color.Black
+                .FlatAppearance.MouseDownBackColor = Color.Black
+                .Dock = System.Windows.Forms.DockStyle.Fill
+                .Visible = True
+                .Font = New Drawing.Font("Segoe UI Semibold", 10, FontStyle.Bold)
+                ' Column 1 holds the label and column 0 the identifier.
+                .Text = Dt.Rows(j)(1).ToString
+                .Tag = Dt.Rows(j)(0)
+                .Margin = New Padding(0, 0, 1, 1)
+            End With
+            SEBEPLER_PANEL.Controls.Add(myItem)
+            ' Removing first leaves exactly one handler on each button.
+            RemoveHandler myItem.Click, AddressOf not_click
+            AddHandler myItem.Click, AddressOf not_click
+        Next
+        SEBEPLER_PANEL.Visible = True
+        Err.Clear()
     End Sub
 End Class

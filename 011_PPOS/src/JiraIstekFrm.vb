@@ -3,7 +3,7 @@ Imports DevExpress.XtraEditors
 Partial Public Class JiraIstekFrm
 	Public HangiFormdanAcildi As String
 	Private Sub JIRA_ISTEK_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-		Sabitler.Dil.Change(Me, Nothing, Nothing)
+		Sabitler.Dil.Change(Me, Nothing)
 
 		' HangiFormdanAcildi must be set before Load; it also feeds the summary.
 		FORMM.Text = HangiFormdanAcildi

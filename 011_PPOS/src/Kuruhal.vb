@@ -90,7 +90,7 @@ Public Class Kuruhal
             If dosyalar.Length = 0 Then Return
 
             ' Limits each connection attempt to 5 seconds.
-            Dim connection As New Data.SqlClient.SqlConnectionStringBuilder(frn) With {.ConnectTimeout = 5}
+            Dim connection As New System.Data.SqlClient.SqlConnectionStringBuilder(frn) With {.ConnectTimeout = 5}
             ' her dosya için işlem yap
             For Each dosya As String In dosyalar
                 Dim table As ArrayList = FromJson(dosya)

@@ -117,7 +117,7 @@ Public Class BurdanbiOrderInfo
         If addressBuildingNumberName.IsNotNullAndEmpty Then
             _address += " No :" & addressBuildingNumberName
         End If
-        If addressFloorNumber.IsNotNullAndEmpty Then
+        If addressFloorNumber.ExNotEmpty Then
             _address += " Kat :" & addressFloorNumber
         End If
         If addressDoorNumber.IsNotNullAndEmpty Then
@@ -151,7 +151,7 @@ Public Class BurdanbiOrderInfo
             Dim result As Boolean
             Await BiLogin.GetInstance.Init()
 
-            If BiLogin.GetInstance.IsError.IsNullOrEmpty Then
+            If String.IsNullOrEmpty(BiLogin.GetInstance.IsError) Then
                 If Not IsNothing(BiLogin.GetInstance.Login) Then
                     If BiLogin.GetInstance.Login.token.IsNotNullAndEmpty Then
 

@@ -335,7 +335,7 @@ Public Class ManageTrendyol
                 timer.Interval = 30000
             End If
         Catch ex As Exception
-            Sabitler.GetLog.Item("ManageTrendyol").WriteError("Basla", ex)
+            Sabitler.GetLog("ManageTrendyol").WriteError("Basla", ex)
         Finally
             _gidisSayisi += 1
             ' GetStatus is started without awaiting, so its result only updates EntInfo.Status in

@@ -437,7 +437,7 @@ Public Class ManageYemekSepeti
     Private Async Function _postApi(url As String, obje As Object) As Task(Of Boolean)
         Dim lastRes As String = String.Empty
         Try
-            If ExEmpty(Me._token) Then
+            If Me._token.ExEmpty Then
                 Dim LoginRes As Boolean = Await Me._login
                 If LoginRes = False Then
                     Return False
@@ -476,7 +476,7 @@ Public Class ManageYemekSepeti
     Public Async Function _getApi(Of T)(url As String) As Task(Of T)
         Dim lastRes As String = String.Empty
         Try
-            If ExEmpty(Me._token) Then
+            If Me._token.ExEmpty Then
                 Dim LoginRes As Boolean = Await Me._login
                 If LoginRes = False Then
                     Return Nothing

@@ -261,6 +261,14 @@ Public Class Mesajci
     ' joined from Mesajci.2.vb (left-out copy): members the built program calls
 
     ''' <summary>
+    ''' Mesajiver as the callers that name a sound file (and the alert actions) call it: the same
+    ''' arguments as ShowMessage, which shows it.
+    ''' </summary>
+    Public Sub Mesajiver(tur As MesajTuru, mesajEki As String, ekMesaj As String, ses As Boolean, autoFormDelay As Integer, sFormat0 As String, sFormat1 As String, sFormat2 As String, mesajinKonumu As MesajKonumu, sesDosyasi As String, Optional action As Action(Of AlertForm) = Nothing, Optional beforeShow As Action(Of AlertForm) = Nothing)
+        ShowMessage(tur, mesajEki, ekMesaj, ses, autoFormDelay, sFormat0, sFormat1, sFormat2, mesajinKonumu, sesDosyasi, action, beforeShow)
+    End Sub
+
+    ''' <summary>
     ''' Any exception inside is caught and dropped, so callers get no signal when an alert could not
     ''' be shown or logged. autoFormDelay is in milliseconds: the default 2000 is 2 seconds.
     ''' </summary>

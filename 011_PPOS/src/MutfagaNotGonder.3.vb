@@ -152,14 +152,13 @@ Partial Public Class MutfagaNotGonder
         If Dizayn Then
             Me.TopMost = False
         End If
-        Using fr2 As New FastreportClas
+        Dim fr2 = FastreportClas.GetInstance ' the one instance (FastreportClas has no public New)
             If fr2.MutfagaNotYaz(kayit_id, yazici, Dizayn) Then
                 Msg.Mesajiver(Mesajci.MesajTuru.Gul, "YAZICI_KUYRIGUNA_GONDERILDI", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
             Else
                 Msg.Mesajiver(Mesajci.MesajTuru.Gul, "YAZDIRMA_ISLEMI_BASARISIZ", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
             End If
 
-        End Using
         If Dizayn Then
             Me.TopMost = True
         End If

@@ -21,7 +21,7 @@ Partial Public Class NorsatiaPakIptal
 
         Pos_ekrani.Yeni(Nothing, 0, 0, -1, "")
         Pos_ekrani.Id = _posGecici
-        Pos_ekrani.PosSiparisTipi = EnumPosSiparisTipi.PAKET_SIPARISI
+        Pos_ekrani.PosSiparisTipi = Pos_ekrani.PosSiparisTur.PaketServisi
         Pos_ekrani.NorsatiaPaketId = paket.id
         Me.TopMost = False
         ' Closing here restarts the timer before the POS screen is shown.

@@ -221,7 +221,7 @@ Public Class Notlar
     Public Shared Function GetNots(ByVal posGeciciId As Long) As String
         Dim yazilacakNot As String
         Dim yazilacakNotlar = New Text.StringBuilder
-        Using dt As ResultDataTable = Sabitler.DblLocal.GetDataTable("EXEC POS_NOTLARI @POS_GECICI=" & posGeciciId)
+        Using dt As Utility.ResultDataTable = Sabitler.DblLocal.GetDataTable("EXEC POS_NOTLARI @POS_GECICI=" & posGeciciId)
             If dt.NotNothing Then
                 For Each row As DataRow In dt.Value.Rows
                     yazilacakNot = (If(String.IsNullOrWhiteSpace(row.Item("NOTU").ToString) = False, row.Item("NOTU").ToString.Trim & " ", "")) &
@@ -241,7 +241,7 @@ Public Class Notlar
     ''' Only the first type-3 row is used. Nothing is returned when there is none.
     ''' </summary>
     Public Shared Function GetBelgeNotu(ByVal posGeciciId As Long) As Notlar
-        Using dt As ResultDataTable = Sabitler.DblLocal.GetDataTable("SELECT * FROM POS_GECICI_NOTLAR WHERE POS_NOT_TIPI = 3 AND POS_GECICI=" & posGeciciId)
+        Using dt As Utility.ResultDataTable = Sabitler.DblLocal.GetDataTable("SELECT * FROM POS_GECICI_NOTLAR WHERE POS_NOT_TIPI = 3 AND POS_GECICI=" & posGeciciId)
             If dt.NotNothing Then
                 Return New Notlar(dt.Value.Rows(0))
             End If
@@ -255,7 +255,7 @@ Public Class Notlar
     End Function
 
     Public Shared Function GetTahsilatNotu(ByVal posGeciciId As Long) As Notlar
-        Using dt As ResultDataTable = Sabitler.DblLocal.GetDataTable("SELECT * FROM POS_GECICI_NOTLAR WHERE POS_NOT_TIPI = 10 AND POS_GECICI=" & posGeciciId)
+        Using dt As Utility.ResultDataTable = Sabitler.DblLocal.GetDataTable("SELECT * FROM POS_GECICI_NOTLAR WHERE POS_NOT_TIPI = 10 AND POS_GECICI=" & posGeciciId)
             If dt.NotNothing Then
                 Return New Notlar(dt.Value.Rows(0))
             End If
@@ -269,7 +269,7 @@ Public Class Notlar
     ''' </summary>
     Public Shared Function GetPelnovanNotu(ByVal posGeciciId As Long) As Notlar
 
-        Using dt As ResultDataTable = Sabitler.DblLocal.GetDataTable("SELECT * FROM POS_GECICI_NOTLAR WHERE POS_NOT_TIPI = 17 AND POS_GECICI=" & posGeciciId)
+        Using dt As Utility.ResultDataTable = Sabitler.DblLocal.GetDataTable("SELECT * FROM POS_GECICI_NOTLAR WHERE POS_NOT_TIPI = 17 AND POS_GECICI=" & posGeciciId)
             If dt.NotNothing Then
                 Return New Notlar(dt.Value.Rows(0))
             End If

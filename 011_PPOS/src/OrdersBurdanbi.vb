@@ -13,7 +13,7 @@ Public Class OrdersBurdanbi
         Try
             ' Init must finish before IsError and Login are read.
             Await BiLogin.GetInstance.Init()
-            If BiLogin.GetInstance.IsError.IsNullOrEmpty Then
+            If String.IsNullOrEmpty(BiLogin.GetInstance.IsError) Then
                 If Not IsNothing(BiLogin.GetInstance.Login) Then
                     If BiLogin.GetInstance.Login.token.IsNotNullAndEmpty() Then
 

@@ -114,7 +114,7 @@ Public Class OtomatikKaydet
             ManageEntegrasyon.GetInstance.Kabul(_iEntagrasyon.EntInfo.Id, _order.Id, kabulDakikasi, _order.Teslimat.ExNotEmpty, _order.Kod)
 
             Using _yhesapla = New YenidenHesapla(_id)
-                Dim notlar = Notlar.GetNots(_id).Replace("'", "")
+                Dim notlar = P_POS.Notlar.GetNots(_id).Replace("'", "")
 
                 If notlar.ExNotEmpty Then Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET NOTU='" & notlar & "' WHERE ID=" & _id, True)
 

@@ -342,7 +342,7 @@ Partial Public Class PaketServisFrm
 
         ' Row handles 0 to RowCount - 1 cover only the rows the view shows. Orders hidden by the
         ' auto-filter row are never paid, even when SECIM is set.
-        For r = 0 To PAKET_SERVIS_GW.RowCount - 1
+        For r As Integer = 0 To PAKET_SERVIS_GW.RowCount - 1
             Dim row = PAKET_SERVIS_GW.GetDataRow(r)
             If IsNothing(row) Then Continue For
             If Not IsNumeric(row.Item("TUTAR")) Then Continue For
@@ -532,7 +532,7 @@ Partial Public Class PaketServisFrm
     End Sub
 
     Private Sub AtaPaketci(ByVal paketciId As Long, paketciAd As String)
-        For r = 0 To PAKET_SERVIS_GW.RowCount - 1
+        For r As Integer = 0 To PAKET_SERVIS_GW.RowCount - 1
             Dim row = PAKET_SERVIS_GW.GetDataRow(r)
             If IsNothing(row) Then Continue For
 
@@ -547,7 +547,7 @@ Partial Public Class PaketServisFrm
 
                 ' The stored procedure decides per order whether the integration gets a "prepared"
                 ' notice instead of "on the way". The SMS is sent only on the "on the way" path.
-                If Sabitler.DblLocal.Has("EXEC TRENDYOL_YOLDA_CEVAP_YOLLANIRMI @ID=" & id) Then
+                If Sabitler.DblLocal.Has("EXEC TRENDYOL_YOLDA_CEVAP_YOLLANIRMI @ID=" & id, False) Then
                     PaketHazirlandi(row, paketciId)
                 Else
                     PaketYolda(row, paketciId, paketciAd)
@@ -572,7 +572,7 @@ Partial Public Class PaketServisFrm
 
     Public Sub Sec(ByVal okunanBarkodlar As List(Of IdAdTutarDto))
         For Each barkodu In okunanBarkodlar
-            For r = 0 To PAKET_SERVIS_GW.RowCount - 1
+            For r As Integer = 0 To PAKET_SERVIS_GW.RowCount - 1
                 Dim row = PAKET_SERVIS_GW.GetDataRow(r)
                 If IsNothing(row) Then Continue For
 
@@ -1163,7 +1163,7 @@ Partial Public Class PaketServisFrm
         Try
             Dim count_ As Integer = 0
             If PAKET_SERVIS_GW.RowCount > 0 Then
-                For r = 0 To PAKET_SERVIS_GW.RowCount - 1
+                For r As Integer = 0 To PAKET_SERVIS_GW.RowCount - 1
                     Dim row = PAKET_SERVIS_GW.GetDataRow(r)
                     If Not IsNothing(row) Then
 
@@ -1409,7 +1409,7 @@ Partial Public Class PaketServisFrm
 
     Private Sub Secim(ByVal value As Boolean)
 
-        For r = 0 To PAKET_SERVIS_GW.RowCount - 1
+        For r As Integer = 0 To PAKET_SERVIS_GW.RowCount - 1
             Dim row = PAKET_SERVIS_GW.GetDataRow(r)
             If IsNothing(row) Then Continue For
 
@@ -1435,7 +1435,7 @@ Partial Public Class PaketServisFrm
     ''' </summary>
     Private Function SeciliSatirVarmi() As SeciliSatir
 
-        For r = 0 To PAKET_SERVIS_GW.RowCount - 1
+        For r As Integer = 0 To PAKET_SERVIS_GW.RowCount - 1
             Dim row = PAKET_SERVIS_GW.GetDataRow(r)
             If IsNothing(row) Then Continue For
 

@@ -59,7 +59,7 @@ Partial Public Class Pos_ekrani
     ''' matching its Tag to the line's Id. An existing row is refreshed and a missing one is added,
     ''' so calling this twice for the same line leaves one row.
     ''' </summary>
-    Private Sub XIkinciEkraniYenile(anaEkranSatiri As Satir)
+    Public Sub XIkinciEkraniYenile(anaEkranSatiri As Satir)
         ' Nothing happens unless more than one monitor is connected, the second-screen setting is
         ' on and _bulDanGeldi is False. While any of these fails, the customer display is neither
         ' refreshed nor given new rows.

@@ -195,7 +195,7 @@ Partial Public Class Pos_ekrani
 
             ' The line just added is removed when the remaining amount exceeds the customer's
             ' risk. DoEvents lets the removal repaint before totals are recomputed.
-            If satir.Sil(New DeleteInfo("RiskAsimi")) Then
+            If satir.Sil(New DeleteInfo("RiskAsimi", "OnOdemeliKartRiskAsimiVarmi")) Then
                 UrunDispose(satir)
                 Application.DoEvents()
                 AltToplamAlGoster()
@@ -219,7 +219,7 @@ Partial Public Class Pos_ekrani
 
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.GUNLUKLIMITI_ASILDI, "KULLANILABILIR_BAKIYE", "{" & Sabitler.Yuvarla(gunlukKalanBakiye) & "} " & vbCrLf & CariSecBtn.Text)
 
-                If urun.Sil(New DeleteInfo("GunlukLimitAsimi")) Then
+                If urun.Sil(New DeleteInfo("GunlukLimitAsimi", "LimitAsimKotrol")) Then
                     Dim kayitArr = New ArrayList From {urun.KayitSetiVerIptal()}
                     UrunDispose(urun)
                     LimitAsimKotrolFisIptal(kayitArr, "GunlukSatisLimitKontrollu")
@@ -234,7 +234,7 @@ Partial Public Class Pos_ekrani
 
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.AYLIKLIMITI_ASILDI, "KULLANILABILIR_BAKIYE", "{" & Sabitler.Yuvarla(aylikKalanBakiye) & "} " & vbCrLf & CariSecBtn.Text)
 
-                If urun.Sil(New DeleteInfo("AylikLimitAsimi")) Then
+                If urun.Sil(New DeleteInfo("AylikLimitAsimi", "LimitAsimKotrol")) Then
                     Dim kayitArr = New ArrayList From {urun.KayitSetiVerIptal()}
                     UrunDispose(urun)
                     LimitAsimKotrolFisIptal(kayitArr, "AylikSatisLimitKontrolu")
@@ -301,7 +301,7 @@ Partial Public Class Pos_ekrani
     Private Sub SilLimitAsimKotrolFisIptal(barkod As String, urun As Satir, urunIptalValueArray As ArrayList, nerden As String)
         ' Acts only when that barcode appears exactly once in this receipt's stored details.
         If Sabitler.DblLocal.GetInt($"SELECT COUNT(ID) AS SAYI FROM POS_GECICI_DETAY WHERE BARKOD ='{SqlMetni(barkod)}' AND POS_GECICI={Id}") = 1 Then
-            If urun.Sil(New DeleteInfo("AylikLimitAsimi")) Then
+            If urun.Sil(New DeleteInfo("AylikLimitAsimi", nerden)) Then
                 urunIptalValueArray.Add(urun.KayitSetiVerIptal)
                 Dim c = Carii
                 Kaydetiptal(nerden, urunIptalValueArray)

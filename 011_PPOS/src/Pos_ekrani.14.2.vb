@@ -177,11 +177,11 @@ Partial Public Class Pos_ekrani
         Return True
     End Function
 
-    Private Sub ErrorLogDataAynimi(data As Result(Of Integer))
+    Private Sub ErrorLogDataAynimi(data As Utility.Result(Of Integer))
         Sabitler.GetLog(Me.GetType.Name).WriteError(ErrorLogDataMesaji(data))
     End Sub
 
-    Private Function ErrorLogDataMesaji(data As Result(Of Integer)) As String
+    Private Function ErrorLogDataMesaji(data As Utility.Result(Of Integer)) As String
         Return "Datadaki  urun sayisi : " & data.Value & " Ekrandaki urun sayisi :" & urunlerPanel.Controls.Count & " Id : " & Id
     End Function
 
@@ -419,6 +419,25 @@ Partial Public Class Pos_ekrani
         ' Leaving re-enables package selection before the exit runs.
         PAKET_SERVIS_SEC.Enabled = True
         CikisIslemi(True, False)
+    End Sub
+
+    Private Sub CikisIslemi(cik As Boolean, adisyonYazdanmiGeldi As Boolean, birSaniyeBekle As Boolean)
+        ' the form Pos_ekrani.4.vb and .17.vb call (as in the left-out Pos_ekrani.24.vb): an
+        ' optional one-second pause before the exit
+        If birSaniyeBekle Then Bekle(1000)
+        CikisIslemi(cik, adisyonYazdanmiGeldi)
+    End Sub
+
+    ''' <summary>
+    ''' Waits sure milliseconds while keeping the UI responsive (joined from Pos_ekrani.14.vb).
+    ''' </summary>
+    Private Shared Sub Bekle(Optional sure As Integer = 1000)
+        Dim w = New Stopwatch()
+        w.Start()
+        While w.ElapsedMilliseconds < sure
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
     End Sub
 
     Private Sub CikisIslemi(Optional cik As Boolean = True, Optional adisyonYazdanmiGeldi As Boolean = False)

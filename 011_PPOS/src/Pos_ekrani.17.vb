@@ -261,8 +261,8 @@ Partial Public Class Pos_ekrani
                 ' cancelled bill is printed only when IptalAdisyonu is set, while the kitchen
                 ' cancel is printed every time.
                 If urunlerPanel.Controls.Count > 0 Then
-                    Dim belgeDurumu As BelgeTipi = BelgeDurumuOku()
-                    If KontrolMasaKapandi(belgeDurumu) Then Exit Sub
+                    ' the built KontrolMasaKapandi reads the document state itself
+                    If KontrolMasaKapandi() Then Exit Sub
                     If IptalAdisyonu Then
                         PrintFastReport.AdisyonYazIptal(Id, _masa.GetId, True)
                     End If
@@ -634,7 +634,7 @@ Partial Public Class Pos_ekrani
                 ' document note.
                 Dim posteNot = pm.Notu.Replace("Not:", "")
 
-                If IsRestorant AndAlso KontrolAdisyonYazdirildi(Nothing) Then
+                If IsRestorant AndAlso KontrolAdisyonYazdirildi() Then
                     AdisyonYazildiEkraniAyarla()
                 End If
                 If Not MerkezId = 0 Then

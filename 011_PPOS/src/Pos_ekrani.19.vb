@@ -732,7 +732,7 @@ Partial Public Class Pos_ekrani
                 Return False
             End If
 
-            If KontrolMasaKapandi(BelgeDurumuOku()) Then Return False
+            If KontrolMasaKapandi() Then Return False
 
             Dim YetkiVarmi As Boolean
 

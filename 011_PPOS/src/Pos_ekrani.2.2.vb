@@ -191,7 +191,7 @@ Partial Public Class Pos_ekrani
                             kullanilmis.Add(urun2.Id)
                             Exit For
                         End If
-                    ElseIf urun2.Stok Is promasyon.Stok Then
+                    ElseIf urun2.Stok = promasyon.Stok Then
 
                         If Not promasyon.IndirimMi AndAlso promasyon.Fiyat > urun2.Fiyat Then promasyon.Fiyat = urun2.Fiyat
                         UruneUrunPromosyonuUygula(promasyon, urun2)

@@ -33,7 +33,7 @@ Partial Public Class Pos_ekrani
     ''' </summary>
     Private Sub SonFisiTekrarYaz()
         If HasYazici("1") Then
-            Dim row As FisIdCariId = GetValue(Of FisIdCariId)("SELECT TOP 1 ID AS FisId," &
+            Dim row As FisIdCariId = DataDapper.GetValue(Of FisIdCariId)("SELECT TOP 1 ID AS FisId," &
                                                         "CARI AS CariId " &
                                                         "FROM POS_GECICI WHERE PC_ID = " & PcId & " " &
                                                         "ORDER BY TARIH DESC", False, 120, "LOCAL")
@@ -530,7 +530,7 @@ Partial Public Class Pos_ekrani
                     ' Wastage marks the row instead of deleting it, and complimentary rows cannot
                     ' be marked as wastage.
                     If ZayiMi Then
-                        If satir.IslemDurumu <> IslemDurumu.IKRAM Then
+                        If satir.IslemDurumu <> Satir.SatirdakiIslem.Ikram Then
                             satir.Zayi(iptalsebebi)
                             satir.Degisti(False)
                         Else

@@ -203,7 +203,7 @@ Partial Public Class Pos_ekrani
                 Me.KeyPreview = True
             Case Keys.F5
                 Me.KeyPreview = False
-                VeresiyeTahsilatIslemi(False)
+                VeresiyeTahsilatIslemi()
                 Me.KeyPreview = True
             Case Keys.Escape
                 ' The third argument tells the exit routine whether the receipt still has lines.
@@ -427,7 +427,7 @@ Partial Public Class Pos_ekrani
 
                 ' The cancel records gathered above are saved as a last line cancel after totals
                 ' and the left button panel are refreshed.
-                Kaydetiptal(SonsatirIptal, liste, True, 0D, Nothing, False, False)
+                Kaydetiptal(SabitText.SonsatirIptal, liste, True, 0D, Nothing, False, False)
             Else
                 Msg.ShowMessage(Mesajci.MesajTuru.HATA, "SON_URUN_IPTALI", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
             End If
@@ -624,7 +624,7 @@ Partial Public Class Pos_ekrani
     Private Sub MaliAdisyonYaz(dizayn As Boolean)
         If Yetki.MaliAdisyon Then
             If urunlerPanel.Controls.Count > 0 Then
-                If KontrolMasaKapandi(BelgeDurumuOku()) Then
+                If KontrolMasaKapandi() Then
                     Exit Sub
                 End If
                 MasaIceriginiBaskasiDegistirmisIseIcerigiYenidenAl()

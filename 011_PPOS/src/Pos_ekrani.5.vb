@@ -112,7 +112,7 @@ Partial Public Class Pos_ekrani
 
                             If FisLimitiAsmaOnayi = False AndAlso kasaLimitiAsildi Then
                                 ' On refusal the line keeps its old quantity and stays selected.
-                                If Sabitler.SorSoru("FIS_LIMITI_ASILDI_ONAY") = False Then
+                                If Sabitler.SorSoru("FIS_LIMITI_ASILDI_ONAY", "DIKKAT") = False Then
                                     Msg.ShowMessage(Mesajci.MesajTuru.HATA, "FIS_LIMITI_ASILDI", "", True)
                                 Else
                                     FisLimitiAsmaOnayi = True
@@ -300,7 +300,7 @@ Partial Public Class Pos_ekrani
                                 Dim kasaLimitiAsildi = Toplamlar.GenelToplam + (miktarc * urun.Fiyat) - urun.Tutar > YazarKasaUtil.FisLimiti
 
                                 If FisLimitiAsmaOnayi = False AndAlso kasaLimitiAsildi Then
-                                    If Sabitler.SorSoru("FIS_LIMITI_ASILDI_ONAY") = False Then
+                                    If Sabitler.SorSoru("FIS_LIMITI_ASILDI_ONAY", "DIKKAT") = False Then
                                         Msg.ShowMessage(Mesajci.MesajTuru.HATA, "FIS_LIMITI_ASILDI", "", True)
                                     Else
                                         FisLimitiAsmaOnayi = True
@@ -540,7 +540,7 @@ Partial Public Class Pos_ekrani
     Private Function IkramSebebiOnaylandiSatir(ByRef nedenIkranEdildi As String) As Boolean
         ' The reason list is read with caching on both read and write, so repeated prompts reuse
         ' the same table.
-        Dim res = Sabitler.DblLocal.GetDataTableWithCache(New Utility.QueryParameter With {.Sql = "SELECT ID, AD FROM POS_IKRAM_SEBEBI", .GetCache = True, .SetCache = True})
+        Dim res = Sabitler.DblLocal.GetDataTableWithCache(New QueryParameter With {.Sql = "SELECT ID, AD FROM POS_IKRAM_SEBEBI", .GetCache = True, .SetCache = True})
 
         If res.NotNothing() Then
             Using frm As New IkramSebebiFrm()

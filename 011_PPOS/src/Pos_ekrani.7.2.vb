@@ -277,7 +277,7 @@ Partial Public Class Pos_ekrani
             Gosterge.GetInstance.PosCariSecildi(Carii)
 
             ' A special-day text takes the second line instead of the balance.
-            If ExNotEmpty(Carii.OzelGun) AndAlso Carii.Id <> Sabitler.VarsayilanCari Then
+            If Carii.OzelGun.ExNotEmpty AndAlso Carii.Id <> Sabitler.VarsayilanCari Then
                 SON_SATIR.Text = SonsatirBilgiKisalt(Carii.Ad) + Chr(13) + Chr(10) + Carii.OzelGun
             ElseIf Carii.Id <> Sabitler.VarsayilanCari Then
                 If Sabitler.Yetki.CariBakiye Then
@@ -320,13 +320,13 @@ Partial Public Class Pos_ekrani
     Private Sub KayitsizFisCariNotu()
         ' Shown on screen only while the receipt is unsaved; CariNotuKaydet stores it once an id
         ' exists.
-        If Me.Id = 0 AndAlso Carii.Id <> Sabitler.VarsayilanCari AndAlso ExNotEmpty(Carii.CariPosFisNotu) Then
+        If Me.Id = 0 AndAlso Carii.Id <> Sabitler.VarsayilanCari AndAlso Carii.CariPosFisNotu.ExNotEmpty Then
             LabelBelgeNotu.Text = Carii.CariPosFisNotu
         End If
     End Sub
 
     Private Sub CariNotuKaydet()
-        If ExNotEmpty(Carii.CariPosFisNotu) Then
+        If Carii.CariPosFisNotu.ExNotEmpty Then
             Dim n As New Notlar
             n.NewSave(Me.Id, Carii.CariPosFisNotu, Notlar.Tip.CARI_FIS_NOTU)
         End If

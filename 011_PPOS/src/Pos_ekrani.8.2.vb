@@ -745,4 +745,11 @@ Partial Public Class Pos_ekrani
         Return yazilan.TrimEnd("."c)
     End Function
 
+    ' joined from Pos_ekrani.17.2.vb (left-out copy)
+    Private Sub KisiSayisiSorMasaDegitsi()
+        If _masa.GetId > 0 AndAlso (Sabitler.IsRestorant And Sabitler.PosKisisayisiZorunlu) Then
+            KisiSayisiSor()
+        End If
+    End Sub
+
 End Class

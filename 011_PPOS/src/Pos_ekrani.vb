@@ -72,6 +72,14 @@ Partial Public Class Pos_ekrani
     Private _masa As masaBtn
     Public PuanPara As Decimal
     Public PosSiparisTipi As Long
+    ''' <summary>The PosSiparisTipi values the screens set: 1 a plain ticket, 2 a table, 3 a package order.</summary>
+    Public Enum PosSiparisTur
+        GeciciPos = 1
+        MasadakiAcMasa = 2
+        PaketServisi = 3
+    End Enum
+    ' joined from Pos_ekrani.26.vb (left-out copy): the package order NorsatiaPakIptal opens
+    Public NorsatiaPaketId As Integer = 0
     Public PakettenGelenCari As Long
     Public PakettenGelenAdres As Long
     Public PakettenGelenTelefon As String

@@ -160,7 +160,7 @@ Partial Public Class RezervasyonListeFrm
 
     Private Sub txtArama_KeyDown(sender As Object, e As KeyEventArgs) Handles txtArama.KeyDown
         If e.KeyCode = Keys.Enter Then
-            If ExEmpty(txtArama.Text) Then
+            If txtArama.Text.ExEmpty Then
                 Listele()
             Else
                 ListeleArama()

@@ -994,7 +994,7 @@ Public Class SabitleriDatadanOku
     ''' query has no ORDER BY, so the order of the added pairs follows the database.
     ''' </summary>
     Private Shared Sub HediyeCekiEklimitler()
-        Using dtLimitler As ResultDataTable = Sabitler.DblLocal.GetDataTable("SELECT URETIM_LIMITI,URETILECEK_TUTAR FROM HEDIYE_CEKI_URETIM_LIMITLERI")
+        Using dtLimitler As Utility.ResultDataTable = Sabitler.DblLocal.GetDataTable("SELECT URETIM_LIMITI,URETILECEK_TUTAR FROM HEDIYE_CEKI_URETIM_LIMITLERI")
             If dtLimitler.NotNothing() Then
                 For i As Integer = 0 To dtLimitler.Value.Rows.Count - 1
                     Sabitler.HediyeCekiLimitleri.Add(New HediyeCekibilgi() With {

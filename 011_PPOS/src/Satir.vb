@@ -66,6 +66,12 @@ Partial Public Class Satir
     ''' by Zayi, and 0 otherwise. TutarHesapla, IkramHesapla and ZayiHesapla branch on these values.
     ''' </summary>
     Public Property IslemDurumu As Long = 0
+    ''' <summary>The IslemDurumu values Ikram, Iade and Zayi set on the line (0 is a plain sale).</summary>
+    Public Enum SatirdakiIslem
+        Ikram = 1
+        Iade = 2
+        Zayi = 7
+    End Enum
     Public Property StokBirimId As Long
     Public Property Carpan As Decimal
     ''' <summary>
@@ -576,13 +582,13 @@ Partial Public Class Satir
         If Not Sabitler.SatirYatay Then
             Me.Height = _text.Height + _rakam.Height + 1
             If _ekranIlklezOlusturuldu Then
-                Me.Width = Sabitler.SatirWidth()
+                Me.Width = Sabitler.SatirWidth
             End If
         Else
             Me.Height = _text.Height + 1
             If _ekranIlklezOlusturuldu Then
-                Me.Width = Sabitler.SatirWidth()
-                Dim dildGenisligi As Integer = Sabitler.SatirWidth() \ 5
+                Me.Width = Sabitler.SatirWidth
+                Dim dildGenisligi As Integer = Sabitler.SatirWidth \ 5
                 _text.Width = (dildGenisligi * 3) - 5
                 _rakam.Width = (dildGenisligi * 2) + 10
                 _ekranIlklezOlusturuldu = False

@@ -1000,7 +1000,7 @@ Public Class SatirClas
                     ' time since Saat. Example: a difference of 90 gives 90/60 = 1.5. A zero
                     ' difference is counted as 1, and a quantity that rounds to zero falls back to
                     ' one sixtieth.
-                    Dim sure As Long = TarihCikar(DateTime.Now, Saat)
+                    Dim sure As Long = TarihCikar(DateTime.Now, Saat, Utility.Enumlar.ZamanAd.DAKIKA)
                     If sure = 0 Then sure = 1
                     Miktar = YuvarlaSatir(CDec_((1 / 60) * sure, 0))
                     If Miktar = 0 Then Miktar = YuvarlaSatir(CDec_(1 / 60, 0))

@@ -20,6 +20,7 @@ Public Class SatirYeniParameter
     Public Kap As Integer = 0
     Public Masa As Long = 0
     Public SeriNo As String = String.Empty
+    Public PartiNo As String = String.Empty ' the lot number Satir.Yeni copies onto the line
     Public HapyHours As HapyHouse = Nothing
     Public SecilmisYazici As Integer = 0
     Public EtiketYaz As Boolean = False

@@ -552,7 +552,7 @@ Public Class ServerDataLayer
         _ekSorgularIlkCalisacak.Clear()
         ' An ErrorKod of 547 is treated like success, so the pull goes on. Any other failure stops
         ' it and returns the message.
-        If Not res.IsSave AndAlso res.ErrorKod() <> 547 Then Return res.ErrorMessage()
+        If Not res.IsSave AndAlso res.ErrorKod <> 547 Then Return res.ErrorMessage
         Return String.Empty
     End Function
 
@@ -733,8 +733,8 @@ Public Class ServerDataLayer
                                         ' disables the cut.
                                         If itemm.DATA_TYPE <> "date" And itemm.DATA_TYPE <> "datetime" Then
                                             If IsNumeric(itemm.COLUM_SIZE) Then
-                                                If value.Length > CInt_(itemm.COLUM_SIZE()) And CInt_(itemm.COLUM_SIZE()) > 0 Then
-                                                    value = Mid(value.ToString, 1, CInt_(itemm.COLUM_SIZE())).Trim
+                                                If value.Length > CInt_(itemm.COLUM_SIZE) And CInt_(itemm.COLUM_SIZE) > 0 Then
+                                                    value = Mid(value.ToString, 1, CInt_(itemm.COLUM_SIZE)).Trim
                                                 End If
                                             End If
                                         End If
@@ -909,8 +909,8 @@ Public Class ServerDataLayer
                                     Else
                                         If itemm.DATA_TYPE <> "date" And itemm.DATA_TYPE <> "datetime" Then
                                             If IsNumeric(itemm.COLUM_SIZE) Then
-                                                If value.Length > CInt_(itemm.COLUM_SIZE()) And CInt_(itemm.COLUM_SIZE()) > 0 Then
-                                                    value = Mid(value.ToString, 1, CInt_(itemm.COLUM_SIZE())).Trim
+                                                If value.Length > CInt_(itemm.COLUM_SIZE) And CInt_(itemm.COLUM_SIZE) > 0 Then
+                                                    value = Mid(value.ToString, 1, CInt_(itemm.COLUM_SIZE)).Trim
                                                 End If
                                             End If
                                         End If
@@ -1006,8 +1006,8 @@ Public Class ServerDataLayer
                                             Else
                                                 If itemm.DATA_TYPE <> "date" And itemm.DATA_TYPE <> "datetime" Then
                                                     If IsNumeric(itemm.COLUM_SIZE) Then
-                                                        If value.Length > CInt_(itemm.COLUM_SIZE()) And CInt_(itemm.COLUM_SIZE()) > 0 Then
-                                                            value = Mid(value.ToString, 1, CInt_(itemm.COLUM_SIZE())).Trim
+                                                        If value.Length > CInt_(itemm.COLUM_SIZE) And CInt_(itemm.COLUM_SIZE) > 0 Then
+                                                            value = Mid(value.ToString, 1, CInt_(itemm.COLUM_SIZE)).Trim
                                                         End If
                                                     End If
                                                 End If

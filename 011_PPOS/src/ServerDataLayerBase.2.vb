@@ -234,7 +234,7 @@ Public Class ServerDataLayerBase
                 End Using
 
             Catch ex As Exception
-                result.IsError = True
+                result.ErrorMessage = ex.Message ' IsError reads ErrorMessage
             End Try
 
         End Using

@@ -81,7 +81,7 @@ Partial Public Class SorMesajciFrm
         End If
         If Sabitler.GetLog.LogWrite Then
             ' The logged text has the HTML tags removed.
-            Sabitler.GetLog.Item(GetType(SorMesajciFrm).ToString).WriteLog(Sabitler.HtmlToPlainText(MESAJ.Text, True))
+            Sabitler.GetLog(GetType(SorMesajciFrm).ToString).WriteLog(Sabitler.HtmlToPlainText(MESAJ.Text, True))
         End If
 
     End Sub

@@ -143,7 +143,7 @@ Partial Public Class StokAramafrm
     ''' Finally, even when the query throws.
     ''' </summary>
     Private Sub GetStokList(Optional arananlar As String = "")
-        Dim msg = WaitingMessage.BekleyiciMessageOpen(Sabitler.Dil.Cevir("STOKLAR_LISTELENIYOR"))
+        WaitingMessage.BekleyiciMessageOpen(Sabitler.Dil.Cevir("STOKLAR_LISTELENIYOR"))
         Try
             Dim dt As DataTable
 
@@ -530,7 +530,7 @@ Partial Public Class StokAramafrm
 
             GrupUrunYerlesim.GetInstance.EkraniYenile()
 
-            Utility.Cache.RemoveIn({"POS_URUN_SATISA_KAPALIMI"})
+            Utility.Cache.RemoveIn("POS_URUN_SATISA_KAPALIMI")
         Else
             For Each indis As Integer In SECILIH
                 Dim Rw As DataRow = STOK.GetDataRow(indis)
@@ -550,7 +550,7 @@ Partial Public Class StokAramafrm
 
                 GrupUrunYerlesim.GetInstance.EkraniYenile()
 
-                Utility.Cache.RemoveIn({"POS_URUN_SATISA_KAPALIMI"})
+                Utility.Cache.RemoveIn("POS_URUN_SATISA_KAPALIMI")
 
             Next
         End If
@@ -648,7 +648,7 @@ Partial Public Class StokAramafrm
     ''' flag are reset, so SetGridView and translation run again for the new column set.
     ''' </summary>
     Private Sub LISTEYI_SERVERDEN_AL_Click(sender As Object, e As EventArgs) Handles MIKTARLI_LISTEYI_GOSTER.Click
-        Dim msg = WaitingMessage.BekleyiciMessageOpen(Sabitler.Dil.Cevir("STOKLAR_LISTELENIYOR"))
+        WaitingMessage.BekleyiciMessageOpen(Sabitler.Dil.Cevir("STOKLAR_LISTELENIYOR"))
         Try
             grd.DataSource = Nothing
             STOK.Columns.Clear()

@@ -99,7 +99,7 @@ Partial Public Class TahsilatFrm
                     ' Strips brackets, dashes and spaces from the customer's first mobile number
                     ' and keeps the last ten characters, so "(532) 123-45 67" becomes
                     ' "5321234567". Anything shorter than ten characters is not passed on.
-                    Dim telefon As String = Right(Sabitler.DblLocal.GetString("SELECT TOP 1 TELEFON_CEP FROM CARI_ADRES WHERE CARI=" & Carii.Id).Replace("(", "").Replace(")", "").Replace("-", "").Replace(" ", "").ToString, 10)
+                    Dim telefon As String = Strings.Right(Sabitler.DblLocal.GetString("SELECT TOP 1 TELEFON_CEP FROM CARI_ADRES WHERE CARI=" & Carii.Id).Replace("(", "").Replace(")", "").Replace("-", "").Replace(" ", "").ToString, 10)
                     If telefon.Length = 10 Then Tarayici.TelefonNumarası = telefon
                 End If
                 Tarayici.AlisVerisTutari = CDec_(txtTahsilatTutari.Text)

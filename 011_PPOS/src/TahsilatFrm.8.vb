@@ -173,7 +173,7 @@ Partial Public Class TahsilatFrm
                             tahsilatButon.Info.DovizId <> Sabitler.DovizAdId AndAlso
                             (Sabitler.CDec_(txtParaUstuTutar.Text) <> 0 OrElse
                              Sabitler.CDec_(txtYerelParaUstu.Text) <> 0) AndAlso
-                            Not Sabitler.SorSoru("PARA_USTU_VERILDIMI") Then
+                            Not Sabitler.SorSoru("PARA_USTU_VERILDIMI", "DIKKAT") Then
                                 txtParaUstuTutar.Text = "0"
                                 txtYerelParaUstu.Text = "0"
                             End If

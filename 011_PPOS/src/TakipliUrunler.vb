@@ -12,7 +12,7 @@ Public Class TakipliUrunler
             urunler = New Dictionary(Of String, Integer)
 
             Using sql As New LocalDataLayer()
-                Using result As ResultDataTable = sql.GetDataTable("SELECT FK_BARKOD , MIKTAR FROM POSTA_STOK_TAKIBI_YAPILANLAR")
+                Using result As Utility.ResultDataTable = sql.GetDataTable("SELECT FK_BARKOD , MIKTAR FROM POSTA_STOK_TAKIBI_YAPILANLAR")
                     If result.NotNothing Then
                         For Each r As DataRow In result.Value.Rows
                             ' MIKTAR values that Sabitler.CInt_ cannot convert become 0. A barcode

@@ -409,7 +409,7 @@ Public Class MyUrunButon
     ''' itself. Both modes then add the tracked-quantity prefix and set the text and hover colours.
     ''' </summary>
     Public Sub Ekran()
-        If ExEmpty(_urun.Renk) Then
+        If _urun.Renk.ExEmpty Then
             BackColor = _urun.BckColor
         Else
             ' A non-empty Renk string wins over BckColor.
@@ -502,7 +502,7 @@ Public Class MyUrunButon
     ''' </summary>
     Private Sub TakipliUrunKotrolu()
         If TakipliUrun Then
-            If ExEmpty(Me.Barkod) Then Return
+            If Me.Barkod.ExEmpty Then Return
             Dim satilanMiktar As Integer = _takipliUrunMiktari - Sabitler.DblLocal.GetInt("EXEC POS_TAKIPLI_STOK @BARKOD='" & Me.Barkod.Replace("'", "''") & "'")
             Me.Text = " [" & satilanMiktar.ToString & "] " & Me.Text
         End If
@@ -567,7 +567,7 @@ Public Class MyUrunButon
         MyBase.OnPaint(pevent)
 
         ' Control is disabled and there is some text
-        If Enabled OrElse ExEmpty(Text) Then
+        If Enabled OrElse Text.ExEmpty Then
             Return
         End If
 

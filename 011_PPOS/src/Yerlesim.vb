@@ -85,7 +85,7 @@ Public Class Yerlesim
             End Using
 
             ' An empty file leaves the map unchanged.
-            If Extensions.ExNotEmpty(jsonString) Then
+            If jsonString.ExNotEmpty Then
                 _locations = JsonConvert.DeserializeObject(Of Dictionary(Of String, MasaLoaction))(jsonString)
             End If
         End If
@@ -102,7 +102,7 @@ Public Class Yerlesim
             Using sr = New IO.StreamReader(fs)
                 jsonString = sr.ReadToEnd
             End Using
-            If Extensions.ExNotEmpty(jsonString) Then
+            If jsonString.ExNotEmpty Then
                 _locations = JsonConvert.DeserializeObject(Of Dictionary(Of String, MasaLoaction))(jsonString)
                 Masalar.GetInstance.ListeyiDoldur()
             End If

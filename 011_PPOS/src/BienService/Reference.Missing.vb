@@ -196,6 +196,22 @@ Namespace BienService
         End Sub
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(SmsProviderInfoAttribute)),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public MustInherit Class Attribute
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
 <System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -303,6 +319,16 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CompanyBaseEntity
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class CreditNoteType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -484,11 +510,192 @@ End Class
     Partial Public Class CustomerInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property [Alias]() As String
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
     End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class CustomerServiceInformation
+    Inherits Object
+    Implements System.ComponentModel.INotifyPropertyChanged
+    Private hasEarchiveField As Boolean
+    Private hasEInvoiceField As Boolean
+    
+    Private hasELedgerField As Boolean
+    
+    Private hasETicketField As Boolean
+    
+    Private hasVoucherField As Boolean
+    
+    Private hasProducerReceiptField As Boolean
+    
+    Private hasEDespatchField As Boolean
+    
+    Private hasEGuestCheckField As Boolean
+    
+    Private hasEForeignExchangeField As Boolean
+    
+    Private hasEGibArchiveField As Boolean
+    
+    Private hasEInsuranceCommissionField As Boolean
+    
+    Private hasPreAccountingField As Boolean
+    
+    Private hasLucaIntegrationField As Boolean
+    Private hasExpenseReceiptField As Boolean
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEarchive() As Boolean
+        Get
+            Return Me.hasEarchiveField
+        End Get
+        Set
+            Me.hasEarchiveField = value
+            Me.RaisePropertyChanged("HasEarchive")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEInvoice() As Boolean
+        Get
+            Return Me.hasEInvoiceField
+        End Get
+        Set
+            Me.hasEInvoiceField = value
+            Me.RaisePropertyChanged("HasEInvoice")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasELedger() As Boolean
+        Get
+            Return Me.hasELedgerField
+        End Get
+        Set
+            Me.hasELedgerField = value
+            Me.RaisePropertyChanged("HasELedger")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasETicket() As Boolean
+        Get
+            Return Me.hasETicketField
+        End Get
+        Set
+            Me.hasETicketField = value
+            Me.RaisePropertyChanged("HasETicket")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasVoucher() As Boolean
+        Get
+            Return Me.hasVoucherField
+        End Get
+        Set
+            Me.hasVoucherField = value
+            Me.RaisePropertyChanged("HasVoucher")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasProducerReceipt() As Boolean
+        Get
+            Return Me.hasProducerReceiptField
+        End Get
+        Set
+            Me.hasProducerReceiptField = value
+            Me.RaisePropertyChanged("HasProducerReceipt")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEDespatch() As Boolean
+        Get
+            Return Me.hasEDespatchField
+        End Get
+        Set
+            Me.hasEDespatchField = value
+            Me.RaisePropertyChanged("HasEDespatch")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEGuestCheck() As Boolean
+        Get
+            Return Me.hasEGuestCheckField
+        End Get
+        Set
+            Me.hasEGuestCheckField = value
+            Me.RaisePropertyChanged("HasEGuestCheck")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEForeignExchange() As Boolean
+        Get
+            Return Me.hasEForeignExchangeField
+        End Get
+        Set
+            Me.hasEForeignExchangeField = value
+            Me.RaisePropertyChanged("HasEForeignExchange")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEGibArchive() As Boolean
+        Get
+            Return Me.hasEGibArchiveField
+        End Get
+        Set
+            Me.hasEGibArchiveField = value
+            Me.RaisePropertyChanged("HasEGibArchive")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEInsuranceCommission() As Boolean
+        Get
+            Return Me.hasEInsuranceCommissionField
+        End Get
+        Set
+            Me.hasEInsuranceCommissionField = value
+            Me.RaisePropertyChanged("HasEInsuranceCommission")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasPreAccounting() As Boolean
+        Get
+            Return Me.hasPreAccountingField
+        End Get
+        Set
+            Me.hasPreAccountingField = value
+            Me.RaisePropertyChanged("HasPreAccounting")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasLucaIntegration() As Boolean
+        Get
+            Return Me.hasLucaIntegrationField
+        End Get
+        Set
+            Me.hasLucaIntegrationField = value
+            Me.RaisePropertyChanged("HasLucaIntegration")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasExpenseReceipt() As Boolean
+        Get
+            Return Me.hasExpenseReceiptField
+        End Get
+        Set
+            Me.hasExpenseReceiptField = value
+            Me.RaisePropertyChanged("HasExpenseReceipt")
+        End Set
+    End Property
+    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerServiceStatus
@@ -551,6 +758,146 @@ End Class
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class DocumentMailingAttachmentInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:names:myinvoice:domain")>  _
+    Public Class DocumentMailingEntry
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private subjectField As String
+        
+        Private attachmentField As DocumentMailingAttachmentInfo
+        
+        Private enableNotificationField As Boolean
+        
+        Private toField As String
+        
+        Private bodyXsltIdentifierField As String
+        
+        Private emailAccountIdentifierField As String
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Subject() As String
+            Get
+                Return Me.subjectField
+            End Get
+            Set
+                Me.subjectField = value
+                Me.RaisePropertyChanged("Subject")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property Attachment() As DocumentMailingAttachmentInfo
+            Get
+                Return Me.attachmentField
+            End Get
+            Set
+                Me.attachmentField = value
+                Me.RaisePropertyChanged("Attachment")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property EnableNotification() As Boolean
+            Get
+                Return Me.enableNotificationField
+            End Get
+            Set
+                Me.enableNotificationField = value
+                Me.RaisePropertyChanged("EnableNotification")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property [To]() As String
+            Get
+                Return Me.toField
+            End Get
+            Set
+                Me.toField = value
+                Me.RaisePropertyChanged("To")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property BodyXsltIdentifier() As String
+            Get
+                Return Me.bodyXsltIdentifierField
+            End Get
+            Set
+                Me.bodyXsltIdentifierField = value
+                Me.RaisePropertyChanged("BodyXsltIdentifier")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property EmailAccountIdentifier() As String
+            Get
+                Return Me.emailAccountIdentifierField
+            End Get
+            Set
+                Me.emailAccountIdentifierField = value
+                Me.RaisePropertyChanged("EmailAccountIdentifier")
+            End Set
+        End Property
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:names:myinvoice:domain")>  _
+    Public Class DocumentNotificationInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Private mailingField() As DocumentMailingEntry
+        
+        Private messagingField() As DocumentSmsEntry
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute("Mailing", Order:=0)>  _
+        Public Property Mailing() As DocumentMailingEntry()
+            Get
+                Return Me.mailingField
+            End Get
+            Set
+                Me.mailingField = value
+                Me.RaisePropertyChanged("Mailing")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute("Messaging", Order:=1)>  _
+        Public Property Messaging() As DocumentSmsEntry()
+            Get
+                Return Me.messagingField
+            End Get
+            Set
+                Me.messagingField = value
+                Me.RaisePropertyChanged("Messaging")
+            End Set
+        End Property
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DocumentResponseInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -590,6 +937,16 @@ End Class
                 Me.RaisePropertyChanged("Value")
             End Set
         End Property
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class DocumentSmsEntry
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
@@ -636,6 +993,8 @@ End Class
     Partial Public Class EArchiveInvoiceInformation
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property DeliveryType() As InvoiceDeliveryType
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -2211,6 +2570,12 @@ End Class
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Enum InvoiceDeliveryType
+        Electronic
+        Paper
+    End Enum
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceExportGtbInformation
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -2268,6 +2633,12 @@ End Class
     Partial Public Class InvoiceInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Invoice() As InvoiceType
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property TargetCustomer() As CustomerInfo
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property EArchiveInvoiceInfo() As EArchiveInvoiceInformation
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -2341,6 +2712,10 @@ End Class
     Partial Public Class InvoiceStatusInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property StatusCode() As Integer
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property InvoiceId() As String
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -2370,14 +2745,19 @@ End Class
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceStatusType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+    Public Enum InvoiceStatusType
+        Draft
+        Cancelled
+        InQueue
+        InProgress
+        Sent
+        Accepted
+        AwaitsApproval
+        Rejected
+        ForceCancelled
+        EArchiveCancelled
+        [Error]
+    End Enum
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceStatusWithLogInfo
@@ -2937,6 +3317,10 @@ End Class
     Partial Public Class OutboxInvoiceListQueryModel
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlArrayAttribute(Order:=0)>  _
+        Public Property InvoiceIds() As String()
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property PageSize() As Integer
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -3308,6 +3692,8 @@ End Class
     Partial Public Class PagedResponseOfOutboxInvoiceListItem
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlArrayAttribute(Order:=0)>  _
+        Public Property Items() As OutboxInvoiceListItem()
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -4003,6 +4389,16 @@ End Class
         End Property
     End Class
 
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class SmsProviderType
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -4260,6 +4656,88 @@ End Class
     Partial Public Class UserInformation
     End Class
 
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class UserPasswordStatus
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class UserShortInfo
+    Inherits Object
+    Implements System.ComponentModel.INotifyPropertyChanged
+    Private usernameField As String
+    
+    Private nameField As String
+    
+    Private surnameField As String
+    Private emailField As String
+    Private passwordStatusField As UserPasswordStatus
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Username() As String
+        Get
+            Return Me.usernameField
+        End Get
+        Set
+            Me.usernameField = value
+            Me.RaisePropertyChanged("Username")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+    Public Property Name() As String
+        Get
+            Return Me.nameField
+        End Get
+        Set
+            Me.nameField = value
+            Me.RaisePropertyChanged("Name")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+    Public Property Surname() As String
+        Get
+            Return Me.surnameField
+        End Get
+        Set
+            Me.surnameField = value
+            Me.RaisePropertyChanged("Surname")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+    Public Property Email() As String
+        Get
+            Return Me.emailField
+        End Get
+        Set
+            Me.emailField = value
+            Me.RaisePropertyChanged("Email")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+    Public Property PasswordStatus() As UserPasswordStatus
+        Get
+            Return Me.passwordStatusField
+        End Get
+        Set
+            Me.passwordStatusField = value
+            Me.RaisePropertyChanged("PasswordStatus")
+        End Set
+    End Property
+    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+    
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
+
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
 <System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -4307,6 +4785,79 @@ End Class
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>
+    <System.SerializableAttribute(),
+             System.Diagnostics.DebuggerStepThroughAttribute(),
+             System.ComponentModel.DesignerCategoryAttribute("code"),
+             System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),
+             System.Xml.Serialization.XmlIncludeAttribute(GetType(UserVerificationInfo))>
+    Public Class WhoAmIInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Private userField As UserShortInfo
+
+        Private customerField As CustomerWithoutServiceInformation
+
+        Private companyField As CompanyBaseEntity
+        Private servicesField As CustomerServiceInformation
+        Private detailedServiceInfoField() As CustomerServiceStatus
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>
+        Public Property User() As UserShortInfo
+            Get
+                Return Me.userField
+            End Get
+            Set
+                Me.userField = value
+                Me.RaisePropertyChanged("User")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>
+        Public Property Customer() As CustomerWithoutServiceInformation
+            Get
+                Return Me.customerField
+            End Get
+            Set
+                Me.customerField = value
+                Me.RaisePropertyChanged("Customer")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>
+        Public Property Company() As CompanyBaseEntity
+            Get
+                Return Me.companyField
+            End Get
+            Set
+                Me.companyField = value
+                Me.RaisePropertyChanged("Company")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>
+        Public Property Services() As CustomerServiceInformation
+            Get
+                Return Me.servicesField
+            End Get
+            Set
+                Me.servicesField = value
+                Me.RaisePropertyChanged("Services")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute("DetailedServiceInfo", Order:=4)>
+        Public Property DetailedServiceInfo() As CustomerServiceStatus()
+            Get
+                Return Me.detailedServiceInfoField
+            End Get
+            Set
+                Me.detailedServiceInfoField = value
+                Me.RaisePropertyChanged("DetailedServiceInfo")
+            End Set
+        End Property
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub

@@ -640,6 +640,24 @@ Namespace EdmWebService
     Partial Public Class INVOICE
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property HEADER() As INVOICEHEADER
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property CONTENT() As base64Binary
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property ID() As String
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property UUID() As String
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class INVOICEHEADER
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -670,6 +688,14 @@ Namespace EdmWebService
     Partial Public Class LoginRequest
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property REQUEST_HEADER() As REQUEST_HEADERType
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property USER_NAME() As String
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property PASSWORD() As String
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property SECRET_KEY() As String
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -747,9 +773,23 @@ Namespace EdmWebService
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class REQUEST_HEADERType
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SendInvoiceRequest
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlArrayAttribute(Order:=0)>  _
+        Public Property INVOICE() As INVOICE()
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property REQUEST_HEADER() As REQUEST_HEADERType
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -760,6 +800,8 @@ Namespace EdmWebService
     Partial Public Class SendInvoiceResponse
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlArrayAttribute(Order:=0)>  _
+        Public Property INVOICE() As INVOICE()
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))

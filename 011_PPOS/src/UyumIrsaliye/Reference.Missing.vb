@@ -19,6 +19,16 @@ Namespace UyumIrsaliye
         End Sub
     End Class
 
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class CompanyBaseEntity
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -198,12 +208,225 @@ Namespace UyumIrsaliye
         End Sub
     End Class
 
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class CustomerServiceInformation
+    Inherits Object
+    Implements System.ComponentModel.INotifyPropertyChanged
+    Private hasEarchiveField As Boolean
+    Private hasEInvoiceField As Boolean
+    
+    Private hasELedgerField As Boolean
+    
+    Private hasETicketField As Boolean
+    
+    Private hasVoucherField As Boolean
+    
+    Private hasProducerReceiptField As Boolean
+    
+    Private hasEDespatchField As Boolean
+    
+    Private hasEGuestCheckField As Boolean
+    
+    Private hasEForeignExchangeField As Boolean
+    
+    Private hasEGibArchiveField As Boolean
+    
+    Private hasEInsuranceCommissionField As Boolean
+    
+    Private hasPreAccountingField As Boolean
+    
+    Private hasLucaIntegrationField As Boolean
+    Private hasExpenseReceiptField As Boolean
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEarchive() As Boolean
+        Get
+            Return Me.hasEarchiveField
+        End Get
+        Set
+            Me.hasEarchiveField = value
+            Me.RaisePropertyChanged("HasEarchive")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEInvoice() As Boolean
+        Get
+            Return Me.hasEInvoiceField
+        End Get
+        Set
+            Me.hasEInvoiceField = value
+            Me.RaisePropertyChanged("HasEInvoice")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasELedger() As Boolean
+        Get
+            Return Me.hasELedgerField
+        End Get
+        Set
+            Me.hasELedgerField = value
+            Me.RaisePropertyChanged("HasELedger")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasETicket() As Boolean
+        Get
+            Return Me.hasETicketField
+        End Get
+        Set
+            Me.hasETicketField = value
+            Me.RaisePropertyChanged("HasETicket")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasVoucher() As Boolean
+        Get
+            Return Me.hasVoucherField
+        End Get
+        Set
+            Me.hasVoucherField = value
+            Me.RaisePropertyChanged("HasVoucher")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasProducerReceipt() As Boolean
+        Get
+            Return Me.hasProducerReceiptField
+        End Get
+        Set
+            Me.hasProducerReceiptField = value
+            Me.RaisePropertyChanged("HasProducerReceipt")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEDespatch() As Boolean
+        Get
+            Return Me.hasEDespatchField
+        End Get
+        Set
+            Me.hasEDespatchField = value
+            Me.RaisePropertyChanged("HasEDespatch")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEGuestCheck() As Boolean
+        Get
+            Return Me.hasEGuestCheckField
+        End Get
+        Set
+            Me.hasEGuestCheckField = value
+            Me.RaisePropertyChanged("HasEGuestCheck")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEForeignExchange() As Boolean
+        Get
+            Return Me.hasEForeignExchangeField
+        End Get
+        Set
+            Me.hasEForeignExchangeField = value
+            Me.RaisePropertyChanged("HasEForeignExchange")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEGibArchive() As Boolean
+        Get
+            Return Me.hasEGibArchiveField
+        End Get
+        Set
+            Me.hasEGibArchiveField = value
+            Me.RaisePropertyChanged("HasEGibArchive")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasEInsuranceCommission() As Boolean
+        Get
+            Return Me.hasEInsuranceCommissionField
+        End Get
+        Set
+            Me.hasEInsuranceCommissionField = value
+            Me.RaisePropertyChanged("HasEInsuranceCommission")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasPreAccounting() As Boolean
+        Get
+            Return Me.hasPreAccountingField
+        End Get
+        Set
+            Me.hasPreAccountingField = value
+            Me.RaisePropertyChanged("HasPreAccounting")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasLucaIntegration() As Boolean
+        Get
+            Return Me.hasLucaIntegrationField
+        End Get
+        Set
+            Me.hasLucaIntegrationField = value
+            Me.RaisePropertyChanged("HasLucaIntegration")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlAttributeAttribute()>  _
+    Public Property HasExpenseReceipt() As Boolean
+        Get
+            Return Me.hasExpenseReceiptField
+        End Get
+        Set
+            Me.hasExpenseReceiptField = value
+            Me.RaisePropertyChanged("HasExpenseReceipt")
+        End Set
+    End Property
+    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class CustomerServiceStatus
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class CustomerWithoutServiceInformation
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
     <System.ServiceModel.MessageContractAttribute(WrapperName:="ValidateDespath", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class DespatchAdviceType
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="SendDespatchResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class DespatchIdentitiesResponse
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class DespatchIdentity
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Id() As String
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property Number() As String
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -279,6 +502,30 @@ Namespace UyumIrsaliye
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityBaseInt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerCreditInfo)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityCreateHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
+    Public Class EntityBase
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
      System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerCreditInfo)),  _
      System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityCreateHistory)),  _
      System.Xml.Serialization.XmlIncludeAttribute(GetType(EntityUpdatedHistory)),  _
@@ -306,6 +553,19 @@ Namespace UyumIrsaliye
      System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
     Public MustInherit Class EntityCreateHistory
         Inherits EntityBaseInt
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/"),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(ExpenseReceipt)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CompanyBaseEntity)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerServiceStatus)),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(CustomerWithoutServiceInformation))>  _
+    Public MustInherit Class EntityUpdatedHistory
+        Inherits EntityCreateHistory
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -379,6 +639,241 @@ Namespace UyumIrsaliye
     Public Class EnvelopeResponse
         Inherits ResponseOfEnvelopeData
     End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Class ExpenseReceipt
+        Inherits EntityUpdatedHistory
+        
+        Private documentIdField As String
+        
+        Private expenseReceiptNumberField As String
+        
+        Private issueDateField As System.Nullable(Of Date)
+        
+        Private typeEnumField As ExpenseReceiptType
+        Private statusField As Integer
+        
+        Private statusEnumField As ExpenseReceiptStatus
+        
+        Private targetTitleField As String
+        
+        Private targetVknTcknField As String
+        
+        Private documentCurrencyCodeField As String
+        Private payableAmountField As Decimal
+        
+        Private taxAmountField As Decimal
+        
+        Private localDocumentIdField As String
+        
+        Private isArchivedField As Boolean
+        
+        Private signedDateField As System.Nullable(Of Date)
+        
+        Private hashField As String
+        
+        Private isImportedField As Boolean
+        
+        Private isVerifiedField As Boolean
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property DocumentId() As String
+            Get
+                Return Me.documentIdField
+            End Get
+            Set
+                Me.documentIdField = value
+                Me.RaisePropertyChanged("DocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property ExpenseReceiptNumber() As String
+            Get
+                Return Me.expenseReceiptNumberField
+            End Get
+            Set
+                Me.expenseReceiptNumberField = value
+                Me.RaisePropertyChanged("ExpenseReceiptNumber")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=2)>  _
+        Public Property IssueDate() As System.Nullable(Of Date)
+            Get
+                Return Me.issueDateField
+            End Get
+            Set
+                Me.issueDateField = value
+                Me.RaisePropertyChanged("IssueDate")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+        Public Property TypeEnum() As ExpenseReceiptType
+            Get
+                Return Me.typeEnumField
+            End Get
+            Set
+                Me.typeEnumField = value
+                Me.RaisePropertyChanged("TypeEnum")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+        Public Property Status() As Integer
+            Get
+                Return Me.statusField
+            End Get
+            Set
+                Me.statusField = value
+                Me.RaisePropertyChanged("Status")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
+        Public Property StatusEnum() As ExpenseReceiptStatus
+            Get
+                Return Me.statusEnumField
+            End Get
+            Set
+                Me.statusEnumField = value
+                Me.RaisePropertyChanged("StatusEnum")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
+        Public Property TargetTitle() As String
+            Get
+                Return Me.targetTitleField
+            End Get
+            Set
+                Me.targetTitleField = value
+                Me.RaisePropertyChanged("TargetTitle")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
+        Public Property TargetVknTckn() As String
+            Get
+                Return Me.targetVknTcknField
+            End Get
+            Set
+                Me.targetVknTcknField = value
+                Me.RaisePropertyChanged("TargetVknTckn")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
+        Public Property DocumentCurrencyCode() As String
+            Get
+                Return Me.documentCurrencyCodeField
+            End Get
+            Set
+                Me.documentCurrencyCodeField = value
+                Me.RaisePropertyChanged("DocumentCurrencyCode")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
+        Public Property PayableAmount() As Decimal
+            Get
+                Return Me.payableAmountField
+            End Get
+            Set
+                Me.payableAmountField = value
+                Me.RaisePropertyChanged("PayableAmount")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
+        Public Property TaxAmount() As Decimal
+            Get
+                Return Me.taxAmountField
+            End Get
+            Set
+                Me.taxAmountField = value
+                Me.RaisePropertyChanged("TaxAmount")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
+        Public Property LocalDocumentId() As String
+            Get
+                Return Me.localDocumentIdField
+            End Get
+            Set
+                Me.localDocumentIdField = value
+                Me.RaisePropertyChanged("LocalDocumentId")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
+        Public Property IsArchived() As Boolean
+            Get
+                Return Me.isArchivedField
+            End Get
+            Set
+                Me.isArchivedField = value
+                Me.RaisePropertyChanged("IsArchived")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=13)>  _
+        Public Property SignedDate() As System.Nullable(Of Date)
+            Get
+                Return Me.signedDateField
+            End Get
+            Set
+                Me.signedDateField = value
+                Me.RaisePropertyChanged("SignedDate")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
+        Public Property Hash() As String
+            Get
+                Return Me.hashField
+            End Get
+            Set
+                Me.hashField = value
+                Me.RaisePropertyChanged("Hash")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=15)>  _
+        Public Property IsImported() As Boolean
+            Get
+                Return Me.isImportedField
+            End Get
+            Set
+                Me.isImportedField = value
+                Me.RaisePropertyChanged("IsImported")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlElementAttribute(Order:=16)>  _
+        Public Property IsVerified() As Boolean
+            Get
+                Return Me.isVerifiedField
+            End Get
+            Set
+                Me.isVerifiedField = value
+                Me.RaisePropertyChanged("IsVerified")
+            End Set
+        End Property
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class ExpenseReceiptStatus
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Enum ExpenseReceiptType
+        None
+    End Enum
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="RequestProductInformationResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class FlagResponse
@@ -1133,6 +1628,88 @@ Namespace UyumIrsaliye
         End Property
         
     End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class UserPasswordStatus
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
+<System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class UserShortInfo
+    Inherits Object
+    Implements System.ComponentModel.INotifyPropertyChanged
+    Private usernameField As String
+    
+    Private nameField As String
+    
+    Private surnameField As String
+    Private emailField As String
+    Private passwordStatusField As UserPasswordStatus
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Username() As String
+        Get
+            Return Me.usernameField
+        End Get
+        Set
+            Me.usernameField = value
+            Me.RaisePropertyChanged("Username")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+    Public Property Name() As String
+        Get
+            Return Me.nameField
+        End Get
+        Set
+            Me.nameField = value
+            Me.RaisePropertyChanged("Name")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+    Public Property Surname() As String
+        Get
+            Return Me.surnameField
+        End Get
+        Set
+            Me.surnameField = value
+            Me.RaisePropertyChanged("Surname")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
+    Public Property Email() As String
+        Get
+            Return Me.emailField
+        End Get
+        Set
+            Me.emailField = value
+            Me.RaisePropertyChanged("Email")
+        End Set
+    End Property
+    <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
+    Public Property PasswordStatus() As UserPasswordStatus
+        Get
+            Return Me.passwordStatusField
+        End Get
+        Set
+            Me.passwordStatusField = value
+            Me.RaisePropertyChanged("PasswordStatus")
+        End Set
+    End Property
+    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+    
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
 <System.SerializableAttribute(),  _

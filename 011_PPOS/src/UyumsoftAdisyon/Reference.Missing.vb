@@ -720,14 +720,9 @@ Namespace UyumsoftAdisyon
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ExpenseReceiptType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+    Public Enum ExpenseReceiptType
+        None
+    End Enum
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
      System.SerializableAttribute(),  _
@@ -1042,6 +1037,10 @@ Namespace UyumsoftAdisyon
     Partial Public Class GuestCheckIdentity
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property DocumentId() As String
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property GuestCheckNumber() As String
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -1390,14 +1389,9 @@ Public Class ServisSonuc
 End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class SystemDocumentType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+    Public Enum SystemDocumentType
+        GuestCheck
+    End Enum
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class TextType

@@ -299,6 +299,10 @@ Namespace UyumsoftGiderPusulasi
     Partial Public Class ExpenseReceiptStatusInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property ExpenseReceiptNumber() As String
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property StatusCode() As Integer
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -440,14 +444,9 @@ Namespace UyumsoftGiderPusulasi
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class SystemDocumentType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
+    Public Enum SystemDocumentType
+        ExpenseReceipt
+    End Enum
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class TextType

@@ -206,6 +206,22 @@ Namespace UyumsoftService
         End Sub
     End Class
 
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlIncludeAttribute(GetType(SmsProviderInfoAttribute)),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public MustInherit Class Attribute
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
 <System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -270,6 +286,16 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CompanyBaseEntity
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class CreditNoteType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -451,6 +477,8 @@ End Class
     Partial Public Class CustomerInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property [Alias]() As String
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -539,6 +567,146 @@ End Class
     End Enum
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class DocumentMailingAttachmentInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:names:myinvoice:domain")>  _
+    Public Class DocumentMailingEntry
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        
+        Private subjectField As String
+        
+        Private attachmentField As DocumentMailingAttachmentInfo
+        
+        Private enableNotificationField As Boolean
+        
+        Private toField As String
+        
+        Private bodyXsltIdentifierField As String
+        
+        Private emailAccountIdentifierField As String
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Subject() As String
+            Get
+                Return Me.subjectField
+            End Get
+            Set
+                Me.subjectField = value
+                Me.RaisePropertyChanged("Subject")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property Attachment() As DocumentMailingAttachmentInfo
+            Get
+                Return Me.attachmentField
+            End Get
+            Set
+                Me.attachmentField = value
+                Me.RaisePropertyChanged("Attachment")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property EnableNotification() As Boolean
+            Get
+                Return Me.enableNotificationField
+            End Get
+            Set
+                Me.enableNotificationField = value
+                Me.RaisePropertyChanged("EnableNotification")
+            End Set
+        End Property
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property [To]() As String
+            Get
+                Return Me.toField
+            End Get
+            Set
+                Me.toField = value
+                Me.RaisePropertyChanged("To")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property BodyXsltIdentifier() As String
+            Get
+                Return Me.bodyXsltIdentifierField
+            End Get
+            Set
+                Me.bodyXsltIdentifierField = value
+                Me.RaisePropertyChanged("BodyXsltIdentifier")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property EmailAccountIdentifier() As String
+            Get
+                Return Me.emailAccountIdentifierField
+            End Get
+            Set
+                Me.emailAccountIdentifierField = value
+                Me.RaisePropertyChanged("EmailAccountIdentifier")
+            End Set
+        End Property
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:names:myinvoice:domain")>  _
+    Public Class DocumentNotificationInfo
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Private mailingField() As DocumentMailingEntry
+        
+        Private messagingField() As DocumentSmsEntry
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute("Mailing", Order:=0)>  _
+        Public Property Mailing() As DocumentMailingEntry()
+            Get
+                Return Me.mailingField
+            End Get
+            Set
+                Me.mailingField = value
+                Me.RaisePropertyChanged("Mailing")
+            End Set
+        End Property
+        
+        <System.Xml.Serialization.XmlElementAttribute("Messaging", Order:=1)>  _
+        Public Property Messaging() As DocumentSmsEntry()
+            Get
+                Return Me.messagingField
+            End Get
+            Set
+                Me.messagingField = value
+                Me.RaisePropertyChanged("Messaging")
+            End Set
+        End Property
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DocumentResponseInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -559,9 +727,21 @@ End Class
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class DocumentSmsEntry
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class EArchiveInvoiceInformation
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property DeliveryType() As InvoiceDeliveryType
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -2074,6 +2254,12 @@ End Class
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Public Enum InvoiceDeliveryType
+        CdFirst
+        InternetEnv
+    End Enum
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceExportGtbInformation
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
@@ -2087,6 +2273,12 @@ End Class
     Partial Public Class InvoiceInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property Invoice() As InvoiceType
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property TargetCustomer() As CustomerInfo
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property EArchiveInvoiceInfo() As EArchiveInvoiceInformation
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -2137,6 +2329,10 @@ End Class
     Partial Public Class InvoiceStatusInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property StatusCode() As Integer
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property InvoiceId() As String
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -2280,6 +2476,10 @@ End Class
     Partial Public Class OutboxInvoiceListQueryModel
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlArrayAttribute(Order:=0)>  _
+        Public Property InvoiceIds() As String()
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property PageSize() As Integer
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -2629,6 +2829,8 @@ End Class
     Partial Public Class PagedResponseOfOutboxInvoiceListItem
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlArrayAttribute(Order:=0)>  _
+        Public Property Items() As OutboxInvoiceListItem()
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -3046,6 +3248,16 @@ End Class
                 Me.RaisePropertyChanged("Vkn")
             End Set
         End Property
+    End Class
+
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class SmsProviderType
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
