@@ -150,7 +150,7 @@ Partial Public Class HizliIslemler
     End Sub
     Private Sub AdisyonYaz(dizaynmi As Boolean)
         If FindYazici(DblLocal.GetLong("EXEC POS_MASA_ADISYON_YAZICALARI @MASA_ID=" & Masa.GetId()).ToString) Then
-            Using New FisiYenidenHesapla(PosGecici)
+            Using New YenidenHesapla(PosGecici) ' the built recalculation (FisiYenidenHesapla is its older copy)
                 Dim f = FastreportClas.GetInstance ' the one instance (FastreportClas has no public New)
                     f.AdisyonYaz(PosGecici, Masa.GetId, dizaynmi, False, False, 0L)
             End Using

@@ -61,7 +61,10 @@ Public Class ManageTrendyol
     ''' </summary>
     Private ReadOnly Property LoginModel As TrendyolLoginModel
         Get
-            If IsNothing(_loginModel) Then _loginModel = New TrendyolLoginModel(EntInfo)
+            ' the account comes from this integration's row: StoreId is the supplier id the endpoints carry
+            If IsNothing(_loginModel) Then _loginModel = New TrendyolLoginModel(New Utility.TrendyolLoginInfo With {
+                .ApiKey = EntInfo.ApiKey, .ApiSecret = EntInfo.ApiSecret, .Path = EntInfo.Path,
+                .Id = EntInfo.StoreId, .RestoranId = Sabitler.CInt_(EntInfo.RestoranId, 0)})
             Return _loginModel
         End Get
     End Property
@@ -173,7 +176,7 @@ Public Class ManageTrendyol
         ' When enabled, a stored description that is non-empty and differs from the line name is
         ' added as a zero-priced companion item with quantity 1, so it prints under the product.
         If AdaYerineAcilama Then
-            Dim aciklama = ProductData.GetInstance.GetDesciription(prd)
+            Dim aciklama = ProductData.GetInstance.GetDesciription(prd.Id)
             If aciklama.ExNotEmpty AndAlso aciklama <> item.name Then
                 Dim inp = New EntUrun With {.Id = "", .Barkod = "", .Miktar = 1, .Ad = aciklama, .Fiyat = 0}
                 urn.BirlikteSatilanlar.Add(inp)

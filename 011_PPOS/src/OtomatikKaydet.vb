@@ -165,7 +165,7 @@ Public Class OtomatikKaydet
             End If
 
             Dim str As New SatirClas()
-            If Not str.Yeni(f, miktar, _id, fiyat, 1, 1, Nothing, fiyatSifirOlabilir, Nothing, 1, 0, "", Nothing, _cari.Carii) Then Return False
+            If Not str.Yeni(f, miktar, _id, fiyat, 1, 1, Nothing, fiyatSifirOlabilir, 1, 0, "", Nothing, _cari.Carii) Then Return False
 
             If urunNotu.ExNotEmpty Then
                 Dim u As New UrunEki With {.Ind = 0, .Ad = urunNotu, .Fiyat = 0}

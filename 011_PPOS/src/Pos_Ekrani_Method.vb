@@ -240,6 +240,7 @@ sonra:
         Return value.ExEmpty OrElse value.Trim = "0"
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Function ExGarsoniyeUrunuDegil(value As String) As Boolean
         Return Not ExGarsoniyeUrunu(value)
     End Function
@@ -247,6 +248,7 @@ sonra:
     ''' <summary>
     ''' Matches only the GarsoniyeKisiSayisiBarkodu constant.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension>
     Function ExGarsoniyeUrunuKisiSayisindan(value As String) As Boolean
         If ExEmptyOrZero(value) Then Return False
         Return value.Trim = Sabitler.GarsoniyeKisiSayisiBarkodu.Trim

@@ -65,4 +65,9 @@ Public Class UrunEki
 		End If
 		Return Ad
 	End Function
+	' joined from UrunEki.vb (left-out copy): the copy Pos_Ekrani_Method.UrunEkiKopyalari makes
+	Public Function Kopya() As UrunEki
+		Return DirectCast(MemberwiseClone(), UrunEki)
+	End Function
+
 End Class

@@ -208,7 +208,7 @@ Public Class Taksitci
             sonuc = "SELECT TOP " & pGecisGunu & " GUNAY FROM S_TATILMI WHERE (GUNAY >" & Sabitler.TarihiCevir(Date.Now.Date.ToString) & ") ORDER BY GUNAY"
         End If
 
-        Return (TariheCevir(Sabitler.DblLocal.GetTextSonsatir(sonuc)))
+        Return (TariheCevir(New DataBase().GetTextSonsatir(sonuc))) ' GetTextSonsatir stands on DataBase, not on DblLocal
     End Function
 
     ''' <summary>

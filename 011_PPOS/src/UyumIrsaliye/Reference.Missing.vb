@@ -407,12 +407,26 @@ End Class
         End Sub
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="ValidateDespath", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:oasis:names:specification:ubl:schema:xsd:DespatchAdvice-2")>  _
     Partial Public Class DespatchAdviceType
+        Inherits Object
+        Implements System.ComponentModel.INotifyPropertyChanged
+        ' The UBL document travels as read: every element and attribute of it is kept here.
+        <System.Xml.Serialization.XmlAnyElementAttribute()>  _
+        Public Property Any() As System.Xml.XmlElement()
+        <System.Xml.Serialization.XmlAnyAttributeAttribute()>  _
+        Public Property AnyAttr() As System.Xml.XmlAttribute()
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="SendDespatchResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchIdentitiesResponse
+        Inherits Response
+        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+        Public Property Value() As DespatchIdentity()
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -433,6 +447,8 @@ End Class
     Partial Public Class DespatchInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property DespatchAdvice() As DespatchAdviceType
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))

@@ -202,6 +202,11 @@ Namespace UyumsoftAdisyon
     Partial Public Class CreditNoteType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        ' The UBL document travels as read: every element and attribute of it is kept here.
+        <System.Xml.Serialization.XmlAnyElementAttribute()>  _
+        Public Property Any() As System.Xml.XmlElement()
+        <System.Xml.Serialization.XmlAnyAttributeAttribute()>  _
+        Public Property AnyAttr() As System.Xml.XmlAttribute()
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -1051,6 +1056,8 @@ Namespace UyumsoftAdisyon
     Partial Public Class GuestCheckInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property GuestCheck() As CreditNoteType
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))

@@ -49,6 +49,11 @@ Namespace UyumsoftGiderPusulasi
     Partial Public Class CreditNoteType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        ' The UBL document travels as read: every element and attribute of it is kept here.
+        <System.Xml.Serialization.XmlAnyElementAttribute()>  _
+        Public Property Any() As System.Xml.XmlElement()
+        <System.Xml.Serialization.XmlAnyAttributeAttribute()>  _
+        Public Property AnyAttr() As System.Xml.XmlAttribute()
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))

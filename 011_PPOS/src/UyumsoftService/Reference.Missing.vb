@@ -2329,6 +2329,8 @@ End Class
     Partial Public Class InvoiceStatusInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
+        Public Property Message() As String
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property StatusCode() As Integer
         <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
@@ -2353,6 +2355,11 @@ End Class
     Partial Public Class InvoiceType
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        ' The UBL document travels as read: every element and attribute of it is kept here.
+        <System.Xml.Serialization.XmlAnyElementAttribute()>  _
+        Public Property Any() As System.Xml.XmlElement()
+        <System.Xml.Serialization.XmlAnyAttributeAttribute()>  _
+        Public Property AnyAttr() As System.Xml.XmlAttribute()
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -2466,6 +2473,10 @@ End Class
     Partial Public Class OutboxInvoiceListItem
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
+        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+        Public Property DocumentId() As String
+        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
+        Public Property InvoiceId() As String
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))

@@ -473,13 +473,11 @@ Namespace eFaturaServis
         Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
     End Class
 
-    <System.Runtime.Serialization.DataContractAttribute(Name:="File", [Namespace]:="http://tempuri.org/"), System.SerializableAttribute()>  _
-    Partial Public Class File
-        Inherits Object
-        Implements System.Runtime.Serialization.IExtensibleDataObject
-        <System.ComponentModel.BrowsableAttribute(false)>  _
-        Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
-    End Class
+    <System.Runtime.Serialization.DataContractAttribute(Name:="File", [Namespace]:="http://tempuri.org/")>  _
+    Public Enum File As Integer
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        UBL = 0
+    End Enum
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class GetAvailableApplicationResponsesRequest
