@@ -282,6 +282,20 @@ Namespace Global.Extensions
             Return Not String.IsNullOrEmpty(value)
         End Function
 
+        ''' <summary>The first letter upper case and the rest lower case: "MERKEZ GRUP" gives "Merkez grup".</summary>
+        <Extension>
+        Public Function FirstUppercase(ByVal value As String) As String
+            If String.IsNullOrEmpty(value) Then Return value
+            Return value.Substring(0, 1).ToUpper() & value.Substring(1).ToLower()
+        End Function
+
+        ''' <summary>True when both lists hold the same values, in any order.</summary>
+        <Extension>
+        Public Function EqualList(ByVal value As List(Of Long), ByVal other As List(Of Long)) As Boolean
+            If value Is Nothing OrElse other Is Nothing Then Return value Is other
+            Return value.Count = other.Count AndAlso value.OrderBy(Function(x) x).SequenceEqual(other.OrderBy(Function(x) x))
+        End Function
+
         ''' <summary>Doubles each single quote so the text can stand inside a SQL string literal.</summary>
         <Extension>
         Public Function ReplaceTirnak(ByVal value As String) As String

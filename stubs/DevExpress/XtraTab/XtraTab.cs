@@ -50,8 +50,17 @@ namespace DevExpress.XtraTab
             if (p == null || placing) return;
             if (!allPages.Contains(p)) allPages.Add(p);
             p.Owner = this;
-            if (!p.PageVisible) { placing = true; try { TabPages.Remove(p); } finally { placing = false; } }
+            if (!p.PageVisible) { placing = true; try { base.TabPages.Remove(p); } finally { placing = false; } }
         }
+
+        protected override void OnControlRemoved(ControlEventArgs e)
+        {
+            base.OnControlRemoved(e);
+            if (!placing) allPages.Remove(e.Control as XtraTabPage);
+        }
+
+        /// <summary>All pages, hidden ones included, in the order they were added.</summary>
+        public new XtraTabPageCollection TabPages { get { return new XtraTabPageCollection(this, allPages); } }
 
         /// <summary>Takes a page off the strip, or puts it back after the visible pages that came before it.</summary>
         internal void SetPageVisible(XtraTabPage page, bool visible)
@@ -59,11 +68,11 @@ namespace DevExpress.XtraTab
             placing = true;
             try
             {
-                if (!visible) { TabPages.Remove(page); return; }
-                if (TabPages.Contains(page)) return;
+                if (!visible) { base.TabPages.Remove(page); return; }
+                if (base.TabPages.Contains(page)) return;
                 int at = 0;
-                foreach (var p in allPages) { if (p == page) break; if (TabPages.Contains(p)) at++; }
-                TabPages.Insert(at, page);
+                foreach (var p in allPages) { if (p == page) break; if (base.TabPages.Contains(p)) at++; }
+                base.TabPages.Insert(at, page);
             }
             finally { placing = false; }
         }
@@ -120,7 +129,7 @@ namespace DevExpress.XtraTab
             get { return SelectedTab as XtraTabPage; }
             set { SelectedTab = value; }
         }
-        public int SelectedTabPageIndex { get { return SelectedIndex; } set { SelectedIndex = value; } }
+        public int SelectedTabPageIndex { get { return allPages.IndexOf(SelectedTabPage); } set { SelectedTabPage = allPages[value]; } }
 
         public event TabPageChangedEventHandler SelectedPageChanged;
         public event TabPageChangingEventHandler SelectedPageChanging;
@@ -143,6 +152,20 @@ namespace DevExpress.XtraTab
 
         public void BeginInit() { }
         public void EndInit() { prev = SelectedTabPage; }
+    }
+
+    /// <summary>The pages of an XtraTabControl, typed as XtraTabPage.</summary>
+    public class XtraTabPageCollection : IEnumerable<XtraTabPage>
+    {
+        readonly XtraTabControl owner;
+        readonly List<XtraTabPage> pages;
+        internal XtraTabPageCollection(XtraTabControl owner, List<XtraTabPage> pages) { this.owner = owner; this.pages = pages; }
+        public XtraTabPage this[int index] { get { return pages[index]; } }
+        public int Count { get { return pages.Count; } }
+        public void Add(XtraTabPage page) { owner.Controls.Add(page); }
+        public void AddRange(XtraTabPage[] pages) { foreach (var p in pages) Add(p); }
+        public IEnumerator<XtraTabPage> GetEnumerator() { return new List<XtraTabPage>(pages).GetEnumerator(); }
+        System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return GetEnumerator(); }
     }
 
     public class XtraTabPage : TabPage
