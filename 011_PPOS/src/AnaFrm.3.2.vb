@@ -297,6 +297,15 @@ Partial Public Class AnaFrm
           End Function)
     End Sub
 
+    ''' <summary>
+    ''' Opens the SMS service's panel (appSettings SmsPanelUrl) in the default browser.
+    ''' </summary>
+    Private Sub SMSIslemleriIcinYonlendir()
+        Dim adres = System.Configuration.ConfigurationManager.AppSettings("SmsPanelUrl")
+        If String.IsNullOrWhiteSpace(adres) Then Return
+        Process.Start(adres)
+    End Sub
+
     Private Sub GarsonCagirTimmer_Tick(sender As Object, e As EventArgs) Handles GarsonCagirTimmer.Tick
         Try
             ' The list is walked backwards so that RemoveAt(I) does not shift entries that have

@@ -44,6 +44,9 @@ Public Class BelgeDizayn
     Public Enum Yazici
         BIR = 1
         DIGER = 2
+        ' Yaz.vb's names for the two: a receipt goes to printer "1", an invoice to the one asked for.
+        FIS = BIR
+        FATURA = DIGER
     End Enum
 
     ''' <summary>

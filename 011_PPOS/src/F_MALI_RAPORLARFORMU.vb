@@ -622,7 +622,7 @@ Partial Public Class F_MALI_RAPORLARFORMU
 
         ' Only one VAT line is sent; its percent comes from VatPercent, whose designer default is
         ' "18".
-        Dim vatAmountItem = New VatAmount
+        Dim vatAmountItem = New AzerNBA.VatAmount
         vatAmountItem.VatSum = Conv.CDec_(VatSum.Value, 0)
         vatAmountItem.VatPercent = Conv.CDec_(VatPercent.Value, 0)
 

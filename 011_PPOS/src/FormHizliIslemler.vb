@@ -73,7 +73,7 @@ Partial Public Class FormHizliIslemler
     ''' print buttons and text area show.
     ''' </summary>
     Private Sub Listele()
-        Dim result As AdoResult
+        Dim result As Utility.ResultDataTable
         Dim sql As String
 
         sql = "SELECT ID,AD FROM POS_GARSON_NOTLARI WHERE NOT AD IS NULL"

@@ -599,6 +599,71 @@ Public Class GrupUrunYerlesim
         Err.Clear()
     End Sub
 
+    ' joined from GrupUrunYerlesim.vb (left-out copy): Gruplar.GrupUrunYenidenOku calls EskiGruplariBirak
+    ''' <summary>
+    ''' Empties the product area. It disposes the table panels recursively, while ordinary group
+    ''' and product buttons are only detached so they can be shown again.
+    ''' </summary>
+    Private Shared Sub UrunPaneliniTemizle()
+        ' The children are copied into a list first because Controls.Clear empties the collection
+        ' that would otherwise be walked.
+        Dim cntrol = Pos_ekrani.URUN_PANEL.Controls.Cast(Of Control)().ToList
+        Pos_ekrani.URUN_PANEL.Controls.Clear()
+        For Each kontrol In cntrol
+            KapsayiciPanelleriBirak(kontrol)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Clears the screen and all selection and swap state, then disposes the given group tree. Call
+    ''' it before replacing the group set so no stale button stays referenced.
+    ''' </summary>
+    Friend Sub EskiGruplariBirak(ByVal eskiGruplar As List(Of MyGrupButton))
+        UrunPaneliniTemizle()
+        Sabitler.TakipliUrunlerEkrandaki.Clear()
+        If _yeriDegisecekUrun IsNot Nothing Then _yeriDegisecekUrun.Clear()
+        If _yeriDegisecekGrup IsNot Nothing Then _yeriDegisecekGrup.Clear()
+        If _yeriDegisecekAltGrup IsNot Nothing Then _yeriDegisecekAltGrup.Clear()
+        AktifGrup = Nothing
+        AktifAltGrup = Nothing
+        For Each grp In eskiGruplar
+            GrupButonlariniBirak(grp)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Recursively disposes a group's products, its subgroups' trees, and then the group itself.
+    ''' </summary>
+    Private Shared Sub GrupButonlariniBirak(ByVal grup As MyGrupButton)
+        For Each urn In grup.Urunler
+            urn.Dispose()
+        Next
+
+        For Each altGrp In grup.AltGruplar
+            GrupButonlariniBirak(altGrp)
+        Next
+
+        grup.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Only MyTableLayoutPanel instances are disposed. Other controls are detached by the parent's
+    ''' Clear and left alive, which keeps the reusable buttons usable.
+    ''' </summary>
+    Private Shared Sub KapsayiciPanelleriBirak(ByVal kontrol As Control)
+        Dim tableLayoutPanel = TryCast(kontrol, MyTableLayoutPanel)
+        If tableLayoutPanel Is Nothing Then Exit Sub
+
+        Dim kontroller = kontrol.Controls.Cast(Of Control)().ToList
+        kontrol.Controls.Clear()
+
+        For Each altKontrol In kontroller
+            KapsayiciPanelleriBirak(altKontrol)
+        Next
+
+        kontrol.Dispose()
+    End Sub
+
     Public Sub EkraniYenile()
         If Not IsNothing(AktifGrup) Then
             UrunYerlestir(AktifGrup)

@@ -42,8 +42,6 @@ Public Class MyButton : Inherits Button
             _resimVarsaIsim = New MyResimliButonYazi() With {.FlatStyle = FlatStyle.Flat, .Font = New Font("Segoe UI Semibold", 9, FontStyle.Bold),
                                                              .ForeColor = Color.White, .TextAlign = ContentAlignment.MiddleCenter, .Dock = DockStyle.Bottom, .Margin = New Padding(0, 0, 0, 0),
                                                              .Padding = New Padding(0), .TabStop = False, .BackColor = Color.Black, .Visible = True}
-            _resimVarsaIsim.FlatAppearance.MouseOverBackColor = Color.Crimson
-            _resimVarsaIsim.FlatAppearance.BorderSize = 0
             ' The strip carries the same Tag, and a click on it is forwarded so that it counts
             ' as a click on this button.
             _resimVarsaIsim.Tag = Me.Tag
@@ -103,9 +101,8 @@ Public Class MyButton : Inherits Button
         If barkod.IsEmpty Then Exit Sub
         Dim _takipList = TakipliUrunler.GetInstance
 
-        Dim bulunanMyButton As TakipUrun = _takipList.IsFind(barkod)
-        If IsNothing(bulunanMyButton) Then Exit Sub
-        Dim _baslangic As Integer = bulunanMyButton.Miktar
+        If Not _takipList.IsFind(barkod) Then Exit Sub
+        Dim _baslangic As Integer = _takipList.GetMiktar(barkod)
         Dim _satisQuery As String = "EXEC POS_TAKIPLI_STOK @BARKOD='{0}'"
         ' Single quotes are doubled because the barcode is placed inside the SQL string.
         Dim _satis As Integer = DblLocal.GetInt(String.Format(_satisQuery, barkod.Replace("'", "''")))

@@ -268,7 +268,7 @@ Partial Public Class PaketPersonelTahasilati
     Private Async Function MobilKasalardanFisiSil(id As Long) As Task
         If id = 0 Then Exit Function
         If MobilPosList.ExEmptyList Then Exit Function
-        Dim mobilSikmaId = DataDapper.GetValue(Of MobilIdDto)($"EXEC {NameOf(POS_PELNOVAN_OR_SYBENO_ACIK)} @ID={id}", True)
+        Dim mobilSikmaId = DataDapper.GetValue(Of MobilIdDto)($"EXEC POS_PELNOVAN_OR_SYBENO_ACIK @ID={id}", True)
         If mobilSikmaId.Has Then
             For Each item In MobilPosList
                 Dim t1 = Await item.Remove(mobilSikmaId)

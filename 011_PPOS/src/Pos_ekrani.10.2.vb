@@ -273,11 +273,11 @@ Partial Public Class Pos_ekrani
 
             ' The limit covers the whole receipt: lines already on it plus this scan. With a
             ' maximum of 5 and 4 already on the receipt, a scan of 2 gives 6, which is rejected.
-            Dim MaximumSatisAdeti = Sabitler.MaximumSatisAdetKotrolu.Max(barkod)
+            Dim MaximumSatisAdeti = Sabitler.MaximumSatisAdetKotrolu.Max(barkod, Carii.Id, UniqId)
 
-            If MaximumSatisAdeti > 0 Then
-                If urunlerPanel.FistekiKacAdetVar(barkod) + parametre.Miktar > MaximumSatisAdeti Then
-                    FistekiMaximumSatisAdetiniAsti(barkod, MaximumSatisAdeti)
+            If MaximumSatisAdeti.Has Then
+                If urunlerPanel.FistekiKacAdetVar(barkod) + parametre.Miktar > MaximumSatisAdeti.Miktar Then
+                    FistekiMaximumSatisAdetiniAsti(barkod, MaximumSatisAdeti.Miktar)
                     Exit Sub
                 End If
             End If

@@ -495,9 +495,10 @@ Partial Public Class Pos_ekrani
                     ' before they are added to the panel.
                     _bulDanGeldi = True
 
+                    Dim ekler = Satir.EkleriTopluYukle(Id, _lst)
                     For Each sts In _lst
                         Dim urun = New Satir
-                        urun.DatadanOkuSatir(sts)
+                        urun.DatadanOkuSatir(sts, ekler)
 
                         ' The amount read back into the line is compared with the stored amount. A
                         ' line whose amount changed is marked changed so it is saved again.

@@ -131,6 +131,19 @@ Partial Public Class Pos_ekrani
     ''' returns False only when Kaydet fails; a remaining amount above 0.02 leaves the receipt open
     ''' and still returns True.
     ''' </summary>
+    ' joined from Pos_ekrani.12.3.vb (left-out copy): called by SyritraMain when the receipt was cancelled at the till
+    Public Function YazarkasaKasaBelgesiniBitirKasadanIptal(ByVal belgeBilgi As BelgeTipi) As Boolean
+        ' A receipt cancelled at the till is cancelled here too, with the till's reason after a
+        ' fixed prefix.
+        If belgeBilgi.Iptal Then
+            Dim iptalSebebi As String = "Kasada iptal edildi / " & belgeBilgi.IptalSebebi
+            Me.FisiIptalEt(New Entegrasyon.CancelDto With {.Id = "", .Ad = iptalSebebi})
+            Return True
+        Else
+            Return False
+        End If
+    End Function
+
     Public Function YazarKasaBelgesiniBitir(belgeBilgi As BelgeTipi, Optional departmanSatisimi As Boolean = False, Optional ByVal financialDocument As CashRegister.Pelnovan507.FinancialDocument = Nothing, Optional ByVal kapanisTarihi As DateTime = Nothing) As Boolean
         If belgeBilgi.Tipi = BelgeTipi.Tip.GIDER_PUSULASI Then
             GiderPusulasiIslem()

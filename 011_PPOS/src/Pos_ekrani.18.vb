@@ -647,7 +647,7 @@ Partial Public Class Pos_ekrani
 
                         Dim st As BolumYazicilari.Yazici = BolumYazicilari.GetInstance.GetYazici(rs.Stok, _masa.UstId)
 
-                        rs.Yazici = st.cbp
+                        rs.Yazici = st.Yazici1
                         rs.Yazici2 = st.Yazici2
                         rs.Yazici3 = st.Yazici3
 

@@ -176,7 +176,7 @@ Partial Public Class Pos_ekrani
             Dim sebep As CancelDto = Nothing
 
             If Not IsNothing(iptalsebepleri) AndAlso iptalsebepleri.Count > 0 Then
-                Using ip As New iptalsebebiFRM(iptalsebepleri)
+                Using ip As New iptalsebebiFRM(iptalsebepleri, False)
                     ip.IptalSebepleri = iptalsebepleri
                     ip.ShowDialog()
                     If ip.DialogResult = DialogResult.OK Then

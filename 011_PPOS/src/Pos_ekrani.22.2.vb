@@ -11,7 +11,7 @@ Imports DevExpress.XtraBars
 Partial Public Class Pos_ekrani
     Inherits System.Windows.Forms.Form
 
-    Private Async Sub FisiIptalEt(iptalSebebi As Entegrasyon.CancelDto)
+    Private Async Sub FisiIptalEt(iptalSebebi As Entegrasyon.CancelDto, Optional teraziFisleriSatildi As Boolean = False)
         If SendIptalToCom() Then
             ' A missing reason is replaced so the later reads of .Ad do not fail.
             If IsNothing(iptalSebebi) Then iptalSebebi = New Entegrasyon.CancelDto
@@ -52,7 +52,7 @@ Partial Public Class Pos_ekrani
             ' The linked platform's cancel is awaited before the cancel is saved, and only when
             ' ENT_FIRMA_ID is positive.
             Await EntegrasyonIptal(iptalSebebi)
-            Kaydetiptal(iptalSebebi.Ad, array, False, rounded, red)
+            Kaydetiptal(iptalSebebi.Ad, array, False, rounded, red, teraziFisleriSatildi)
         End If
     End Sub
     Private Async Function EntegrasyonIptal(iptalSebebi As Entegrasyon.CancelDto) As Task

@@ -99,7 +99,7 @@ Partial Public Class Pos_ekrani
             Else
                 CariSecildi(c.Id, kartNo)
 
-                If KartaOtomatikUrun.GetInstance.Durum Then
+                If KartaOtomatikUrun.GetInstance.Has Then
                     Dim stoklar As List(Of String) = KartaOtomatikUrun.GetInstance.GetBarkod(kartNo)
                     If stoklar.ExNotEmptyList Then
                         For Each stok In stoklar
@@ -419,6 +419,21 @@ Partial Public Class Pos_ekrani
             End If
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Opens the stock card of a product on the receipt: the stock quantity screen of its line.
+    ''' sayfa is the card's page to open; the quantity screen has only one.
+    ''' </summary>
+    Private Sub Stok_Kart_Goster(stokId As Long, sayfa As Integer)
+        For Each satir As Satir In urunlerPanel.Controls
+            If satir.Stok = stokId Then
+                StokMiktarFrm.Barkod = satir.Barkod
+                StokMiktarFrm.Ad = satir.Ad
+                StokMiktarFrm.ShowDialog()
+                Exit Sub
+            End If
+        Next
     End Sub
 
     Private Sub StokIstihbaratiGoster(stok As Satir)

@@ -116,6 +116,12 @@ Public Class SabitTexList
     ''' translated by passing the field's own initial value and others by a literal repeated here.
     ''' Changing a key therefore means checking both the field initializer and its assignment below.
     ''' </summary>
+    ''' <summary>
+    ''' Id of the till's other-payment type for credit (KRD/VAD/AÇKH.) sales: VeraMain registers it
+    ''' and pays the credit part of a receipt with OtherPayment(1, ...).
+    ''' </summary>
+    Public ReadOnly KRD_VAD_ACKH As Integer = 1
+
     Private Sub New()
         BosGecilemez = Sabitler.Dil.Cevir("bosgecilemez", False)
         IskontoluFiyat = Sabitler.Dil.Cevir("ISKONTOLU_FIYAT", False)

@@ -384,7 +384,7 @@ Partial Public Class TahsilatFrm
                 FindOdeme.Controls.Clear()
 
                 ' The strip is a child button that carries only the id and currency. Clicking it
-                ' forwards to btn_Click with the parent button, so clicking the amount acts like
+                ' forwards to KartClick with the parent button, so clicking the amount acts like
                 ' clicking the payment button itself.
                 Dim oneEdit As New MyTahsilatButon(New TahsilatButonInfo(0) With {.Id = FindOdeme.Info.Id, .DovizId = FindOdeme.Info.DovizId}, MarginYatay, False)
                 With oneEdit
@@ -410,7 +410,7 @@ Partial Public Class TahsilatFrm
                 End With
                 FindOdeme.Controls.Add(oneEdit)
                 AddHandler oneEdit.Click, Sub()
-                                              btn_Click(FindOdeme)
+                                              KartClick(FindOdeme, EventArgs.Empty)
                                           End Sub
             Next
         Catch ex As Exception

@@ -741,6 +741,12 @@ Public Class Toplamlar
             Return Tutar - CariIndirimTutari
         End Get
     End Property
+    ' joined from Toplamlar.2.vb (left-out copy): called by BekoMain
+    Public ReadOnly Property GetFisTotalDouble() As Double
+        Get
+            Return Tutar - CariIndirimTutari
+        End Get
+    End Property
     ' joined from Toplamlar.vb (left-out copy): members the built program calls
     ''' <summary>
     ''' Returns 0 when no mobile POS is configured. Amounts are converted with KurAlacak.

@@ -12,123 +12,11 @@ Namespace BienService
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class Adres
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private extensionDataField As ExtensionDataObject
-        
-        Private mahalleSemtField As String
-        
-        Private caddeSokakField As String
-        
-        Private kapiNOField As String
-        
-        Private daireNOField As String
-        
-        Private ilceAdiField As String
-        
-        Private ilKoduField As String
-        
-        Private ilAdiField As String
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property ExtensionData() As ExtensionDataObject
-            Get
-                Return Me.extensionDataField
-            End Get
-            Set
-                Me.extensionDataField = value
-                Me.RaisePropertyChanged("ExtensionData")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property MahalleSemt() As String
-            Get
-                Return Me.mahalleSemtField
-            End Get
-            Set
-                Me.mahalleSemtField = value
-                Me.RaisePropertyChanged("MahalleSemt")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property CaddeSokak() As String
-            Get
-                Return Me.caddeSokakField
-            End Get
-            Set
-                Me.caddeSokakField = value
-                Me.RaisePropertyChanged("CaddeSokak")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property KapiNO() As String
-            Get
-                Return Me.kapiNOField
-            End Get
-            Set
-                Me.kapiNOField = value
-                Me.RaisePropertyChanged("KapiNO")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-        Public Property DaireNO() As String
-            Get
-                Return Me.daireNOField
-            End Get
-            Set
-                Me.daireNOField = value
-                Me.RaisePropertyChanged("DaireNO")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
-        Public Property IlceAdi() As String
-            Get
-                Return Me.ilceAdiField
-            End Get
-            Set
-                Me.ilceAdiField = value
-                Me.RaisePropertyChanged("IlceAdi")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
-        Public Property IlKodu() As String
-            Get
-                Return Me.ilKoduField
-            End Get
-            Set
-                Me.ilKoduField = value
-                Me.RaisePropertyChanged("IlKodu")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
-        Public Property IlAdi() As String
-            Get
-                Return Me.ilAdiField
-            End Get
-            Set
-                Me.ilAdiField = value
-                Me.RaisePropertyChanged("IlAdi")
-            End Set
-        End Property
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class AmountType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -137,63 +25,7 @@ Namespace BienService
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ApplicationUsageModel
-        Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private operatingSystemField As String
-        Private additionalData1Field As String
-        
-        Private additionalData2Field As String
-        
-        Private additionalData3Field As String
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property OperatingSystem() As String
-            Get
-                Return Me.operatingSystemField
-            End Get
-            Set
-                Me.operatingSystemField = value
-                Me.RaisePropertyChanged("OperatingSystem")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property AdditionalData1() As String
-            Get
-                Return Me.additionalData1Field
-            End Get
-            Set
-                Me.additionalData1Field = value
-                Me.RaisePropertyChanged("AdditionalData1")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property AdditionalData2() As String
-            Get
-                Return Me.additionalData2Field
-            End Get
-            Set
-                Me.additionalData2Field = value
-                Me.RaisePropertyChanged("AdditionalData2")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property AdditionalData3() As String
-            Get
-                Return Me.additionalData3Field
-            End Get
-            Set
-                Me.additionalData3Field = value
-                Me.RaisePropertyChanged("AdditionalData3")
-            End Set
-        End Property
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -221,37 +53,14 @@ Namespace BienService
  System.Xml.Serialization.XmlIncludeAttribute(GetType(TurmobResponse))>  _
 Public Class BilgiSorguSonuc
     Inherits ServisSonuc
-    Private sonucReferansNOField As Long
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property SonucReferansNO() As Long
-        Get
-            Return Me.sonucReferansNOField
-        End Get
-        Set
-            Me.sonucReferansNOField = value
-            Me.RaisePropertyChanged("SonucReferansNO")
-        End Set
-    End Property
 End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class BinaryObjectType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class BinaryRequestData
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -261,18 +70,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ByteArrayResponse
         Inherits Response
-        
-        Private valueField() As Byte
-        <System.Xml.Serialization.XmlElementAttribute(DataType:="base64Binary", Order:=0)>  _
-        Public Property Value() As Byte()
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -282,59 +79,15 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class CloneInvoiceServiceResponse
         Inherits Response
-        
-        Private valueField() As ClonedInvoiceInfo
-        
-        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-        Public Property Value() As ClonedInvoiceInfo()
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ClonedInvoiceInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CodeType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CompanyBaseEntity
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class CreditNoteType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits EntityUpdatedHistory
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -344,178 +97,13 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class CustomerCreditInfo
         Inherits EntityBaseInt
-        Private vknTcknField As String
-        
-        Private productField As String
-        Private typeIdField As Integer
-        Private contractStartDateField As System.Nullable(Of Date)
-        
-        Private contractEndDateField As System.Nullable(Of Date)
-        Private creditsField As Integer
-        Private maxFreeDateField As System.Nullable(Of Date)
-        Private lastBuyedQuantityField As Integer
-        Private isNeedToBuyField As Boolean
-        
-        Private isPrepaidField As Boolean
-        
-        Private tunedUsageField As Integer
-        Private calculatedCreditsField As Integer
-        Private quantityUnitEnumField As QuantityUnitType
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property VknTckn() As String
-            Get
-                Return Me.vknTcknField
-            End Get
-            Set
-                Me.vknTcknField = value
-                Me.RaisePropertyChanged("VknTckn")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property Product() As String
-            Get
-                Return Me.productField
-            End Get
-            Set
-                Me.productField = value
-                Me.RaisePropertyChanged("Product")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property TypeId() As Integer
-            Get
-                Return Me.typeIdField
-            End Get
-            Set
-                Me.typeIdField = value
-                Me.RaisePropertyChanged("TypeId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=3)>  _
-        Public Property ContractStartDate() As System.Nullable(Of Date)
-            Get
-                Return Me.contractStartDateField
-            End Get
-            Set
-                Me.contractStartDateField = value
-                Me.RaisePropertyChanged("ContractStartDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
-        Public Property ContractEndDate() As System.Nullable(Of Date)
-            Get
-                Return Me.contractEndDateField
-            End Get
-            Set
-                Me.contractEndDateField = value
-                Me.RaisePropertyChanged("ContractEndDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
-        Public Property Credits() As Integer
-            Get
-                Return Me.creditsField
-            End Get
-            Set
-                Me.creditsField = value
-                Me.RaisePropertyChanged("Credits")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=6)>  _
-        Public Property MaxFreeDate() As System.Nullable(Of Date)
-            Get
-                Return Me.maxFreeDateField
-            End Get
-            Set
-                Me.maxFreeDateField = value
-                Me.RaisePropertyChanged("MaxFreeDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
-        Public Property LastBuyedQuantity() As Integer
-            Get
-                Return Me.lastBuyedQuantityField
-            End Get
-            Set
-                Me.lastBuyedQuantityField = value
-                Me.RaisePropertyChanged("LastBuyedQuantity")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
-        Public Property IsNeedToBuy() As Boolean
-            Get
-                Return Me.isNeedToBuyField
-            End Get
-            Set
-                Me.isNeedToBuyField = value
-                Me.RaisePropertyChanged("IsNeedToBuy")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
-        Public Property IsPrepaid() As Boolean
-            Get
-                Return Me.isPrepaidField
-            End Get
-            Set
-                Me.isPrepaidField = value
-                Me.RaisePropertyChanged("IsPrepaid")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
-        Public Property TunedUsage() As Integer
-            Get
-                Return Me.tunedUsageField
-            End Get
-            Set
-                Me.tunedUsageField = value
-                Me.RaisePropertyChanged("TunedUsage")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
-        Public Property CalculatedCredits() As Integer
-            Get
-                Return Me.calculatedCreditsField
-            End Get
-            Set
-                Me.calculatedCreditsField = value
-                Me.RaisePropertyChanged("CalculatedCredits")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
-        Public Property QuantityUnitEnum() As QuantityUnitType
-            Get
-                Return Me.quantityUnitEnumField
-            End Get
-            Set
-                Me.quantityUnitEnumField = value
-                Me.RaisePropertyChanged("QuantityUnitEnum")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerInfo
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property [Alias]() As String
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -526,171 +114,6 @@ End Class
 Public Class CustomerServiceInformation
     Inherits Object
     Implements System.ComponentModel.INotifyPropertyChanged
-    Private hasEarchiveField As Boolean
-    Private hasEInvoiceField As Boolean
-    
-    Private hasELedgerField As Boolean
-    
-    Private hasETicketField As Boolean
-    
-    Private hasVoucherField As Boolean
-    
-    Private hasProducerReceiptField As Boolean
-    
-    Private hasEDespatchField As Boolean
-    
-    Private hasEGuestCheckField As Boolean
-    
-    Private hasEForeignExchangeField As Boolean
-    
-    Private hasEGibArchiveField As Boolean
-    
-    Private hasEInsuranceCommissionField As Boolean
-    
-    Private hasPreAccountingField As Boolean
-    
-    Private hasLucaIntegrationField As Boolean
-    Private hasExpenseReceiptField As Boolean
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEarchive() As Boolean
-        Get
-            Return Me.hasEarchiveField
-        End Get
-        Set
-            Me.hasEarchiveField = value
-            Me.RaisePropertyChanged("HasEarchive")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEInvoice() As Boolean
-        Get
-            Return Me.hasEInvoiceField
-        End Get
-        Set
-            Me.hasEInvoiceField = value
-            Me.RaisePropertyChanged("HasEInvoice")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasELedger() As Boolean
-        Get
-            Return Me.hasELedgerField
-        End Get
-        Set
-            Me.hasELedgerField = value
-            Me.RaisePropertyChanged("HasELedger")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasETicket() As Boolean
-        Get
-            Return Me.hasETicketField
-        End Get
-        Set
-            Me.hasETicketField = value
-            Me.RaisePropertyChanged("HasETicket")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasVoucher() As Boolean
-        Get
-            Return Me.hasVoucherField
-        End Get
-        Set
-            Me.hasVoucherField = value
-            Me.RaisePropertyChanged("HasVoucher")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasProducerReceipt() As Boolean
-        Get
-            Return Me.hasProducerReceiptField
-        End Get
-        Set
-            Me.hasProducerReceiptField = value
-            Me.RaisePropertyChanged("HasProducerReceipt")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEDespatch() As Boolean
-        Get
-            Return Me.hasEDespatchField
-        End Get
-        Set
-            Me.hasEDespatchField = value
-            Me.RaisePropertyChanged("HasEDespatch")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEGuestCheck() As Boolean
-        Get
-            Return Me.hasEGuestCheckField
-        End Get
-        Set
-            Me.hasEGuestCheckField = value
-            Me.RaisePropertyChanged("HasEGuestCheck")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEForeignExchange() As Boolean
-        Get
-            Return Me.hasEForeignExchangeField
-        End Get
-        Set
-            Me.hasEForeignExchangeField = value
-            Me.RaisePropertyChanged("HasEForeignExchange")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEGibArchive() As Boolean
-        Get
-            Return Me.hasEGibArchiveField
-        End Get
-        Set
-            Me.hasEGibArchiveField = value
-            Me.RaisePropertyChanged("HasEGibArchive")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEInsuranceCommission() As Boolean
-        Get
-            Return Me.hasEInsuranceCommissionField
-        End Get
-        Set
-            Me.hasEInsuranceCommissionField = value
-            Me.RaisePropertyChanged("HasEInsuranceCommission")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasPreAccounting() As Boolean
-        Get
-            Return Me.hasPreAccountingField
-        End Get
-        Set
-            Me.hasPreAccountingField = value
-            Me.RaisePropertyChanged("HasPreAccounting")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasLucaIntegration() As Boolean
-        Get
-            Return Me.hasLucaIntegrationField
-        End Get
-        Set
-            Me.hasLucaIntegrationField = value
-            Me.RaisePropertyChanged("HasLucaIntegration")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasExpenseReceipt() As Boolean
-        Get
-            Return Me.hasExpenseReceiptField
-        End Get
-        Set
-            Me.hasExpenseReceiptField = value
-            Me.RaisePropertyChanged("HasExpenseReceipt")
-        End Set
-    End Property
     Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
     Protected Sub RaisePropertyChanged(ByVal propertyName As String)
         RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -699,22 +122,12 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerServiceStatus
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits EntityUpdatedHistory
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerWithoutServiceInformation
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits EntityUpdatedHistory
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -724,47 +137,14 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class DateResponse
         Inherits Response
-        Private valueField As Date
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property Value() As Date
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DateType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchToInvoiceConversionRequest
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class DocumentMailingAttachmentInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -774,87 +154,7 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:names:myinvoice:domain")>  _
     Public Class DocumentMailingEntry
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private subjectField As String
-        
-        Private attachmentField As DocumentMailingAttachmentInfo
-        
-        Private enableNotificationField As Boolean
-        
-        Private toField As String
-        
-        Private bodyXsltIdentifierField As String
-        
-        Private emailAccountIdentifierField As String
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Subject() As String
-            Get
-                Return Me.subjectField
-            End Get
-            Set
-                Me.subjectField = value
-                Me.RaisePropertyChanged("Subject")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property Attachment() As DocumentMailingAttachmentInfo
-            Get
-                Return Me.attachmentField
-            End Get
-            Set
-                Me.attachmentField = value
-                Me.RaisePropertyChanged("Attachment")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property EnableNotification() As Boolean
-            Get
-                Return Me.enableNotificationField
-            End Get
-            Set
-                Me.enableNotificationField = value
-                Me.RaisePropertyChanged("EnableNotification")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property [To]() As String
-            Get
-                Return Me.toField
-            End Get
-            Set
-                Me.toField = value
-                Me.RaisePropertyChanged("To")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property BodyXsltIdentifier() As String
-            Get
-                Return Me.bodyXsltIdentifierField
-            End Get
-            Set
-                Me.bodyXsltIdentifierField = value
-                Me.RaisePropertyChanged("BodyXsltIdentifier")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property EmailAccountIdentifier() As String
-            Get
-                Return Me.emailAccountIdentifierField
-            End Get
-            Set
-                Me.emailAccountIdentifierField = value
-                Me.RaisePropertyChanged("EmailAccountIdentifier")
-            End Set
-        End Property
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -865,32 +165,8 @@ End Class
     Public Class DocumentNotificationInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private mailingField() As DocumentMailingEntry
-        
-        Private messagingField() As DocumentSmsEntry
         
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlElementAttribute("Mailing", Order:=0)>  _
-        Public Property Mailing() As DocumentMailingEntry()
-            Get
-                Return Me.mailingField
-            End Get
-            Set
-                Me.mailingField = value
-                Me.RaisePropertyChanged("Mailing")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute("Messaging", Order:=1)>  _
-        Public Property Messaging() As DocumentSmsEntry()
-            Get
-                Return Me.messagingField
-            End Get
-            Set
-                Me.messagingField = value
-                Me.RaisePropertyChanged("Messaging")
-            End Set
-        End Property
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -899,22 +175,6 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DocumentResponseInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class DocumentResponseStatusInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -924,29 +184,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class DocumentResponseStatusResponse
         Inherits Response
-        
-        Private valueField() As DocumentResponseStatusInfo
-        
-        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-        Public Property Value() As DocumentResponseStatusInfo()
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class DocumentSmsEntry
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
@@ -958,30 +195,6 @@ End Class
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private invoiceIdField As String
-        
-        Private cancelDateField As Date
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property InvoiceId() As String
-            Get
-                Return Me.invoiceIdField
-            End Get
-            Set
-                Me.invoiceIdField = value
-                Me.RaisePropertyChanged("InvoiceId")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property CancelDate() As Date
-            Get
-                Return Me.cancelDateField
-            End Get
-            Set
-                Me.cancelDateField = value
-                Me.RaisePropertyChanged("CancelDate")
-            End Set
-        End Property
-        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
@@ -992,13 +205,8 @@ End Class
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class EArchiveInvoiceInformation
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property DeliveryType() As InvoiceDeliveryType
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1017,12 +225,6 @@ End Class
      System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
      System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
     Public Class EntityBase
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1088,217 +290,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ExpenseReceipt
         Inherits EntityUpdatedHistory
-        
-        Private documentIdField As String
-        
-        Private expenseReceiptNumberField As String
-        
-        Private issueDateField As System.Nullable(Of Date)
-        
-        Private typeEnumField As ExpenseReceiptType
-        Private statusField As Integer
-        
-        Private statusEnumField As ExpenseReceiptStatus
-        
-        Private targetTitleField As String
-        
-        Private targetVknTcknField As String
-        
-        Private documentCurrencyCodeField As String
-        Private payableAmountField As Decimal
-        
-        Private taxAmountField As Decimal
-        
-        Private localDocumentIdField As String
-        
-        Private isArchivedField As Boolean
-        
-        Private signedDateField As System.Nullable(Of Date)
-        
-        Private hashField As String
-        
-        Private isImportedField As Boolean
-        
-        Private isVerifiedField As Boolean
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property DocumentId() As String
-            Get
-                Return Me.documentIdField
-            End Get
-            Set
-                Me.documentIdField = value
-                Me.RaisePropertyChanged("DocumentId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property ExpenseReceiptNumber() As String
-            Get
-                Return Me.expenseReceiptNumberField
-            End Get
-            Set
-                Me.expenseReceiptNumberField = value
-                Me.RaisePropertyChanged("ExpenseReceiptNumber")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=2)>  _
-        Public Property IssueDate() As System.Nullable(Of Date)
-            Get
-                Return Me.issueDateField
-            End Get
-            Set
-                Me.issueDateField = value
-                Me.RaisePropertyChanged("IssueDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property TypeEnum() As ExpenseReceiptType
-            Get
-                Return Me.typeEnumField
-            End Get
-            Set
-                Me.typeEnumField = value
-                Me.RaisePropertyChanged("TypeEnum")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-        Public Property Status() As Integer
-            Get
-                Return Me.statusField
-            End Get
-            Set
-                Me.statusField = value
-                Me.RaisePropertyChanged("Status")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
-        Public Property StatusEnum() As ExpenseReceiptStatus
-            Get
-                Return Me.statusEnumField
-            End Get
-            Set
-                Me.statusEnumField = value
-                Me.RaisePropertyChanged("StatusEnum")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
-        Public Property TargetTitle() As String
-            Get
-                Return Me.targetTitleField
-            End Get
-            Set
-                Me.targetTitleField = value
-                Me.RaisePropertyChanged("TargetTitle")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
-        Public Property TargetVknTckn() As String
-            Get
-                Return Me.targetVknTcknField
-            End Get
-            Set
-                Me.targetVknTcknField = value
-                Me.RaisePropertyChanged("TargetVknTckn")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
-        Public Property DocumentCurrencyCode() As String
-            Get
-                Return Me.documentCurrencyCodeField
-            End Get
-            Set
-                Me.documentCurrencyCodeField = value
-                Me.RaisePropertyChanged("DocumentCurrencyCode")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
-        Public Property PayableAmount() As Decimal
-            Get
-                Return Me.payableAmountField
-            End Get
-            Set
-                Me.payableAmountField = value
-                Me.RaisePropertyChanged("PayableAmount")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
-        Public Property TaxAmount() As Decimal
-            Get
-                Return Me.taxAmountField
-            End Get
-            Set
-                Me.taxAmountField = value
-                Me.RaisePropertyChanged("TaxAmount")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
-        Public Property LocalDocumentId() As String
-            Get
-                Return Me.localDocumentIdField
-            End Get
-            Set
-                Me.localDocumentIdField = value
-                Me.RaisePropertyChanged("LocalDocumentId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
-        Public Property IsArchived() As Boolean
-            Get
-                Return Me.isArchivedField
-            End Get
-            Set
-                Me.isArchivedField = value
-                Me.RaisePropertyChanged("IsArchived")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=13)>  _
-        Public Property SignedDate() As System.Nullable(Of Date)
-            Get
-                Return Me.signedDateField
-            End Get
-            Set
-                Me.signedDateField = value
-                Me.RaisePropertyChanged("SignedDate")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
-        Public Property Hash() As String
-            Get
-                Return Me.hashField
-            End Get
-            Set
-                Me.hashField = value
-                Me.RaisePropertyChanged("Hash")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=15)>  _
-        Public Property IsImported() As Boolean
-            Get
-                Return Me.isImportedField
-            End Get
-            Set
-                Me.isImportedField = value
-                Me.RaisePropertyChanged("IsImported")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=16)>  _
-        Public Property IsVerified() As Boolean
-            Get
-                Return Me.isVerifiedField
-            End Get
-            Set
-                Me.isVerifiedField = value
-                Me.RaisePropertyChanged("IsVerified")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1308,18 +299,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ExpenseReceiptData
         Inherits ExpenseReceiptIdentity
-        
-        Private fileDataField() As Byte
-        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="base64Binary")>  _
-        Public Property FileData() As Byte()
-            Get
-                Return Me.fileDataField
-            End Get
-            Set
-                Me.fileDataField = value
-                Me.RaisePropertyChanged("FileData")
-            End Set
-        End Property
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -1329,17 +308,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ExpenseReceiptDataResponse
     Inherits Response
-    Private valueField As ExpenseReceiptData
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As ExpenseReceiptData
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1352,32 +320,7 @@ End Class
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private documentIdField As String
-        
-        Private expenseReceiptNumberField As String
-        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property DocumentId() As String
-            Get
-                Return Me.documentIdField
-            End Get
-            Set
-                Me.documentIdField = value
-                Me.RaisePropertyChanged("DocumentId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property ExpenseReceiptNumber() As String
-            Get
-                Return Me.expenseReceiptNumberField
-            End Get
-            Set
-                Me.expenseReceiptNumberField = value
-                Me.RaisePropertyChanged("ExpenseReceiptNumber")
-            End Set
-        End Property
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -1391,17 +334,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ExpenseReceiptIdentityResponse
         Inherits Response
-        Private valueField() As ExpenseReceiptIdentity
-        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-        Public Property Value() As ExpenseReceiptIdentity()
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1413,42 +345,7 @@ End Class
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private localDocumentIdField As String
-        
-        Private notificationField As DocumentNotificationInfo
-        Private expenseReceiptField As CreditNoteType
-        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property LocalDocumentId() As String
-            Get
-                Return Me.localDocumentIdField
-            End Get
-            Set
-                Me.localDocumentIdField = value
-                Me.RaisePropertyChanged("LocalDocumentId")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute([Namespace]:="urn:names:myinvoice:domain", Order:=1)>  _
-        Public Property Notification() As DocumentNotificationInfo
-            Get
-                Return Me.notificationField
-            End Get
-            Set
-                Me.notificationField = value
-                Me.RaisePropertyChanged("Notification")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute([Namespace]:="urn:oasis:names:specification:ubl:schema:xsd:CreditNote-2", Order:=2)>  _
-        Public Property ExpenseReceipt() As CreditNoteType
-            Get
-                Return Me.expenseReceiptField
-            End Get
-            Set
-                Me.expenseReceiptField = value
-                Me.RaisePropertyChanged("ExpenseReceipt")
-            End Set
-        End Property
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -1462,69 +359,7 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ExpenseReceiptInfoResponse
     Inherits Response
-    Private valueField As ExpenseReceiptInfo
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As ExpenseReceiptInfo
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ExpenseReceiptStatus
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ExpenseReceiptStatusInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ExpenseReceiptStatusWithLogInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Public Enum ExpenseReceiptType
-        None
-    End Enum
-
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Public Class ExtensionDataObject
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -1534,31 +369,6 @@ End Class
     Public Class FileUploadRequest
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        
-        Private fileDataField() As Byte
-        
-        Private fileNameField As String
-        <System.Xml.Serialization.XmlElementAttribute(DataType:="base64Binary", Order:=0)>  _
-        Public Property FileData() As Byte()
-            Get
-                Return Me.fileDataField
-            End Get
-            Set
-                Me.fileDataField = value
-                Me.RaisePropertyChanged("FileData")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property FileName() As String
-            Get
-                Return Me.fileNameField
-            End Get
-            Set
-                Me.fileNameField = value
-                Me.RaisePropertyChanged("FileName")
-            End Set
-        End Property
         
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         
@@ -1575,17 +385,6 @@ End Class
      System.Xml.Serialization.XmlIncludeAttribute(GetType(PagedExpenseReceiptFilterContext))>  _
     Public Class FilterablePagedQueryContext
         Inherits PagedQueryContext
-        Private filterField As String
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Filter() As String
-            Get
-                Return Me.filterField
-            End Get
-            Set
-                Me.filterField = value
-                Me.RaisePropertyChanged("Filter")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1617,32 +416,7 @@ End Class
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private htmlField As String
-        Private isUsingDefaultXsltField As Boolean
-        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Html() As String
-            Get
-                Return Me.htmlField
-            End Get
-            Set
-                Me.htmlField = value
-                Me.RaisePropertyChanged("Html")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property IsUsingDefaultXslt() As Boolean
-            Get
-                Return Me.isUsingDefaultXsltField
-            End Get
-            Set
-                Me.isUsingDefaultXsltField = value
-                Me.RaisePropertyChanged("IsUsingDefaultXslt")
-            End Set
-        End Property
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -2041,22 +815,10 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class IdentifierType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InboxInvoiceListQueryModel
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -2066,39 +828,15 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class InboxInvoiceListResponse
         Inherits Response
-        Private valueField As PagedResponseOfInboxInvoiceListItem
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As PagedResponseOfInboxInvoiceListItem
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                RaisePropertyChanged("Value")
-            End Set
-        End Property
         
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InboxInvoiceQueryModel
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class IndicatorType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -2514,38 +1252,10 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class InvoiceBatchOperationResponse
         Inherits Response
-        
-        Private valueField() As InvoiceBatchOperationResult
-        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-        Public Property Value() As InvoiceBatchOperationResult()
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceBatchOperationStatusCode
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceData
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -2555,17 +1265,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class InvoiceDataResponse
         Inherits Response
-        Private valueField As InvoiceData
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As InvoiceData
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                RaisePropertyChanged("Value")
-            End Set
-        End Property
         
     End Class
 
@@ -2575,16 +1274,6 @@ End Class
         Paper
     End Enum
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceExportGtbInformation
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
@@ -2592,19 +1281,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class InvoiceGtbInfoResponse
         Inherits Response
-        
-        Private valueField() As InvoiceExportGtbInformation
-        
-        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-        Public Property Value() As InvoiceExportGtbInformation()
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -2632,37 +1308,20 @@ End Class
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceInfo
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property Invoice() As InvoiceType
         <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
         Public Property TargetCustomer() As CustomerInfo
         <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
         Public Property EArchiveInvoiceInfo() As EArchiveInvoiceInformation
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceListItemBase
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceQueryModel
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -2673,55 +1332,25 @@ End Class
     Public Class InvoiceResponse
         Inherits Response
         
-        Private valueField As InvoiceInfo
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As InvoiceInfo
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                RaisePropertyChanged("Value")
-            End Set
-        End Property
-        
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceScenarioType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceStatus
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceStatusInfo
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
         Public Property Message() As String
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property StatusCode() As Integer
         <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
         Public Property InvoiceId() As String
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -2761,16 +1390,6 @@ End Class
         [Error]
     End Enum
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceStatusWithLogInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
@@ -2778,34 +1397,16 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class InvoiceStatusWithLogResponse
         Inherits Response
-        
-        Private valueField() As InvoiceStatusWithLogInfo
-        
-        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-        Public Property Value() As InvoiceStatusWithLogInfo()
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceType
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         ' The UBL document travels as read: every element and attribute of it is kept here.
         <System.Xml.Serialization.XmlAnyElementAttribute()>  _
         Public Property Any() As System.Xml.XmlElement()
         <System.Xml.Serialization.XmlAnyAttributeAttribute()>  _
         Public Property AnyAttr() As System.Xml.XmlAttribute()
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -2815,29 +1416,10 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class InvoiceViewResponse
         Inherits Response
-        
-        Private valueField As ViewResult
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As ViewResult
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoicesBatchSubmitType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -2847,18 +1429,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class InvoicesDataResponse
         Inherits Response
-        Private valueField As PagedResponseOfInvoiceData
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As PagedResponseOfInvoiceData
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                RaisePropertyChanged("Value")
-            End Set
-        End Property
         
     End Class
 
@@ -2870,39 +1440,10 @@ End Class
     Public Class InvoicesResponse
         Inherits Response
         
-        Private valueField As PagedResponseOfInvoiceInfo
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As PagedResponseOfInvoiceInfo
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                RaisePropertyChanged("Value")
-            End Set
-        End Property
-        
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class KimlikNOTipi
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class LogRecordItem
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
@@ -2913,57 +1454,6 @@ End Class
     Public Class MailAttachmentInformation
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private xmlField As Boolean
-        
-        Private pdfField As Boolean
-        
-        Private htmlField As Boolean
-        
-        Private additionalDocumentsField As Boolean
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property Xml() As Boolean
-            Get
-                Return Me.xmlField
-            End Get
-            Set
-                Me.xmlField = value
-                Me.RaisePropertyChanged("Xml")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property Pdf() As Boolean
-            Get
-                Return Me.pdfField
-            End Get
-            Set
-                Me.pdfField = value
-                Me.RaisePropertyChanged("Pdf")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property Html() As Boolean
-            Get
-                Return Me.htmlField
-            End Get
-            Set
-                Me.htmlField = value
-                Me.RaisePropertyChanged("Html")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property AdditionalDocuments() As Boolean
-            Get
-                Return Me.additionalDocumentsField
-            End Get
-            Set
-                Me.additionalDocumentsField = value
-                Me.RaisePropertyChanged("AdditionalDocuments")
-            End Set
-        End Property
         
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         
@@ -2981,81 +1471,6 @@ End Class
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private subjectField As String
-        
-        Private attachmentField As MailAttachmentInformation
-        Private enableNotificationField As Boolean
-        
-        Private toField As String
-        
-        Private bodyXsltIdentifierField As String
-        
-        Private emailAccountIdentifierField As String
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Subject() As String
-            Get
-                Return Me.subjectField
-            End Get
-            Set
-                Me.subjectField = value
-                Me.RaisePropertyChanged("Subject")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property Attachment() As MailAttachmentInformation
-            Get
-                Return Me.attachmentField
-            End Get
-            Set
-                Me.attachmentField = value
-                Me.RaisePropertyChanged("Attachment")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property EnableNotification() As Boolean
-            Get
-                Return Me.enableNotificationField
-            End Get
-            Set
-                Me.enableNotificationField = value
-                Me.RaisePropertyChanged("EnableNotification")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property [To]() As String
-            Get
-                Return Me.toField
-            End Get
-            Set
-                Me.toField = value
-                Me.RaisePropertyChanged("To")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property BodyXsltIdentifier() As String
-            Get
-                Return Me.bodyXsltIdentifierField
-            End Get
-            Set
-                Me.bodyXsltIdentifierField = value
-                Me.RaisePropertyChanged("BodyXsltIdentifier")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property EmailAccountIdentifier() As String
-            Get
-                Return Me.emailAccountIdentifierField
-            End Get
-            Set
-                Me.emailAccountIdentifierField = value
-                Me.RaisePropertyChanged("EmailAccountIdentifier")
-            End Set
-        End Property
-        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
@@ -3065,12 +1480,6 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class MeasureType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -3081,170 +1490,6 @@ End Class
  System.Xml.Serialization.XmlIncludeAttribute(GetType(TurmobResponse))>  _
 Public Class MerkezBilgiSorguSonuc
     Inherits BilgiSorguSonuc
-    Private adiField As String
-    
-    Private soyadiField As String
-    
-    Private babaAdiField As String
-    
-    Private vergiDairesiAdiField As String
-    
-    Private vergiDairesiKoduField As String
-    
-    Private vKNField As String
-    
-    Private unvanField As String
-    Private isAdresiField As Adres
-    
-    Private ikametgahAdresiField As Adres
-    Private meslekListesiField() As Meslek
-    
-    Private faalTerkBilgisiField As GIBFaalKodlari
-    
-    Private sirketTuruField As GIBSirketTurleri
-    
-    Private sorguKimlikNOTipiField As KimlikNOTipi
-    Private sorguKimlikNOField As String
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Adi() As String
-        Get
-            Return Me.adiField
-        End Get
-        Set
-            Me.adiField = value
-            Me.RaisePropertyChanged("Adi")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-    Public Property Soyadi() As String
-        Get
-            Return Me.soyadiField
-        End Get
-        Set
-            Me.soyadiField = value
-            Me.RaisePropertyChanged("Soyadi")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-    Public Property BabaAdi() As String
-        Get
-            Return Me.babaAdiField
-        End Get
-        Set
-            Me.babaAdiField = value
-            Me.RaisePropertyChanged("BabaAdi")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-    Public Property VergiDairesiAdi() As String
-        Get
-            Return Me.vergiDairesiAdiField
-        End Get
-        Set
-            Me.vergiDairesiAdiField = value
-            Me.RaisePropertyChanged("VergiDairesiAdi")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-    Public Property VergiDairesiKodu() As String
-        Get
-            Return Me.vergiDairesiKoduField
-        End Get
-        Set
-            Me.vergiDairesiKoduField = value
-            Me.RaisePropertyChanged("VergiDairesiKodu")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
-    Public Property VKN() As String
-        Get
-            Return Me.vKNField
-        End Get
-        Set
-            Me.vKNField = value
-            Me.RaisePropertyChanged("VKN")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
-    Public Property Unvan() As String
-        Get
-            Return Me.unvanField
-        End Get
-        Set
-            Me.unvanField = value
-            Me.RaisePropertyChanged("Unvan")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
-    Public Property IsAdresi() As Adres
-        Get
-            Return Me.isAdresiField
-        End Get
-        Set
-            Me.isAdresiField = value
-            Me.RaisePropertyChanged("IsAdresi")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
-    Public Property IkametgahAdresi() As Adres
-        Get
-            Return Me.ikametgahAdresiField
-        End Get
-        Set
-            Me.ikametgahAdresiField = value
-            Me.RaisePropertyChanged("IkametgahAdresi")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlArrayAttribute(Order:=9)>  _
-    Public Property MeslekListesi() As Meslek()
-        Get
-            Return Me.meslekListesiField
-        End Get
-        Set
-            Me.meslekListesiField = value
-            Me.RaisePropertyChanged("MeslekListesi")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
-    Public Property FaalTerkBilgisi() As GIBFaalKodlari
-        Get
-            Return Me.faalTerkBilgisiField
-        End Get
-        Set
-            Me.faalTerkBilgisiField = value
-            Me.RaisePropertyChanged("FaalTerkBilgisi")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
-    Public Property SirketTuru() As GIBSirketTurleri
-        Get
-            Return Me.sirketTuruField
-        End Get
-        Set
-            Me.sirketTuruField = value
-            Me.RaisePropertyChanged("SirketTuru")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
-    Public Property SorguKimlikNOTipi() As KimlikNOTipi
-        Get
-            Return Me.sorguKimlikNOTipiField
-        End Get
-        Set
-            Me.sorguKimlikNOTipiField = value
-            Me.RaisePropertyChanged("SorguKimlikNOTipi")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=13)>  _
-    Public Property SorguKimlikNO() As String
-        Get
-            Return Me.sorguKimlikNOField
-        End Get
-        Set
-            Me.sorguKimlikNOField = value
-            Me.RaisePropertyChanged("SorguKimlikNO")
-        End Set
-    End Property
 End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -3256,44 +1501,7 @@ End Class
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private extensionDataField As ExtensionDataObject
-        
-        Private meslekAdiField As String
-        
-        Private meslekKoduField As String
-        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property ExtensionData() As ExtensionDataObject
-            Get
-                Return Me.extensionDataField
-            End Get
-            Set
-                Me.extensionDataField = value
-                Me.RaisePropertyChanged("ExtensionData")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property MeslekAdi() As String
-            Get
-                Return Me.meslekAdiField
-            End Get
-            Set
-                Me.meslekAdiField = value
-                Me.RaisePropertyChanged("MeslekAdi")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property MeslekKodu() As String
-            Get
-                Return Me.meslekKoduField
-            End Get
-            Set
-                Me.meslekKoduField = value
-                Me.RaisePropertyChanged("MeslekKodu")
-            End Set
-        End Property
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -3302,40 +1510,24 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class NumericType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class OutboxInvoiceListItem
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property DocumentId() As String
         <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
         Public Property InvoiceId() As String
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class OutboxInvoiceListQueryModel
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlArrayAttribute(Order:=0)>  _
         Public Property InvoiceIds() As String()
         <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
         Public Property PageSize() As Integer
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -3367,191 +1559,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class PagedExpenseReceiptFilterContext
         Inherits FilterablePagedQueryContext
-        Private documentIdField As String
-        
-        Private expenseReceiptNumberField As String
-        Private typeField? As ExpenseReceiptType
-        
-        Private targetTitleField As String
-        
-        Private targetVknTcknField As String
-        Private creationSartDateField? As Date
-        
-        Private creationEndDateField? As Date
-        
-        Private documentStartDateField? As Date
-        
-        Private documentEndDateField? As Date
-        Private statusesField() As Integer
-        
-        Private statusesNotField() As Integer
-        
-        Private idListField() As String
-        Private isArchivedField? As Boolean
-        Private sortedColumnField As String
-        Private ascendingField As Boolean
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property DocumentId() As String
-            Get
-                Return Me.documentIdField
-            End Get
-            Set
-                Me.documentIdField = value
-                Me.RaisePropertyChanged("DocumentId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property ExpenseReceiptNumber() As String
-            Get
-                Return Me.expenseReceiptNumberField
-            End Get
-            Set
-                Me.expenseReceiptNumberField = value
-                Me.RaisePropertyChanged("ExpenseReceiptNumber")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=2)>  _
-        Public Property [Type]() As Nullable(Of ExpenseReceiptType)
-            Get
-                Return Me.typeField
-            End Get
-            Set
-                Me.typeField = value
-                Me.RaisePropertyChanged("Type")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property TargetTitle() As String
-            Get
-                Return Me.targetTitleField
-            End Get
-            Set
-                Me.targetTitleField = value
-                Me.RaisePropertyChanged("TargetTitle")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-        Public Property TargetVknTckn() As String
-            Get
-                Return Me.targetVknTcknField
-            End Get
-            Set
-                Me.targetVknTcknField = value
-                Me.RaisePropertyChanged("TargetVknTckn")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=5)>  _
-        Public Property CreationSartDate() As Nullable(Of Date)
-            Get
-                Return Me.creationSartDateField
-            End Get
-            Set
-                Me.creationSartDateField = value
-                Me.RaisePropertyChanged("CreationSartDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=6)>  _
-        Public Property CreationEndDate() As Nullable(Of Date)
-            Get
-                Return Me.creationEndDateField
-            End Get
-            Set
-                Me.creationEndDateField = value
-                Me.RaisePropertyChanged("CreationEndDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=7)>  _
-        Public Property DocumentStartDate() As Nullable(Of Date)
-            Get
-                Return Me.documentStartDateField
-            End Get
-            Set
-                Me.documentStartDateField = value
-                Me.RaisePropertyChanged("DocumentStartDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=8)>  _
-        Public Property DocumentEndDate() As Nullable(Of Date)
-            Get
-                Return Me.documentEndDateField
-            End Get
-            Set
-                Me.documentEndDateField = value
-                Me.RaisePropertyChanged("DocumentEndDate")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute("Statuses", Order:=9)>  _
-        Public Property Statuses() As Integer()
-            Get
-                Return Me.statusesField
-            End Get
-            Set
-                Me.statusesField = value
-                Me.RaisePropertyChanged("Statuses")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute("StatusesNot", Order:=10)>  _
-        Public Property StatusesNot() As Integer()
-            Get
-                Return Me.statusesNotField
-            End Get
-            Set
-                Me.statusesNotField = value
-                Me.RaisePropertyChanged("StatusesNot")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute("IdList", Order:=11)>  _
-        Public Property IdList() As String()
-            Get
-                Return Me.idListField
-            End Get
-            Set
-                Me.idListField = value
-                Me.RaisePropertyChanged("IdList")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=12)>  _
-        Public Property IsArchived() As Nullable(Of Boolean)
-            Get
-                Return Me.isArchivedField
-            End Get
-            Set
-                Me.isArchivedField = value
-                Me.RaisePropertyChanged("IsArchived")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=13)>  _
-        Public Property SortedColumn() As String
-            Get
-                Return Me.sortedColumnField
-            End Get
-            Set
-                Me.sortedColumnField = value
-                Me.RaisePropertyChanged("SortedColumn")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
-        Public Property Ascending() As Boolean
-            Get
-                Return Me.ascendingField
-            End Get
-            Set
-                Me.ascendingField = value
-                Me.RaisePropertyChanged("Ascending")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -3562,35 +1569,7 @@ End Class
      System.Xml.Serialization.XmlIncludeAttribute(GetType(FilterablePagedQueryContext)),  _
      System.Xml.Serialization.XmlIncludeAttribute(GetType(PagedExpenseReceiptFilterContext))>  _
     Public Class PagedQueryContext
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Private pageIndexField As Integer
-        Private pageSizeField As Integer
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property PageIndex() As Integer
-            Get
-                Return Me.pageIndexField
-            End Get
-            Set
-                Me.pageIndexField = value
-                Me.RaisePropertyChanged("PageIndex")
-            End Set
-        End Property
         
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property PageSize() As Integer
-            Get
-                Return Me.pageSizeField
-            End Get
-            Set
-                Me.pageSizeField = value
-                Me.RaisePropertyChanged("PageSize")
-            End Set
-        End Property
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -3600,125 +1579,14 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class PagedResponseOfExpenseReceipt
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Private itemsField() As ExpenseReceipt
         
-        Private pageIndexField As Integer
-        
-        Private pageSizeField As Integer
-        
-        Private totalCountField As Integer
-        
-        Private totalPagesField As Integer
-        <System.Xml.Serialization.XmlElementAttribute("Items", Order:=0)>  _
-        Public Property Items() As ExpenseReceipt()
-            Get
-                Return Me.itemsField
-            End Get
-            Set
-                Me.itemsField = value
-                Me.RaisePropertyChanged("Items")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property PageIndex() As Integer
-            Get
-                Return Me.pageIndexField
-            End Get
-            Set
-                Me.pageIndexField = value
-                Me.RaisePropertyChanged("PageIndex")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property PageSize() As Integer
-            Get
-                Return Me.pageSizeField
-            End Get
-            Set
-                Me.pageSizeField = value
-                Me.RaisePropertyChanged("PageSize")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property TotalCount() As Integer
-            Get
-                Return Me.totalCountField
-            End Get
-            Set
-                Me.totalCountField = value
-                Me.RaisePropertyChanged("TotalCount")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property TotalPages() As Integer
-            Get
-                Return Me.totalPagesField
-            End Get
-            Set
-                Me.totalPagesField = value
-                Me.RaisePropertyChanged("TotalPages")
-            End Set
-        End Property
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class PagedResponseOfInboxInvoiceListItem
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class PagedResponseOfInvoiceData
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class PagedResponseOfInvoiceInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfOutboxInvoiceListItem
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlArrayAttribute(Order:=0)>  _
         Public Property Items() As OutboxInvoiceListItem()
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class PagedResponseOfSystemUser
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -3728,108 +1596,14 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ProductInformationRequest
         Inherits EntityCreateHistory
-        Private productTypeEnumField As ProductType
-        
-        Private dateField As System.Nullable(Of Date)
-        
-        Private nameField As String
-        
-        Private phoneNumberField As String
-        
-        Private emailAddressField As String
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property ProductTypeEnum() As ProductType
-            Get
-                Return Me.productTypeEnumField
-            End Get
-            Set
-                Me.productTypeEnumField = value
-                Me.RaisePropertyChanged("ProductTypeEnum")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=1)>  _
-        Public Property [Date]() As System.Nullable(Of Date)
-            Get
-                Return Me.dateField
-            End Get
-            Set
-                Me.dateField = value
-                Me.RaisePropertyChanged("Date")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property Name() As String
-            Get
-                Return Me.nameField
-            End Get
-            Set
-                Me.nameField = value
-                Me.RaisePropertyChanged("Name")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property PhoneNumber() As String
-            Get
-                Return Me.phoneNumberField
-            End Get
-            Set
-                Me.phoneNumberField = value
-                Me.RaisePropertyChanged("PhoneNumber")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-        Public Property EmailAddress() As String
-            Get
-                Return Me.emailAddressField
-            End Get
-            Set
-                Me.emailAddressField = value
-                Me.RaisePropertyChanged("EmailAddress")
-            End Set
-        End Property
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ProductType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class QuantityType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class QuantityUnitType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class QueryType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9037.0"),  _
@@ -3840,43 +1614,6 @@ End Class
     Public Class QueueInvoiceNotificationRequest
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        
-        Private mailingField() As MailingInformation
-        
-        Private messagingField() As SmsMessageInformation
-        
-        Private documentIdField As String
-        <System.Xml.Serialization.XmlElementAttribute("Mailing", Order:=0)>  _
-        Public Property Mailing() As MailingInformation()
-            Get
-                Return Me.mailingField
-            End Get
-            Set
-                Me.mailingField = value
-                Me.RaisePropertyChanged("Mailing")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute("Messaging", Order:=1)>  _
-        Public Property Messaging() As SmsMessageInformation()
-            Get
-                Return Me.messagingField
-            End Get
-            Set
-                Me.messagingField = value
-                Me.RaisePropertyChanged("Messaging")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property DocumentId() As String
-            Get
-                Return Me.documentIdField
-            End Get
-            Set
-                Me.documentIdField = value
-                Me.RaisePropertyChanged("DocumentId")
-            End Set
-        End Property
         
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         
@@ -3948,19 +1685,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ResponseOfEnvelopeData
         Inherits Response
-        
-        Private valueField As EnvelopeData
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As EnvelopeData
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -3970,17 +1694,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfExpenseReceipt
     Inherits Response
-    Private valueField As ExpenseReceipt
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As ExpenseReceipt
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -3990,17 +1703,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfHtmlViewResult
     Inherits Response
-    Private valueField As HtmlViewResult
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As HtmlViewResult
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -4010,18 +1712,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ResponseOfListOfCustomerCreditInfo
         Inherits Response
-        
-        Private valueField() As CustomerCreditInfo
-        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-        Public Property Value() As CustomerCreditInfo()
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -4031,17 +1721,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfListOfExpenseReceipt
     Inherits Response
-    Private valueField() As ExpenseReceipt
-    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-    Public Property Value() As ExpenseReceipt()
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -4051,17 +1730,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfListOfExpenseReceiptStatusInfo
     Inherits Response
-    Private valueField() As ExpenseReceiptStatusInfo
-    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-    Public Property Value() As ExpenseReceiptStatusInfo()
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
     
 End Class
 
@@ -4072,17 +1740,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfListOfExpenseReceiptStatusWithLogInfo
     Inherits Response
-    Private valueField() As ExpenseReceiptStatusWithLogInfo
-    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-    Public Property Value() As ExpenseReceiptStatusWithLogInfo()
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -4092,18 +1749,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ResponseOfListOfOutboxInvoiceListItem
         Inherits Response
-        
-        Private valueField() As OutboxInvoiceListItem
-        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-        Public Property Value() As OutboxInvoiceListItem()
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -4113,19 +1758,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ResponseOfOutboxInvoiceListItem
         Inherits Response
-        
-        Private valueField As OutboxInvoiceListItem
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As OutboxInvoiceListItem
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -4135,17 +1767,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfPagedResponseOfExpenseReceipt
     Inherits Response
-    Private valueField As PagedResponseOfExpenseReceipt
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As PagedResponseOfExpenseReceipt
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -4155,17 +1776,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfSmsProviderInfoAttribute
     Inherits Response
-    Private valueField As SmsProviderInfoAttribute
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As SmsProviderInfoAttribute
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -4175,18 +1785,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ResponseOfTurmobResponse
         Inherits Response
-        
-        Private valueField As TurmobResponse
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As TurmobResponse
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -4197,18 +1795,6 @@ End Class
      System.Xml.Serialization.XmlIncludeAttribute(GetType(TokenResponse))>  _
     Public Class ResponseOfUserAccessToken
         Inherits Response
-        
-        Private valueField As UserAccessToken
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As UserAccessToken
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -4219,18 +1805,6 @@ End Class
      System.Xml.Serialization.XmlIncludeAttribute(GetType(UserVerificationInfoResult))>  _
     Public Class ResponseOfUserVerificationInfo
         Inherits Response
-        
-        Private valueField As UserVerificationInfo
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As UserVerificationInfo
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="WhoAmIResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
@@ -4248,39 +1822,6 @@ End Class
 Public Class ServisSonuc
     Inherits Object
     Implements System.ComponentModel.INotifyPropertyChanged
-    Private extensionDataField As ExtensionDataObject
-    Private sonucKodField As Short
-    Private sonucAciklamaField As String
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property ExtensionData() As ExtensionDataObject
-        Get
-            Return Me.extensionDataField
-        End Get
-        Set
-            Me.extensionDataField = value
-            Me.RaisePropertyChanged("ExtensionData")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-    Public Property SonucKod() As Short
-        Get
-            Return Me.sonucKodField
-        End Get
-        Set
-            Me.sonucKodField = value
-            Me.RaisePropertyChanged("SonucKod")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-    Public Property SonucAciklama() As String
-        Get
-            Return Me.sonucAciklamaField
-        End Get
-        Set
-            Me.sonucAciklamaField = value
-            Me.RaisePropertyChanged("SonucAciklama")
-        End Set
-    End Property
     Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
     Protected Sub RaisePropertyChanged(ByVal propertyName As String)
         RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -4295,57 +1836,6 @@ End Class
     Public Class SmsMessageInformation
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private subjectField As String
-        
-        Private toField As String
-        
-        Private bodyXsltIdentifierField As String
-        
-        Private smsAccountIdentifierField As String
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Subject() As String
-            Get
-                Return Me.subjectField
-            End Get
-            Set
-                Me.subjectField = value
-                Me.RaisePropertyChanged("Subject")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property [To]() As String
-            Get
-                Return Me.toField
-            End Get
-            Set
-                Me.toField = value
-                Me.RaisePropertyChanged("To")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property BodyXsltIdentifier() As String
-            Get
-                Return Me.bodyXsltIdentifierField
-            End Get
-            Set
-                Me.bodyXsltIdentifierField = value
-                Me.RaisePropertyChanged("BodyXsltIdentifier")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property SmsAccountIdentifier() As String
-            Get
-                Return Me.smsAccountIdentifierField
-            End Get
-            Set
-                Me.smsAccountIdentifierField = value
-                Me.RaisePropertyChanged("SmsAccountIdentifier")
-            End Set
-        End Property
         
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         
@@ -4361,53 +1851,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class SmsProviderInfoAttribute
         Inherits Attribute
-        
-        Private providerTypeField As SmsProviderType
-        
-        Private nameField As String
-        
-        Private vknField As String
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property ProviderType() As SmsProviderType
-            Get
-                Return Me.providerTypeField
-            End Get
-            Set
-                Me.providerTypeField = value
-                Me.RaisePropertyChanged("ProviderType")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property Name() As String
-            Get
-                Return Me.nameField
-            End Get
-            Set
-                Me.nameField = value
-                Me.RaisePropertyChanged("Name")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property Vkn() As String
-            Get
-                Return Me.vknField
-            End Get
-            Set
-                Me.vknField = value
-                Me.RaisePropertyChanged("Vkn")
-            End Set
-        End Property
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class SmsProviderType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -4417,23 +1860,12 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class StringElementResponse
         Inherits Response
-        Private valueField As String
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As String
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                RaisePropertyChanged("Value")
-            End Set
-        End Property
         
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="GetSystemDateWithFormatResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class StringResponse
+        Inherits Response
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -4443,49 +1875,14 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class SummaryReportResponse
         Inherits Response
-        
-        Private valueField As CustomerSummaryUsageReport
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As CustomerSummaryUsageReport
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SystemDocumentType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SystemUserFilterContext
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class SystemUserWithAlias
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -4496,39 +1893,14 @@ End Class
     Public Class SystemUsersResponse
         Inherits Response
         
-        Private valueField As PagedResponseOfSystemUser
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As PagedResponseOfSystemUser
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                RaisePropertyChanged("Value")
-            End Set
-        End Property
-        
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class TextType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class TimeType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -4548,28 +1920,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class TurmobResponse
     Inherits MerkezBilgiSorguSonuc
-    Private fromDbField As Integer
-    Private lastQueryDateField As Date
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property FromDb() As Integer
-        Get
-            Return Me.fromDbField
-        End Get
-        Set
-            Me.fromDbField = value
-            Me.RaisePropertyChanged("FromDb")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-    Public Property LastQueryDate() As Date
-        Get
-            Return Me.lastQueryDateField
-        End Get
-        Set
-            Me.lastQueryDateField = value
-            Me.RaisePropertyChanged("LastQueryDate")
-        End Set
-    End Property
 End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -4579,66 +1929,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class UserAccessToken
         Inherits EntityCreateHistory
-        Private tokenField As String
-        Private expiresAtUtcField As Date
-        Private claimTextField As String
-        Private refreshTokenField As String
-        Private refreshExpiresAtUtcField As System.Nullable(Of Date)
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Token() As String
-            Get
-                Return Me.tokenField
-            End Get
-            Set
-                Me.tokenField = value
-                Me.RaisePropertyChanged("Token")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property ExpiresAtUtc() As Date
-            Get
-                Return Me.expiresAtUtcField
-            End Get
-            Set
-                Me.expiresAtUtcField = value
-                Me.RaisePropertyChanged("ExpiresAtUtc")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property ClaimText() As String
-            Get
-                Return Me.claimTextField
-            End Get
-            Set
-                Me.claimTextField = value
-                Me.RaisePropertyChanged("ClaimText")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property RefreshToken() As String
-            Get
-                Return Me.refreshTokenField
-            End Get
-            Set
-                Me.refreshTokenField = value
-                Me.RaisePropertyChanged("RefreshToken")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
-        Public Property RefreshExpiresAtUtc() As System.Nullable(Of Date)
-            Get
-                Return Me.refreshExpiresAtUtcField
-            End Get
-            Set
-                Me.refreshExpiresAtUtcField = value
-                Me.RaisePropertyChanged("RefreshExpiresAtUtc")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -4648,33 +1938,11 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class UserAliassesResponse
         Inherits Response
-        Private valueField As SystemUserWithAlias
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As SystemUserWithAlias
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                RaisePropertyChanged("Value")
-            End Set
-        End Property
         
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="WhoAmI", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class UserInformation
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class UserPasswordStatus
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -4685,63 +1953,6 @@ End Class
 Public Class UserShortInfo
     Inherits Object
     Implements System.ComponentModel.INotifyPropertyChanged
-    Private usernameField As String
-    
-    Private nameField As String
-    
-    Private surnameField As String
-    Private emailField As String
-    Private passwordStatusField As UserPasswordStatus
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Username() As String
-        Get
-            Return Me.usernameField
-        End Get
-        Set
-            Me.usernameField = value
-            Me.RaisePropertyChanged("Username")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-    Public Property Name() As String
-        Get
-            Return Me.nameField
-        End Get
-        Set
-            Me.nameField = value
-            Me.RaisePropertyChanged("Name")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-    Public Property Surname() As String
-        Get
-            Return Me.surnameField
-        End Get
-        Set
-            Me.surnameField = value
-            Me.RaisePropertyChanged("Surname")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-    Public Property Email() As String
-        Get
-            Return Me.emailField
-        End Get
-        Set
-            Me.emailField = value
-            Me.RaisePropertyChanged("Email")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-    Public Property PasswordStatus() As UserPasswordStatus
-        Get
-            Return Me.passwordStatusField
-        End Get
-        Set
-            Me.passwordStatusField = value
-            Me.RaisePropertyChanged("PasswordStatus")
-        End Set
-    End Property
     Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
     
     Protected Sub RaisePropertyChanged(ByVal propertyName As String)
@@ -4756,29 +1967,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class UserVerificationInfo
     Inherits WhoAmIInfo
-    Private isPortalAdminField As Boolean
-    
-    Private isWebServiceAdminField As Boolean
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property IsPortalAdmin() As Boolean
-        Get
-            Return Me.isPortalAdminField
-        End Get
-        Set
-            Me.isPortalAdminField = value
-            Me.RaisePropertyChanged("IsPortalAdmin")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-    Public Property IsWebServiceAdmin() As Boolean
-        Get
-            Return Me.isWebServiceAdminField
-        End Get
-        Set
-            Me.isWebServiceAdminField = value
-            Me.RaisePropertyChanged("IsWebServiceAdmin")
-        End Set
-    End Property
 End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -4791,16 +1979,6 @@ End Class
         
     End Class
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ViewResult
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>
     <System.SerializableAttribute(),
              System.Diagnostics.DebuggerStepThroughAttribute(),
@@ -4810,63 +1988,6 @@ End Class
     Public Class WhoAmIInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private userField As UserShortInfo
-
-        Private customerField As CustomerWithoutServiceInformation
-
-        Private companyField As CompanyBaseEntity
-        Private servicesField As CustomerServiceInformation
-        Private detailedServiceInfoField() As CustomerServiceStatus
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>
-        Public Property User() As UserShortInfo
-            Get
-                Return Me.userField
-            End Get
-            Set
-                Me.userField = value
-                Me.RaisePropertyChanged("User")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>
-        Public Property Customer() As CustomerWithoutServiceInformation
-            Get
-                Return Me.customerField
-            End Get
-            Set
-                Me.customerField = value
-                Me.RaisePropertyChanged("Customer")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>
-        Public Property Company() As CompanyBaseEntity
-            Get
-                Return Me.companyField
-            End Get
-            Set
-                Me.companyField = value
-                Me.RaisePropertyChanged("Company")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>
-        Public Property Services() As CustomerServiceInformation
-            Get
-                Return Me.servicesField
-            End Get
-            Set
-                Me.servicesField = value
-                Me.RaisePropertyChanged("Services")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute("DetailedServiceInfo", Order:=4)>
-        Public Property DetailedServiceInfo() As CustomerServiceStatus()
-            Get
-                Return Me.detailedServiceInfoField
-            End Get
-            Set
-                Me.detailedServiceInfoField = value
-                Me.RaisePropertyChanged("DetailedServiceInfo")
-            End Set
-        End Property
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
@@ -4876,12 +1997,6 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class XsltViewType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
 End Namespace

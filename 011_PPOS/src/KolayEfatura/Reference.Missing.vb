@@ -14,86 +14,6 @@ Namespace KolayEfatura
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
 
-        Private purchase_dateField As String
-        Private purchase_countField As Decimal
-        Private consideredCountField As Decimal
-        Private credit_unitField As Integer
-
-        Private credit_pool_idField As String
-
-        Private buyer_VKN_TCKNField As String
-        Private action_typeField As CreditActionTypes
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>
-        Public Property purchase_date() As String
-            Get
-                Return Me.purchase_dateField
-            End Get
-            Set
-                Me.purchase_dateField = Value
-                Me.RaisePropertyChanged("purchase_date")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>
-        Public Property purchase_count() As Decimal
-            Get
-                Return Me.purchase_countField
-            End Get
-            Set
-                Me.purchase_countField = Value
-                Me.RaisePropertyChanged("purchase_count")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=2)>
-        Public Property consideredCount() As Decimal
-            Get
-                Return Me.consideredCountField
-            End Get
-            Set
-                Me.consideredCountField = Value
-                Me.RaisePropertyChanged("consideredCount")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=3)>
-        Public Property credit_unit() As Integer
-            Get
-                Return Me.credit_unitField
-            End Get
-            Set
-                Me.credit_unitField = Value
-                Me.RaisePropertyChanged("credit_unit")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=4)>
-        Public Property credit_pool_id() As String
-            Get
-                Return Me.credit_pool_idField
-            End Get
-            Set
-                Me.credit_pool_idField = Value
-                Me.RaisePropertyChanged("credit_pool_id")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=5)>
-        Public Property buyer_VKN_TCKN() As String
-            Get
-                Return Me.buyer_VKN_TCKNField
-            End Get
-            Set
-                Me.buyer_VKN_TCKNField = Value
-                Me.RaisePropertyChanged("buyer_VKN_TCKN")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=6)>
-        Public Property action_type() As CreditActionTypes
-            Get
-                Return Me.action_typeField
-            End Get
-            Set
-                Me.action_typeField = Value
-                Me.RaisePropertyChanged("action_type")
-            End Set
-        End Property
-
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
@@ -109,52 +29,6 @@ Namespace KolayEfatura
     Partial Public Class CreditInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private codeField As String
-
-        Private explanationField As String
-        Private totalCreditField As Decimal
-
-        Private remainCreditField As Decimal
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>
-        Public Property code() As String
-            Get
-                Return Me.codeField
-            End Get
-            Set
-                Me.codeField = Value
-                Me.RaisePropertyChanged("code")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>
-        Public Property explanation() As String
-            Get
-                Return Me.explanationField
-            End Get
-            Set
-                Me.explanationField = Value
-                Me.RaisePropertyChanged("explanation")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=2)>
-        Public Property totalCredit() As Decimal
-            Get
-                Return Me.totalCreditField
-            End Get
-            Set
-                Me.totalCreditField = Value
-                Me.RaisePropertyChanged("totalCredit")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=3)>
-        Public Property remainCredit() As Decimal
-            Get
-                Return Me.remainCreditField
-            End Get
-            Set
-                Me.remainCreditField = Value
-                Me.RaisePropertyChanged("remainCredit")
-            End Set
-        End Property
 
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
@@ -165,18 +39,11 @@ Namespace KolayEfatura
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://invoiceservice.entegrator.com/")>  _
     Partial Public Class DocumentQueryResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://invoiceservice.entegrator.com/")>  _
     Partial Public Class EntResponse
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>  _
         Public Property code() As String
         <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>  _
@@ -185,10 +52,6 @@ Namespace KolayEfatura
         Public Property documentID() As String
         <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=3)>  _
         Public Property documentUUID() As String
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
@@ -330,76 +193,6 @@ Namespace KolayEfatura
     Partial Public Class ResponseUser
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private vkn_tcknField As String
-
-        Private unvan_adField As String
-
-        Private etiketField As String
-
-        Private tipField As String
-        Private ilkKayitZamaniField As String
-
-        Private etiketKayitZamaniField As String
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>
-        Public Property vkn_tckn() As String
-            Get
-                Return Me.vkn_tcknField
-            End Get
-            Set
-                Me.vkn_tcknField = Value
-                Me.RaisePropertyChanged("vkn_tckn")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>
-        Public Property unvan_ad() As String
-            Get
-                Return Me.unvan_adField
-            End Get
-            Set
-                Me.unvan_adField = Value
-                Me.RaisePropertyChanged("unvan_ad")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=2)>
-        Public Property etiket() As String
-            Get
-                Return Me.etiketField
-            End Get
-            Set
-                Me.etiketField = Value
-                Me.RaisePropertyChanged("etiket")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=3)>
-        Public Property tip() As String
-            Get
-                Return Me.tipField
-            End Get
-            Set
-                Me.tipField = Value
-                Me.RaisePropertyChanged("tip")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=4)>
-        Public Property ilkKayitZamani() As String
-            Get
-                Return Me.ilkKayitZamaniField
-            End Get
-            Set
-                Me.ilkKayitZamaniField = Value
-                Me.RaisePropertyChanged("ilkKayitZamani")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=5)>
-        Public Property etiketKayitZamani() As String
-            Get
-                Return Me.etiketKayitZamaniField
-            End Get
-            Set
-                Me.etiketKayitZamaniField = Value
-                Me.RaisePropertyChanged("etiketKayitZamani")
-            End Set
-        End Property
 
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
@@ -416,51 +209,6 @@ Namespace KolayEfatura
     Partial Public Class UserQueryResponse
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private queryStateField As Integer
-
-        Private stateExplanationField As String
-        Private userCountField As Integer
-        Private usersField As ResponseUser()
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>
-        Public Property queryState() As Integer
-            Get
-                Return Me.queryStateField
-            End Get
-            Set
-                Me.queryStateField = Value
-                Me.RaisePropertyChanged("queryState")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>
-        Public Property stateExplanation() As String
-            Get
-                Return Me.stateExplanationField
-            End Get
-            Set
-                Me.stateExplanationField = Value
-                Me.RaisePropertyChanged("stateExplanation")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=2)>
-        Public Property userCount() As Integer
-            Get
-                Return Me.userCountField
-            End Get
-            Set
-                Me.userCountField = Value
-                Me.RaisePropertyChanged("userCount")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute("users", Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=3)>
-        Public Property users() As ResponseUser()
-            Get
-                Return Me.usersField
-            End Get
-            Set
-                Me.usersField = Value
-                Me.RaisePropertyChanged("users")
-            End Set
-        End Property
 
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
@@ -513,51 +261,6 @@ Namespace KolayEfatura
     Partial Public Class flagSetter
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private document_directionField As String
-
-        Private flag_nameField As String
-        Private flag_valueField As Integer
-        Private document_uuidField As String
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>
-        Public Property document_direction() As String
-            Get
-                Return Me.document_directionField
-            End Get
-            Set
-                Me.document_directionField = Value
-                Me.RaisePropertyChanged("document_direction")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>
-        Public Property flag_name() As String
-            Get
-                Return Me.flag_nameField
-            End Get
-            Set
-                Me.flag_nameField = Value
-                Me.RaisePropertyChanged("flag_name")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=2)>
-        Public Property flag_value() As Integer
-            Get
-                Return Me.flag_valueField
-            End Get
-            Set
-                Me.flag_valueField = Value
-                Me.RaisePropertyChanged("flag_value")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=3)>
-        Public Property document_uuid() As String
-            Get
-                Return Me.document_uuidField
-            End Get
-            Set
-                Me.document_uuidField = Value
-                Me.RaisePropertyChanged("document_uuid")
-            End Set
-        End Property
 
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 

@@ -7,12 +7,6 @@ Namespace KolayQuery
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://queryinvoiceservice.entegrator.com/")>  _
     Partial Public Class DocumentQueryResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GetLastInvoiceIdAndDate", WrapperNamespace:="http://queryinvoiceservice.entegrator.com/", IsWrapped:=true)>  _
@@ -279,76 +273,6 @@ Namespace KolayQuery
     Partial Public Class ResponseUser
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private vkn_tcknField As String
-
-        Private unvan_adField As String
-
-        Private etiketField As String
-
-        Private tipField As String
-        Private ilkKayitZamaniField As String
-
-        Private etiketKayitZamaniField As String
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>
-        Public Property vkn_tckn() As String
-            Get
-                Return Me.vkn_tcknField
-            End Get
-            Set
-                Me.vkn_tcknField = Value
-                Me.RaisePropertyChanged("vkn_tckn")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>
-        Public Property unvan_ad() As String
-            Get
-                Return Me.unvan_adField
-            End Get
-            Set
-                Me.unvan_adField = Value
-                Me.RaisePropertyChanged("unvan_ad")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=2)>
-        Public Property etiket() As String
-            Get
-                Return Me.etiketField
-            End Get
-            Set
-                Me.etiketField = Value
-                Me.RaisePropertyChanged("etiket")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=3)>
-        Public Property tip() As String
-            Get
-                Return Me.tipField
-            End Get
-            Set
-                Me.tipField = Value
-                Me.RaisePropertyChanged("tip")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=4)>
-        Public Property ilkKayitZamani() As String
-            Get
-                Return Me.ilkKayitZamaniField
-            End Get
-            Set
-                Me.ilkKayitZamaniField = Value
-                Me.RaisePropertyChanged("ilkKayitZamani")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=5)>
-        Public Property etiketKayitZamani() As String
-            Get
-                Return Me.etiketKayitZamaniField
-            End Get
-            Set
-                Me.etiketKayitZamaniField = Value
-                Me.RaisePropertyChanged("etiketKayitZamani")
-            End Set
-        End Property
 
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
@@ -371,22 +295,10 @@ Namespace KolayQuery
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://queryinvoiceservice.entegrator.com/")>  _
     Partial Public Class UserListDocument
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://queryinvoiceservice.entegrator.com/")>  _
     Partial Public Class UserListInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),
@@ -397,51 +309,6 @@ Namespace KolayQuery
     Partial Public Class UserQueryResponse
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private queryStateField As Integer
-
-        Private stateExplanationField As String
-        Private userCountField As Integer
-        Private usersField As ResponseUser()
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=0)>
-        Public Property queryState() As Integer
-            Get
-                Return Me.queryStateField
-            End Get
-            Set
-                Me.queryStateField = Value
-                Me.RaisePropertyChanged("queryState")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=1)>
-        Public Property stateExplanation() As String
-            Get
-                Return Me.stateExplanationField
-            End Get
-            Set
-                Me.stateExplanationField = Value
-                Me.RaisePropertyChanged("stateExplanation")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=2)>
-        Public Property userCount() As Integer
-            Get
-                Return Me.userCountField
-            End Get
-            Set
-                Me.userCountField = Value
-                Me.RaisePropertyChanged("userCount")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute("users", Form:=System.Xml.Schema.XmlSchemaForm.Unqualified, Order:=3)>
-        Public Property users() As ResponseUser()
-            Get
-                Return Me.usersField
-            End Get
-            Set
-                Me.usersField = Value
-                Me.RaisePropertyChanged("users")
-            End Set
-        End Property
 
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 

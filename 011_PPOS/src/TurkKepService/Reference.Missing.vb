@@ -205,12 +205,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class EarsivFaturaIptalEtResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="EarsivFaturaIptalEtResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As EarsivFaturaIptalEtResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class EarsivFaturaIptalEtResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -549,12 +543,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class GelenFaturaArsivdenGeriAlResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="GelenFaturaArsivdenGeriAlResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As GelenFaturaArsivdenGeriAlResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GelenFaturaArsivdenGeriAlResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -573,12 +561,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class GelenFaturaArsiveGonderResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="GelenFaturaArsiveGonderResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As GelenFaturaArsiveGonderResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GelenFaturaArsiveGonderResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -757,12 +739,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class GelenFaturaYanitlaResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="GelenFaturaYanitlaResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As GelenFaturaYanitlaResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GelenFaturaYanitlaResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -781,12 +757,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class GelenIrsaliyeArsivdenGeriAlResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="GelenIrsaliyeArsivdenGeriAlResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As GelenIrsaliyeArsivdenGeriAlResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GelenIrsaliyeArsivdenGeriAlResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -805,12 +775,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class GelenIrsaliyeArsiveGonderResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="GelenIrsaliyeArsiveGonderResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As GelenIrsaliyeArsiveGonderResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GelenIrsaliyeArsiveGonderResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -947,12 +911,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class GelenIrsaliyeYanitlaResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="GelenIrsaliyeYanitlaResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As GelenIrsaliyeYanitlaResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GelenIrsaliyeYanitlaResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -1059,12 +1017,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class GidenFaturaArsivdenGeriAlResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="GidenFaturaArsivdenGeriAlResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As GidenFaturaArsivdenGeriAlResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GidenFaturaArsivdenGeriAlResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -1083,12 +1035,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class GidenFaturaArsiveGonderResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="GidenFaturaArsiveGonderResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As GidenFaturaArsiveGonderResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GidenFaturaArsiveGonderResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -1539,12 +1485,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class GidenIrsaliyeArsivdenGeriAlResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="GidenIrsaliyeArsivdenGeriAlResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As GidenIrsaliyeArsivdenGeriAlResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GidenIrsaliyeArsivdenGeriAlResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -1563,12 +1503,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class GidenIrsaliyeArsiveGonderResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="GidenIrsaliyeArsiveGonderResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As GidenIrsaliyeArsiveGonderResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class GidenIrsaliyeArsiveGonderResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -1701,12 +1635,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class HataliFaturaTekrarGonderResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="HataliFaturaTekrarGonderResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As HataliFaturaTekrarGonderResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class HataliFaturaTekrarGonderResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -2055,12 +1983,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class TaslakFaturaIptalEtResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="TaslakFaturaIptalEtResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As TaslakFaturaIptalEtResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class TaslakFaturaIptalEtResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -2105,12 +2027,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class TaslakFaturaOnaylaResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="TaslakFaturaOnaylaResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As TaslakFaturaOnaylaResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class TaslakFaturaOnaylaResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -2153,12 +2069,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class TaslakIrsaliyeIptalEtResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="TaslakIrsaliyeIptalEtResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As TaslakIrsaliyeIptalEtResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class TaslakIrsaliyeIptalEtResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -2177,12 +2087,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class TaslakIrsaliyeOnaylaResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="TaslakIrsaliyeOnaylaResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As TaslakIrsaliyeOnaylaResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class TaslakIrsaliyeOnaylaResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -2337,12 +2241,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class YeniGelenFaturaAlindiByFaturaNoVknResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="YeniGelenFaturaAlindiByFaturaNoVknResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As YeniGelenFaturaAlindiByFaturaNoVknResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class YeniGelenFaturaAlindiByFaturaNoVknResponseBody
     End Class
 
     <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -2355,12 +2253,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class YeniGelenFaturaAlindiByUUIDResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="YeniGelenFaturaAlindiByUUIDResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As YeniGelenFaturaAlindiByUUIDResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class YeniGelenFaturaAlindiByUUIDResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
@@ -2379,12 +2271,6 @@ Namespace TurkKepService
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
     Partial Public Class YeniGelenFaturaYanitlariAlindiByUUIDResponse
-        <System.ServiceModel.MessageBodyMemberAttribute(Name:="YeniGelenFaturaYanitlariAlindiByUUIDResponse", [Namespace]:="http://tempuri.org/", Order:=0)>  _
-        Public Body As YeniGelenFaturaYanitlariAlindiByUUIDResponseBody
-    End Class
-
-    <System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class YeniGelenFaturaYanitlariAlindiByUUIDResponseBody
     End Class
 
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _

@@ -11,22 +11,12 @@ Namespace UyumIrsaliye
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ClonedDespatchServiceResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits Response
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CompanyBaseEntity
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits EntityUpdatedHistory
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -36,176 +26,10 @@ Namespace UyumIrsaliye
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class CustomerCreditInfo
         Inherits EntityBaseInt
-        Private vknTcknField As String
-        
-        Private productField As String
-        Private typeIdField As Integer
-        Private contractStartDateField As System.Nullable(Of Date)
-        
-        Private contractEndDateField As System.Nullable(Of Date)
-        Private creditsField As Integer
-        Private maxFreeDateField As System.Nullable(Of Date)
-        Private lastBuyedQuantityField As Integer
-        Private isNeedToBuyField As Boolean
-        
-        Private isPrepaidField As Boolean
-        
-        Private tunedUsageField As Integer
-        Private calculatedCreditsField As Integer
-        Private quantityUnitEnumField As QuantityUnitType
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property VknTckn() As String
-            Get
-                Return Me.vknTcknField
-            End Get
-            Set
-                Me.vknTcknField = value
-                Me.RaisePropertyChanged("VknTckn")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property Product() As String
-            Get
-                Return Me.productField
-            End Get
-            Set
-                Me.productField = value
-                Me.RaisePropertyChanged("Product")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property TypeId() As Integer
-            Get
-                Return Me.typeIdField
-            End Get
-            Set
-                Me.typeIdField = value
-                Me.RaisePropertyChanged("TypeId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=3)>  _
-        Public Property ContractStartDate() As System.Nullable(Of Date)
-            Get
-                Return Me.contractStartDateField
-            End Get
-            Set
-                Me.contractStartDateField = value
-                Me.RaisePropertyChanged("ContractStartDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
-        Public Property ContractEndDate() As System.Nullable(Of Date)
-            Get
-                Return Me.contractEndDateField
-            End Get
-            Set
-                Me.contractEndDateField = value
-                Me.RaisePropertyChanged("ContractEndDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
-        Public Property Credits() As Integer
-            Get
-                Return Me.creditsField
-            End Get
-            Set
-                Me.creditsField = value
-                Me.RaisePropertyChanged("Credits")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=6)>  _
-        Public Property MaxFreeDate() As System.Nullable(Of Date)
-            Get
-                Return Me.maxFreeDateField
-            End Get
-            Set
-                Me.maxFreeDateField = value
-                Me.RaisePropertyChanged("MaxFreeDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
-        Public Property LastBuyedQuantity() As Integer
-            Get
-                Return Me.lastBuyedQuantityField
-            End Get
-            Set
-                Me.lastBuyedQuantityField = value
-                Me.RaisePropertyChanged("LastBuyedQuantity")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
-        Public Property IsNeedToBuy() As Boolean
-            Get
-                Return Me.isNeedToBuyField
-            End Get
-            Set
-                Me.isNeedToBuyField = value
-                Me.RaisePropertyChanged("IsNeedToBuy")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
-        Public Property IsPrepaid() As Boolean
-            Get
-                Return Me.isPrepaidField
-            End Get
-            Set
-                Me.isPrepaidField = value
-                Me.RaisePropertyChanged("IsPrepaid")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
-        Public Property TunedUsage() As Integer
-            Get
-                Return Me.tunedUsageField
-            End Get
-            Set
-                Me.tunedUsageField = value
-                Me.RaisePropertyChanged("TunedUsage")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
-        Public Property CalculatedCredits() As Integer
-            Get
-                Return Me.calculatedCreditsField
-            End Get
-            Set
-                Me.calculatedCreditsField = value
-                Me.RaisePropertyChanged("CalculatedCredits")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
-        Public Property QuantityUnitEnum() As QuantityUnitType
-            Get
-                Return Me.quantityUnitEnumField
-            End Get
-            Set
-                Me.quantityUnitEnumField = value
-                Me.RaisePropertyChanged("QuantityUnitEnum")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -216,171 +40,6 @@ Namespace UyumIrsaliye
 Public Class CustomerServiceInformation
     Inherits Object
     Implements System.ComponentModel.INotifyPropertyChanged
-    Private hasEarchiveField As Boolean
-    Private hasEInvoiceField As Boolean
-    
-    Private hasELedgerField As Boolean
-    
-    Private hasETicketField As Boolean
-    
-    Private hasVoucherField As Boolean
-    
-    Private hasProducerReceiptField As Boolean
-    
-    Private hasEDespatchField As Boolean
-    
-    Private hasEGuestCheckField As Boolean
-    
-    Private hasEForeignExchangeField As Boolean
-    
-    Private hasEGibArchiveField As Boolean
-    
-    Private hasEInsuranceCommissionField As Boolean
-    
-    Private hasPreAccountingField As Boolean
-    
-    Private hasLucaIntegrationField As Boolean
-    Private hasExpenseReceiptField As Boolean
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEarchive() As Boolean
-        Get
-            Return Me.hasEarchiveField
-        End Get
-        Set
-            Me.hasEarchiveField = value
-            Me.RaisePropertyChanged("HasEarchive")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEInvoice() As Boolean
-        Get
-            Return Me.hasEInvoiceField
-        End Get
-        Set
-            Me.hasEInvoiceField = value
-            Me.RaisePropertyChanged("HasEInvoice")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasELedger() As Boolean
-        Get
-            Return Me.hasELedgerField
-        End Get
-        Set
-            Me.hasELedgerField = value
-            Me.RaisePropertyChanged("HasELedger")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasETicket() As Boolean
-        Get
-            Return Me.hasETicketField
-        End Get
-        Set
-            Me.hasETicketField = value
-            Me.RaisePropertyChanged("HasETicket")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasVoucher() As Boolean
-        Get
-            Return Me.hasVoucherField
-        End Get
-        Set
-            Me.hasVoucherField = value
-            Me.RaisePropertyChanged("HasVoucher")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasProducerReceipt() As Boolean
-        Get
-            Return Me.hasProducerReceiptField
-        End Get
-        Set
-            Me.hasProducerReceiptField = value
-            Me.RaisePropertyChanged("HasProducerReceipt")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEDespatch() As Boolean
-        Get
-            Return Me.hasEDespatchField
-        End Get
-        Set
-            Me.hasEDespatchField = value
-            Me.RaisePropertyChanged("HasEDespatch")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEGuestCheck() As Boolean
-        Get
-            Return Me.hasEGuestCheckField
-        End Get
-        Set
-            Me.hasEGuestCheckField = value
-            Me.RaisePropertyChanged("HasEGuestCheck")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEForeignExchange() As Boolean
-        Get
-            Return Me.hasEForeignExchangeField
-        End Get
-        Set
-            Me.hasEForeignExchangeField = value
-            Me.RaisePropertyChanged("HasEForeignExchange")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEGibArchive() As Boolean
-        Get
-            Return Me.hasEGibArchiveField
-        End Get
-        Set
-            Me.hasEGibArchiveField = value
-            Me.RaisePropertyChanged("HasEGibArchive")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasEInsuranceCommission() As Boolean
-        Get
-            Return Me.hasEInsuranceCommissionField
-        End Get
-        Set
-            Me.hasEInsuranceCommissionField = value
-            Me.RaisePropertyChanged("HasEInsuranceCommission")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasPreAccounting() As Boolean
-        Get
-            Return Me.hasPreAccountingField
-        End Get
-        Set
-            Me.hasPreAccountingField = value
-            Me.RaisePropertyChanged("HasPreAccounting")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasLucaIntegration() As Boolean
-        Get
-            Return Me.hasLucaIntegrationField
-        End Get
-        Set
-            Me.hasLucaIntegrationField = value
-            Me.RaisePropertyChanged("HasLucaIntegration")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlAttributeAttribute()>  _
-    Public Property HasExpenseReceipt() As Boolean
-        Get
-            Return Me.hasExpenseReceiptField
-        End Get
-        Set
-            Me.hasExpenseReceiptField = value
-            Me.RaisePropertyChanged("HasExpenseReceipt")
-        End Set
-    End Property
     Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
     Protected Sub RaisePropertyChanged(ByVal propertyName As String)
         RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -389,37 +48,22 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerServiceStatus
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits EntityUpdatedHistory
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerWithoutServiceInformation
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits EntityUpdatedHistory
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:oasis:names:specification:ubl:schema:xsd:DespatchAdvice-2")>  _
     Partial Public Class DespatchAdviceType
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         ' The UBL document travels as read: every element and attribute of it is kept here.
         <System.Xml.Serialization.XmlAnyElementAttribute()>  _
         Public Property Any() As System.Xml.XmlElement()
         <System.Xml.Serialization.XmlAnyAttributeAttribute()>  _
         Public Property AnyAttr() As System.Xml.XmlAttribute()
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -432,81 +76,47 @@ End Class
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchIdentity
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property Id() As String
         <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
         Public Property Number() As String
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchInfo
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property DespatchAdvice() As DespatchAdviceType
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits Response
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchStatusResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits Response
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchStatusWithLogResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits Response
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchViewResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits Response
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="GetInboxDespatchPdfResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchesDataResponse
+        Inherits Response
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchesResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits Response
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GenerateDocumentUrl", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
@@ -529,12 +139,6 @@ End Class
      System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
      System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
     Public Class EntityBase
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -592,53 +196,6 @@ End Class
     Public Class EnvelopeData
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private envelopeField() As Byte
-        
-        Private statusField As EnvelopeStatus
-        Private statusCodeField As Integer
-        
-        Private envelopeIdentifierField As String
-        <System.Xml.Serialization.XmlElementAttribute(DataType:="base64Binary", Order:=0)>  _
-        Public Property Envelope() As Byte()
-            Get
-                Return Me.envelopeField
-            End Get
-            Set
-                Me.envelopeField = value
-                Me.RaisePropertyChanged("Envelope")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property Status() As EnvelopeStatus
-            Get
-                Return Me.statusField
-            End Get
-            Set
-                Me.statusField = value
-                Me.RaisePropertyChanged("Status")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property StatusCode() As Integer
-            Get
-                Return Me.statusCodeField
-            End Get
-            Set
-                Me.statusCodeField = value
-                Me.RaisePropertyChanged("StatusCode")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property EnvelopeIdentifier() As String
-            Get
-                Return Me.envelopeIdentifierField
-            End Get
-            Set
-                Me.envelopeIdentifierField = value
-                Me.RaisePropertyChanged("EnvelopeIdentifier")
-            End Set
-        End Property
         
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
         
@@ -663,236 +220,11 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ExpenseReceipt
         Inherits EntityUpdatedHistory
-        
-        Private documentIdField As String
-        
-        Private expenseReceiptNumberField As String
-        
-        Private issueDateField As System.Nullable(Of Date)
-        
-        Private typeEnumField As ExpenseReceiptType
-        Private statusField As Integer
-        
-        Private statusEnumField As ExpenseReceiptStatus
-        
-        Private targetTitleField As String
-        
-        Private targetVknTcknField As String
-        
-        Private documentCurrencyCodeField As String
-        Private payableAmountField As Decimal
-        
-        Private taxAmountField As Decimal
-        
-        Private localDocumentIdField As String
-        
-        Private isArchivedField As Boolean
-        
-        Private signedDateField As System.Nullable(Of Date)
-        
-        Private hashField As String
-        
-        Private isImportedField As Boolean
-        
-        Private isVerifiedField As Boolean
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property DocumentId() As String
-            Get
-                Return Me.documentIdField
-            End Get
-            Set
-                Me.documentIdField = value
-                Me.RaisePropertyChanged("DocumentId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property ExpenseReceiptNumber() As String
-            Get
-                Return Me.expenseReceiptNumberField
-            End Get
-            Set
-                Me.expenseReceiptNumberField = value
-                Me.RaisePropertyChanged("ExpenseReceiptNumber")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=2)>  _
-        Public Property IssueDate() As System.Nullable(Of Date)
-            Get
-                Return Me.issueDateField
-            End Get
-            Set
-                Me.issueDateField = value
-                Me.RaisePropertyChanged("IssueDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property TypeEnum() As ExpenseReceiptType
-            Get
-                Return Me.typeEnumField
-            End Get
-            Set
-                Me.typeEnumField = value
-                Me.RaisePropertyChanged("TypeEnum")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-        Public Property Status() As Integer
-            Get
-                Return Me.statusField
-            End Get
-            Set
-                Me.statusField = value
-                Me.RaisePropertyChanged("Status")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
-        Public Property StatusEnum() As ExpenseReceiptStatus
-            Get
-                Return Me.statusEnumField
-            End Get
-            Set
-                Me.statusEnumField = value
-                Me.RaisePropertyChanged("StatusEnum")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
-        Public Property TargetTitle() As String
-            Get
-                Return Me.targetTitleField
-            End Get
-            Set
-                Me.targetTitleField = value
-                Me.RaisePropertyChanged("TargetTitle")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
-        Public Property TargetVknTckn() As String
-            Get
-                Return Me.targetVknTcknField
-            End Get
-            Set
-                Me.targetVknTcknField = value
-                Me.RaisePropertyChanged("TargetVknTckn")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
-        Public Property DocumentCurrencyCode() As String
-            Get
-                Return Me.documentCurrencyCodeField
-            End Get
-            Set
-                Me.documentCurrencyCodeField = value
-                Me.RaisePropertyChanged("DocumentCurrencyCode")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
-        Public Property PayableAmount() As Decimal
-            Get
-                Return Me.payableAmountField
-            End Get
-            Set
-                Me.payableAmountField = value
-                Me.RaisePropertyChanged("PayableAmount")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
-        Public Property TaxAmount() As Decimal
-            Get
-                Return Me.taxAmountField
-            End Get
-            Set
-                Me.taxAmountField = value
-                Me.RaisePropertyChanged("TaxAmount")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
-        Public Property LocalDocumentId() As String
-            Get
-                Return Me.localDocumentIdField
-            End Get
-            Set
-                Me.localDocumentIdField = value
-                Me.RaisePropertyChanged("LocalDocumentId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
-        Public Property IsArchived() As Boolean
-            Get
-                Return Me.isArchivedField
-            End Get
-            Set
-                Me.isArchivedField = value
-                Me.RaisePropertyChanged("IsArchived")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=13)>  _
-        Public Property SignedDate() As System.Nullable(Of Date)
-            Get
-                Return Me.signedDateField
-            End Get
-            Set
-                Me.signedDateField = value
-                Me.RaisePropertyChanged("SignedDate")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
-        Public Property Hash() As String
-            Get
-                Return Me.hashField
-            End Get
-            Set
-                Me.hashField = value
-                Me.RaisePropertyChanged("Hash")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=15)>  _
-        Public Property IsImported() As Boolean
-            Get
-                Return Me.isImportedField
-            End Get
-            Set
-                Me.isImportedField = value
-                Me.RaisePropertyChanged("IsImported")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=16)>  _
-        Public Property IsVerified() As Boolean
-            Get
-                Return Me.isVerifiedField
-            End Get
-            Set
-                Me.isVerifiedField = value
-                Me.RaisePropertyChanged("IsVerified")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ExpenseReceiptStatus
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Public Enum ExpenseReceiptType
-        None
-    End Enum
-
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="RequestProductInformationResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class FlagResponse
+        Inherits Response
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
@@ -1324,24 +656,27 @@ End Class
     Partial Public Class InboxDespatchListQueryModel
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="GetInboxDespatchListResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InboxDespatchListResponse
+        Inherits Response
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GetInboxDespatchesData", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class InboxDespatchQueryModel
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="GetInboxReceiptAdvicesDataResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InboxReceiptAdviceDataResponse
+        Inherits Response
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GetInboxReceiptAdvicesList", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class InboxReceiptAdviceListQueryModel
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="GetInboxReceiptAdvicesListResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InboxReceiptAdviceListResponse
+        Inherits Response
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GetInboxReceiptAdvicesData", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
@@ -1350,20 +685,16 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InboxReceiptAdvicesResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits Response
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GetOutboxDespatchList", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class OutboxDespatchListQueryModel
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="GetOutboxDespatchListResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class OutboxDespatchListResponse
+        Inherits Response
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GetOutboxDespatchesData", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
@@ -1374,56 +705,32 @@ End Class
     Partial Public Class PagedQueryContext
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="GetReceiptAdvicePdfResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PdfDataResponse
-    End Class
-
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="RequestProductInformation", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
-    Partial Public Class ProductInformationRequest
+        Inherits Response
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class QuantityUnitType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+    Partial Public Class ProductInformationRequest
+        Inherits EntityCreateHistory
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="CompressedSaveReceiptAdviceUblAsDraftResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ReceiptAdviceIdentitiesResponse
+        Inherits Response
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ReceiptAdviceInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ReceiptAdviceStatusResponse
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits Response
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ReceiptAdviceType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -1434,19 +741,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ResponseOfEnvelopeData
         Inherits Response
-        
-        Private valueField As EnvelopeData
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As EnvelopeData
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1456,28 +750,11 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ResponseOfListOfCustomerCreditInfo
         Inherits Response
-        
-        Private valueField() As CustomerCreditInfo
-        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-        Public Property Value() As CustomerCreditInfo()
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ResponseOfMerkezBilgiSorguSonuc
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits Response
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1488,18 +765,6 @@ End Class
      System.Xml.Serialization.XmlIncludeAttribute(GetType(TokenResponse))>  _
     Public Class ResponseOfUserAccessToken
         Inherits Response
-        
-        Private valueField As UserAccessToken
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As UserAccessToken
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1510,22 +775,11 @@ End Class
      System.Xml.Serialization.XmlIncludeAttribute(GetType(UserVerificationInfoResult))>  _
     Public Class ResponseOfUserVerificationInfo
         Inherits Response
-        
-        Private valueField As UserVerificationInfo
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As UserVerificationInfo
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="GenerateDocumentUrlResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class StringResponse
+        Inherits Response
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="FilterEDespatchUsers", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
@@ -1533,25 +787,17 @@ End Class
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class SystemUserWithAlias
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="GetEDespatchUsersResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class SystemUsersResponse
+        Inherits Response
     End Class
 
     <System.ServiceModel.MessageContractAttribute(WrapperName:="GetAccessToken", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Partial Public Class TokenRequest
     End Class
 
-    <System.ServiceModel.MessageContractAttribute(WrapperName:="GetAccessTokenResponse", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class TokenResponse
+        Inherits ResponseOfUserAccessToken
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -1561,66 +807,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class UserAccessToken
         Inherits EntityCreateHistory
-        Private tokenField As String
-        Private expiresAtUtcField As Date
-        Private claimTextField As String
-        Private refreshTokenField As String
-        Private refreshExpiresAtUtcField As System.Nullable(Of Date)
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Token() As String
-            Get
-                Return Me.tokenField
-            End Get
-            Set
-                Me.tokenField = value
-                Me.RaisePropertyChanged("Token")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property ExpiresAtUtc() As Date
-            Get
-                Return Me.expiresAtUtcField
-            End Get
-            Set
-                Me.expiresAtUtcField = value
-                Me.RaisePropertyChanged("ExpiresAtUtc")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property ClaimText() As String
-            Get
-                Return Me.claimTextField
-            End Get
-            Set
-                Me.claimTextField = value
-                Me.RaisePropertyChanged("ClaimText")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property RefreshToken() As String
-            Get
-                Return Me.refreshTokenField
-            End Get
-            Set
-                Me.refreshTokenField = value
-                Me.RaisePropertyChanged("RefreshToken")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
-        Public Property RefreshExpiresAtUtc() As System.Nullable(Of Date)
-            Get
-                Return Me.refreshExpiresAtUtcField
-            End Get
-            Set
-                Me.refreshExpiresAtUtcField = value
-                Me.RaisePropertyChanged("RefreshExpiresAtUtc")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -1630,29 +816,7 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class UserAliassesResponse
         Inherits Response
-        Private valueField As SystemUserWithAlias
         
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Value() As SystemUserWithAlias
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                RaisePropertyChanged("Value")
-            End Set
-        End Property
-        
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class UserPasswordStatus
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -1663,63 +827,6 @@ End Class
 Public Class UserShortInfo
     Inherits Object
     Implements System.ComponentModel.INotifyPropertyChanged
-    Private usernameField As String
-    
-    Private nameField As String
-    
-    Private surnameField As String
-    Private emailField As String
-    Private passwordStatusField As UserPasswordStatus
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Username() As String
-        Get
-            Return Me.usernameField
-        End Get
-        Set
-            Me.usernameField = value
-            Me.RaisePropertyChanged("Username")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-    Public Property Name() As String
-        Get
-            Return Me.nameField
-        End Get
-        Set
-            Me.nameField = value
-            Me.RaisePropertyChanged("Name")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-    Public Property Surname() As String
-        Get
-            Return Me.surnameField
-        End Get
-        Set
-            Me.surnameField = value
-            Me.RaisePropertyChanged("Surname")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-    Public Property Email() As String
-        Get
-            Return Me.emailField
-        End Get
-        Set
-            Me.emailField = value
-            Me.RaisePropertyChanged("Email")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-    Public Property PasswordStatus() As UserPasswordStatus
-        Get
-            Return Me.passwordStatusField
-        End Get
-        Set
-            Me.passwordStatusField = value
-            Me.RaisePropertyChanged("PasswordStatus")
-        End Set
-    End Property
     Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
     
     Protected Sub RaisePropertyChanged(ByVal propertyName As String)
@@ -1734,29 +841,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class UserVerificationInfo
     Inherits WhoAmIInfo
-    Private isPortalAdminField As Boolean
-    
-    Private isWebServiceAdminField As Boolean
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property IsPortalAdmin() As Boolean
-        Get
-            Return Me.isPortalAdminField
-        End Get
-        Set
-            Me.isPortalAdminField = value
-            Me.RaisePropertyChanged("IsPortalAdmin")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-    Public Property IsWebServiceAdmin() As Boolean
-        Get
-            Return Me.isWebServiceAdminField
-        End Get
-        Set
-            Me.isWebServiceAdminField = value
-            Me.RaisePropertyChanged("IsWebServiceAdmin")
-        End Set
-    End Property
 End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1778,63 +862,6 @@ End Class
     Public Class WhoAmIInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private userField As UserShortInfo
-
-        Private customerField As CustomerWithoutServiceInformation
-
-        Private companyField As CompanyBaseEntity
-        Private servicesField As CustomerServiceInformation
-        Private detailedServiceInfoField() As CustomerServiceStatus
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>
-        Public Property User() As UserShortInfo
-            Get
-                Return Me.userField
-            End Get
-            Set
-                Me.userField = value
-                Me.RaisePropertyChanged("User")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>
-        Public Property Customer() As CustomerWithoutServiceInformation
-            Get
-                Return Me.customerField
-            End Get
-            Set
-                Me.customerField = value
-                Me.RaisePropertyChanged("Customer")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>
-        Public Property Company() As CompanyBaseEntity
-            Get
-                Return Me.companyField
-            End Get
-            Set
-                Me.companyField = value
-                Me.RaisePropertyChanged("Company")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>
-        Public Property Services() As CustomerServiceInformation
-            Get
-                Return Me.servicesField
-            End Get
-            Set
-                Me.servicesField = value
-                Me.RaisePropertyChanged("Services")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute("DetailedServiceInfo", Order:=4)>
-        Public Property DetailedServiceInfo() As CustomerServiceStatus()
-            Get
-                Return Me.detailedServiceInfoField
-            End Get
-            Set
-                Me.detailedServiceInfoField = value
-                Me.RaisePropertyChanged("DetailedServiceInfo")
-            End Set
-        End Property
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)

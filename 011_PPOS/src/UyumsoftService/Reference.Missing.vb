@@ -12,113 +12,7 @@ Namespace UyumsoftService
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class Adres
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private extensionDataField As ExtensionDataObject
-        
-        Private mahalleSemtField As String
-        
-        Private caddeSokakField As String
-        
-        Private kapiNOField As String
-        
-        Private daireNOField As String
-        
-        Private ilceAdiField As String
-        
-        Private ilKoduField As String
-        
-        Private ilAdiField As String
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property ExtensionData() As ExtensionDataObject
-            Get
-                Return Me.extensionDataField
-            End Get
-            Set
-                Me.extensionDataField = value
-                Me.RaisePropertyChanged("ExtensionData")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property MahalleSemt() As String
-            Get
-                Return Me.mahalleSemtField
-            End Get
-            Set
-                Me.mahalleSemtField = value
-                Me.RaisePropertyChanged("MahalleSemt")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property CaddeSokak() As String
-            Get
-                Return Me.caddeSokakField
-            End Get
-            Set
-                Me.caddeSokakField = value
-                Me.RaisePropertyChanged("CaddeSokak")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property KapiNO() As String
-            Get
-                Return Me.kapiNOField
-            End Get
-            Set
-                Me.kapiNOField = value
-                Me.RaisePropertyChanged("KapiNO")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-        Public Property DaireNO() As String
-            Get
-                Return Me.daireNOField
-            End Get
-            Set
-                Me.daireNOField = value
-                Me.RaisePropertyChanged("DaireNO")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
-        Public Property IlceAdi() As String
-            Get
-                Return Me.ilceAdiField
-            End Get
-            Set
-                Me.ilceAdiField = value
-                Me.RaisePropertyChanged("IlceAdi")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
-        Public Property IlKodu() As String
-            Get
-                Return Me.ilKoduField
-            End Get
-            Set
-                Me.ilKoduField = value
-                Me.RaisePropertyChanged("IlKodu")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
-        Public Property IlAdi() As String
-            Get
-                Return Me.ilAdiField
-            End Get
-            Set
-                Me.ilAdiField = value
-                Me.RaisePropertyChanged("IlAdi")
-            End Set
-        End Property
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(),
@@ -133,12 +27,6 @@ Namespace UyumsoftService
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class AmountType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -147,63 +35,7 @@ Namespace UyumsoftService
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ApplicationUsageModel
-        Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private operatingSystemField As String
-        Private additionalData1Field As String
-        
-        Private additionalData2Field As String
-        
-        Private additionalData3Field As String
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property OperatingSystem() As String
-            Get
-                Return Me.operatingSystemField
-            End Get
-            Set
-                Me.operatingSystemField = value
-                Me.RaisePropertyChanged("OperatingSystem")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property AdditionalData1() As String
-            Get
-                Return Me.additionalData1Field
-            End Get
-            Set
-                Me.additionalData1Field = value
-                Me.RaisePropertyChanged("AdditionalData1")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property AdditionalData2() As String
-            Get
-                Return Me.additionalData2Field
-            End Get
-            Set
-                Me.additionalData2Field = value
-                Me.RaisePropertyChanged("AdditionalData2")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property AdditionalData3() As String
-            Get
-                Return Me.additionalData3Field
-            End Get
-            Set
-                Me.additionalData3Field = value
-                Me.RaisePropertyChanged("AdditionalData3")
-            End Set
-        End Property
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -231,77 +63,27 @@ Namespace UyumsoftService
  System.Xml.Serialization.XmlIncludeAttribute(GetType(TurmobResponse))>  _
 Public Class BilgiSorguSonuc
     Inherits ServisSonuc
-    Private sonucReferansNOField As Long
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property SonucReferansNO() As Long
-        Get
-            Return Me.sonucReferansNOField
-        End Get
-        Set
-            Me.sonucReferansNOField = value
-            Me.RaisePropertyChanged("SonucReferansNO")
-        End Set
-    End Property
 End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class BinaryObjectType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class BinaryRequestData
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ClonedInvoiceInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CodeType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CompanyBaseEntity
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class CreditNoteType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits EntityUpdatedHistory
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -311,178 +93,13 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class CustomerCreditInfo
         Inherits EntityBaseInt
-        Private vknTcknField As String
-        
-        Private productField As String
-        Private typeIdField As Integer
-        Private contractStartDateField As System.Nullable(Of Date)
-        
-        Private contractEndDateField As System.Nullable(Of Date)
-        Private creditsField As Integer
-        Private maxFreeDateField As System.Nullable(Of Date)
-        Private lastBuyedQuantityField As Integer
-        Private isNeedToBuyField As Boolean
-        
-        Private isPrepaidField As Boolean
-        
-        Private tunedUsageField As Integer
-        Private calculatedCreditsField As Integer
-        Private quantityUnitEnumField As QuantityUnitType
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property VknTckn() As String
-            Get
-                Return Me.vknTcknField
-            End Get
-            Set
-                Me.vknTcknField = value
-                Me.RaisePropertyChanged("VknTckn")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property Product() As String
-            Get
-                Return Me.productField
-            End Get
-            Set
-                Me.productField = value
-                Me.RaisePropertyChanged("Product")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property TypeId() As Integer
-            Get
-                Return Me.typeIdField
-            End Get
-            Set
-                Me.typeIdField = value
-                Me.RaisePropertyChanged("TypeId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=3)>  _
-        Public Property ContractStartDate() As System.Nullable(Of Date)
-            Get
-                Return Me.contractStartDateField
-            End Get
-            Set
-                Me.contractStartDateField = value
-                Me.RaisePropertyChanged("ContractStartDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
-        Public Property ContractEndDate() As System.Nullable(Of Date)
-            Get
-                Return Me.contractEndDateField
-            End Get
-            Set
-                Me.contractEndDateField = value
-                Me.RaisePropertyChanged("ContractEndDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
-        Public Property Credits() As Integer
-            Get
-                Return Me.creditsField
-            End Get
-            Set
-                Me.creditsField = value
-                Me.RaisePropertyChanged("Credits")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=6)>  _
-        Public Property MaxFreeDate() As System.Nullable(Of Date)
-            Get
-                Return Me.maxFreeDateField
-            End Get
-            Set
-                Me.maxFreeDateField = value
-                Me.RaisePropertyChanged("MaxFreeDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
-        Public Property LastBuyedQuantity() As Integer
-            Get
-                Return Me.lastBuyedQuantityField
-            End Get
-            Set
-                Me.lastBuyedQuantityField = value
-                Me.RaisePropertyChanged("LastBuyedQuantity")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
-        Public Property IsNeedToBuy() As Boolean
-            Get
-                Return Me.isNeedToBuyField
-            End Get
-            Set
-                Me.isNeedToBuyField = value
-                Me.RaisePropertyChanged("IsNeedToBuy")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
-        Public Property IsPrepaid() As Boolean
-            Get
-                Return Me.isPrepaidField
-            End Get
-            Set
-                Me.isPrepaidField = value
-                Me.RaisePropertyChanged("IsPrepaid")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
-        Public Property TunedUsage() As Integer
-            Get
-                Return Me.tunedUsageField
-            End Get
-            Set
-                Me.tunedUsageField = value
-                Me.RaisePropertyChanged("TunedUsage")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
-        Public Property CalculatedCredits() As Integer
-            Get
-                Return Me.calculatedCreditsField
-            End Get
-            Set
-                Me.calculatedCreditsField = value
-                Me.RaisePropertyChanged("CalculatedCredits")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
-        Public Property QuantityUnitEnum() As QuantityUnitType
-            Get
-                Return Me.quantityUnitEnumField
-            End Get
-            Set
-                Me.quantityUnitEnumField = value
-                Me.RaisePropertyChanged("QuantityUnitEnum")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerInfo
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property [Alias]() As String
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(),
@@ -497,22 +114,12 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerServiceStatus
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits EntityUpdatedHistory
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class CustomerWithoutServiceInformation
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
+        Inherits EntityUpdatedHistory
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -522,37 +129,14 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class DateResponse
         Inherits Response
-        Private valueField As Date
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property Value() As Date
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DateType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DespatchToInvoiceConversionRequest
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(),
@@ -566,16 +150,6 @@ End Class
         Html = 4
     End Enum
 
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class DocumentMailingAttachmentInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
      System.SerializableAttribute(),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -583,87 +157,7 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="urn:names:myinvoice:domain")>  _
     Public Class DocumentMailingEntry
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private subjectField As String
-        
-        Private attachmentField As DocumentMailingAttachmentInfo
-        
-        Private enableNotificationField As Boolean
-        
-        Private toField As String
-        
-        Private bodyXsltIdentifierField As String
-        
-        Private emailAccountIdentifierField As String
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Subject() As String
-            Get
-                Return Me.subjectField
-            End Get
-            Set
-                Me.subjectField = value
-                Me.RaisePropertyChanged("Subject")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property Attachment() As DocumentMailingAttachmentInfo
-            Get
-                Return Me.attachmentField
-            End Get
-            Set
-                Me.attachmentField = value
-                Me.RaisePropertyChanged("Attachment")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property EnableNotification() As Boolean
-            Get
-                Return Me.enableNotificationField
-            End Get
-            Set
-                Me.enableNotificationField = value
-                Me.RaisePropertyChanged("EnableNotification")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property [To]() As String
-            Get
-                Return Me.toField
-            End Get
-            Set
-                Me.toField = value
-                Me.RaisePropertyChanged("To")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property BodyXsltIdentifier() As String
-            Get
-                Return Me.bodyXsltIdentifierField
-            End Get
-            Set
-                Me.bodyXsltIdentifierField = value
-                Me.RaisePropertyChanged("BodyXsltIdentifier")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property EmailAccountIdentifier() As String
-            Get
-                Return Me.emailAccountIdentifierField
-            End Get
-            Set
-                Me.emailAccountIdentifierField = value
-                Me.RaisePropertyChanged("EmailAccountIdentifier")
-            End Set
-        End Property
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -674,32 +168,8 @@ End Class
     Public Class DocumentNotificationInfo
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
-        Private mailingField() As DocumentMailingEntry
-        
-        Private messagingField() As DocumentSmsEntry
         
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlElementAttribute("Mailing", Order:=0)>  _
-        Public Property Mailing() As DocumentMailingEntry()
-            Get
-                Return Me.mailingField
-            End Get
-            Set
-                Me.mailingField = value
-                Me.RaisePropertyChanged("Mailing")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute("Messaging", Order:=1)>  _
-        Public Property Messaging() As DocumentSmsEntry()
-            Get
-                Return Me.messagingField
-            End Get
-            Set
-                Me.messagingField = value
-                Me.RaisePropertyChanged("Messaging")
-            End Set
-        End Property
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -708,44 +178,17 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DocumentResponseInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class DocumentResponseStatusInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class DocumentSmsEntry
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class EArchiveInvoiceInformation
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property DeliveryType() As InvoiceDeliveryType
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -764,12 +207,6 @@ End Class
      System.Xml.Serialization.XmlIncludeAttribute(GetType(UserAccessToken)),  _
      System.Xml.Serialization.XmlIncludeAttribute(GetType(ProductInformationRequest))>  _
     Public Class EntityBase
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -872,217 +309,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ExpenseReceipt
         Inherits EntityUpdatedHistory
-        
-        Private documentIdField As String
-        
-        Private expenseReceiptNumberField As String
-        
-        Private issueDateField As System.Nullable(Of Date)
-        
-        Private typeEnumField As ExpenseReceiptType
-        Private statusField As Integer
-        
-        Private statusEnumField As ExpenseReceiptStatus
-        
-        Private targetTitleField As String
-        
-        Private targetVknTcknField As String
-        
-        Private documentCurrencyCodeField As String
-        Private payableAmountField As Decimal
-        
-        Private taxAmountField As Decimal
-        
-        Private localDocumentIdField As String
-        
-        Private isArchivedField As Boolean
-        
-        Private signedDateField As System.Nullable(Of Date)
-        
-        Private hashField As String
-        
-        Private isImportedField As Boolean
-        
-        Private isVerifiedField As Boolean
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property DocumentId() As String
-            Get
-                Return Me.documentIdField
-            End Get
-            Set
-                Me.documentIdField = value
-                Me.RaisePropertyChanged("DocumentId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property ExpenseReceiptNumber() As String
-            Get
-                Return Me.expenseReceiptNumberField
-            End Get
-            Set
-                Me.expenseReceiptNumberField = value
-                Me.RaisePropertyChanged("ExpenseReceiptNumber")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=2)>  _
-        Public Property IssueDate() As System.Nullable(Of Date)
-            Get
-                Return Me.issueDateField
-            End Get
-            Set
-                Me.issueDateField = value
-                Me.RaisePropertyChanged("IssueDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property TypeEnum() As ExpenseReceiptType
-            Get
-                Return Me.typeEnumField
-            End Get
-            Set
-                Me.typeEnumField = value
-                Me.RaisePropertyChanged("TypeEnum")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-        Public Property Status() As Integer
-            Get
-                Return Me.statusField
-            End Get
-            Set
-                Me.statusField = value
-                Me.RaisePropertyChanged("Status")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=5)>  _
-        Public Property StatusEnum() As ExpenseReceiptStatus
-            Get
-                Return Me.statusEnumField
-            End Get
-            Set
-                Me.statusEnumField = value
-                Me.RaisePropertyChanged("StatusEnum")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=6)>  _
-        Public Property TargetTitle() As String
-            Get
-                Return Me.targetTitleField
-            End Get
-            Set
-                Me.targetTitleField = value
-                Me.RaisePropertyChanged("TargetTitle")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=7)>  _
-        Public Property TargetVknTckn() As String
-            Get
-                Return Me.targetVknTcknField
-            End Get
-            Set
-                Me.targetVknTcknField = value
-                Me.RaisePropertyChanged("TargetVknTckn")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=8)>  _
-        Public Property DocumentCurrencyCode() As String
-            Get
-                Return Me.documentCurrencyCodeField
-            End Get
-            Set
-                Me.documentCurrencyCodeField = value
-                Me.RaisePropertyChanged("DocumentCurrencyCode")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=9)>  _
-        Public Property PayableAmount() As Decimal
-            Get
-                Return Me.payableAmountField
-            End Get
-            Set
-                Me.payableAmountField = value
-                Me.RaisePropertyChanged("PayableAmount")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=10)>  _
-        Public Property TaxAmount() As Decimal
-            Get
-                Return Me.taxAmountField
-            End Get
-            Set
-                Me.taxAmountField = value
-                Me.RaisePropertyChanged("TaxAmount")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=11)>  _
-        Public Property LocalDocumentId() As String
-            Get
-                Return Me.localDocumentIdField
-            End Get
-            Set
-                Me.localDocumentIdField = value
-                Me.RaisePropertyChanged("LocalDocumentId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=12)>  _
-        Public Property IsArchived() As Boolean
-            Get
-                Return Me.isArchivedField
-            End Get
-            Set
-                Me.isArchivedField = value
-                Me.RaisePropertyChanged("IsArchived")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=13)>  _
-        Public Property SignedDate() As System.Nullable(Of Date)
-            Get
-                Return Me.signedDateField
-            End Get
-            Set
-                Me.signedDateField = value
-                Me.RaisePropertyChanged("SignedDate")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
-        Public Property Hash() As String
-            Get
-                Return Me.hashField
-            End Get
-            Set
-                Me.hashField = value
-                Me.RaisePropertyChanged("Hash")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=15)>  _
-        Public Property IsImported() As Boolean
-            Get
-                Return Me.isImportedField
-            End Get
-            Set
-                Me.isImportedField = value
-                Me.RaisePropertyChanged("IsImported")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=16)>  _
-        Public Property IsVerified() As Boolean
-            Get
-                Return Me.isVerifiedField
-            End Get
-            Set
-                Me.isVerifiedField = value
-                Me.RaisePropertyChanged("IsVerified")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1092,18 +318,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ExpenseReceiptData
         Inherits ExpenseReceiptIdentity
-        
-        Private fileDataField() As Byte
-        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="base64Binary")>  _
-        Public Property FileData() As Byte()
-            Get
-                Return Me.fileDataField
-            End Get
-            Set
-                Me.fileDataField = value
-                Me.RaisePropertyChanged("FileData")
-            End Set
-        End Property
     End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -1113,17 +327,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ExpenseReceiptDataResponse
     Inherits Response
-    Private valueField As ExpenseReceiptData
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As ExpenseReceiptData
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1136,32 +339,7 @@ End Class
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private documentIdField As String
-        
-        Private expenseReceiptNumberField As String
-        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property DocumentId() As String
-            Get
-                Return Me.documentIdField
-            End Get
-            Set
-                Me.documentIdField = value
-                Me.RaisePropertyChanged("DocumentId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property ExpenseReceiptNumber() As String
-            Get
-                Return Me.expenseReceiptNumberField
-            End Get
-            Set
-                Me.expenseReceiptNumberField = value
-                Me.RaisePropertyChanged("ExpenseReceiptNumber")
-            End Set
-        End Property
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -1175,17 +353,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ExpenseReceiptIdentityResponse
         Inherits Response
-        Private valueField() As ExpenseReceiptIdentity
-        <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-        Public Property Value() As ExpenseReceiptIdentity()
-            Get
-                Return Me.valueField
-            End Get
-            Set
-                Me.valueField = value
-                Me.RaisePropertyChanged("Value")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -1197,42 +364,7 @@ End Class
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private localDocumentIdField As String
-        
-        Private notificationField As DocumentNotificationInfo
-        Private expenseReceiptField As CreditNoteType
-        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property LocalDocumentId() As String
-            Get
-                Return Me.localDocumentIdField
-            End Get
-            Set
-                Me.localDocumentIdField = value
-                Me.RaisePropertyChanged("LocalDocumentId")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute([Namespace]:="urn:names:myinvoice:domain", Order:=1)>  _
-        Public Property Notification() As DocumentNotificationInfo
-            Get
-                Return Me.notificationField
-            End Get
-            Set
-                Me.notificationField = value
-                Me.RaisePropertyChanged("Notification")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute([Namespace]:="urn:oasis:names:specification:ubl:schema:xsd:CreditNote-2", Order:=2)>  _
-        Public Property ExpenseReceipt() As CreditNoteType
-            Get
-                Return Me.expenseReceiptField
-            End Get
-            Set
-                Me.expenseReceiptField = value
-                Me.RaisePropertyChanged("ExpenseReceipt")
-            End Set
-        End Property
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -1246,69 +378,7 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ExpenseReceiptInfoResponse
     Inherits Response
-    Private valueField As ExpenseReceiptInfo
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As ExpenseReceiptInfo
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ExpenseReceiptStatus
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ExpenseReceiptStatusInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ExpenseReceiptStatusWithLogInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Public Enum ExpenseReceiptType
-        None
-    End Enum
-
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
-     System.SerializableAttribute(),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code"),  _
-     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Public Class ExtensionDataObject
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
      System.SerializableAttribute(),  _
@@ -1318,17 +388,6 @@ End Class
      System.Xml.Serialization.XmlIncludeAttribute(GetType(PagedExpenseReceiptFilterContext))>  _
     Public Class FilterablePagedQueryContext
         Inherits PagedQueryContext
-        Private filterField As String
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Filter() As String
-            Get
-                Return Me.filterField
-            End Get
-            Set
-                Me.filterField = value
-                Me.RaisePropertyChanged("Filter")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(),
@@ -1365,32 +424,7 @@ End Class
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private htmlField As String
-        Private isUsingDefaultXsltField As Boolean
-        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Html() As String
-            Get
-                Return Me.htmlField
-            End Get
-            Set
-                Me.htmlField = value
-                Me.RaisePropertyChanged("Html")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property IsUsingDefaultXslt() As Boolean
-            Get
-                Return Me.isUsingDefaultXsltField
-            End Get
-            Set
-                Me.isUsingDefaultXsltField = value
-                Me.RaisePropertyChanged("IsUsingDefaultXslt")
-            End Set
-        End Property
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -1789,42 +823,18 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class IdentifierType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InboxInvoiceListQueryModel
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InboxInvoiceQueryModel
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class IndicatorType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -2235,22 +1245,10 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceBatchOperationStatusCode
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceData
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -2261,149 +1259,74 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceExportGtbInformation
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceInfo
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property Invoice() As InvoiceType
         <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
         Public Property TargetCustomer() As CustomerInfo
         <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
         Public Property EArchiveInvoiceInfo() As EArchiveInvoiceInformation
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceListItemBase
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceQueryModel
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceScenarioType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceStatus
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceStatusInfo
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
         Public Property Message() As String
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property StatusCode() As Integer
         <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
         Public Property InvoiceId() As String
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceStatusWithLogInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceType
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         ' The UBL document travels as read: every element and attribute of it is kept here.
         <System.Xml.Serialization.XmlAnyElementAttribute()>  _
         Public Property Any() As System.Xml.XmlElement()
         <System.Xml.Serialization.XmlAnyAttributeAttribute()>  _
         Public Property AnyAttr() As System.Xml.XmlAttribute()
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoicesBatchSubmitType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class KimlikNOTipi
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class LogRecordItem
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class MeasureType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -2415,44 +1338,7 @@ End Class
         Inherits Object
         Implements System.ComponentModel.INotifyPropertyChanged
         
-        Private extensionDataField As ExtensionDataObject
-        
-        Private meslekAdiField As String
-        
-        Private meslekKoduField As String
-        
         Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property ExtensionData() As ExtensionDataObject
-            Get
-                Return Me.extensionDataField
-            End Get
-            Set
-                Me.extensionDataField = value
-                Me.RaisePropertyChanged("ExtensionData")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property MeslekAdi() As String
-            Get
-                Return Me.meslekAdiField
-            End Get
-            Set
-                Me.meslekAdiField = value
-                Me.RaisePropertyChanged("MeslekAdi")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property MeslekKodu() As String
-            Get
-                Return Me.meslekKoduField
-            End Get
-            Set
-                Me.meslekKoduField = value
-                Me.RaisePropertyChanged("MeslekKodu")
-            End Set
-        End Property
         
         Protected Sub RaisePropertyChanged(ByVal propertyName As String)
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -2461,40 +1347,24 @@ End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class NumericType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class OutboxInvoiceListItem
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
         Public Property DocumentId() As String
         <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
         Public Property InvoiceId() As String
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class OutboxInvoiceListQueryModel
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlArrayAttribute(Order:=0)>  _
         Public Property InvoiceIds() As String()
         <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
         Public Property PageSize() As Integer
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -2504,191 +1374,6 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class PagedExpenseReceiptFilterContext
         Inherits FilterablePagedQueryContext
-        Private documentIdField As String
-        
-        Private expenseReceiptNumberField As String
-        Private typeField? As ExpenseReceiptType
-        
-        Private targetTitleField As String
-        
-        Private targetVknTcknField As String
-        Private creationSartDateField? As Date
-        
-        Private creationEndDateField? As Date
-        
-        Private documentStartDateField? As Date
-        
-        Private documentEndDateField? As Date
-        Private statusesField() As Integer
-        
-        Private statusesNotField() As Integer
-        
-        Private idListField() As String
-        Private isArchivedField? As Boolean
-        Private sortedColumnField As String
-        Private ascendingField As Boolean
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property DocumentId() As String
-            Get
-                Return Me.documentIdField
-            End Get
-            Set
-                Me.documentIdField = value
-                Me.RaisePropertyChanged("DocumentId")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property ExpenseReceiptNumber() As String
-            Get
-                Return Me.expenseReceiptNumberField
-            End Get
-            Set
-                Me.expenseReceiptNumberField = value
-                Me.RaisePropertyChanged("ExpenseReceiptNumber")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=2)>  _
-        Public Property [Type]() As Nullable(Of ExpenseReceiptType)
-            Get
-                Return Me.typeField
-            End Get
-            Set
-                Me.typeField = value
-                Me.RaisePropertyChanged("Type")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property TargetTitle() As String
-            Get
-                Return Me.targetTitleField
-            End Get
-            Set
-                Me.targetTitleField = value
-                Me.RaisePropertyChanged("TargetTitle")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-        Public Property TargetVknTckn() As String
-            Get
-                Return Me.targetVknTcknField
-            End Get
-            Set
-                Me.targetVknTcknField = value
-                Me.RaisePropertyChanged("TargetVknTckn")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=5)>  _
-        Public Property CreationSartDate() As Nullable(Of Date)
-            Get
-                Return Me.creationSartDateField
-            End Get
-            Set
-                Me.creationSartDateField = value
-                Me.RaisePropertyChanged("CreationSartDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=6)>  _
-        Public Property CreationEndDate() As Nullable(Of Date)
-            Get
-                Return Me.creationEndDateField
-            End Get
-            Set
-                Me.creationEndDateField = value
-                Me.RaisePropertyChanged("CreationEndDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=7)>  _
-        Public Property DocumentStartDate() As Nullable(Of Date)
-            Get
-                Return Me.documentStartDateField
-            End Get
-            Set
-                Me.documentStartDateField = value
-                Me.RaisePropertyChanged("DocumentStartDate")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=8)>  _
-        Public Property DocumentEndDate() As Nullable(Of Date)
-            Get
-                Return Me.documentEndDateField
-            End Get
-            Set
-                Me.documentEndDateField = value
-                Me.RaisePropertyChanged("DocumentEndDate")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute("Statuses", Order:=9)>  _
-        Public Property Statuses() As Integer()
-            Get
-                Return Me.statusesField
-            End Get
-            Set
-                Me.statusesField = value
-                Me.RaisePropertyChanged("Statuses")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute("StatusesNot", Order:=10)>  _
-        Public Property StatusesNot() As Integer()
-            Get
-                Return Me.statusesNotField
-            End Get
-            Set
-                Me.statusesNotField = value
-                Me.RaisePropertyChanged("StatusesNot")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute("IdList", Order:=11)>  _
-        Public Property IdList() As String()
-            Get
-                Return Me.idListField
-            End Get
-            Set
-                Me.idListField = value
-                Me.RaisePropertyChanged("IdList")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=True, Order:=12)>  _
-        Public Property IsArchived() As Nullable(Of Boolean)
-            Get
-                Return Me.isArchivedField
-            End Get
-            Set
-                Me.isArchivedField = value
-                Me.RaisePropertyChanged("IsArchived")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=13)>  _
-        Public Property SortedColumn() As String
-            Get
-                Return Me.sortedColumnField
-            End Get
-            Set
-                Me.sortedColumnField = value
-                Me.RaisePropertyChanged("SortedColumn")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=14)>  _
-        Public Property Ascending() As Boolean
-            Get
-                Return Me.ascendingField
-            End Get
-            Set
-                Me.ascendingField = value
-                Me.RaisePropertyChanged("Ascending")
-            End Set
-        End Property
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -2699,35 +1384,7 @@ End Class
      System.Xml.Serialization.XmlIncludeAttribute(GetType(FilterablePagedQueryContext)),  _
      System.Xml.Serialization.XmlIncludeAttribute(GetType(PagedExpenseReceiptFilterContext))>  _
     Public Class PagedQueryContext
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Private pageIndexField As Integer
-        Private pageSizeField As Integer
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property PageIndex() As Integer
-            Get
-                Return Me.pageIndexField
-            End Get
-            Set
-                Me.pageIndexField = value
-                Me.RaisePropertyChanged("PageIndex")
-            End Set
-        End Property
         
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property PageSize() As Integer
-            Get
-                Return Me.pageSizeField
-            End Get
-            Set
-                Me.pageSizeField = value
-                Me.RaisePropertyChanged("PageSize")
-            End Set
-        End Property
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -2737,125 +1394,30 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class PagedResponseOfExpenseReceipt
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Private itemsField() As ExpenseReceipt
         
-        Private pageIndexField As Integer
-        
-        Private pageSizeField As Integer
-        
-        Private totalCountField As Integer
-        
-        Private totalPagesField As Integer
-        <System.Xml.Serialization.XmlElementAttribute("Items", Order:=0)>  _
-        Public Property Items() As ExpenseReceipt()
-            Get
-                Return Me.itemsField
-            End Get
-            Set
-                Me.itemsField = value
-                Me.RaisePropertyChanged("Items")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property PageIndex() As Integer
-            Get
-                Return Me.pageIndexField
-            End Get
-            Set
-                Me.pageIndexField = value
-                Me.RaisePropertyChanged("PageIndex")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property PageSize() As Integer
-            Get
-                Return Me.pageSizeField
-            End Get
-            Set
-                Me.pageSizeField = value
-                Me.RaisePropertyChanged("PageSize")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property TotalCount() As Integer
-            Get
-                Return Me.totalCountField
-            End Get
-            Set
-                Me.totalCountField = value
-                Me.RaisePropertyChanged("TotalCount")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlAttributeAttribute()>  _
-        Public Property TotalPages() As Integer
-            Get
-                Return Me.totalPagesField
-            End Get
-            Set
-                Me.totalPagesField = value
-                Me.RaisePropertyChanged("TotalPages")
-            End Set
-        End Property
-        
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfInboxInvoiceListItem
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfInvoiceData
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfInvoiceInfo
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfOutboxInvoiceListItem
         Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
         <System.Xml.Serialization.XmlArrayAttribute(Order:=0)>  _
         Public Property Items() As OutboxInvoiceListItem()
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class PagedResponseOfSystemUser
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -2865,108 +1427,14 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class ProductInformationRequest
         Inherits EntityCreateHistory
-        Private productTypeEnumField As ProductType
-        
-        Private dateField As System.Nullable(Of Date)
-        
-        Private nameField As String
-        
-        Private phoneNumberField As String
-        
-        Private emailAddressField As String
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property ProductTypeEnum() As ProductType
-            Get
-                Return Me.productTypeEnumField
-            End Get
-            Set
-                Me.productTypeEnumField = value
-                Me.RaisePropertyChanged("ProductTypeEnum")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=1)>  _
-        Public Property [Date]() As System.Nullable(Of Date)
-            Get
-                Return Me.dateField
-            End Get
-            Set
-                Me.dateField = value
-                Me.RaisePropertyChanged("Date")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property Name() As String
-            Get
-                Return Me.nameField
-            End Get
-            Set
-                Me.nameField = value
-                Me.RaisePropertyChanged("Name")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property PhoneNumber() As String
-            Get
-                Return Me.phoneNumberField
-            End Get
-            Set
-                Me.phoneNumberField = value
-                Me.RaisePropertyChanged("PhoneNumber")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=4)>  _
-        Public Property EmailAddress() As String
-            Get
-                Return Me.emailAddressField
-            End Get
-            Set
-                Me.emailAddressField = value
-                Me.RaisePropertyChanged("EmailAddress")
-            End Set
-        End Property
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class ProductType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class QuantityType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class QuantityUnitType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class QueryType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0"),  _
@@ -3031,17 +1499,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfExpenseReceipt
     Inherits Response
-    Private valueField As ExpenseReceipt
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As ExpenseReceipt
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -3051,17 +1508,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfHtmlViewResult
     Inherits Response
-    Private valueField As HtmlViewResult
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As HtmlViewResult
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -3071,17 +1517,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfListOfExpenseReceipt
     Inherits Response
-    Private valueField() As ExpenseReceipt
-    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-    Public Property Value() As ExpenseReceipt()
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -3091,17 +1526,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfListOfExpenseReceiptStatusInfo
     Inherits Response
-    Private valueField() As ExpenseReceiptStatusInfo
-    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-    Public Property Value() As ExpenseReceiptStatusInfo()
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
     
 End Class
 
@@ -3112,17 +1536,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfListOfExpenseReceiptStatusWithLogInfo
     Inherits Response
-    Private valueField() As ExpenseReceiptStatusWithLogInfo
-    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
-    Public Property Value() As ExpenseReceiptStatusWithLogInfo()
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -3132,17 +1545,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfPagedResponseOfExpenseReceipt
     Inherits Response
-    Private valueField As PagedResponseOfExpenseReceipt
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As PagedResponseOfExpenseReceipt
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -3152,17 +1554,6 @@ End Class
  System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
 Public Class ResponseOfSmsProviderInfoAttribute
     Inherits Response
-    Private valueField As SmsProviderInfoAttribute
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property Value() As SmsProviderInfoAttribute
-        Get
-            Return Me.valueField
-        End Get
-        Set
-            Me.valueField = value
-            Me.RaisePropertyChanged("Value")
-        End Set
-    End Property
 End Class
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.3062.0")>  _
@@ -3176,39 +1567,6 @@ End Class
 Public Class ServisSonuc
     Inherits Object
     Implements System.ComponentModel.INotifyPropertyChanged
-    Private extensionDataField As ExtensionDataObject
-    Private sonucKodField As Short
-    Private sonucAciklamaField As String
-    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-    Public Property ExtensionData() As ExtensionDataObject
-        Get
-            Return Me.extensionDataField
-        End Get
-        Set
-            Me.extensionDataField = value
-            Me.RaisePropertyChanged("ExtensionData")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-    Public Property SonucKod() As Short
-        Get
-            Return Me.sonucKodField
-        End Get
-        Set
-            Me.sonucKodField = value
-            Me.RaisePropertyChanged("SonucKod")
-        End Set
-    End Property
-    <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-    Public Property SonucAciklama() As String
-        Get
-            Return Me.sonucAciklamaField
-        End Get
-        Set
-            Me.sonucAciklamaField = value
-            Me.RaisePropertyChanged("SonucAciklama")
-        End Set
-    End Property
     Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
     Protected Sub RaisePropertyChanged(ByVal propertyName As String)
         RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
@@ -3222,103 +1580,26 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class SmsProviderInfoAttribute
         Inherits Attribute
-        
-        Private providerTypeField As SmsProviderType
-        
-        Private nameField As String
-        
-        Private vknField As String
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property ProviderType() As SmsProviderType
-            Get
-                Return Me.providerTypeField
-            End Get
-            Set
-                Me.providerTypeField = value
-                Me.RaisePropertyChanged("ProviderType")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property Name() As String
-            Get
-                Return Me.nameField
-            End Get
-            Set
-                Me.nameField = value
-                Me.RaisePropertyChanged("Name")
-            End Set
-        End Property
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property Vkn() As String
-            Get
-                Return Me.vknField
-            End Get
-            Set
-                Me.vknField = value
-                Me.RaisePropertyChanged("Vkn")
-            End Set
-        End Property
-    End Class
-
-    <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class SmsProviderType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SystemDocumentType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SystemUserFilterContext
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class SystemUserWithAlias
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class TextType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class TimeType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.CodeDom.Compiler.GeneratedCodeAttribute("svcutil", "4.7.2053.0"),  _
@@ -3328,96 +1609,18 @@ End Class
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Public Class UserAccessToken
         Inherits EntityCreateHistory
-        Private tokenField As String
-        Private expiresAtUtcField As Date
-        Private claimTextField As String
-        Private refreshTokenField As String
-        Private refreshExpiresAtUtcField As System.Nullable(Of Date)
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
-        Public Property Token() As String
-            Get
-                Return Me.tokenField
-            End Get
-            Set
-                Me.tokenField = value
-                Me.RaisePropertyChanged("Token")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=1)>  _
-        Public Property ExpiresAtUtc() As Date
-            Get
-                Return Me.expiresAtUtcField
-            End Get
-            Set
-                Me.expiresAtUtcField = value
-                Me.RaisePropertyChanged("ExpiresAtUtc")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=2)>  _
-        Public Property ClaimText() As String
-            Get
-                Return Me.claimTextField
-            End Get
-            Set
-                Me.claimTextField = value
-                Me.RaisePropertyChanged("ClaimText")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(Order:=3)>  _
-        Public Property RefreshToken() As String
-            Get
-                Return Me.refreshTokenField
-            End Get
-            Set
-                Me.refreshTokenField = value
-                Me.RaisePropertyChanged("RefreshToken")
-            End Set
-        End Property
-        
-        <System.Xml.Serialization.XmlElementAttribute(IsNullable:=true, Order:=4)>  _
-        Public Property RefreshExpiresAtUtc() As System.Nullable(Of Date)
-            Get
-                Return Me.refreshExpiresAtUtcField
-            End Get
-            Set
-                Me.refreshExpiresAtUtcField = value
-                Me.RaisePropertyChanged("RefreshExpiresAtUtc")
-            End Set
-        End Property
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class UserPasswordStatus
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ViewResult
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class XsltViewType
-        Inherits Object
-        Implements System.ComponentModel.INotifyPropertyChanged
-        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
-        End Sub
     End Class
 
 End Namespace
