@@ -1,6 +1,7 @@
 // Stand-in for Microsoft SQL Server: the TCP listener on 127.0.0.1 and the TDS conversation per connection
 // (PRELOGIN, LOGIN7, SQL batch, RPC, transaction manager, bulk load, attention).
-// Usage: SqlServer [--settings file.json] [--port N] [--data DIR]
+// Usage: SqlServer [--settings file.json] [--port N] [--data DIR] [--init CATALOG=script.sql ...]
+// --init creates CATALOG and runs the script (GO-separated batches) into it, when the catalog does not exist yet.
 using System.Net;
 using System.Net.Sockets;
 using System.Text;
@@ -23,6 +24,17 @@ public static class Program
         if (A("--port") is string p) s.Port = int.Parse(p);
         if (A("--data") is string d) s.DataFolder = d;
         var srv = new Server(Path.GetFullPath(s.DataFolder), s.Logins);
+        for (int i = 0; i < args.Length - 1; i++)
+        {
+            if (args[i] != "--init") continue;
+            var (db, script) = (args[i + 1].Split('=', 2)[0], args[i + 1].Split('=', 2)[1]);
+            if (srv.DbId(db) != null) continue;
+            srv.Create(db);
+            var init = new Session(srv, 1);
+            try { init.Use(db); init.RunBatch(File.ReadAllText(script), new Frame()); init.Conn.Dispose(); }
+            catch (Exception e) { init.Conn?.Dispose(); srv.Drop(db); Console.Error.WriteLine($"--init {db}: {e.Message}"); return 1; }
+            Console.WriteLine($"Created {db} from {script}");
+        }
         var l = new TcpListener(IPAddress.Loopback, s.Port); l.Start();
         Console.WriteLine($"SQL Server stand-in listening on 127.0.0.1:{s.Port}, data in {srv.Dir}");
         while (true)
@@ -34,7 +46,7 @@ public static class Program
 
     sealed class Connection
     {
-        readonly Server srv; readonly NetworkStream ns; Session s; int packetSize = 4096;
+        readonly Server srv; readonly NetworkStream ns; Session s; int packetSize = 4096; string last;
         public Connection(Server srv, TcpClient c) { this.srv = srv; c.NoDelay = true; ns = c.GetStream(); }
 
         bool ReadFull(byte[] b, int n) { int o = 0; while (o < n) { int k = ns.Read(b, o, n - o); if (k <= 0) return false; o += k; } return true; }
@@ -72,7 +84,7 @@ public static class Program
                 {
                     case 0x12: PreLogin(); break;
                     case 0x10: if (!Login(data)) return; break;
-                    case 0x01: Request(f => s.RunBatch(Encoding.Unicode.GetString(data, AllHeaders(data), data.Length - AllHeaders(data)), f), false); break;
+                    case 0x01: last = Encoding.Unicode.GetString(data, AllHeaders(data), data.Length - AllHeaders(data)); Request(f => s.RunBatch(last, f), false); break;
                     case 0x03: Request(f => Rpc(data), true); break;
                     case 0x0E: Request(f => Tm(data), false); break;
                     case 0x07: Request(f => BulkLoad(data), false); break;
@@ -132,7 +144,7 @@ public static class Program
             catch (Exception e)
             {
                 var te = e as TsqlError ?? new TsqlError(e is ReturnSignal ? 0 : 50000, e is ReturnSignal ? null : e.Message);
-                if (te.Message != null && te.Number != 0) { s.Out.Error(te.Number, te.Message, te.Class, "", 1); s.LastError = te.Number; }
+                if (te.Message != null && te.Number != 0) { Console.Error.WriteLine($"error {te.Number}: {te.Message} | in: {last}"); s.Out.Error(te.Number, te.Message, te.Class, "", 1); s.LastError = te.Number; }
                 s.Out.Done((ushort)(te.Number != 0 ? 0x02 : 0), 0, rpc ? (byte)0xFE : (byte)0xFD);
             }
             Flush();
@@ -151,6 +163,7 @@ public static class Program
                 var pn = r.BVarChar(); var st = r.U8(); var (t, v) = r.TypedValue();
                 args.Add(new Arg { Name = pn == "" ? null : pn, Output = (st & 1) != 0, Default = (st & 2) != 0, Value = Values.ToDb(v), Type = t });
             }
+            last = name == "sp_executesql" && args.Count > 0 ? args[0].Value?.ToString() : name;
             int ret; Dictionary<string, object> outs;
             try { ret = s.CallProc(name.Split('.').Last().Trim('[', ']'), args, out outs, name.Contains('.') && name.Split('.').Length == 3 ? name.Split('.')[0].Trim('[', ']') : null); }
             catch (ReturnSignal) { ret = 0; outs = new(); }
