@@ -509,6 +509,8 @@ Partial Public Class AnaFrm
         End Using
     End Sub
 
+    Private _kapaniyor As Boolean
+
     Private Sub AnaFrm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' Holding Alt cancels the close, which blocks Alt+F4 from closing the menu.
@@ -516,6 +518,10 @@ Partial Public Class AnaFrm
                Control.ModifierKeys = Keys.F4 Then
                 e.Cancel = True
             Else
+                ' Application.Exit below raises FormClosing again, and Mono's has no guard against
+                ' that: the second raise finds the work done.
+                If _kapaniyor Then Exit Sub
+                _kapaniyor = True
                 ' The open-session row and logout are handled only when data was loaded.
                 If _dataVar Then
                     Using db As New LocalDataLayer

@@ -698,7 +698,7 @@ Partial Class Pos_ekrani
         Me.CariSecBtn.Margin = New System.Windows.Forms.Padding(1)
         Me.CariSecBtn.Name = "CariSecBtn"
         Me.CariSecBtn.TabStop = False
-        Me.CariSecBtn.Text = "Cari"
+        ' No text here: its TextChanged handler reads Carii, which the sale sets when it loads.
         Me.CariSecBtn.UseVisualStyleBackColor = False
         '
         'MasaSecBtn
@@ -712,7 +712,7 @@ Partial Class Pos_ekrani
         Me.MasaSecBtn.Margin = New System.Windows.Forms.Padding(1)
         Me.MasaSecBtn.Name = "MasaSecBtn"
         Me.MasaSecBtn.TabStop = False
-        Me.MasaSecBtn.Text = "Masa"
+        ' No text here: its TextChanged handler reads Carii, which the sale sets when it loads.
         Me.MasaSecBtn.UseVisualStyleBackColor = False
         '
         'PAKET_SERVIS_SEC

@@ -1,0 +1,141 @@
+Imports System.Windows.Forms
+Imports P_POS
+Imports Xunit
+
+''' <summary>The screens open under Xvfb with their controls on them, and their buttons reach their handlers.</summary>
+Public Class FormTests
+    Private Shared Function Yeni(ad As String) As Form
+        Return CType(Activator.CreateInstance(GetType(AnaFrm).Assembly.GetType("P_POS." & ad, True)), Form)
+    End Function
+
+    <Theory>
+    <InlineData("FinasFrm", "ISLEM_TIPI,KartIdTxt,TUTAR_TXT,ACIKLAMA_TXT,KAYDET", "IPTAL")>
+    <InlineData("ArayanlarFrm", "ARAYANLAR_GRID,YENILE", "KAPAT")>
+    <InlineData("MerkezdenGelenPaketFrm", "PAKET_GRID,PAKETI_AL", "KAPAT")>
+    <InlineData("BirlikteSatilanUrunlerFrm", "BIRLIKTE_SATILANLAR,URUNLER,TAMAM", "IPTAL")>
+    <InlineData("EntSeting", "ENT_GRID,ENT_AC,ENT_YOGUN,ENT_KAPAT,URUNLERI_GONDER", "KAPAT")>
+    <InlineData("SifreSorFrm", "YETKI_LBL,SIFRE_TXT,TAMAM", "IPTAL")>
+    <InlineData("InternetKontrolFrm", "DURUM_LBL,TEKRAR_DENE", "KAPAT")>
+    <InlineData("KisiSayisiFrm", "sayi,TAMAM", "IPTAL")>
+    <InlineData("ParcalaSorarakFrm", "B1,B2,TAMAM", "IPTAL")>
+    <InlineData("SayiGirisiFrm", "BASLIK_LBL,ACIKLAMA_LBL,girilenDeger,TAMAM", "IPTAL")>
+    <InlineData("SorulanFiyat", "ACIKLAMA_LBL,girilenDeger,Doviz,TAMAM", "IPTAL")>
+    <InlineData("IndirimFrm", "MATRAH_LBL,tutar,ALINAN_TUTAR,TAMAM", "IPTAL")>
+    <InlineData("TeraziTartimFormu", "URUN_LBL,txtAgirlik,txtKapSayisi,txtDara,ETIKET_YAZ,TAMAM", "IPTAL")>
+    <InlineData("PaketServisFrm", "AksiyonPanel,KURYE_CAGIR", "KAPAT")>
+    Public Sub Opens_WithItsControls_AndItsCloseButtonAnswers(ad As String, kontroller As String, kapat As String)
+        Using f = Yeni(ad)
+            Goster(f)
+            Assert.True(f.Visible)
+            For Each k In kontroller.Split(","c)
+                Assert.True(Uzerinde(f, k).Visible, ad & "." & k & " is hidden")
+            Next
+            ' Cancel answers Cancel, or the form closes.
+            MesajlariKapat(Sub() Tikla(Uzerinde(f, kapat)), f)
+            Assert.True(f.IsDisposed OrElse f.DialogResult = DialogResult.Cancel, ad & "." & kapat)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PaketServis_ContextMenuHoldsThePrintItems()
+        Using f As New PaketServisFrm()
+            Dim menu = f.SAG_MENU.Items.Cast(Of ToolStripItem).ToList()
+            For Each k In {f.KASAYA_NAKIT_YAZDIR, f.KASAYA_NAKIT_YAZDIR_TIRE, f.SECILENLERE_ADISYON_YAZDIR, f.SECILENLERE_ADISYON_YAZDIR_TT}
+                Assert.Contains(k, menu)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CancelledNumberDialogs_ReadAsNoEntry()
+        ' The callers read an empty box after ShowDialog as "nothing entered".
+        Using f As New SayiGirisiFrm()
+            Goster(f)
+            f.girilenDeger.Text = "12"
+            f.IPTAL.PerformClick()
+            Assert.Equal(String.Empty, f.girilenDeger.Text)
+            Assert.Equal(DialogResult.Cancel, f.DialogResult)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub KisiSayisi_RefusesNoGuests_AcceptsACount()
+        Using f As New KisiSayisiFrm()
+            Goster(f)
+            f.sayi.Text = "0"
+            MesajlariKapat(Sub() f.TAMAM.PerformClick(), f)
+            Assert.Equal(DialogResult.None, f.DialogResult)
+            Assert.True(f.Visible)
+            f.sayi.Text = "3"
+            f.TAMAM.PerformClick()
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Parcala_SplitsTheQuantityInTwo()
+        Using f As New ParcalaSorarakFrm With {.GelenAdet = 5D}
+            Goster(f)
+            f.B1.Text = "2"
+            Assert.Equal(3D, CDec(f.B2.Text))
+            f.TAMAM.PerformClick()
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Indirim_StopsAtTheUsersDiscountLimit()
+        Using f As New IndirimFrm With {.YerelMatrah = 100D, .PosIskontoUstLimit = 10D}
+            Goster(f)
+            ' 80 to pay out of 100 is 20 % off: over the limit of 10 %.
+            f.tutar.Text = "80"
+            MesajlariKapat(Sub() f.TAMAM.PerformClick(), f)
+            Assert.Equal(DialogResult.None, f.DialogResult)
+            f.tutar.Text = "95"
+            f.TAMAM.PerformClick()
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnaFrm_BuildsItsTileMenu()
+        ' Its Load asks for the database and the login: the menu is checked as the form builds it.
+        Using f As New AnaFrm()
+            Dim menu = f.Tile_Control
+            Assert.Same(f, menu.FindForm())
+            Assert.False(menu.Visible)
+            For Each k In {"DIS_PANEL", "UST_PANEL", "ALT_PANEL", "AD_KULLANICI"}
+                Uzerinde(f, k)
+            Next
+            Dim yuzler = menu.Controls.Cast(Of Control).Select(Function(c) c.Text).ToList()
+            For Each tile In {"SATIS", "RAPORLAR", "TAHSILAT", "ODEME", "MASRAF_GIRISI", "ARAYANLAR", "MASALAR", "PAKET_SERVIS", "CARILER", "INI_AYARLAR", "KAPAT"}
+                Assert.Contains(tile, yuzler)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PosEkrani_KeypadWritesIntoTheSearchBox()
+        ' Load and Shown read the open sale from the database: the sale screen is checked as built.
+        Using f As New Pos_ekrani()
+            For Each k In {"DockSatis", "Aranan", "KT_NAKIT", "KT_TAHSILAT", "FIS_IPTAL", "LabelToplam", "urunlerPanel", "REnter"}
+                Uzerinde(f, k)
+            Next
+            ' Unshown, a button takes no PerformClick: its click is raised as a press raises it.
+            Tikla(f.r1, True)
+            Tikla(f.r2, True)
+            Assert.Equal("12", f.Aranan.Text)
+            Tikla(f.RClear, True)
+            Assert.Equal("1", f.Aranan.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TahsilatFrm_BuildsItsPaymentControls()
+        Using f As New TahsilatFrm()
+            For Each k In {"txtTahsilatTutari", "txtParaTutari", "TAHSILAT_INDIRIMI", "FisTipiTxt", "TahsilatDoviz"}
+                Uzerinde(f, k)
+            Next
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,42 @@
+Imports System.Windows.Forms
+
+''' <summary>What the P_POS tests share: message boxes closed by a timer so no test waits on one.</summary>
+Friend Module Ortak
+    ''' <summary>Runs the job, closing each form it opens (the program's message boxes and waiting windows).</summary>
+    Friend Sub MesajlariKapat(is_ As Action, ParamArray kalsin As Form())
+        Dim ana = Application.OpenForms.Cast(Of Form).Concat(kalsin).ToList()
+        Using t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each k In Application.OpenForms.Cast(Of Form).Where(Function(x) Not ana.Contains(x)).ToList()
+                                       k.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            is_()
+        End Using
+    End Sub
+
+    ''' <summary>Shows the form as its callers do, closing what its Load opens.</summary>
+    Friend Sub Goster(f As Form)
+        MesajlariKapat(Sub()
+                           f.Show()
+                           Application.DoEvents()
+                       End Sub, f)
+    End Sub
+
+    ''' <summary>Clicks the control: PerformClick on a shown button, else its Click raised as a press raises it (a label).</summary>
+    Friend Sub Tikla(c As Control, Optional dogrudan As Boolean = False)
+        If Not dogrudan AndAlso TypeOf c Is IButtonControl Then
+            DirectCast(c, IButtonControl).PerformClick()
+        Else
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
+        End If
+    End Sub
+
+    ''' <summary>The control of that name, checked to sit on the form.</summary>
+    Friend Function Uzerinde(f As Form, ad As String) As Control
+        Dim c = f.Controls.Find(ad, True).FirstOrDefault()
+        Xunit.Assert.True(c IsNot Nothing, f.Name & " has no " & ad)
+        Return c
+    End Function
+End Module
