@@ -41,7 +41,7 @@ Public Class InternetConnection
                 _isConnet = False
                 Dim myPing = New System.Net.NetworkInformation.Ping()
                 ' Any exception from the ping counts as offline.
-                _isConnet = (myPing.Send("www.google.com.tr").Status = System.Net.NetworkInformation.IPStatus.Success)
+                _isConnet = (myPing.Send(Configuration.ConfigurationManager.AppSettings("PingAdresi")).Status = System.Net.NetworkInformation.IPStatus.Success)
 
             Catch ex As Exception
                 _isConnet = False
