@@ -119,6 +119,7 @@ Partial Class Pos_ekrani
         Me.DEPO_SEVK = New P_POS.MyPosTahsilatButon()
         Me.menuButton = New P_POS.MyPosTahsilatButon()
         Me.CIKIS = New P_POS.MyPosTahsilatButon()
+        Me.SAG_PANEL = New P_POS.MyTableLayoutPanel()
         Me.grupPanel = New P_POS.MyTableLayoutPanel()
         Me.URUN_PANEL = New P_POS.MyFakePanel()
         Me.DIZAYN_MENU = New System.Windows.Forms.ContextMenuStrip(Me.components)
@@ -153,6 +154,7 @@ Partial Class Pos_ekrani
         Me.ToplamPanel.SuspendLayout()
         Me.TOPLAMLAR_PANEL.SuspendLayout()
         Me.TAHSILAT_PANEL.SuspendLayout()
+        Me.SAG_PANEL.SuspendLayout()
         Me.grupPanel.SuspendLayout()
         Me.DIZAYN_MENU.SuspendLayout()
         Me.SuspendLayout()
@@ -1647,6 +1649,17 @@ Partial Class Pos_ekrani
         Me.CIKIS.Size = New System.Drawing.Size(108, 60)
         Me.CIKIS.Sira = 11
         '
+        'SAG_PANEL
+        '
+        Me.SAG_PANEL.ColumnCount = 1
+        Me.SAG_PANEL.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.SAG_PANEL.Controls.Add(Me.grupPanel, 0, 0)
+        Me.SAG_PANEL.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SAG_PANEL.Margin = New System.Windows.Forms.Padding(0)
+        Me.SAG_PANEL.Name = "SAG_PANEL"
+        Me.SAG_PANEL.RowCount = 1
+        Me.SAG_PANEL.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        '
         'grupPanel
         '
         Me.grupPanel.BackColor = System.Drawing.Color.White
@@ -1730,7 +1743,7 @@ Partial Class Pos_ekrani
         '
         'ControlContainer3
         '
-        Me.ControlContainer3.Controls.Add(Me.grupPanel)
+        Me.ControlContainer3.Controls.Add(Me.SAG_PANEL)
         Me.ControlContainer3.Name = "ControlContainer3"
         '
         'DockUrun
@@ -1788,6 +1801,7 @@ Partial Class Pos_ekrani
         CType(Me.DockManager, System.ComponentModel.ISupportInitialize).EndInit()
         Me.DIZAYN_MENU.ResumeLayout(False)
         Me.grupPanel.ResumeLayout(False)
+        Me.SAG_PANEL.ResumeLayout(False)
         Me.TAHSILAT_PANEL.ResumeLayout(False)
         Me.TOPLAMLAR_PANEL.ResumeLayout(False)
         Me.ToplamPanel.ResumeLayout(False)

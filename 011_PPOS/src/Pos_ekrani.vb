@@ -118,7 +118,7 @@ Partial Public Class Pos_ekrani
     ''' be added, changed or removed. Reading a missing key through the indexer throws
     ''' KeyNotFoundException.
     ''' </summary>
-    Private ReadOnly _islenemeyenDosyalar As Dictionary(Of String, Integer)
+    Private ReadOnly _islenemeyenDosyalar As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
     ''' <summary>
     ''' Being a Const, this limit of 5 is fixed and cannot be changed at run time.
     ''' </summary>
@@ -152,12 +152,12 @@ Partial Public Class Pos_ekrani
     ''' A Queue is first-in, first-out and has no built-in locking. Dequeue or Peek on an empty
     ''' queue throws InvalidOperationException, so Count must be checked first.
     ''' </summary>
-    Private ReadOnly _enterdanAranacaklar As Queue(Of String)
+    Private ReadOnly _enterdanAranacaklar As New Queue(Of String)
     ''' <summary>
     ''' Keys are strings that map to TableLayoutPanel RowStyle objects. Add with an existing key
     ''' throws ArgumentException, and reading an absent key throws KeyNotFoundException.
     ''' </summary>
-    Private panelDictionary As Dictionary(Of String, RowStyle)
+    Private panelDictionary As New Dictionary(Of String, RowStyle)
     Private _tahsilatWidth As Integer
     Private _tahsilatHeight As Integer
     Private _barkodAskiDerinligi As Integer

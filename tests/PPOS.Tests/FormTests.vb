@@ -115,17 +115,24 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub PosEkrani_KeypadWritesIntoTheSearchBox()
-        ' Load and Shown read the open sale from the database: the sale screen is checked as built.
+    Public Sub PosEkrani_OpensWithAnEmptySale_AndItsKeypadWritesIntoTheSearchBox()
+        OturumAc()
         Using f As New Pos_ekrani()
+            ' As the sale tile opens it: a new receipt, then the screen.
+            f.Yeni(Nothing, 0, 0, -1, "", "")
+            Goster(f)
+            Assert.True(f.Visible)
             For Each k In {"DockSatis", "Aranan", "KT_NAKIT", "KT_TAHSILAT", "FIS_IPTAL", "LabelToplam", "urunlerPanel", "REnter"}
                 Uzerinde(f, k)
             Next
-            ' Unshown, a button takes no PerformClick: its click is raised as a press raises it.
-            Tikla(f.r1, True)
-            Tikla(f.r2, True)
+            Assert.Equal(0, f.urunlerPanel.Controls.Count)
+            f.Aranan.Text = String.Empty
+            MesajlariKapat(Sub()
+                               f.r1.PerformClick()
+                               f.r2.PerformClick()
+                           End Sub, f)
             Assert.Equal("12", f.Aranan.Text)
-            Tikla(f.RClear, True)
+            f.RClear.PerformClick()
             Assert.Equal("1", f.Aranan.Text)
         End Using
     End Sub

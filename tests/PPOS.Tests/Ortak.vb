@@ -33,6 +33,23 @@ Friend Module Ortak
         End If
     End Sub
 
+    Private _oturumAcik As Boolean
+
+    ''' <summary>Opens the session as AnaFrm's Load does before the sale screen: this PC's row, the company settings,
+    ''' then the cashier's login (password 123456 of POS.sql). Once per run: the program keeps it in Sabitler.</summary>
+    Friend Sub OturumAc()
+        If _oturumAcik Then Return
+        _oturumAcik = True
+        Dim mesaj = String.Empty
+        Xunit.Assert.True(New P_POS.PcControl().Check(mesaj), mesaj)
+        P_POS.Giris.GirisKontrol()
+        MesajlariKapat(Sub()
+                           Using sifre As New QUALALIA.SifreGirisFrm(False)
+                               Xunit.Assert.True(sifre.KullaniciBilgileriniVer("123456"))
+                           End Using
+                       End Sub)
+    End Sub
+
     ''' <summary>The control of that name, checked to sit on the form.</summary>
     Friend Function Uzerinde(f As Form, ad As String) As Control
         Dim c = f.Controls.Find(ad, True).FirstOrDefault()
