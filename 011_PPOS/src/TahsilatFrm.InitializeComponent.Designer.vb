@@ -1138,6 +1138,7 @@ Partial Class TahsilatFrm
         Me.PASAPORT_TARIH_TXT.Font = New System.Drawing.Font("Segoe UI Semibold", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
         Me.PASAPORT_TARIH_TXT.Margin = New System.Windows.Forms.Padding(1, 3, 1, 1)
         Me.PASAPORT_TARIH_TXT.Name = "PASAPORT_TARIH_TXT"
+        Me.PASAPORT_TARIH_TXT.Tag = "PASAPORT_TARIHI"
         Me.PASAPORT_TARIH_TXT.Visible = False
         '
         'TELEFON

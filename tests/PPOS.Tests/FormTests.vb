@@ -138,11 +138,24 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub TahsilatFrm_BuildsItsPaymentControls()
+    Public Sub TahsilatFrm_Opens_AndItsCashButtonsAddUpTheTenderedAmount()
+        OturumAc()
+        ' As the sale screen opens it: a new payment, the amount due, the default customer.
         Using f As New TahsilatFrm()
+            f.Yeni()
+            f.txtTahsilatTutari.Text = "100"
+            f.Carii = New Cari With {.Id = 0}
+            Goster(f)
+            Assert.True(f.Visible)
             For Each k In {"txtTahsilatTutari", "txtParaTutari", "TAHSILAT_INDIRIMI", "FisTipiTxt", "TahsilatDoviz"}
                 Uzerinde(f, k)
             Next
+            f.txtParaTutari.Text = String.Empty
+            MesajlariKapat(Sub()
+                               f.bn20.PerformClick()
+                               f.bn50.PerformClick()
+                           End Sub, f)
+            Assert.Equal(CDec(f.bn20.Text) + CDec(f.bn50.Text), CDec(f.txtParaTutari.Text))
         End Using
     End Sub
 End Class
