@@ -98,20 +98,37 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub AnaFrm_BuildsItsTileMenu()
-        ' Its Load asks for the database and the login: the menu is checked as the form builds it.
-        Using f As New AnaFrm()
-            Dim menu = f.Tile_Control
-            Assert.Same(f, menu.FindForm())
-            Assert.False(menu.Visible)
-            For Each k In {"DIS_PANEL", "UST_PANEL", "ALT_PANEL", "AD_KULLANICI"}
-                Uzerinde(f, k)
-            Next
-            Dim yuzler = menu.Controls.Cast(Of Control).Select(Function(c) c.Text).ToList()
-            For Each tile In {"SATIS", "RAPORLAR", "TAHSILAT", "ODEME", "MASRAF_GIRISI", "ARAYANLAR", "MASALAR", "PAKET_SERVIS", "CARILER", "INI_AYARLAR", "KAPAT"}
-                Assert.Contains(tile, yuzler)
-            Next
+    Public Sub AnaFrm_OpensAfterLogin_AndItsReportTileOpensTheReports()
+        OturumAc()
+        ' The program starts the default instance (My.Forms.AnaFrm): the password dialog shows that one's tiles.
+        Dim forms = GetType(AnaFrm).Assembly.GetType("P_POS.My.MyProject", True).GetProperty("Forms", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim f = DirectCast(forms.GetType().GetProperty("AnaFrm").GetValue(forms), AnaFrm)
+        Dim rapor As Rapor = Nothing
+        ' Its Load asks for the password (123456 of POS.sql); the report screen is closed by its own button.
+        Using t As New Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   For Each k In Application.OpenForms.OfType(Of QUALALIA.SifreGirisFrm).ToList()
+                                       k.KullaniciBilgileriniVer("123456")
+                                   Next
+                                   For Each k In Application.OpenForms.OfType(Of Rapor).Where(Function(x) x.Visible).ToList()
+                                       rapor = k
+                                       Tikla(k.CIKIS, True)
+                                   Next
+                               End Sub
+            t.Start()
+            Goster(f)
+            Try
+                Assert.True(f.Visible)
+                Assert.True(f.Tile_Control.Visible)
+                Tikla(f.Tile_Control.Controls.Cast(Of Control).First(Function(c) c.Text = f.RAPORLAR.Text), True)
+            Finally
+                t.Stop()
+                ' Disposed, not closed: its FormClosing ends the application.
+                f.Dispose()
+            End Try
         End Using
+        Assert.NotNull(rapor)
+        Assert.True(rapor.IsDisposed)
     End Sub
 
     <Fact>
