@@ -25,12 +25,12 @@ Public Class Cache
         ch.Remove(key)
     End Sub
 
-    Public Shared Sub RemoveIn(ByVal key As String)
+    Public Shared Sub RemoveIn(ByVal ParamArray keys As String())
         ' ToList copies the entries first, so removing while looping never changes what is being
         ' enumerated.
         For Each item In ch.ToList()
-            ' Case-sensitive substring match.
-            If item.Key.Contains(key) Then Remove(item.Key)
+            ' Case-sensitive substring match, against each key given.
+            If keys.Any(Function(key) item.Key.Contains(key)) Then Remove(item.Key)
         Next
     End Sub
 

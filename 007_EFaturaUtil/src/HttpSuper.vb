@@ -74,6 +74,22 @@ Public Class HttpSuper
         Return Post(Of AdisyonSendResult)("adisyon/send", body, gonderici.FaturaKullaniciAdi, gonderici.FaturaSifre, gonderici.VergiNumarasi)
     End Function
 
+    ''' <summary>A producer receipt (e-müstahsil) goes with the e-invoice account; erpReferenceId is the receipt id.</summary>
+    Public Function MustahsilSend(gonderici As GondericiInfo, xml As XmlDonus) As MustahsilSendResult
+        Dim body As New MustahsilSendResponse With {
+            .erpReferenceId = xml.FisId.ToString(),
+            .documentIdPrefix = xml.Prefix,
+            .documentData = Base64(xml.Xml)
+        }
+        Return Post(Of MustahsilSendResult)("mustahsil/send", body, gonderici.FaturaKullaniciAdi, gonderici.FaturaSifre, gonderici.VergiNumarasi)
+    End Function
+
+    ''' <summary>The producer receipt of the uid as JSON (eProducersReceipt filled), without its binary data.</summary>
+    Public Function MustahsilGet(gonderici As GondericiInfo, uid As String) As MustahsilGetResult
+        Dim body As New MustahsilGetResponse(uid, "JSON_FORMAT") With {.includeDocumentBinaryData = False}
+        Return Post(Of MustahsilGetResult)("mustahsil/get", body, gonderici.FaturaKullaniciAdi, gonderici.FaturaSifre, gonderici.VergiNumarasi)
+    End Function
+
     Public Function InvoiceGetStatus(gonderici As GondericiInfo, uuidList As List(Of String)) As InvoiceGetStatusResult
         Return Post(Of InvoiceGetStatusResult)("invoice/status", New ArchiveGetStatusResponse(uuidList), gonderici.FaturaKullaniciAdi, gonderici.FaturaSifre, gonderici.VergiNumarasi)
     End Function

@@ -68,6 +68,31 @@ Public Class Xml
     End Function
 
     ''' <summary>
+    ''' The producer receipt (e-müstahsil) as a UBL CreditNote (profile EARSIVBELGE, type
+    ''' MUSTAHSILMAKBUZ): the producer, the receipt's customer, is the supplier.
+    ''' </summary>
+    Public Function GetXmlMustahsil() As XmlDonus
+        Dim b = GetBelge()
+        Dim doviz = If(String.IsNullOrWhiteSpace(b.DovizAd), "TRY", b.DovizAd)
+        Dim root As New XElement(CreditNoteNs + "CreditNote",
+            Ortak(b.Uid, "EARSIVBELGE", b.GetDateString(), Saat(b.GetTimeString())),
+            New XElement(Cbc + "CreditNoteTypeCode", "MUSTAHSILMAKBUZ"),
+            If(String.IsNullOrWhiteSpace(b.Aciklama), Nothing, New XElement(Cbc + "Note", b.Aciklama)),
+            New XElement(Cbc + "DocumentCurrencyCode", doviz),
+            New XElement(Cbc + "LineCountNumeric", b.Satirlar.Count),
+            New XElement(Cac + "AccountingSupplierParty", Taraf(b.Alici.VergiNo, b.Alici.Adi, b.Alici.Adress, b.Alici.Ilce, b.Alici.Il, b.VergiDairesi)),
+            New XElement(Cac + "AccountingCustomerParty", Taraf(_gonderici.VergiNumarasi, _gonderici.Ad, _gonderici.Adres, _gonderici.Ilce, _gonderici.Il, _gonderici.VergiDairesi)),
+            Toplamlar(b.LineExtensionAmount, b.TaxExclusiveAmount, b.TaxInclusiveAmount, b.AllowanceTotalAmount, b.PayableAmount, doviz),
+            b.Satirlar.Select(Function(s, i) New XElement(Cac + "CreditNoteLine",
+                New XElement(Cbc + "ID", i + 1),
+                New XElement(Cbc + "CreditedQuantity", New XAttribute("unitCode", Birim(s.StokBirimAd)), Tutar(s.MiktarFis)),
+                Para("LineExtensionAmount", s.Tutar, doviz),
+                New XElement(Cac + "Item", New XElement(Cbc + "Name", s.Ad)),
+                New XElement(Cac + "Price", Para("PriceAmount", s.Fiyat, doviz)))))
+        Return Donus(root, b.Uid, b.GetDateString(), b.Email, b.Alici.VergiNo, Enumlar.BelgeTipi.E_MUSTAHSIL)
+    End Function
+
+    ''' <summary>
     ''' The voucher as a UBL CreditNote (profile EARSIVBELGE, type GIDERPUSULASI) in its ETTN; the
     ''' seller is the customer the goods were bought from.
     ''' </summary>

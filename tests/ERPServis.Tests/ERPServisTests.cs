@@ -39,7 +39,10 @@ namespace ERPServis.Tests
                 string body;
                 using (var r = new StreamReader(ctx.Request.InputStream, Encoding.UTF8)) body = r.ReadToEnd();
                 Requests.Enqueue(new KeyValuePair<string, string>(ctx.Request.Url.PathAndQuery, body));
-                byte[] answer = Encoding.UTF8.GetBytes(ctx.Request.Url.AbsolutePath == "/ip" ? "<html><body>Current IP Address: 10.20.30.40</body></html>" : "OK");
+                var path = ctx.Request.Url.AbsolutePath;
+                byte[] answer = Encoding.UTF8.GetBytes(path == "/ip" ? "<html><body>Current IP Address: 10.20.30.40</body></html>"
+                    : path == "/auth/login" ? "{\"isSuccessed\":true,\"accessToken\":\"t1\"}"
+                    : path == "/mustahsil/get" ? "{\"status\":\"ACCEPTED\",\"statusEnumValue\":3}" : "OK");
                 ctx.Response.OutputStream.Write(answer, 0, answer.Length);
                 ctx.Response.Close();
             }
@@ -175,6 +178,57 @@ namespace ERPServis.Tests
             var json = JObject.Parse(web.BodyOf("/paket1/Classes/Data/veri.php"));
             Assert.Equal("DELETE FROM stok_miktar WHERE barkod_id=5 and lokasyon=2", (string)json["Sql"]);
             Assert.Equal("QR-1", (string)json["QrCode"]);
+        }
+
+        /// <summary>The e-document library on a database of the SQL Server stand-in (127.0.0.1,1433).</summary>
+        [Fact]
+        public void EDocuments_SenderFromEbelgeChoosesTheIntegratorClient()
+        {
+            const string sunucu = "Data Source=127.0.0.1,1433;User ID=sa;Password=Erp.12345;Initial Catalog=";
+            Action<string, string[]> calistir = (katalog, komutlar) =>
+            {
+                using (var c = new System.Data.SqlClient.SqlConnection(sunucu + katalog))
+                {
+                    c.Open();
+                    foreach (var k in komutlar) using (var cmd = new System.Data.SqlClient.SqlCommand(k, c)) cmd.ExecuteNonQuery();
+                }
+            };
+            calistir("master", new[] { "IF DB_ID('ERPSERVIS_EBELGE') IS NOT NULL DROP DATABASE ERPSERVIS_EBELGE", "CREATE DATABASE ERPSERVIS_EBELGE" });
+            calistir("ERPSERVIS_EBELGE", new[] {
+                "CREATE TABLE EBELGE (ID BIGINT, LOKASYON BIGINT, AD NVARCHAR(50), VERGI_NUMARASI NVARCHAR(11), ENTEGRATOR INT, E_FATURA BIT, FATURA_FIRMA_KODU NVARCHAR(20), FATURA_KULLANICI_ADI NVARCHAR(20), FATURA_SIFRE NVARCHAR(20))",
+                "INSERT INTO EBELGE VALUES (1, 0, N'Firma', N'1234567890', 7, 1, N'FK1', N'kul', N'sif')",
+                "CREATE TABLE EBELGE_FIRMA_ADRES (ADRES NVARCHAR(50), IL NVARCHAR(20), ILCE NVARCHAR(20))",
+                "INSERT INTO EBELGE_FIRMA_ADRES VALUES (N'Cad. 1', N'Ankara', N'Cankaya')",
+                "CREATE TABLE E_FATURA_SERILERI (SERI NVARCHAR(3), FK_EBELGE_TIPI INT, LOKASYON BIGINT)",
+                "INSERT INTO E_FATURA_SERILERI VALUES (N'ARS', 2, 0), (N'MUS', 4, 0)",
+                "CREATE TABLE FIS (ID BIGINT, E_FATURA_GIDIS_KODU NVARCHAR(50), BELGENO NVARCHAR(16), E_FATURA_GIDIS_ZAMANI DATETIME)",
+                "INSERT INTO FIS (ID) VALUES (5)" });
+            var conn = sunucu + "ERPSERVIS_EBELGE";
+
+            EFatura.Sabitler.Start(conn, "ADMIN");
+            Assert.True(EFatura.Sabitler.EConsts.Fatura && EFatura.Sabitler.EConsts.Arsiv);
+            Assert.Equal("FK1", EFatura.EbelgeConsts.GetInstance.FirmaKodu);
+            Assert.Equal("Ankara", EFatura.Sabitler.Gonderici.Il);
+            Assert.Equal("ARS", EFatura.Sabitler.Gonderici.ArsivSerileri.Single());
+            var fatura = new EFatura.FactoryEFatura().Instance();
+            Assert.Equal(0, fatura.GetStatus(5, ""));
+            Assert.Equal(1, fatura.GetStatus(5, "uuid-1"));
+            // a receipt whose data cannot be read goes nowhere and stays unstamped
+            var donus = fatura.SendEArsiv(5, 4, "FK1");
+            Assert.Equal(-1, donus.ErrorCode);
+            Assert.Equal("", donus.BelgeNo);
+            Assert.DoesNotContain(web.Requests, r => r.Key.StartsWith("/archive/send"));
+            var mustahsil = new EFatura.FactoryMustahsil().instance();
+            Assert.Equal("", mustahsil.GetStatus(5, ""));
+            Assert.Equal("3", mustahsil.GetStatus(5, "uuid-1"));
+            Assert.Contains("uuid-1", web.BodyOf("/mustahsil/get"));
+
+            calistir("ERPSERVIS_EBELGE", new[] { "UPDATE EBELGE SET ENTEGRATOR=1" });
+            EFatura.Sabitler.Start(conn, "ADMIN");
+            Assert.Null(new EFatura.FactoryEFatura().Instance());
+            calistir("ERPSERVIS_EBELGE", new[] { "UPDATE EBELGE SET E_FATURA=0" });
+            EFatura.Sabitler.Start(conn, "ADMIN");
+            Assert.False(EFatura.Sabitler.EConsts.Fatura || EFatura.Sabitler.EConsts.Irsaliye);
         }
 
         [Fact]
