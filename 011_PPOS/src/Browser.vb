@@ -147,7 +147,7 @@ Partial Public Class Browser
 
         'convert string to byte
         Dim postByte As Byte() = Encoding.UTF8.GetBytes(json)
-        Dim request As WebRequest = WebRequest.Create("https://alisverisservis.tekkart.com.tr/Service1.svc/" & fonk)
+        Dim request As WebRequest = WebRequest.Create(System.Configuration.ConfigurationManager.AppSettings("TekkartUrl") & fonk)
         request.Method = "POST"
         ' ContentLength must be the UTF-8 byte count, not the string length, because names with
         ' non-ASCII letters take more bytes.

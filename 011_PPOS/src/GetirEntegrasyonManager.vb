@@ -29,9 +29,6 @@ Public Class GetirMenu
 End Class
 Module GetirPath
     Public Function GetGetirPath() As String
-        If (New Utility.GetirLooginInfo().appSecretKey.Trim = "YOUR_GETIR_DEVELOPMENT_APP_SECRET_KEY") Then
-            Return "https://food-external-api-gateway.development.getirapi.com"
-        End If
-        Return "https://food-external-api-gateway.getirapi.com"
+        Return Utility.GetirPath.GetGetirPath()
     End Function
 End Module

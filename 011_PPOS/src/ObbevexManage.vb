@@ -81,9 +81,9 @@ Public Class ObbevexManage : Implements IApiCari
             ' A numeric query such as "1234" is sent as _UYENO; any other text, such as a name, is
             ' sent as _ADSOYAD.
             If IsNumeric(value) Then
-                responStr = "https://webapi.uyeyonetim.org/STK/getObbevex?APIKEY=" & Key & "&" & "_UYENO=" & value
+                responStr = System.Configuration.ConfigurationManager.AppSettings("ObbevexUrl") & "?APIKEY=" & Key & "&" & "_UYENO=" & value
             Else
-                responStr = "https://webapi.uyeyonetim.org/STK/getObbevex?APIKEY=" & Key & "&" & "_ADSOYAD=" & value
+                responStr = System.Configuration.ConfigurationManager.AppSettings("ObbevexUrl") & "?APIKEY=" & Key & "&" & "_ADSOYAD=" & value
             End If
             Using client As HttpClient = New HttpClient
                 client.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
