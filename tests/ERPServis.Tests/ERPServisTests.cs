@@ -42,7 +42,8 @@ namespace ERPServis.Tests
                 var path = ctx.Request.Url.AbsolutePath;
                 byte[] answer = Encoding.UTF8.GetBytes(path == "/ip" ? "<html><body>Current IP Address: 10.20.30.40</body></html>"
                     : path == "/auth/login" ? "{\"isSuccessed\":true,\"accessToken\":\"t1\"}"
-                    : path == "/mustahsil/get" ? "{\"status\":\"ACCEPTED\",\"statusEnumValue\":3}" : "OK");
+                    : path == "/mustahsil/get" ? "{\"status\":\"ACCEPTED\",\"statusEnumValue\":3}"
+                    : path == "/archive/send" ? "{\"status\":\"success\",\"invoiceId\":\"ARS2026000000001\",\"invoiceUUID\":\"u-1\",\"documentUrl\":\"x\"}" : "OK");
                 ctx.Response.OutputStream.Write(answer, 0, answer.Length);
                 ctx.Response.Close();
             }
@@ -185,13 +186,15 @@ namespace ERPServis.Tests
         public void EDocuments_SenderFromEbelgeChoosesTheIntegratorClient()
         {
             const string sunucu = "Data Source=127.0.0.1,1433;User ID=sa;Password=Erp.12345;Initial Catalog=";
-            Action<string, string[]> calistir = (katalog, komutlar) =>
+            Func<string, string[], object> calistir = (katalog, komutlar) =>
             {
+                object son = null;
                 using (var c = new System.Data.SqlClient.SqlConnection(sunucu + katalog))
                 {
                     c.Open();
-                    foreach (var k in komutlar) using (var cmd = new System.Data.SqlClient.SqlCommand(k, c)) cmd.ExecuteNonQuery();
+                    foreach (var k in komutlar) using (var cmd = new System.Data.SqlClient.SqlCommand(k, c)) son = cmd.ExecuteScalar();
                 }
+                return son;
             };
             calistir("master", new[] { "IF DB_ID('ERPSERVIS_EBELGE') IS NOT NULL DROP DATABASE ERPSERVIS_EBELGE", "CREATE DATABASE ERPSERVIS_EBELGE" });
             calistir("ERPSERVIS_EBELGE", new[] {
@@ -222,6 +225,41 @@ namespace ERPServis.Tests
             Assert.Equal("", mustahsil.GetStatus(5, ""));
             Assert.Equal("3", mustahsil.GetStatus(5, "uuid-1"));
             Assert.Contains("uuid-1", web.BodyOf("/mustahsil/get"));
+
+            // with the receipt's data (procedures as Utility.Belge reads them) the e-archive document goes and is stamped
+            Func<string, string> bos = kolonlar => string.Join(", ", kolonlar.Split(' ').Select(k => "NULL AS " + k));
+            calistir("ERPSERVIS_EBELGE", new[] {
+                "CREATE TABLE FINANS (FIS BIGINT, BELGENO NVARCHAR(16))", "INSERT INTO FINANS (FIS) VALUES (5)",
+                "CREATE PROCEDURE E_FATURA_FIS @ID BIGINT AS SELECT CAST('2026-01-02 10:20:30' AS DATETIME) AS FIS_TARIHI, 100 AS SATIR_TOPLAM, 18 AS KDV_TOPLAM, 118 AS GENELTOPLAM, "
+                    + "N'' AS VERGI_MUAFIYET_KODU, NEWID() AS E_FATURA_GIDIS_KODU_GECICI, 4 AS FIS_BASIM_TIPI, 1 AS FIS_ALT_TIPI, " + bos("FIS_TURU CARI FIS_ISKONTO_ORAN FIS_ISKONTO_TOPLAM "
+                    + "SATIR_ISKONTO_TOPLAM TEFKIFAT_TOPLAM OTV_TOPLAM YUVARLAMA ARTTIRIM SATILDIGI_PAZAR_YERI ODEMEMNIN_YAPILDIGI_TARIH GONDERIM_TARIHI ACIKLAMA DOVIZ_AD_ID DOVIZ_AD "
+                    + "DOVIZ_KUR MUSTERI_AD ADRES ULKE EMAIL VERGI_NUMARASI VERGI_DAIRESI PASAPORT_NO PASAPORT_TARIHI SEVK_TARIHI KARGO_CARISI INTERNET_ODEME_SEKLI "
+                    + "INTERNET_ODEME_ACIKLAMASI IHRACAT_GONDERIM_SEKLI IHRACAT_TESLIM_SEKLI E_FATURA_BELGE_NO_GEICICI SGK_DOSYA_NO SGK_DONEM_BASLANGIC SGK_DONEM_BITIS"),
+                "CREATE PROCEDURE E_FATURA_FIS_DETAY @ID BIGINT AS SELECT 1 AS ID, N'Elma Sirkesi' AS AD, 2 AS MIKTAR_FIS, 50 AS FIYAT, 100 AS TUTAR, 18 AS TOPLAM_KDV, 18 AS KDV_TOPTAN, "
+                    + "N'C62' AS FK_STOK_BRIM_EFATURA, " + bos("STOK BARKOD KOD MIKTAR_BEDELSIZ DOVIZ_AD HESAPLANAN_TUTAR ISKONTO_HESAP MUHAFIYET_KODU MUAFIYET_ACIKLAMA TOPLAM_OTV "
+                    + "STOK_OTV_LISTE_KOD STOK_OTV_LISTE_AD TOPLAM_TEVKIF TEVKIF TEVKIFAT_KODU TEVKIFAT_LISTE_ADI ACIKLAMA GTIPNO KUR STOK_BIRIM_AD ISKONTO YEREL_FIYAT "
+                    + "TOPLAM_SATIR_ISKONTOSU TOPLAM_FIS_ISKONTOSU IKC_AD IKC_KOD IHRACAT_KAB_NO IHRACAT_KAB_ADET"),
+                "CREATE PROCEDURE E_FATURA_GET_SATICI_KODU @CARI BIGINT, @STOK BIGINT, @BARKOD NVARCHAR(50) AS SELECT N'S1'",
+                "CREATE PROCEDURE E_FATURA_SERI_NOLAR @FIS BIGINT, @FIS_DETAY BIGINT AS RETURN",
+                "CREATE PROCEDURE E_FATURA_CARI @ID BIGINT AS SELECT N'Deneme Market' AS AD, N'11111111111' AS VERGI_NUMARASI, 0 AS EFATURA, 0 AS EIRSALIYE, " + bos("ADRES ILCE IL "
+                    + "POSTA_KODU WEB TICARI_SICILNO MERSIS_NO KIMLIK_NO VERGI_DAIRESI TELEFON TELEFON_CEP FAX EMAIL ULKE TAPDK ODEMEYI_YAPACAK_VKN ODEMEYI_YAPACAK_KURUM "
+                    + "ODEMEYI_YAPACAK_KURUM_ILCE ODEMEYI_YAPACAK_KURUM_IL MUKELLEF_KODU MUKELLEF_ADI E_FATURA_TIP_ID"),
+                "CREATE PROCEDURE E_FATURA_FIS_VERGILER @ID BIGINT AS SELECT 18 AS KDV_TOPTAN, N'' AS MUHAFIYET_KODU, N'' AS MUAFIYET_ACIKLAMA, 18 AS TOPLAM_KDV, 100 AS TOPLAM_KDV_MATRAHI",
+                "CREATE PROCEDURE E_FATURA_IRSALIYE_BILGILERI @ID BIGINT AS RETURN",
+                "CREATE PROCEDURE E_FATURA_SIPARIS_BILGILERI @ID NVARCHAR(100) AS RETURN",
+                "CREATE PROCEDURE E_FATURA_FIS_ARAC_SATIS_BILGI @ID NVARCHAR(20) AS RETURN",
+                "CREATE PROCEDURE E_FATURA_FIS_YAZARKASA_BILGILERI @FIS BIGINT AS RETURN",
+                "CREATE FUNCTION RAKAMYAZIYA (@TUTAR DECIMAL(18,2), @TIP INT, @DOVIZ BIGINT) RETURNS NVARCHAR(100) AS BEGIN RETURN N'yüzonsekiz' END" });
+            donus = fatura.SendEArsiv(5, 4, "FK1");
+            Assert.Equal("ARS2026000000001", donus.BelgeNo);
+            Assert.Equal("u-1", donus.Uid);
+            var govde = JObject.Parse(web.BodyOf("/archive/send"));
+            Assert.Equal("ARS", (string)govde["invoiceIdPrefix"]);
+            var ubl = Encoding.UTF8.GetString(Convert.FromBase64String((string)govde["invoiceData"]));
+            Assert.Contains(">Elma Sirkesi</cbc:Name>", ubl);
+            Assert.Contains(">118.00</cbc:PayableAmount>", ubl);
+            Assert.Equal("ARS2026000000001|u-1|ARS2026000000001", calistir("ERPSERVIS_EBELGE", new[] {
+                "SELECT F.BELGENO + '|' + F.E_FATURA_GIDIS_KODU + '|' + N.BELGENO FROM FIS F JOIN FINANS N ON N.FIS = F.ID WHERE F.ID = 5" }));
 
             calistir("ERPSERVIS_EBELGE", new[] { "UPDATE EBELGE SET ENTEGRATOR=1" });
             EFatura.Sabitler.Start(conn, "ADMIN");
