@@ -68,12 +68,11 @@ namespace ERPServis
                     foreach (ITask item in Basic.taskList)
                     {
                         Log.Add("Görevler Başlıyor DB: " + item.selectdb.Name + " , AD: " + item.Name, " Liste", "");
-                        // A finished .NET thread cannot be started again, so Start here throws;
-                        // the catch logs it and the loop goes on to the next cycle.
+                        // A finished .NET thread cannot be started again, so the task makes a new one.
                         if (item.taskThread.ThreadState == System.Threading.ThreadState.Stopped || item.taskThread.ThreadState == System.Threading.ThreadState.Aborted)
                         {
-                            item.taskThread.Abort();
-                            item.taskThread.Start();
+                            item.taskThread = null;
+                            item.Start();
                             Log.Add("Stop Task Restart", item.Name + " > " + item.selectdb.Name, "");
                         }
                     }

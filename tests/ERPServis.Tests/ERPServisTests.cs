@@ -71,7 +71,7 @@ namespace ERPServis.Tests
 
         static dbItem Db(string taskString)
         {
-            return new dbItem { Name = "ERP12", ConnectionString = "Data Source=127.0.0.1,1;Initial Catalog=ERP12;User ID=sa;Password=x", taskString = taskString };
+            return new dbItem { Name = "ERP12", ConnectionString = "Data Source=127.0.0.1,1;Initial Catalog=ERP12;User ID=sa;Password=x;Connect Timeout=1", taskString = taskString };
         }
 
         [Fact]
@@ -87,6 +87,20 @@ namespace ERPServis.Tests
             Call(new taskManager(), "taskCreate", new List<dbItem> { Db("34"), Db("267") });
             Assert.Equal(new[] { "taskErpBasicTask", "taskKasaCepteAcikFisler", "taskZenlenixMiktar", "taskErpBasicTask", "taskStatikIpGonder", "taskEIrsaliyeGonder", "taskEMustahsilGonder" },
                 Basic.taskList.Select(t => t.GetType().Name).ToArray());
+        }
+
+        [Fact]
+        public void TaskControl_RestartsATaskWhoseThreadEnded()
+        {
+            var task = new taskEFaturaGonder { selectdb = Db("5"), taskStop = true };
+            task.StartAsync();
+            var ended = task.taskThread;
+            Assert.True(ended.Join(10000));
+            Basic.taskList = new List<ITask> { task };
+            new Thread(() => Call(new taskManager(), "taskControlRun")) { IsBackground = true }.Start();
+            for (int i = 0; i < 100 && ReferenceEquals(task.taskThread, ended); i++) Thread.Sleep(100);
+            Assert.NotSame(ended, task.taskThread);
+            Assert.True(task.taskThread.Join(10000));
         }
 
         [Fact]
