@@ -12,7 +12,7 @@ namespace ERPServis.Tests
     /// <summary>The service's data access against the SQL Server stand-in on 127.0.0.1,1433 (catalog made fresh from master).</summary>
     public class DatabaseTests
     {
-        const string Sunucu = "Data Source=127.0.0.1,1433;User ID=sa;Password=Erp.12345;Initial Catalog=";
+        internal const string Sunucu = "Data Source=127.0.0.1,1433;User ID=sa;Password=Erp.12345;Initial Catalog=";
         static readonly Lazy<bool> Hazir = new Lazy<bool>(() =>
         {
             Calistir("master", "IF DB_ID('ERPSERVIS_TEST') IS NOT NULL DROP DATABASE ERPSERVIS_TEST", "CREATE DATABASE ERPSERVIS_TEST");
@@ -20,13 +20,16 @@ namespace ERPServis.Tests
         });
         static readonly dbItem Db = new dbItem { Name = "ERPSERVIS_TEST", ConnectionString = Sunucu + "ERPSERVIS_TEST" };
 
-        static void Calistir(string katalog, params string[] komutlar)
+        /// <summary>Runs the commands on the catalog; gives the first value of the last one.</summary>
+        internal static object Calistir(string katalog, params string[] komutlar)
         {
+            object son = null;
             using (var c = new SqlConnection(Sunucu + katalog))
             {
                 c.Open();
-                foreach (var k in komutlar) using (var cmd = new SqlCommand(k, c)) cmd.ExecuteNonQuery();
+                foreach (var k in komutlar) using (var cmd = new SqlCommand(k, c)) son = cmd.ExecuteScalar();
             }
+            return son;
         }
 
         [Fact]

@@ -199,17 +199,7 @@ namespace ERPServis.Tests
         [Fact]
         public void EDocuments_SenderFromEbelgeChoosesTheIntegratorClient()
         {
-            const string sunucu = "Data Source=127.0.0.1,1433;User ID=sa;Password=Erp.12345;Initial Catalog=";
-            Func<string, string[], object> calistir = (katalog, komutlar) =>
-            {
-                object son = null;
-                using (var c = new System.Data.SqlClient.SqlConnection(sunucu + katalog))
-                {
-                    c.Open();
-                    foreach (var k in komutlar) using (var cmd = new System.Data.SqlClient.SqlCommand(k, c)) son = cmd.ExecuteScalar();
-                }
-                return son;
-            };
+            Func<string, string[], object> calistir = DatabaseTests.Calistir;
             calistir("master", new[] { "IF DB_ID('ERPSERVIS_EBELGE') IS NOT NULL DROP DATABASE ERPSERVIS_EBELGE", "CREATE DATABASE ERPSERVIS_EBELGE" });
             calistir("ERPSERVIS_EBELGE", new[] {
                 "CREATE TABLE EBELGE (ID BIGINT, LOKASYON BIGINT, AD NVARCHAR(50), VERGI_NUMARASI NVARCHAR(11), ENTEGRATOR INT, E_FATURA BIT, FATURA_FIRMA_KODU NVARCHAR(20), FATURA_KULLANICI_ADI NVARCHAR(20), FATURA_SIFRE NVARCHAR(20))",
@@ -220,7 +210,7 @@ namespace ERPServis.Tests
                 "INSERT INTO E_FATURA_SERILERI VALUES (N'ARS', 2, 0), (N'MUS', 4, 0)",
                 "CREATE TABLE FIS (ID BIGINT, E_FATURA_GIDIS_KODU NVARCHAR(50), BELGENO NVARCHAR(16), E_FATURA_GIDIS_ZAMANI DATETIME)",
                 "INSERT INTO FIS (ID) VALUES (5)" });
-            var conn = sunucu + "ERPSERVIS_EBELGE";
+            var conn = DatabaseTests.Sunucu + "ERPSERVIS_EBELGE";
 
             EFatura.Sabitler.Start(conn, "ADMIN");
             Assert.True(EFatura.Sabitler.EConsts.Fatura && EFatura.Sabitler.EConsts.Arsiv);
