@@ -110,7 +110,7 @@ namespace ErpKurulumArac
                     {
                         if (!kol.EndsWith("(")) { kol += ","; }
                         kol += SKOL.ColumnName;
-                        if (DR[SKOL.ColumnName] == null)
+                        if (DR.IsNull(SKOL.ColumnName))
                         {
                             if (!values.EndsWith("(")) { values += ","; }
                             values += "null";
@@ -428,6 +428,7 @@ namespace ErpKurulumArac
                     int birimId = yeniBirimSunucu(BirimAd);
                     yeniBirimLocal(birimId, BirimAd);
                     DataLayer.SQLCalistir("UPDATE POS_GECICI_DETAY SET STOK_BIRIM=" + birimId.ToString() + " WHERE STOK_BIRIM=" + stokBirim.ToString(), EzLocal);
+                    stokBirim = birimId;
                 }
 
 

@@ -8,7 +8,7 @@ Public Class BurdanbiSend
 
 
     Public Shared Async Function SendProduct(body As List(Of BurdanbiUrun)) As Task(Of ResultBurdanbi)
-        Dim Url As String = "https://" & BiLogin.GetInstance.Login.api & "/api/satis/urunkart"
+        Dim Url As String = If(InStr(BiLogin.GetInstance.Login.api, "://") > 0, BiLogin.GetInstance.Login.api.TrimEnd("/"c), "https://" & BiLogin.GetInstance.Login.api) & "/api/satis/urunkart"
         ' A Nothing or empty list fails at once, without logging in or calling the API.
         If IsNothing(body) OrElse body.Count = 0 Then
             Dim Log As New ResultBurdanbi("Liste bos Send product")
@@ -21,7 +21,7 @@ Public Class BurdanbiSend
         Return result
     End Function
     Public Shared Async Function SendStock(body As List(Of BurdanbiStokMiktar)) As Task(Of ResultBurdanbi)
-        Dim Url As String = "https://" & BiLogin.GetInstance.Login.api & "/api/satis/rafmiktar"
+        Dim Url As String = If(InStr(BiLogin.GetInstance.Login.api, "://") > 0, BiLogin.GetInstance.Login.api.TrimEnd("/"c), "https://" & BiLogin.GetInstance.Login.api) & "/api/satis/rafmiktar"
         If IsNothing(body) OrElse body.Count = 0 Then
             Dim Log As New ResultBurdanbi("Liste Bos SendStock")
             Return Log

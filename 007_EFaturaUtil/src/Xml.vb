@@ -62,7 +62,7 @@ Public Class Xml
             New XElement(Cac + "DeliveryCustomerParty", Taraf(b.Alici.VergiNo, b.Alici.Adi, b.Alici.Adress, b.Alici.Ilce, b.Alici.Il, b.VergiDairesi)),
             b.Satirlar.Select(Function(s, i) New XElement(Cac + "DespatchLine",
                 New XElement(Cbc + "ID", i + 1),
-                New XElement(Cbc + "DeliveredQuantity", New XAttribute("unitCode", Birim(s.StokBirimAd)), Tutar(s.MiktarFis)),
+                New XElement(Cbc + "DeliveredQuantity", New XAttribute("unitCode", Birim(s.StokBrimListeAd)), Tutar(s.MiktarFis)),
                 New XElement(Cac + "Item", New XElement(Cbc + "Name", s.Ad)))))
         Return Donus(root, b.Uid, b.GetDateString(), b.Email, b.Alici.VergiNo, Enumlar.BelgeTipi.E_IRSALIYE)
     End Function
@@ -85,7 +85,7 @@ Public Class Xml
             Toplamlar(b.LineExtensionAmount, b.TaxExclusiveAmount, b.TaxInclusiveAmount, b.AllowanceTotalAmount, b.PayableAmount, doviz),
             b.Satirlar.Select(Function(s, i) New XElement(Cac + "CreditNoteLine",
                 New XElement(Cbc + "ID", i + 1),
-                New XElement(Cbc + "CreditedQuantity", New XAttribute("unitCode", Birim(s.StokBirimAd)), Tutar(s.MiktarFis)),
+                New XElement(Cbc + "CreditedQuantity", New XAttribute("unitCode", Birim(s.StokBrimListeAd)), Tutar(s.MiktarFis)),
                 Para("LineExtensionAmount", s.Tutar, doviz),
                 New XElement(Cac + "Item", New XElement(Cbc + "Name", s.Ad)),
                 New XElement(Cac + "Price", Para("PriceAmount", s.Fiyat, doviz)))))
@@ -131,6 +131,7 @@ Public Class Xml
             Ortak(b.Uid, profil, b.GetDateString(), Saat(b.GetTimeString())),
             New XElement(Cbc + "InvoiceTypeCode", "SATIS"),
             If(String.IsNullOrWhiteSpace(b.Aciklama), Nothing, New XElement(Cbc + "Note", b.Aciklama)),
+            If(String.IsNullOrWhiteSpace(b.Yaziyla), Nothing, New XElement(Cbc + "Note", b.Yaziyla)),
             New XElement(Cbc + "DocumentCurrencyCode", doviz),
             New XElement(Cbc + "LineCountNumeric", b.Satirlar.Count),
             New XElement(Cac + "AccountingSupplierParty", Taraf(_gonderici.VergiNumarasi, _gonderici.Ad, _gonderici.Adres, _gonderici.Ilce, _gonderici.Il, _gonderici.VergiDairesi)),
@@ -139,7 +140,7 @@ Public Class Xml
             Toplamlar(b.LineExtensionAmount, b.TaxExclusiveAmount, b.TaxInclusiveAmount, b.AllowanceTotalAmount, b.PayableAmount, doviz),
             b.Satirlar.Select(Function(s, i) New XElement(Cac + "InvoiceLine",
                 New XElement(Cbc + "ID", i + 1),
-                New XElement(Cbc + "InvoicedQuantity", New XAttribute("unitCode", Birim(s.StokBirimAd)), Tutar(s.MiktarFis)),
+                New XElement(Cbc + "InvoicedQuantity", New XAttribute("unitCode", Birim(s.StokBrimListeAd)), Tutar(s.MiktarFis)),
                 Para("LineExtensionAmount", s.Tutar, doviz),
                 New XElement(Cac + "TaxTotal", Para("TaxAmount", s.ToplamKdv, doviz)),
                 New XElement(Cac + "Item", New XElement(Cbc + "Name", s.Ad)),

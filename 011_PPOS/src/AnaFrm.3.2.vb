@@ -205,10 +205,8 @@ Partial Public Class AnaFrm
 
     Public Shared Function GetServerTime() As DateTime
         Dim serverTime As Date = DateTime.Now
-        ' Servers are tried in list order, and the first healthy reply is returned.
-        Dim timeServers() As String = {"time-c.nist.gov", "time-d.nist.gov", "nist1-macon.macon.ga.us", "wolfnisttime.com", "nist.netservicesgroup.com",
-                                       "nisttime.carsoncity.k12.mi.us", "nist1-lnk.binary.net", "wwv.nist.gov", "time.nist.gov",
-                                       "utcnist.colorado.edu", "utcnist2.colorado.edu", "nist-time-server.eoni.com", "nist-time-server.eoni.com"}
+        ' Servers (the ZamanSunuculari setting, comma separated) are tried in list order, and the first healthy reply is returned.
+        Dim timeServers() As String = System.Configuration.ConfigurationManager.AppSettings("ZamanSunuculari").Split(","c)
         For Each server As String In timeServers
             Try
                 Dim timeResponse As String = System.String.Empty

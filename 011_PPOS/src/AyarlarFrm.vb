@@ -32,7 +32,7 @@ Partial Public Class AyarlarFrm
         CEKMECE_COM.Properties.Items.Clear()
         GrupSecici()
         BolumSecici()
-        For Each p In portlar
+        For Each p As String In portlar
             GOSTERGE_PORTU.Properties.Items.Add(p.ToString)
             TERAZI_COM_TXT.Properties.Items.Add(p.ToString)
             CEKMECE_COM.Properties.Items.Add(p.ToString)

@@ -1,8 +1,8 @@
 ''' <summary>
 ''' Cash-desk finance entry: FinansTipi 0 is a collection from the chosen card into the user's cash
 ''' desk (finance type 1), 1 a payment and 2 an expense, both out of the cash desk to the card
-''' (finance type 2). KAYDET sends one FINANS header and its FINANS_DETAY row to the server the way
-''' FinansKapat does. The caller sets ISLEM_TIPI's text and colour, and may preset KartIdTxt.
+''' (finance type 2). KAYDET records it on this PC for FinansKapat to post to the server. The caller sets
+''' ISLEM_TIPI's text and colour, and may preset KartIdTxt.
 ''' </summary>
 Public Class FinasFrm
 
@@ -27,22 +27,23 @@ Public Class FinasFrm
         End If
         Dim tarih = Date.Now
         Dim kasa = Sabitler.KullaniciKasasi
+        ' The entry is a closed receipt of order type 4, 5 or 6 with its amount as a payment row, as the report screen
+        ' lists and deletes it; FinansKapat posts it to the server (an expense's card goes in CARI_ADRES).
         Dim al As New ArrayList From {
-            New Hashtable From {{"ID", 0}, {"PROJE", Sabitler.VarsayilanProje}, {"LOKASYON", Sabitler.Lokasyon}, {"KASA_AD", kasa},
-                                {"BELGENO", Sabitler.GetBelgeNo(0)}, {"FIS", 0}, {"TARIH", tarih}, {"IS", "S"}, {"TABLO", "FINANS"}},
-            New Hashtable From {{"ID", 0}, {"FINANS", "FOREGEN_KEY"}, {"DOVIZ_AD", Sabitler.DovizAdId}, {"KUR", 1},
-                                {"FINANS_ISLEM_TURU", If(FinansTipi = 0, 1, 2)},
-                                {"KART_ALACAKLI", If(FinansTipi = 0, kart, kasa)},
-                                {"KART_BORCLU", If(FinansTipi = 0, kasa, kart)},
-                                {"VADE_TARIHI", tarih}, {"TUTAR", tutar_}, {"SECIM", 0}, {"FIS", 0},
-                                {"ACIKLAMA", "Pos " & ACIKLAMA_TXT.Text}, {"IS", "S"}, {"ISLEM_TARIHI", tarih},
-                                {"FK_PERSONEL", Sabitler.Kullanici}, {"YENIDEN_TAKSIT", 0}, {"TABLO", "FINANS_DETAY"}}}
-        Dim server = New ServerDataLayer
-        server.FinansLocalToServer(al)
-        If server.KayitDurumu.Hatavarmi Then
-            Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILA_MADI)
-            Exit Sub
-        End If
+            New Hashtable From {{"ID", 0}, {"PC_ID", Sabitler.PcId}, {"MASA", 0}, {"CARI", kart}, {"CARI_ADRES", If(FinansTipi = 2, kart, 0)},
+                                {"KAPANDI", 1}, {"TARIH", tarih}, {"KAPANIS_TARIHI", tarih}, {"LOKASYON", Sabitler.Lokasyon},
+                                {"POS_SIPARIS_TIPI", 4 + FinansTipi}, {"GUN_NO", 0}, {"Z_NO", 0}, {"PERSONEL", Sabitler.Kullanici},
+                                {"NOTU", ACIKLAMA_TXT.Text}, {"TUTAR", tutar_}, {"IS", "S"}, {"TABLO", "POS_GECICI"}},
+            New Hashtable From {{"ID", 0}, {"POS_GECICI", "FOREGEN_KEY"}, {"KART_ID", kasa}, {"AD", Sabitler.SabitText.Nakit},
+                                {"DOVIZ_AD_ALACAK", Sabitler.DovizAdId}, {"KUR_ALACAK", 1}, {"ALACAK", tutar_},
+                                {"YEREL_BORC", tutar_}, {"IS", "S"}, {"TABLO", "POS_TAHSILATLAR"}}}
+        Using local As New LocalDataLayer
+            local.Save(al, "FINANS")
+            If local.KayitDurumu.Hatavarmi Then
+                Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILA_MADI)
+                Exit Sub
+            End If
+        End Using
         Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILDI)
         DialogResult = DialogResult.OK
         Close()

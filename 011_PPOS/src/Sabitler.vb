@@ -1029,7 +1029,7 @@ Module Sabitler
     ''' </summary>
     Public Sub AutoCompleteStringCollection_txte_bagla(ByRef text As TextEdit, ByVal hangiKarta As AutoCompleteStringCollection)
         Try
-            CType(text.MaskBox, TextBox).AutoCompleteCustomSource.Clear()
+            If CType(text.MaskBox, TextBox).AutoCompleteCustomSource IsNot hangiKarta Then CType(text.MaskBox, TextBox).AutoCompleteCustomSource.Clear()
             CType(text.MaskBox, TextBox).AutoCompleteCustomSource = hangiKarta
             CType(text.MaskBox, TextBox).AutoCompleteSource =
                 System.Windows.Forms.AutoCompleteSource.CustomSource

@@ -666,7 +666,7 @@ Partial Public Class TahsilatFrm
                 hediyeCeki.ShowDialog()
                 ' The amount to collect is taken from the chosen voucher's value, even before the
                 ' caller checks the returned id.
-                txtTahsilatTutari.Text = hediyeCeki.HediyeCekiTutari.ToString
+                txtTahsilatTutari.Text = Sabitler.Yuvarla(hediyeCeki.HediyeCekiTutari).ToString
                 Return hediyeCeki.KullanilanHediyeCekiId
             End Using
         Else

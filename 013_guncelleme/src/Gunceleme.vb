@@ -326,6 +326,8 @@ Public Class Gunceleme
         exe = exe.Substring(1, (exe.Length - 7))
         c.Close()
 
+        ' Mono on Unix: "/" separates folders, and the arguments are split as a shell splits them (a backslash escapes).
+        If Path.DirectorySeparatorChar = "/"c Then WorkingDirectory = WorkingDirectory.Replace("\", "/") : filepath = Path.GetFullPath(filepath.Replace("\", "/"))
         Dim s = Convert.ToString((Convert.ToString(" X  ") & filepath & "  ") & WorkingDirectory)
         Dim oInfo As New ProcessStartInfo()
         oInfo.UseShellExecute = False
@@ -334,6 +336,7 @@ Public Class Gunceleme
         oInfo.CreateNoWindow = True
         oInfo.WindowStyle = ProcessWindowStyle.Hidden
         oInfo.WorkingDirectory = WorkingDirectory + Convert.ToString("\")
+        If Path.DirectorySeparatorChar = "/"c Then oInfo.WorkingDirectory = WorkingDirectory
 
         Dim proc As New Process()
         proc.StartInfo = oInfo

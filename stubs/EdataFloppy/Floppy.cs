@@ -215,9 +215,10 @@ namespace Edata.Floppy
             return Ok();
         }
 
-        /// <summary>An empty id asks for the last closed receipt, otherwise the named document.</summary>
-        public bool bGetLastReceiptStatus(string documentID, out int documentState, out int receiptType, out string outDocumentID, out int zNumber,
-            out int receiptNumber, out string receiptContent, out int receiptSubNumberToday, out int year, out int month, out int day,
+        /// <summary>An empty id asks for the last closed receipt, otherwise the named document. The device's Z and receipt
+        /// numbers of that receipt are the 8th and 9th out parameters, where both Profilo drivers read them.</summary>
+        public bool bGetLastReceiptStatus(string documentID, out int documentState, out int receiptType, out string outDocumentID, out int cardBankId,
+            out int actionCode, out string receiptContent, out int selectedPosNumber, out int zNumber, out int receiptNumber, out int orderNoInReceipt,
             out double totalReceiptAmount, out double forGibLloydRegistirationMoneyVat, out double diiigerLloydRegistirationMoneyVat,
             out double totalCash, out double totalCheck, out double totalCrdit, out List<SoldItemEntry> soldItems,
             out List<PaymentItemEntry> paymentItemEntries, out DateTime lastReceiptDateTime)
@@ -226,12 +227,12 @@ namespace Edata.Floppy
             documentState = doc?.State ?? 0;
             receiptType = doc == null ? 0 : (int)doc.Type;
             outDocumentID = doc?.Id ?? "";
+            cardBankId = 0; actionCode = 0; selectedPosNumber = 0;
             zNumber = _zNumber;
             receiptNumber = doc?.ReceiptNumber ?? 0;
+            orderNoInReceipt = receiptNumber;
             receiptContent = doc == null ? "" : Converter.strStrToHexString(doc.Id);
-            receiptSubNumberToday = receiptNumber;
             lastReceiptDateTime = doc?.Date ?? DateTime.MinValue;
-            year = lastReceiptDateTime.Year; month = lastReceiptDateTime.Month; day = lastReceiptDateTime.Day;
             totalReceiptAmount = doc == null ? 0 : Total(doc);
             forGibLloydRegistirationMoneyVat = 0;
             diiigerLloydRegistirationMoneyVat = 0;

@@ -1,6 +1,6 @@
 // Stand-in for FastReport's Report class (outside library, not served): loads a report design
-// (.frx XML, from a file, a string or base64) and keeps its connections, parameters, pages and the
-// data the code registers. Prepare renders the design as plain text lines: every text object with
+// (.frx XML, from a file, a string or base64) and keeps its connections, parameters, data sources, pages and
+// the data the code registers. Prepare renders the design as plain text lines: every text object with
 // its [Parameter] and [Source.Column] references filled in, a data band repeated once per row of
 // its registered data source. Print writes that text to a spool file named after the printer,
 // Export hands it to an export. No layout engine, no real printer.
@@ -56,6 +56,7 @@ namespace FastReport
             IsPrepared = false;
             Dictionary.Connections.Clear();
             Dictionary.Parameters.Clear();
+            Dictionary.DataSources.Clear();
             Pages.Clear();
             foreach (XmlElement el in doc.GetElementsByTagName("*"))
             {
@@ -63,6 +64,10 @@ namespace FastReport
                     Dictionary.Connections.Add(new Data.MsSqlDataConnection { Name = el.GetAttribute("Name"), ConnectionString = el.GetAttribute("ConnectionString") });
                 else if (el.LocalName == "Parameter" && el.HasAttribute("Name"))
                     Dictionary.Parameters.Add(new Data.Parameter { Name = el.GetAttribute("Name"), Expression = el.GetAttribute("Expression") });
+                else if (el.LocalName == "TableDataSource" && el.HasAttribute("Name"))
+                    // A data source the design uses: the data registered under its name fills it.
+                    Dictionary.DataSources.Add(new Data.TableDataSource { Name = el.GetAttribute("Name"),
+                        Alias = el.HasAttribute("Alias") ? el.GetAttribute("Alias") : el.GetAttribute("Name"), Enabled = el.GetAttribute("Enabled") != "false" });
                 else if (el.LocalName == "ReportPage")
                     Pages.Add(new ReportPage { Name = el.GetAttribute("Name"), Element = el });
             }
@@ -97,6 +102,7 @@ namespace FastReport
             var ds = Dictionary.DataSources.FirstOrDefault(d => string.Equals(d.Name, name, StringComparison.OrdinalIgnoreCase));
             if (ds == null) Dictionary.DataSources.Add(ds = new Data.TableDataSource { Name = name, Alias = name });
             ds.Table = data;
+            IsPrepared = false;   // the next Print or Show prepares with this data
         }
 
         public Data.DataSourceBase GetDataSource(string alias)

@@ -101,7 +101,7 @@ namespace GMPSmartDLLNet
     public enum EItemSubType { PERCENT = 1 }
     public enum EItemUnitTypes { ITEM_NUMBER = 0, ITEM_KG = 1, ITEM_LT = 2 }
     public enum ECurrency { CURRENCY_TL = 949 }
-    public enum TTicketResponseCommandTypes { CMD_ATTRIBUTES_TLV = 1 }
+    public enum TTicketResponseCommandTypes { CMD_ATTRIBUTES_TLV = 0xFF8A89 }
 
     public class ST_ECHO
     {
@@ -291,13 +291,13 @@ namespace GMPSmartDLLNet
 {
     public enum TSetType : uint
     {
-        CMD_MULTIPLE_ITEM_SALE_TO_OPEN_TICKET_TLV = 0x2001,
-        CMD_MULTIPLE_ITEM_SALE_TO_OPEN_TICKET_HL_BASED_TLV = 0x2002
+        CMD_MULTIPLE_ITEM_SALE_TO_OPEN_TICKET_TLV = 0xFF8A89,
+        CMD_MULTIPLE_ITEM_SALE_TO_OPEN_TICKET_HL_BASED_TLV = 0xFF8B89
     }
 
     public enum TTicketRequestCommandTypes : uint
     {
-        CMD_MULTIPLE_TLV = 0x3001,
-        CMD_TICKET_MULTIPLE_HL_BASED_TLV = 0x3002
+        CMD_MULTIPLE_TLV = 0xFF8A80,
+        CMD_TICKET_MULTIPLE_HL_BASED_TLV = 0xFF8B80
     }
 }

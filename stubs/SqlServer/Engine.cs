@@ -265,6 +265,7 @@ public sealed partial class Session
                 rows = tables.Select(r => new object[] { r[0], Hash((string)r[0]), Hash((string)r[0]), 0L, 0L, 1L, (string)r[1] == "view" ? "V" : "U", (string)r[1] == "view" ? "V" : "U", (string)r[1] == "view" ? "VIEW" : "USER_TABLE", now, now, 0L, 0L, 0L })
                     .Concat(modules.Select(m => new object[] { m[0], Hash((string)m[0]), Hash((string)m[0]), m[2] == null ? 0L : Hash((string)m[2]), m[2] == null ? 0L : Hash((string)m[2]), 1L, m[1], m[1],
                         (string)m[1] switch { "P" => "SQL_STORED_PROCEDURE", "TR" => "SQL_TRIGGER", "FN" => "SQL_SCALAR_FUNCTION", _ => "VIEW" }, m[4], m[5], 0L, 0L, 1L }))
+                    .Concat(Rows("SELECT name, created FROM __tsql_sequences").Select(q => new object[] { q[0], Hash((string)q[0]), Hash((string)q[0]), 0L, 0L, 1L, "SO", "SO", "SEQUENCE_OBJECT", q[1], q[1], 0L, 0L, 1L }))
                     .Where(r => (string)r[6] != "V" || !modules.Any(m => ((string)m[0]).Equals((string)r[0], StringComparison.OrdinalIgnoreCase)) || r[12] is long)
                     .GroupBy(r => ((string)r[0]).ToLowerInvariant() + r[6]).Select(g => g.First()).ToList();
                 var only = key switch { "sys.tables" => "U", "sys.views" => "V", "sys.procedures" => "P", "sys.triggers" => "TR", _ => null };
@@ -310,6 +311,19 @@ public sealed partial class Session
             case "information_schema.views":
                 cols = "TABLE_CATALOG TEXT, TABLE_SCHEMA TEXT, TABLE_NAME TEXT COLLATE NOCASE, VIEW_DEFINITION TEXT";
                 rows = modules.Where(m => (string)m[1] == "V").Select(m => new object[] { Db, "dbo", m[0], m[3] }).ToList();
+                break;
+            case "sys.indexes":
+                // The tables' indexes; those that SQLite makes for a PRIMARY KEY or UNIQUE constraint count as the key's.
+                cols = "name TEXT COLLATE NOCASE, object_id INT, index_id INT, type INT, type_desc TEXT, is_unique BIT, is_primary_key BIT, is_unique_constraint BIT";
+                rows = Rows("SELECT name, tbl_name, sql FROM sqlite_master WHERE type = 'index' AND tbl_name NOT LIKE '\\_\\_tsql%' ESCAPE '\\'")
+                    .Select((r, i) => new object[] { r[0], Hash((string)r[1]), (long)i + 2, 2L, "NONCLUSTERED", r[2] == null || ((string)r[2]).StartsWith("CREATE UNIQUE", StringComparison.OrdinalIgnoreCase) ? 1L : 0L, r[2] == null ? 1L : 0L, 0L }).ToList();
+                break;
+            case "sys.foreign_keys": case "sys.foreign_key_columns": case "sys.stats":
+                // Foreign keys are not kept, and SQLite keeps no named statistics: these are empty.
+                cols = key == "sys.foreign_keys" ? "name TEXT COLLATE NOCASE, object_id INT, parent_object_id INT, referenced_object_id INT"
+                    : key == "sys.stats" ? "name TEXT COLLATE NOCASE, object_id INT, stats_id INT, auto_created BIT, user_created BIT"
+                    : "constraint_object_id INT, constraint_column_id INT, parent_object_id INT, parent_column_id INT, referenced_object_id INT, referenced_column_id INT";
+                rows = new();
                 break;
             default: throw new TsqlError(208, $"Invalid object name '{name}'.");
         }
@@ -361,6 +375,13 @@ public sealed partial class Session
             cols.Add((oc != null ? oc.Name : name.StartsWith("__c") ? "" : name, t));
         }
         return cols;
+    }
+
+    /// <summary>The column names of a query's result.</summary>
+    public List<string> ColumnNames(string sql, Dictionary<string, object> ps)
+    {
+        try { using var c = Cmd(sql, ps); using var r = c.ExecuteReader(); return Enumerable.Range(0, r.FieldCount).Select(r.GetName).ToList(); }
+        catch (SqliteException e) { throw Map(e); }
     }
 
     List<(string, SqlT)> Describe(string sql, Tr tr)
@@ -453,12 +474,12 @@ public sealed partial class Session
                         foreach (var r in rows) Exec(head + " VALUES (" + string.Join(", ", r.Select((_, k) => "@r" + k)) + ")", r.Select((v, k) => (v, k)).ToDictionary(p => "@r" + p.k, p => p.v));
                         RowCount = rows.Count; Done(f, true, rows.Count); break;
                     }
-                    var sql = tr.Insert(i.InsertSpecification, out _);
+                    var sql = tr.With(i.WithCtesAndXmlNamespaces) + tr.Insert(i.InsertSpecification, out _);
                     if (i.InsertSpecification.OutputClause != null) { RowCount = SendQuery(sql, tr, f); break; }
                     RowCount = Exec(sql, tr.Params); Done(f, true, RowCount); break;
                 }
-            case UpdateStatement u: { var tr = new Tr(this, f); var sql = tr.Update(u.UpdateSpecification, out _); RowCount = u.UpdateSpecification.OutputClause != null ? SendQuery(sql, tr, f) : Exec(sql, tr.Params); if (u.UpdateSpecification.OutputClause == null) Done(f, true, RowCount); break; }
-            case DeleteStatement d: { var tr = new Tr(this, f); var sql = tr.Delete(d.DeleteSpecification, out _); RowCount = Exec(sql, tr.Params); Done(f, true, RowCount); break; }
+            case UpdateStatement u: { var tr = new Tr(this, f); var sql = tr.With(u.WithCtesAndXmlNamespaces) + tr.Update(u.UpdateSpecification, out _); RowCount = u.UpdateSpecification.OutputClause != null ? SendQuery(sql, tr, f) : Exec(sql, tr.Params); if (u.UpdateSpecification.OutputClause == null) Done(f, true, RowCount); break; }
+            case DeleteStatement d: { var tr = new Tr(this, f); var sql = tr.With(d.WithCtesAndXmlNamespaces) + tr.Delete(d.DeleteSpecification, out _); RowCount = Exec(sql, tr.Params); Done(f, true, RowCount); break; }
             case TruncateTableStatement t: Exec("DELETE FROM " + new Tr(this, f).Table(t.TableName)); Done(f, false, 0); break;
             case CreateTableStatement ct:
                 {
@@ -501,7 +522,7 @@ public sealed partial class Session
             case ViewStatementBody v:
                 {
                     var name = Tr.Plain(v.SchemaObjectName); var tr = new Tr(this, f);
-                    var q = tr.Query(v.SelectStatement.QueryExpression);
+                    var q = tr.With(v.SelectStatement.WithCtesAndXmlNamespaces) + tr.Query(v.SelectStatement.QueryExpression);
                     bool alter = !(v is CreateViewStatement);
                     Exec("DROP VIEW IF EXISTS " + Tr.Q(name));
                     Exec("CREATE VIEW " + Tr.Q(name) + (v.Columns.Count > 0 ? " (" + string.Join(", ", v.Columns.Select(c => Tr.Q(c.Value))) + ")" : "") + " AS " + q, tr.Params.Count > 0 ? null : null);
@@ -622,10 +643,16 @@ public sealed partial class Session
                 }
             case AlterDatabaseStatement: case DbccStatement: case PredicateSetStatement { Options: not (SetOptions.NoCount or SetOptions.FmtOnly) }:
             case SetCommandStatement: case SetTransactionIsolationLevelStatement: case SetIdentityInsertStatement: case SetRowCountStatement:
-            case SecurityStatement: case SecurityStatementBody80: case UserStatement: case DropUserStatement: case CreateLoginStatement: case AlterLoginStatement: case DropLoginStatement:
+            case SecurityStatement: case SecurityStatementBody80: case UserStatement: case DropUserStatement: case AlterLoginStatement:
             case AlterTableAlterColumnStatement: case AlterTableConstraintModificationStatement: case AlterTableTriggerModificationStatement:
             case WaitForStatement: case CheckpointStatement: case SetStatisticsStatement: case UpdateStatisticsStatement: case AlterIndexStatement:
                 if (st is DbccStatement dbcc && dbcc.Command == DbccCommand.CheckDB) Out.Error(0, "CHECKDB found 0 allocation errors and 0 consistency errors in database.", 0, "", 1, true);
+                Done(f, false, 0); break;
+            case CreateLoginStatement cl:
+                if (Srv.Logins.ContainsKey(cl.Name.Value)) throw new TsqlError(15025, $"The server principal '{cl.Name.Value}' already exists.");
+                Srv.Logins[cl.Name.Value] = (cl.Source as PasswordCreateLoginSource)?.Password is Literal pw ? Values.Text(Eval(pw, f)) : ""; Done(f, false, 0); break;
+            case DropLoginStatement dl:
+                if (!Srv.Logins.Remove(dl.Name.Value)) throw new TsqlError(15151, $"Cannot drop the login '{dl.Name.Value}', because it does not exist or you do not have permission.");
                 Done(f, false, 0); break;
             case PredicateSetStatement ps:
                 if (ps.Options.HasFlag(SetOptions.NoCount)) NoCount = ps.IsOn;
@@ -637,7 +664,9 @@ public sealed partial class Session
                     var file = Srv.File(name) ?? throw new TsqlError(911, $"Database '{name}' does not exist.");
                     foreach (var dev in bk.Devices)
                     {
+                        // A Windows path names this machine's disk as MONO_IOMAP maps it: the drive letter dropped, '\\' as '/'.
                         var path = Values.Text(Eval(dev.PhysicalDevice, f)).Replace('\\', '/');
+                        if (path.Length > 2 && path[1] == ':' && path[2] == '/') path = path[2..];
                         if (Path.GetDirectoryName(path) is string dir && dir != "") Directory.CreateDirectory(dir);
                         if (name.Equals(Db, StringComparison.OrdinalIgnoreCase)) Exec("VACUUM INTO @p", new() { ["@p"] = path + ".tmp" });
                         else { using var o = Server.Open(file); using var cmd = o.CreateCommand(); cmd.CommandText = "VACUUM INTO $p"; cmd.Parameters.AddWithValue("$p", path + ".tmp"); cmd.ExecuteNonQuery(); }
@@ -648,7 +677,7 @@ public sealed partial class Session
                 }
             case DeclareCursorStatement dc:
                 {
-                    var tr = new Tr(this, f); f.Cursors[dc.Name.Value] = (tr.Query(dc.CursorDefinition.Select.QueryExpression), tr, null, 0); break;
+                    var tr = new Tr(this, f); f.Cursors[dc.Name.Value] = (tr.With(dc.CursorDefinition.Select.WithCtesAndXmlNamespaces) + tr.Query(dc.CursorDefinition.Select.QueryExpression), tr, null, 0); break;
                 }
             case OpenCursorStatement oc:
                 {
@@ -673,7 +702,7 @@ public sealed partial class Session
         var tr = new Tr(this, f);
         if (s.Into != null)
         {
-            var name = Tr.Plain(s.Into); var q = tr.Query(s.QueryExpression, true);
+            var name = Tr.Plain(s.Into); var q = tr.With(s.WithCtesAndXmlNamespaces) + tr.Query(s.QueryExpression, true);
             var temp = name.StartsWith("#");
             var cols = Describe($"SELECT * FROM ({q}) LIMIT 0", tr);
             Exec($"CREATE {(temp ? "TEMP " : "")}TABLE {Tr.Q(name)} ({string.Join(", ", cols.Select(c => Tr.Q(c.Item1) + (c.Item2 == null ? "" : " " + c.Item2.Decl() + (c.Item2.Kind == K.NVarChar ? " COLLATE NOCASE" : ""))))})");
@@ -684,12 +713,12 @@ public sealed partial class Session
         var qs = s.QueryExpression as QuerySpecification;
         if (qs != null && qs.SelectElements.Any(e => e is SelectSetVariable))
         {
-            var sql = tr.Query(qs); var rows = Rows(sql, tr.Params);
+            var sql = tr.With(s.WithCtesAndXmlNamespaces) + tr.Query(qs); var rows = Rows(sql, tr.Params);
             var vars = qs.SelectElements.OfType<SelectSetVariable>().ToList();
             foreach (var r in rows) for (int i = 0; i < vars.Count; i++) { var v = f.Get(vars[i].Variable.Name, this); v.Value = Values.Store(v.Type, r[i]); }
             RowCount = rows.Count; return;
         }
-        var text = tr.Query(s.QueryExpression, true);
+        var text = tr.With(s.WithCtesAndXmlNamespaces) + tr.Query(s.QueryExpression, true);
         RowCount = SendQuery(text, tr, f);
     }
 

@@ -1,4 +1,4 @@
-// Stand-in for Microsoft SQL Server: EXEC of stored procedures, sp_executesql, dynamic SQL and scalar functions,
+// Stand-in for Microsoft SQL Server: EXEC of stored procedures, sp_executesql, dynamic SQL, scalar and table-valued functions,
 // with the procedures' T-SQL text kept in each database and run by the interpreter of Engine.cs.
 using Microsoft.SqlServer.TransactSql.ScriptDom;
 
@@ -41,18 +41,18 @@ public sealed partial class Session
         return ((ProcedureStatementBody)s.Batches[0].Statements[0]).Parameters;
     }
 
-    /// <summary>Binds arguments to declared parameters (by name, else by position) into a new frame.</summary>
+    /// <summary>Binds arguments to declared parameters (by name, trailing spaces ignored as SQL Server compares names, else by position) into a new frame.</summary>
     Frame Bind(string proc, IList<ProcedureParameter> ps, List<Arg> args)
     {
         var f = new Frame { InProc = true, Proc = proc };
         int pos = 0;
         foreach (var a in args.Where(a => a.Name != null && a.Name != ""))
-            if (!ps.Any(p => p.VariableName.Value.Equals(a.Name, StringComparison.OrdinalIgnoreCase)))
+            if (!ps.Any(p => p.VariableName.Value.Equals(a.Name.TrimEnd(), StringComparison.OrdinalIgnoreCase)))
                 throw new TsqlError(8145, $"{a.Name} is not a parameter for procedure {proc}.");
         foreach (var p in ps)
         {
             var n = p.VariableName.Value; var t = SqlT.Parse(Tr.TypeName(p.DataType)) ?? SqlT.NVarMax;
-            var a = args.FirstOrDefault(x => n.Equals(x.Name, StringComparison.OrdinalIgnoreCase));
+            var a = args.FirstOrDefault(x => n.Equals(x.Name?.TrimEnd(), StringComparison.OrdinalIgnoreCase));
             if (a == null && pos < args.Count && string.IsNullOrEmpty(args[pos].Name)) a = args[pos++];
             if (a == null || a.Default)
             {
@@ -67,6 +67,7 @@ public sealed partial class Session
     public int CallProc(string name, List<Arg> args, out Dictionary<string, object> outs, string db = null)
     {
         outs = new(StringComparer.OrdinalIgnoreCase);
+        name = name.TrimEnd();   // SQL Server compares names without their trailing spaces (an RPC to "NAME " runs NAME)
         if (db != null && !db.Equals(Db, StringComparison.OrdinalIgnoreCase) && Srv.DbId(db) != null)
         {
             var back = Db; Use(db);
@@ -110,6 +111,51 @@ public sealed partial class Session
         catch (ReturnSignal r) { return body.ReturnType is ScalarFunctionReturnType rt ? Values.Store(SqlT.Parse(Tr.TypeName(rt.DataType)), r.Value) : r.Value; }
         finally { Out = old; }
         return null;
+    }
+
+    static int tvfSeq;
+    readonly List<string> tvfTables = new();
+
+    /// <summary>A table-valued function in FROM. An inline one (RETURNS TABLE AS RETURN SELECT ...) becomes a derived table over
+    /// the caller's parameters; a multi-statement one (RETURNS @t TABLE (...)) runs its body, and its table is kept as a temp
+    /// table until the request ends.</summary>
+    public string TableFunction(string name, List<object> args, Dictionary<string, object> ps)
+    {
+        var text = Module(name, "FN", out _) ?? throw new TsqlError(208, $"Invalid object name '{name}'.");
+        var body = (FunctionStatementBody)((TSqlScript)Parse(text)).Batches[0].Statements[0];
+        var f = Bind(name, body.Parameters, args.Select(a => new Arg { Value = a }).ToList());
+        if (body.ReturnType is SelectFunctionReturnType sr)
+        {
+            var tr = new Tr(this, f, ps);
+            return "(" + tr.With(sr.SelectStatement.WithCtesAndXmlNamespaces) + tr.Query(sr.SelectStatement.QueryExpression) + ")";
+        }
+        var tv = (body.ReturnType as TableValuedFunctionReturnType ?? throw new TsqlError(208, $"Invalid object name '{name}'.")).DeclareTableVariableBody;
+        var v = Tr.Q(tv.VariableName.Value); var table = Tr.Q("__tvf" + Interlocked.Increment(ref tvfSeq)); var stash = Tr.Q("__tvf" + tvfSeq + "_caller");
+        // a table variable of the caller with the same name waits aside
+        var caller = Scalar("SELECT count(*) FROM sqlite_temp_master WHERE name = @n", new() { ["@n"] = tv.VariableName.Value }) is long n && n > 0;
+        if (caller) Exec($"ALTER TABLE temp.{v} RENAME TO {stash}");
+        var old = Out; Out = new TdsWriter();
+        try
+        {
+            Exec(new Tr(this, f).CreateTable(tv.VariableName.Value, tv.Definition, out _)); f.Declare(tv.VariableName.Value, SqlT.NVarChar);
+            try { foreach (var st in body.StatementList.Statements) Run(st, f, text); } catch (ReturnSignal) { }
+            Exec($"ALTER TABLE temp.{v} RENAME TO {table}");
+        }
+        finally
+        {
+            Out = old; Exec($"DROP TABLE IF EXISTS temp.{v}");
+            if (caller) Exec($"ALTER TABLE temp.{stash} RENAME TO {v}");
+            SchemaChanged();
+        }
+        tvfTables.Add(table);
+        return "temp." + table;
+    }
+
+    /// <summary>Drops the tables of the multi-statement functions that the request ran.</summary>
+    public void DropFunctionTables()
+    {
+        foreach (var t in tvfTables) try { Exec("DROP TABLE IF EXISTS temp." + t); } catch (TsqlError) { }
+        tvfTables.Clear();
     }
 }
 

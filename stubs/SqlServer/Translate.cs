@@ -11,14 +11,14 @@ public sealed class OutCol { public string Name; public SqlT Hint; }
 public sealed class Tr
 {
     readonly Session S; readonly Frame F;
-    public readonly Dictionary<string, object> Params = new();
+    public readonly Dictionary<string, object> Params;
     readonly Dictionary<string, string> varMap = new(StringComparer.OrdinalIgnoreCase);
     readonly List<Dictionary<string, string>> scopes = new();  // alias -> table, innermost last
     public Dictionary<string, OutCol> Cols;                      // hints for the outermost select list
     int noname;
     string wrapTable; List<string> wrapCols;   // INSERT ... SELECT: normalise values for date/guid/bit target columns
 
-    public Tr(Session s, Frame f) { S = s; F = f; }
+    public Tr(Session s, Frame f, Dictionary<string, object> ps = null) { S = s; F = f; Params = ps ?? new(); }
 
     public static string Q(string id) => "\"" + id.Replace("\"", "\"\"") + "\"";
     static string Lit(string s) => "'" + s.Replace("'", "''") + "'";
@@ -65,6 +65,7 @@ public sealed class Tr
             case StringLiteral s: return Lit(s.Value);
             case BinaryLiteral b: return "X'" + (b.Value.StartsWith("0x", StringComparison.OrdinalIgnoreCase) ? b.Value.Substring(2) : b.Value) + "'";
             case DefaultLiteral: return "NULL";
+            case IdentifierLiteral il: return Lit(il.Value);
             case VariableReference v: return Var(v.Name);
             case GlobalVariableExpression g: return Global(g.Name);
             case ColumnReferenceExpression c: return Column(c);
@@ -162,7 +163,7 @@ public sealed class Tr
         return t?.Name?.BaseIdentifier?.Value?.ToUpperInvariant() ?? "SQL_VARIANT";
     }
 
-    static string Part(ScalarExpression e) => e is ColumnReferenceExpression c ? c.MultiPartIdentifier.Identifiers.Last().Value : e is StringLiteral s ? s.Value : "day";
+    static string Part(ScalarExpression e) => e is ColumnReferenceExpression c ? c.MultiPartIdentifier.Identifiers.Last().Value : e is StringLiteral s ? s.Value : e is IdentifierLiteral il ? il.Value : "day";
 
     string Function(FunctionCall f)
     {
@@ -379,6 +380,16 @@ public sealed class Tr
     public void PushTable(string alias, string table) => scopes.Add(new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase) { [alias] = table });
 
     // ---------------- queries ----------------
+    string ctes = "";   // the statement's WITH clause so far, which a PIVOT's source may read
+    /// <summary>The common table expressions of a statement (WITH x AS (...)) as SQLite's WITH clause.</summary>
+    public string With(WithCtesAndXmlNamespaces w)
+    {
+        foreach (var c in w?.CommonTableExpressions ?? new List<CommonTableExpression>())
+            ctes = (ctes == "" ? "WITH RECURSIVE " : ctes.TrimEnd() + ", ") + Q(c.ExpressionName.Value)
+                + (c.Columns.Count > 0 ? " (" + string.Join(", ", c.Columns.Select(x => Q(x.Value))) + ")" : "") + " AS (" + Query(c.QueryExpression) + ") ";
+        return ctes;
+    }
+
     public string OrderBy(OrderByClause o) => "ORDER BY " + string.Join(", ", o.OrderByElements.Select(x => Expr(x.Expression) + (x.SortOrder == SortOrder.Descending ? " DESC" : "")));
 
     public string Query(QueryExpression q, bool top = false)
@@ -464,6 +475,23 @@ public sealed class Tr
                 return Table(n.SchemaObject) + (n.Alias != null ? " AS " + Q(n.Alias.Value) : Id(n.SchemaObject.SchemaIdentifier) != null && Table(n.SchemaObject).Contains('.') ? " AS " + Q(Plain(n.SchemaObject)) : "");
             case VariableTableReference v: return "temp." + Q(v.Variable.Name) + (v.Alias != null ? " AS " + Q(v.Alias.Value) : "");
             case QueryDerivedTable d: return "(" + Query(d.QueryExpression) + ") AS " + Q(d.Alias.Value);
+            case InlineDerivedTable v:
+                return "(SELECT " + string.Join(", ", v.Columns.Select((c, i) => "column" + (i + 1) + " AS " + Q(c.Value))) + " FROM (VALUES "
+                    + string.Join(", ", v.RowValues.Select(r => "(" + string.Join(", ", r.ColumnValues.Select(Expr)) + ")")) + ")) AS " + Q(v.Alias.Value);
+            case PivotedTableReference p:
+                {
+                    // PIVOT as conditional aggregation: grouped by the source's other columns, one aggregate per IN value.
+                    var src = TableRef(p.TableReference);
+                    string Name(ColumnReferenceExpression c) => c.MultiPartIdentifier.Identifiers.Last().Value;
+                    var pivot = Name(p.PivotColumn); var values = p.ValueColumns.Select(Name).ToList();
+                    var keep = S.ColumnNames(ctes + "SELECT * FROM " + src + " LIMIT 0", Params).Where(c => !c.Equals(pivot, StringComparison.OrdinalIgnoreCase) && !values.Contains(c, StringComparer.OrdinalIgnoreCase)).Select(Q).ToList();
+                    var agg = p.AggregateFunctionIdentifier.Identifiers.Last().Value.ToUpperInvariant() is "COUNT_BIG" ? "count" : p.AggregateFunctionIdentifier.Identifiers.Last().Value.ToLowerInvariant();
+                    var cols = p.InColumns.Select(i => agg + "(CASE WHEN " + Q(pivot) + " = " + Lit(i.Value) + " COLLATE NOCASE"
+                        + (double.TryParse(i.Value, NumberStyles.Float, CultureInfo.InvariantCulture, out _) ? " OR " + Q(pivot) + " = " + i.Value : "") + " THEN " + Q(values[0]) + " END) AS " + Q(i.Value));
+                    return "(SELECT " + string.Join(", ", keep.Concat(cols)) + " FROM " + src + (keep.Count > 0 ? " GROUP BY " + string.Join(", ", keep) : "") + ") AS " + Q(p.Alias.Value);
+                }
+            case SchemaObjectFunctionTableReference fn:
+                return S.TableFunction(Plain(fn.SchemaObject), fn.Parameters.Select(x => S.Eval(x, F)).ToList(), Params) + " AS " + Q(fn.Alias?.Value ?? Plain(fn.SchemaObject));
             case JoinParenthesisTableReference jp: return "(" + TableRef(jp.Join) + ")";
             case QualifiedJoin j:
                 var kind = j.QualifiedJoinType switch

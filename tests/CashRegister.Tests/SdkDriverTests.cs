@@ -2,7 +2,7 @@ using Xunit;
 
 namespace CashRegister.Tests
 {
-    /// <summary>The Sybeno driver against the GMP SDK stand-in.</summary>
+    /// <summary>The Sybeno driver against the GMP SDK stand-in, the Profilo driver against the Edata.Floppy stand-in.</summary>
     public class SdkDriverTests
     {
         [Fact]
@@ -25,6 +25,24 @@ namespace CashRegister.Tests
             var cancel = driver.CancelReceipt("");
             Assert.False(cancel.Successful);
             Assert.False(string.IsNullOrEmpty(cancel.Message));
+        }
+
+        [Fact]
+        public void Profilo_sale_stores_the_z_and_receipt_numbers_the_device_gave()
+        {
+            var driver = new Profilo.ProfiloS900(Samples.Model(CashRegisterType.Profilo));
+
+            var first = Samples.Receipt();
+            var result = driver.PrintReceipt(first);
+            Assert.True(result.Successful, result.Message);
+            var second = Samples.Receipt();
+            Assert.True(driver.PrintReceipt(second).Successful);
+
+            // A new device starts at Z 1 and numbers its receipts from 1 within the Z.
+            Assert.Equal(1, first.ZNumber);
+            Assert.Equal(1, first.ReceiptNumber);
+            Assert.Equal(1, second.ZNumber);
+            Assert.Equal(2, second.ReceiptNumber);
         }
     }
 }

@@ -40,9 +40,14 @@ namespace ERPServis.Tests
                 using (var r = new StreamReader(ctx.Request.InputStream, Encoding.UTF8)) body = r.ReadToEnd();
                 Requests.Enqueue(new KeyValuePair<string, string>(ctx.Request.Url.PathAndQuery, body));
                 var path = ctx.Request.Url.AbsolutePath;
+                // The marketplace login (taskBurdanbiStok): its api address is this listener, its session a cookie.
+                if (path == "/bb/api/pos/login") ctx.Response.AddHeader("Set-Cookie", "sid=bb1; Path=/");
                 byte[] answer = Encoding.UTF8.GetBytes(path == "/ip" ? "<html><body>Current IP Address: 10.20.30.40</body></html>"
                     : path == "/auth/login" ? "{\"isSuccessed\":true,\"accessToken\":\"t1\"}"
                     : path == "/mustahsil/get" ? "{\"status\":\"ACCEPTED\",\"statusEnumValue\":3}"
+                    : path == "/mustahsil/send" ? "{\"status\":\"ACCEPTED\",\"documentId\":\"MUS2026000000001\",\"documentUuid\":\"u-3\"}"
+                    : path == "/invoice/send" ? "{\"status\":\"success\",\"invoiceId\":\"FTR2026000000001\",\"invoiceUUID\":\"u-2\"}"
+                    : path == "/bb/api/pos/login" ? "{\"api\":\"http://127.0.0.1:18765/bb\",\"changedAt\":\"2000-01-01T00:00:00\"}"
                     : path == "/archive/send" ? "{\"status\":\"success\",\"invoiceId\":\"ARS2026000000001\",\"invoiceUUID\":\"u-1\",\"documentUrl\":\"x\"}" : "OK");
                 ctx.Response.OutputStream.Write(answer, 0, answer.Length);
                 ctx.Response.Close();
@@ -98,7 +103,8 @@ namespace ERPServis.Tests
             Assert.True(ended.Join(10000));
             Basic.taskList = new List<ITask> { task };
             new Thread(() => Call(new taskManager(), "taskControlRun")) { IsBackground = true }.Start();
-            for (int i = 0; i < 100 && ReferenceEquals(task.taskThread, ended); i++) Thread.Sleep(100);
+            // The control drops the ended thread before the task makes and starts its new one.
+            for (int i = 0; i < 100 && (task.taskThread == null || ReferenceEquals(task.taskThread, ended) || (task.taskThread.ThreadState & ThreadState.Unstarted) != 0); i++) Thread.Sleep(100);
             Assert.NotSame(ended, task.taskThread);
             Assert.True(task.taskThread.Join(10000));
         }
@@ -195,22 +201,16 @@ namespace ERPServis.Tests
             Assert.Equal("QR-1", (string)json["QrCode"]);
         }
 
-        /// <summary>The e-document library on a database of the SQL Server stand-in (127.0.0.1,1433).</summary>
+        /// <summary>The e-document library on a catalog of the product's schema (SQL Server stand-in, 127.0.0.1,1433).</summary>
         [Fact]
         public void EDocuments_SenderFromEbelgeChoosesTheIntegratorClient()
         {
+            var conn = ErpTestSema.Sema.Katalog("ERPSERVIS_EBELGE");
             Func<string, string[], object> calistir = DatabaseTests.Calistir;
-            calistir("master", new[] { "IF DB_ID('ERPSERVIS_EBELGE') IS NOT NULL DROP DATABASE ERPSERVIS_EBELGE", "CREATE DATABASE ERPSERVIS_EBELGE" });
             calistir("ERPSERVIS_EBELGE", new[] {
-                "CREATE TABLE EBELGE (ID BIGINT, LOKASYON BIGINT, AD NVARCHAR(50), VERGI_NUMARASI NVARCHAR(11), ENTEGRATOR INT, E_FATURA BIT, FATURA_FIRMA_KODU NVARCHAR(20), FATURA_KULLANICI_ADI NVARCHAR(20), FATURA_SIFRE NVARCHAR(20))",
-                "INSERT INTO EBELGE VALUES (1, 0, N'Firma', N'1234567890', 7, 1, N'FK1', N'kul', N'sif')",
-                "CREATE TABLE EBELGE_FIRMA_ADRES (ADRES NVARCHAR(50), IL NVARCHAR(20), ILCE NVARCHAR(20))",
-                "INSERT INTO EBELGE_FIRMA_ADRES VALUES (N'Cad. 1', N'Ankara', N'Cankaya')",
-                "CREATE TABLE E_FATURA_SERILERI (SERI NVARCHAR(3), FK_EBELGE_TIPI INT, LOKASYON BIGINT)",
-                "INSERT INTO E_FATURA_SERILERI VALUES (N'ARS', 2, 0), (N'MUS', 4, 0)",
-                "CREATE TABLE FIS (ID BIGINT, E_FATURA_GIDIS_KODU NVARCHAR(50), BELGENO NVARCHAR(16), E_FATURA_GIDIS_ZAMANI DATETIME)",
-                "INSERT INTO FIS (ID) VALUES (5)" });
-            var conn = DatabaseTests.Sunucu + "ERPSERVIS_EBELGE";
+                "INSERT INTO EBELGE (LOKASYON, AD, VERGI_NUMARASI, ENTEGRATOR, E_FATURA, FATURA_FIRMA_KODU, FATURA_KULLANICI_ADI, FATURA_SIFRE) VALUES (0, N'Firma', N'1234567890', 7, 1, N'FK1', N'kul', N'sif')",
+                "INSERT INTO EBELGE_FIRMA_ADRES (ADRES, IL, ILCE) VALUES (N'Cad. 1', N'Ankara', N'Cankaya')",
+                "INSERT INTO E_FATURA_SERILERI (SERI, FK_EBELGE_TIPI, LOKASYON) VALUES (N'ARS', 2, 0), (N'MUS', 4, 0)" });
 
             EFatura.Sabitler.Start(conn, "ADMIN");
             Assert.True(EFatura.Sabitler.EConsts.Fatura && EFatura.Sabitler.EConsts.Arsiv);
@@ -230,37 +230,26 @@ namespace ERPServis.Tests
             Assert.Equal("3", mustahsil.GetStatus(5, "uuid-1"));
             Assert.Contains("uuid-1", web.BodyOf("/mustahsil/get"));
 
-            // with the receipt's data (procedures as Utility.Belge reads them) the e-archive document goes and is stamped
-            Func<string, string> bos = kolonlar => string.Join(", ", kolonlar.Split(' ').Select(k => "NULL AS " + k));
+            // with the receipt's rows (read through the schema's E_FATURA_* procedures) the e-archive document goes and is stamped
             calistir("ERPSERVIS_EBELGE", new[] {
-                "CREATE TABLE FINANS (FIS BIGINT, BELGENO NVARCHAR(16))", "INSERT INTO FINANS (FIS) VALUES (5)",
-                "CREATE PROCEDURE E_FATURA_FIS @ID BIGINT AS SELECT CAST('2026-01-02 10:20:30' AS DATETIME) AS FIS_TARIHI, 100 AS SATIR_TOPLAM, 18 AS KDV_TOPLAM, 118 AS GENELTOPLAM, "
-                    + "N'' AS VERGI_MUAFIYET_KODU, NEWID() AS E_FATURA_GIDIS_KODU_GECICI, 4 AS FIS_BASIM_TIPI, 1 AS FIS_ALT_TIPI, " + bos("FIS_TURU CARI FIS_ISKONTO_ORAN FIS_ISKONTO_TOPLAM "
-                    + "SATIR_ISKONTO_TOPLAM TEFKIFAT_TOPLAM OTV_TOPLAM YUVARLAMA ARTTIRIM SATILDIGI_PAZAR_YERI ODEMEMNIN_YAPILDIGI_TARIH GONDERIM_TARIHI ACIKLAMA DOVIZ_AD_ID DOVIZ_AD "
-                    + "DOVIZ_KUR MUSTERI_AD ADRES ULKE EMAIL VERGI_NUMARASI VERGI_DAIRESI PASAPORT_NO PASAPORT_TARIHI SEVK_TARIHI KARGO_CARISI INTERNET_ODEME_SEKLI "
-                    + "INTERNET_ODEME_ACIKLAMASI IHRACAT_GONDERIM_SEKLI IHRACAT_TESLIM_SEKLI E_FATURA_BELGE_NO_GEICICI SGK_DOSYA_NO SGK_DONEM_BASLANGIC SGK_DONEM_BITIS"),
-                "CREATE PROCEDURE E_FATURA_FIS_DETAY @ID BIGINT AS SELECT 1 AS ID, N'Elma Sirkesi' AS AD, 2 AS MIKTAR_FIS, 50 AS FIYAT, 100 AS TUTAR, 18 AS TOPLAM_KDV, 18 AS KDV_TOPTAN, "
-                    + "N'C62' AS FK_STOK_BRIM_EFATURA, " + bos("STOK BARKOD KOD MIKTAR_BEDELSIZ DOVIZ_AD HESAPLANAN_TUTAR ISKONTO_HESAP MUHAFIYET_KODU MUAFIYET_ACIKLAMA TOPLAM_OTV "
-                    + "STOK_OTV_LISTE_KOD STOK_OTV_LISTE_AD TOPLAM_TEVKIF TEVKIF TEVKIFAT_KODU TEVKIFAT_LISTE_ADI ACIKLAMA GTIPNO KUR STOK_BIRIM_AD ISKONTO YEREL_FIYAT "
-                    + "TOPLAM_SATIR_ISKONTOSU TOPLAM_FIS_ISKONTOSU IKC_AD IKC_KOD IHRACAT_KAB_NO IHRACAT_KAB_ADET"),
-                "CREATE PROCEDURE E_FATURA_GET_SATICI_KODU @CARI BIGINT, @STOK BIGINT, @BARKOD NVARCHAR(50) AS SELECT N'S1'",
-                "CREATE PROCEDURE E_FATURA_SERI_NOLAR @FIS BIGINT, @FIS_DETAY BIGINT AS RETURN",
-                "CREATE PROCEDURE E_FATURA_CARI @ID BIGINT AS SELECT N'Deneme Market' AS AD, N'11111111111' AS VERGI_NUMARASI, 0 AS EFATURA, 0 AS EIRSALIYE, " + bos("ADRES ILCE IL "
-                    + "POSTA_KODU WEB TICARI_SICILNO MERSIS_NO KIMLIK_NO VERGI_DAIRESI TELEFON TELEFON_CEP FAX EMAIL ULKE TAPDK ODEMEYI_YAPACAK_VKN ODEMEYI_YAPACAK_KURUM "
-                    + "ODEMEYI_YAPACAK_KURUM_ILCE ODEMEYI_YAPACAK_KURUM_IL MUKELLEF_KODU MUKELLEF_ADI E_FATURA_TIP_ID"),
-                "CREATE PROCEDURE E_FATURA_FIS_VERGILER @ID BIGINT AS SELECT 18 AS KDV_TOPTAN, N'' AS MUHAFIYET_KODU, N'' AS MUAFIYET_ACIKLAMA, 18 AS TOPLAM_KDV, 100 AS TOPLAM_KDV_MATRAHI",
-                "CREATE PROCEDURE E_FATURA_IRSALIYE_BILGILERI @ID BIGINT AS RETURN",
-                "CREATE PROCEDURE E_FATURA_SIPARIS_BILGILERI @ID NVARCHAR(100) AS RETURN",
-                "CREATE PROCEDURE E_FATURA_FIS_ARAC_SATIS_BILGI @ID NVARCHAR(20) AS RETURN",
-                "CREATE PROCEDURE E_FATURA_FIS_YAZARKASA_BILGILERI @FIS BIGINT AS RETURN",
-                "CREATE FUNCTION RAKAMYAZIYA (@TUTAR DECIMAL(18,2), @TIP INT, @DOVIZ BIGINT) RETURNS NVARCHAR(100) AS BEGIN RETURN N'yüzonsekiz' END" });
+                "INSERT INTO CARI (KOD, AD, VERGI_NUMARASI) VALUES (N'EB-1', N'Deneme Market', N'11111111111')",
+                "INSERT INTO FK_STOK_BRIM_EFATURA (ID, KOD, AD) VALUES (1, N'C62', N'Adet')",
+                "INSERT INTO STOK_BIRIM (ID, AD, FK_STOK_BRIM_EFATURA) VALUES (1, N'Adet', 1)",
+                "INSERT INTO STOK (AD) VALUES (N'Elma Sirkesi')",
+                "INSERT INTO FIS (ID, FIS_TURU, CARI, FIS_TARIHI, FIS_BASIM_TIPI, SATIR_TOPLAM, KDV_TOPLAM, GENELTOPLAM, E_FATURA_GIDIS_KODU_GECICI) "
+                    + "SELECT 5, 2, ID, '2026-01-02 10:20:30', 4, 100, 18, 118, CAST(NEWID() AS NVARCHAR(50)) FROM CARI WHERE KOD = N'EB-1'",
+                "INSERT INTO FIS_DETAY (ID, FIS, STOK, STOK_BIRIM, MIKTAR_FIS, FIYAT, TUTAR, KDV_TOPTAN, TOPLAM_KDV, TOPLAM_KDV_MATRAHI) "
+                    + "SELECT 51, 5, ID, 1, 2, 50, 100, 18, 18, 100 FROM STOK WHERE AD = N'Elma Sirkesi'",
+                "INSERT INTO FINANS (ID, FIS) VALUES (52, 5)" });
             donus = fatura.SendEArsiv(5, 4, "FK1");
-            Assert.Equal("ARS2026000000001", donus.BelgeNo);
+            Assert.True("ARS2026000000001" == donus.BelgeNo, donus.ErrorMesage);
             Assert.Equal("u-1", donus.Uid);
             var govde = JObject.Parse(web.BodyOf("/archive/send"));
             Assert.Equal("ARS", (string)govde["invoiceIdPrefix"]);
             var ubl = Encoding.UTF8.GetString(Convert.FromBase64String((string)govde["invoiceData"]));
             Assert.Contains(">Elma Sirkesi</cbc:Name>", ubl);
+            // the line's quantity carries the unit's e-invoice code, not its name
+            Assert.Contains("unitCode=\"C62\">2</cbc:InvoicedQuantity>", ubl);
             Assert.Contains(">118.00</cbc:PayableAmount>", ubl);
             Assert.Equal("ARS2026000000001|u-1|ARS2026000000001", calistir("ERPSERVIS_EBELGE", new[] {
                 "SELECT F.BELGENO + '|' + F.E_FATURA_GIDIS_KODU + '|' + N.BELGENO FROM FIS F JOIN FINANS N ON N.FIS = F.ID WHERE F.ID = 5" }));

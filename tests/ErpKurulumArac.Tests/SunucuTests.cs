@@ -6,23 +6,19 @@ using Xunit;
 namespace ErpKurulumArac.Tests
 {
     /// <summary>
-    /// Against the SQL Server stand-in (stubs/SqlServer) on 127.0.0.1,1433, or the address in
-    /// ERP_SQLSERVER.
+    /// Against a catalog of the product's schema on the SQL Server stand-in (stubs/SqlServer), 127.0.0.1,1433.
     /// </summary>
     public class SunucuTests
     {
-        static readonly string Sunucu = Environment.GetEnvironmentVariable("ERP_SQLSERVER") ?? "127.0.0.1,1433";
+        const string Sunucu = "127.0.0.1,1433";
         const string Parola = "Erp.12345";
         const string Katalog = "ERPKURULUM_TEST";
         readonly DatabaseInfo db = new DatabaseInfo(DatabaseInfo.databasetype.MsSQL, Sunucu, "sa", Parola, Katalog);
 
         public SunucuTests()
         {
-            DatabaseInfo master = new DatabaseInfo(DatabaseInfo.databasetype.MsSQL, Sunucu, "sa", Parola, "master");
-            DataLayer.SQLCalistir("IF DB_ID('" + Katalog + "') IS NULL CREATE DATABASE " + Katalog, master);
-            DataLayer.SQLCalistir("IF OBJECT_ID('STOK_BIRIM') IS NOT NULL DROP TABLE STOK_BIRIM", db);
-            Assert.True(DataLayer.SQLCalistir("CREATE TABLE STOK_BIRIM (ID INT, AD NVARCHAR(20))", db), DataLayer.HataMesaj?.Message);
-            DataLayer.SQLCalistir("INSERT INTO STOK_BIRIM (ID,AD) VALUES (1,N'Adet'),(2,N'Kg')", db);
+            ErpTestSema.Sema.Katalog(Katalog);
+            Assert.True(DataLayer.SQLCalistir("IF NOT EXISTS (SELECT 1 FROM STOK_BIRIM WHERE ID = 1) INSERT INTO STOK_BIRIM (ID,AD) VALUES (1,N'Adet'),(2,N'Kg')", db), DataLayer.HataMesaj?.Message);
         }
 
         [Fact]
@@ -72,10 +68,8 @@ namespace ErpKurulumArac.Tests
         [Fact]
         public void UretimFisiMaliyetlendirCostsProducedLinesInRange()
         {
-            DataLayer.SQLCalistir("IF OBJECT_ID('FIS_DETAY') IS NOT NULL DROP TABLE FIS_DETAY", db);
-            DataLayer.SQLCalistir("CREATE TABLE FIS_DETAY (ID INT, FIS INT, FIS_TARIHI DATETIME, URETILENMI BIT, MIKTAR_GIRIS DECIMAL(18,4), MIKTAR_CIKIS DECIMAL(18,4), YEREL_KARSI_FIYAT DECIMAL(18,4))", db);
-            DataLayer.SQLCalistir("INSERT INTO FIS_DETAY VALUES (1,10,'2024-03-05',0,0,2,5),(2,10,'2024-03-05',0,0,3,2),(3,10,'2024-03-05',1,4,0,0)," +
-                                  "(4,11,'2024-04-05',0,0,1,9),(5,11,'2024-04-05',1,1,0,0)", db);
+            Assert.True(DataLayer.SQLCalistir("INSERT INTO FIS_DETAY (ID,FIS,FIS_TARIHI,URETILENMI,MIKTAR_GIRIS,MIKTAR_CIKIS,YEREL_KARSI_FIYAT) VALUES (1,10,'2024-03-05',0,0,2,5),(2,10,'2024-03-05',0,0,3,2),(3,10,'2024-03-05',1,4,0,0)," +
+                                  "(4,11,'2024-04-05',0,0,1,9),(5,11,'2024-04-05',1,1,0,0)", db), DataLayer.HataMesaj?.Message);
 
             Assert.True(new UretimFisiMaliyetlendir { db = db }.Maliyetlendir(new DateTime(2024, 3, 1), new DateTime(2024, 3, 31)));
 

@@ -15,6 +15,7 @@ Public Class BaslangicTests
             Assert.Same(P_POS.My.MyProject.Forms.AnaFrm, ana)
             Assert.Same(CType(ana, AnaFrm), Uzerinde(CType(ana, AnaFrm), "Tile_Control").FindForm())
         Finally
+            GonderimiDurdur()
             P_POS.My.MyProject.Forms.AnaFrm = Nothing
         End Try
     End Sub

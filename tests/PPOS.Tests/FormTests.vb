@@ -101,10 +101,9 @@ Public Class FormTests
     Public Sub AnaFrm_OpensAfterLogin_AndItsReportTileOpensTheReports()
         OturumAc()
         ' The program starts the default instance (My.Forms.AnaFrm): the password dialog shows that one's tiles.
-        Dim forms = GetType(AnaFrm).Assembly.GetType("P_POS.My.MyProject", True).GetProperty("Forms", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
-        Dim f = DirectCast(forms.GetType().GetProperty("AnaFrm").GetValue(forms), AnaFrm)
+        Dim f = AnaEkran()
         Dim rapor As Rapor = Nothing
-        ' Its Load asks for the password (123456 of POS.sql); the report screen is closed by its own button.
+        ' Its Load asks for the password (123456 of 01_POS.sql); the report screen is closed by its own button.
         Using t As New Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
                                    For Each k In Application.OpenForms.OfType(Of QUALALIA.SifreGirisFrm).ToList()
@@ -116,14 +115,15 @@ Public Class FormTests
                                    Next
                                End Sub
             t.Start()
-            Goster(f)
+            AnaEkraniGoster(f)
             Try
                 Assert.True(f.Visible)
                 Assert.True(f.Tile_Control.Visible)
                 Tikla(f.Tile_Control.Controls.Cast(Of Control).First(Function(c) c.Text = f.RAPORLAR.Text), True)
             Finally
                 t.Stop()
-                ' Disposed, not closed: its FormClosing ends the application.
+                ' Disposed, not closed: its FormClosing ends the application. Its sending worker is not left running beside the next one's.
+                GonderimiDurdur()
                 f.Dispose()
             End Try
         End Using
@@ -134,7 +134,9 @@ Public Class FormTests
     <Fact>
     Public Sub PosEkrani_OpensWithAnEmptySale_AndItsKeypadWritesIntoTheSearchBox()
         OturumAc()
-        Using f As New Pos_ekrani()
+        ' Hidden, not disposed: its first opening lays the program's one set of group buttons out on it.
+        Dim f As New Pos_ekrani()
+        Try
             ' As the sale tile opens it: a new receipt, then the screen.
             f.Yeni(Nothing, 0, 0, -1, "", "")
             Goster(f)
@@ -151,7 +153,9 @@ Public Class FormTests
             Assert.Equal("12", f.Aranan.Text)
             f.RClear.PerformClick()
             Assert.Equal("1", f.Aranan.Text)
-        End Using
+        Finally
+            f.Hide()
+        End Try
     End Sub
 
     <Fact>

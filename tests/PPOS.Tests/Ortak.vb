@@ -36,7 +36,7 @@ Friend Module Ortak
     Private _oturumAcik As Boolean
 
     ''' <summary>Opens the session as AnaFrm's Load does before the sale screen: this PC's row, the company settings,
-    ''' then the cashier's login (password 123456 of POS.sql). Once per run: the program keeps it in Sabitler.</summary>
+    ''' then the cashier's login (password 123456 of 01_POS.sql). Once per run: the program keeps it in Sabitler.</summary>
     Friend Sub OturumAc()
         If _oturumAcik Then Return
         _oturumAcik = True
@@ -49,6 +49,16 @@ Friend Module Ortak
                            End Using
                        End Sub)
     End Sub
+
+    ''' <summary>The program's main screen, its default instance (My.Forms.AnaFrm), as the tests open it: behind the licence. Its
+    ''' Load starts a worker that runs the licence check, which refuses here and ends the process, as the program's code says;
+    ''' that worker is replaced by an idle one before the screen is shown.</summary>
+    Friend Function AnaEkran() As P_POS.AnaFrm
+        Dim forms = GetType(P_POS.AnaFrm).Assembly.GetType("P_POS.My.MyProject", True).GetProperty("Forms", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim f = DirectCast(forms.GetType().GetProperty("AnaFrm").GetValue(forms), P_POS.AnaFrm)
+        GetType(P_POS.AnaFrm).GetField("_WorkerTarihAlici", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, New System.ComponentModel.BackgroundWorker())
+        Return f
+    End Function
 
     ''' <summary>The control of that name, checked to sit on the form.</summary>
     Friend Function Uzerinde(f As Form, ad As String) As Control

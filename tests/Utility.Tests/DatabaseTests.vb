@@ -28,30 +28,14 @@ Public Class DatabaseTests
     Private Shared ReadOnly Hazir As New Lazy(Of Boolean)(AddressOf Hazirla)
 
     Private Shared Function Hazirla() As Boolean
-        ' The catalog is made from master first, as a fresh server needs.
-        Dim b As New Data.SqlClient.SqlConnectionStringBuilder(ConfigurationManager.AppSettings("sqlServer"))
-        Dim katalog = b.InitialCatalog
-        b.InitialCatalog = "master"
-        Using baglanti As New Data.SqlClient.SqlConnection(b.ConnectionString), komut = baglanti.CreateCommand
-            baglanti.Open()
-            komut.CommandText = "SELECT DB_ID(@ad)"
-            komut.Parameters.AddWithValue("@ad", katalog)
-            If IsDBNull(komut.ExecuteScalar) Then
-                komut.CommandText = "CREATE DATABASE [" & katalog & "]"
-                komut.ExecuteNonQuery()
-            End If
-        End Using
+        ' The catalog holds the product's schema (.ci/run loads it); the tests add their own rows.
         Start.SetConfig(ConfigurationManager.AppSettings("sqlServer"), "test")
         Dim db = DataLayer.GetInstance
-        For Each komut As String In {"DROP TABLE IF EXISTS SearchView", "DROP TABLE IF EXISTS BANKA_URUN",
-                         "CREATE TABLE SearchView (ID BIGINT, AD NVARCHAR(200))",
-                         "CREATE TABLE BANKA_URUN (Barkod NVARCHAR(20), Ad NVARCHAR(50), Fiyat DECIMAL(18,2))",
-                         "INSERT INTO SearchView VALUES (1, 'KALEM KUTUSU'), (2, 'SU BARDAGI'), (3, 'KURSUN KALEM')",
-                         "INSERT INTO BANKA_URUN VALUES ('869001', 'Defter', 12.50), ('869002', 'Silgi', 3.25)"}
-            Assert.True(db.SaveRow(komut), komut)
-        Next
-        For Each komut As String In {"DROP TABLE IF EXISTS FIS", "CREATE TABLE FIS (ID BIGINT, FIS_BASIM_TIPI INT, E_FATURA_GIDIS_KODU NVARCHAR(50))",
-                         "INSERT INTO FIS VALUES (11, 4, 'uuid-arsiv'), (12, 10, 'uuid-irsaliye'), (13, 3, 'uuid-fatura')"}
+        For Each komut As String In {"DELETE FROM STOK WHERE ID BETWEEN 101 AND 105", "DELETE FROM STOK_BARKOD WHERE ID BETWEEN 104 AND 105",
+                         "DELETE FROM FIS WHERE ID IN (11, 12, 13)",
+                         "INSERT INTO STOK (ID, AD, AKTIF) VALUES (101, 'KALEM KUTUSU', 1), (102, 'SU BARDAGI', 1), (103, 'KURSUN KALEM', 1), (104, 'Defter', 0), (105, 'Silgi', 0)",
+                         "INSERT INTO STOK_BARKOD (ID, STOK, BARKOD) VALUES (104, 104, '869001'), (105, 105, '869002')",
+                         "INSERT INTO FIS (ID, FIS_BASIM_TIPI, E_FATURA_GIDIS_KODU) VALUES (11, 4, 'uuid-arsiv'), (12, 10, 'uuid-irsaliye'), (13, 3, 'uuid-fatura')"}
             Assert.True(db.SaveRow(komut), komut)
         Next
         Return True
@@ -61,13 +45,13 @@ Public Class DatabaseTests
     Public Sub DataLayer_ReadsTablesValuesAndMappedLists()
         Assert.True(Hazir.Value)
         Dim db = DataLayer.GetInstance
-        Using dt = db.GetDataTable("SELECT * FROM BANKA_URUN ORDER BY Barkod")
+        Using dt = db.GetDataTable("SELECT * FROM STOK WHERE ID IN (104, 105) ORDER BY ID")
             Assert.True(dt.NotNothing)
-            Assert.Equal("Silgi", dt.Value.Rows(1)("Ad"))
+            Assert.Equal("Silgi", dt.Value.Rows(1)("AD"))
         End Using
-        Assert.Equal(2, db.GetInt("SELECT COUNT(*) FROM BANKA_URUN").Value)
-        Assert.Equal("Silgi", db.GetStringLastRow("SELECT Ad FROM BANKA_URUN ORDER BY Barkod").Value)
-        Dim urunler = db.GetList(Of BurdanbiUrun)("SELECT Barkod FROM BANKA_URUN ORDER BY Barkod")
+        Assert.Equal(2, db.GetInt("SELECT COUNT(*) FROM STOK_BARKOD WHERE ID IN (104, 105)").Value)
+        Assert.Equal("Silgi", db.GetStringLastRow("SELECT AD FROM STOK WHERE ID IN (104, 105) ORDER BY ID").Value)
+        Dim urunler = db.GetList(Of BurdanbiUrun)("SELECT BARKOD AS Barkod FROM STOK_BARKOD WHERE ID IN (104, 105) ORDER BY BARKOD")
         Assert.Equal({"869001", "869002"}, urunler.Select(Function(u) u.Barkod).ToArray())
         Using hatali = db.GetDataTable("SELECT * FROM YOK_BOYLE_TABLO")
             Assert.True(hatali.IsError)
@@ -87,8 +71,8 @@ Public Class DatabaseTests
     <SqlServerFact>
     Public Sub SearchEngine_LearnsTheProductsOfSearchView()
         Assert.True(Hazir.Value)
-        Assert.Equal({1L, 3L}, SearchEngine.Instance.Search("kalem").OrderBy(Function(i) i).ToArray())
-        Assert.Equal({2L}, SearchEngine.Instance.Search("bardagi").ToArray())
+        Assert.Equal({101L, 103L}, SearchEngine.Instance.Search("kalem").OrderBy(Function(i) i).ToArray())
+        Assert.Equal({102L}, SearchEngine.Instance.Search("bardagi").ToArray())
     End Sub
 
 End Class

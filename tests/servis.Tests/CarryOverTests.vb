@@ -5,33 +5,42 @@ Imports System.Text.RegularExpressions
 Imports servis
 Imports Xunit
 
+' The tests share ERP_ESKI and ERP_YENI, and the carry-over empties and rebuilds the new one: one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
-''' The carry-over's data steps against the SQL Server stand-in on 127.0.0.1,1433: ERP_ESKI and ERP_YENI are made
-''' fresh from master, and YENI gets the program's Database/Sequnces.sql.
+''' The carry-over's data steps against the SQL Server stand-in on 127.0.0.1,1433: ERP_ESKI and ERP_YENI are made fresh
+''' from master, each with the product's schema (the Database folder's scripts, as the stand-in loads them).
 ''' </summary>
 Public Class CarryOverTests
     Private Shared ReadOnly Hazir As New Lazy(Of Boolean)(AddressOf Hazirla)
 
+    ''' <summary>Both catalogs, once per run, fresh with the product's schema.</summary>
+    Friend Shared Sub SemaHazir()
+        Assert.True(Hazir.Value)
+    End Sub
+
     Private Shared Function Hazirla() As Boolean
+        ' No pooled connection may still hold a catalog that is dropped.
+        SqlConnection.ClearAllPools()
         For Each ad In {"ESKI", "YENI"}
-            Dim b As New SqlConnectionStringBuilder(ConfigurationManager.ConnectionStrings(ad).ConnectionString)
+            Dim b As New SqlConnectionStringBuilder(Baglanti(ad))
             Dim katalog = b.InitialCatalog
             b.InitialCatalog = "master"
             Calistir(b.ConnectionString, "IF DB_ID('" & katalog & "') IS NOT NULL DROP DATABASE [" & katalog & "]")
             Calistir(b.ConnectionString, "CREATE DATABASE [" & katalog & "]")
-        Next
-        Dim betik = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", "Sequnces.sql"))
-        For Each parca In Regex.Split(betik, "^\s*GO\s*$", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
-            If parca.Trim <> "" Then Calistir(Baglanti("YENI"), parca)
+            For Each betik In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database"), "*.sql").OrderBy(Function(f) f, StringComparer.Ordinal)
+                Calistir(Baglanti(ad), Regex.Split(File.ReadAllText(betik), "^\s*GO\s*$", RegexOptions.Multiline Or RegexOptions.IgnoreCase).Where(Function(p) p.Trim <> "").ToArray())
+            Next
         Next
         Return True
     End Function
 
-    Private Shared Function Baglanti(ad As String) As String
+    Friend Shared Function Baglanti(ad As String) As String
         Return ConfigurationManager.ConnectionStrings(ad).ConnectionString
     End Function
 
-    Private Shared Sub Calistir(baglantiMetni As String, ParamArray komutlar As String())
+    Friend Shared Sub Calistir(baglantiMetni As String, ParamArray komutlar As String())
         Using c As New SqlConnection(baglantiMetni)
             c.Open()
             For Each k In komutlar
@@ -42,7 +51,7 @@ Public Class CarryOverTests
         End Using
     End Sub
 
-    Private Shared Function Oku(ad As String, sql As String) As String()
+    Friend Shared Function Oku(ad As String, sql As String) As String()
         Dim sonuc As New List(Of String)
         Using c As New SqlConnection(Baglanti(ad)), cmd As New SqlCommand(sql, c)
             c.Open()
@@ -57,13 +66,13 @@ Public Class CarryOverTests
 
     <Fact>
     Public Sub SequencesYenile_RebuildsSequncesFromTheListedTables()
-        Assert.True(Hazir.Value)
+        SemaHazir()
         Calistir(Baglanti("YENI"),
-                 "CREATE TABLE CARI (ID BIGINT, AD NVARCHAR(50))", "CREATE TABLE RESIM (IDX BIGINT)",
-                 "INSERT INTO CARI VALUES (5, N'A'), (7, N'B')", "INSERT INTO RESIM VALUES (9)",
+                 "INSERT INTO CARI (ID, AD) VALUES (900005, N'A'), (900007, N'B')",
+                 "INSERT INTO RESIM (AD, IDX) VALUES (N'R', 900009)",
                  "INSERT INTO SEQUNCES_YENILEME_TABLOLARI VALUES ('CARI'), ('RESIM')",
-                 "INSERT INTO SEQUNCES VALUES (99, 'ESKI_TABLO', 0)",
-                 "INSERT INTO SEQUNCES_DEGISIKLIK (KOD_PC,SEQUNCES,KULLANICI,ISLEM,TABLO) VALUES (0,5,0,1,'CARI'), (0,99,0,1,'ESKI_TABLO')")
+                 "INSERT INTO SEQUNCES VALUES (900099, 'ESKI_TABLO', 0)",
+                 "INSERT INTO SEQUNCES_DEGISIKLIK (KOD_PC,SEQUNCES,KULLANICI,ISLEM,TABLO) VALUES (0,900005,0,1,'CARI'), (0,900099,0,1,'ESKI_TABLO')")
         Dim mesajlar As New List(Of String)
         Dim i As New ISLEMLER With {.Data = "YENI"}
         AddHandler i.Mesaj, Sub(m) mesajlar.Add(m)
@@ -71,48 +80,44 @@ Public Class CarryOverTests
         i.SequencesYenile()
 
         Assert.Equal("*** SEQUNCES alındı İşlem tamamlandı ***", mesajlar.Last())
-        Assert.Equal({"5|CARI", "7|CARI", "9|RESIM"}, Oku("YENI", "SELECT ID, TABLO FROM SEQUNCES ORDER BY ID"))
+        Assert.Equal({"900005|CARI", "900007|CARI", "900009|RESIM"}, Oku("YENI", "SELECT ID, TABLO FROM SEQUNCES WHERE ID BETWEEN 900000 AND 909999 ORDER BY ID"))
         ' The change of a vanished ID is dropped; each ID keeps exactly one "added" change.
-        Assert.Equal({"5|CARI", "7|CARI", "9|RESIM"}, Oku("YENI", "SELECT SEQUNCES, TABLO FROM SEQUNCES_DEGISIKLIK WHERE ISLEM=1 ORDER BY SEQUNCES"))
+        Assert.Equal({"900005|CARI", "900007|CARI", "900009|RESIM"}, Oku("YENI", "SELECT SEQUNCES, TABLO FROM SEQUNCES_DEGISIKLIK WHERE ISLEM=1 AND SEQUNCES BETWEEN 900000 AND 909999 ORDER BY SEQUNCES"))
     End Sub
 
     <Fact>
     Public Sub DocumentStep_ProcedureWithDateReadsOldYear_BulkCopyWritesNewYear()
-        Assert.True(Hazir.Value)
-        Calistir(Baglanti("ESKI"),
-                 "CREATE TABLE FIS (ID BIGINT, BELGENO NVARCHAR(20), TARIH DATETIME, ESKI_ALAN INT)",
-                 "INSERT INTO FIS VALUES (1, N'A-1', '2023-12-30', 0), (2, N'A-2', '2024-01-02', 0)",
-                 "CREATE PROCEDURE DEVIR_FIS @TARIH DATETIME AS SELECT ID, BELGENO, TARIH FROM FIS WHERE TARIH >= @TARIH")
-        Calistir(Baglanti("YENI"), "CREATE TABLE FIS (ID BIGINT, BELGENO NVARCHAR(20), TARIH DATETIME)")
+        SemaHazir()
+        Calistir(Baglanti("ESKI"), "INSERT INTO FIS (ID, BELGENO, FIS_TARIHI) VALUES (910001, N'A-1', '2031-12-30'), (910002, N'A-2', '2032-01-02')")
         Dim dbl As New DataLayer
 
-        Using dt = dbl.GetDataTable("DEVIR_FIS", New Hashtable From {{"TARIH", New Date(2024, 1, 1).ToString()}}, "ESKI")
-            Assert.Equal(1, dt.Rows.Count)
+        Using dt = dbl.GetDataTable("DEVIR_FIS", New Hashtable From {{"TARIH", New Date(2032, 1, 1).ToString()}}, "ESKI")
+            Assert.Equal({910002L}, dt.Rows.Cast(Of DataRow).Select(Function(r) CLng(r("ID"))).Where(Function(id) id >= 910000 AndAlso id < 920000).ToArray())
             Assert.True(dbl.BulkInsertDataTable("FIS", dt, "YENI"))
         End Using
 
-        Assert.Equal({"2|A-2|2024-01-02"}, Oku("YENI", "SELECT ID, BELGENO, CONVERT(VARCHAR(10), TARIH, 120) FROM FIS"))
+        Assert.Equal({"910002|A-2|2032-01-02"}, Oku("YENI", "SELECT ID, BELGENO, CONVERT(VARCHAR(10), FIS_TARIHI, 120) FROM FIS WHERE ID BETWEEN 910000 AND 919999"))
         Assert.Null(dbl.GetDataTable("DEVIR_YOK", New Hashtable From {{"TARIH", Date.Today.ToString()}}, "ESKI"))
     End Sub
 
     <Fact>
     Public Sub Save_GivesHeaderIdToDetails_AndRollsBackTheWholeBatchOnAnError()
-        Assert.True(Hazir.Value)
-        Calistir(Baglanti("YENI"), "CREATE TABLE FINANS (ID BIGINT, BELGENO NVARCHAR(5), TARIH DATETIME)",
-                 "CREATE TABLE FINANS_DETAY (ID BIGINT, FINANS BIGINT, TUTAR DECIMAL(18,2), KAPALI BIT)")
+        SemaHazir()
         Dim dbl As New DataLayer
+        ' BELGENO is NVARCHAR(500): a longer number is cut to it.
         Dim Parti = Function(detayTablo As String) New ArrayList From {
-            New Hashtable From {{"ID", 0}, {"BELGENO", "DEVIR-2024"}, {"TARIH", ""}, {"IS", "S"}, {"TABLO", "FINANS"}},
-            New Hashtable From {{"ID", 0}, {"FINANS", "FOREGEN_KEY"}, {"TUTAR", 250.5D.ToString("N2")}, {"KAPALI", "True"}, {"IS", "S"}, {"TABLO", detayTablo}}}
+            New Hashtable From {{"ID", 0}, {"BELGENO", "DEVIR-" & New String("9"c, 500)}, {"TARIH", ""}, {"IS", "S"}, {"TABLO", "FINANS"}},
+            New Hashtable From {{"ID", 0}, {"FINANS", "FOREGEN_KEY"}, {"TUTAR", 250.5D.ToString("N2")}, {"SECIM", "True"}, {"IS", "S"}, {"TABLO", detayTablo}}}
 
         dbl.Save(Parti("FINANS_DETAY"), "", "YENI")
 
-        Dim baslik = Oku("YENI", "SELECT ID, BELGENO FROM FINANS")
-        Assert.Equal({dbl.HataDurumu & "|DEVIR"}, baslik)
-        Assert.Equal({dbl.HataDurumu & "|250.50|True"}, Oku("YENI", "SELECT FINANS, TUTAR, KAPALI FROM FINANS_DETAY"))
+        Dim baslik = Oku("YENI", "SELECT ID, LEN(BELGENO), LEFT(BELGENO, 6) FROM FINANS WHERE ID = " & dbl.HataDurumu)
+        Assert.Equal({dbl.HataDurumu & "|500|DEVIR-"}, baslik)
+        Assert.Equal({"250.5000|True"}, Oku("YENI", "SELECT TUTAR, SECIM FROM FINANS_DETAY WHERE FINANS = " & dbl.HataDurumu))
 
+        Dim sayi = Oku("YENI", "SELECT COUNT(*) FROM FINANS")
         dbl.Save(Parti("FINANS_DETAY_YOK"), "", "YENI")
         Assert.Equal("E", dbl.HataDurumu)
-        Assert.Equal(baslik, Oku("YENI", "SELECT ID, BELGENO FROM FINANS"))
+        Assert.Equal(sayi, Oku("YENI", "SELECT COUNT(*) FROM FINANS"))
     End Sub
 End Class

@@ -120,7 +120,10 @@ namespace CashRegister.HuginS1
         {
             var doc = Open(category);
             if (!doc.Successful) return doc;
-            return Finalize(receipt, doc.Data, new FinalizeBody { items = null, payments = HuginS1Mapper.SetPayments(receipt) });
+            var payments = HuginS1Mapper.SetPayments(receipt);
+            // A cash in/out carries only its Total: it is the document's cash payment.
+            if (payments.Count == 0) payments.Add(new HuginPayment { type = "CASH", amount = F2(receipt.Total) });
+            return Finalize(receipt, doc.Data, new FinalizeBody { items = null, payments = payments });
         }
 
         /// <summary>Pairs with the device, which must be waiting for PC-Link pairing; answers its serial number.</summary>

@@ -1280,9 +1280,13 @@ End Class
     Partial Public Class InvoiceQueryModel
     End Class
 
+    ''' <summary>The scenario (UBL profile) of an invoice, an enum as the InvoiceScenario attribute carries it.</summary>
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
-    Partial Public Class InvoiceScenarioType
-    End Class
+    Public Enum InvoiceScenarioType
+        TEMELFATURA = 0
+        TICARIFATURA = 1
+        EARSIVFATURA = 2
+    End Enum
 
     <System.SerializableAttribute(), System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class InvoiceStatus

@@ -272,6 +272,7 @@ namespace DevExpress.XtraEditors
     {
         readonly RepositoryItemComboBox properties;
         object lastValue;
+        object freeValue;
 
         public ComboBoxEdit()
         {
@@ -286,11 +287,12 @@ namespace DevExpress.XtraEditors
         public event EventHandler EditValueChanged;
         public event ChangingEventHandler EditValueChanging;
 
-        /// <summary>The chosen item, or the typed text when it is none of the items.</summary>
+        /// <summary>The chosen item, or the typed text when it is none of the items; a value set that is none of the
+        /// items is kept as it was set (as DevExpress keeps it), also when the list takes no typing.</summary>
         [Bindable(true)]
         public object EditValue
         {
-            get { return SelectedIndex >= 0 ? SelectedItem : (Text.Length > 0 ? Text : null); }
+            get { return SelectedIndex >= 0 ? SelectedItem : (Text.Length > 0 ? Text : freeValue); }
             set
             {
                 int i = -1;
@@ -301,6 +303,7 @@ namespace DevExpress.XtraEditors
                     SelectedIndex = -1;
                     if (DropDownStyle != ComboBoxStyle.DropDownList) base.Text = value?.ToString() ?? "";
                 }
+                freeValue = i >= 0 ? null : value;
                 CheckChanged();
             }
         }

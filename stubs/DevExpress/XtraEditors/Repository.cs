@@ -178,7 +178,13 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemTreeListLookUpEdit : RepositoryItemLookUpEditBase
     {
-        public XtraTreeList.TreeList TreeList { get; set; }
+        XtraTreeList.TreeList treeList;
+        /// <summary>The editor's drop-down tree; it shows the editor's DataSource, as DevExpress binds it.</summary>
+        public XtraTreeList.TreeList TreeList
+        {
+            get { return treeList; }
+            set { treeList = value; if (value != null) value.DataSource = DataSource; }
+        }
     }
 
     public class RepositoryItemCheckEdit : RepositoryItem

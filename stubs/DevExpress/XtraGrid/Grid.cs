@@ -107,7 +107,7 @@ namespace DevExpress.XtraGrid
         public new object DataSource
         {
             get { return dataSource; }
-            set { dataSource = value; ApplyColumns(); base.DataSource = value; }
+            set { if (base.DataSource != null) base.DataSource = null; dataSource = value; ApplyColumns(); base.DataSource = value; }
         }
         public new BaseView FocusedView { get { return mainView; } }
         public void BeginInit() { }
@@ -173,6 +173,10 @@ namespace DevExpress.XtraGrid
         internal void ApplyColumns()
         {
             var view = mainView as ColumnView;
+            // A view without columns makes one for each field of the data bound to it (OptionsBehavior.AutoPopulateColumns).
+            DataTable t = dataSource as DataTable ?? (dataSource as DataView)?.Table;
+            if (view != null && view.Columns.Count == 0 && t != null && (view as DevExpress.XtraGrid.Views.Grid.GridView)?.OptionsBehavior.AutoPopulateColumns != false)
+                foreach (DataColumn c in t.Columns) view.Columns.AddField(c.ColumnName);
             if (view == null || view.Columns.Count == 0) { AutoGenerateColumns = true; return; }
             AutoGenerateColumns = false;
             Columns.Clear();
@@ -544,7 +548,8 @@ namespace DevExpress.XtraGrid.Views.Base
             set
             {
                 var v = GridControl?.DataSource as DataView ?? (GridControl?.DataSource as DataTable)?.DefaultView;
-                if (v != null) v.RowFilter = value ?? "";
+                // The same filter again changes nothing (the rows and their selection stay).
+                if (v != null && v.RowFilter != (value ?? "")) v.RowFilter = value ?? "";
             }
         }
     }

@@ -1,0 +1,11 @@
+-- Tables of area A1 (Start and login): the columns the code names.
+CREATE TABLE BANKA_KART (
+    ID BIGINT NOT NULL PRIMARY KEY,
+    KESIM_GUNU INT NULL,
+    SON_ODEME_GUNU INT NULL
+)
+GO
+CREATE TABLE POS_ALINACAK_TABLOLAR (
+    AD NVARCHAR(500) NULL
+)
+GO

@@ -1,0 +1,79 @@
+-- Area A1, start and login (SabitleriDatadanOku, SifreGirisFrm, PcControl): what the program reads once at start.
+
+-- The banks loaded on the fiscal register (CARI rows with their acquirer code BANAK_AQ), by register brand:
+-- 1 Vera, 5 Mx, 6 Sybeno, and the generic drivers (SabitleriDatadanOku, YazarKasaUtil.BankaAqdenBankaBilgisiListesi).
+CREATE PROCEDURE POS_BANKA_ID_1 @PC_ID BIGINT
+AS
+BEGIN
+    SELECT AD AS Ad, ID AS Id, CAST(BANAK_AQ AS INT) AS Aq FROM CARI WHERE YAZARKASADA_YUKLU = 1 AND ISNULL(BANAK_AQ, '') <> '' ORDER BY ID
+END
+GO
+CREATE PROCEDURE POS_BANKA_ID_5 @PC_ID BIGINT
+AS
+BEGIN
+    SELECT AD AS Ad, ID AS Id, CAST(BANAK_AQ AS INT) AS Aq FROM CARI WHERE YAZARKASADA_YUKLU = 1 AND ISNULL(BANAK_AQ, '') <> '' ORDER BY ID
+END
+GO
+CREATE PROCEDURE POS_BANKA_ID_6 @PC_ID BIGINT
+AS
+BEGIN
+    SELECT AD AS Ad, ID AS Id, CAST(BANAK_AQ AS INT) AS Aq FROM CARI WHERE YAZARKASADA_YUKLU = 1 AND ISNULL(BANAK_AQ, '') <> '' ORDER BY ID
+END
+GO
+CREATE PROCEDURE POS_BANKA_ID_GENERIC @PC_ID BIGINT
+AS
+BEGIN
+    SELECT AD AS Ad, ID AS Id, CAST(BANAK_AQ AS INT) AS Aq FROM CARI WHERE YAZARKASADA_YUKLU = 1 AND ISNULL(BANAK_AQ, '') <> '' ORDER BY ID
+END
+GO
+-- The payment buttons (bank POS) of this location and PC when the register is a Vera or an Mx (SifreGirisFrm), as
+-- POS_BANKA_POS gives them for the others.
+CREATE PROCEDURE POS_BANKA_POS_VERA @LOKASYON BIGINT, @FK_PC_AD BIGINT
+AS
+BEGIN
+    EXEC POS_BANKA_POS @LOKASYON, @FK_PC_AD
+END
+GO
+CREATE PROCEDURE POS_BANKA_POS_MX @LOKASYON BIGINT, @FK_PC_AD BIGINT
+AS
+BEGIN
+    EXEC POS_BANKA_POS @LOKASYON, @FK_PC_AD
+END
+GO
+-- The accounts (meal-voucher firms) whose payments are printed on the register as cash (SifreGirisFrm).
+CREATE PROCEDURE POS_NAKIT_FISLI_TAHSILAT_CARILERI
+AS
+BEGIN
+    SELECT ID FROM CARI WHERE NAKIT_FISLI_TAHSILAT = 1
+END
+GO
+-- The tables of a location (rows under a section: USTID <> 0) and their seats, for the tables screen's totals.
+CREATE PROCEDURE POS_TOPLAM_MASA @LOKASYON BIGINT
+AS
+BEGIN
+    SELECT COUNT(*) FROM POS_MASA WHERE USTID <> 0 AND LOKASYON = @LOKASYON
+END
+GO
+CREATE PROCEDURE POS_TOPLA_KISI_SAYISI @LOKASYON BIGINT
+AS
+BEGIN
+    SELECT ISNULL(SUM(KISI_SAYISI), 0) FROM POS_MASA WHERE USTID <> 0 AND LOKASYON = @LOKASYON
+END
+GO
+-- The server's id for this PC replaces the local one (PcControl): its receipts move to it and the local row goes.
+CREATE PROCEDURE POS_UPDATE_PC_ID @LOCAL BIGINT, @SERVER BIGINT
+AS
+BEGIN
+    UPDATE POS_GECICI SET PC_ID = @SERVER WHERE PC_ID = @LOCAL
+    UPDATE POS_BEKLEYENLER SET PC_ID = @SERVER WHERE PC_ID = @LOCAL
+    UPDATE POS_ACIK SET PC_ID = @SERVER WHERE PC_ID = @LOCAL
+    DELETE FROM PC_AD WHERE ID = @LOCAL
+END
+GO
+-- The products that carry a note (ISTIHBARAT), shown when one is sold (SabitleriDatadanOku.IstihbaratliUrunleriAl).
+CREATE PROCEDURE STOK_ISTIHBARAT
+AS
+BEGIN
+    SELECT I.ID AS Id, I.AD AS Ad FROM ISTIHBARAT I INNER JOIN STOK S ON S.ID = I.ID WHERE ISNULL(I.AD, '') <> ''
+END
+GO

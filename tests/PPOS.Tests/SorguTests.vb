@@ -1,0 +1,34 @@
+Imports System.Windows.Forms
+Imports P_POS
+Imports Xunit
+
+''' <summary>Jobs whose own SQL numbers rows in a common table expression or marks rows from a VALUES table.</summary>
+Public Class SorguTests
+    <Fact>
+    Public Sub EfisSeri_GivesThePcTheSeriesOfItsRankOnTheServer()
+        OturumAc()
+        ' This PC (code '' under Mono) is the first PC_AD row of the server: rank 1, so each series is the code list's
+        ' entry 1, 11251, 17001 or 19001 followed by the year.
+        Call New EfisSeri().AddPcAdEbelgeSerino(Sabitler.PcId)
+
+        Dim yil = Date.Now.Year.ToString()
+        Using dt = Sabitler.DblServer.GetDataTable("SELECT POS_E_FATURA_SERI, POS_E_ARSIV_SERI, POS_E_IRSALIYE_SERI, POS_ADISYON_SERI FROM PC_AD WHERE ID = " & Sabitler.PcId)
+            Assert.True(dt.NotNothing, dt.ErrorMessage)
+            Assert.Equal({"A01" & yil, "KZJ" & yil, "SJ9" & yil, "UHR" & yil}, dt.Value.Rows(0).ItemArray)
+        End Using
+        Assert.True(Sabitler.DblLocal.HasResult("SELECT name FROM sys.sequences WHERE name = 'UHR" & yil & "'").Value)
+    End Sub
+
+    <Fact>
+    Public Sub ResimStokEkran_WritesTheImageAndMarksItReceivedForThisPc()
+        OturumAc()
+        Dim id = Sabitler.DblLocal.GetLong("INSERT INTO RESIM (AD, RESIM, IKINCI_EKRAN) OUTPUT INSERTED.ID VALUES (N'std-resim', 0x0102, 0)")
+        ' AnaFrm's Load makes the folder before it downloads the images.
+        IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "URUN_RESIM"))
+
+        Call New LocalDataLayer().ResimStokEkran()
+
+        Assert.Equal(New Byte() {1, 2}, IO.File.ReadAllBytes(IO.Path.Combine(Application.StartupPath, "URUN_RESIM", id & ".jpg")))
+        Assert.Equal("1", Sabitler.DblLocal.GetString("SELECT COUNT(*) FROM RESIM_POS_SONALIS WHERE IDX = " & id & " AND PC_ID = " & Sabitler.PcId & " AND SON_ALMA_POS IS NOT NULL"))
+    End Sub
+End Class

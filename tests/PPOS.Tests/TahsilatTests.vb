@@ -1,0 +1,557 @@
+Imports System.Configuration
+Imports System.Data.SqlClient
+Imports System.Windows.Forms
+Imports P_POS
+Imports Xunit
+
+''' <summary>Payment (TahsilatFrm), the closed receipt (FisiKapat, FinansKapat), the fiscal register and its X/Z reports.</summary>
+Public Class TahsilatTests
+    ''' <summary>Runs the SQL on the program's LOCAL or SERVER database and returns its first result.</summary>
+    Private Shared Function Sorgu(baglanti As String, sql As String, ParamArray degerler As Object()) As DataTable
+        Using c As New SqlConnection(ConfigurationManager.ConnectionStrings(baglanti).ConnectionString)
+            c.Open()
+            Using k As New SqlCommand(sql, c)
+                For i = 0 To degerler.Length - 1
+                    k.Parameters.AddWithValue("@p" & i, degerler(i))
+                Next
+                Dim t As New DataTable()
+                Using r = k.ExecuteReader()
+                    t.Load(r)
+                End Using
+                Return t
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>The program's default instance of a form (My.Forms), as the program itself reaches it.</summary>
+    Private Shared Function Varsayilan(Of T As Form)() As T
+        Dim forms = GetType(AnaFrm).Assembly.GetType("P_POS.My.MyProject", True).GetProperty("Forms", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Return DirectCast(forms.GetType().GetProperty(GetType(T).Name).GetValue(forms), T)
+    End Function
+
+    ''' <summary>An open receipt of one product line (as the sale screen leaves it), made with plain INSERTs; returns its id.</summary>
+    Private Shared Function AcikFis(etiket As String, fiyat As Decimal, miktar As Decimal) As Long
+        Dim stok = CLng(Sorgu("LOCAL", "INSERT INTO STOK (AD, AKTIF) VALUES (@p0, 1); SELECT MAX(ID) FROM STOK WHERE AD = @p0", etiket).Rows(0)(0))
+        Dim id = CLng(Sorgu("LOCAL", "INSERT INTO POS_GECICI (PC_ID, MASA, CARI, LOKASYON, TUTAR, NOTU, PERSONEL, TARIH) VALUES (@p0, 0, @p1, @p2, @p3, @p4, @p5, GETDATE()); SELECT MAX(ID) FROM POS_GECICI WHERE NOTU = @p4",
+                              Sabitler.PcId, Sabitler.VarsayilanCari, Sabitler.Lokasyon, fiyat * miktar, etiket, Sabitler.Kullanici).Rows(0)(0))
+        Dim satir = CLng(Sorgu("LOCAL", "EXEC SEQUENS_VER_POS @TABLO='POS_GECICI_DETAY', @KOD_PC=@p0", Sabitler.PcId).Rows(0)(0))
+        Sorgu("LOCAL", "INSERT INTO POS_GECICI_DETAY (ID, POS_GECICI, STOK, BARKOD, AD, MIKTAR, FIYAT, TUTAR, KDV_PAREKENDE, KDV_DAHILMI, LISTE_FIYATI, ISLEM_DURUMU, SAAT) VALUES (@p0, @p1, @p2, @p3, @p3, @p4, @p5, @p6, 10, 1, @p5, 0, GETDATE())",
+              satir, id, stok, etiket, miktar, fiyat, fiyat * miktar)
+        Return id
+    End Function
+
+    ''' <summary>The sale screen (the program's own instance) with the receipt loaded, as the parked-receipt list loads it.</summary>
+    Private Shared Function Ekran(id As Long) As Pos_ekrani
+        Dim f = Varsayilan(Of Pos_ekrani)()
+        f.Yeni(Nothing, 0, 0, -1, "", "")
+        Goster(f)
+        Assert.True(f.Bul(id))
+        Return f
+    End Function
+
+    ''' <summary>Runs the job while timers answer the screens it opens: each screen of a handled type once, by its handler, each
+    ''' other new form (the program's messages) is closed. One timer a handler: a timer does not tick again while its handler waits
+    ''' in a modal screen. An assertion made on a screen fails the test (and closes that screen).</summary>
+    Private Shared Sub Pencerelerle(is_ As Action, ParamArray islemler As KeyValuePair(Of Type, Action(Of Form))())
+        Dim ana = Application.OpenForms.Cast(Of Form).ToList()
+        Dim gorulen As New List(Of Form)
+        Dim hata As Exception = Nothing
+        Dim zamanlayicilar As New List(Of Timer)
+        Dim kapatici As New Timer With {.Interval = 100}
+        AddHandler kapatici.Tick, Sub()
+                                      For Each k In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso Not ana.Contains(x) AndAlso Not islemler.Any(Function(i) i.Key.IsInstanceOfType(x))).ToList()
+                                          k.Close()
+                                      Next
+                                  End Sub
+        zamanlayicilar.Add(kapatici)
+        For Each islem In islemler
+            Dim t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each k In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso islem.Key.IsInstanceOfType(x) AndAlso Not gorulen.Contains(x)).ToList()
+                                       gorulen.Add(k)
+                                       Try
+                                           islem.Value.Invoke(k)
+                                       Catch ex As Exception
+                                           hata = ex
+                                           k.Close()
+                                       End Try
+                                   Next
+                               End Sub
+            zamanlayicilar.Add(t)
+        Next
+        Try
+            zamanlayicilar.ForEach(Sub(t) t.Start())
+            is_()
+        Finally
+            zamanlayicilar.ForEach(Sub(t) t.Dispose())
+        End Try
+        If hata IsNot Nothing Then Throw hata
+    End Sub
+
+    ''' <summary>A handler for Pencerelerle: what the cashier does on a screen of type T.</summary>
+    Private Shared Function Ile(Of T As Form)(islem As Action(Of T)) As KeyValuePair(Of Type, Action(Of Form))
+        Return New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(k) islem(DirectCast(k, T)))
+    End Function
+
+    ''' <summary>Presses the sale screen's payment button and does on the payment screen (and the ones it opens) what the cashier does.</summary>
+    Private Shared Sub Ode(f As Pos_ekrani, kasiyer As Action(Of TahsilatFrm), ParamArray digerleri As KeyValuePair(Of Type, Action(Of Form))())
+        Dim yapildi = False
+        Pencerelerle(Sub() Tikla(f.KT_TAHSILAT), {Ile(Of TahsilatFrm)(Sub(tf)
+                                                                        yapildi = True
+                                                                        kasiyer(tf)
+                                                                    End Sub)}.Concat(digerleri).ToArray())
+        Assert.True(yapildi)
+    End Sub
+
+    ''' <summary>The payment screen's button of that kind (and id, when given).</summary>
+    Private Shared Function Kart(tf As TahsilatFrm, tip As TahsilatButonInfo.Tip, Optional id As Long = 0) As MyTahsilatButon
+        Return tf.panelKartlar.Controls.OfType(Of MyTahsilatButon)().First(Function(b) b.Info.KartTipi = tip AndAlso (id = 0 OrElse b.Info.Id = id))
+    End Function
+
+    ''' <summary>Logs the cashier in again and drops the payment screen, as the program starts: the payment buttons are read at
+    ''' login and laid out when the payment screen is first made.</summary>
+    Private Shared Sub YenidenGiris()
+        MesajlariKapat(Sub()
+                           Using sifre As New QUALALIA.SifreGirisFrm(False)
+                               Assert.True(sifre.KullaniciBilgileriniVer("123456"))
+                           End Using
+                       End Sub)
+        Dim forms = GetType(AnaFrm).Assembly.GetType("P_POS.My.MyProject", True).GetProperty("Forms", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        forms.GetType().GetProperty("TahsilatFrm").SetValue(forms, Nothing)
+    End Sub
+
+    Private Shared Function YeniId(tablo As String) As Long
+        Return CLng(Sorgu("LOCAL", "EXEC SEQUENS_VER_POS @TABLO=@p0, @KOD_PC=@p1", tablo, Sabitler.PcId).Rows(0)(0))
+    End Function
+
+    ''' <summary>The FINANS_DETAY rows of the receipt's document, summed by FINANS_ISLEM_TURU.</summary>
+    Private Shared Function Finans(id As Long) As Dictionary(Of Integer, Decimal)
+        Return Sorgu("LOCAL", "SELECT FINANS_ISLEM_TURU, SUM(TUTAR) FROM FINANS_DETAY WHERE FIS IN (SELECT ID FROM FIS WHERE YAZAR_KASA_FIS_NO = @p0 AND YAZAR_KASA_NO = @p1) GROUP BY FINANS_ISLEM_TURU", id, Sabitler.PcId).
+            Rows.Cast(Of DataRow).ToDictionary(Function(r) CInt(r(0)), Function(r) CDec(r(1)))
+    End Function
+
+    <Fact>
+    Public Sub Nakit_ParaUstuyle_FisKapanirYeniFisBaslarMerkezBelgesiYazilir()
+        OturumAc()
+        Dim id = AcikFis("TAH-NAKIT", 30D, 2D)
+        Dim f = Ekran(id)
+        Assert.Equal(60D, f.LabelKalan.NumericValue)
+        Ode(f, Sub(tf)
+                   ' 100 handed over for 60: 40 change.
+                   tf.txtParaTutari.Text = "100"
+                   Assert.Equal(40D, CDec(tf.txtParaUstuTutar.Text))
+                   Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
+               End Sub)
+        ' The receipt is closed and a new one starts.
+        Assert.Equal(0L, f.Id)
+        Assert.Equal(0, f.urunlerPanel.Controls.Count)
+        Dim fis = Sorgu("LOCAL", "SELECT KAPANDI, ODENEN_TUTAR FROM POS_GECICI WHERE ID = @p0", id).Rows(0)
+        Assert.True(CBool(fis("KAPANDI")))
+        Assert.Equal(60D, CDec(fis("ODENEN_TUTAR")))
+        Dim odeme = Sorgu("LOCAL", "SELECT KART_ID, ALACAK, PARA_USTU FROM POS_TAHSILATLAR WHERE POS_GECICI = @p0", id)
+        Assert.Equal(1, odeme.Rows.Count)
+        Assert.Equal(Sabitler.KullaniciKasasi, CLng(odeme.Rows(0)("KART_ID")))
+        Assert.Equal(60D, CDec(odeme.Rows(0)("ALACAK")))
+        Assert.Equal(40D, CDec(odeme.Rows(0)("PARA_USTU")))
+        ' The closed receipt becomes the document (FIS, its line, the POS data) and its finance rows: the debt and the cash.
+        GonderimDurmusken(Sub() FisiKapat.GetInstance.TekGonder(id))
+        Dim belge = Sorgu("LOCAL", "SELECT F.ID, F.GENELTOPLAM, D.MIKTAR_FIS, P.PC_ID FROM FIS F INNER JOIN FIS_DETAY D ON D.FIS = F.ID INNER JOIN FIS_POS P ON P.FIS = F.ID WHERE F.YAZAR_KASA_FIS_NO = @p0", id)
+        Assert.Equal(1, belge.Rows.Count)
+        Assert.Equal(60D, CDec(belge.Rows(0)("GENELTOPLAM")))
+        Assert.Equal(2D, CDec(belge.Rows(0)("MIKTAR_FIS")))
+        Assert.Equal(CLng(belge.Rows(0)("ID")), CLng(Sorgu("LOCAL", "SELECT FIS FROM POS_GECICI WHERE ID = @p0", id).Rows(0)(0)))
+        Dim hareket = Finans(id)
+        Assert.Equal(60D, hareket(53))
+        Assert.Equal(60D, hareket(1))
+    End Sub
+
+    <Fact>
+    Public Sub KartVeNakit_BolunmusOdeme_IkiTahsilatOlarakYazilir()
+        OturumAc()
+        Dim banka = YeniId("POS_BANKA")
+        Sorgu("LOCAL", "INSERT INTO POS_BANKA (ID, AD, DOVIZ_AD, BKM) VALUES (@p0, 'TAH-BANKA', @p1, 0)", banka, Sabitler.DovizAdId)
+        YenidenGiris()
+        Dim id = AcikFis("TAH-BOLUNMUS", 50D, 1D)
+        Dim f = Ekran(id)
+        Ode(f, Sub(tf)
+                   ' 20 by card, the remaining 30 in cash.
+                   tf.txtTahsilatTutari.Text = "20"
+                   Tikla(Kart(tf, TahsilatButonInfo.Tip.BANKA, banka))
+                   Assert.Equal(30D, CDec(tf.txtTahsilatTutari.Text))
+                   Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
+               End Sub)
+        Assert.Equal(0L, f.Id)
+        Dim odeme = Sorgu("LOCAL", "SELECT KART_ID, ALACAK FROM POS_TAHSILATLAR WHERE POS_GECICI = @p0 ORDER BY ID", id)
+        Assert.Equal(2, odeme.Rows.Count)
+        Assert.Equal(banka, CLng(odeme.Rows(0)("KART_ID")))
+        Assert.Equal(20D, CDec(odeme.Rows(0)("ALACAK")))
+        Assert.Equal(30D, CDec(odeme.Rows(1)("ALACAK")))
+        GonderimDurmusken(Sub() FisiKapat.GetInstance.TekGonder(id))
+        Dim hareket = Finans(id)
+        Assert.Equal(50D, hareket(53))
+        Assert.Equal(20D, hareket(15))
+        Assert.Equal(30D, hareket(1))
+    End Sub
+
+    <Fact>
+    Public Sub AcikHesap_MusterininHesabinaYazilir()
+        OturumAc()
+        Dim cari = CLng(Sorgu("LOCAL", "INSERT INTO CARI (AD, AKTIF, RISK, RISK_DAVRANISI) VALUES ('TAH-MUSTERI', 1, 1000, 0); SELECT MAX(ID) FROM CARI WHERE AD = 'TAH-MUSTERI'").Rows(0)(0))
+        Dim id = AcikFis("TAH-VERESIYE", 40D, 1D)
+        Sorgu("LOCAL", "UPDATE POS_GECICI SET CARI = @p0 WHERE ID = @p1", cari, id)
+        Dim f = Ekran(id)
+        Assert.Equal(cari, f.Carii.Id)
+        Ode(f, Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.ACIK_HESAP)))
+        Assert.Equal(0L, f.Id)
+        Assert.Equal(-1L, CLng(Sorgu("LOCAL", "SELECT KART_ID FROM POS_TAHSILATLAR WHERE POS_GECICI = @p0", id).Rows(0)(0)))
+        GonderimDurmusken(Sub() FisiKapat.GetInstance.TekGonder(id))
+        ' The customer owes the receipt: the debt row is the customer's.
+        Dim borc = Sorgu("LOCAL", "SELECT D.KART_BORCLU, D.TUTAR FROM FINANS_DETAY D INNER JOIN FIS F ON F.ID = D.FIS WHERE F.YAZAR_KASA_FIS_NO = @p0 AND D.FINANS_ISLEM_TURU = 53", id).Rows(0)
+        Assert.Equal(cari, CLng(borc("KART_BORCLU")))
+        Assert.Equal(40D, CDec(borc("TUTAR")))
+    End Sub
+    <Fact>
+    Public Sub HediyeCeki_TutariKadarOder_CekKullanilmisOlur()
+        OturumAc()
+        ' A meal-voucher card that asks for a gift voucher, and a voucher of 20.
+        Dim cekKarti = -YeniId("POS_BANKA")
+        Sorgu("LOCAL", "INSERT INTO POS_BANKA (ID, AD, DOVIZ_AD, HEDIYE_CEKI_SORAR) VALUES (@p0, 'TAH-CEK KARTI', @p1, 1)", cekKarti, Sabitler.DovizAdId)
+        Dim cek = YeniId("POS_HEDIYE_CEKI")
+        Sorgu("LOCAL", "INSERT INTO POS_HEDIYE_CEKI (ID, ACIKLAMA, TUTAR, YUZDE, SON_KULLANMA_TARIHI) VALUES (@p0, @p1, 20, 0, @p2)", cek, "TAHCEK" & cek, Date.Today.AddDays(10))
+        YenidenGiris()
+        Dim id = AcikFis("TAH-HEDIYE", 50D, 1D)
+        Dim f = Ekran(id)
+        Ode(f, Sub(tf)
+                   Tikla(Kart(tf, TahsilatButonInfo.Tip.YEMEK_CEKI, cekKarti))
+                   ' The voucher paid 20; the rest in cash.
+                   Assert.Equal(30D, CDec(tf.txtTahsilatTutari.Text))
+                   Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
+               End Sub, Ile(Of HediyeCekiFrm)(Sub(h)
+                                                 h.CEK_NO.Text = "TAHCEK" & cek
+                                                 Tikla(h.SEC)
+                                             End Sub))
+        Assert.Equal(0L, f.Id)
+        Dim odeme = Sorgu("LOCAL", "SELECT KART_ID, ALACAK, HEDIYE_CEKI_ID FROM POS_TAHSILATLAR WHERE POS_GECICI = @p0 ORDER BY ID", id).Rows(0)
+        Assert.Equal(cekKarti, CLng(odeme("KART_ID")))
+        Assert.Equal(20D, CDec(odeme("ALACAK")))
+        Assert.Equal(cek, CLng(odeme("HEDIYE_CEKI_ID")))
+        GonderimDurmusken(Sub() FisiKapat.GetInstance.TekGonder(id))
+        ' The voucher is marked with the document that used it.
+        Dim belge = CLng(Sorgu("LOCAL", "SELECT FIS FROM POS_GECICI WHERE ID = @p0", id).Rows(0)(0))
+        Assert.Equal(belge, CLng(Sorgu("LOCAL", "SELECT FIS FROM POS_HEDIYE_CEKI WHERE ID = @p0", cek).Rows(0)(0)))
+        Dim hareket = Finans(id)
+        Assert.Equal(20D, hareket(68))
+    End Sub
+
+    ''' <summary>Chooses the PC's fiscal register in its device settings (PC_AD) and reads the settings as the program's start does;
+    ''' the register is chosen anew. The job runs, then the PC is set back to no register.</summary>
+    Private Shared Sub KasaIle(marka As YazarKasaUtil.Markalar, ip As String, port As Integer, is_ As Action)
+        Sorgu("LOCAL", "UPDATE PC_AD SET YAZARKASA_MARKASI = @p0, IP = @p1, PORT = @p2, YAZARKASA_SERINO = 'TAH0001' WHERE ID = @p3", CInt(marka), ip, port, Sabitler.PcId)
+        Try
+            P_POS.Giris.GirisKontrol()
+            GenericCashRegister.GetInstance.ReSetInfo()
+            is_()
+        Finally
+            Sorgu("LOCAL", "UPDATE PC_AD SET YAZARKASA_MARKASI = NULL, IP = NULL, PORT = NULL, YAZARKASA_SERINO = NULL WHERE ID = @p0", Sabitler.PcId)
+            P_POS.Giris.GirisKontrol()
+            GenericCashRegister.GetInstance.ReSetInfo()
+        End Try
+    End Sub
+
+    ''' <summary>Pays the receipt in cash on the payment screen, then, behind the register licence that the sale screen checks
+    ''' first (its stand-in refuses), sends it to the register as the sale screen does (GenericCashRegister.Print).</summary>
+    Private Shared Function KasayaYaz(f As Pos_ekrani) As Boolean
+        Ode(f, Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT)))
+        Dim tahsilat = Varsayilan(Of TahsilatFrm)()
+        For Each t In tahsilat.Tahsilatlar
+            f.Toplamlar.SetTahsilat = t
+        Next
+        Dim belge = tahsilat.BelgeBilgi
+        belge.Rpi = f.Id.ToString()
+        Dim sonuc = False
+        Pencerelerle(Sub() sonuc = GenericCashRegister.GetInstance.Print(belge))
+        Return sonuc
+    End Function
+
+    <Fact>
+    Public Sub Yazarkasa_Sdk_FisVeZNumarasiSaklanir()
+        OturumAc()
+        Dim ilk = AcikFis("TAH-KASA-SDK", 25D, 2D)
+        Dim ikinci = AcikFis("TAH-KASA-SDK2", 10D, 1D)
+        KasaIle(YazarKasaUtil.Markalar.SybenoV2, "", 0,
+                Sub()
+                    Dim f = Ekran(ilk)
+                    Assert.True(KasayaYaz(f))
+                    Assert.Equal(0L, f.Id)
+                    ' The register's Z report closes its day: the next receipt falls in its next Z.
+                    MaliRaporlarla(Sub(m) Pencerelerle(Sub() Tikla(m.Z_Raporu), Evet()))
+                    Assert.True(KasayaYaz(Ekran(ikinci)))
+                End Sub)
+        Dim birinci = Sorgu("LOCAL", "SELECT KAPANDI, KASA_Z, KASA_FIS FROM POS_GECICI WHERE ID = @p0", ilk).Rows(0)
+        Dim sonraki = Sorgu("LOCAL", "SELECT KAPANDI, KASA_Z, KASA_FIS FROM POS_GECICI WHERE ID = @p0", ikinci).Rows(0)
+        Assert.True(CBool(birinci("KAPANDI")))
+        Assert.True(CBool(sonraki("KAPANDI")))
+        Assert.True(CInt(birinci("KASA_FIS")) > 0)
+        Assert.Equal(CInt(birinci("KASA_Z")) + 1, CInt(sonraki("KASA_Z")))
+    End Sub
+
+    ''' <summary>The HuginS1 register's PC-Link JSON service, on 127.0.0.1: it numbers the documents it finalizes, keeps the cash in its
+    ''' drawer (the cash payments of sales, cash in and cash out), counts drawer openings and X reports, and closes a Z.</summary>
+    Private NotInheritable Class HuginCihazi
+        Implements IDisposable
+        Private ReadOnly _dinleyici As New Net.HttpListener()
+        Private ReadOnly _belgeler As New Dictionary(Of String, String)
+        Public ReadOnly Port As Integer
+        Public FisNo, ZNo, XSayisi, CekmeceAcilis As Integer
+        Public Kasa As Decimal
+
+        Public Sub New()
+            Port = BosPort()
+            _dinleyici.Prefixes.Add("http://127.0.0.1:" & Port & "/")
+            _dinleyici.Start()
+            _dinleyici.BeginGetContext(AddressOf Gelen, Nothing)
+        End Sub
+
+        Private Sub Gelen(sonuc As IAsyncResult)
+            Dim c As Net.HttpListenerContext
+            Try
+                c = _dinleyici.EndGetContext(sonuc)
+                _dinleyici.BeginGetContext(AddressOf Gelen, Nothing)
+            Catch
+                Return
+            End Try
+            Dim govde = New IO.StreamReader(c.Request.InputStream).ReadToEnd()
+            Dim cevap = Yanit(c.Request.HttpMethod, c.Request.Url.AbsolutePath, govde)
+            Dim b = Text.Encoding.UTF8.GetBytes(cevap)
+            c.Response.ContentType = "application/json"
+            c.Response.OutputStream.Write(b, 0, b.Length)
+            c.Response.Close()
+        End Sub
+
+        Private Function Yanit(yontem As String, yol As String, govde As String) As String
+            SyncLock Me
+                Dim veri = "{}"
+                If yol = "/documents" Then
+                    Dim id = "D" & (_belgeler.Count + 1)
+                    _belgeler(id) = CStr(Newtonsoft.Json.Linq.JObject.Parse(govde)("docCategory"))
+                    veri = "{""documentId"":""" & id & """}"
+                ElseIf yol.EndsWith("/finalize") Then
+                    Dim tur = _belgeler(yol.Split("/"c)(2))
+                    Dim nakit = Newtonsoft.Json.Linq.JObject.Parse(govde)("payments").Where(Function(p) CStr(p("type")) = "CASH").Sum(Function(p) Decimal.Parse(CStr(p("amount")), Globalization.CultureInfo.InvariantCulture))
+                    Kasa += If(tur = "CASH_OUT", -nakit, nakit)
+                    FisNo += 1
+                    veri = "{""receiptNo"":""" & FisNo & """}"
+                ElseIf yol = "/drawer/open" Then
+                    CekmeceAcilis += 1
+                ElseIf yol = "/reports/x" Then
+                    XSayisi += 1
+                ElseIf yol = "/reports/z" Then
+                    ZNo += 1
+                    FisNo = 0
+                End If
+                Return "{""status"":""success"",""data"":" & veri & "}"
+            End SyncLock
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _dinleyici.Close()
+        End Sub
+    End Class
+
+    ''' <summary>A port on 127.0.0.1 that nothing listens on.</summary>
+    Private Shared Function BosPort() As Integer
+        Dim t As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        t.Start()
+        Dim port = CType(t.LocalEndpoint, Net.IPEndPoint).Port
+        t.Stop()
+        Return port
+    End Function
+
+    ''' <summary>The fiscal reports screen, as the report tile opens it. Receipts that other tests leave open on this PC would stop a Z
+    ''' (POS_ACIK_BELGE_VARMI): the cashier is given the right to take it with open receipts while the screen is used.</summary>
+    Private Shared Sub MaliRaporlarla(is_ As Action(Of F_MALI_RAPORLARFORMU))
+        Sorgu("LOCAL", "UPDATE CARI_PERSONEL SET ACIK_BELGE_VARKEN_Z_RAPORU_ALINIR_MI = 1 WHERE SIFRE = '123456'")
+        YenidenGiris()
+        Try
+            Using m As New F_MALI_RAPORLARFORMU()
+                Goster(m)
+                is_(m)
+            End Using
+        Finally
+            Sorgu("LOCAL", "UPDATE CARI_PERSONEL SET ACIK_BELGE_VARKEN_Z_RAPORU_ALINIR_MI = 0 WHERE SIFRE = '123456'")
+            YenidenGiris()
+        End Try
+    End Sub
+
+    ''' <summary>Answers the program's questions (SorMesajciFrm) with yes.</summary>
+    Private Shared Function Evet() As KeyValuePair(Of Type, Action(Of Form))
+        Return Ile(Of SorMesajciFrm)(Sub(s) Tikla(s.EVET, True))
+    End Function
+
+    <Fact>
+    Public Sub Yazarkasa_Http_FisiAlirFisNumarasiSaklanir()
+        OturumAc()
+        Dim id = AcikFis("TAH-KASA-HTTP", 12.5D, 2D)
+        Using cihaz As New HuginCihazi()
+            KasaIle(YazarKasaUtil.Markalar.HuginS1, "127.0.0.1", cihaz.Port,
+                    Sub()
+                        Dim f = Ekran(id)
+                        Assert.True(KasayaYaz(f))
+                        Assert.Equal(0L, f.Id)
+                    End Sub)
+            ' The register took the 25 in cash and gave its receipt number, which the receipt keeps.
+            Assert.Equal(25D, cihaz.Kasa)
+            Dim fis = Sorgu("LOCAL", "SELECT KAPANDI, KASA_FIS FROM POS_GECICI WHERE ID = @p0", id).Rows(0)
+            Assert.True(CBool(fis("KAPANDI")))
+            Assert.Equal(cihaz.FisNo, CInt(fis("KASA_FIS")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Yazarkasa_Cevapsiz_FisAcikKalir()
+        OturumAc()
+        Dim id = AcikFis("TAH-KASA-YOK", 10D, 1D)
+        KasaIle(YazarKasaUtil.Markalar.HuginS1, "127.0.0.1", BosPort(),
+                Sub()
+                    Dim f = Ekran(id)
+                    Assert.False(KasayaYaz(f))
+                    ' The receipt stays on the screen, open and without a register number.
+                    Assert.Equal(id, f.Id)
+                End Sub)
+        Dim fis = Sorgu("LOCAL", "SELECT KAPANDI, KASA_FIS FROM POS_GECICI WHERE ID = @p0", id).Rows(0)
+        Assert.False(CBool(fis("KAPANDI")))
+        Assert.True(IsDBNull(fis("KASA_FIS")))
+    End Sub
+
+    <Fact>
+    Public Sub MaliRaporlar_XVeZ_KasadaAlinirZNumarasiFislereYazilir()
+        OturumAc()
+        Dim id = AcikFis("TAH-Z", 40D, 1D)
+        Using cihaz As New HuginCihazi()
+            KasaIle(YazarKasaUtil.Markalar.HuginS1, "127.0.0.1", cihaz.Port,
+                    Sub()
+                        Assert.True(KasayaYaz(Ekran(id)))
+                        MaliRaporlarla(Sub(m)
+                                           Pencerelerle(Sub() Tikla(m.X_Raporu), Evet())
+                                           Pencerelerle(Sub() Tikla(m.Z_Raporu), Evet())
+                                       End Sub)
+                    End Sub)
+            Assert.Equal(1, cihaz.XSayisi)
+            Assert.Equal(1, cihaz.ZNo)
+        End Using
+        ' P_POS lists the Z and puts its number on the receipts it covers.
+        Dim z = CInt(Sorgu("LOCAL", "SELECT Z_NO FROM POS_GECICI WHERE ID = @p0", id).Rows(0)(0))
+        Assert.True(z > 0)
+        Assert.Equal(1, CInt(Sorgu("LOCAL", "SELECT COUNT(*) FROM POS_Z_LISTESI WHERE PC_ID = @p0 AND Z_NO = @p1", Sabitler.PcId, z).Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub Cekmece_VeKasaGirisCikis_KasayaGider()
+        OturumAc()
+        Using cihaz As New HuginCihazi()
+            KasaIle(YazarKasaUtil.Markalar.HuginS1, "127.0.0.1", cihaz.Port,
+                    Sub()
+                        ' The sale screen shows its drawer button or not when it is made (CekmeceKotrol): a screen made
+                        ' after the register is set, as at the program's start, its program-wide buttons taken off the old one.
+                        SatisEkraniniAt(Varsayilan(Of Pos_ekrani)())
+                        Dim f = Varsayilan(Of Pos_ekrani)()
+                        f.Yeni(Nothing, 0, 0, -1, "", "")
+                        Goster(f)
+                        Dim once = CInt(Sorgu("LOCAL", "SELECT COUNT(*) FROM POS_GECICI_CEKMECE WHERE PC_AD = @p0", Sabitler.PcId).Rows(0)(0))
+                        MesajlariKapat(Sub() Tikla(f.CEKMECE), f)
+                        Assert.Equal(1, cihaz.CekmeceAcilis)
+                        Assert.Equal(once + 1, CInt(Sorgu("LOCAL", "SELECT COUNT(*) FROM POS_GECICI_CEKMECE WHERE PC_AD = @p0", Sabitler.PcId).Rows(0)(0)))
+                        MaliRaporlarla(Sub(m)
+                                           m.KASA_PARA_GIRIRSI.Checked = True
+                                           m.TUTAR_TXT.EditValue = "100"
+                                           MesajlariKapat(Sub() Tikla(m.KASAYA_GONDER, True), m)
+                                           m.KASADAN_PARA_CIKISI.Checked = True
+                                           m.TUTAR_TXT.EditValue = "30"
+                                           MesajlariKapat(Sub() Tikla(m.KASAYA_GONDER, True), m)
+                                       End Sub)
+                    End Sub)
+            Assert.Equal(70D, cihaz.Kasa)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OtomatikZ_SaatiGelinceKapanmisFislerZAlir()
+        OturumAc()
+        Dim id = AcikFis("TAH-OTOMATIK-Z", 15D, 1D)
+        Ode(Ekran(id), Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT)))
+        ' The automatic Z time has come (the main form's worker asks after each send); no print design is set.
+        Dim saat = Date.Now
+        OtomatikZRaporuAl.GetInstance(saat, False, 0).BugunuKotrolEt()
+        Dim z = CInt(Sorgu("LOCAL", "SELECT Z_NO FROM POS_GECICI WHERE ID = @p0", id).Rows(0)(0))
+        Assert.True(z > 0)
+        Assert.Equal(1, CInt(Sorgu("LOCAL", "SELECT COUNT(*) FROM POS_Z_LISTESI WHERE PC_ID = @p0 AND Z_NO = @p1 AND TARIH >= @p2", Sabitler.PcId, z, saat).Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub Fatura_SeriVeNumarasiylaBelgeOlur()
+        OturumAc()
+        Dim id = AcikFis("TAH-FATURA", 100D, 1D)
+        Ode(Ekran(id), Sub(tf)
+                           tf.FisTipiTxt.EditValue = CInt(BelgeTipi.Tip.FATURA)
+                           tf.txtSeriNoTxt.Text = "TAH"
+                           tf.txtFisNumarasiTxt.Text = "000123"
+                           tf.txtMusteriAdiTxt.Text = "TAH ALICI"
+                           tf.txtVergiNumarasiTxt.Text = "1234567890"
+                           Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
+                       End Sub)
+        Dim fis = Sorgu("LOCAL", "SELECT KAPANDI, FIS_TIPI, SERI_NO, BELGE_NUMARASI FROM POS_GECICI WHERE ID = @p0", id).Rows(0)
+        Assert.True(CBool(fis("KAPANDI")))
+        Assert.Equal(1, CInt(fis("FIS_TIPI")))
+        GonderimDurmusken(Sub() FisiKapat.GetInstance.TekGonder(id))
+        ' A sale invoice (FIS_TURU 35) numbered with the series and number entered.
+        Dim belge = Sorgu("LOCAL", "SELECT FIS_TURU, BELGENO, FIS_BASIM_TIPI FROM FIS WHERE YAZAR_KASA_FIS_NO = @p0", id).Rows(0)
+        Assert.Equal(35, CInt(belge("FIS_TURU")))
+        Assert.Equal("TAH000123", CStr(belge("BELGENO")))
+        Assert.Equal("TAH ALICI", CStr(Sorgu("LOCAL", "SELECT MUSTERI_AD FROM FIS_EK_EFATURA WHERE FIS = (SELECT ID FROM FIS WHERE YAZAR_KASA_FIS_NO = @p0)", id).Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub GiderPusulasi_IadeBelgesiOlur()
+        OturumAc()
+        Dim id = AcikFis("TAH-GIDER", 20D, 1D)
+        ' The cashier with the expense-voucher right.
+        Sorgu("LOCAL", "UPDATE CARI_PERSONEL SET GIDER_PUSULASI = 1 WHERE SIFRE = '123456'")
+        YenidenGiris()
+        Try
+            Ode(Ekran(id), Sub(tf)
+                               tf.FisTipiTxt.EditValue = CInt(BelgeTipi.Tip.GIDER_PUSULASI)
+                               tf.txtFisNumarasiTxt.Text = "G1"
+                               Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
+                           End Sub)
+        Finally
+            Sorgu("LOCAL", "UPDATE CARI_PERSONEL SET GIDER_PUSULASI = 0 WHERE SIFRE = '123456'")
+            YenidenGiris()
+        End Try
+        ' Its line is turned into a return, and the voucher becomes an expense voucher document (FIS_TURU 12).
+        Dim fis = Sorgu("LOCAL", "SELECT KAPANDI, FIS_TIPI FROM POS_GECICI WHERE ID = @p0", id).Rows(0)
+        Assert.True(CBool(fis("KAPANDI")))
+        Assert.Equal(2, CInt(fis("FIS_TIPI")))
+        Assert.True(CDec(Sorgu("LOCAL", "SELECT MIKTAR FROM POS_GECICI_DETAY WHERE POS_GECICI = @p0", id).Rows(0)(0)) < 0)
+        GonderimDurmusken(Sub() FisiKapat.GetInstance.TekGonder(id))
+        Dim belge = Sorgu("LOCAL", "SELECT FIS_TURU, BELGENO FROM FIS WHERE YAZAR_KASA_FIS_NO = @p0", id).Rows(0)
+        Assert.Equal(12, CInt(belge("FIS_TURU")))
+        Assert.Equal("G1", CStr(belge("BELGENO")))
+    End Sub
+
+    <Fact>
+    Public Sub EksikOdeme_FisKapanmaz()
+        OturumAc()
+        Dim id = AcikFis("TAH-EKSIK", 50D, 1D)
+        Dim f = Ekran(id)
+        Ode(f, Sub(tf)
+                   ' 20 of 50 paid: the payment screen stays open for the remaining 30; the cashier then leaves it.
+                   tf.txtTahsilatTutari.Text = "20"
+                   Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
+                   Assert.True(tf.Visible)
+                   Assert.Equal(30D, tf.txtTahsilIcinGelenTutar.NumericValue)
+                   tf.Close()
+               End Sub)
+        Assert.Equal(id, f.Id)
+        Assert.False(CBool(Sorgu("LOCAL", "SELECT KAPANDI FROM POS_GECICI WHERE ID = @p0", id).Rows(0)(0)))
+    End Sub
+End Class
