@@ -144,8 +144,8 @@ Friend Module SatisOrtak
                           If cevap IsNot Nothing AndAlso cevap(k) Then Continue For
                           Dim b = TryCast(k, BilgilendirFrm)
                           Dim a = TryCast(k, DevExpress.XtraBars.Alerter.AlertForm)
-                          ' The main screen's seat check (TimmerKullaniciSayisiKotrol) warns every minute while the licence
-                          ' refuses; that warning is not the job's.
+                          ' The main screen's licence seat check (TimmerKullaniciSayisiKotrol) warns every minute while it
+                          ' finds no free seat; that warning is not the job's.
                           If a IsNot Nothing AndAlso a.Info.Text.Contains("MKS") Then k.Close() : Continue For
                           mesajlar.Add(If(b IsNot Nothing, b.metinLabel.Text, If(a IsNot Nothing, a.Info.Caption & " " & a.Info.Text, k.Text)))
                           k.Close()
