@@ -607,10 +607,31 @@ Public Class AyarlarTests
         End Sub
     End Class
 
+    ''' <summary>
+    ''' The test thread with no synchronization context while it lives. With one on the calling thread (xunit's, or the
+    ''' WinForms one of a program's screen), Mono's WCF client here now and then waits out its one-minute time-out for a
+    ''' reply that the service had already sent; with none it never did (2,700 calls).
+    ''' </summary>
+    Private NotInheritable Class Baglamsiz
+        Implements IDisposable
+        Private ReadOnly _onceki As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Private ReadOnly _kur As Boolean = WindowsFormsSynchronizationContext.AutoInstall
+
+        Public Sub New()
+            WindowsFormsSynchronizationContext.AutoInstall = False
+            Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Threading.SynchronizationContext.SetSynchronizationContext(_onceki)
+            WindowsFormsSynchronizationContext.AutoInstall = _kur
+        End Sub
+    End Class
+
     <Fact>
     Public Sub EArsiv_ThroughUyumsoftsWcfService_GetsTheNumberOfTheLocationsSeries()
         OturumAc()
-        Using uyumsoft As New UyumsoftEntegrator()
+        Using uyumsoft As New UyumsoftEntegrator(), baglamsiz As New Baglamsiz()
             Dim onceki = FactoryFatura.GetInstance.Gonderici
             ' A sender of the Uyumsoft integrator (1) with its e-archive series for this location.
             Yerel("INSERT INTO EBELGE (LOKASYON, AD, VERGI_NUMARASI, VERGI_DAIRESI, ADRES, ILCE, IL, ENTEGRATOR, E_FATURA, FATURA_KULLANICI_ADI, FATURA_SIFRE) VALUES (" &
@@ -711,7 +732,7 @@ Public Class AyarlarTests
     <Fact>
     Public Sub EGiderPusulasi_IsSavedAtUyumsoftAsADraft_UnderTheReceiptsEttn()
         OturumAc()
-        Using uyumsoft As New UyumsoftEntegrator()
+        Using uyumsoft As New UyumsoftEntegrator(), baglamsiz As New Baglamsiz()
             Yerel("INSERT INTO EBELGE (LOKASYON, AD, VERGI_NUMARASI, VERGI_DAIRESI, ADRES, ILCE, IL, ENTEGRATOR, E_FATURA, FATURA_KULLANICI_ADI, FATURA_SIFRE) VALUES (" &
                   Sabitler.Lokasyon & ", N'AYR Gider Gıda Ltd', '4650012347', N'Kozyatağı', N'Atatürk Cad. 4', N'Kadıköy', N'İstanbul', 1, 1, N'ayr-gider', N'sifre')")
             Yerel("INSERT INTO EBELGE_FIRMA_ADRES (ADRES, IL, ILCE) VALUES (N'AYR Atatürk Cad. 4', N'İstanbul', N'Kadıköy')")
