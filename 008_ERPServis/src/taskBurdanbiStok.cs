@@ -52,17 +52,18 @@ namespace ERPServis
 
         void ITask.Start() { StartAsync(); }
         /// <summary>
-        /// Runs in order: the SQL objects first, so the loop's EXEC calls find them; then login;
-        /// then the worker thread. The thread is created only once and reused after that.
+        /// Runs in order: the SQL objects first, so the loop's EXEC calls find them; then the worker
+        /// thread is made, so the task control finds it during the login; it starts after login and
+        /// lives as long as its loop.
         /// </summary>
         async public void StartAsync()
         {
             StokTriggerSet();
-            await BurdanBiReConnect();
             if (taskThread == null)
             {
                 taskThread = new Thread(taskBBProductUpdateAsync);
             }
+            await BurdanBiReConnect();
             // The thread name joins the task name with the database name, for example "Burdan Bi
             // StokGönder[name]".
             taskThread.Name = this.Name + "[" + selectdb.Name + "]";
@@ -239,7 +240,7 @@ END";
         /// The worker loop. Each pass runs the product phase, then the stock phase, then sleeps.
         /// Any exception ends the current pass early and leads to a re-login.
         /// </summary>
-        async private void taskBBProductUpdateAsync()
+        private void taskBBProductUpdateAsync()
         {
             startTime = DateTime.Now;
             while (!taskStop)
@@ -278,7 +279,7 @@ END";
                                 // Each packet overwrites BurdanBiStok.Json in the application
                                 // folder, so the file shows only the last packet tried.
                                 System.IO.File.WriteAllText(AppDomain.CurrentDomain.BaseDirectory.ToString().TrimEnd('\\') + "\\BurdanBiStok.Json", JsonConvert.SerializeObject(newList));
-                                ResultBurdanbi result = await BurdanbiSend.SendProduct(newList);
+                                ResultBurdanbi result = BurdanbiSend.SendProduct(newList).GetAwaiter().GetResult();
                                 if (result.Status)
                                 {
                                     // This is assigned, not added, so the final log shows the size
@@ -328,7 +329,7 @@ END";
                             // in lstStock becomes the new baseline.
                             if (stockList.Count <= 1000)
                             {
-                                ResultBurdanbi result = await BurdanbiSend.SendStock(stockList);
+                                ResultBurdanbi result = BurdanbiSend.SendStock(stockList).GetAwaiter().GetResult();
                                 if (result.Status == true)
                                 {
                                     updateStock = stockList.Count;
@@ -353,7 +354,7 @@ END";
                                 {
                                     if (stocksd.Count == 1000)
                                     {
-                                        ResultBurdanbi result = await BurdanbiSend.SendStock(stocksd);
+                                        ResultBurdanbi result = BurdanbiSend.SendStock(stocksd).GetAwaiter().GetResult();
                                         if (result.Status)
                                         {
                                             updateStock += 1000;
@@ -373,7 +374,7 @@ END";
                                 }
                                 if (stocksd.Count > 0)
                                 {
-                                    ResultBurdanbi result = await BurdanbiSend.SendStock(stocksd);
+                                    ResultBurdanbi result = BurdanbiSend.SendStock(stocksd).GetAwaiter().GetResult();
                                     if (result.Status)
                                     {
                                         updateStock += stocksd.Count;
@@ -405,7 +406,7 @@ END";
                 {
                     // Logs in again before logging the error, so the next pass starts with a fresh
                     // session.
-                    await BurdanBiReConnect();
+                    BurdanBiReConnect().GetAwaiter().GetResult();
                     Log.Add("Hata", this.Name, ex.Message);
                 }
                 // The sleep also follows a failed pass. Stop is checked only at the top of the
