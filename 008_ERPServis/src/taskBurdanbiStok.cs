@@ -249,15 +249,15 @@ END";
                 {
                     //Ürün gönderimi
                     string sqlSiparisId = "SELECT TOP 1 ID FROM  STOK_STOK_BIRIM_DEGISIM ORDER BY ID DESC";
-                    // The highest change id is read before the procedure runs, so only change rows
-                    // up to this id can be marked as sent in this pass.
+                    // The highest change id is read after the procedure has recorded this pass's
+                    // changes, so the change rows of the products it returned can be marked as sent.
                     string sqlSiparisIdsort = "SELECT TOP 1 ID FROM TABLO_DEGISIKLIK ORDER BY ID DESC";
                     long toplam = DataLayer.GetInstance.GetLong(ref sqlSiparisId).Value;
-                    long toplamSort = DataLayer.GetInstance.GetLong(ref sqlSiparisIdsort).Value;
                     int changeproduct = 0;
                     // Running the procedure also records new changes, so this call both finds and
                     // returns the unsent product rows.
                     List<BurdanbiUrun> lst = DataLayer.GetInstance.GetList<BurdanbiUrun>("EXEC ZenlenixStokServis");
+                    long toplamSort = DataLayer.GetInstance.GetLong(ref sqlSiparisIdsort).Value;
                     // Packets shrink from 50 to 10 to 1 over at most three passes. When packetSize
                     // is 1 the list is not fetched again, so the loop ends after that pass.
                     int packetSize = 50;
