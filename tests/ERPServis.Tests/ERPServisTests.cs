@@ -110,6 +110,32 @@ namespace ERPServis.Tests
         }
 
         [Fact]
+        public void BurdanbiStock_TheTaskThreadLivesAsLongAsItsLoop()
+        {
+            var conn = ErpTestSema.Sema.Katalog("ERPSERVIS_BBLOOP");
+            DatabaseTests.Calistir("ERPSERVIS_BBLOOP",
+                "UPDATE FIRMASABITLERI SET WEB_FIYAT_ID = 1051",
+                "INSERT INTO STOK_GRUP (ID, USTID, AD, WEBDEYAYINLANIRMI) VALUES (1001, 0, N'Gıda', 1)",
+                "INSERT INTO STOK_VERGI (ID, AD, KDV_PAREKENDE) VALUES (1001, N'%20', 20)",
+                "INSERT INTO STOK_BIRIM (ID, AD) VALUES (1001, N'Adet')",
+                "INSERT INTO STOK (ID, AD, WEBDEYAYINLANIRMI, STOK_VERGI, STOK_GRUP) VALUES (1001, N'Bal', 1, 1001, 1001)",
+                "INSERT INTO STOK_STOK_BIRIM (ID, STOK, STOK_BIRIM, CARPAN, VARSAYILAN) VALUES (1011, 1001, 1001, 1, 1)",
+                "INSERT INTO STOK_BARKOD (ID, STOK_STOK_BIRIM, BARKOD) VALUES (1021, 1011, N'8680901')",
+                "INSERT INTO STOK_STOK_BIRIM_FIYAT (ID, STOK_STOK_BIRIM, STOK_FIYAT_AD, FIYAT) VALUES (1031, 1011, 1051, 150)",
+                "INSERT INTO SEQUNCES_DEGISIKLIK (SEQUNCES, TABLO, ISLEM, TARIH) VALUES (1001, N'STOK', 2, GETDATE())");
+            var task = new taskBurdanbiStok { selectdb = new dbItem { Name = "BBLOOP", ConnectionString = conn, taskString = "8" } };
+            task.StartAsync();
+            // The task control (taskControlRun) reads the thread at once and restarts the task when it has stopped.
+            Assert.NotNull(task.taskThread);
+            Assert.True(SpinWait.SpinUntil(() => web.Requests.Any(r => r.Key == "/bb/api/satis/urunkart" && r.Value.Contains("8680901")), 60000));
+            // The loop sends the product once, then sleeps two minutes before its next pass: its thread lives on.
+            Assert.False(task.taskThread.Join(2000));
+            Assert.Single(web.Requests, r => r.Key == "/bb/api/satis/urunkart" && r.Value.Contains("8680901"));
+            task.Stop();
+            task.taskThread.IsBackground = true;
+        }
+
+        [Fact]
         public void DatabaseList_ReadFromServisSet()
         {
             File.WriteAllLines(Basic.ServicePath + "Servis.Set", new[] { "A|Data Source=127.0.0.1;Initial Catalog=ERPA|015", "B|Data Source=127.0.0.1;Initial Catalog=ERPB" });
