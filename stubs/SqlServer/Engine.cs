@@ -28,6 +28,8 @@ public sealed class Server
     {
         var c = new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = file, Pooling = false, DefaultTimeout = 60 }.ToString());
         c.Open();
+        // A double-quoted name is an identifier only, as in T-SQL: an unknown column is an error, not a string.
+        foreach (var op in new[] { SQLitePCL.raw.SQLITE_DBCONFIG_DQS_DML, SQLitePCL.raw.SQLITE_DBCONFIG_DQS_DDL }) SQLitePCL.raw.sqlite3_db_config(c.Handle, op, 0, out int _);
         using var cmd = c.CreateCommand(); cmd.CommandText = "PRAGMA journal_mode=WAL; PRAGMA busy_timeout=60000;"; cmd.ExecuteNonQuery();
         return c;
     }
@@ -163,7 +165,7 @@ public sealed partial class Session
         var m = e.Message; int i = m.IndexOf(": '", StringComparison.Ordinal); if (i >= 0 && m.EndsWith("'.")) m = m.Substring(i + 3, m.Length - i - 5);
         string After(string p) => m.Substring(m.IndexOf(p, StringComparison.Ordinal) + p.Length).Trim();
         if (m.Contains("no such table: ")) return new TsqlError(208, $"Invalid object name '{After("no such table: ").Replace("temp.", "")}'.");
-        if (m.Contains("no such column: ")) return new TsqlError(207, $"Invalid column name '{After("no such column: ").Split('.').Last()}'.");
+        if (m.Contains("no such column: ")) return new TsqlError(207, $"Invalid column name '{After("no such column: ").Split(" - ")[0].Split('.').Last().Trim('"')}'.");
         if (m.Contains("UNIQUE constraint failed: ")) { var t = After("UNIQUE constraint failed: ").Split('.')[0]; return new TsqlError(2627, $"Violation of PRIMARY KEY constraint 'PK_{t}'. Cannot insert duplicate key in object 'dbo.{t}'."); }
         if (m.Contains("NOT NULL constraint failed: ")) { var p = After("NOT NULL constraint failed: ").Split('.'); return new TsqlError(515, $"Cannot insert the value NULL into column '{p.Last()}', table '{p[0]}'; column does not allow nulls. INSERT fails."); }
         if (m.Contains("already exists")) return new TsqlError(2714, $"There is already an object named '{m.Split(' ').Reverse().Skip(2).FirstOrDefault()?.Trim('"')}' in the database.");
