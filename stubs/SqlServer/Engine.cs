@@ -259,8 +259,9 @@ public sealed partial class Session
         switch (key)
         {
             case "sys.databases": case "sys.sysdatabases": case "dbo.sysdatabases":
-                cols = "name TEXT COLLATE NOCASE, database_id INT, dbid INT, state INT, state_desc TEXT, user_access INT, user_access_desc TEXT, create_date DATETIME, crdate DATETIME, compatibility_level INT, collation_name TEXT, recovery_model_desc TEXT, is_read_only BIT, owner_sid VARBINARY";
-                rows = Srv.Databases().Select(d => new object[] { d[0], d[1], d[1], (string)d[2] == "ONLINE" ? 0L : (string)d[2] == "OFFLINE" ? 6L : 5L, d[2], (string)d[3] == "MULTI_USER" ? 0L : (string)d[3] == "SINGLE_USER" ? 1L : 2L, d[3], d[4], d[4], 150L, "Turkish_CI_AS", "SIMPLE", 0L, new byte[] { 1 } }).ToList();
+                // is_read_committed_snapshot_on: a reader in SQLite's WAL mode reads the last committed state, as under that option.
+                cols = "name TEXT COLLATE NOCASE, database_id INT, dbid INT, state INT, state_desc TEXT, user_access INT, user_access_desc TEXT, create_date DATETIME, crdate DATETIME, compatibility_level INT, collation_name TEXT, recovery_model_desc TEXT, is_read_only BIT, owner_sid VARBINARY, is_read_committed_snapshot_on BIT";
+                rows = Srv.Databases().Select(d => new object[] { d[0], d[1], d[1], (string)d[2] == "ONLINE" ? 0L : (string)d[2] == "OFFLINE" ? 6L : 5L, d[2], (string)d[3] == "MULTI_USER" ? 0L : (string)d[3] == "SINGLE_USER" ? 1L : 2L, d[3], d[4], d[4], 150L, "Turkish_CI_AS", "SIMPLE", 0L, new byte[] { 1 }, 1L }).ToList();
                 break;
             case "sys.tables": case "sys.views": case "sys.objects": case "sys.all_objects": case "sys.procedures": case "sys.triggers": case "sys.sysobjects": case "dbo.sysobjects":
                 cols = "name TEXT COLLATE NOCASE, object_id INT, id INT, parent_object_id INT, parent_id INT, schema_id INT, type TEXT, xtype TEXT, type_desc TEXT, create_date DATETIME, modify_date DATETIME, is_disabled BIT, is_ms_shipped BIT, parent_class INT";
