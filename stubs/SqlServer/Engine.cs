@@ -182,10 +182,12 @@ public sealed partial class Session
         else if (dot > 0) { schema = table.Substring(1, dot - 1); name = table.Substring(dot + 2); }
         name = name.Trim('"').Replace("\"\"", "\"");
         d = new(StringComparer.OrdinalIgnoreCase);
+        // A view's columns take the T-SQL types of its query (SQLite gives a UNION's column the type of its first branch, or none).
+        var view = schema == "main" && Module(name, "V", out _) is string text ? new Tr(this, new Frame()).Types(((ViewStatementBody)((TSqlScript)Parse(text)).Batches[0].Statements[0]).SelectStatement.QueryExpression) : null;
         foreach (var r in Rows($"PRAGMA {Tr.Q(schema)}.table_xinfo({Tr.Q(name)})"))
         {
             var t = (string)r[2]; var isIdentity = t == "INTEGER" && Convert.ToInt64(r[5]) == 1;
-            d[(string)r[1]] = isIdentity ? SqlT.Int : SqlT.Parse(t) ?? (t == "INTEGER" ? SqlT.BigInt : t == "TEXT" ? SqlT.NVarMax : t == "REAL" ? SqlT.Float : t.StartsWith("NUM") ? new SqlT(K.Decimal, 0, 38, 6) : null);
+            d[(string)r[1]] = view?.ElementAtOrDefault(Convert.ToInt32(r[0])) ?? (isIdentity ? SqlT.Int : SqlT.Parse(t) ?? (t == "INTEGER" ? SqlT.BigInt : t == "TEXT" ? SqlT.NVarMax : t == "REAL" ? SqlT.Float : t.StartsWith("NUM") ? new SqlT(K.Decimal, 0, 38, 6) : null));
         }
         return d.Count == 0 ? null : colCache[table] = d;
     }

@@ -23,6 +23,17 @@ public sealed class SqlT
         K.Guid => "UNIQUEIDENTIFIER", _ => Kind.ToString().ToUpperInvariant()
     };
 
+    /// <summary>The type of a UNION's column whose branches give a and b: the higher in SQL Server's type precedence; two
+    /// decimals keep the larger integer part and scale, two strings the longer length.</summary>
+    public static SqlT Merge(SqlT a, SqlT b)
+    {
+        if (a == null || b == null) return a ?? b;
+        if (a.Kind != b.Kind) return Array.IndexOf(Precedence, a.Kind) >= Array.IndexOf(Precedence, b.Kind) ? a : b;
+        if (a.Kind == K.Decimal) { var s = Math.Max(a.Scale, b.Scale); return new SqlT(K.Decimal, 0, (byte)Math.Min(38, Math.Max(a.Prec - a.Scale, b.Prec - b.Scale) + s), s); }
+        return a.Kind is K.NVarChar or K.VarBinary ? new SqlT(a.Kind, a.IsMax || b.IsMax ? -1 : Math.Max(a.Len, b.Len)) : a;
+    }
+    static readonly K[] Precedence = { K.VarBinary, K.NVarChar, K.Guid, K.Bit, K.TinyInt, K.SmallInt, K.Int, K.BigInt, K.Decimal, K.Real, K.Float, K.DateTime };
+
     /// <summary>Reads a T-SQL type name such as "NVARCHAR(50)", "decimal(18, 2)" or "int"; null when unknown.</summary>
     public static SqlT Parse(string name)
     {

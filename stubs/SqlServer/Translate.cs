@@ -341,6 +341,16 @@ public sealed class Tr
         return null;
     }
 
+    /// <summary>The T-SQL types of a query's columns (null where unknown; null for all when a branch selects *), the
+    /// branches of a UNION merged as SQL Server merges them.</summary>
+    public List<SqlT> Types(QueryExpression q) => q switch
+    {
+        QueryParenthesisExpression p => Types(p.QueryExpression),
+        BinaryQueryExpression b => Types(b.FirstQueryExpression) is { } x && Types(b.SecondQueryExpression) is { } y ? x.Zip(y, SqlT.Merge).ToList() : null,
+        QuerySpecification qs when qs.SelectElements.All(e => e is SelectScalarExpression) => Scoped(qs, () => qs.SelectElements.Select(e => Hint(((SelectScalarExpression)e).Expression)).ToList()),
+        _ => null
+    };
+
     T Scoped<T>(QuerySpecification qs, Func<T> f)
     {
         PushScope(qs.FromClause); try { return f(); } finally { scopes.RemoveAt(scopes.Count - 1); }
@@ -407,6 +417,7 @@ public sealed class Tr
                     var op = b.BinaryQueryExpressionType switch { BinaryQueryExpressionType.Except => " EXCEPT ", BinaryQueryExpressionType.Intersect => " INTERSECT ", _ => b.All ? " UNION ALL " : " UNION " };
                     var sql = Part(b.FirstQueryExpression, true) + op + Part(b.SecondQueryExpression, false);
                     if (b.OrderByClause != null) sql += " " + OrderBy(b.OrderByClause);
+                    if (top && Cols != null && Types(b) is { } ts && ts.Count == Cols.Count) foreach (var (oc, t) in Cols.Values.Zip(ts)) oc.Hint = t;
                     return sql;
                 }
             case QuerySpecification qs:

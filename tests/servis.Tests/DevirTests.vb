@@ -86,14 +86,14 @@ Public Class DevirTests
                 "INSERT INTO PROJE (ID, AD) VALUES (920030, N'DEVIR PROJE')",
                 "UPDATE FIRMASABITLERI SET DEVIR_MASRAF_KARTI = 920002")
         Next
-        ' The closing year (carry-over day 2030-01-01): the customer owes 1500, paid with two open cheques (400, 300) and a
+        ' The closing year (carry-over day 2030-01-01): the customer owes 1500, paid with two open cheques (500.25, 300) and a
         ' note (200) into the cash box, and 100 in cash after the day; stock came in at both locations and one sale after the day.
         CarryOverTests.Calistir(Eski,
             "INSERT INTO FINANS (ID, BELGENO, TARIH) VALUES (920100, N'F-2029', '2029-06-01'), (920210, N'F-2030', '2030-01-05')",
             "INSERT INTO FINANS_DETAY (ID, FINANS, DOVIZ_AD, KART_BORCLU, KART_ALACAKLI, TUTAR) VALUES (920105, 920100, 1, 920001, NULL, 1500), " &
-                "(920101, 920100, 1, 920010, 920001, 400), (920102, 920100, 1, 920010, 920001, 300), (920104, 920100, 1, 920010, 920001, 200), (920211, 920210, 1, 920010, 920001, 100)",
+                "(920101, 920100, 1, 920010, 920001, 500.25), (920102, 920100, 1, 920010, 920001, 300), (920104, 920100, 1, 920010, 920001, 200), (920211, 920210, 1, 920010, 920001, 100)",
             "INSERT INTO FINANS_CEK (ID, CEK_NO, TARIH, DOVIZ_AD, TUTAR, FINANS_CEK_TURU, KASA_AD, CARI_ID) VALUES " &
-                "(920101, N'C-1', '2030-03-01', 1, 400, 17, 920010, 920001), (920102, N'C-2', '2030-04-01', 1, 300, 21, 920010, 920001)",
+                "(920101, N'C-1', '2030-03-01', 1, 500.25, 17, 920010, 920001), (920102, N'C-2', '2030-04-01', 1, 300, 21, 920010, 920001)",
             "INSERT INTO FINANS_SENET (ID, SAHIBI, TARIH, DOVIZ_AD, TUTAR, FINANS_SENET_TURU, KASA_AD, CARI_ID) VALUES (920104, N'DEVIR MUSTERI', '2030-05-01', 1, 200, 31, 920010, 920001)",
             "INSERT INTO FIS (ID, BELGENO, FIS_TARIHI) VALUES (920300, N'R-2029', '2029-03-01'), (920200, N'R-2030', '2030-01-05')",
             "INSERT INTO FIS_DETAY (ID, FIS, LOKASYON, STOK, STOK_BIRIM, CARPAN, MIKTAR_GIRIS, MIKTAR_CIKIS) VALUES " &
@@ -130,9 +130,10 @@ Public Class DevirTests
         ' the new year's payment under its own document.
         Assert.Equal({"920101|920010|920030|920020", "920102|920010|920030|920020", "920104|920010|920030|920020", "920211|||"},
                      Oku("SELECT D.ID, F.KASA_AD, F.PROJE, F.LOKASYON FROM FINANS_DETAY D INNER JOIN FINANS F ON F.ID = D.FINANS WHERE D.ID >= 920000 ORDER BY D.ID"))
-        ' The customer's opening balance against the carry-over card, so that its balance is the old year's (500).
+        ' The customer's opening balance against the carry-over card: its old balance less exactly what stands for it in the
+        ' new year already (the open cheques and note, the new year's payment), so that its balance is the old year's (399.75).
         Assert.Equal({"920001|920002|62|1500.0000"}, Oku("SELECT KART_BORCLU, KART_ALACAKLI, FINANS_ISLEM_TURU, TUTAR FROM FINANS_DETAY WHERE ACIKLAMA = 'Devir'"))
-        Assert.Equal({"920001|500", "920010|1000"}, Oku("SELECT KART, CONVERT(INT, SUM(BORC) - SUM(ALACAK)) FROM FINANS_DETAY_W WHERE KART IN (920001, 920010) GROUP BY KART ORDER BY KART"))
+        Assert.Equal({"920001|399.7500", "920010|1100.2500"}, Oku("SELECT KART, SUM(BORC) - SUM(ALACAK) FROM FINANS_DETAY_W WHERE KART IN (920001, 920010) GROUP BY KART ORDER BY KART"))
         Assert.Equal({"920020|920040|8.0000", "920021|920040|4.0000"}, Oku("SELECT S.LOKASYON, D.STOK, D.MIKTAR FROM SAYIM S INNER JOIN SAYIM_DETAY D ON D.SAYIM = S.ID ORDER BY S.LOKASYON"))
         Assert.Equal({"920200|FIS", "920201|FIS_DETAY", "920211|FINANS_DETAY"}, Oku("SELECT ID, TABLO FROM SEQUNCES WHERE ID IN (920200, 920201, 920211) ORDER BY ID"))
         Assert.Equal({"IX_FIS_FIS_TARIHI"}, Oku("SELECT name FROM sys.indexes WHERE name = 'IX_FIS_FIS_TARIHI'"))
