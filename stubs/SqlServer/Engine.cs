@@ -175,6 +175,7 @@ public sealed partial class Session
 
     public Dictionary<string, SqlT> ColumnTypes(string table)
     {
+        if (seenSchema != schemaVersion) { colCache.Clear(); seenSchema = schemaVersion; }
         if (colCache.TryGetValue(table, out var d)) return d;
         string schema = "main", name = table;
         int dot = table.IndexOf("\".\"", StringComparison.Ordinal);
@@ -198,7 +199,9 @@ public sealed partial class Session
         if (cols.Count == 0) throw new TsqlError(208, $"Invalid object name '{name}'.");
         return cols.Where(r => !((string)r[2] == "INTEGER" && Convert.ToInt64(r[5]) == 1) && Convert.ToInt64(r[6]) == 0).Select(r => (string)r[1]).ToList();
     }
-    void SchemaChanged() => colCache.Clear();
+    // A change of the schema in any session makes every session read the column types anew.
+    static int schemaVersion; int seenSchema;
+    void SchemaChanged() { colCache.Clear(); Interlocked.Increment(ref schemaVersion); }
 
     // ---------------- objects ----------------
     public static long Hash(string s) { uint h = 2166136261; foreach (var ch in s.ToLowerInvariant()) h = (h ^ ch) * 16777619; return (h & 0x3FFFFFFF) + 1000; }
