@@ -28,6 +28,8 @@ public sealed class Server
     {
         var c = new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = file, Pooling = false, DefaultTimeout = 60 }.ToString());
         c.Open();
+        // A double-quoted name is an identifier only, as in T-SQL: an unknown column is an error, not a string.
+        foreach (var op in new[] { SQLitePCL.raw.SQLITE_DBCONFIG_DQS_DML, SQLitePCL.raw.SQLITE_DBCONFIG_DQS_DDL }) SQLitePCL.raw.sqlite3_db_config(c.Handle, op, 0, out int _);
         using var cmd = c.CreateCommand(); cmd.CommandText = "PRAGMA journal_mode=WAL; PRAGMA busy_timeout=60000;"; cmd.ExecuteNonQuery();
         return c;
     }
@@ -163,7 +165,7 @@ public sealed partial class Session
         var m = e.Message; int i = m.IndexOf(": '", StringComparison.Ordinal); if (i >= 0 && m.EndsWith("'.")) m = m.Substring(i + 3, m.Length - i - 5);
         string After(string p) => m.Substring(m.IndexOf(p, StringComparison.Ordinal) + p.Length).Trim();
         if (m.Contains("no such table: ")) return new TsqlError(208, $"Invalid object name '{After("no such table: ").Replace("temp.", "")}'.");
-        if (m.Contains("no such column: ")) return new TsqlError(207, $"Invalid column name '{After("no such column: ").Split('.').Last()}'.");
+        if (m.Contains("no such column: ")) return new TsqlError(207, $"Invalid column name '{After("no such column: ").Split(" - ")[0].Split('.').Last().Trim('"')}'.");
         if (m.Contains("UNIQUE constraint failed: ")) { var t = After("UNIQUE constraint failed: ").Split('.')[0]; return new TsqlError(2627, $"Violation of PRIMARY KEY constraint 'PK_{t}'. Cannot insert duplicate key in object 'dbo.{t}'."); }
         if (m.Contains("NOT NULL constraint failed: ")) { var p = After("NOT NULL constraint failed: ").Split('.'); return new TsqlError(515, $"Cannot insert the value NULL into column '{p.Last()}', table '{p[0]}'; column does not allow nulls. INSERT fails."); }
         if (m.Contains("already exists")) return new TsqlError(2714, $"There is already an object named '{m.Split(' ').Reverse().Skip(2).FirstOrDefault()?.Trim('"')}' in the database.");
@@ -173,6 +175,7 @@ public sealed partial class Session
 
     public Dictionary<string, SqlT> ColumnTypes(string table)
     {
+        if (seenSchema != schemaVersion) { colCache.Clear(); seenSchema = schemaVersion; }
         if (colCache.TryGetValue(table, out var d)) return d;
         string schema = "main", name = table;
         int dot = table.IndexOf("\".\"", StringComparison.Ordinal);
@@ -180,10 +183,12 @@ public sealed partial class Session
         else if (dot > 0) { schema = table.Substring(1, dot - 1); name = table.Substring(dot + 2); }
         name = name.Trim('"').Replace("\"\"", "\"");
         d = new(StringComparer.OrdinalIgnoreCase);
+        // A view's columns take the T-SQL types of its query (SQLite gives a UNION's column the type of its first branch, or none).
+        var view = schema == "main" && Module(name, "V", out _) is string text ? new Tr(this, new Frame()).Types(((ViewStatementBody)((TSqlScript)Parse(text)).Batches[0].Statements[0]).SelectStatement.QueryExpression) : null;
         foreach (var r in Rows($"PRAGMA {Tr.Q(schema)}.table_xinfo({Tr.Q(name)})"))
         {
             var t = (string)r[2]; var isIdentity = t == "INTEGER" && Convert.ToInt64(r[5]) == 1;
-            d[(string)r[1]] = isIdentity ? SqlT.Int : SqlT.Parse(t) ?? (t == "INTEGER" ? SqlT.BigInt : t == "TEXT" ? SqlT.NVarMax : t == "REAL" ? SqlT.Float : t.StartsWith("NUM") ? new SqlT(K.Decimal, 0, 38, 6) : null);
+            d[(string)r[1]] = view?.ElementAtOrDefault(Convert.ToInt32(r[0])) ?? (isIdentity ? SqlT.Int : SqlT.Parse(t) ?? (t == "INTEGER" ? SqlT.BigInt : t == "TEXT" ? SqlT.NVarMax : t == "REAL" ? SqlT.Float : t.StartsWith("NUM") ? new SqlT(K.Decimal, 0, 38, 6) : null));
         }
         return d.Count == 0 ? null : colCache[table] = d;
     }
@@ -194,7 +199,9 @@ public sealed partial class Session
         if (cols.Count == 0) throw new TsqlError(208, $"Invalid object name '{name}'.");
         return cols.Where(r => !((string)r[2] == "INTEGER" && Convert.ToInt64(r[5]) == 1) && Convert.ToInt64(r[6]) == 0).Select(r => (string)r[1]).ToList();
     }
-    void SchemaChanged() => colCache.Clear();
+    // A change of the schema in any session makes every session read the column types anew.
+    static int schemaVersion; int seenSchema;
+    void SchemaChanged() { colCache.Clear(); Interlocked.Increment(ref schemaVersion); }
 
     // ---------------- objects ----------------
     public static long Hash(string s) { uint h = 2166136261; foreach (var ch in s.ToLowerInvariant()) h = (h ^ ch) * 16777619; return (h & 0x3FFFFFFF) + 1000; }
@@ -257,8 +264,9 @@ public sealed partial class Session
         switch (key)
         {
             case "sys.databases": case "sys.sysdatabases": case "dbo.sysdatabases":
-                cols = "name TEXT COLLATE NOCASE, database_id INT, dbid INT, state INT, state_desc TEXT, user_access INT, user_access_desc TEXT, create_date DATETIME, crdate DATETIME, compatibility_level INT, collation_name TEXT, recovery_model_desc TEXT, is_read_only BIT, owner_sid VARBINARY";
-                rows = Srv.Databases().Select(d => new object[] { d[0], d[1], d[1], (string)d[2] == "ONLINE" ? 0L : (string)d[2] == "OFFLINE" ? 6L : 5L, d[2], (string)d[3] == "MULTI_USER" ? 0L : (string)d[3] == "SINGLE_USER" ? 1L : 2L, d[3], d[4], d[4], 150L, "Turkish_CI_AS", "SIMPLE", 0L, new byte[] { 1 } }).ToList();
+                // is_read_committed_snapshot_on: a reader in SQLite's WAL mode reads the last committed state, as under that option.
+                cols = "name TEXT COLLATE NOCASE, database_id INT, dbid INT, state INT, state_desc TEXT, user_access INT, user_access_desc TEXT, create_date DATETIME, crdate DATETIME, compatibility_level INT, collation_name TEXT, recovery_model_desc TEXT, is_read_only BIT, owner_sid VARBINARY, is_read_committed_snapshot_on BIT";
+                rows = Srv.Databases().Select(d => new object[] { d[0], d[1], d[1], (string)d[2] == "ONLINE" ? 0L : (string)d[2] == "OFFLINE" ? 6L : 5L, d[2], (string)d[3] == "MULTI_USER" ? 0L : (string)d[3] == "SINGLE_USER" ? 1L : 2L, d[3], d[4], d[4], 150L, "Turkish_CI_AS", "SIMPLE", 0L, new byte[] { 1 }, 1L }).ToList();
                 break;
             case "sys.tables": case "sys.views": case "sys.objects": case "sys.all_objects": case "sys.procedures": case "sys.triggers": case "sys.sysobjects": case "dbo.sysobjects":
                 cols = "name TEXT COLLATE NOCASE, object_id INT, id INT, parent_object_id INT, parent_id INT, schema_id INT, type TEXT, xtype TEXT, type_desc TEXT, create_date DATETIME, modify_date DATETIME, is_disabled BIT, is_ms_shipped BIT, parent_class INT";
