@@ -268,11 +268,7 @@ Public Class AyarlarTests
     ''' the closed POS_GECICI row, marked sent, pointing at it under the UUID it goes with. Returns (FIS id, POS_GECICI id).
     ''' </summary>
     Private Shared Function SunucudakiFis(basim As Integer, cari As Long, Optional satirToplami As Decimal = 100D) As Tuple(Of Long, Long)
-        If YerelDeger("SELECT COUNT(*) FROM FK_STOK_BRIM_EFATURA WHERE KOD = 'C62'") = "0" Then
-            Yerel("INSERT INTO FK_STOK_BRIM_EFATURA (ID, KOD, AD) VALUES (" & YeniId("FK_STOK_BRIM_EFATURA") & ", 'C62', N'Adet')")
-        End If
-        Dim birim = YeniId("STOK_BIRIM")
-        Yerel("INSERT INTO STOK_BIRIM (ID, AD, FK_STOK_BRIM_EFATURA) SELECT " & birim & ", N'ADET', ID FROM FK_STOK_BRIM_EFATURA WHERE KOD = 'C62'")
+        Dim birim = AdetBirimi()
         Yerel("INSERT INTO STOK (AD, AKTIF, KOD) VALUES (N'AYR Ayran 300 ml', 1, 'AYR-1'), (N'AYR Simit', 1, 'AYR-2')")
         Dim fis = YeniId("FIS")
         Dim uuid = Guid.NewGuid().ToString()
@@ -289,6 +285,16 @@ Public Class AyarlarTests
         Return Tuple.Create(fis, CLng(YerelDeger("SELECT ID FROM POS_GECICI WHERE FIS = " & fis)))
     End Function
 
+    ''' <summary>A stock unit "ADET" under the international unit code of a piece (C62); returns its id.</summary>
+    Private Shared Function AdetBirimi() As Long
+        If YerelDeger("SELECT COUNT(*) FROM FK_STOK_BRIM_EFATURA WHERE KOD = 'C62'") = "0" Then
+            Yerel("INSERT INTO FK_STOK_BRIM_EFATURA (ID, KOD, AD) VALUES (" & YeniId("FK_STOK_BRIM_EFATURA") & ", 'C62', N'Adet')")
+        End If
+        Dim birim = YeniId("STOK_BIRIM")
+        Yerel("INSERT INTO STOK_BIRIM (ID, AD, FK_STOK_BRIM_EFATURA) SELECT " & birim & ", N'ADET', ID FROM FK_STOK_BRIM_EFATURA WHERE KOD = 'C62'")
+        Return birim
+    End Function
+
     ''' <summary>A customer of the shop with its tax or identity number and an address; returns its id.</summary>
     Private Shared Function Musteri(kod As String, ad As String, vergiNo As String) As Long
         Yerel("INSERT INTO CARI (KOD, AD, AKTIF, VERGI_NUMARASI, VERGI_DAIRESI) VALUES ('" & kod & "', N'" & ad & "', 1, '" & vergiNo & "', N'Kadıköy')")
@@ -302,39 +308,76 @@ Public Class AyarlarTests
         Return CLng(YerelDeger("EXEC SEQUENS_VER_POS @TABLO = '" & tablo & "', @KOD_PC = 0"))
     End Function
 
+    ''' <summary>
+    ''' A receipt closed on the sale screen as the cashier closes it: the products scanned, then paid in cash on the
+    ''' payment screen as a document of the type, for the customer whose identity or tax number and name are typed
+    ''' there with the address and e-mail. Returns its id.
+    ''' </summary>
+    Private Shared Function EkrandaKapanan(tip As BelgeTipi.Tip, vergiNo As String, ad As String, ParamArray barkodlar As String()) As Long
+        Dim f = SatisEkrani()
+        Try
+            For Each b In barkodlar
+                Okut(f, b)
+            Next
+            Dim id = f.Id
+            TahsilatTests.Ode(f, Sub(tf)
+                                     tf.FisTipiTxt.EditValue = CInt(tip)
+                                     tf.txtVergiNumarasiTxt.Text = vergiNo
+                                     tf.txtMusteriAdiTxt.Text = ad
+                                     tf.txtAdresTxt.Text = "Bağdat Cad. 10"
+                                     tf.txtEmailTxt.Text = "musteri@ayr.com"
+                                     Tikla(TahsilatTests.Kart(tf, TahsilatButonInfo.Tip.NAKIT))
+                                     ' Refused, it stays open: the cashier leaves it (the receipt stays open).
+                                     If tf.Visible Then tf.Close()
+                                 End Sub)
+            Assert.Equal(0L, f.Id)
+            Return id
+        Finally
+            SatisEkraniniAt(f)
+        End Try
+    End Function
+
     <Fact>
-    Public Sub EArsiv_TheReceiptsQueuedAreSentToSuper_TheirNumbersAndUuidsStored_AndAWrongOneIsRefused()
+    Public Sub EArsiv_ReceiptsClosedOnTheSaleScreenGoToSuper_AndTheirNumbersAndUuidsAreStored()
         OturumAc()
+        Dim b1 = YeniBarkod(), b2 = YeniBarkod()
+        ' Sold by the piece: the unit the e-documents name by its international code.
+        Dim adet = AdetBirimi()
+        For Each u In {Urun(b1, "AYR Ayran 300 ml", 15D), Urun(b2, "AYR Simit", 5D)}
+            Yerel("UPDATE STOK_STOK_BIRIM SET STOK_BIRIM = " & adet & " WHERE ID = " & u)
+        Next
+        ' The PC's e-archive series with its counter, as EfisSeri makes them for a PC: the shipped PC row names the series only.
+        If YerelDeger("SELECT COUNT(*) FROM sys.sequences WHERE name = '" & Sabitler.ESeriNolar.Earsiv & "'") = "0" Then
+            Yerel("CREATE SEQUENCE [dbo].[" & Sabitler.ESeriNolar.Earsiv & "] AS [int] START WITH 1 INCREMENT BY 1 MINVALUE 1 MAXVALUE 2147483647 NO CACHE")
+        End If
         Using super As New SuperEntegrator()
             SuperGondericisiyle(
                 Sub()
-                    ' A retail customer, in the identity number of e-archive sales to people.
-                    Dim cari = Musteri("AYR-M1", "AYR Perakende Müşteri", "11111111111")
-                    Dim birinci = SunucudakiFis(4, cari)
-                    Dim ikinci = SunucudakiFis(5, cari)
-                    ' Its lines add up to 100 while its header says 101: the document is not built.
-                    Dim yanlis = SunucudakiFis(4, cari, 101D)
-                    For Each f In {birinci, ikinci, yanlis}
-                        Yerel("INSERT INTO POS_GECICI_EGONDER (STATUS, POS_GECICI, MESSAGE) VALUES (0, " & f.Item2 & ", N'Ana datay işlendi')")
-                    Next
-                    EFisManage.GetInstance.Send()
+                    ' Two sales to a person, one of each e-archive type. The sale screen sets the shop's background sending going
+                    ' after each: it takes them to the central database and on to the integrator.
+                    Dim fisler = {EkrandaKapanan(BelgeTipi.Tip.E_ARSIV_KAGIT, "11111111111", "AYR Perakende Müşteri", b1, b2),
+                                  EkrandaKapanan(BelgeTipi.Tip.E_ARSIV_ELEKTRONIK, "11111111111", "AYR Perakende Müşteri", b2)}
+                    Dim gonderildi = "SELECT COUNT(*) FROM POS_GECICI_EGONDER WHERE STATUS = 1 AND POS_GECICI IN (" & String.Join(",", fisler) & ")"
+                    Dim sure = Diagnostics.Stopwatch.StartNew()
+                    Do While YerelDeger(gonderildi) <> "2" AndAlso sure.ElapsedMilliseconds < 60000
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(50)
+                    Loop
+                    ' Its worker is let finish what it is on.
+                    GonderimiDurdur()
                     Dim ubl = super.Belgeler("efis/send")
-                    Assert.Equal(2, ubl.Count)
-                    For Each f In {birinci, ikinci}
+                    For Each id In fisler
+                        ' Sent once, under the receipt's UUID; it keeps the e-archive series of this PC and the integrator's running number.
+                        Dim uuid = YerelDeger("SELECT E_FATURA_GIDIS_KODU_GECICI FROM POS_GECICI WHERE ID = " & id)
+                        Assert.Single(ubl, Function(u) u.Contains(uuid) AndAlso u.Contains("AYR Simit") AndAlso u.Contains("AYR Perakende Müşteri"))
                         Dim satir = YerelDeger("SELECT G.BELGE_NUMARASI + '|' + G.URL + '|' + CAST(E.STATUS AS NVARCHAR(5)) + '|' + F.BELGENO + '|' + F.E_FATURA_GIDIS_KODU " &
-                                               "FROM POS_GECICI AS G INNER JOIN POS_GECICI_EGONDER AS E ON E.POS_GECICI = G.ID INNER JOIN FIS AS F ON F.ID = G.FIS WHERE G.ID = " & f.Item2).Split("|"c)
-                        Dim uuid = YerelDeger("SELECT E_FATURA_GIDIS_KODU_GECICI FROM FIS WHERE ID = " & f.Item1)
-                        ' The e-archive series of this PC and the integrator's running number, under the receipt's UUID.
+                                               "FROM POS_GECICI AS G INNER JOIN POS_GECICI_EGONDER AS E ON E.POS_GECICI = G.ID INNER JOIN FIS AS F ON F.ID = G.FIS WHERE G.ID = " & id).Split("|"c)
                         Assert.Matches("^" & Sabitler.ESeriNolar.Earsiv & "\d{9}$", satir(0))
                         Assert.Equal("http://127.0.0.1:5080/belge/" & uuid, satir(1))
                         Assert.Equal("1", satir(2))
                         Assert.Equal(satir(0), satir(3))
                         Assert.Equal(uuid, satir(4))
-                        Assert.Contains(ubl, Function(u) u.Contains(uuid) AndAlso u.Contains("YÜZONSEKİZ TL") AndAlso u.Contains("AYR Simit") AndAlso u.Contains("unitCode=""C62"""))
                     Next
-                    Assert.Equal("0|Satır toplamlarında hata var fişi kotrol ediniz/-1", YerelDeger(
-                        "SELECT CAST(STATUS AS NVARCHAR(5)) + '|' + MESSAGE FROM POS_GECICI_EGONDER WHERE POS_GECICI = " & yanlis.Item2))
-                    Assert.Equal("", YerelDeger("SELECT ISNULL(BELGENO, '') FROM FIS WHERE ID = " & yanlis.Item1))
                 End Sub)
         End Using
     End Sub

@@ -94,7 +94,7 @@ Public Class TahsilatTests
     End Function
 
     ''' <summary>Presses the sale screen's payment button and does on the payment screen (and the ones it opens) what the cashier does.</summary>
-    Private Shared Sub Ode(f As Pos_ekrani, kasiyer As Action(Of TahsilatFrm), ParamArray digerleri As KeyValuePair(Of Type, Action(Of Form))())
+    Friend Shared Sub Ode(f As Pos_ekrani, kasiyer As Action(Of TahsilatFrm), ParamArray digerleri As KeyValuePair(Of Type, Action(Of Form))())
         Dim yapildi = False
         Pencerelerle(Sub() Tikla(f.KT_TAHSILAT), {Ile(Of TahsilatFrm)(Sub(tf)
                                                                         yapildi = True
@@ -104,7 +104,7 @@ Public Class TahsilatTests
     End Sub
 
     ''' <summary>The payment screen's button of that kind (and id, when given).</summary>
-    Private Shared Function Kart(tf As TahsilatFrm, tip As TahsilatButonInfo.Tip, Optional id As Long = 0) As MyTahsilatButon
+    Friend Shared Function Kart(tf As TahsilatFrm, tip As TahsilatButonInfo.Tip, Optional id As Long = 0) As MyTahsilatButon
         Return tf.panelKartlar.Controls.OfType(Of MyTahsilatButon)().First(Function(b) b.Info.KartTipi = tip AndAlso (id = 0 OrElse b.Info.Id = id))
     End Function
 

@@ -65,11 +65,12 @@ BEGIN
 END
 GO
 
--- A row while the receipt on the central database has no e-document yet (EFisManage.Send sends it then).
+-- A row while the receipt on the central database has no e-document yet: the integrators write its UUID to
+-- E_FATURA_GIDIS_KODU when they send it (EUtil.UpdateFinans); BELGENO holds the receipt's own number before that.
 CREATE PROCEDURE POS_E_BELGE_GONDERILMEMIS @ID BIGINT
 AS
 BEGIN
-    SELECT ID FROM FIS WHERE ID = @ID AND LTRIM(RTRIM(ISNULL(E_FATURA_GIDIS_KODU, N''))) = N'' AND LTRIM(RTRIM(ISNULL(BELGENO, N''))) = N''
+    SELECT ID FROM FIS WHERE ID = @ID AND LTRIM(RTRIM(ISNULL(E_FATURA_GIDIS_KODU, N''))) = N''
 END
 GO
 
