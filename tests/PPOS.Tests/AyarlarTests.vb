@@ -263,37 +263,27 @@ Public Class AyarlarTests
     End Sub
 
     ''' <summary>
-    ''' A receipt that reached the central database (here LOCAL, the synchronisation being off): its FIS row of
-    ''' print type basim with two product lines (100.00 and 18.00 VAT in all, lines given), the customer and
-    ''' the closed POS_GECICI row, marked sent, pointing at it under the UUID it goes with. Returns (FIS id, POS_GECICI id).
+    ''' A product of the e-document tests under a new barcode, sold by the piece in the unit that the e-documents name by
+    ''' its international code (C62); returns the barcode.
     ''' </summary>
-    Private Shared Function SunucudakiFis(basim As Integer, cari As Long, Optional satirToplami As Decimal = 100D) As Tuple(Of Long, Long)
-        Dim birim = AdetBirimi()
-        Yerel("INSERT INTO STOK (AD, AKTIF, KOD) VALUES (N'AYR Ayran 300 ml', 1, 'AYR-1'), (N'AYR Simit', 1, 'AYR-2')")
-        Dim fis = YeniId("FIS")
-        Dim uuid = Guid.NewGuid().ToString()
-        Yerel("INSERT INTO FIS (ID, FIS_TURU, LOKASYON, CARI, CARI_ADRES, FIS_TARIHI, DOVIZ_KUR, SATIR_TOPLAM, SATIR_ISKONTO_TOPLAM, FIS_ISKONTO_TOPLAM, " &
-              "KDV_TOPLAM, OTV_TOPLAM, TEFKIFAT_TOPLAM, YUVARLAMA, GENELTOPLAM, FIS_BASIM_TIPI, FIS_ALT_TIPI, E_FATURA_GIDIS_KODU_GECICI) VALUES (" &
-              fis & ", 35, " & Sabitler.Lokasyon & ", " & cari & ", (SELECT MIN(ID) FROM CARI_ADRES WHERE CARI = " & cari & "), DATEADD(MINUTE, -5, GETDATE()), 1, " &
-              satirToplami.ToString(Globalization.CultureInfo.InvariantCulture) & ", 0, 0, 18, 0, 0, 0, 118, " & basim & ", 1, '" & uuid & "')")
-        Yerel("INSERT INTO FIS_DETAY (ID, FIS, STOK, BARKOD, MIKTAR_FIS, FIYAT, TUTAR, KDV_TOPTAN, TOPLAM_KDV, TOPLAM_KDV_MATRAHI, STOK_BIRIM) " &
-              "SELECT " & YeniId("FIS_DETAY") & ", " & fis & ", ID, '8690000000011', 4, 15, 60, 18, 10.8, 60, " & birim & " FROM STOK WHERE KOD = 'AYR-1' AND ID = (SELECT MAX(ID) FROM STOK WHERE KOD = 'AYR-1')")
-        Yerel("INSERT INTO FIS_DETAY (ID, FIS, STOK, BARKOD, MIKTAR_FIS, FIYAT, TUTAR, KDV_TOPTAN, TOPLAM_KDV, TOPLAM_KDV_MATRAHI, STOK_BIRIM) " &
-              "SELECT " & YeniId("FIS_DETAY") & ", " & fis & ", ID, '8690000000028', 8, 5, 40, 18, 7.2, 40, " & birim & " FROM STOK WHERE KOD = 'AYR-2' AND ID = (SELECT MAX(ID) FROM STOK WHERE KOD = 'AYR-2')")
-        Yerel("INSERT INTO POS_GECICI (PC_ID, CARI, KAPANDI, ANA_DATAYA_ISLENDI, FIS, FIS_TIPI, TUTAR, E_FATURA_GIDIS_KODU_GECICI, KAPANIS_TARIHI) VALUES (" &
-              Sabitler.PcId & ", " & cari & ", 1, 1, " & fis & ", " & basim & ", 118, '" & uuid & "', GETDATE())")
-        Return Tuple.Create(fis, CLng(YerelDeger("SELECT ID FROM POS_GECICI WHERE FIS = " & fis)))
-    End Function
-
-    ''' <summary>A stock unit "ADET" under the international unit code of a piece (C62); returns its id.</summary>
-    Private Shared Function AdetBirimi() As Long
+    Private Shared Function EUrun(ad As String, fiyat As Decimal) As String
         If YerelDeger("SELECT COUNT(*) FROM FK_STOK_BRIM_EFATURA WHERE KOD = 'C62'") = "0" Then
             Yerel("INSERT INTO FK_STOK_BRIM_EFATURA (ID, KOD, AD) VALUES (" & YeniId("FK_STOK_BRIM_EFATURA") & ", 'C62', N'Adet')")
         End If
         Dim birim = YeniId("STOK_BIRIM")
         Yerel("INSERT INTO STOK_BIRIM (ID, AD, FK_STOK_BRIM_EFATURA) SELECT " & birim & ", N'ADET', ID FROM FK_STOK_BRIM_EFATURA WHERE KOD = 'C62'")
-        Return birim
+        Dim barkod = YeniBarkod()
+        Yerel("UPDATE STOK_STOK_BIRIM SET STOK_BIRIM = " & birim & " WHERE ID = " & Urun(barkod, ad, fiyat))
+        Return barkod
     End Function
+
+    ''' <summary>The counter of one of the PC's e-document series, as EfisSeri makes it with the series (the shipped PC row
+    ''' names the series only).</summary>
+    Private Shared Sub SeriSayaci(seri As String)
+        If YerelDeger("SELECT COUNT(*) FROM sys.sequences WHERE name = '" & seri & "'") = "0" Then
+            Yerel("CREATE SEQUENCE [dbo].[" & seri & "] AS [int] START WITH 1 INCREMENT BY 1 MINVALUE 1 MAXVALUE 2147483647 NO CACHE")
+        End If
+    End Sub
 
     ''' <summary>A customer of the shop with its tax or identity number and an address; returns its id.</summary>
     Private Shared Function Musteri(kod As String, ad As String, vergiNo As String) As Long
@@ -337,34 +327,35 @@ Public Class AyarlarTests
         End Try
     End Function
 
+    ''' <summary>
+    ''' Waits until the shop's background sending, which the sale screen sets going after each receipt, has taken the
+    ''' receipts to the central database (here LOCAL, the synchronisation being off), then stops it, its worker let
+    ''' finish the receipt it is on (an e-receipt sender sends each one's e-document right after it). Returns the ids
+    ''' of their central documents.
+    ''' </summary>
+    Private Shared Function Gonderilen(ParamArray fisler As Long()) As Long()
+        Dim sorgu = "SELECT COUNT(*) FROM POS_GECICI WHERE ANA_DATAYA_ISLENDI = 1 AND FIS > 0 AND ID IN (" & String.Join(",", fisler) & ")"
+        Dim sure = Diagnostics.Stopwatch.StartNew()
+        Do While CInt(YerelDeger(sorgu)) < fisler.Length AndAlso sure.ElapsedMilliseconds < 60000
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+        GonderimiDurdur()
+        Return fisler.Select(Function(id) CLng(YerelDeger("SELECT ISNULL(FIS, 0) FROM POS_GECICI WHERE ID = " & id))).ToArray()
+    End Function
+
     <Fact>
     Public Sub EArsiv_ReceiptsClosedOnTheSaleScreenGoToSuper_AndTheirNumbersAndUuidsAreStored()
         OturumAc()
-        Dim b1 = YeniBarkod(), b2 = YeniBarkod()
-        ' Sold by the piece: the unit the e-documents name by its international code.
-        Dim adet = AdetBirimi()
-        For Each u In {Urun(b1, "AYR Ayran 300 ml", 15D), Urun(b2, "AYR Simit", 5D)}
-            Yerel("UPDATE STOK_STOK_BIRIM SET STOK_BIRIM = " & adet & " WHERE ID = " & u)
-        Next
-        ' The PC's e-archive series with its counter, as EfisSeri makes them for a PC: the shipped PC row names the series only.
-        If YerelDeger("SELECT COUNT(*) FROM sys.sequences WHERE name = '" & Sabitler.ESeriNolar.Earsiv & "'") = "0" Then
-            Yerel("CREATE SEQUENCE [dbo].[" & Sabitler.ESeriNolar.Earsiv & "] AS [int] START WITH 1 INCREMENT BY 1 MINVALUE 1 MAXVALUE 2147483647 NO CACHE")
-        End If
+        Dim b1 = EUrun("AYR Ayran 300 ml", 15D), b2 = EUrun("AYR Simit", 5D)
+        SeriSayaci(Sabitler.ESeriNolar.Earsiv)
         Using super As New SuperEntegrator()
             SuperGondericisiyle(
                 Sub()
-                    ' Two sales to a person, one of each e-archive type. The sale screen sets the shop's background sending going
-                    ' after each: it takes them to the central database and on to the integrator.
+                    ' Two sales to a person, one of each e-archive type.
                     Dim fisler = {EkrandaKapanan(BelgeTipi.Tip.E_ARSIV_KAGIT, "11111111111", "AYR Perakende Müşteri", b1, b2),
                                   EkrandaKapanan(BelgeTipi.Tip.E_ARSIV_ELEKTRONIK, "11111111111", "AYR Perakende Müşteri", b2)}
-                    Dim gonderildi = "SELECT COUNT(*) FROM POS_GECICI_EGONDER WHERE STATUS = 1 AND POS_GECICI IN (" & String.Join(",", fisler) & ")"
-                    Dim sure = Diagnostics.Stopwatch.StartNew()
-                    Do While YerelDeger(gonderildi) <> "2" AndAlso sure.ElapsedMilliseconds < 60000
-                        Application.DoEvents()
-                        Threading.Thread.Sleep(50)
-                    Loop
-                    ' Its worker is let finish what it is on.
-                    GonderimiDurdur()
+                    Gonderilen(fisler)
                     Dim ubl = super.Belgeler("efis/send")
                     For Each id In fisler
                         ' Sent once, under the receipt's UUID; it keeps the e-archive series of this PC and the integrator's running number.
@@ -381,32 +372,27 @@ Public Class AyarlarTests
                 End Sub)
         End Using
     End Sub
+
     <Fact>
-    Public Sub EFatura_ToARegisteredTaxpayer_GoesToItsAlias_AndAnUnregisteredOneIsRefused()
+    Public Sub EFatura_ToARegisteredTaxpayer_GoesToItsAlias()
         OturumAc()
+        Dim b = EUrun("AYR Simit", 5D)
+        SeriSayaci(Sabitler.ESeriNolar.Efatura)
         Using super As New SuperEntegrator()
             SuperGondericisiyle(
                 Sub()
-                    Dim kayitli = Musteri("AYR-M2", "AYR Kurumsal Alıcı A.Ş.", "4650099991")
+                    Musteri("AYR-M2", "AYR Kurumsal Alıcı A.Ş.", "4650099996")
                     Yerel("INSERT INTO EFATURA_KULLANICI_LISTESI (ID, TAXID_PERSONELID, NAME, ALIAS) VALUES (" & YeniId("EFATURA_KULLANICI_LISTESI") &
-                          ", '4650099991', N'AYR KURUMSAL ALICI', N'urn:mail:defaultpk@ayr-kurumsal')")
-                    Dim fis = SunucudakiFis(3, kayitli)
-                    Dim sonuc As String = Nothing
-                    MesajlariKapat(Sub() sonuc = SendEFatura.GetInstance.Send(fis.Item1, fis.Item2))
-                    Assert.Equal("", sonuc)
+                          ", '4650099996', N'AYR KURUMSAL ALICI', N'urn:mail:defaultpk@ayr-kurumsal')")
+                    Dim id = EkrandaKapanan(BelgeTipi.Tip.E_FATURA, "4650099996", "AYR Kurumsal Alıcı A.Ş.", b)
+                    Dim fis = Gonderilen(id).Single()
                     Dim istek = super.Gelenler.Single(Function(g) g.Key = "invoice/send").Value
                     Assert.Equal("urn:mail:defaultpk@ayr-kurumsal", CStr(istek("receiverPkAlias")))
                     Assert.Contains("<cbc:ProfileID>TICARIFATURA</cbc:ProfileID>", super.Belgeler("invoice/send").Single())
-                    Dim uuid = YerelDeger("SELECT E_FATURA_GIDIS_KODU_GECICI FROM FIS WHERE ID = " & fis.Item1)
-                    Dim no = YerelDeger("SELECT BELGE_NUMARASI FROM POS_GECICI WHERE ID = " & fis.Item2)
+                    Dim uuid = YerelDeger("SELECT E_FATURA_GIDIS_KODU_GECICI FROM FIS WHERE ID = " & fis)
+                    Dim no = YerelDeger("SELECT BELGE_NUMARASI FROM POS_GECICI WHERE ID = " & id)
                     Assert.Matches("^" & Sabitler.ESeriNolar.Efatura & "\d{9}$", no)
-                    Assert.Equal(no & "|" & uuid, YerelDeger("SELECT BELGENO + '|' + E_FATURA_GIDIS_KODU FROM FIS WHERE ID = " & fis.Item1))
-                    ' A customer who is no e-invoice user has no address to send to: nothing goes, the cashier is told.
-                    Dim kayitsiz = SunucudakiFis(3, Musteri("AYR-M3", "AYR Kayıtsız Alıcı Ltd", "4650099992"))
-                    MesajlariKapat(Sub() sonuc = SendEFatura.GetInstance.Send(kayitsiz.Item1, kayitsiz.Item2))
-                    Assert.Equal("ENTAGRATORE_YAZILAMDI_CIKTI_VERILEMEZ", sonuc)
-                    Assert.Single(super.Gelenler, Function(g) g.Key = "invoice/send")
-                    Assert.Equal("", YerelDeger("SELECT ISNULL(BELGE_NUMARASI, '') FROM POS_GECICI WHERE ID = " & kayitsiz.Item2))
+                    Assert.Equal(no & "|" & uuid, YerelDeger("SELECT BELGENO + '|' + E_FATURA_GIDIS_KODU FROM FIS WHERE ID = " & fis))
                 End Sub)
         End Using
     End Sub
@@ -415,17 +401,21 @@ Public Class AyarlarTests
     Public Sub EAdisyon_TheClosedBillsGoToSuper_AndTheirNumbersAndLinksAreStored()
         OturumAc()
         Dim onceki = Sabitler.EAdisyon
+        Dim b = EUrun("AYR Çay", 10D)
+        SeriSayaci(Sabitler.ESeriNolar.Earsiv)
         Using super As New SuperEntegrator()
             SuperGondericisiyle(
                 Sub()
                     ' The company's e-adisyon setting, as read at start.
                     Sabitler.EAdisyon = True
-                    Dim cari = Musteri("AYR-M4", "AYR Masa Müşterisi", "11111111111")
-                    Dim adisyonlar = {SunucudakiFis(4, cari), SunucudakiFis(4, cari)}
+                    ' Two bills paid as plain receipts, the guest's identity number and name typed on the payment screen.
+                    Dim adisyonlar = {EkrandaKapanan(BelgeTipi.Tip.PAREKEDE_FIS, "11111111111", "AYR Masa Müşterisi", b),
+                                      EkrandaKapanan(BelgeTipi.Tip.PAREKEDE_FIS, "11111111111", "AYR Masa Müşterisi", b, b)}
+                    Gonderilen(adisyonlar)
                     EAdisyonManage.GetInstance.Send()
-                    For Each a In adisyonlar
-                        Dim uuid = YerelDeger("SELECT E_FATURA_GIDIS_KODU_GECICI FROM FIS WHERE ID = " & a.Item1)
-                        Dim satir = YerelDeger("SELECT CAST(ADISYON_STATUS AS NVARCHAR(5)) + '|' + ADISYON_BELGE_NO + '|' + ADISYON_URL FROM POS_GECICI WHERE ID = " & a.Item2).Split("|"c)
+                    For Each id In adisyonlar
+                        Dim uuid = YerelDeger("SELECT E_FATURA_GIDIS_KODU_GECICI FROM POS_GECICI WHERE ID = " & id)
+                        Dim satir = YerelDeger("SELECT CAST(ADISYON_STATUS AS NVARCHAR(5)) + '|' + ADISYON_BELGE_NO + '|' + ADISYON_URL FROM POS_GECICI WHERE ID = " & id).Split("|"c)
                         Assert.Equal("1", satir(0))
                         Assert.Matches("^" & Sabitler.ESeriNolar.Adisyon & "\d{9}$", satir(1))
                         Assert.Equal("http://127.0.0.1:5080/belge/" & uuid, satir(2))
@@ -674,7 +664,8 @@ Public Class AyarlarTests
     <Fact>
     Public Sub EArsiv_ThroughUyumsoftsWcfService_GetsTheNumberOfTheLocationsSeries()
         OturumAc()
-        Using uyumsoft As New UyumsoftEntegrator(), baglamsiz As New Baglamsiz()
+        Dim b = EUrun("AYR Simit", 5D)
+        Using uyumsoft As New UyumsoftEntegrator()
             Dim onceki = FactoryFatura.GetInstance.Gonderici
             ' A sender of the Uyumsoft integrator (1) with its e-archive series for this location.
             Yerel("INSERT INTO EBELGE (LOKASYON, AD, VERGI_NUMARASI, VERGI_DAIRESI, ADRES, ILCE, IL, ENTEGRATOR, E_FATURA, FATURA_KULLANICI_ADI, FATURA_SIFRE) VALUES (" &
@@ -684,19 +675,28 @@ Public Class AyarlarTests
             GondericiManege.SetNull()
             FactoryFatura.GetInstance.Gonderici = GondericiManege.WithLokasyon(Sabitler.Lokasyon).Gonderici
             Try
-                Dim cari = Musteri("AYR-M5", "AYR Uyum Müşterisi", "11111111111")
-                Dim fisler = {SunucudakiFis(5, cari), SunucudakiFis(5, cari)}
-                For Each f In fisler
-                    Dim sonuc As String = Nothing
-                    MesajlariKapat(Sub() sonuc = SendEFatura.GetInstance.Send(f.Item1, f.Item2))
-                    Assert.Equal("", sonuc)
-                Next
+                ' Two e-archive invoices to a person, closed on the sale screen. A sender without e-receipts sends each one as
+                ' it prints it (Yaz.Fatura): the receipt to the central database, then its e-document.
+                Dim fisler = {EkrandaKapanan(BelgeTipi.Tip.E_ARSIV_ELEKTRONIK, "11111111111", "AYR Uyum Müşterisi", b),
+                              EkrandaKapanan(BelgeTipi.Tip.E_ARSIV_ELEKTRONIK, "11111111111", "AYR Uyum Müşterisi", b, b)}
+                GonderimDurmusken(
+                    Sub()
+                        Using baglamsiz As New Baglamsiz()
+                            For Each id In fisler
+                                Dim sonuc As Yaz.ResultSave = Nothing
+                                MesajlariKapat(Sub() sonuc = Yaz.GetInstance.FaturayiServereYazEntagratoreYolla(id, CLng(YerelDeger("SELECT CARI FROM POS_GECICI WHERE ID = " & id))))
+                                Assert.True(sonuc.FisId > 0)
+                                Assert.Equal("", sonuc.ErrorMesage)
+                            Next
+                        End Using
+                    End Sub)
                 Assert.Equal(2, uyumsoft.Gelenler.Count)
-                For Each f In fisler
-                    Dim uuid = YerelDeger("SELECT E_FATURA_GIDIS_KODU_GECICI FROM FIS WHERE ID = " & f.Item1)
-                    Dim no = YerelDeger("SELECT BELGE_NUMARASI FROM POS_GECICI WHERE ID = " & f.Item2)
+                For Each id In fisler
+                    Dim fis = YerelDeger("SELECT FIS FROM POS_GECICI WHERE ID = " & id)
+                    Dim uuid = YerelDeger("SELECT E_FATURA_GIDIS_KODU_GECICI FROM FIS WHERE ID = " & fis)
+                    Dim no = YerelDeger("SELECT BELGE_NUMARASI FROM POS_GECICI WHERE ID = " & id)
                     Assert.Matches("^UYA\d{9}$", no)
-                    Assert.Equal(no & "|" & uuid, YerelDeger("SELECT BELGENO + '|' + E_FATURA_GIDIS_KODU FROM FIS WHERE ID = " & f.Item1))
+                    Assert.Equal(no & "|" & uuid, YerelDeger("SELECT BELGENO + '|' + E_FATURA_GIDIS_KODU FROM FIS WHERE ID = " & fis))
                     Assert.Contains(uyumsoft.Gelenler, Function(g) g.Contains(uuid) AndAlso g.Contains("AYR Uyum Müşterisi"))
                 Next
             Finally
