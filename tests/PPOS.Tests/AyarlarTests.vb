@@ -432,10 +432,6 @@ Public Class AyarlarTests
                         Merkez("INSERT INTO SEQUNCES_DEGISIKLIK (SEQUNCES, ISLEM, KULLANICI, KOD_PC) VALUES (1, 2, 0, 0)")
                     End If
                     Dim son = CLng(Merkez("SELECT MAX(ID) FROM SEQUNCES_DEGISIKLIK"))
-                    ' The central ids stand far above those that the tests gave the shop's own rows, as a shop's copy of the
-                    ' central data does not hold ids that the central office has still to give.
-                    Dim merkezSonraki = CLng(Merkez("SELECT NEXT VALUE FOR [dbo].[ID]")), yerelSonraki = CLng(YerelDeger("SELECT NEXT VALUE FOR [dbo].[ID]"))
-                    Merkez("ALTER SEQUENCE [dbo].[ID] RESTART WITH " & Math.Max(merkezSonraki, yerelSonraki + 1000000))
                     Yerel("DELETE FROM POS_SON_ALINAN")
                     Yerel("INSERT INTO POS_SON_ALINAN (ID) VALUES (" & son & ")")
                     yap()

@@ -436,7 +436,7 @@ Public Class MasalarTests
         Dim b1 = YeniBarkod(), b2 = YeniBarkod()
         Urun(b1, "PLATFORM LAHMACUN", 60D)
         Urun(b2, "PLATFORM SALGAM", 15D)
-        Dim kart1 = YeniId().ToString(), kart2 = YeniId().ToString()
+        Dim kart1 = (YeniId() Mod 100000000).ToString(), kart2 = (YeniId() Mod 100000000).ToString()
         Dim cari1 = Musteri("TRENDYOL MUSTERI A " & no, "Deniz Sok. 7|0544 111 " & no)
         Dim cari2 = Musteri("TRENDYOL MUSTERI B " & no, "Deniz Sok. 7|0544 222 " & no)
         For Each k In {New With {.Cari = cari1, .Kart = kart1}, New With {.Cari = cari2, .Kart = kart2}}
@@ -448,7 +448,7 @@ Public Class MasalarTests
         Dim p1 = "9" & YeniId(), p2 = "9" & YeniId()
         Using platform As New Platform()
             Dim durum = "OPEN"
-            Dim u1 = YeniId(), u2 = YeniId()
+            Dim u1 = YeniId() Mod 100000000, u2 = YeniId() Mod 100000000
             Dim paketler = "[" & TrendyolPaketi(p1, kart1, "Ayse", {u1, "Lahmacun", 2, 60D}, {u2, "Salgam", 1, 15D}) & "," & TrendyolPaketi(p2, kart2, "Mehmet", {u2, "Salgam", 3, 15D}) & "]"
             ' The next poll brings the first order again (the platform had not seen it accepted), then nothing.
             Dim sonraki = "[" & TrendyolPaketi(p1, kart1, "Ayse", {u1, "Lahmacun", 2, 60D}, {u2, "Salgam", 1, 15D}) & "]"

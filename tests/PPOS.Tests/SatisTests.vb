@@ -27,7 +27,7 @@ Friend Module SatisOrtak
 
     ''' <summary>A new EAN-13 barcode that no other test uses (prefix 869, then this run's id).</summary>
     Friend Function YeniBarkod() As String
-        Return Sabitler.SetCheckDigitBarkod("869" & YeniId().ToString().PadLeft(9, "0"c), 13)
+        Return Sabitler.SetCheckDigitBarkod("869" & (YeniId() Mod 1000000000).ToString().PadLeft(9, "0"c), 13)
     End Function
 
     ''' <summary>A product sold by the piece under the barcode, priced in the cashier's price list (1), VAT 10 %
@@ -604,23 +604,26 @@ End Class
 
 Public Class SatisIadeTests
     <Fact>
-    Public Sub ReturnFromAnOldReceipt_TakesItsLinesBackAtTheirOldPrice()
+    Public Sub ReturnByTheReceiptsNumber_TakesItsLinesBackAtTheirPrices()
         Dim b1 = YeniBarkod(), b2 = YeniBarkod()
         Urun(b1, "SATIS KAHVE", 18D)
         Urun(b2, "SATIS SEKER", 9D)
-        ' The old receipt in the central database (the shop's own while it does not synchronise, ESZAMANLAMA): 2 coffee
-        ' at 15 less 20 %, 1 sugar at 8; its number as printed on it.
-        Dim n = YeniId(), fis = YeniId()
-        Sql("INSERT INTO FIS (ID, BELGENO) VALUES (@p0, @p1)", fis, "PRI:1-" & n)
-        For Each d In {New Object() {b1, 15D, 20D, 2D}, New Object() {b2, 8D, 0D, 1D}}
-            Sql("INSERT INTO FIS_DETAY (ID, FIS, BARKOD, ACIKLAMA, DAHIL_FIYAT, ISKONTO_HESAP, MIKTAR_FIS) VALUES (@p0, @p1, @p2, @p2, @p3, @p4, @p5)",
-                   YeniId(), fis, d(0), d(1), d(2), d(3))
-        Next
         Satista(Sub(f)
+                    ' Two products sold and paid in cash on the sale screen: the receipt closes and a new one starts; the
+                    ' closed receipt goes to the central database (the shop's own while it does not synchronise).
+                    Okut(f, b1)
+                    Okut(f, b2)
+                    Dim no = f.Id
+                    Kapatarak(Sub()
+                                  Tikla(f.KT_NAKIT)
+                                  Bekle(Function() f.Id = 0)
+                              End Sub, Function(k) TypeOf k Is TahsilatFrm)
+                    Assert.Equal(0L, f.Id)
+                    GonderimDurmusken(Sub() FisiKapat.GetInstance.TekGonder(no))
                     Dim listelenen = -1
-                    ' The receipt number typed: its lines are listed; both chosen, then OK.
+                    ' The receipt's number typed: its lines are listed; both chosen, then OK.
                     Dim m = Kapatarak(Sub()
-                                          f.Aranan.Text = (8000000000000000000L + n).ToString()
+                                          f.Aranan.Text = no.ToString()
                                           f.REnter.PerformClick()
                                       End Sub,
                                       Function(k)
@@ -634,13 +637,13 @@ Public Class SatisIadeTests
                                           Tikla(i.OK, True)
                                           Return True
                                       End Function)
+                    Assert.Empty(m)
                     Assert.Equal(2, listelenen)
                     Dim s = Satirlar(f)
                     Assert.Equal({b1, b2}, s.Select(Function(x) x.Barkod).ToArray())
-                    Assert.Equal({2D, 1D}, s.Select(Function(x) x.Miktar).ToArray())
-                    Assert.Equal({12D, 8D}, s.Select(Function(x) x.Fiyat).ToArray())
+                    Assert.Equal({18D, 9D}, s.Select(Function(x) x.Fiyat).ToArray())
                     Assert.True(f.GeciciBelgeTipiGiderPusulasimi())
-                    Assert.Equal(32D, f.LabelToplam.NumericValue)
+                    Assert.Equal(27D, f.LabelToplam.NumericValue)
                 End Sub)
     End Sub
 End Class

@@ -5,6 +5,10 @@
 -- rows that these scripts seed. A row saved without an id takes the next one: it is its table's ID default.
 CREATE SEQUENCE [dbo].[ID] AS BIGINT START WITH 1000 INCREMENT BY 1
 GO
+-- The shop's own database (P_POS's LOCAL: catalog POS of its config, P_POS of 013's sample) gives its ids from
+-- 8000000000000000000 on, as P_POS reads them (BelgeTipi.Rpi, Sabitler.GetBelgeNo: the receipt number on the sale screen).
+IF DB_NAME() IN ('POS', 'P_POS') ALTER SEQUENCE [dbo].[ID] RESTART WITH 8000000000000001000
+GO
 CREATE TABLE [dbo].[SEQUNCES] ([ID] BIGINT NOT NULL PRIMARY KEY, [TABLO] NVARCHAR(50) NULL, [KOD_PC] BIGINT NULL)
 GO
 CREATE TABLE [dbo].[SEQUNCES_DEGISIKLIK] ([ID] BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY, [KOD_PC] BIGINT NULL, [SEQUNCES] BIGINT NULL,

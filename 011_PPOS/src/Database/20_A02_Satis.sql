@@ -890,8 +890,8 @@ END
 GO
 
 -- The lines of an old receipt to take back (central database; rows for IadeSecimiFrm): by its document number
--- (BELGENO, 'PRI:pc-n'), or by the receipt number printed on it (the POS receipt id, whose BELGENO ends in
--- '-' + (id - 8000000000000000000)).
+-- (BELGENO, 'PRI:pc-n'), or by the receipt number printed on it (the POS receipt id, whose BELGENO is 'PRI:n', as a
+-- receipt closed on the sale screen gets it, or ends in '-n', n = id - 8000000000000000000).
 CREATE PROCEDURE POS_IADE_FIS_SECIMI @BELGE_NO NVARCHAR(100)
 AS
 BEGIN
@@ -905,11 +905,11 @@ GO
 CREATE PROCEDURE POS_IADE_FIS_SECIMI_FIS_NO @FISNO NVARCHAR(50)
 AS
 BEGIN
-    DECLARE @SON NVARCHAR(30) = '-' + CAST(CAST(@FISNO AS BIGINT) - 8000000000000000000 AS NVARCHAR(30))
+    DECLARE @N NVARCHAR(30) = CAST(CAST(@FISNO AS BIGINT) - 8000000000000000000 AS NVARCHAR(30))
     SELECT D.BARKOD, D.DAHIL_FIYAT AS FIYAT, ISNULL(D.ISKONTO_HESAP, 0) AS ISKONTO_HESAP,
            D.DAHIL_FIYAT * (100 - ISNULL(D.ISKONTO_HESAP, 0)) / 100 AS ISKONTOLU_FIYAT, D.ACIKLAMA AS AD, D.MIKTAR_FIS AS MIKTAR
     FROM FIS F INNER JOIN FIS_DETAY D ON D.FIS = F.ID
-    WHERE F.BELGENO LIKE 'PRI:%' AND RIGHT(F.BELGENO, LEN(@SON)) = @SON AND ISNULL(D.BARKOD, '') <> ''
+    WHERE (F.BELGENO = 'PRI:' + @N OR F.BELGENO LIKE 'PRI:%-' + @N) AND ISNULL(D.BARKOD, '') <> ''
     ORDER BY D.ID
 END
 GO
