@@ -181,18 +181,19 @@ Public Class SatisTests
     <Fact>
     Public Sub Barkod_AddsALinePerProduct_WithPriceAndTotal_AndSavesThem()
         Dim b1 = YeniBarkod(), b2 = YeniBarkod()
-        Urun(b1, "SATIS SU", 8D)
-        Urun(b2, "SATIS EKMEK", 12D)
+        ' Priced in kuruş: the shipped settings keep them (two digits).
+        Urun(b1, "SATIS SU", 7.5D)
+        Urun(b2, "SATIS EKMEK", 12.25D)
         Satista(Sub(f)
             Okut(f, b1)
             Okut(f, b2)
             Dim s = Satirlar(f)
             Assert.Equal({"SATIS SU", "SATIS EKMEK"}, s.Select(Function(x) x.Ad).ToArray())
-            Assert.Equal({8D, 12D}, s.Select(Function(x) x.Fiyat).ToArray())
-            Assert.Equal(20D, f.LabelToplam.NumericValue)
+            Assert.Equal({7.5D, 12.25D}, s.Select(Function(x) x.Fiyat).ToArray())
+            Assert.Equal(19.75D, f.LabelToplam.NumericValue)
             ' The receipt and its lines are in the database.
             Assert.Equal(2, CInt(Sql("SELECT COUNT(*) FROM POS_GECICI_DETAY WHERE POS_GECICI=@p0 AND BARKOD IN (@p1, @p2)", f.Id, b1, b2)))
-            Assert.Equal(20D, CDec(Sql("SELECT SUM(TUTAR) FROM POS_GECICI_DETAY WHERE POS_GECICI=@p0", f.Id)))
+            Assert.Equal(19.75D, CDec(Sql("SELECT SUM(TUTAR) FROM POS_GECICI_DETAY WHERE POS_GECICI=@p0", f.Id)))
         End Sub)
     End Sub
 
@@ -238,12 +239,6 @@ Friend Module SatisIsleri
                                Assert.True(sifre.KullaniciBilgileriniVer("123456"))
                            End Using
                        End Sub)
-    End Sub
-
-    ''' <summary>Runs the job with the cashier's discount limit (percent) and complimentary right.</summary>
-    Friend Sub IndirimYetkisiyle(is_ As Action)
-        Ayarlarla("UPDATE CARI_PERSONEL SET POS_ISKONTO_UST_LIMIT=20, IKRAM=1 WHERE SIFRE='123456'",
-                  "UPDATE CARI_PERSONEL SET POS_ISKONTO_UST_LIMIT=NULL, IKRAM=NULL WHERE SIFRE='123456'", is_)
     End Sub
 
     ''' <summary>The line clicked (selected) as the cashier clicks it.</summary>
@@ -461,74 +456,66 @@ End Class
 Public Class SatisSatirTests
     <Fact>
     Public Sub PriceChange_TypedPriceWithinTheDiscountLimit_RepricesTheSelectedLine()
-        IndirimYetkisiyle(Sub()
-            IkiSatirla(Sub(f, s)
-                ' 8 for the line of 10: a 20 % discount, the cashier's limit.
-                Sec(s(0))
-                Kapatarak(Sub()
-                              f.Aranan.Text = "8"
-                              Tikla(f.SATIR_FIYAT_DEGIS, True)
-                          End Sub)
-                Assert.Equal(8D, s(0).Tutar)
-                Assert.Equal(28D, f.LabelToplam.NumericValue)
-                Assert.Equal(8D, Kayitli(s(0)))
-            End Sub)
+        IkiSatirla(Sub(f, s)
+            ' 8 for the line of 10: a 20 % discount, the cashier's limit.
+            Sec(s(0))
+            Kapatarak(Sub()
+                          f.Aranan.Text = "8"
+                          Tikla(f.SATIR_FIYAT_DEGIS)
+                      End Sub)
+            Assert.Equal(8D, s(0).Tutar)
+            Assert.Equal(28D, f.LabelToplam.NumericValue)
+            Assert.Equal(8D, Kayitli(s(0)))
         End Sub)
     End Sub
 
     <Fact>
     Public Sub LineDiscount_WithinTheLimit_IsGiven_AndAboveItRefused()
-        IndirimYetkisiyle(Sub()
-            IkiSatirla(Sub(f, s)
-                Sec(s(1))
-                Kapatarak(Sub()
-                              f.Aranan.Text = "10"
-                              Tikla(f.INDIRIM, True)
-                          End Sub)
-                Assert.Equal(18D, s(1).Tutar)
-                Assert.Equal(28D, f.LabelToplam.NumericValue)
-                Assert.Equal(18D, Kayitli(s(1)))
-                ' 25 % is above the limit: refused with its message, the line stays as it was.
-                Sec(s(0))
-                Dim m = Kapatarak(Sub()
-                                      f.Aranan.Text = "25"
-                                      Tikla(f.INDIRIM, True)
-                                  End Sub)
-                Assert.Contains(m, Function(x) x.Contains(Sabitler.Dil.Cevir("ISKONTO_US_LIMITINI_ASTINIZ", True)))
-                Assert.Equal(10D, s(0).Tutar)
-                Assert.Equal(28D, f.LabelToplam.NumericValue)
-            End Sub)
+        IkiSatirla(Sub(f, s)
+            Sec(s(1))
+            Kapatarak(Sub()
+                          f.Aranan.Text = "10"
+                          Tikla(f.INDIRIM, True)
+                      End Sub)
+            Assert.Equal(18D, s(1).Tutar)
+            Assert.Equal(28D, f.LabelToplam.NumericValue)
+            Assert.Equal(18D, Kayitli(s(1)))
+            ' 25 % is above the limit: refused with its message, the line stays as it was.
+            Sec(s(0))
+            Dim m = Kapatarak(Sub()
+                                  f.Aranan.Text = "25"
+                                  Tikla(f.INDIRIM, True)
+                              End Sub)
+            Assert.Contains(m, Function(x) x.Contains(Sabitler.Dil.Cevir("ISKONTO_US_LIMITINI_ASTINIZ", True)))
+            Assert.Equal(10D, s(0).Tutar)
+            Assert.Equal(28D, f.LabelToplam.NumericValue)
         End Sub)
     End Sub
 
     <Fact>
     Public Sub ReceiptDiscount_TheAmountToPay_WithinTheLimit()
-        IndirimYetkisiyle(Sub()
-            IkiSatirla(Sub(f, s)
-                ' 27 to pay of 30: 10 %.
-                Kapatarak(Sub() Tikla(f.FK_INDIRIM, True),
-                          Function(k)
-                              Dim i = TryCast(k, IndirimFrm)
-                              If i Is Nothing Then Return False
-                              i.tutar.Text = "27"
-                              Tikla(i.TAMAM, True)
-                              Return True
-                          End Function)
-                Assert.Equal(27D, f.LabelToplam.NumericValue)
-            End Sub)
+        IkiSatirla(Sub(f, s)
+            ' 27 to pay of 30: 10 %.
+            Kapatarak(Sub() Tikla(f.FK_INDIRIM, True),
+                      Function(k)
+                          Dim i = TryCast(k, IndirimFrm)
+                          If i Is Nothing Then Return False
+                          i.tutar.Text = "27"
+                          Tikla(i.TAMAM, True)
+                          Return True
+                      End Function)
+            Assert.Equal(27D, f.LabelToplam.NumericValue)
         End Sub)
     End Sub
 
     <Fact>
     Public Sub Complimentary_TheSelectedLineIsFree()
-        IndirimYetkisiyle(Sub()
-            IkiSatirla(Sub(f, s)
-                Sec(s(1))
-                Kapatarak(Sub() Tikla(f.IKRAM, True), AddressOf EvetDe)
-                Assert.Equal(0D, s(1).Tutar)
-                Assert.Equal(10D, f.LabelToplam.NumericValue)
-                Assert.Equal(0D, Kayitli(s(1)))
-            End Sub)
+        IkiSatirla(Sub(f, s)
+            Sec(s(1))
+            Kapatarak(Sub() Tikla(f.IKRAM, True), AddressOf EvetDe)
+            Assert.Equal(0D, s(1).Tutar)
+            Assert.Equal(10D, f.LabelToplam.NumericValue)
+            Assert.Equal(0D, Kayitli(s(1)))
         End Sub)
     End Sub
 
