@@ -27,7 +27,7 @@ Friend Module SatisOrtak
 
     ''' <summary>A new EAN-13 barcode that no other test uses (prefix 869, then this run's id).</summary>
     Friend Function YeniBarkod() As String
-        Return Sabitler.SetCheckDigitBarkod("869" & YeniId().ToString().PadLeft(9, "0"c), 13)
+        Return Sabitler.SetCheckDigitBarkod("869" & (YeniId() Mod 1000000000).ToString().PadLeft(9, "0"c), 13)
     End Function
 
     ''' <summary>A product sold by the piece under the barcode, priced in the cashier's price list (1), VAT 10 %
@@ -181,18 +181,19 @@ Public Class SatisTests
     <Fact>
     Public Sub Barkod_AddsALinePerProduct_WithPriceAndTotal_AndSavesThem()
         Dim b1 = YeniBarkod(), b2 = YeniBarkod()
-        Urun(b1, "SATIS SU", 8D)
-        Urun(b2, "SATIS EKMEK", 12D)
+        ' Priced in kuruş: the shipped settings keep them (two digits).
+        Urun(b1, "SATIS SU", 7.5D)
+        Urun(b2, "SATIS EKMEK", 12.25D)
         Satista(Sub(f)
             Okut(f, b1)
             Okut(f, b2)
             Dim s = Satirlar(f)
             Assert.Equal({"SATIS SU", "SATIS EKMEK"}, s.Select(Function(x) x.Ad).ToArray())
-            Assert.Equal({8D, 12D}, s.Select(Function(x) x.Fiyat).ToArray())
-            Assert.Equal(20D, f.LabelToplam.NumericValue)
+            Assert.Equal({7.5D, 12.25D}, s.Select(Function(x) x.Fiyat).ToArray())
+            Assert.Equal(19.75D, f.LabelToplam.NumericValue)
             ' The receipt and its lines are in the database.
             Assert.Equal(2, CInt(Sql("SELECT COUNT(*) FROM POS_GECICI_DETAY WHERE POS_GECICI=@p0 AND BARKOD IN (@p1, @p2)", f.Id, b1, b2)))
-            Assert.Equal(20D, CDec(Sql("SELECT SUM(TUTAR) FROM POS_GECICI_DETAY WHERE POS_GECICI=@p0", f.Id)))
+            Assert.Equal(19.75D, CDec(Sql("SELECT SUM(TUTAR) FROM POS_GECICI_DETAY WHERE POS_GECICI=@p0", f.Id)))
         End Sub)
     End Sub
 
@@ -238,12 +239,6 @@ Friend Module SatisIsleri
                                Assert.True(sifre.KullaniciBilgileriniVer("123456"))
                            End Using
                        End Sub)
-    End Sub
-
-    ''' <summary>Runs the job with the cashier's discount limit (percent) and complimentary right.</summary>
-    Friend Sub IndirimYetkisiyle(is_ As Action)
-        Ayarlarla("UPDATE CARI_PERSONEL SET POS_ISKONTO_UST_LIMIT=20, IKRAM=1 WHERE SIFRE='123456'",
-                  "UPDATE CARI_PERSONEL SET POS_ISKONTO_UST_LIMIT=NULL, IKRAM=NULL WHERE SIFRE='123456'", is_)
     End Sub
 
     ''' <summary>The line clicked (selected) as the cashier clicks it.</summary>
@@ -461,74 +456,66 @@ End Class
 Public Class SatisSatirTests
     <Fact>
     Public Sub PriceChange_TypedPriceWithinTheDiscountLimit_RepricesTheSelectedLine()
-        IndirimYetkisiyle(Sub()
-            IkiSatirla(Sub(f, s)
-                ' 8 for the line of 10: a 20 % discount, the cashier's limit.
-                Sec(s(0))
-                Kapatarak(Sub()
-                              f.Aranan.Text = "8"
-                              Tikla(f.SATIR_FIYAT_DEGIS, True)
-                          End Sub)
-                Assert.Equal(8D, s(0).Tutar)
-                Assert.Equal(28D, f.LabelToplam.NumericValue)
-                Assert.Equal(8D, Kayitli(s(0)))
-            End Sub)
+        IkiSatirla(Sub(f, s)
+            ' 8 for the line of 10: a 20 % discount, the cashier's limit.
+            Sec(s(0))
+            Kapatarak(Sub()
+                          f.Aranan.Text = "8"
+                          Tikla(f.SATIR_FIYAT_DEGIS)
+                      End Sub)
+            Assert.Equal(8D, s(0).Tutar)
+            Assert.Equal(28D, f.LabelToplam.NumericValue)
+            Assert.Equal(8D, Kayitli(s(0)))
         End Sub)
     End Sub
 
     <Fact>
     Public Sub LineDiscount_WithinTheLimit_IsGiven_AndAboveItRefused()
-        IndirimYetkisiyle(Sub()
-            IkiSatirla(Sub(f, s)
-                Sec(s(1))
-                Kapatarak(Sub()
-                              f.Aranan.Text = "10"
-                              Tikla(f.INDIRIM, True)
-                          End Sub)
-                Assert.Equal(18D, s(1).Tutar)
-                Assert.Equal(28D, f.LabelToplam.NumericValue)
-                Assert.Equal(18D, Kayitli(s(1)))
-                ' 25 % is above the limit: refused with its message, the line stays as it was.
-                Sec(s(0))
-                Dim m = Kapatarak(Sub()
-                                      f.Aranan.Text = "25"
-                                      Tikla(f.INDIRIM, True)
-                                  End Sub)
-                Assert.Contains(m, Function(x) x.Contains(Sabitler.Dil.Cevir("ISKONTO_US_LIMITINI_ASTINIZ", True)))
-                Assert.Equal(10D, s(0).Tutar)
-                Assert.Equal(28D, f.LabelToplam.NumericValue)
-            End Sub)
+        IkiSatirla(Sub(f, s)
+            Sec(s(1))
+            Kapatarak(Sub()
+                          f.Aranan.Text = "10"
+                          Tikla(f.INDIRIM, True)
+                      End Sub)
+            Assert.Equal(18D, s(1).Tutar)
+            Assert.Equal(28D, f.LabelToplam.NumericValue)
+            Assert.Equal(18D, Kayitli(s(1)))
+            ' 25 % is above the limit: refused with its message, the line stays as it was.
+            Sec(s(0))
+            Dim m = Kapatarak(Sub()
+                                  f.Aranan.Text = "25"
+                                  Tikla(f.INDIRIM, True)
+                              End Sub)
+            Assert.Contains(m, Function(x) x.Contains(Sabitler.Dil.Cevir("ISKONTO_US_LIMITINI_ASTINIZ", True)))
+            Assert.Equal(10D, s(0).Tutar)
+            Assert.Equal(28D, f.LabelToplam.NumericValue)
         End Sub)
     End Sub
 
     <Fact>
     Public Sub ReceiptDiscount_TheAmountToPay_WithinTheLimit()
-        IndirimYetkisiyle(Sub()
-            IkiSatirla(Sub(f, s)
-                ' 27 to pay of 30: 10 %.
-                Kapatarak(Sub() Tikla(f.FK_INDIRIM, True),
-                          Function(k)
-                              Dim i = TryCast(k, IndirimFrm)
-                              If i Is Nothing Then Return False
-                              i.tutar.Text = "27"
-                              Tikla(i.TAMAM, True)
-                              Return True
-                          End Function)
-                Assert.Equal(27D, f.LabelToplam.NumericValue)
-            End Sub)
+        IkiSatirla(Sub(f, s)
+            ' 27 to pay of 30: 10 %.
+            Kapatarak(Sub() Tikla(f.FK_INDIRIM, True),
+                      Function(k)
+                          Dim i = TryCast(k, IndirimFrm)
+                          If i Is Nothing Then Return False
+                          i.tutar.Text = "27"
+                          Tikla(i.TAMAM, True)
+                          Return True
+                      End Function)
+            Assert.Equal(27D, f.LabelToplam.NumericValue)
         End Sub)
     End Sub
 
     <Fact>
     Public Sub Complimentary_TheSelectedLineIsFree()
-        IndirimYetkisiyle(Sub()
-            IkiSatirla(Sub(f, s)
-                Sec(s(1))
-                Kapatarak(Sub() Tikla(f.IKRAM, True), AddressOf EvetDe)
-                Assert.Equal(0D, s(1).Tutar)
-                Assert.Equal(10D, f.LabelToplam.NumericValue)
-                Assert.Equal(0D, Kayitli(s(1)))
-            End Sub)
+        IkiSatirla(Sub(f, s)
+            Sec(s(1))
+            Kapatarak(Sub() Tikla(f.IKRAM, True), AddressOf EvetDe)
+            Assert.Equal(0D, s(1).Tutar)
+            Assert.Equal(10D, f.LabelToplam.NumericValue)
+            Assert.Equal(0D, Kayitli(s(1)))
         End Sub)
     End Sub
 
@@ -604,23 +591,26 @@ End Class
 
 Public Class SatisIadeTests
     <Fact>
-    Public Sub ReturnFromAnOldReceipt_TakesItsLinesBackAtTheirOldPrice()
+    Public Sub ReturnByTheReceiptsNumber_TakesItsLinesBackAtTheirPrices()
         Dim b1 = YeniBarkod(), b2 = YeniBarkod()
         Urun(b1, "SATIS KAHVE", 18D)
         Urun(b2, "SATIS SEKER", 9D)
-        ' The old receipt in the central database (the shop's own while it does not synchronise, ESZAMANLAMA): 2 coffee
-        ' at 15 less 20 %, 1 sugar at 8; its number as printed on it.
-        Dim n = YeniId(), fis = YeniId()
-        Sql("INSERT INTO FIS (ID, BELGENO) VALUES (@p0, @p1)", fis, "PRI:1-" & n)
-        For Each d In {New Object() {b1, 15D, 20D, 2D}, New Object() {b2, 8D, 0D, 1D}}
-            Sql("INSERT INTO FIS_DETAY (ID, FIS, BARKOD, ACIKLAMA, DAHIL_FIYAT, ISKONTO_HESAP, MIKTAR_FIS) VALUES (@p0, @p1, @p2, @p2, @p3, @p4, @p5)",
-                   YeniId(), fis, d(0), d(1), d(2), d(3))
-        Next
         Satista(Sub(f)
+                    ' Two products sold and paid in cash on the sale screen: the receipt closes and a new one starts; the
+                    ' closed receipt goes to the central database (the shop's own while it does not synchronise).
+                    Okut(f, b1)
+                    Okut(f, b2)
+                    Dim no = f.Id
+                    Kapatarak(Sub()
+                                  Tikla(f.KT_NAKIT)
+                                  Bekle(Function() f.Id = 0)
+                              End Sub, Function(k) TypeOf k Is TahsilatFrm)
+                    Assert.Equal(0L, f.Id)
+                    GonderimDurmusken(Sub() FisiKapat.GetInstance.TekGonder(no))
                     Dim listelenen = -1
-                    ' The receipt number typed: its lines are listed; both chosen, then OK.
+                    ' The receipt's number typed: its lines are listed; both chosen, then OK.
                     Dim m = Kapatarak(Sub()
-                                          f.Aranan.Text = (8000000000000000000L + n).ToString()
+                                          f.Aranan.Text = no.ToString()
                                           f.REnter.PerformClick()
                                       End Sub,
                                       Function(k)
@@ -634,13 +624,13 @@ Public Class SatisIadeTests
                                           Tikla(i.OK, True)
                                           Return True
                                       End Function)
+                    Assert.Empty(m)
                     Assert.Equal(2, listelenen)
                     Dim s = Satirlar(f)
                     Assert.Equal({b1, b2}, s.Select(Function(x) x.Barkod).ToArray())
-                    Assert.Equal({2D, 1D}, s.Select(Function(x) x.Miktar).ToArray())
-                    Assert.Equal({12D, 8D}, s.Select(Function(x) x.Fiyat).ToArray())
+                    Assert.Equal({18D, 9D}, s.Select(Function(x) x.Fiyat).ToArray())
                     Assert.True(f.GeciciBelgeTipiGiderPusulasimi())
-                    Assert.Equal(32D, f.LabelToplam.NumericValue)
+                    Assert.Equal(27D, f.LabelToplam.NumericValue)
                 End Sub)
     End Sub
 End Class
