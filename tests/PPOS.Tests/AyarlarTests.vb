@@ -277,14 +277,6 @@ Public Class AyarlarTests
         Return barkod
     End Function
 
-    ''' <summary>The counter of one of the PC's e-document series, as EfisSeri makes it with the series (the shipped PC row
-    ''' names the series only).</summary>
-    Private Shared Sub SeriSayaci(seri As String)
-        If YerelDeger("SELECT COUNT(*) FROM sys.sequences WHERE name = '" & seri & "'") = "0" Then
-            Yerel("CREATE SEQUENCE [dbo].[" & seri & "] AS [int] START WITH 1 INCREMENT BY 1 MINVALUE 1 MAXVALUE 2147483647 NO CACHE")
-        End If
-    End Sub
-
     ''' <summary>A customer of the shop with its tax or identity number and an address; returns its id.</summary>
     Private Shared Function Musteri(kod As String, ad As String, vergiNo As String) As Long
         Yerel("INSERT INTO CARI (KOD, AD, AKTIF, VERGI_NUMARASI, VERGI_DAIRESI) VALUES ('" & kod & "', N'" & ad & "', 1, '" & vergiNo & "', N'Kadıköy')")
@@ -348,7 +340,6 @@ Public Class AyarlarTests
     Public Sub EArsiv_ReceiptsClosedOnTheSaleScreenGoToSuper_AndTheirNumbersAndUuidsAreStored()
         OturumAc()
         Dim b1 = EUrun("AYR Ayran 300 ml", 15D), b2 = EUrun("AYR Simit", 5D)
-        SeriSayaci(Sabitler.ESeriNolar.Earsiv)
         Using super As New SuperEntegrator()
             SuperGondericisiyle(
                 Sub()
@@ -377,7 +368,6 @@ Public Class AyarlarTests
     Public Sub EFatura_ToARegisteredTaxpayer_GoesToItsAlias()
         OturumAc()
         Dim b = EUrun("AYR Simit", 5D)
-        SeriSayaci(Sabitler.ESeriNolar.Efatura)
         Using super As New SuperEntegrator()
             SuperGondericisiyle(
                 Sub()
@@ -402,7 +392,6 @@ Public Class AyarlarTests
         OturumAc()
         Dim onceki = Sabitler.EAdisyon
         Dim b = EUrun("AYR Çay", 10D)
-        SeriSayaci(Sabitler.ESeriNolar.Earsiv)
         Using super As New SuperEntegrator()
             SuperGondericisiyle(
                 Sub()
