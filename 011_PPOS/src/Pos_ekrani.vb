@@ -106,7 +106,7 @@ Partial Public Class Pos_ekrani
     Private _downTusuIleKimSecilmis As Integer
     Private _duzenlemeModunaGecildi As Boolean
 
-    Public YenimiAcildi As Boolean
+    Public YenimiAcildi As Boolean = True
     Private _isVisibleMenuButonmuTahsilat As Boolean
     ''' <summary>
     ''' No list is created here, so this field is Nothing until code assigns one, and Add or For

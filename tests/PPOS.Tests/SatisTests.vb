@@ -365,10 +365,9 @@ Public Class SatisBarkodTests
         Dim ad1 = "SATIS ZEYTIN " & b1, ad2 = "SATIS PEKMEZ " & b2
         Urun(b1, ad1, 30D)
         Urun(b2, ad2, 20D)
-        ' The screen is laid out again at its next opening, as after a price-list change at login: it fills the
-        ' auto-complete list (POS_BARKOD_AD) in the background.
-        OturumAc()
-        Gruplar.GetInstance.GrupUrunYenidenOku()
+        ' A new screen, as at the program's start: its first opening fills the auto-complete list (POS_BARKOD_AD) in
+        ' the background.
+        SatisEkraniniAt(P_POS.My.MyProject.Forms.Pos_ekrani)
         Satista(Sub(f)
             Dim bitis = Date.Now.AddSeconds(20)
             While Not Sabitler.StokAutocomplateCollection.Contains(ad2) AndAlso Date.Now < bitis
@@ -402,10 +401,11 @@ Public Class SatisListeTests
         For Each u In {Urun(b1, "SATIS SIMIT", 10D), Urun(b2, "SATIS POGACA", 15D)}
             Sql("UPDATE STOK SET STOK_GRUP=@p0 WHERE ID=(SELECT STOK FROM STOK_STOK_BIRIM WHERE ID=@p1)", grup, u)
         Next
-        ' The screen is laid out afresh with the group, as at the program's start (one laid out with no groups gave the
-        ' whole width to the sale lines), and the groups are read again as after a price-list change at login.
-        SatisEkraniniAt(P_POS.My.MyProject.Forms.Pos_ekrani)
+        ' The groups are read again with the new one, as after a price-list change at login; then a new screen, as at the
+        ' program's start, lays itself out at its first opening (one laid out with no groups gave the whole width to the
+        ' sale lines).
         Gruplar.GetInstance.GrupUrunYenidenOku()
+        SatisEkraniniAt(P_POS.My.MyProject.Forms.Pos_ekrani)
         Satista(Sub(f)
                     Dim btn = Gruplar.GetInstance.Grups.Single(Function(g) g.GetId() = grup)
                     Assert.Same(f, btn.FindForm())
