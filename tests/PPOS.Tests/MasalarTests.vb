@@ -881,12 +881,15 @@ Public Class MasalarTests
         Assert.Equal(0, CInt(aramalar.Rows(0)("DURUM")))
         Assert.Equal(0L, CLng(aramalar.Rows(1)("KARTID")))
         Assert.Equal(1, CInt(aramalar.Rows(1)("DURUM")))
+        ' The unknown caller has no name: the name label's own resource key is not saved in its place.
+        Assert.Equal("", aramalar.Rows(1)("KART").ToString())
 
         Using f As New ArayanlarFrm()
             Goster(f)
             Dim liste = DirectCast(f.ARAYANLAR_GRID.DataSource, DataTable).Select("TELEFON IN ('(532)211-" & no & "', '(212)211-" & no & "')")
             Assert.Equal(2, liste.Length)
             Assert.Contains(liste, Function(r) r("KART").ToString() = "ARAYAN " & no AndAlso CInt(r("DURUM")) = 0)
+            Assert.Contains(liste, Function(r) r("KART").ToString() = "" AndAlso CInt(r("DURUM")) = 1)
         End Using
     End Sub
 End Class
