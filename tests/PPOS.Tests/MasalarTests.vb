@@ -374,12 +374,18 @@ Public Class MasalarTests
         Public ReadOnly Istekler As New Concurrent.ConcurrentQueue(Of String)
         Public Cevap As Func(Of String, String) = Function(istek) "{}"
 
-        Public Sub New()
-            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            l.Start()
-            Dim port = DirectCast(l.LocalEndpoint, Net.IPEndPoint).Port
-            l.Stop()
-            Adres = "http://127.0.0.1:" & port & "/platform"
+        Private ReadOnly _yol As String
+
+        ''' <summary>At the address given (a setting's), else at a free port's /platform.</summary>
+        Public Sub New(Optional ayar As String = Nothing)
+            If ayar Is Nothing Then
+                Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+                l.Start()
+                ayar = "http://127.0.0.1:" & DirectCast(l.LocalEndpoint, Net.IPEndPoint).Port & "/platform"
+                l.Stop()
+            End If
+            Adres = ayar
+            _yol = New Uri(Adres).AbsolutePath.TrimEnd("/"c)
             _dinleyici.Prefixes.Add(Adres & "/")
             _dinleyici.Start()
             Dim t As New Threading.Thread(AddressOf Dinle) With {.IsBackground = True}
@@ -391,7 +397,7 @@ Public Class MasalarTests
                 Try
                     Dim c = _dinleyici.GetContext()
                     Dim govde = New IO.StreamReader(c.Request.InputStream).ReadToEnd()
-                    Dim istek = c.Request.HttpMethod & " " & c.Request.Url.PathAndQuery.Substring("/platform".Length)
+                    Dim istek = c.Request.HttpMethod & " " & c.Request.Url.PathAndQuery.Substring(_yol.Length)
                     Istekler.Enqueue(istek & " " & govde)
                     Dim yanit = Text.Encoding.UTF8.GetBytes(Cevap(istek))
                     c.Response.ContentType = "application/json"
@@ -551,6 +557,30 @@ Public Class MasalarTests
                                      End Function, f)
                     End Using
                 End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GetirOrders_AreReadAtTheSettingsAddress_AfterTheLogin()
+        ' Getir's service at the address P_POS's config gives it (getirPath).
+        Using getir As New Platform(Configuration.ConfigurationManager.AppSettings("getirPath"))
+            getir.Cevap = Function(istek)
+                              If istek = "POST /auth/login" Then Return "{""token"":""tk-1"",""restaurantId"":""r1""}"
+                              If istek = "POST /food-orders/periodic/unapproved" Then Return "[{""id"":""o1"",""confirmationId"":""K9""}]"
+                              Return "{}"
+                          End Function
+            ' What ManageGetir's poll does with the restaurant's account: log in (no login kept from an earlier run), then
+            ' read the orders waiting for approval.
+            Dim login As New GetirLogin()
+            login.DeleteFile()
+            Dim giris = login.Init(New Entegrasyon.EntFirmaInfo With {.Firma = Entegrasyon.EntFirma.Getir, .ApiSecret = "restoran-anahtari"})
+            Bekle(Function() giris.IsCompleted, "the login answered")
+            Dim siparisler As New OrdersGetir()
+            Dim okuma = siparisler.GetOrders(login)
+            Bekle(Function() okuma.IsCompleted, "the orders answered")
+            Assert.Contains(getir.Istekler, Function(i) i.StartsWith("POST /auth/login ") AndAlso i.Contains("""restaurantSecretKey"":""restoran-anahtari"""))
+            Assert.True(okuma.Result)
+            Assert.Equal("K9", Assert.Single(siparisler.Siparisler).confirmationId)
         End Using
     End Sub
 
