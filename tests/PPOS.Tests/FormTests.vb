@@ -140,6 +140,8 @@ Public Class FormTests
             ' As the sale tile opens it: a new receipt, then the screen.
             f.Yeni(Nothing, 0, 0, -1, "", "")
             Goster(f)
+            ' A receipt another job left open is taken up at the first opening (power-cut recovery): the cashier starts a new one.
+            If f.Id <> 0 Then f.Yeni(Nothing, 0, 0, -1, "", "")
             Assert.True(f.Visible)
             For Each k In {"DockSatis", "Aranan", "KT_NAKIT", "KT_TAHSILAT", "FIS_IPTAL", "LabelToplam", "urunlerPanel", "REnter"}
                 Uzerinde(f, k)

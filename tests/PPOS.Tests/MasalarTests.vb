@@ -94,14 +94,14 @@ Public Class MasalarTests
             ' The receipt taken back is closed afterwards, as Satista closes the job's receipts, so that no later screen
             ' takes it up at its first opening (power-cut recovery).
             Sql("UPDATE POS_GECICI SET KAPANDI=1 WHERE ID=@p0", birinci)
-            ' The program started again: the new screen's first opening takes up no held receipt (it recovers only one left
-            ' open by a power cut).
-            Dim yeni As New Pos_ekrani()
-            yeni.Yeni(Nothing, 0, 0, -1, "", "")
-            Goster(yeni)
-            Assert.Equal(0L, yeni.Id)
-            SatisEkraniniAt(yeni)
         End Using
+        ' The program started again: the new screen's first opening takes up no held receipt (it recovers only one left open
+        ' by a power cut).
+        Dim yeni = P_POS.My.MyProject.Forms.Pos_ekrani
+        yeni.Yeni(Nothing, 0, 0, -1, "", "")
+        Goster(yeni)
+        Assert.Equal(0L, yeni.Id)
+        SatisEkraniniAt(yeni)
     End Sub
 
     ''' <summary>A section of the location with its tables (POS_MASA); returns the tables' ids.</summary>

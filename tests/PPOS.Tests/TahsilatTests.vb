@@ -421,6 +421,9 @@ Public Class TahsilatTests
         Dim fis = Sorgu("LOCAL", "SELECT KAPANDI, KASA_FIS FROM POS_GECICI WHERE ID = @p0", id).Rows(0)
         Assert.False(CBool(fis("KAPANDI")))
         Assert.True(IsDBNull(fis("KASA_FIS")))
+        ' The receipt left open is closed afterwards, as Satista closes the job's receipts, so that no later screen takes it up
+        ' at its first opening (power-cut recovery).
+        Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
     End Sub
 
     <Fact>
@@ -553,5 +556,8 @@ Public Class TahsilatTests
                End Sub)
         Assert.Equal(id, f.Id)
         Assert.False(CBool(Sorgu("LOCAL", "SELECT KAPANDI FROM POS_GECICI WHERE ID = @p0", id).Rows(0)(0)))
+        ' The receipt left open is closed afterwards, as Satista closes the job's receipts, so that no later screen takes it up
+        ' at its first opening (power-cut recovery).
+        Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
     End Sub
 End Class
