@@ -592,6 +592,10 @@ Public Class SabitleriDatadanOku
                 Sabitler.Yuvarlamasayisi = 2
                 Sabitler.YuvarlamasayisiAlt = 2
             End If
+            ' joined from SabitleriDatadanOku.3.vb (left-out copy): the rounding steps of Aritmetik.Yuvarla and YuvarlaSatir
+            ' (the receipt's totals in FisiKapat), from the final digit counts: 2 gives 0.01, 0 or 1 give 0.1.
+            Sabitler.YuvarlamBoleni = CDec(10 ^ -Math.Max(Sabitler.Yuvarlamasayisi, 1))
+            Sabitler.YuvarlamaBoleniAlt = CDec(10 ^ -Math.Max(Sabitler.YuvarlamasayisiAlt, 1))
 
             ' Built from the final digit counts. For example, Yuvarlamasayisi 2 gives "{0:n2}",
             ' and the editor mask becomes "n2" once the braces and "0:" are stripped.
