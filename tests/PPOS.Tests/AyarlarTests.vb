@@ -693,31 +693,23 @@ Public Class AyarlarTests
             End Try
         End Using
     End Sub
-    ''' <summary>A receipt the cashier closed and paid in cash (as the payment screen leaves it), made with plain INSERTs.</summary>
-    Private Shared Function KapaliFis(etiket As String, fiyat As Decimal, miktar As Decimal) As Long
-        Yerel("INSERT INTO STOK (AD, AKTIF) VALUES (N'" & etiket & "', 1)")
-        Dim stok = YerelDeger("SELECT MAX(ID) FROM STOK WHERE AD = N'" & etiket & "'")
-        Dim tutar = (fiyat * miktar).ToString(Globalization.CultureInfo.InvariantCulture)
-        Yerel("INSERT INTO POS_GECICI (PC_ID, MASA, CARI, LOKASYON, TUTAR, ODENEN_TUTAR, NOTU, PERSONEL, TARIH, KAPANDI, KAPANIS_TARIHI, FIS_TIPI) VALUES (" &
-              Sabitler.PcId & ", 0, " & Sabitler.VarsayilanCari & ", " & Sabitler.Lokasyon & ", " & tutar & ", " & tutar & ", N'" & etiket & "', " & Sabitler.Kullanici & ", GETDATE(), 1, GETDATE(), 0)")
-        Dim id = CLng(YerelDeger("SELECT MAX(ID) FROM POS_GECICI WHERE NOTU = N'" & etiket & "'"))
-        Yerel("INSERT INTO POS_GECICI_DETAY (ID, POS_GECICI, STOK, BARKOD, AD, MIKTAR, FIYAT, TUTAR, KDV_PAREKENDE, KDV_DAHILMI, LISTE_FIYATI, ISLEM_DURUMU, SAAT) VALUES (" &
-              YeniId("POS_GECICI_DETAY") & ", " & id & ", " & stok & ", N'" & etiket & "', N'" & etiket & "', " & miktar.ToString(Globalization.CultureInfo.InvariantCulture) & ", " &
-              fiyat.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & tutar & ", 10, 1, " & fiyat.ToString(Globalization.CultureInfo.InvariantCulture) & ", 0, GETDATE())")
-        Yerel("INSERT INTO POS_TAHSILATLAR (ID, POS_GECICI, KART_ID, AD, ALACAK, KUR_ALACAK, BORC, PARA_USTU) VALUES (" & YeniId("POS_TAHSILATLAR") & ", " & id & ", " &
-              Sabitler.KullaniciKasasi & ", N'NAKIT', " & tutar & ", 1, 0, 0)")
-        Return id
-    End Function
 
     <Fact>
     Public Sub Gonder_ClosedReceiptsGoToTheCentralDatabaseUnderItsIds_AndAreMarkedSent()
         OturumAc()
-        ' Its receipts wait for the send below, not for AnaFrm's background sending.
+        ' Two products priced in kuruş, VAT 10 % included.
+        Dim vergi = YeniId("STOK_VERGI")
+        Yerel("INSERT INTO STOK_VERGI (ID, AD, KDV_PAREKENDE) VALUES (" & vergi & ", N'AYR %10', 10)")
+        Dim b1 = EUrun("AYR Gönderilen Simit", 7.5D), b2 = EUrun("AYR Gönderilen Çay", 12.25D)
+        Yerel("UPDATE STOK SET STOK_VERGI = " & vergi & " WHERE ID IN (SELECT STOK FROM STOK_BARKOD WHERE BARKOD IN ('" & b1 & "', '" & b2 & "'))")
         GonderimDurmusken(
             Sub()
-                Dim fisler = {KapaliFis("AYR Gönderilen Simit", 5D, 3D), KapaliFis("AYR Gönderilen Çay", 4D, 2D)}
                 EszamanlamaIle(
                     Sub()
+                        ' Two receipts closed on the sale screen; the background sending that each sets going is held again: they
+                        ' wait for the send below.
+                        Dim fisler = {EkrandaKapanan(BelgeTipi.Tip.PAREKEDE_FIS, "", "", b1, b1), EkrandaKapanan(BelgeTipi.Tip.PAREKEDE_FIS, "", "", b2)}
+                        GonderimiDurdur()
                         ' AnaFrm's sending worker, as its timer runs it.
                         Dim ana = DirectCast(GetType(AnaFrm).Assembly.GetType("P_POS.My.MyProject", True).GetProperty("Forms", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing), Object)
                         Dim f = DirectCast(ana.GetType().GetProperty("AnaFrm").GetValue(ana), AnaFrm)
@@ -733,14 +725,16 @@ Public Class AyarlarTests
                                          Assert.True(sonuc.BaglantiVarmi)
                                      End Sub
                         gonder()
-                        For Each beklenen In {(fisler(0), 15D, "AYR Gönderilen Simit"), (fisler(1), 8D, "AYR Gönderilen Çay")}
-                            Dim id = beklenen.Item1, tutar = beklenen.Item2, satir = beklenen.Item3
+                        For Each beklenen In {(fisler(0), {13.64D, 1.36D, 15D, 0D}, b1), (fisler(1), {11.14D, 1.11D, 12.25D, 0D}, b2)}
+                            Dim id = beklenen.Item1, toplamlar = beklenen.Item2, satir = beklenen.Item3
                             ' The shop's receipt names the central document; that document has its id from the central sequence.
                             Assert.Equal("True", YerelDeger("SELECT CASE WHEN ANA_DATAYA_ISLENDI = 1 THEN 'True' ELSE 'False' END FROM POS_GECICI WHERE ID = " & id))
                             Dim belge = CLng(YerelDeger("SELECT FIS FROM POS_GECICI WHERE ID = " & id))
                             Assert.Equal("FIS", Merkez("SELECT TABLO FROM SEQUNCES WHERE ID = " & belge))
-                            Assert.Equal(tutar, CDec(Merkez("SELECT GENELTOPLAM FROM FIS WHERE ID = " & belge & " AND YAZAR_KASA_FIS_NO = " & id)))
-                            Assert.Equal(satir, Merkez("SELECT BARKOD FROM FIS_DETAY WHERE FIS = " & belge))
+                            ' Its totals keep their kuruş (the shipped two digits): net, VAT, total, no rounding difference.
+                            Assert.Equal(toplamlar, {"SATIR_TOPLAM", "KDV_TOPLAM", "GENELTOPLAM", "YUVARLAMA"}.Select(
+                                         Function(k) CDec(Merkez("SELECT " & k & " FROM FIS WHERE ID = " & belge & " AND YAZAR_KASA_FIS_NO = " & id))))
+                            Assert.Equal(satir, Merkez("SELECT MAX(BARKOD) FROM FIS_DETAY WHERE FIS = " & belge))
                             Assert.Equal(1, CInt(Merkez("SELECT COUNT(*) FROM FIS_POS WHERE FIS = " & belge)))
                             Assert.True(CInt(Merkez("SELECT COUNT(*) FROM FINANS WHERE FIS = " & belge)) > 0)
                             ' Nothing of it was written to the shop's own document tables.
@@ -760,6 +754,22 @@ Public Class AyarlarTests
     <Fact>
     Public Sub EGiderPusulasi_IsSavedAtUyumsoftAsADraft_UnderTheReceiptsEttn()
         OturumAc()
+        ' Two vouchers closed on the sale screen by a cashier with the expense-voucher right: goods bought from a person
+        ' without a tax office, the seller typed on the payment screen.
+        Dim fisler As New Dictionary(Of String, Long)
+        Yerel("UPDATE CARI_PERSONEL SET GIDER_PUSULASI = 1 WHERE SIFRE = '123456'")
+        TahsilatTests.YenidenGiris()
+        Try
+            GonderimDurmusken(Sub()
+                                  For Each etiket In {"AYR-GP1", "AYR-GP2"}
+                                      Dim b = EUrun(etiket, 125D)
+                                      fisler(etiket) = EkrandaKapanan(BelgeTipi.Tip.GIDER_PUSULASI, "11111111111", "AYR Çiftçi Ali", b, b)
+                                  Next
+                              End Sub)
+        Finally
+            Yerel("UPDATE CARI_PERSONEL SET GIDER_PUSULASI = 0 WHERE SIFRE = '123456'")
+            TahsilatTests.YenidenGiris()
+        End Try
         Using uyumsoft As New UyumsoftEntegrator(), baglamsiz As New Baglamsiz()
             Yerel("INSERT INTO EBELGE (LOKASYON, AD, VERGI_NUMARASI, VERGI_DAIRESI, ADRES, ILCE, IL, ENTEGRATOR, E_FATURA, FATURA_KULLANICI_ADI, FATURA_SIFRE) VALUES (" &
                   Sabitler.Lokasyon & ", N'AYR Gider Gıda Ltd', '4650012347', N'Kozyatağı', N'Atatürk Cad. 4', N'Kadıköy', N'İstanbul', 1, 1, N'ayr-gider', N'sifre')")
@@ -767,10 +777,8 @@ Public Class AyarlarTests
             GondericiManege.SetNull()
             Try
                 Dim gider = UyumsoftEGiderPusulasi.GetInstance(GondericiManege.WithLokasyon(Sabitler.Lokasyon).Gonderici)
-                ' Two vouchers: goods bought from people without a tax office (the seller is the receipt's customer).
-                For Each etiket In {"AYR-GP1", "AYR-GP2"}
-                    Dim f = KapaliFis(etiket, 125D, 2D)
-                    Yerel("UPDATE POS_GECICI SET MUSTERI_AD = N'AYR Çiftçi Ali', VERGI_NUMARASI = '11111111111', ADRES = N'Köy Yolu 1' WHERE ID = " & f)
+                For Each etiket In fisler.Keys
+                    Dim f = fisler(etiket)
                     Dim sonuc = gider.TaslakKaydet(f, Nothing)
                     Assert.Null(sonuc.ErrorMesage)
                     ' The receipt keeps the document's UUID; the integrator answered with it and the voucher's number.

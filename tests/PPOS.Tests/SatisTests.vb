@@ -30,8 +30,8 @@ Friend Module SatisOrtak
         Return Sabitler.SetCheckDigitBarkod("869" & (YeniId() Mod 1000000000).ToString().PadLeft(9, "0"c), 13)
     End Function
 
-    ''' <summary>A product sold by the piece under the barcode, priced in the cashier's price list (1), VAT 10 %
-    ''' included. Returns the unit's id (STOK_STOK_BIRIM).</summary>
+    ''' <summary>A product sold by the piece under the barcode, priced in the cashier's price list (1), VAT included (it
+    ''' has no VAT class: 0 %). Returns the unit's id (STOK_STOK_BIRIM).</summary>
     Friend Function Urun(barkod As String, ad As String, fiyat As Decimal, Optional carpan As Decimal = 1) As Long
         Dim stok = CLng(Sql("INSERT INTO STOK (AD, KOD, AKTIF) OUTPUT INSERTED.ID VALUES (@p0, @p1, 1)", ad, barkod))
         Dim birim = YeniId()

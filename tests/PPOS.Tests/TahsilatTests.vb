@@ -110,7 +110,7 @@ Public Class TahsilatTests
 
     ''' <summary>Logs the cashier in again and drops the payment screen, as the program starts: the payment buttons are read at
     ''' login and laid out when the payment screen is first made.</summary>
-    Private Shared Sub YenidenGiris()
+    Friend Shared Sub YenidenGiris()
         MesajlariKapat(Sub()
                            Using sifre As New QUALALIA.SifreGirisFrm(False)
                                Assert.True(sifre.KullaniciBilgileriniVer("123456"))
