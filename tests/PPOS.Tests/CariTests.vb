@@ -220,39 +220,58 @@ Public Class CariTests
         Return Sabitler.DblLocal.GetLong("EXEC SEQUENS_VER_POS @TABLO='" & tablo & "', @KOD_PC=0")
     End Function
 
-    ''' <summary>A closed receipt of today on this PC, as the sale screen leaves it: its lines (name, quantity, price) and
-    ''' one payment of the whole amount. Returns its id.</summary>
-    Private Shared Function Fis(gunNo As Integer, personel As Long, odeme As String, siparisTipi As Integer, paketci As Long,
-                                ParamArray satirlar As Tuple(Of String, Decimal, Decimal)()) As Long
-        Dim id = YeniId("POS_GECICI")
-        Dim toplam = satirlar.Sum(Function(sat) sat.Item2 * sat.Item3)
-        Assert.True(Sabitler.DblLocal.SaveRow("INSERT INTO POS_GECICI (ID, PC_ID, MASA, CARI, KAPANDI, PARK, TARIH, KAPANIS_TARIHI, Z_NO, GUN_NO, LOKASYON, POS_SIPARIS_TIPI, PERSONEL, PAKETCI, TUTAR) VALUES (" &
-                                              id & ", " & Sabitler.PcId & ", 0, " & Sabitler.VarsayilanCari & ", 1, 0, GETDATE(), GETDATE(), 0, " & gunNo & ", " & Sabitler.Lokasyon & ", " & siparisTipi & ", " & personel & ", " & paketci & ", " & toplam.ToString(Globalization.CultureInfo.InvariantCulture) & ")"))
-        For Each sat In satirlar
-            Assert.True(Sabitler.DblLocal.SaveRow(String.Format(Globalization.CultureInfo.InvariantCulture,
-                "INSERT INTO POS_GECICI_DETAY (ID, POS_GECICI, STOK, AD, MIKTAR, FIYAT, TUTAR, YAZICI, YAZILDI, SIRA) VALUES ({0}, {1}, 0, '{2}', {3}, {4}, {5}, 1, 0, 1)",
-                YeniId("POS_GECICI_DETAY"), id, sat.Item1, sat.Item2, sat.Item3, sat.Item2 * sat.Item3)))
-        Next
-        Assert.True(Sabitler.DblLocal.SaveRow(String.Format(Globalization.CultureInfo.InvariantCulture,
-            "INSERT INTO POS_TAHSILATLAR (ID, POS_GECICI, KART_ID, AD, DOVIZ_AD_ALACAK, KUR_ALACAK, ALACAK, YEREL_BORC) VALUES ({0}, {1}, 1, '{2}', {3}, 1, {4}, {4})",
-            YeniId("POS_TAHSILATLAR"), id, odeme, Sabitler.DovizAdId, toplam)))
-        Return id
-    End Function
-
     <Fact>
     Public Sub Raporlar_EachReportOfTheScreen_ShownAndPrinted()
         OturumAc()
-        ' A day with two receipts paid by a payment type of this test, sold by a waiter of this test, and a delivery.
-        Dim garson = "GARSON " & Ek, kurye = "KURYE " & Ek, odeme = "KART" & Ek
-        For Each ad In {garson, kurye}
+        ' A day with two receipts paid by a payment type of this test, sold by a waiter of this test, and a customer's
+        ' delivery, which a courier takes and pays in by that type.
+        Dim garson = "GARSON " & Ek, kurye = "KURYE " & Ek, musteri = "MUSTERI P" & Ek, odeme = "KART" & Ek
+        For Each ad In {garson, kurye, musteri}
             Assert.True(Sabitler.DblLocal.SaveRow("INSERT INTO CARI (AD, AKTIF) VALUES ('" & ad & "', 1)"))
         Next
         Dim garsonId = CLng(Yerel("SELECT ID FROM CARI WHERE AD='" & garson & "'").Rows(0)(0))
         Dim kuryeId = CLng(Yerel("SELECT ID FROM CARI WHERE AD='" & kurye & "'").Rows(0)(0))
-        Dim cay = "CAY " & Ek, tost = "TOST " & Ek
-        Dim fis1 = Fis(901, garsonId, odeme, 1, 0, Tuple.Create(cay, 2D, 5D), Tuple.Create(tost, 1D, 40D))
-        Dim fis2 = Fis(902, garsonId, odeme, 1, 0, Tuple.Create(cay, 3D, 5D))
-        Fis(903, garsonId, odeme, 3, kuryeId, Tuple.Create(tost, 2D, 40D))
+        ' The waiter logs in with a password of their own to sell, take payments and delivery orders and give these to the
+        ' courier (staff of type 6).
+        Dim sifre = (700000 + Ek Mod 100000).ToString()
+        Assert.True(Sabitler.DblLocal.SaveRow("INSERT INTO CARI_PERSONEL (CARI, SIFRE, LOKASYON, KULLANICI, KULLANICI_KASASI, KULLANICI_FIYAT_ID, SATIS, TAHSILAT, URUN_ARAMA, PARK, PAKET_SERVIS, PAKETCI_SECIMINDE_SADECE_PAKETCILER, MASADA_TUTAR_GOZUKSUN) VALUES (" &
+                                              garsonId & ", '" & sifre & "', " & Sabitler.Lokasyon & ", " & garsonId & ", 1, 1, 1, 1, 1, 1, 1, 1, 1)"))
+        Assert.True(Sabitler.DblLocal.SaveRow("INSERT INTO CARI_PERSONEL (CARI, SIFRE, LOKASYON, CARI_PERSONEL_TUR) VALUES (" & kuryeId & ", '8" & sifre & "', " & Sabitler.Lokasyon & ", 6)"))
+        Dim banka = YeniId("POS_BANKA")
+        Assert.True(Sabitler.DblLocal.SaveRow("INSERT INTO POS_BANKA (ID, AD, DOVIZ_AD, BKM) VALUES (" & banka & ", '" & odeme & "', " & Sabitler.DovizAdId & ", 0)"))
+        Dim cay = "CAY " & Ek, tost = "TOST " & Ek, bCay = YeniBarkod(), bTost = YeniBarkod()
+        Urun(bCay, cay, 5D)
+        Urun(bTost, tost, 40D)
+        Dim fis1, fis2 As Long
+        TahsilatTests.YenidenGiris(sifre)
+        Try
+            Dim f = SatisEkrani()
+            fis1 = TahsilatTests.Sat(f, banka, Tuple.Create(bCay, 2D), Tuple.Create(bTost, 1D))
+            fis2 = TahsilatTests.Sat(f, banka, Tuple.Create(bCay, 3D))
+            ' The customer's order (as a caller's), parked for the package service.
+            f.Yeni(Nothing, CLng(Yerel("SELECT ID FROM CARI WHERE AD='" & musteri & "'").Rows(0)(0)))
+            Dim paket = TahsilatTests.Sat(f, 0, Tuple.Create(bTost, 2D))
+            Kapatarak(Sub() Tikla(f.PARK))
+            SatisEkraniniAt(f)
+            ' On the package-service screen it is given to the courier, who then pays in 80 by the payment type.
+            Using p As New PaketServisFrm()
+                Goster(p)
+                DirectCast(p.PAKET_SERVIS_GRD.DataSource, DataTable).Select("ID=" & paket).Single()("SECIM") = True
+                Dim kuryeKutusu = Function(k As PersonelSecimiFrm) k.personelPanel.Controls.Cast(Of Control).First(Function(c) DirectCast(c.Tag, PersonelSecimiFrm.TagValue).Id = kuryeId)
+                Diyaloglar(Sub() Tikla(p.PAKETCI), Isle(Of PersonelSecimiFrm)(Sub(k) Tikla(kuryeKutusu(k), True)))
+                Diyaloglar(Sub() Tikla(p.paketciIcinSec),
+                           Isle(Of PersonelSecimiFrm)(Sub(k)
+                                                          k.tahsilatIcinSec.Checked = True
+                                                          Tikla(kuryeKutusu(k), True)
+                                                      End Sub),
+                           Isle(Of PaketPersonelTahasilati)(Sub(k)
+                                                                DirectCast(k.tahsilatTiplari.DataSource, DataTable).Select("ID=" & banka).Single()("TUTAR") = 80D
+                                                                Diyaloglar(Sub() Tikla(k.tahsilatAl), Isle(Of SorMesajciFrm)(Sub(soru) Tikla(soru.EVET, True)))
+                                                            End Sub))
+            End Using
+        Finally
+            TahsilatTests.YenidenGiris()
+        End Try
         ' The designs of the reports: each lists the payment types, the long ones also the products.
         Dim kisa = Dizayn("KISA", "RaporVerisi|AD TUTAR", "RaporVerisi1|FIS_SAYISI TOPLAM")
         Dim uzun = Dizayn("UZUN", "RaporVerisi|AD TUTAR", "RaporVerisi2|AD MIKTAR TUTAR")
@@ -332,6 +351,17 @@ Public Class CariTests
         For Each y In {"1", "2"}
             If Not Sabitler.TanimliYazicilar.Contains(y) Then Sabitler.TanimliYazicilar.Add(y)
         Next
+        ' A receipt sold on the sale screen and paid by a payment type of this test; its two products are made on printers 1
+        ' and 2.
+        Dim corba = "CORBA " & Ek, pilav = "PILAV " & Ek, odeme = "NAKIT" & Ek, bCorba = YeniBarkod(), bPilav = YeniBarkod()
+        Urun(bCorba, corba, 30D)
+        Urun(bPilav, pilav, 45D)
+        Sql("UPDATE STOK SET YAZICI = 1 WHERE KOD = @p0", bCorba)
+        Sql("UPDATE STOK SET YAZICI = 2 WHERE KOD = @p0", bPilav)
+        Dim banka = YeniId("POS_BANKA")
+        Assert.True(Sabitler.DblLocal.SaveRow("INSERT INTO POS_BANKA (ID, AD, DOVIZ_AD, BKM) VALUES (" & banka & ", '" & odeme & "', " & Sabitler.DovizAdId & ", 0)"))
+        TahsilatTests.YenidenGiris()
+        Dim id = TahsilatTests.Sat(SatisEkrani(), banka, Tuple.Create(bCorba, 2D), Tuple.Create(bPilav, 1D))
         For Each tur In {"Fis", "Adisyon", "Mutfak"}
             Dim tablo = If(tur = "Fis", "POS_FIS", If(tur = "Adisyon", "POS_ADISYON_PAKET", "POS_MUTFAK"))
             Dim satirlar = If(tur = "Mutfak", tablo, tablo & "1")
@@ -342,10 +372,6 @@ Public Class CariTests
         ' The chooser's lists are read once per program start.
         GetType(FastreportClas).GetField("tempDizaynlar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Sabitler.PrintFastReport, New Dictionary(Of String, List(Of String)))
         Try
-
-            Dim corba = "CORBA " & Ek, pilav = "PILAV " & Ek, odeme = "NAKIT" & Ek
-            Dim id = Fis(904, Sabitler.Kullanici, odeme, 1, 0, Tuple.Create(corba, 2D, 30D), Tuple.Create(pilav, 1D, 45D))
-            Assert.True(Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI_DETAY SET YAZICI=2 WHERE POS_GECICI=" & id & " AND AD='" & pilav & "'"))
 
             ' The receipt, in the long design.
             Dim makbuz = Yazilan("1", Sub() Diyaloglar(Sub() Sabitler.PrintFastReport.FisYaz(id, False, Sabitler.VarsayilanCari, False), DizaynSec("Fis-Uzun.frx")))

@@ -29,24 +29,28 @@ Public Class TahsilatTests
         Return DirectCast(forms.GetType().GetProperty(GetType(T).Name).GetValue(forms), T)
     End Function
 
-    ''' <summary>An open receipt of one product line (as the sale screen leaves it), made with plain INSERTs; returns its id.</summary>
-    Private Shared Function AcikFis(etiket As String, fiyat As Decimal, miktar As Decimal) As Long
-        Dim stok = CLng(Sorgu("LOCAL", "INSERT INTO STOK (AD, AKTIF) VALUES (@p0, 1); SELECT MAX(ID) FROM STOK WHERE AD = @p0", etiket).Rows(0)(0))
-        Dim id = CLng(Sorgu("LOCAL", "INSERT INTO POS_GECICI (PC_ID, MASA, CARI, LOKASYON, TUTAR, NOTU, PERSONEL, TARIH) VALUES (@p0, 0, @p1, @p2, @p3, @p4, @p5, GETDATE()); SELECT MAX(ID) FROM POS_GECICI WHERE NOTU = @p4",
-                              Sabitler.PcId, Sabitler.VarsayilanCari, Sabitler.Lokasyon, fiyat * miktar, etiket, Sabitler.Kullanici).Rows(0)(0))
-        Dim satir = CLng(Sorgu("LOCAL", "EXEC SEQUENS_VER_POS @TABLO='POS_GECICI_DETAY', @KOD_PC=@p0", Sabitler.PcId).Rows(0)(0))
-        Sorgu("LOCAL", "INSERT INTO POS_GECICI_DETAY (ID, POS_GECICI, STOK, BARKOD, AD, MIKTAR, FIYAT, TUTAR, KDV_PAREKENDE, KDV_DAHILMI, LISTE_FIYATI, ISLEM_DURUMU, SAAT) VALUES (@p0, @p1, @p2, @p3, @p3, @p4, @p5, @p6, 10, 1, @p5, 0, GETDATE())",
-              satir, id, stok, etiket, miktar, fiyat, fiyat * miktar)
-        Return id
+    ''' <summary>The sale screen (the program's own instance) with a new receipt, of the customer when one is given (as a
+    ''' caller's receipt is opened): a product of that price made under a new barcode and sold in that quantity.</summary>
+    Private Shared Function Ekran(ad As String, fiyat As Decimal, miktar As Decimal, Optional cari As Long = 0) As Pos_ekrani
+        Dim b = YeniBarkod()
+        Urun(b, ad, fiyat)
+        Dim f = SatisEkrani()
+        If cari <> 0 Then f.Yeni(Nothing, cari)
+        Sat(f, 0, Tuple.Create(b, miktar))
+        Return f
     End Function
 
-    ''' <summary>The sale screen (the program's own instance) with the receipt loaded, as the parked-receipt list loads it.</summary>
-    Private Shared Function Ekran(id As Long) As Pos_ekrani
-        Dim f = Varsayilan(Of Pos_ekrani)()
-        f.Yeni(Nothing, 0, 0, -1, "", "")
-        Goster(f)
-        Assert.True(f.Bul(id))
-        Return f
+    ''' <summary>Sells the products on the sale screen, each in its quantity (the multiply key, then the barcode), and pays
+    ''' the receipt on the payment screen by the payment button of that id (0: it stays open); returns the receipt's id.</summary>
+    Friend Shared Function Sat(f As Pos_ekrani, banka As Long, ParamArray satirlar As Tuple(Of String, Decimal)()) As Long
+        For Each u In satirlar
+            f.Aranan.Text = u.Item2.ToString()
+            Tus(f.Aranan, Keys.Multiply)
+            Okut(f, u.Item1)
+        Next
+        Dim id = f.Id
+        If banka <> 0 Then Ode(f, Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.BANKA, banka)))
+        Return id
     End Function
 
     ''' <summary>Runs the job while timers answer the screens it opens: each screen of a handled type once, by its handler, each
@@ -108,12 +112,12 @@ Public Class TahsilatTests
         Return tf.panelKartlar.Controls.OfType(Of MyTahsilatButon)().First(Function(b) b.Info.KartTipi = tip AndAlso (id = 0 OrElse b.Info.Id = id))
     End Function
 
-    ''' <summary>Logs the cashier in again and drops the payment screen, as the program starts: the payment buttons are read at
-    ''' login and laid out when the payment screen is first made.</summary>
-    Private Shared Sub YenidenGiris()
+    ''' <summary>Logs the cashier (or the staff member of that password) in again and drops the payment screen, as the program
+    ''' starts: the payment buttons are read at login and laid out when the payment screen is first made.</summary>
+    Friend Shared Sub YenidenGiris(Optional kod As String = "123456")
         MesajlariKapat(Sub()
                            Using sifre As New QUALALIA.SifreGirisFrm(False)
-                               Assert.True(sifre.KullaniciBilgileriniVer("123456"))
+                               Assert.True(sifre.KullaniciBilgileriniVer(kod))
                            End Using
                        End Sub)
         Dim forms = GetType(AnaFrm).Assembly.GetType("P_POS.My.MyProject", True).GetProperty("Forms", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
@@ -133,8 +137,8 @@ Public Class TahsilatTests
     <Fact>
     Public Sub Nakit_ParaUstuyle_FisKapanirYeniFisBaslarMerkezBelgesiYazilir()
         OturumAc()
-        Dim id = AcikFis("TAH-NAKIT", 30D, 2D)
-        Dim f = Ekran(id)
+        Dim f = Ekran("TAH-NAKIT", 30D, 2D)
+        Dim id = f.Id
         Assert.Equal(60D, f.LabelKalan.NumericValue)
         Ode(f, Sub(tf)
                    ' 100 handed over for 60: 40 change.
@@ -171,8 +175,8 @@ Public Class TahsilatTests
         Dim banka = YeniId("POS_BANKA")
         Sorgu("LOCAL", "INSERT INTO POS_BANKA (ID, AD, DOVIZ_AD, BKM) VALUES (@p0, 'TAH-BANKA', @p1, 0)", banka, Sabitler.DovizAdId)
         YenidenGiris()
-        Dim id = AcikFis("TAH-BOLUNMUS", 50D, 1D)
-        Dim f = Ekran(id)
+        Dim f = Ekran("TAH-BOLUNMUS", 50D, 1D)
+        Dim id = f.Id
         Ode(f, Sub(tf)
                    ' 20 by card, the remaining 30 in cash.
                    tf.txtTahsilatTutari.Text = "20"
@@ -197,9 +201,8 @@ Public Class TahsilatTests
     Public Sub AcikHesap_MusterininHesabinaYazilir()
         OturumAc()
         Dim cari = CLng(Sorgu("LOCAL", "INSERT INTO CARI (AD, AKTIF, RISK, RISK_DAVRANISI) VALUES ('TAH-MUSTERI', 1, 1000, 0); SELECT MAX(ID) FROM CARI WHERE AD = 'TAH-MUSTERI'").Rows(0)(0))
-        Dim id = AcikFis("TAH-VERESIYE", 40D, 1D)
-        Sorgu("LOCAL", "UPDATE POS_GECICI SET CARI = @p0 WHERE ID = @p1", cari, id)
-        Dim f = Ekran(id)
+        Dim f = Ekran("TAH-VERESIYE", 40D, 1D, cari)
+        Dim id = f.Id
         Assert.Equal(cari, f.Carii.Id)
         Ode(f, Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.ACIK_HESAP)))
         Assert.Equal(0L, f.Id)
@@ -219,8 +222,8 @@ Public Class TahsilatTests
         Dim cek = YeniId("POS_HEDIYE_CEKI")
         Sorgu("LOCAL", "INSERT INTO POS_HEDIYE_CEKI (ID, ACIKLAMA, TUTAR, YUZDE, SON_KULLANMA_TARIHI) VALUES (@p0, @p1, 20, 0, @p2)", cek, "TAHCEK" & cek, Date.Today.AddDays(10))
         YenidenGiris()
-        Dim id = AcikFis("TAH-HEDIYE", 50D, 1D)
-        Dim f = Ekran(id)
+        Dim f = Ekran("TAH-HEDIYE", 50D, 1D)
+        Dim id = f.Id
         Ode(f, Sub(tf)
                    Tikla(Kart(tf, TahsilatButonInfo.Tip.YEMEK_CEKI, cekKarti))
                    ' The voucher paid 20; the rest in cash.
@@ -276,16 +279,18 @@ Public Class TahsilatTests
     <Fact>
     Public Sub Yazarkasa_Sdk_FisVeZNumarasiSaklanir()
         OturumAc()
-        Dim ilk = AcikFis("TAH-KASA-SDK", 25D, 2D)
-        Dim ikinci = AcikFis("TAH-KASA-SDK2", 10D, 1D)
+        Dim ilk, ikinci As Long
         KasaIle(YazarKasaUtil.Markalar.SybenoV2, "", 0,
                 Sub()
-                    Dim f = Ekran(ilk)
+                    Dim f = Ekran("TAH-KASA-SDK", 25D, 2D)
+                    ilk = f.Id
                     Assert.True(KasayaYaz(f))
                     Assert.Equal(0L, f.Id)
                     ' The register's Z report closes its day: the next receipt falls in its next Z.
                     MaliRaporlarla(Sub(m) Pencerelerle(Sub() Tikla(m.Z_Raporu), Evet()))
-                    Assert.True(KasayaYaz(Ekran(ikinci)))
+                    f = Ekran("TAH-KASA-SDK2", 10D, 1D)
+                    ikinci = f.Id
+                    Assert.True(KasayaYaz(f))
                 End Sub)
         Dim birinci = Sorgu("LOCAL", "SELECT KAPANDI, KASA_Z, KASA_FIS FROM POS_GECICI WHERE ID = @p0", ilk).Rows(0)
         Dim sonraki = Sorgu("LOCAL", "SELECT KAPANDI, KASA_Z, KASA_FIS FROM POS_GECICI WHERE ID = @p0", ikinci).Rows(0)
@@ -391,11 +396,12 @@ Public Class TahsilatTests
     <Fact>
     Public Sub Yazarkasa_Http_FisiAlirFisNumarasiSaklanir()
         OturumAc()
-        Dim id = AcikFis("TAH-KASA-HTTP", 12.5D, 2D)
+        Dim id As Long
         Using cihaz As New HuginCihazi()
             KasaIle(YazarKasaUtil.Markalar.HuginS1, "127.0.0.1", cihaz.Port,
                     Sub()
-                        Dim f = Ekran(id)
+                        Dim f = Ekran("TAH-KASA-HTTP", 12.5D, 2D)
+                        id = f.Id
                         Assert.True(KasayaYaz(f))
                         Assert.Equal(0L, f.Id)
                     End Sub)
@@ -410,10 +416,11 @@ Public Class TahsilatTests
     <Fact>
     Public Sub Yazarkasa_Cevapsiz_FisAcikKalir()
         OturumAc()
-        Dim id = AcikFis("TAH-KASA-YOK", 10D, 1D)
+        Dim id As Long
         KasaIle(YazarKasaUtil.Markalar.HuginS1, "127.0.0.1", BosPort(),
                 Sub()
-                    Dim f = Ekran(id)
+                    Dim f = Ekran("TAH-KASA-YOK", 10D, 1D)
+                    id = f.Id
                     Assert.False(KasayaYaz(f))
                     ' The receipt stays on the screen, open and without a register number.
                     Assert.Equal(id, f.Id)
@@ -429,11 +436,13 @@ Public Class TahsilatTests
     <Fact>
     Public Sub MaliRaporlar_XVeZ_KasadaAlinirZNumarasiFislereYazilir()
         OturumAc()
-        Dim id = AcikFis("TAH-Z", 40D, 1D)
+        Dim id As Long
         Using cihaz As New HuginCihazi()
             KasaIle(YazarKasaUtil.Markalar.HuginS1, "127.0.0.1", cihaz.Port,
                     Sub()
-                        Assert.True(KasayaYaz(Ekran(id)))
+                        Dim f = Ekran("TAH-Z", 40D, 1D)
+                        id = f.Id
+                        Assert.True(KasayaYaz(f))
                         MaliRaporlarla(Sub(m)
                                            Pencerelerle(Sub() Tikla(m.X_Raporu), Evet())
                                            Pencerelerle(Sub() Tikla(m.Z_Raporu), Evet())
@@ -480,8 +489,9 @@ Public Class TahsilatTests
     <Fact>
     Public Sub OtomatikZ_SaatiGelinceKapanmisFislerZAlir()
         OturumAc()
-        Dim id = AcikFis("TAH-OTOMATIK-Z", 15D, 1D)
-        Ode(Ekran(id), Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT)))
+        Dim f = Ekran("TAH-OTOMATIK-Z", 15D, 1D)
+        Dim id = f.Id
+        Ode(f, Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT)))
         ' The automatic Z time has come (the main form's worker asks after each send); no print design is set.
         Dim saat = Date.Now
         OtomatikZRaporuAl.GetInstance(saat, False, 0).BugunuKotrolEt()
@@ -493,15 +503,16 @@ Public Class TahsilatTests
     <Fact>
     Public Sub Fatura_SeriVeNumarasiylaBelgeOlur()
         OturumAc()
-        Dim id = AcikFis("TAH-FATURA", 100D, 1D)
-        Ode(Ekran(id), Sub(tf)
-                           tf.FisTipiTxt.EditValue = CInt(BelgeTipi.Tip.FATURA)
-                           tf.txtSeriNoTxt.Text = "TAH"
-                           tf.txtFisNumarasiTxt.Text = "000123"
-                           tf.txtMusteriAdiTxt.Text = "TAH ALICI"
-                           tf.txtVergiNumarasiTxt.Text = "1234567890"
-                           Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
-                       End Sub)
+        Dim f = Ekran("TAH-FATURA", 100D, 1D)
+        Dim id = f.Id
+        Ode(f, Sub(tf)
+                   tf.FisTipiTxt.EditValue = CInt(BelgeTipi.Tip.FATURA)
+                   tf.txtSeriNoTxt.Text = "TAH"
+                   tf.txtFisNumarasiTxt.Text = "000123"
+                   tf.txtMusteriAdiTxt.Text = "TAH ALICI"
+                   tf.txtVergiNumarasiTxt.Text = "1234567890"
+                   Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
+               End Sub)
         Dim fis = Sorgu("LOCAL", "SELECT KAPANDI, FIS_TIPI, SERI_NO, BELGE_NUMARASI FROM POS_GECICI WHERE ID = @p0", id).Rows(0)
         Assert.True(CBool(fis("KAPANDI")))
         Assert.Equal(1, CInt(fis("FIS_TIPI")))
@@ -516,16 +527,18 @@ Public Class TahsilatTests
     <Fact>
     Public Sub GiderPusulasi_IadeBelgesiOlur()
         OturumAc()
-        Dim id = AcikFis("TAH-GIDER", 20D, 1D)
+        Dim id As Long
         ' The cashier with the expense-voucher right.
         Sorgu("LOCAL", "UPDATE CARI_PERSONEL SET GIDER_PUSULASI = 1 WHERE SIFRE = '123456'")
         YenidenGiris()
         Try
-            Ode(Ekran(id), Sub(tf)
-                               tf.FisTipiTxt.EditValue = CInt(BelgeTipi.Tip.GIDER_PUSULASI)
-                               tf.txtFisNumarasiTxt.Text = "G1"
-                               Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
-                           End Sub)
+            Dim f = Ekran("TAH-GIDER", 20D, 1D)
+            id = f.Id
+            Ode(f, Sub(tf)
+                       tf.FisTipiTxt.EditValue = CInt(BelgeTipi.Tip.GIDER_PUSULASI)
+                       tf.txtFisNumarasiTxt.Text = "G1"
+                       Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
+                   End Sub)
         Finally
             Sorgu("LOCAL", "UPDATE CARI_PERSONEL SET GIDER_PUSULASI = 0 WHERE SIFRE = '123456'")
             YenidenGiris()
@@ -544,8 +557,8 @@ Public Class TahsilatTests
     <Fact>
     Public Sub EksikOdeme_FisKapanmaz()
         OturumAc()
-        Dim id = AcikFis("TAH-EKSIK", 50D, 1D)
-        Dim f = Ekran(id)
+        Dim f = Ekran("TAH-EKSIK", 50D, 1D)
+        Dim id = f.Id
         Ode(f, Sub(tf)
                    ' 20 of 50 paid: the payment screen stays open for the remaining 30; the cashier then leaves it.
                    tf.txtTahsilatTutari.Text = "20"
