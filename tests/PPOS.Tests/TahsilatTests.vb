@@ -152,9 +152,10 @@ Public Class TahsilatTests
         Dim fis = Sorgu("LOCAL", "SELECT KAPANDI, ODENEN_TUTAR FROM POS_GECICI WHERE ID = @p0", id).Rows(0)
         Assert.True(CBool(fis("KAPANDI")))
         Assert.Equal(60D, CDec(fis("ODENEN_TUTAR")))
-        Dim odeme = Sorgu("LOCAL", "SELECT KART_ID, ALACAK, PARA_USTU FROM POS_TAHSILATLAR WHERE POS_GECICI = @p0", id)
+        Dim odeme = Sorgu("LOCAL", "SELECT KART_ID, AD, ALACAK, PARA_USTU FROM POS_TAHSILATLAR WHERE POS_GECICI = @p0", id)
         Assert.Equal(1, odeme.Rows.Count)
         Assert.Equal(Sabitler.KullaniciKasasi, CLng(odeme.Rows(0)("KART_ID")))
+        Assert.Equal("NAKIT", CStr(odeme.Rows(0)("AD")))
         Assert.Equal(60D, CDec(odeme.Rows(0)("ALACAK")))
         Assert.Equal(40D, CDec(odeme.Rows(0)("PARA_USTU")))
         ' The closed receipt becomes the document (FIS, its line, the POS data) and its finance rows: the debt and the cash.
