@@ -508,69 +508,110 @@ Public Class AyarlarTests
                 Assert.Equal(Merkez("SELECT MAX(ID) FROM SEQUNCES_DEGISIKLIK").ToString(), YerelDeger("SELECT ID FROM POS_SON_ALINAN"))
             End Sub)
     End Sub
+    ''' <summary>
+    ''' Receipts of one product closed in cash on the sale screen (its cash key); returns their ids. With cari, each is
+    ''' for the customer of that name, picked first on the list the customer button opens, once it has listed.
+    ''' </summary>
+    Private Shared Function NakitKapanan(adet As Integer, Optional cari As String = Nothing) As List(Of Long)
+        Dim b = YeniBarkod()
+        Urun(b, "AYR Nakit Satış", 10D)
+        Dim fisler As New List(Of Long)
+        Satista(Sub(f)
+                    For i = 1 To adet
+                        Okut(f, b)
+                        fisler.Add(f.Id)
+                        If cari IsNot Nothing Then Kapatarak(Sub() Tikla(f.CariSecBtn, True),
+                            Function(k)
+                                Dim s = TryCast(k, CariSecFrm)
+                                If s IsNot Nothing AndAlso s.CARI_GRD.Visible AndAlso s.DialogResult = DialogResult.None Then
+                                    s.CARI_GW.FocusedRowHandle = Enumerable.Range(0, s.CARI_GW.RowCount).First(Function(r) Equals(s.CARI_GW.GetRowCellValue(r, "AD"), cari))
+                                    Tikla(s.OK)
+                                End If
+                                Return s IsNot Nothing
+                            End Function)
+                        Kapatarak(Sub()
+                                      Tikla(f.KT_NAKIT)
+                                      Bekle(Function() f.Id = 0)
+                                  End Sub, Function(k) TypeOf k Is TahsilatFrm)
+                    Next
+                End Sub)
+        Return fisler
+    End Function
+
     <Fact>
     Public Sub EskiVeriler_SentReceiptsOlderThan60DaysGo_UnsentAndRecentOnesStay()
-        OturumAc()
-        ' The unsent receipt stays unsent meanwhile: AnaFrm's background sending is held.
-        GonderimDurmusken(
-            Sub()
-                Dim fisler As New List(Of Long)
-                For Each f In {"70, 1", "65, 1", "70, 0", "10, 1"}
-                    Dim gun = f.Split(","c)(0).Trim(), gonderildi = f.Split(","c)(1).Trim()
-                    Yerel("INSERT INTO POS_GECICI (PC_ID, KAPANDI, ANA_DATAYA_ISLENDI, TARIH, TUTAR, NOTU) VALUES (" & Sabitler.PcId & ", 1, " & gonderildi &
-                          ", DATEADD(DAY, -" & gun & ", GETDATE()), 10, N'AYR eski veri')")
-                    Dim id = CLng(YerelDeger("SELECT MAX(ID) FROM POS_GECICI WHERE NOTU = N'AYR eski veri'"))
-                    Yerel("INSERT INTO POS_GECICI_DETAY (ID, POS_GECICI, STOK, MIKTAR, FIYAT, TUTAR) VALUES (" & YeniId("POS_GECICI_DETAY") & ", " & id & ", 1, 1, 10, 10)")
-                    Yerel("INSERT INTO POS_TAHSILATLAR (ID, POS_GECICI, ALACAK) VALUES (" & YeniId("POS_TAHSILATLAR") & ", " & id & ", 10)")
-                    fisler.Add(id)
-                Next
-                ' AnaFrm's background worker, when the clean-up of old data is on.
-                Call New EskiPosBilgileriniSil().Yap()
-                Dim kalanlar = Function(tablo As String, kolon As String) fisler.Select(Function(id) YerelDeger("SELECT COUNT(*) FROM " & tablo & " WHERE " & kolon & " = " & id)).ToArray()
-                ' The two sent 60 days ago and more are gone with their lines and payments; the unsent and the recent stay.
-                Assert.Equal({"0", "0", "1", "1"}, kalanlar("POS_GECICI", "ID"))
-                Assert.Equal({"0", "0", "1", "1"}, kalanlar("POS_GECICI_DETAY", "POS_GECICI"))
-                Assert.Equal({"0", "0", "1", "1"}, kalanlar("POS_TAHSILATLAR", "POS_GECICI"))
-            End Sub)
+        ' Three receipts closed on the sale screen and taken to the central database by the background sending; then a
+        ' fourth, closed while the central database cannot be reached, stays unsent.
+        Dim fisler = NakitKapanan(3)
+        Gonderilen(fisler.ToArray())
+        Dim merkez = Sabitler.DblServer.ServerConnectionStringBuilder.DataSource
+        Sabitler.DblServer.ServerConnectionStringBuilder.DataSource = "127.0.0.1,9"
+        Try
+            fisler.Insert(2, NakitKapanan(1).Single())
+            ' Closed 70, 65, 70 and 10 days ago.
+            For i = 0 To 3
+                Yerel("UPDATE POS_GECICI SET TARIH = DATEADD(DAY, -" & {70, 65, 70, 10}(i) & ", TARIH) WHERE ID = " & fisler(i))
+            Next
+            ' AnaFrm's background worker, when the clean-up of old data is on.
+            Call New EskiPosBilgileriniSil().Yap()
+        Finally
+            Sabitler.DblServer.ServerConnectionStringBuilder.DataSource = merkez
+        End Try
+        Dim kalanlar = Function(tablo As String, kolon As String) fisler.Select(Function(id) YerelDeger("SELECT COUNT(*) FROM " & tablo & " WHERE " & kolon & " = " & id)).ToArray()
+        ' The two sent 60 days ago and more are gone with their lines and payments; the unsent and the recent stay.
+        Assert.Equal({"0", "0", "1", "1"}, kalanlar("POS_GECICI", "ID"))
+        Assert.Equal({"0", "0", "1", "1"}, kalanlar("POS_GECICI_DETAY", "POS_GECICI"))
+        Assert.Equal({"0", "0", "1", "1"}, kalanlar("POS_TAHSILATLAR", "POS_GECICI"))
     End Sub
     <Fact>
     Public Sub CariToServer_TheShopsNewCustomerGetsACentralId_AndItsReceiptNamesIt_AnUnknownOneWaits()
         OturumAc()
-        ' Its receipts wait for the synchronisation below, not for AnaFrm's background sending.
-        GonderimDurmusken(
+        ' A customer group and a district of the shop; a customer the central office sends the shop (it deletes it below).
+        Dim grup = YeniId("CARI_GRUP"), ilce = YeniId("ILILCE"), gidecek As Long
+        Yerel("INSERT INTO CARI_GRUP (ID, AD, AKTIF, POS_EKRANIDA_GOZUKUR, USTID) VALUES (" & grup & ", N'AYR Grup', 1, 1, 0)")
+        Yerel("INSERT INTO ILILCE (ID, USTID, AD) VALUES (" & ilce & ", 0, N'AYR İlçe')")
+        EszamanlamaIle(Sub()
+                           gidecek = MerkezdeEkle("CARI", "KOD, AD, AKTIF", "'AYR-GC', N'AYR Giden Müşteri', 1")
+                           MerkezdeEkle("CARI_ADRES", "CARI, AD, ADRES, AKTIF", gidecek & ", N'Ev', N'Bahariye Cad. 3', 1")
+                           Assert.Equal("", ServerdanAl())
+                       End Sub)
+        ' The cashier adds a customer on the customer screen (as the customer list's new button opens it): the shop's own ids.
+        Using c As New Carifrm
+            Goster(c)
+            c.cariAd.Text = "AYR Dükkan Müşterisi"
+            c.cariGrupTxt.EditValue = grup
+            c.adresText0.Text = "Moda Cad. 7"
+            c.ilIlce0.EditValue = ilce
+            MesajlariKapat(Sub() c.OK.PerformClick(), c)
+        End Using
+        ' A receipt closed on the sale screen for each customer.
+        Dim fis = NakitKapanan(1, "AYR Dükkan Müşterisi").Single(), kayip = NakitKapanan(1, "AYR Giden Müşteri").Single()
+        Dim yerelCari = CLng(YerelDeger("SELECT CARI FROM POS_GECICI WHERE ID = " & fis))
+        EszamanlamaIle(
             Sub()
-                ' A customer the cashier added at the shop (its own ids, far from the central ones) and its closed receipt.
-                Dim yerelCari = 7000000 + YeniId("CARI"), yerelAdres = 7000000 + YeniId("CARI_ADRES")
-                Yerel("INSERT INTO CARI (ID, KOD, AD, AKTIF, VERGI_NUMARASI) VALUES (" & yerelCari & ", 'AYR-YC', N'AYR Dükkan Müşterisi', 1, '4650077777')")
-                Yerel("INSERT INTO CARI_ADRES (ID, CARI, AD, ADRES, AKTIF) VALUES (" & yerelAdres & ", " & yerelCari & ", N'Ev', N'Moda Cad. 7', 1)")
-                Yerel("INSERT INTO POS_GECICI (PC_ID, CARI, CARI_ADRES, KAPANDI, TUTAR, NOTU) VALUES (" & Sabitler.PcId & ", " & yerelCari & ", " & yerelAdres & ", 1, 25, N'AYR cari fişi')")
-                Dim fis = CLng(YerelDeger("SELECT MAX(ID) FROM POS_GECICI WHERE NOTU = N'AYR cari fişi'"))
-                ' A receipt of a customer that is neither here nor there.
-                Yerel("INSERT INTO POS_GECICI (PC_ID, CARI, CARI_ADRES, KAPANDI, TUTAR, NOTU) VALUES (" & Sabitler.PcId & ", 6999999, 6999999, 1, 25, N'AYR cari yok')")
-                Dim kayip = CLng(YerelDeger("SELECT MAX(ID) FROM POS_GECICI WHERE NOTU = N'AYR cari yok'"))
-                EszamanlamaIle(
-                    Sub()
-                        ' As FisiKapat.KaydetFis does before it sends a receipt: the first run gives the customer its client ids.
-                        Assert.False(New CariToServer(fis).Start())
-                        Dim istemci = YerelDeger("SELECT CLIENT_ID FROM CARI WHERE ID = " & yerelCari)
-                        Assert.True(Utility.Util.IsGuid(istemci))
-                        Assert.True(New CariToServer(fis).Start())
-                        ' On the central database: the customer and its address under ids of its own sequence, logged as new.
-                        Dim merkezCari = CLng(Merkez("SELECT ID FROM CARI WHERE CLIENT_ID = '" & istemci & "'"))
-                        Assert.NotEqual(yerelCari, merkezCari)
-                        Assert.Equal("CARI", Merkez("SELECT TABLO FROM SEQUNCES WHERE ID = " & merkezCari))
-                        Dim merkezAdres = CLng(Merkez("SELECT ID FROM CARI_ADRES WHERE CARI = " & merkezCari))
-                        Assert.Equal("AYR Dükkan Müşterisi|Moda Cad. 7", Merkez("SELECT C.AD + '|' + A.ADRES FROM CARI AS C INNER JOIN CARI_ADRES AS A ON A.CARI = C.ID WHERE A.ID = " & merkezAdres))
-                        Assert.Equal(2, CInt(Merkez("SELECT COUNT(*) FROM SEQUNCES_DEGISIKLIK WHERE ISLEM = 1 AND KOD_PC = " & Sabitler.PcId & " AND SEQUNCES IN (" & merkezCari & ", " & merkezAdres & ")")))
-                        ' The receipt now names the central customer, which the shop took back.
-                        Assert.Equal(merkezCari & "|" & merkezAdres, YerelDeger("SELECT CAST(CARI AS NVARCHAR(20)) + '|' + CAST(CARI_ADRES AS NVARCHAR(20)) FROM POS_GECICI WHERE ID = " & fis))
-                        Assert.Equal("AYR Dükkan Müşterisi", YerelDeger("SELECT AD FROM CARI WHERE ID = " & merkezCari))
-                        ' The unknown customer's receipt is held back and nothing of it is sent.
-                        Dim oncekiSayi = Merkez("SELECT COUNT(*) FROM CARI").ToString()
-                        Assert.False(New CariToServer(kayip).Start())
-                        Assert.False(New CariToServer(kayip).Start())
-                        Assert.Equal(oncekiSayi, Merkez("SELECT COUNT(*) FROM CARI").ToString())
-                    End Sub)
+                ' The central office deletes its customer and the shop takes that: its receipt names a customer neither here nor there.
+                Merkez("DELETE FROM CARI WHERE ID = " & gidecek)
+                Merkez("INSERT INTO SEQUNCES_DEGISIKLIK (SEQUNCES, ISLEM, KULLANICI, KOD_PC, TABLO, ALAN) VALUES (" & gidecek & ", 3, 0, 0, 'CARI', 'ID')")
+                Assert.Equal("", ServerdanAl())
+                ' As FisiKapat.KaydetFis does before it sends a receipt; the customer screen gave the customer its client ids.
+                Dim istemci = YerelDeger("SELECT CLIENT_ID FROM CARI WHERE ID = " & yerelCari)
+                Assert.True(Utility.Util.IsGuid(istemci))
+                Assert.True(New CariToServer(fis).Start())
+                ' On the central database: the customer and its address under ids of its own sequence, logged as new.
+                Dim merkezCari = CLng(Merkez("SELECT ID FROM CARI WHERE CLIENT_ID = '" & istemci & "'"))
+                Assert.NotEqual(yerelCari, merkezCari)
+                Assert.Equal("CARI", Merkez("SELECT TABLO FROM SEQUNCES WHERE ID = " & merkezCari))
+                Dim merkezAdres = CLng(Merkez("SELECT ID FROM CARI_ADRES WHERE ADRES <> '' AND CARI = " & merkezCari))
+                Assert.Equal("AYR Dükkan Müşterisi|Moda Cad. 7", Merkez("SELECT C.AD + '|' + A.ADRES FROM CARI AS C INNER JOIN CARI_ADRES AS A ON A.CARI = C.ID WHERE A.ID = " & merkezAdres))
+                Assert.Equal(2, CInt(Merkez("SELECT COUNT(*) FROM SEQUNCES_DEGISIKLIK WHERE ISLEM = 1 AND KOD_PC = " & Sabitler.PcId & " AND SEQUNCES IN (" & merkezCari & ", " & merkezAdres & ")")))
+                ' The receipt now names the central customer, which the shop took back.
+                Assert.Equal(merkezCari & "|" & merkezAdres, YerelDeger("SELECT CAST(CARI AS NVARCHAR(20)) + '|' + CAST(CARI_ADRES AS NVARCHAR(20)) FROM POS_GECICI WHERE ID = " & fis))
+                Assert.Equal("AYR Dükkan Müşterisi", YerelDeger("SELECT AD FROM CARI WHERE ID = " & merkezCari))
+                ' The unknown customer's receipt is held back and nothing of it is sent.
+                Dim oncekiSayi = Merkez("SELECT COUNT(*) FROM CARI").ToString()
+                Assert.False(New CariToServer(kayip).Start())
+                Assert.False(New CariToServer(kayip).Start())
+                Assert.Equal(oncekiSayi, Merkez("SELECT COUNT(*) FROM CARI").ToString())
             End Sub)
     End Sub
     ''' <summary>

@@ -174,17 +174,6 @@ Public Class MasalarTests
         End Try
     End Sub
 
-    ''' <summary>An open order on the table served by the waiter, with one line of that amount; returns its id.</summary>
-    Private Shared Function AcikMasa(masa As Long, garson As Long, tutar As Decimal) As Long
-        Yaz("INSERT INTO POS_GECICI (PC_ID, MASA, CARI, PERSONEL, LOKASYON, POS_SIPARIS_TIPI, KISI, TARIH) VALUES (" & Sabitler.PcId & ", " & masa & ", " &
-            Sabitler.VarsayilanCari & ", " & garson & ", " & Sabitler.Lokasyon & ", 2, 2, GETDATE())")
-        Dim id = Sabitler.DblLocal.GetLong("SELECT MAX(ID) FROM POS_GECICI WHERE MASA = " & masa)
-        Dim satir = Sabitler.DblLocal.GetLong("EXEC SEQUENS_VER_POS @TABLO='POS_GECICI_DETAY'")
-        Yaz("INSERT INTO POS_GECICI_DETAY (ID, POS_GECICI, MASA, GARSON, AD, MIKTAR, FIYAT, TUTAR, SAAT) VALUES (" & satir & ", " & id & ", " & masa & ", " & garson &
-            ", 'CAY', 1, " & tutar.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & tutar.ToString(Globalization.CultureInfo.InvariantCulture) & ", GETDATE())")
-        Return id
-    End Function
-
     <Fact>
     Public Sub TablesScreen_ShowsTheOpenTables_AndTheWaiterHandsThemToAnother()
         OturumAc()
@@ -192,14 +181,20 @@ Public Class MasalarTests
         Dim bolumAd = "SALON " & no
         Dim masalar = Bolum(bolumAd, "T1", "T2", "T3")
         Dim bolumId = Sabitler.DblLocal.GetLong("SELECT USTID FROM POS_MASA WHERE ID = " & masalar(0))
-        Dim garson1 = Personel("GARSON A " & no, "31" & no, 0, bolumId, "MASALAR", "ACIK_MASALARI_GORUR", "MASADA_TUTAR_GOZUKSUN", "MASA_GARSONUNU_DEGISRITE_BILIR")
+        Dim garson1 = Personel("GARSON A " & no, "31" & no, 0, bolumId, "MASALAR", "ACIK_MASALARI_GORUR", "MASADA_TUTAR_GOZUKSUN", "MASA_GARSONUNU_DEGISRITE_BILIR",
+                               "BEKLEYEN_VARKEN_EKRAN_KAPANIR", "SATIS", "URUN_ARAMA")
         Dim garson2 = Personel("GARSON B " & no, "32" & no, 0, bolumId, "MASALAR")
-        Dim acik1 = AcikMasa(masalar(0), garson1, 12.5D)
-        Dim acik2 = AcikMasa(masalar(1), garson1, 30D)
+        Dim b1 = YeniBarkod(), b2 = YeniBarkod()
+        Urun(b1, "DEVIR CAY", 12.5D)
+        Urun(b2, "DEVIR PIDE", 30D)
         Oturumla("31" & no, True,
             Sub()
+                ' The waiter, logged in with their password, opens T1 and T2 on the tables screen with an order each.
                 Using f As New MasalarFrm With {.FormaNerdenGeldi = MasalarFrm.FormNerdengeldi.MASALAR_EKRANINDAN_GELDI}
                     Goster(f)
+                    MasayiAc(f, masalar(0), Sub(s) Okut(s, b1))
+                    MasayiAc(f, masalar(1), Sub(s) Okut(s, b2))
+                    f.Listele()
                     Dim sayfa = f.masalarTabControl.TabPages.Cast(Of DevExpress.XtraTab.XtraTabPage).Single(Function(p) p.Text = bolumAd)
                     Dim butonlar = sayfa.Controls(0).Controls.OfType(Of masaBtn).ToDictionary(Function(b) b.GetId)
                     Assert.Equal(3, butonlar.Count)
@@ -225,7 +220,7 @@ Public Class MasalarTests
                     Assert.Equal(DialogResult.OK, f.DialogResult)
                 End Using
             End Sub)
-        Dim devredilen = Oku("SELECT G.PERSONEL, D.GARSON FROM POS_GECICI G INNER JOIN POS_GECICI_DETAY D ON D.POS_GECICI = G.ID WHERE G.ID IN (" & acik1 & "," & acik2 & ")")
+        Dim devredilen = Oku("SELECT G.PERSONEL, D.GARSON FROM POS_GECICI G INNER JOIN POS_GECICI_DETAY D ON D.POS_GECICI = G.ID WHERE G.KAPANDI = 0 AND G.MASA IN (" & masalar(0) & "," & masalar(1) & ")")
         Assert.Equal(2, devredilen.Rows.Count)
         Assert.All(devredilen.Rows.Cast(Of DataRow), Sub(r)
                                                         Assert.Equal(garson2, CLng(r("PERSONEL")))
