@@ -508,46 +508,43 @@ Public Class AyarlarTests
                 Assert.Equal(Merkez("SELECT MAX(ID) FROM SEQUNCES_DEGISIKLIK").ToString(), YerelDeger("SELECT ID FROM POS_SON_ALINAN"))
             End Sub)
     End Sub
-    ''' <summary>
-    ''' Receipts of one product closed in cash on the sale screen (its cash key); returns their ids. With cari, each is
-    ''' for the customer of that name, picked first on the list the customer button opens, once it has listed.
-    ''' </summary>
-    Private Shared Function NakitKapanan(adet As Integer, Optional cari As String = Nothing) As List(Of Long)
-        Dim b = YeniBarkod()
+    ''' <summary>A receipt of one product closed in cash on the sale screen (its cash key) for the customer of that name,
+    ''' picked first on the list the customer button opens, once it has listed; returns its id.</summary>
+    Private Shared Function CarininFisi(cari As String) As Long
+        Dim b = YeniBarkod(), id = 0L
         Urun(b, "AYR Nakit Satış", 10D)
-        Dim fisler As New List(Of Long)
         Satista(Sub(f)
-                    For i = 1 To adet
-                        Okut(f, b)
-                        fisler.Add(f.Id)
-                        If cari IsNot Nothing Then Kapatarak(Sub() Tikla(f.CariSecBtn, True),
-                            Function(k)
-                                Dim s = TryCast(k, CariSecFrm)
-                                If s IsNot Nothing AndAlso s.CARI_GRD.Visible AndAlso s.DialogResult = DialogResult.None Then
-                                    s.CARI_GW.FocusedRowHandle = Enumerable.Range(0, s.CARI_GW.RowCount).First(Function(r) Equals(s.CARI_GW.GetRowCellValue(r, "AD"), cari))
-                                    Tikla(s.OK)
-                                End If
-                                Return s IsNot Nothing
-                            End Function)
-                        Kapatarak(Sub()
-                                      Tikla(f.KT_NAKIT)
-                                      Bekle(Function() f.Id = 0)
-                                  End Sub, Function(k) TypeOf k Is TahsilatFrm)
-                    Next
+                    Okut(f, b)
+                    id = f.Id
+                    Kapatarak(Sub() Tikla(f.CariSecBtn, True),
+                              Function(k)
+                                  Dim s = TryCast(k, CariSecFrm)
+                                  If s IsNot Nothing AndAlso s.CARI_GRD.Visible AndAlso s.DialogResult = DialogResult.None Then
+                                      s.CARI_GW.FocusedRowHandle = Enumerable.Range(0, s.CARI_GW.RowCount).First(Function(r) Equals(s.CARI_GW.GetRowCellValue(r, "AD"), cari))
+                                      Tikla(s.OK)
+                                  End If
+                                  Return s IsNot Nothing
+                              End Function)
+                    Kapatarak(Sub()
+                                  Tikla(f.KT_NAKIT)
+                                  Bekle(Function() f.Id = 0)
+                              End Sub, Function(k) TypeOf k Is TahsilatFrm)
                 End Sub)
-        Return fisler
+        Return id
     End Function
 
     <Fact>
     Public Sub EskiVeriler_SentReceiptsOlderThan60DaysGo_UnsentAndRecentOnesStay()
         ' Three receipts closed on the sale screen and taken to the central database by the background sending; then a
         ' fourth, closed while the central database cannot be reached, stays unsent.
-        Dim fisler = NakitKapanan(3)
+        Dim b = YeniBarkod()
+        Urun(b, "AYR Eski Veri", 10D)
+        Dim fisler = Enumerable.Range(0, 3).Select(Function(i) EkrandaKapanan(BelgeTipi.Tip.PAREKEDE_FIS, "", "", b)).ToList()
         Gonderilen(fisler.ToArray())
         Dim merkez = Sabitler.DblServer.ServerConnectionStringBuilder.DataSource
         Sabitler.DblServer.ServerConnectionStringBuilder.DataSource = "127.0.0.1,9"
         Try
-            fisler.Insert(2, NakitKapanan(1).Single())
+            fisler.Insert(2, EkrandaKapanan(BelgeTipi.Tip.PAREKEDE_FIS, "", "", b))
             ' Closed 70, 65, 70 and 10 days ago.
             For i = 0 To 3
                 Yerel("UPDATE POS_GECICI SET TARIH = DATEADD(DAY, -" & {70, 65, 70, 10}(i) & ", TARIH) WHERE ID = " & fisler(i))
@@ -585,7 +582,7 @@ Public Class AyarlarTests
             MesajlariKapat(Sub() c.OK.PerformClick(), c)
         End Using
         ' A receipt closed on the sale screen for each customer.
-        Dim fis = NakitKapanan(1, "AYR Dükkan Müşterisi").Single(), kayip = NakitKapanan(1, "AYR Giden Müşteri").Single()
+        Dim fis = CarininFisi("AYR Dükkan Müşterisi"), kayip = CarininFisi("AYR Giden Müşteri")
         Dim yerelCari = CLng(YerelDeger("SELECT CARI FROM POS_GECICI WHERE ID = " & fis))
         EszamanlamaIle(
             Sub()
