@@ -109,7 +109,7 @@ namespace ErpKurulumArac
         }
         
         /// <summary>
-        /// Appends appSettings, system.diagnostics and sys.web after connectionStrings; calling it
+        /// Appends appSettings, system.diagnostics and system.web after connectionStrings; calling it
         /// twice would duplicate these sections.
         /// </summary>
         public void DigerIcerikler()
@@ -174,7 +174,7 @@ namespace ErpKurulumArac
 
             Nconfiguration.AppendChild(system_diagnostics);
 
-            XmlNode sys_web = Icerik.CreateElement("sys.web");
+            XmlNode sys_web = Icerik.CreateElement("system.web");
             XmlNode membership = Icerik.CreateElement("membership");
             XmlAttribute defaultProvider = Icerik.CreateAttribute("defaultProvider");
             defaultProvider.Value = "ClientAuthenticationMembershipProvider";
