@@ -669,8 +669,8 @@ namespace ErpKurulumArac
               "End", masterDB))
             {
                 // Within each database the user is dropped and then created again, so an existing
-                // mapping is replaced. When the drop fails because no user exists, the script
-                // still goes on to the create.
+                // mapping is replaced. When no user exists, the drop is skipped and the script
+                // goes on to the create.
                 if (SQLCalistir("DECLARE @dbname VARCHAR(50)  \r\n " +
                      "DECLARE @statement NVARCHAR(max) \r\n" +
                      "DECLARE db_cursor CURSOR   \r\n" +
@@ -683,7 +683,7 @@ namespace ErpKurulumArac
                      "FETCH NEXT FROM db_cursor INTO @dbname    \r\n" +
                      "WHILE @@FETCH_STATUS = 0  \r\n" +
                      "BEGIN  \r\n" +
-                     "SELECT @statement = 'use '+@dbname +';'+ 'DROP USER [rapor]; CREATE USER [rapor]   \r\n" +
+                     "SELECT @statement = 'use '+@dbname +';'+ 'IF DATABASE_PRINCIPAL_ID(''rapor'') IS NOT NULL DROP USER [rapor]; CREATE USER [rapor]   \r\n" +
                      "FOR LOGIN [rapor]; \r\n" +
                      " EXEC sp_addrolemember N''db_datareader'', [rapor]'  \r\n" +
                      "exec sp_executesql @statement  \r\n" +
