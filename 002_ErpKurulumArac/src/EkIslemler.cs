@@ -167,7 +167,8 @@ namespace ErpKurulumArac
             if (cmbRaporList.SelectedIndex > -1)
             {
                 DataTable TBL = (DataTable)cmbRaporList.DataSource;
-                DataRow[] rows = TBL.Select("ID=" + cmbRaporList.SelectedValue.ToString());
+                long secilenId;
+                DataRow[] rows = long.TryParse(Convert.ToString(cmbRaporList.SelectedValue), out secilenId) ? TBL.Select("ID=" + secilenId.ToString()) : new DataRow[0];
 
                 if (rows.Length > 0)
                 {
@@ -477,14 +478,17 @@ namespace ErpKurulumArac
             }
 
             int kaynakFiyatAdId;
-            // IDs are bigint in the database, but they are parsed as int here. A value outside int
-            // range, or a missing one, becomes 0.
+            // IDs are bigint in the database, but the source ID is parsed as int here. A value
+            // outside int range, or a missing one, becomes 0.
             if (!(int.TryParse(cmbKaynakFiyat.SelectedValue.ToString(), out kaynakFiyatAdId)))
                 kaynakFiyatAdId = 0;
 
-            int hedefFiyatAdId;
-            if (!(int.TryParse(cmbHedefFiyat.SelectedValue.ToString(), out hedefFiyatAdId)))
-                hedefFiyatAdId = 0;
+            long hedefFiyatAdId;
+            if (!(long.TryParse(cmbHedefFiyat.SelectedValue.ToString(), out hedefFiyatAdId)) || hedefFiyatAdId == 900000000000000000)
+            {
+                MessageBox.Show("Hedef Fiyat Seçmelisiniz");
+                return;
+            }
 
             // A table variable holds the new rows, so that the same NEXT VALUE FOR IDs feed the
             // price insert and both log inserts in the same batch.
@@ -1324,7 +1328,7 @@ UPDATE YB SET YB.IC_BARKOD=B.BARKOD
 FROM (
 SELECT Y.ID,B.BARKOD ,ROW_NUMBER() OVER (PARTITION BY Y.ID ORDER BY SSB.VARSAYILAN DESC,B.ID ASC) SIRA
 FROM #YeniBarkodlar Y
-INNER JOIN STOK_STOK_BIRIM SSB ON SSB.STOK=Y.STOK AND Y.CARPAN=1 AND Y.ID<>Y.STOK_STOK_BIRIM
+INNER JOIN STOK_STOK_BIRIM SSB ON SSB.STOK=Y.STOK AND SSB.CARPAN=1 AND Y.ID<>Y.STOK_STOK_BIRIM
 INNER JOIN STOK_BARKOD B ON B.STOK_STOK_BIRIM=SSB.ID
 WHERE Y.CARPAN>1) AS B
 INNER JOIN STOK_BARKOD YB ON YB.ID=B.ID
