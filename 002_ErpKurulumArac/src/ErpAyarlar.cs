@@ -78,6 +78,7 @@ namespace ErpKurulumArac
 
             foreach (XmlNode ND in PosIcerik["configuration"]["connectionStrings"].ChildNodes)
             {
+                if (ND.Attributes == null || ND.Attributes["name"] == null) continue;
                 if(ND.Attributes["name"].Value.ToLower()== "local")
                 {
                     nodLocal = ND;
@@ -113,6 +114,7 @@ namespace ErpKurulumArac
 
             foreach (XmlNode ND in icerik["configuration"]["connectionStrings"].ChildNodes)
             {
+                if (ND.Attributes == null || ND.Attributes["name"] == null) continue;
                 DataBaseEkle(ND);
                 VTadi = VTadi + ND.Attributes["name"].Value.ToString() + "\r\n";
                 
@@ -215,10 +217,15 @@ namespace ErpKurulumArac
                 PosYedekle(PosIcerik);
 
                 XmlNode PosNODListe = PosIcerik["configuration"]["connectionStrings"];
-                XmlNode nodLocal = icerik.CreateElement("add");
-                XmlNode nodServer = icerik.CreateElement("add");
+                XmlNode nodLocal = PosIcerik.CreateElement("add");
+                ((XmlElement)nodLocal).SetAttribute("name", "local");
+                ((XmlElement)nodLocal).SetAttribute("connectionString", "");
+                XmlNode nodServer = PosIcerik.CreateElement("add");
+                ((XmlElement)nodServer).SetAttribute("name", "server");
+                ((XmlElement)nodServer).SetAttribute("connectionString", "");
                 foreach (XmlNode ND in PosNODListe.ChildNodes)
                 {
+                    if (ND.Attributes == null || ND.Attributes["name"] == null) continue;
                     if (ND.Attributes["name"].Value.ToLower() == "local")
                     {
                         nodLocal = ND;
@@ -229,7 +236,8 @@ namespace ErpKurulumArac
                     }
                 }
                
-                PosNODListe.RemoveAll();
+                if (nodLocal.ParentNode == PosNODListe) PosNODListe.RemoveChild(nodLocal);
+                if (nodServer.ParentNode == PosNODListe) PosNODListe.RemoveChild(nodServer);
                 if (DBPcPosLocal != null)
                 {
                     nodLocal.Attributes["connectionString"].Value = DBPcPosLocal.ConnectionString;
