@@ -76,6 +76,7 @@ namespace ERPServis
                 erpConfig.Load(erpConfigFileName);
                 foreach (XmlNode item in erpConfig["configuration"]["connectionStrings"].ChildNodes)
                 {
+                    if (item.Attributes == null || item.Attributes["name"] == null || item.Attributes["connectionString"] == null) continue;
                     dbItem dat = new dbItem();
                     dat.Name = item.Attributes["name"].Value.ToString();
                     dat.ConnectionString = item.Attributes["connectionString"].Value.ToString();
