@@ -19,8 +19,9 @@ namespace ERPServis.Data
         {
             if (DL == null) { DL = new DataBaseLayer(); }
             // The table is reused across calls, and DataTableFill appends, so rows from earlier
-            // runs stay in it.
+            // runs are cleared first.
             if (tbGorevler == null) { tbGorevler = new DataTable(); }
+            tbGorevler.Clear();
 
             if (DL.ConnectionTest(databaseItem))
             {
