@@ -92,10 +92,18 @@ namespace ERPServis.Data
             while (tbStk.Rows.Count > 0)
             {
                 tur++;
-                if (lokasyonBazli)
-                    BaslaLokasyonBazli(tbStk,tbGirisler, CS);
-                else
-                    Basla(tbStk, tbGirisler, CS);
+                // A failed query is logged and ends this batch; the next run takes its products again.
+                try
+                {
+                    if (lokasyonBazli)
+                        BaslaLokasyonBazli(tbStk,tbGirisler, CS);
+                    else
+                        Basla(tbStk, tbGirisler, CS);
+                }
+                catch (Exception ex)
+                {
+                    Log.Add("Hata", Thread.CurrentThread.Name, ex.Message);
+                }
 
                 tbStk.Rows.Clear();
                 StokAl(ref tbStk);
@@ -117,7 +125,7 @@ namespace ERPServis.Data
         {
             lock (kilit)
             {
-                var rows = tbStoklar.Select("STOK>" + kalanStokId.ToString());
+                var rows = tbStoklar.Select("STOK>" + kalanStokId.ToString(), "STOK ASC");
                 int ct = 0;
                 foreach (var r in rows)
                 {
@@ -125,8 +133,8 @@ namespace ERPServis.Data
                     // 100, 100 and 50.
                     if (ct > 99) { break; }
                     tbStk.ImportRow(r);
-                    // The cursor only works if Select returns rows in ascending STOK order, since
-                    // the last imported id becomes the new lower bound.
+                    // Select sorts by STOK ascending, since the last imported id becomes the new
+                    // lower bound.
                     kalanStokId = int.Parse(r["STOK"].ToString());
                     ct++;
                 }
@@ -425,8 +433,7 @@ namespace ERPServis.Data
             Console.WriteLine("Silinmiş,Mükerrer ve Dönüşmüş Hareketler Temizlendi..."+ perf.Elapsed.ToString());
         }
         /// <summary>
-        /// Any exception is swallowed and an empty or partly filled table is returned, so callers
-        /// cannot tell failure from no rows.
+        /// Any exception is passed on to the caller, so a failure is not mistaken for no rows.
         /// </summary>
         public DataTable GetTable(string komut, string connectionString, string tableName = "")
         {
@@ -434,21 +441,14 @@ namespace ERPServis.Data
             if (tableName != "") { tb.TableName = tableName; }
             using (SqlConnection conn = new SqlConnection(connectionString))
             {
-                try
+                conn.Open();
+                using (SqlCommand cmd = new SqlCommand(komut, conn))
                 {
-                    conn.Open();
-                    using (SqlCommand cmd = new SqlCommand(komut, conn))
+                    using (SqlDataAdapter da = new SqlDataAdapter(cmd))
                     {
-                        using (SqlDataAdapter da = new SqlDataAdapter(cmd))
-                        {
-                            da.Fill(tb);
-                            return tb;
-                        }
+                        da.Fill(tb);
+                        return tb;
                     }
-                }
-                catch (Exception)
-                {
-                    return tb;
                 }
             }
         }
@@ -458,24 +458,17 @@ namespace ERPServis.Data
             DataTable tb = new DataTable();
             using (SqlConnection conn = new SqlConnection(connectionString))
             {
-                try
+                conn.Open();
+                using (SqlCommand cmd = new SqlCommand(komut, conn))
                 {
-                    conn.Open();
-                    using (SqlCommand cmd = new SqlCommand(komut, conn))
+                    // Parameters are bound to this command; the same SqlParameter objects
+                    // cannot be added to another command.
+                    if (parametreler != null) { cmd.Parameters.AddRange(parametreler); }
+                    using (SqlDataAdapter da = new SqlDataAdapter(cmd))
                     {
-                        // Parameters are bound to this command; the same SqlParameter objects
-                        // cannot be added to another command.
-                        if (parametreler != null) { cmd.Parameters.AddRange(parametreler); }
-                        using (SqlDataAdapter da = new SqlDataAdapter(cmd))
-                        {
-                            da.Fill(tb);
-                            return tb;
-                        }
+                        da.Fill(tb);
+                        return tb;
                     }
-                }
-                catch (Exception)
-                {
-                    return tb;
                 }
             }
         }
