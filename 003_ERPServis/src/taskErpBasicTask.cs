@@ -51,8 +51,15 @@ namespace ERPServis
                         if(Basic.threadTaskControl.ThreadState == ThreadState.Stopped)
                         {                           
                             Log.Add(this.Name, this.selectdb.GetConnectionStringNoPassword());
-                            Basic.threadTaskControl.Abort();
-                            Basic.threadTaskControl.Start();                           
+                            try
+                            {
+                                Basic.threadTaskControl.Abort();
+                                Basic.threadTaskControl.Start();
+                            }
+                            catch (Exception ex)
+                            {
+                                Log.Add("Hata", this.Name, ex.Message);
+                            }
                         }
                     }
                     if (Basic.DL.ConnectionTest(this.selectdb))
