@@ -178,14 +178,21 @@ END";
             {
                 while (!taskStop)
                 {
-                    // Each job loop also restarts the shared control thread if it has stopped, so
-                    // the watchdog is revived by whichever job notices first.
+                    // Each job loop also tries to restart the shared control thread if it has
+                    // stopped; a failed restart is logged and the loop goes on.
                     if (Basic.threadTaskControl != null)
                     {
                         if (Basic.threadTaskControl.ThreadState == System.Threading.ThreadState.Stopped)
                         {
-                            Basic.threadTaskControl.Abort();
-                            Basic.threadTaskControl.Start();
+                            try
+                            {
+                                Basic.threadTaskControl.Abort();
+                                Basic.threadTaskControl.Start();
+                            }
+                            catch (Exception ex)
+                            {
+                                Log.Add("Hata", Name, ex.Message);
+                            }
                         }
                     }
 
