@@ -526,9 +526,6 @@ namespace SYBENO
                 Buffer.BlockCopy(buffer, offset, temp, 0, len);
                 offset = (ushort)(offset + len);
                 ushort retCount = 0;
-                // The pending list is emptied as soon as the first frame is read. Lines that fail
-                // to send are therefore not kept for another try.
-                YenibachList();
                 switch (tag)
                 {
                     case (uint) TSetType.CMD_MULTIPLE_ITEM_SALE_TO_OPEN_TICKET_TLV:
@@ -567,6 +564,9 @@ namespace SYBENO
                         }
                     }
                 }
+                // The pending list is emptied only after the whole batch was accepted, so failed
+                // lines are kept for another try.
+                YenibachList();
                 _result.Mesaj = "Toplu " + m + " yazdırıldı";
                 _result.Onay = true;
                 return _result;
@@ -1222,12 +1222,19 @@ namespace SYBENO
                 }
 
                 // Checked first: the device total must equal the caller's expected amount and be
-                // fully paid. Only then is printing finished and Mesaj "0" returned with the
-                // payment list. A total that is fully paid but differs from the expected amount
+                // fully paid. Only then is printing finished, and Mesaj "0" is returned with the
+                // payment list when it completes. A total that is fully paid but differs from the expected amount
                 // falls through to the checks below.
                 if (totalReceiptAmount == pFisTutari && pFisTutari == totalReceiptPayment) //ödeme var ve ödediği paymin tamamına denk ise 
                 {
-                    BitmemisFisVarsaTamamlamaya_calis(kapatilmamisFisNumarasi, _mStTicket);
+                    int asama = BitmemisFisVarsaTamamlamaya_calis(kapatilmamisFisNumarasi, _mStTicket);
+                    if (asama != 3)
+                    {
+                        _result.Onay = false;
+                        _result.Mesaj = "-1|Fiş tamamlanamadı";
+                        _result.Odemeler = odemeler;
+                        return _result;
+                    }
 
                     _result.Onay = true;
                     _result.Mesaj = "0";
