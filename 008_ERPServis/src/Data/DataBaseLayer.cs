@@ -174,10 +174,7 @@ namespace ERPServis.Data
 
                         while (dr.Read())
                         {
-                            if (dr[0].ToString().ToUpper() == "TRUE")
-                            {
-                                return true;
-                            }
+                            return dr[0].ToString().ToUpper() == "TRUE";
                         }
                         return defaultValue;
                     }
@@ -209,10 +206,10 @@ namespace ERPServis.Data
                     con.Open();
                     using (SqlCommand comm = new SqlCommand(CommandText, con))
                     {
-                        if (CommandText.ToString().StartsWith("EXEC"))
+                        if (CommandText.ToString().StartsWith("EXEC") && CommandText.Substring(4).Trim().IndexOfAny(new[] { ' ', '\t', '\r', '\n' }) < 0)
                         {
                             comm.CommandType = CommandType.StoredProcedure;
-                            comm.CommandText = CommandText.Replace("EXEC", "").Replace("exec", "").Trim();
+                            comm.CommandText = CommandText.Substring(4).Trim();
 
                         }
                         using (SqlDataAdapter da = new SqlDataAdapter(comm))
