@@ -176,7 +176,7 @@ namespace ERPServis
                                 if (tbFatura != null && tbFatura.Rows.Count > 0)
                                 {
                                     // Print types handled here. Any other type is passed over
-                                    // without a log entry and stays pending.
+                                    // without a log entry and joins the failed list.
                                     var efaturaFisBasimTipleri = new int[4] { 3, 4, 5, 8 };
                                     foreach (DataRow rowFatura in tbFatura.Rows)
                                     {
@@ -241,12 +241,12 @@ namespace ERPServis
                                                         if (sonuc)
                                                         {
                                                             // When AS_E_BELGE_NO_VER returns nothing, the row is
-                                                            // logged and skipped for this pass without joining
-                                                            // the failed list, so it comes back on the next
-                                                            // pass.
+                                                            // logged, joins the failed list and is skipped
+                                                            // for this pass.
                                                             sql_result = Basic.DL.GetString(selectdb, "EXEC AS_E_BELGE_NO_VER @GUID='" + strGecici + "',@NERDEN='SERVIS'", "");
                                                             if (sql_result.ExEmpty())
                                                             {
+                                                                list_GonderilemeyenFisler.Add(fisId.ToString());
                                                                 Log.Add("Hata", "Belge no alınamadı, Komut : EXEC AS_E_BELGE_NO_VER '" + strGecici + "'");
                                                                 continue;
                                                             }
@@ -254,10 +254,13 @@ namespace ERPServis
                                                     }
                                                     #endregion
 
-                                                    // A non-zero status from GetStatus skips the row
-                                                    // without marking it as failed.
+                                                    // A non-zero status from GetStatus puts the ID on
+                                                    // the failed list and skips the row.
                                                     if (iefatura.GetStatus(fisId, strUid) != 0)
+                                                    {
+                                                        list_GonderilemeyenFisler.Add(fisId.ToString());
                                                         continue;
+                                                    }
                                                     int basimTipi = 0;
                                                     // A print type that cannot be parsed becomes 0,
                                                     // which is not in the handled list.
@@ -322,6 +325,8 @@ namespace ERPServis
                                                         }
 
                                                     }
+                                                    else
+                                                        list_GonderilemeyenFisler.Add(fisId.ToString());
                                                 }
                                             }
                                         }
