@@ -38,14 +38,16 @@ namespace ERPServis
 
         void ITask.Start() { StartAsync(); }
         /// <summary>
-        /// The procedure is ensured before the thread starts. The thread object is kept for later
-        /// calls, but a Thread can be started only once.
+        /// The procedure is ensured before the thread starts. A still-running thread is kept and
+        /// resumed; otherwise a new thread is created, since a Thread can be started only once.
         /// </summary>
         public void StartAsync()
         {
             ProcedureControl();
-            if (taskThread == null)
-                taskThread = new Thread(EMustahsilGonder);
+            taskStop = false;
+            if (taskThread != null && taskThread.IsAlive)
+                return;
+            taskThread = new Thread(EMustahsilGonder);
             taskThread.CurrentCulture = SetCulture();
             taskThread.Name = Name + "[" + selectdb.Name + "]";
             taskThread.Start();
@@ -208,7 +210,7 @@ namespace ERPServis
         /// <summary>
         /// Runs the procedure with the comma list of excluded IDs and checks for all eight expected
         /// columns. If one is missing, the procedure is dropped, rebuilt by ProcedureControl, and
-        /// the call is repeated.
+        /// the call is repeated once; if columns are still missing, null is returned.
         /// </summary>
         DataTable GetTableEFatura(string GonderilmeyecekFisler)
         {
@@ -222,7 +224,9 @@ namespace ERPServis
                 {
                     Basic.DL.Exec(selectdb, "DROP PROCEDURE E_MUSTAHSIL_MOBIL_GONDERILMEMIS");
                     ProcedureControl();
-                    return GetTableEFatura(GonderilmeyecekFisler);
+                    tb = new System.Data.DataTable("EFATURA");
+                    Basic.DL.DataTableFill(selectdb, ref tb, " EXEC E_MUSTAHSIL_MOBIL_GONDERILMEMIS @IDLER='" + GonderilmeyecekFisler + "'");
+                    return columsName.All(c => tb.Columns.Contains(c)) ? tb : null;
                 }
             }
             return tb;
