@@ -257,7 +257,8 @@ namespace CashRegister.Beko
                                    }
                                }
 
-                            paymentCash.ChangeAmount = 0;
+                            if (paymentModel == null || paymentModel.GivenAmount <= 0)
+                                paymentCash.ChangeAmount = 0;
                         }
                         break;
                     case 3:
