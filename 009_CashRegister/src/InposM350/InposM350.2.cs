@@ -501,7 +501,7 @@ namespace CashRegister.InposM350
 
 							if (paymentCreditCardCount > 0)
 							{
-								if (!(receipt.HoldUp?.Invoke(item.PaymentType.ToString() + "\n" + item.Amount.ToString() + " için ödeme alındı mı ? ", true)).Value)
+								if (receipt.HoldUp?.Invoke(item.PaymentType.ToString() + "\n" + item.Amount.ToString() + " için ödeme alındı mı ? ", true) == false)
 								{
 									return Result<string>.Fail(Constants.PaymentNotReceived);
 								}
@@ -519,7 +519,7 @@ namespace CashRegister.InposM350
 							});
 							if (paymentCreditCardCount > 0)
 							{
-								if (!(receipt.HoldUp?.Invoke(item.PaymentType.ToString() + "\n" + item.Amount.ToString() + " için ödeme alındı mı ? ", true)).Value)
+								if (receipt.HoldUp?.Invoke(item.PaymentType.ToString() + "\n" + item.Amount.ToString() + " için ödeme alındı mı ? ", true) == false)
 								{
 									return Result<string>.Fail(Constants.PaymentNotReceived);
 								}
@@ -621,11 +621,12 @@ namespace CashRegister.InposM350
 		}
 		public Result<string> _Login()
 		{
-			Execute(() =>
+			return Execute(() =>
 			{
-				return InposExt.Login(timeout);
+				// A register already in a sale counts as logged in, so the print can close that sale.
+				InposExtError login = InposExt.Login(timeout);
+				return login == InposExtError.InposExtErrorSaleAlreadyStarted ? InposExtError.NONE : login;
 			}, tryCount: 5);
-			return Result<string>.Success();
 		}
 
 		public Result<string> _KeyLock()
