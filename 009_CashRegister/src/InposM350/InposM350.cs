@@ -751,7 +751,7 @@ namespace CashRegister.InposM350
                                     // Answering no returns PaymentNotReceived.
                                     if (errorCreditCardCount > 0)
                                     {
-                                        if (!(bool)receipt.HoldUp?.Invoke(payment.PaymentType + "\n" + payment.Amount + " için ödeme alındı mı ? ", true))
+                                        if (receipt.HoldUp?.Invoke(payment.PaymentType + "\n" + payment.Amount + " için ödeme alındı mı ? ", true) == false)
                                         {
                                             return Result<string>.Fail(Constants.PaymentNotReceived);
                                         }
@@ -775,7 +775,7 @@ namespace CashRegister.InposM350
                                 r = Execute(() => InposExt.AddPayment(Inpos.PaymentType.OtherCreditCard, (ulong)(payment.Amount * 100)));
                                 if (errorCreditCardCount > 0)
                                 {
-                                    if (!(bool)receipt.HoldUp?.Invoke(payment.PaymentType + "\n" + payment.Amount + " için ödeme alındı mı ? ", true))
+                                    if (receipt.HoldUp?.Invoke(payment.PaymentType + "\n" + payment.Amount + " için ödeme alındı mı ? ", true) == false)
                                     {
                                         return Result<string>.Fail(Constants.PaymentNotReceived);
                                     }
