@@ -369,6 +369,7 @@ namespace CashRegister.Pelnovan507
                 var saleResult = JsonConvert.DeserializeObject<SaleResult>(_rs.Data);
                 if (saleResult != null)
                 {
+                    if (saleResult.HasError || saleResult.Data == null) return Result<string>.Fail("_refund-\n" + saleResult.Message?.ToString());
                     var _newSale = new Sale();
                     _newSale.RelatedSaleId = saleResult.Data.Id;
                     _newSale.AddedSaleItems = new List<AddedSaleItem>();
