@@ -280,6 +280,7 @@ namespace CashRegister.Pelnovan507
                             _pm.ReferansId = __pm.ReferansId;
                             _pm.ReferansName = __pm.ReferansName;
                         }
+                        continue;
                     }
                     else
                     {
