@@ -482,8 +482,8 @@ namespace CashRegister.Pelnovan507
                         }
 
                         // A positive acquirer id makes a CreditCard payment banked by the
-                        // acquirer. Unlike the two branches below, this one does not continue, so
-                        // the mediator-id checks that follow still run for the same payment.
+                        // acquirer. Like the two branches below, this one continues, so the
+                        // mediator-id checks that follow do not run for the same payment.
                         if (item.OnlinePayment.AcquirerId.ToInteger() > 0)
                         {
                             var payment = new PaymentItem()
@@ -503,6 +503,8 @@ namespace CashRegister.Pelnovan507
                                 payment.ReferansId = xdPayment.ReferansId;
                                 payment.ReferansName = xdPayment.ReferansName;
                             }
+
+                            continue;
                         }
                         else if (receipt.ReceiptType == ReceiptType.Expense && item.OnlinePayment.PaymentMediatorId.ToInteger() == 2)
                         {
