@@ -90,7 +90,7 @@ namespace CashRegister.Pelnovan507
         public List<OnlinePayment> GetOnlinePayment()
         {
             var payments = new List<OnlinePayment>();
-            foreach (var item in AddedPayments)
+            foreach (var item in AddedPayments ?? new List<AddedPayment>())
             {
                 if (item.OnlinePayment != null)
                 {
