@@ -7,7 +7,6 @@
  * VAT and department lists are capped at eight entries.
  */
 using Edata.Floppy.DataModel;
-using Extensions;
 using System.Linq;
 
 namespace CashRegister.Profilo
@@ -25,16 +24,8 @@ namespace CashRegister.Profilo
             if(item.Total == 0)
                 return null;
 
-            // result is zero both when the barcode doesn't parse as a long and when it parses to
-            // zero, e.g. "ABC" or "000", and only those barcodes are passed through
-            // SetCheckDigitBarkod.
-            long.TryParse(item.Barcode, out long result);
-
-            if(result == 0)
-                item.Barcode = item.Barcode.SetCheckDigitBarkod();
-
-            // Read after the possible reassignment above, so the entry carries the processed
-            // barcode.
+            // The barcode goes as the point of sale gives it: a numeric one already ends in its
+            // check digit, and a non-numeric or empty one has none.
             var barcode = item.Barcode;
 
             return new SoldItemEntry
