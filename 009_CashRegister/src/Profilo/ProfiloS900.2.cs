@@ -300,10 +300,18 @@ namespace CashRegister.Profilo
 
 
         /// <summary>
-        /// Uses kasa directly without Init, so Init must already have created it.
+        /// Runs InitLogin first when the device has not been initialised yet.
         /// </summary>
         public Result<string> CashDrawerOpen()
         {
+            if (!isInit)
+            {
+                var init = InitLogin();
+                if (!init.Successful)
+                {
+                    return Result<string>.Fail(init.Message);
+                }
+            }
             return Result<string>.Instance(kasa.bOpenCashDrawer());
         }
 
@@ -411,10 +419,18 @@ namespace CashRegister.Profilo
         }
 
         /// <summary>
-        /// Does not call InitLogin, so kasa must already exist from an earlier Init.
+        /// Runs InitLogin first when the device has not been initialised yet.
         /// </summary>
         public Result<string> BankReport()
         {
+            if (!isInit)
+            {
+                var init = InitLogin();
+                if (!init.Successful)
+                {
+                    return Result<string>.Fail(init.Message);
+                }
+            }
             var set = _SetModeSale();
 
             if (set.Successful)
