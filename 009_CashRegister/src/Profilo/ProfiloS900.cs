@@ -52,6 +52,11 @@ namespace CashRegister.Profilo
         /// None.
         /// </summary>
         private bool _CheckHasOpenedDocumentClose { get; set; } = false;
+        /// <summary>
+        /// True while GetMessage is pairing again, so a nested GetMessage does not start another
+        /// pairing.
+        /// </summary>
+        private bool _rePairRunning = false;
         public ProfiloS900(CashRegisterModel cashRegister):base(cashRegister)
         {
            
@@ -883,10 +888,19 @@ namespace CashRegister.Profilo
         private string GetMessage()
         {
             var message = kasa.strGetLastResponseDescription();
-            if (kasa.xLastRESPONSE_CODE == Edata.Floppy.DataModel.ResponseMessage.RESPONSE_CODE.Folderstructurornonexist)
+            if (kasa.xLastRESPONSE_CODE == Edata.Floppy.DataModel.ResponseMessage.RESPONSE_CODE.Folderstructurornonexist
+                && !_rePairRunning)
             {
                 isInit = false;
-                InitLogin();
+                _rePairRunning = true;
+                try
+                {
+                    InitLogin();
+                }
+                finally
+                {
+                    _rePairRunning = false;
+                }
                 message = "Kasa ile yeniden eşleşilmesi gerekti \nYeniden Deneyiniz";
             }
             return message;
