@@ -43,9 +43,8 @@ namespace CashRegister.Quadanex
         private Result<string> login;
 
         /// <summary>
-        /// Mode last requested with _setModeX, such as "02" for sales and "03" for reports. It is
-        /// set before the device answers, so after a failed change it still holds the requested
-        /// mode.
+        /// Mode last set with _setModeX, such as "02" for sales and "03" for reports. It is
+        /// updated only after the device accepts the change.
         /// </summary>
         private string _ercMode;
         public QuadanexManage(CashRegisterModel cashRegister) : base(cashRegister)
@@ -210,7 +209,7 @@ namespace CashRegister.Quadanex
                     return Result<string>.Fail("Kasa login olamıyor / Kasayı kontrol ediniz");
                 }
             }
-            // Skips the mode command when sales mode was the last one requested.
+            // Skips the mode command when sales mode was the last one set.
             if (_ercMode != "02")
             {
                return _setMode();
@@ -310,9 +309,9 @@ namespace CashRegister.Quadanex
             // The text is wrapped in '#' and then bounded to 42 characters.
             value = "#" + value.Trim() + "#";
              value = value.ExMid(1, 42);
-            // The prefix ends in a two-digit lowercase hex length equal to the text length plus 6.
+            // The prefix ends in a two-digit lowercase hex length equal to the UTF-8 byte length of the text plus 6.
             // For example, "Hi" becomes "#Hi#" with length 4, and 10 gives "0a".
-            _tranPrms.reqMem.FreeText = "0503" + string.Format("{0:x2}", (value.Length + 6));
+            _tranPrms.reqMem.FreeText = "0503" + string.Format("{0:x2}", (Encoding.UTF8.GetByteCount(value) + 6));
 
             var bString = Encoding.UTF8;
             var encodedPhones = bString.GetBytes(value);
@@ -612,9 +611,11 @@ namespace CashRegister.Quadanex
             var successfulAction = false;
             if ((!DLL.isValidCommunicator()))
             {
-                // The reconnect and login send their own commands through _tranPrms. Those replace
-                // the request the caller had prepared.
+                // The reconnect and login send their own commands through _tranPrms, so the
+                // request the caller had prepared is kept aside and put back afterwards.
+                var callerPrms = _tranPrms;
                 Result<string> conRes = _connect();
+                _tranPrms = callerPrms;
                 if ((conRes.Successful == false))
                 {
                     return conRes;
@@ -677,12 +678,14 @@ namespace CashRegister.Quadanex
 
         private Result<string> _setModeX(string ercMode = "02")
         {
-            _ercMode = ercMode;
             _tranPrms.reqTag = Tags.msgREQ_ChangeEcrMode;
             _tranPrms.reqMem = new Members();
             _tranPrms.rspMem = new Members();
             _tranPrms.reqMem.EcrMode = ercMode;
-            return Execute("_setMode", 1);
+            var modeRes = Execute("_setMode", 1);
+            if (modeRes.Successful)
+                _ercMode = ercMode;
+            return modeRes;
         }
 
         private string errorString(ECR_ERRORS error)
