@@ -33,7 +33,7 @@ namespace CashRegister.Quadanex
         /// </summary>
         Result<string> login;
         /// <summary>
-        /// Mode last requested through _setModeX; starts null, so the first IsConnect or
+        /// Mode last set successfully through _setModeX; starts null, so the first IsConnect or
         /// _SetModeSale always sends a mode change.
         /// </summary>
         string _ercMode;
@@ -411,8 +411,8 @@ namespace CashRegister.Quadanex
 
         /// <summary>
         /// Prints one line of free text inside the open document. The text is wrapped in "#", cut
-        /// by ExMid to 42 characters, and sent as a prefix, its length plus 6 in two lowercase hex
-        /// digits, then the UTF-8 bytes as hex.
+        /// by ExMid to 42 characters, and sent as a prefix, its UTF-8 byte length plus 6 in two
+        /// lowercase hex digits, then the UTF-8 bytes as hex.
         /// </summary>
         public Result<string> _freeText(string value)
         {
@@ -426,7 +426,7 @@ namespace CashRegister.Quadanex
                 value = "#" + value.Trim() + "#";
                 value = Extensions.Extensions.ExMid(value, 1, 42);
                 // Example: "Hi" becomes "#Hi#", length 4, so 4 + 6 = 10 is written as "0a".
-                _tranPrms.reqMem.FreeText = "0503" + string.Format("{0:x2}", (value.Length + 6));
+                _tranPrms.reqMem.FreeText = "0503" + string.Format("{0:x2}", (Encoding.UTF8.GetByteCount(value) + 6));
                 UTF8Encoding encoding = new UTF8Encoding();
                 byte[] bytes = encoding.GetBytes(value);
                 _tranPrms.reqMem.FreeText += Utils.ByteArrayToHexString(bytes, bytes.Length);
@@ -618,6 +618,7 @@ namespace CashRegister.Quadanex
             try
             {
                 DLL.CloseComm();
+                login = null;
                 if (cashRegister.Ip.Contains("COM"))
                 {
                     CommMedia media = new CommMedia();
@@ -874,14 +875,18 @@ namespace CashRegister.Quadanex
         /// <returns></returns>
         private Result<string> _setModeX(string ercMode = "02")
         {
-            // The requested mode is stored before the command runs, and IsConnect and _SetModeSale
+            // The requested mode is stored once the command succeeds, and IsConnect and _SetModeSale
             // compare against it.
-            _ercMode = ercMode;
             _tranPrms.reqTag = Tags.msgREQ_ChangeEcrMode;
             _tranPrms.reqMem = new Members();
             _tranPrms.rspMem = new Members();
             _tranPrms.reqMem.EcrMode = ercMode;
-            return Execute(nameof(_setMode));
+            var result = Execute(nameof(_setMode));
+            if (result.Successful)
+            {
+                _ercMode = ercMode;
+            }
+            return result;
         }
 
         /// <summary>
