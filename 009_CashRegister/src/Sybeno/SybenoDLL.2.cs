@@ -1194,7 +1194,7 @@ namespace CashRegister.Sybeno
                             {
                                 Amount = item.payAmount,
                                 TypeOfPayment = (Models.TypeOfPayment)(int)item.typeOfPayment,
-                                BankaId = item.stBankPayment.bankBkmId
+                                BankaId = item.stBankPayment?.bankBkmId ?? 0
                             });
                         }
                     }
@@ -1702,9 +1702,14 @@ namespace CashRegister.Sybeno
                     if (fareniceFisTutari == pFisTutari &&
                         pFisTutari == fisTutatl)
                     {
-                        // The finishing step's return value is not checked, and success is
-                        // reported either way.
-                        BitmemisFisVarsaTamamlamaya_calis(kapatilmamisFisNumarasi, _mStTicket);
+                        // Success is reported only when the finishing step got through MF.
+                        if (BitmemisFisVarsaTamamlamaya_calis(kapatilmamisFisNumarasi, _mStTicket) != 3)
+                        {
+                            _result.IsSuccess = false;
+                            _result.Message = "Fiş tamamlanamadı";
+                            _result.PayList = pays;
+                            return _result;
+                        }
 
                         _result.IsSuccess = true;
                         _result.Message = "0";
