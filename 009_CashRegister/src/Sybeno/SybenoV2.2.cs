@@ -70,7 +70,7 @@ namespace CashRegister.Sybeno
                 var result = _KeyLock().Execute(_HasOpenedDocumentClose).Execute(_StartDocument, receipt)
                              .Execute(_SendItem, receipt).Execute(_SendTotalDiscount, receipt)
                              .Execute(_Payment, receipt).Execute(_EndReceipt, receipt).Execute(_CloseDocument, receipt);
-                LastDocumnetIsSuccesFull = true;
+                LastDocumnetIsSuccesFull = result.Successful;
                 return result;
             }
             catch (Exception e)
@@ -140,7 +140,7 @@ namespace CashRegister.Sybeno
                              .Execute(_SendItem, receipt);
                 if(resultFirst.Successful)
                 {
-                    CancelReceipt(receipt.DocumentID);
+                    resultFirst = CancelReceipt(receipt.DocumentID);
                     if(resultFirst.Successful)
                         return _CloseDocument(receipt); 
                 }  
@@ -387,11 +387,11 @@ namespace CashRegister.Sybeno
                             return Result<string>.Fail(Constants.HasNotBankApp);
                         result = Execute(() => _cashRegister.Bank(item.Amount.ExToCash()));
                         // Only the message "1803" lets the cashier choose. Any other failure
-                        // leaves the loop at once.
+                        // is returned at once.
                         while (!result.Successful || result.IsFail)
                         {
                             if (!result.Message.Equals("1803"))
-                                break;
+                                return result;
                             // Retry charges the card again. Cash pays the same amount in cash
                             // instead. Any other answer abandons the payment.
                             BankErrorRefreshType bankErrorRefreshType = receipt.TryAgainBank();
