@@ -44,8 +44,8 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
     bool isInit = false;
     /// <summary>
     /// Starts false, so the first print after creation checks for an unfinished receipt and closes
-    /// any open document. A print chain sets it true whenever it returns without throwing, whatever
-    /// the Result says, and sets it false only when an exception escapes.
+    /// any open document. A print chain sets it to the Result's success when it returns without
+    /// throwing, and sets it false when an exception escapes.
     /// </summary>
     bool LastDocumnetIsSuccesFull = false;
     /// <summary>
@@ -99,7 +99,7 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
                                       .Execute(_Payment, receipt)
                                       .Execute(_EndReceipt, receipt)
                                       .Execute(_CloseDocument, receipt);
-            LastDocumnetIsSuccesFull = true;
+            LastDocumnetIsSuccesFull = result.Successful;
             return result;
         }
         catch (Exception ex) {
@@ -127,7 +127,7 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
                                       .Execute(_Payment, receipt)
                                       .Execute(_EndReceipt, receipt)
                                       .Execute(_CloseDocument, receipt);
-            LastDocumnetIsSuccesFull = true;
+            LastDocumnetIsSuccesFull = result.Successful;
             return result;
         }
         catch (Exception ex) {
@@ -193,7 +193,7 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
             var result = _HasOpenedDocumentClose().Execute(_StartDocument, receipt)
                                                   .Execute(_SendItem, receipt);
             if (result.Successful) {
-                CancelReceipt(receipt.DocumentID);
+                result = CancelReceipt(receipt.DocumentID);
                 if (result.Successful) {
                     return _CloseDocument(receipt);
                 }
@@ -522,6 +522,9 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
                             return Result<string>.Fail("Kasiyer yeniden denemekten vazgeçti");
                         }
                     }
+                }
+                if (!(r.Successful && !r.IsFail)) {
+                    return r;
                 }
                 break;
             case PaymentType.ExternalCreditCard:
