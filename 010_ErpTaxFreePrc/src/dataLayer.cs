@@ -816,7 +816,7 @@ namespace ErpTaxFreePrc
                 "FETCH NEXT FROM db_cursor INTO @dbname    \r\n" +
                 "WHILE @@FETCH_STATUS = 0  \r\n" +
                 "BEGIN  \r\n" +
-                "SELECT @statement = 'use '+@dbname +';'+ 'DROP USER [rapor]; CREATE USER [rapor]   \r\n" +
+                "SELECT @statement = 'use '+@dbname +';'+ 'IF DATABASE_PRINCIPAL_ID(''rapor'') IS NOT NULL DROP USER [rapor]; CREATE USER [rapor]   \r\n" +
                 "FOR LOGIN [rapor]; \r\n" +
                 " EXEC sp_addrolemember N''db_datareader'', [rapor]'  \r\n" +
                 "exec sp_executesql @statement  \r\n" +
