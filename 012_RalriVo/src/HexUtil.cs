@@ -373,12 +373,12 @@ namespace RalriVo
                 Array.Copy(bcdDate, startIx, temp, shortYear ? 1 : 0, shortYear ? 6 : 7);
             temp.BcdToAsc(dest, 0, 14);
             return new DateTime(
-                bcdDate.BcdToInt(startIx, 2),
-                bcdDate.BcdToInt(startIx + 2, 1),
-                bcdDate.BcdToInt(startIx + 3, 1),
-                bcdDate.BcdToInt(startIx + 4, 1),
-                bcdDate.BcdToInt(startIx + 5, 1),
-                bcdDate.BcdToInt(startIx + 6, 1));
+                temp.BcdToInt(0, 2),
+                temp.BcdToInt(2, 1),
+                temp.BcdToInt(3, 1),
+                temp.BcdToInt(4, 1),
+                temp.BcdToInt(5, 1),
+                temp.BcdToInt(6, 1));
         }
 
         public static DateTime Bcd2DateTime(this byte[] bcdDate, int startIx)
