@@ -521,6 +521,7 @@ namespace RalriVo.OKC
                         case responsestatus.Wait_GMPHDR:
                             if (nBytesReadable < GMPConst.LEN_HDRLEN)
                             {
+                                nBytesReadable = 0;
                                 break;
                             }
 
