@@ -643,7 +643,7 @@ namespace RalriVo.OKC
             CardNo = HexUtil.GetString(ccPay.CardNo, 0, 19);
             AuthorizationCode = HexUtil.GetString(ccPay.AuthorizationCode, 0, 6);
             AcquirerId = HexUtil.BcdToInt(ccPay.AcquirerId, 0, 2);
-            InstallmentCnt = HexUtil.BcdToInt(ccPay.IssuerId, 0, 1);
+            InstallmentCnt = HexUtil.BcdToInt(ccPay.InstallmentCnt, 0, 1);
             UsablePoint = HexUtil.BcdToAmt(ccPay.UsablePoint, 0, 4);
             EarnPoint = HexUtil.BcdToAmt(ccPay.EarnPoint, 0, 3);
             UsedPoint = HexUtil.BcdToAmt(ccPay.UsedPoint, 0, 4);
