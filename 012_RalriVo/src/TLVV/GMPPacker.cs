@@ -178,9 +178,9 @@ namespace RalriVo.TLVV
                 // Invoice number bytes come from the TR encoding, but the length is capped by
                 // character count at 17 (0x11), so it is counted in characters, not encoded bytes.
                 GMP.TAGAdd(TLV_MSGFIELDS.MF_OKCInvoiceSeriNo, HexUtil.TREncoding.GetBytes(salesInfo.InvoiceInfo.InvoiceNo), Math.Min(0x11, salesInfo.InvoiceInfo.InvoiceNo.Length));
-                // The date is formatted year, day, month (yyddMM), not year, month, day; a date of
-                // 5 March 2021 gives "210503". The six digits are then packed into 3 BCD bytes.
-                string str = $"{salesInfo.InvoiceInfo.InvoiceDate:yyddMM}";
+                // The date is formatted year, month, day (yyMMdd); a date of
+                // 5 March 2021 gives "210305". The six digits are then packed into 3 BCD bytes.
+                string str = $"{salesInfo.InvoiceInfo.InvoiceDate:yyMMdd}";
                 GMP.TAGAdd(TLV_MSGFIELDS.MF_OKCInvoiceDate, HexUtil.AscToBcd(str, 6), 3);
                 byte num = (byte) (salesInfo.InvoiceInfo.IsIrsaliye ? 2 : 0);
                 ArrHelp help2 = new ArrHelp(7);
