@@ -96,14 +96,14 @@ namespace RalriVo.Utils
         }
 
         /// <summary>
-        /// The byte is ORed into the current slot, so the buffer must start zeroed. After 7 bits
+        /// The byte is ORed into the current slot, so the buffer must start zeroed. After 8 bits
         /// the cursor moves to the next byte.
         /// </summary>
         public void CopyBit(byte data)
         {
             _Array[_Ix] |= data;
             _BitIx++;
-            if (_BitIx == 7)
+            if (_BitIx == 8)
             {
                 _BitIx = 0;
                 IncOffset();
@@ -176,16 +176,15 @@ namespace RalriVo.Utils
     class MarshalUtil
     {
         /// <summary>
-        /// Copies the unmanaged layout of the struct. Passing true to StructureToPtr frees whatever
-        /// the block already holds, and a freshly allocated block holds none, so this step depends
-        /// on the struct's marshalled fields.
+        /// Copies the unmanaged layout of the struct. Passing false to StructureToPtr skips freeing
+        /// old contents, since a freshly allocated block holds none.
         /// </summary>
         internal static byte[] GetBytes<T>(T strct) where T : struct
         {
             int size = Marshal.SizeOf(strct);
             byte[] arr = new byte[size];
             IntPtr pStr = Marshal.AllocHGlobal(size);
-            Marshal.StructureToPtr(strct, pStr, true);
+            Marshal.StructureToPtr(strct, pStr, false);
             Marshal.Copy(pStr, arr, 0, size);
             Marshal.FreeHGlobal(pStr);
             return arr;
