@@ -301,13 +301,13 @@ namespace IntegrationCore
                 // under the sequence number this request will use.
                 XmlSer.SerializeToXml("sale_data_" + sequenceNr.ToString("D4") + ".xml", typeof(SaleData), saleData);
             }
-            List<byte> requestBytes = clientreq.PrepareSaleRequest(saleData);
-            // In old register sale mode, RegisterNumber is set to 1111 after the request bytes
-            // have already been built from saleData, so this changes the object the caller holds.
+            // In old register sale mode, RegisterNumber is set to 1111 before the request bytes
+            // are built from saleData, so this also changes the object the caller holds.
             if (FCRRequest.OldCrSaleMode)
             {
                 saleData.HeadItems.RegisterNumber = 1111;
             }
+            List<byte> requestBytes = clientreq.PrepareSaleRequest(saleData);
 
             if (OnDebugTlv != null)
             {
@@ -344,7 +344,7 @@ namespace IntegrationCore
                     // to the sale request.
                     resultDetails = null;
                     // Polling budget is 60000 ms, used up in 500 ms steps, so there are at most
-                    // about 120 retries before a communication error ends the loop.
+                    // about 120 retries before an error ends the loop.
                     int saleTimeout = 1000 * 60;
                     while (true)
                     {
@@ -355,10 +355,9 @@ namespace IntegrationCore
                         }
                         else
                         {
-                            // The loop ends on success, or on a communication error once the
-                            // budget has run out. Any other error, such as CrBusy, keeps it
-                            // polling.
-                            if (resultDetails.ResponseError == FcrError.CommError && saleTimeout < 500)
+                            // The loop ends on success, or on any error once the budget has
+                            // run out. Until then, errors such as CrBusy keep it polling.
+                            if (saleTimeout < 500)
                             {
                                 break;
                             }
