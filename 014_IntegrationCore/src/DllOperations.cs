@@ -347,8 +347,8 @@ namespace IntegrationCore
                 comParam.timeout= LONG_TIMEOUT;
                 errorCode = DllOperations.Client_SendData(lastPairInfo.FiscalId, ref comParam, sendData, sendData.Length, &recvData, recvDataLen, (byte)(encrypted?1:0));
                 
-                // The received bytes are copied out of library memory; that memory is not passed
-                // to DLL_FreeMem here.
+                // The received bytes are copied out of library memory, which is then released
+                // with DLL_FreeMem.
                 if (recvDataLen[0] != 0)
                 {
                     int len = recvDataLen[0];
@@ -357,6 +357,10 @@ namespace IntegrationCore
                     {
                         res[i] = recvData[i];
                     }
+                }
+                if (recvData != null)
+                {
+                    DllOperations.DLL_FreeMem(recvData);
                 }
                 if (errorCode != 0)
                 {
@@ -475,7 +479,16 @@ namespace IntegrationCore
                     return result;
                 }
             }
-            nwStreamLinux.Write(sendData, 0, sendData.Length);
+            try
+            {
+                nwStreamLinux.Write(sendData, 0, sendData.Length);
+            }
+            catch (IOException)
+            {
+                nwStreamLinux.Close();
+                nwStreamLinux = null;
+                throw;
+            }
             int responseLen = 0;
             int loopCnt = 0;
             do
@@ -500,7 +513,7 @@ namespace IntegrationCore
                         if (errorCode == 0)
                         {
                             int len=0;
-                            if (nwStreamLinux.DataAvailable)
+                            if (responseLen >= 4 || nwStreamLinux.DataAvailable)
                             {
                                 len = nwStreamLinux.ReadByte();
                                 len = len * 256 + nwStreamLinux.ReadByte();
@@ -509,21 +522,36 @@ namespace IntegrationCore
                                     len = 0;
                                 }
                                 // The reply is clamped to the caller's buffer; any extra bytes
-                                // stay in the stream and get misread as the start of the next
-                                // reply.
+                                // are read and discarded.
+                                int extra = 0;
                                 if (len > recvData.Length)
                                 {
+                                    extra = len - recvData.Length;
                                     len = recvData.Length;
                                 }
-                                // A single Read may return fewer than len bytes, yet len is what
-                                // gets reported.
-                                nwStreamLinux.Read(recvData, 0, len);
+                                // A single Read may return fewer than len bytes, so reading
+                                // repeats until len bytes arrive.
+                                int got = 0;
+                                while (got < len)
+                                {
+                                    int n = nwStreamLinux.Read(recvData, got, len - got);
+                                    if (n <= 0)
+                                    {
+                                        break;
+                                    }
+                                    got += n;
+                                }
+                                len = got;
+                                for (; extra > 0; extra--)
+                                {
+                                    nwStreamLinux.ReadByte();
+                                }
                             }
                             result = len;
                         }
                         else
                         {
-                            result = errorCode;
+                            result = (sendData[2] == (byte)TestTcpCmd.TCP_CMD_SEND_CLEAR || sendData[2] == (byte)TestTcpCmd.TCP_CMD_SEND_ENCYPTED) ? -errorCode : errorCode;
                         }
                         return result;
                     }
