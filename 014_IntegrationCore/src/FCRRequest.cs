@@ -285,7 +285,7 @@ namespace IntegrationCore
             flagsByte2 += (byte)(saleData.VoidOnPowerFail == FCRGeneralEnums.MessageDataSet.NotUsed ? 0 : 1);
             flagsByte2 = (byte)(flagsByte2 << 1);
             flagsByte2 += (byte)(saleData.VoidOnPayFail == FCRGeneralEnums.MessageDataSet.NotUsed ? 0 : 1);
-            flagsByte2 = (byte)(flagsByte2 << 3);
+            flagsByte2 = (byte)(flagsByte2 << 2);
             flagsByte2 += 0;
             flagsByte2 = (byte)(flagsByte2 << 1);
             flagsByte2 += (byte)(saleData.CashierStatus == FCRGeneralEnums.MessageDataSet.NotUsed ? 0 : 1);
@@ -536,6 +536,8 @@ namespace IntegrationCore
                 for (int pInd = 0; pInd < saleDetails.BankPayments.Count; pInd++)
                 {
                     BankPayment bankPaym = (BankPayment)saleDetails.BankPayments[pInd];
+                    if (bankPaym.Amount <= 0)
+                        continue;
                     paymentsList.AddRange(UtilGMP.ConvertIntToBCD(bankPaym.AcquirerId, 2));
                     paymentsList.AddRange(UtilGMP.ConvertIntToBCD(bankPaym.OperationType, 1));
                     paymentsList.AddRange(UtilGMP.ConvertIntToBCD(bankPaym.Installment, 1));
@@ -548,9 +550,9 @@ namespace IntegrationCore
             }
 
             // The count byte goes in front only after the loop, because it counts just the
-            // payments with a positive amount. Every bank payment is still written, so the count
-            // can be smaller than the number of entries that follow. Example: three payments, one
-            // with amount 0, gives count 2 followed by three entries.
+            // payments with a positive amount. Only those payments are written, so the count
+            // matches the number of entries that follow. Example: three payments, one
+            // with amount 0, gives count 2 followed by two entries.
             paymentsList.Insert(0, (byte)nonZeroPayments);
 
             saleParamsList.AddRange(paymentsList);
@@ -1006,10 +1008,10 @@ namespace IntegrationCore
                     // New firmware: 2-byte id, 16-character name and a 10-character text password.
                     if (oldCrSaleMode)
                     {
+                        int password = System.Int32.Parse(crCashier.Password);
                         buff.AddRange(UtilGMP.ConvertIntToBCD(crCashier.Id, 1));
                         string prdStr = UtilGMP.AdjustText(crCashier.Name, 11);
                         buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(prdStr));
-                        int password = System.Int32.Parse(crCashier.Password);
                         buff.AddRange(UtilGMP.ConvertIntToBCD(password, 2));
                     }
                     else
