@@ -200,7 +200,11 @@ namespace IntegrationCore
 								// leaves it unchanged makes the loop read the same bytes again.
 								if (null != onUnknownTag)
 								{
-									onUnknownTag(response, index, out index, tag, tagLen, objToFill);
+									FcrError tagError = onUnknownTag(response, index, out index, tag, tagLen, objToFill);
+									if (FcrError.None != tagError && FcrError.None == this.parseError)
+									{
+										this.parseError = tagError;
+									}
 								}
 								else
 								{
@@ -217,6 +221,10 @@ namespace IntegrationCore
                     this.parseError = FcrError.InvalidMessagePacket;
                 }
                 catch (ArgumentException)
+                {
+                    this.parseError = FcrError.InvalidMessagePacket;
+                }
+                catch (FormatException)
                 {
                     this.parseError = FcrError.InvalidMessagePacket;
                 }
