@@ -14,6 +14,7 @@ namespace IntegrationCore
     public class IntegrationListener
     {
         private string logPath = "log.txt";
+        private static readonly object logLock = new object();
 
         public IntegrationListener()
         {
@@ -90,12 +91,14 @@ namespace IntegrationCore
         }
 
         /// <summary>
-        /// Sets a flag that is read only after the next client is accepted, so a thread blocked in
-        /// AcceptTcpClient goes on waiting.
+        /// Sets the stop flag and stops the listener, so a thread blocked in AcceptTcpClient
+        /// returns and the accept loop ends.
         /// </summary>
         public void StopListener()
         {
             stopRetailThread = true;
+            if (tcpListenerRetail != null)
+                tcpListenerRetail.Stop();
         }
 
         /// <summary>
@@ -164,9 +167,11 @@ namespace IntegrationCore
                     if (!clientSocket.Connected)
                         break;
 
-                    // The byte count read is not kept, so bytes after the received data stay zero
-                    // and the whole buffer goes to ProcessBytes.
-                    networkStream.Read(bytesFrom, 0, bytesFrom.Length);
+                    // Only the bytes actually read are passed to ProcessBytes.
+                    int bytesRead = networkStream.Read(bytesFrom, 0, bytesFrom.Length);
+                    if (bytesRead == 0)
+                        break;
+                    Array.Resize(ref bytesFrom, bytesRead);
                     LogInfo("Packet Received, it is being parsed");
 
                     byte[] outBytes = null;
@@ -197,21 +202,24 @@ namespace IntegrationCore
             // file is opened again for every line.
             string logStr = string.Format("E {0:dd.MM.yyyy HH:mm} {1}\n", DateTime.Now, errLine);
 
-            File.AppendAllText(logPath, logStr);
+            lock (logLock)
+                File.AppendAllText(logPath, logStr);
         }
 
         public void LogData(string strLog)
         {
             string logStr = string.Format("D {0:dd.MM.yyyy HH:mm} {1}\n", DateTime.Now, strLog);
 
-            File.AppendAllText(logPath, logStr);
+            lock (logLock)
+                File.AppendAllText(logPath, logStr);
         }
 
         public void LogInfo(string strInfo)
         {
             string logStr = string.Format("I {0:dd.MM.yyyy HH:mm} {1}\n", DateTime.Now, strInfo);
 
-            File.AppendAllText(logPath, logStr);
+            lock (logLock)
+                File.AppendAllText(logPath, logStr);
         }       
     }
 }
