@@ -420,9 +420,9 @@ namespace IntegrationCore
             datas.Add((byte)0x0A);
 
             int itemsCount = amounts.Count;
-            // The count includes amounts that are not positive, but those amounts are not written,
-            // so the count and the amounts that follow can differ.
-            datas.AddRange(UtilGMP.ConvertIntToBCD(itemsCount, 1));
+            // Amounts that are not positive are not written, so the count covers only the
+            // positive amounts that follow.
+            datas.AddRange(UtilGMP.ConvertIntToBCD(amounts.FindAll(a => a > 0).Count, 1));
             for (int i = 0; i < itemsCount; i++)
             {
                 if (amounts[i] > 0)
