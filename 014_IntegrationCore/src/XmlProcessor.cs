@@ -30,8 +30,7 @@ namespace IntegrationCore
         }
 
         /// <summary>
-        /// Code page 1254 is used both to turn the reply strings into bytes and to read most
-        /// serialized results back out of their buffers.
+        /// Code page 1254 turns the reply strings into bytes.
         /// </summary>
         private static Encoding defaultEncoding = Encoding.GetEncoding(1254);
 
@@ -119,7 +118,7 @@ namespace IntegrationCore
                         // The device's numeric pair result is passed through as the reply's error
                         // code, so both sides must share the FcrError numbering.
                         fcrError = (FcrError)pairResult.ErrorCode;
-                        retValue = DefaultEncoding.GetString(tempBuffer);
+                        retValue = System.Text.Encoding.UTF8.GetString(tempBuffer);
                         // Strips the zero bytes that fill the rest of the fixed buffer. Without
                         // this they would go into XmlDetail.
                         retValue = retValue.TrimEnd(new char[] { '\0' });
@@ -153,7 +152,7 @@ namespace IntegrationCore
                         System.IO.MemoryStream outMsResult = new System.IO.MemoryStream(tempBuffer);
                         serializer = new XmlSerializer(typeof(ResultDetails));
                         serializer.Serialize(outMsResult, result);
-                        retValue = DefaultEncoding.GetString(tempBuffer);
+                        retValue = System.Text.Encoding.UTF8.GetString(tempBuffer);
                         retValue = retValue.TrimEnd(new char[] { '\0' });
 
                         // fcrError is still None at this point. The sale's real outcome travels
@@ -192,7 +191,7 @@ namespace IntegrationCore
                         System.IO.MemoryStream outMsFR = new System.IO.MemoryStream(tempBuffer);
                         serializer = new XmlSerializer(typeof(FiscalReference));
                         serializer.Serialize(outMsFR, fr);
-                        retValue = DefaultEncoding.GetString(tempBuffer);
+                        retValue = System.Text.Encoding.UTF8.GetString(tempBuffer);
                         retValue = retValue.TrimEnd(new char[] { '\0' });
                         fcrError = FcrError.None;
                         if (retValue.Length < 157)
@@ -208,7 +207,7 @@ namespace IntegrationCore
                         System.IO.MemoryStream outMsZD = new System.IO.MemoryStream(tempBuffer);
                         serializer = new XmlSerializer(typeof(ZDetail));
                         serializer.Serialize(outMsZD, ztResult);
-                        retValue = DefaultEncoding.GetString(tempBuffer);
+                        retValue = System.Text.Encoding.UTF8.GetString(tempBuffer);
                         retValue = retValue.TrimEnd(new char[] { '\0' });
                         // The error code comes from the ZResponse itself, while only its ZBlock is
                         // serialized into the detail.
@@ -251,7 +250,7 @@ namespace IntegrationCore
                             System.IO.MemoryStream outMsSU = new System.IO.MemoryStream(tempBuffer);
                             serializer = new XmlSerializer(typeof(SettingData));
                             serializer.Serialize(outMsSU, settingData);
-                            // Unlike the other cases, this buffer is decoded as UTF-8, and the
+                            // Like the other cases, this buffer is decoded as UTF-8, and the
                             // wrapper below decodes as UTF-8 too.
                             retValue = System.Text.Encoding.UTF8.GetString(tempBuffer);
                             retValue = retValue.TrimEnd(new char[] { '\0' });
@@ -281,7 +280,7 @@ namespace IntegrationCore
             System.IO.MemoryStream outMs = new System.IO.MemoryStream(outBuf);
             XmlSerializer ds = new XmlSerializer(typeof(XmlResponse));
             ds.Serialize(outMs, resp);
-            retValue = defaultEncoding.GetString(outBuf);
+            retValue = System.Text.Encoding.UTF8.GetString(outBuf);
             // Without this trim, the zero padding left in the 8192-byte buffer would be encoded
             // and sent with the reply.
             retValue = retValue.TrimEnd(new char[] { '\0' });
@@ -289,8 +288,7 @@ namespace IntegrationCore
         }
 
         /// <summary>
-        /// Same as PrepareResponse, except the buffer is decoded as UTF-8. Only the
-        /// TrySettingsUpload reply uses it.
+        /// Same as PrepareResponse. Only the TrySettingsUpload reply uses it.
         /// </summary>
         private string PrepareUtf8Response(FcrError fcrError, string strXmlResponse)
         {
