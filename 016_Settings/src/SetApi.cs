@@ -31,7 +31,8 @@ namespace Settings
 
         /// <summary>
         /// Each table is read from its XML file; a missing or unreadable file gives null, and only
-        /// that table is replaced by defaults and written back, so the other files stay untouched.
+        /// that table is replaced by defaults, written back only when its file does not exist, so
+        /// the other files stay untouched.
         /// </summary>
         private SetApi() 
         {
@@ -40,8 +41,8 @@ namespace Settings
             this.prdTable = (ProductTable)Utils.LoadFromXml(PATH_PRD, typeof(ProductTable));
             this.otherSettings = (OtherSettings)Utils.LoadFromXml(PATH_OTH, typeof(OtherSettings));
 
-            // Default VAT groups 1, 2 and 3 with rates 0, 1 and 8, written at once so the next
-            // start loads them from disk.
+            // Default VAT groups 1, 2 and 3 with rates 0, 1 and 8, written at once when the file
+            // is missing so the next start loads them from disk.
             if (this.vatTable == null)
             {
                 this.vatTable = new VatTable();
@@ -49,7 +50,8 @@ namespace Settings
                 this.vatTable.VatGroups.Add(new VatGroup(1, 0));
                 this.vatTable.VatGroups.Add(new VatGroup(2, 1));
                 this.vatTable.VatGroups.Add(new VatGroup(3, 8));
-                Utils.SerializeToXml(PATH_VAT, typeof(VatTable), this.vatTable);
+                if (!File.Exists(PATH_VAT))
+                    Utils.SerializeToXml(PATH_VAT, typeof(VatTable), this.vatTable);
             }
 
             if (this.sectTable == null)
@@ -60,7 +62,8 @@ namespace Settings
                 this.sectTable.Sections.Add(new Section(2, 2, "KISIM 2", 2.35m ));
                 this.sectTable.Sections.Add(new Section(3, 3, "KISIM 3", 3.85m ));
                 this.sectTable.Sections.Add(new Section(4, 4, "KISIM 4", 4.98m ));
-                Utils.SerializeToXml(PATH_SEC, typeof(SectionTable), this.sectTable);
+                if (!File.Exists(PATH_SEC))
+                    Utils.SerializeToXml(PATH_SEC, typeof(SectionTable), this.sectTable);
             }
 
             if (this.prdTable == null)
@@ -68,7 +71,8 @@ namespace Settings
                 this.prdTable = new ProductTable();
                 this.prdTable.Version = "001";
                 this.prdTable.Products.Add(new Product(1, "ELMA", 3, "12345", 12.30m, 256m, true));
-                Utils.SerializeToXml(PATH_PRD, typeof(ProductTable), this.prdTable);
+                if (!File.Exists(PATH_PRD))
+                    Utils.SerializeToXml(PATH_PRD, typeof(ProductTable), this.prdTable);
             }
 
             if (this.otherSettings == null)
@@ -94,7 +98,8 @@ namespace Settings
                 this.otherSettings.OtherPayments.Add(new OtherPayType(1, "BANKAÇEKi"));
                 this.otherSettings.OtherPayments.Add(new OtherPayType(2, "SENET"));
 
-                Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
+                if (!File.Exists(PATH_OTH))
+                    Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
             }
         }
 
@@ -165,8 +170,8 @@ namespace Settings
         }
 
         /// <summary>
-        /// Returns 0 on success and -1 when the list is longer than the limit; version is stored as
-        /// its plain decimal text, so 5 becomes "5", not "005".
+        /// Returns 0 on success and -1 when the list is longer than the limit or the file cannot be
+        /// written; version is stored as its plain decimal text, so 5 becomes "5", not "005".
         /// </summary>
         public int SaveAllProducts(List<Product> products, int version)
         {
@@ -189,9 +194,9 @@ namespace Settings
             }
             if (errorCode == 0)
             {
-                // The result of SerializeToXml is ignored, so a failed write still returns 0 while
+                // The result of SerializeToXml is returned, so a failed write returns -1 while
                 // memory already holds the new list.
-                Utils.SerializeToXml(PATH_PRD, typeof(ProductTable), this.prdTable);
+                errorCode = Utils.SerializeToXml(PATH_PRD, typeof(ProductTable), this.prdTable);
             }
             return errorCode;            
         }
@@ -376,9 +381,8 @@ namespace Settings
 
             for (int i = 0; i < this.prdTable.Products.Count; i++)
             {
-                // Substring match, so a short code may return a product whose longer barcode
-                // merely contains it; a null barcode throws.
-                if (this.prdTable.Products[i].Barcode.Contains(barcode))
+                // Exact match only; a product with a null barcode throws.
+                if (this.prdTable.Products[i].Barcode.Equals(barcode))
                 {
                     product = this.prdTable.Products[i];
                     break;
