@@ -433,10 +433,6 @@ lbl:
             i += valueLen
             Dim len As UShort = 0
 
-            ' The pending list is emptied here, before the device has answered. Entries are not
-            ' kept for a retry.
-            YenibachList()
-
             ' Only tags &HFF8A89 and &HFF8B89 are sent. &HFF8A80 and &HFF8B80 force code &HFFFF,
             ' which ends the loop as a failure. Any other tag is skipped.
             If tag = &HFF8A89 OrElse tag = &HFF8B89 Then
@@ -468,6 +464,9 @@ lbl:
             End If
         Next
 
+        ' The pending list is emptied only after the whole batch was accepted, so failed entries
+        ' are kept for another try.
+        YenibachList()
         _result.Mesaj = $"Toplu {m} yazdırıldı" : _result.Onay = True
         Return _result
     End Function
@@ -991,7 +990,7 @@ lbl:
 
     ''' <summary>
     ''' This decides what to do with a receipt left open. If the device total, pFisTutari and the
-    ''' paid amount are all equal, printing is finished and Mesaj is "0". If nothing is paid, or no
+    ''' paid amount are all equal, printing is finished and Mesaj is "0"; if it cannot be finished, an error. If nothing is paid, or no
     ''' payment has a BKM bank id above 0, the receipt is voided and closed. When a bank payment
     ''' exists it is left untouched and an error is reported.
     ''' </summary>
@@ -1030,7 +1029,9 @@ lbl:
                 ' If pFisTutari is 0, this branch is taken only when the device total and payment
                 ' are both 0.
                 If toplamTutar = pFisTutari AndAlso pFisTutari = OdemeMiktari Then
-                    BitmemisFisVarsaTamamlamaya_calis(kapatilmamisFisNumarasi, _mStTicket)
+                    If BitmemisFisVarsaTamamlamaya_calis(kapatilmamisFisNumarasi, _mStTicket) <> 3 Then
+                        _result.Onay = False : _result.Mesaj = "Fiş tamamlanamadı" : _result.Odemeler = Odeme : Return _result
+                    End If
                     _result.Onay = True : _result.Mesaj = "0" : _result.Odemeler = Odeme : Return _result
                 Else
                     If OdemeMiktari = 0 Then
