@@ -890,10 +890,12 @@ namespace CashRegister.InposM350
 
         public Result<string> _Login()
         {
-            // Up to five login attempts are made. The method returns success, so Init goes on to
-            // KeyLock.
-            Result<string> r = Execute(() => InposExt.Login(timeout), 5);
-            return Result<string>.Success();
+            // Up to five login attempts are made. A register already in a sale counts as logged
+            // in, so the print can close that sale.
+            return Execute(() => {
+                InposExtError login = InposExt.Login(timeout);
+                return login == InposExtError.InposExtErrorSaleAlreadyStarted ? InposExtError.Success : login;
+            }, 5);
         }
         public Result<string> KeyLock()
         {
