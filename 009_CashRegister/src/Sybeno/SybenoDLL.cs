@@ -1412,9 +1412,6 @@ namespace CashRegister.Sybeno
 
 				ushort returndeger = 0;
 
-				// The queue was already copied into sendBuffer, so it is emptied as soon as
-				// sending begins, whatever the outcome.
-				YenibachList();
 				if (subCommand == (uint)eGMPcommand.FISCAL_BUFFER_CMD || subCommand == (uint)eGMPcommand.NETWORK_AWARE_FISCAL_BUFFER_CMD)
 
 				{
@@ -1508,6 +1505,9 @@ namespace CashRegister.Sybeno
 
 
 
+				// The queue is emptied only after the whole batch was accepted, so failed entries
+				// are kept for another try.
+				YenibachList();
 				// m only changes the text, e.g. "Toplu Odeme Sonu yazdırıldı" when EndReceipt
 				// calls with "Odeme Sonu".
 				_result.Message = "Toplu " + m + " yazdırıldı";
@@ -2321,7 +2321,7 @@ namespace CashRegister.Sybeno
 
 									TypeOfPayment = (TypeOfPayment)ts.typeOfPayment,
 
-									BankaId = ts.stBankPayment.bankBkmId
+									BankaId = ts.stBankPayment?.bankBkmId ?? 0
 
 								});
 
@@ -2947,9 +2947,14 @@ namespace CashRegister.Sybeno
 					// with the payments.
 					if (amount == pFisTutari && pFisTutari == p)
 					{
-						// The completion step count is ignored, so "0" is returned even if some
-						// print steps failed.
-						BitmemisFisVarsaTamamlamaya_calis(kapatilmamisFisNumarasi, _mStTicket);
+						// Success is reported only when the finishing step got through MF.
+						if (BitmemisFisVarsaTamamlamaya_calis(kapatilmamisFisNumarasi, _mStTicket) != 3)
+						{
+							_result.IsSuccess = false;
+							_result.Message = "Fiş tamamlanamadı";
+							_result.PayList = odemeler;
+							return _result;
+						}
 						_result.IsSuccess = true;
 						_result.Message = "0";
 						_result.PayList = odemeler;
