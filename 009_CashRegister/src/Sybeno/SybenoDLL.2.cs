@@ -652,10 +652,6 @@ namespace CashRegister.Sybeno
 
                 ushort pntLenCnt = 0;
 
-                // The queue has already been serialized into sendBuffer, so it is emptied on the
-                // first TLV, whatever the device answers later.
-                YenibachList();
-
                 switch (retTag)
                 {
                     case 0xFF8A89:
@@ -703,6 +699,9 @@ namespace CashRegister.Sybeno
                     }
                 }
 
+                // The queue is emptied only after the whole batch was accepted, so failed entries
+                // are kept for another try.
+                YenibachList();
                 _result.Message = "Toplu " + title + " yazdırıldı";
                 _result.IsSuccess = true;
                 return _result;
