@@ -28,6 +28,18 @@ namespace CashRegister.Tests
         }
 
         [Fact]
+        public void Sybeno_card_payment_the_device_refuses_fails_the_sale()
+        {
+            var model = Samples.Model(CashRegisterType.SybenoV2);
+            model.HasBankApp = true;
+            var driver = new Sybeno.SybenoV2(model);
+
+            // The device has no bank payment application, so it refuses the card payment.
+            var failure = Assert.Throws<System.Exception>(() => driver.PrintReceipt(Samples.Receipt(PaymentType.CreditCard)));
+            Assert.Contains("Banka", failure.Message);
+        }
+
+        [Fact]
         public void Profilo_sale_stores_the_z_and_receipt_numbers_the_device_gave()
         {
             var driver = new Profilo.ProfiloS900(Samples.Model(CashRegisterType.Profilo));
