@@ -43,6 +43,20 @@ namespace CashRegister.Tests
         }
 
         [Fact]
+        public void Beko_cash_payment_read_back_keeps_the_change_of_the_receipt()
+        {
+            var receipt = Samples.Receipt();
+            receipt.Payments[0].GivenAmount = 40m;
+
+            // The terminal's cash line (code 1) carries the cash handed over: 60.00 paid plus 40.00 change.
+            var terminal = new List<Beko.PaymentItem> { new Beko.PaymentItem { type = 1, amount = 10000 } };
+            var cash = Assert.Single(Beko.BekoMapper.GetPayments(receipt, terminal));
+
+            Assert.Equal(60m, cash.Amount);
+            Assert.Equal(40m, cash.ChangeAmount);
+        }
+
+        [Fact]
         public void Profilo_item_keeps_vat_and_line_discount()
         {
             var item = Profilo.ProfiloMapper.GetItem(Samples.Receipt().Items[1], Samples.Model(CashRegisterType.Profilo));
