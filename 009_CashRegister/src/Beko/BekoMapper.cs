@@ -76,18 +76,18 @@ namespace CashRegister.Beko
                     // items share a line only when both parts match.
                     var name = "KDV % " + ((int)item.Vat).ToString() + " K" + item.DepId;
 
-                    var beko = items.FirstOrDefault(i => i.name == name);
-                    if (beko != null)
+                    var groupLine = items.FirstOrDefault(i => i.name == name);
+                    if (groupLine != null)
                     {
                         // Grouped lines sum item.Total rather than Price times Quantity: totals of
                         // 10.00 and 5.50 in the same group become one line with price 1550.
-                        beko.price += (int)(Math.Round(item.Total, 2) * 100);
+                        groupLine.price += (int)(Math.Round(item.Total, 2) * 100);
                     }
                     else
                     {
                         // The grouped line stands for one unit (quantity 1000), so its price is
                         // the whole group total. Its barcode is left empty.
-                        var beko1 = new Item
+                        var newGroupLine = new Item
                         {
                             barcode = "",
                             name = name,
@@ -98,7 +98,7 @@ namespace CashRegister.Beko
                             unit = item.Unit,
                             quantity = 1000
                         };
-                        items.Add(beko1);
+                        items.Add(newGroupLine);
                     }
 
                 }
@@ -112,7 +112,7 @@ namespace CashRegister.Beko
                     // Unit price and quantity are sent separately: Price 12.34 with Quantity 1.5
                     // gives price 1234 and quantity 1500. taxPercent is the integer part of Vat
                     // times 100, e.g. 18 gives 1800.
-                    var beko = new Item
+                    var line = new Item
                     {
                         barcode = item.Barcode,
                         name = item.Name,
@@ -123,7 +123,7 @@ namespace CashRegister.Beko
                         unit = item.Unit,
                         quantity = (int)(Math.Round(item.Quantity, 3) * 1000)
                     };
-                    items.Add(beko);
+                    items.Add(line);
                 }
             }
 
