@@ -1661,8 +1661,8 @@ namespace CashRegister.Sybeno
                     this.ZNumber = _mStTicket.ZNo;
                     this.ReceiptNumber = _mStTicket.FNo;
                     List<Pay> pays = new List<Pay>();
-                    var fisTutatl = _mStTicket.TotalReceiptPayment;
-                    var fareniceFisTutari = _mStTicket.TotalReceiptAmount;
+                    var odenenTutar = _mStTicket.TotalReceiptPayment;
+                    var fisTutari = _mStTicket.TotalReceiptAmount;
                     // A payment counts as a bank payment only when its bankBkmId is above zero.
                     var bankaTahsilat = false;
 
@@ -1698,8 +1698,8 @@ namespace CashRegister.Sybeno
 
                     // Amounts are compared exactly in the device's units; any difference falls
                     // through to the branches below.
-                    if (fareniceFisTutari == pFisTutari &&
-                        pFisTutari == fisTutatl)
+                    if (fisTutari == pFisTutari &&
+                        pFisTutari == odenenTutar)
                     {
                         // Success is reported only when the finishing step got through MF.
                         if (BitmemisFisVarsaTamamlamaya_calis(kapatilmamisFisNumarasi, _mStTicket) != 3)
@@ -1715,7 +1715,7 @@ namespace CashRegister.Sybeno
                         _result.PayList = pays;
                         return _result;
                     }
-                    else if (fisTutatl == 0)
+                    else if (odenenTutar == 0)
                     {
                         //İptal et 
                         _result = FisIptal(kapatilmamisFisNumarasi);
