@@ -445,22 +445,19 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
         // An empty list fails with PaymentNotFound, after the status has already been set to
         // Payment.
         if (receipt.Payments.Count == 0) {
-            var result = Result<string>.Fail(Constants.PaymentNotFound);
-            return result;
+            return Result<string>.Fail(Constants.PaymentNotFound);
         }
         foreach (var item in receipt.Payments) {
             // Credit card and food card payments fail before any device call when the register has
             // no bank or food card application.
             if (item.PaymentType == PaymentType.CreditCard && !cashRegister.HasBankApp) {
                 if (!cashRegister.HasBankApp) {
-                    var result = Result<string>.Fail(Constants.HasNotBankApp);
-                    return result;
+                    return Result<string>.Fail(Constants.HasNotBankApp);
                 }
             }
             if (item.PaymentType == PaymentType.FoodCard && !cashRegister.HasFoodCardApp) {
                 if (!cashRegister.HasFoodCardApp) {
-                    var result = Result<string>.Fail(Constants.HasNotFoodCardApp);
-                    return result;
+                    return Result<string>.Fail(Constants.HasNotFoodCardApp);
                 }
             }
             Result<string> r = null;
@@ -481,8 +478,7 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
                 break;
             case PaymentType.CreditCard:
                 if (!cashRegister.HasBankApp) {
-                    var result = Result<string>.Fail(Constants.HasNotBankApp);
-                    return result;
+                    return Result<string>.Fail(Constants.HasNotBankApp);
                 }
                 // With BankaAQYolla, the bank id and installment count are sent; otherwise only
                 // the installment count is.
@@ -536,8 +532,7 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
                 break;
             case PaymentType.FoodCard:
                 if (!cashRegister.HasFoodCardApp) {
-                    var result = Result<string>.Fail(Constants.HasNotFoodCardApp);
-                    return result;
+                    return Result<string>.Fail(Constants.HasNotFoodCardApp);
                 }
                 // FoodCard and ExternalFoodCard both send the amount with the bank id to FoodCard.
                 r = Execute(() => _cashRegister.FoodCard(item.Amount.ExToCash(), (ushort)item.BankId));
@@ -547,8 +542,7 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
                 break;
             case PaymentType.ExternalFoodCard:
                 if (!cashRegister.HasFoodCardApp) {
-                    var result = Result<string>.Fail(Constants.HasNotFoodCardApp);
-                    return result;
+                    return Result<string>.Fail(Constants.HasNotFoodCardApp);
                 }
                 r = Execute(() => _cashRegister.FoodCard(item.Amount.ExToCash(), (ushort)item.BankId));
                 if (!(r.Successful && !r.IsFail)) {
@@ -558,12 +552,10 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
             default:
                 // Any other payment type fails with PaynemtTypeNotSupported filled in with the
                 // type name.
-                var result2 = Result<string>.Fail(string.Format(Constants.PaynemtTypeNotSupported, item.PaymentType.ToString()));
-                return result2;
+                return Result<string>.Fail(string.Format(Constants.PaynemtTypeNotSupported, item.PaymentType.ToString()));
             }
         }
-        var result1 = Result<string>.Success();
-        return result1;
+        return Result<string>.Success();
     }
     /// <summary>
     /// Calls func up to tryCount times and stops at the first success; every call in this class
