@@ -3,7 +3,6 @@ namespace CashRegister.Profilo
     using System.Collections.Generic;
     using System.Linq;
     using Edata.Floppy.DataModel;
-    using Extensions;
 
     public static class ProfiloMapper
     {
@@ -11,17 +10,13 @@ namespace CashRegister.Profilo
 
         /// <summary>
         /// Maps one receipt line to the register's sale entry. A zero Total gives null, so callers
-        /// must skip nulls. The caller's item.Barcode may be rewritten.
+        /// must skip nulls.
         /// </summary>
         public static SoldItemEntry GetItem(ReceiptItem item, CashRegisterModel cashRegister)
         {
             if (item.Total == 0) return null;
-            long barcodeNumber = 0;
-            // TryParse leaves barcodeNumber at 0 for empty or non-numeric text, so those barcodes
-            // and a literal zero all get a check digit added.
-            long.TryParse(item.Barcode, out barcodeNumber);
-            if (barcodeNumber == 0)
-                item.Barcode = item.Barcode.SetCheckDigitBarkod();
+            // The barcode goes as the point of sale gives it: a numeric one already ends in its
+            // check digit, and a non-numeric or empty one has none.
             string barcode = item.Barcode;
             // Every line uses the same PLU id 999999, and name, price and department travel with
             // the line. The price limit comes from the register, not the item.
