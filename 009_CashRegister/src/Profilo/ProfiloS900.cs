@@ -33,8 +33,7 @@ namespace CashRegister.Profilo
     public class ProfiloS900: ACashRegister, ICashRegister, ICashRegisterPrivate
     {
         /// <summary>
-        /// Device handle, created anew by every _Pair call. CashDrawerOpen and BankReport use it
-        /// without checking isInit, so Init must have run before them.
+        /// Device handle, created anew by every _Pair call.
         /// </summary>
         private Floppy kasa = null;
         /// <summary>
@@ -318,11 +317,16 @@ namespace CashRegister.Profilo
             return Result<string>.Success();
         }
         /// <summary>
-        /// Works without initialisation or login checks and maps the device's boolean straight to a
-        /// Result.
+        /// Initialises first when needed and maps the device's boolean straight to a Result.
         /// </summary>
         public Result<string> CashDrawerOpen()
         {
+            if (!isInit)
+            {
+                var resultInit = InitLogin();
+                if (!resultInit.Successful)
+                    return Result<string>.Fail(resultInit.Message);
+            }
             var result = kasa.bOpenCashDrawer();
             return Result<string>.Instance(result);
         }
@@ -445,11 +449,17 @@ namespace CashRegister.Profilo
                 return Result<string>.Fail("ZReportNumberBetween-bEnterZScreen\n" + GetMessage());
         }
         /// <summary>
-        /// Runs the bank end-of-day through the device after entering the sales screen. That step
-        /// needs kasa but does not run InitLogin, and the per-bank responses are discarded.
+        /// Runs the bank end-of-day through the device after entering the sales screen, initialising
+        /// first when needed. The per-bank responses are discarded.
         /// </summary>
         public Result<string> BankReport()
         {
+            if (!isInit)
+            {
+                var resultInit = InitLogin();
+                if (!resultInit.Successful)
+                    return Result<string>.Fail(resultInit.Message);
+            }
             if (_SetModeSale().Successful)
             {
                 if (kasa.bStartEndofDay(0, out List<PosEndOfDayInformationEntry> response
