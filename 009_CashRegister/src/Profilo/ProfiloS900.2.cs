@@ -22,6 +22,9 @@ namespace CashRegister.Profilo
 
         bool isInit;
         ReceiptStatus receiptStatus;
+        // True while GetMessage is pairing again, so a nested GetMessage does not start another
+        // pairing.
+        bool rePairRunning;
 
         public ProfiloS900(CashRegisterModel cashRegister) : base(cashRegister) {}
 
@@ -457,10 +460,18 @@ namespace CashRegister.Profilo
             // again, and replaces the device text with a retry prompt. The operation that failed
             // is not repeated. Call this straight after the failing kasa call, because it reads
             // the last response.
-            if (kasa.xLastRESPONSE_CODE == ResponseMessage.RESPONSE_CODE.COMMAND_NOT_ACCEPTABLE_BECAUSE_NEW_PAIR)
+            if (kasa.xLastRESPONSE_CODE == ResponseMessage.RESPONSE_CODE.COMMAND_NOT_ACCEPTABLE_BECAUSE_NEW_PAIR && !rePairRunning)
             {
                 isInit = false;
-                InitLogin();
+                rePairRunning = true;
+                try
+                {
+                    InitLogin();
+                }
+                finally
+                {
+                    rePairRunning = false;
+                }
                 guvenlikKapakMesaj = "Kasa ile yeniden eşleşilmesi gerekti \nYeniden Deneyiniz";
             }
             return guvenlikKapakMesaj;
