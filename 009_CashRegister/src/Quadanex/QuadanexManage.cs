@@ -804,7 +804,11 @@ namespace CashRegister.Quadanex
             bool result = false;
             if (!DLL.isValidCommunicator())
             {
+                // The reconnect and login send their own commands through _tranPrms, so the
+                // request the caller had prepared is kept aside and put back afterwards.
+                var callerPrms = _tranPrms;
                 var connect = _connect();
+                _tranPrms = callerPrms;
                 if(!connect.Successful)
                 {
                     return connect;
