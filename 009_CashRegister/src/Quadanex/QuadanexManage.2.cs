@@ -441,8 +441,10 @@ namespace CashRegister.Quadanex
 
             try
             {
-                // Any existing link is closed first, so each call starts from a fresh connection.
+                // Any existing link is closed first, so each call starts from a fresh connection,
+                // which needs a new login.
                 DLL.CloseComm();
+                login = null;
                 // A target containing "COM" is treated as a serial port. Anything else is treated
                 // as a TCP address, with the port parsed and 0 used when parsing fails.
                 if (cashRegister.Ip.Contains("COM"))
