@@ -442,13 +442,13 @@ namespace CashRegister.Pelnovan507
         }
 
         /// <summary>
-        /// Needs AddedPayments to be non-null. Each OnlinePayment's GivenAmount is overwritten in
+        /// A null AddedPayments gives an empty list. Each OnlinePayment's GivenAmount is overwritten in
         /// place, so the returned objects are shared with AddedPayments.
         /// </summary>
         public List<OnlinePayment> GetOnlinePayment()
         {
             List<OnlinePayment> payments = new List<OnlinePayment>();
-            foreach (var pay in AddedPayments)
+            foreach (var pay in AddedPayments ?? new List<AddedPayment>())
             {
                 if (pay.OnlinePayment != null)
                 {
