@@ -125,13 +125,13 @@ namespace CashRegister.Profilo
                    , out int documentState
                    , out int receiptType
                    , out string documentID
+                   , out int cardBankId
+                   , out int actionCode
+                   , out string receiptContent
+                   , out int selectedPosNumber
                    , out int zNumber
                    , out int receiptNumber
-                   , out string receiptContent
-                   , out int receiptSubNumberToday
-                   , out int year
-                   , out int month
-                   , out int day
+                   , out int orderNoInReceipt
                    , out double totalReceiptAmount
                    , out double forGibLloydRegistirationMoneyVat
                    , out double diiigerLloydRegistirationMoneyVat
@@ -575,13 +575,13 @@ namespace CashRegister.Profilo
                 , out int documentState
                 , out int receiptType
                 , out string documentID
+                , out int cardBankId
+                , out int actionCode
+                , out string receiptContent
+                , out int selectedPosNumber
                 , out int zNumber
                 , out int receiptNumber
-                , out string receiptContent
-                , out int receiptSubNumberToday
-                , out int year
-                , out int month
-                , out int day
+                , out int orderNoInReceipt
                 , out double totalReceiptAmount
                 , out double forGibLloydRegistirationMoneyVat
                 , out double diiigerLloydRegistirationMoneyVat
@@ -613,8 +613,8 @@ namespace CashRegister.Profilo
                         msgCounter++;
                         continue;
                     }
-                    receipt.ZNumber = year;
-                    receipt.ReceiptNumber = month;
+                    receipt.ZNumber = zNumber;
+                    receipt.ReceiptNumber = receiptNumber;
                     if (paymentItemEntries.Count > 0)
                     {
                         if (receipt.Total == payedTotal)
