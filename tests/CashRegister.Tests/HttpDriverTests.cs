@@ -72,6 +72,23 @@ namespace CashRegister.Tests
         }
 
         [Fact]
+        public void Pelnovan_refund_reports_the_device_error_when_the_sale_is_not_found()
+        {
+            using (var server = new LocalServer((method, path, body) =>
+                path == "/Pairing" ? "{\"HasError\":false}" : "{\"HasError\":true,\"Message\":\"yok\"}", https: true))
+            {
+                var receipt = Samples.Receipt();
+                receipt.ReceiptType = ReceiptType.Expense;
+                receipt.OldOrderId = "S-9";
+                var result = new Pelnovan507.Pelnovan(Samples.Model(CashRegisterType.Pelnovan, "127.0.0.1", server.Port)).PrintReceipt(receipt);
+
+                Assert.False(result.Successful);
+                Assert.Contains("yok", result.Message);
+                Assert.DoesNotContain(server.Requests, r => r.StartsWith("POST /PartialReturn "));
+            }
+        }
+
+        [Fact]
         public void Beko_posts_the_basket_and_takes_the_sale_numbers_and_payments_from_it()
         {
             using (var server = new LocalServer((method, path, body) =>

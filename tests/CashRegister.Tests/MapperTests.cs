@@ -19,6 +19,18 @@ namespace CashRegister.Tests
         }
 
         [Fact]
+        public void Pelnovan_reads_a_card_payment_with_an_acquirer_back_once()
+        {
+            var receipt = Samples.Receipt(PaymentType.ExternalCreditCard);
+            var result = new Pelnovan507.SaleResult { Data = new Pelnovan507.SaleComplate { AddedPayments = new List<Pelnovan507.AddedPayment> {
+                new Pelnovan507.AddedPayment { PaymentAmount = 60m, StatusId = 2, PaymentMediatorId = 9,
+                    OnlinePayment = new Pelnovan507.OnlinePayment { TransactionNo = "T1", AcquirerId = "62" } } } } };
+
+            var payment = Assert.Single(Pelnovan507.PelnovanMapper.GetPayment(receipt, result));
+            Assert.Equal(60m, payment.Amount);
+        }
+
+        [Fact]
         public void Beko_basket_carries_cents_vat_hundredths_and_both_discounts()
         {
             var basket = Beko.BekoMapper.MapCloud(Samples.Receipt(subDiscount: 5m));
@@ -65,6 +77,14 @@ namespace CashRegister.Tests
             Assert.Equal(10d, item.decDiscountAmount);
             Assert.Equal(2, item.iDepartmentId);
             Assert.Null(Profilo.ProfiloMapper.GetItem(new ReceiptItem { Name = "x", Quantity = 1 }, Samples.Model(CashRegisterType.Profilo)));
+        }
+
+        [Fact]
+        public void Profilo_item_keeps_a_barcode_that_is_not_a_number()
+        {
+            var item = Profilo.ProfiloMapper.GetItem(new ReceiptItem { Name = "Simit", Barcode = "SMT-1", Quantity = 1, Total = 5m, Vat = 10, DepId = 1 }, Samples.Model(CashRegisterType.Profilo));
+
+            Assert.Equal("SMT-1", item.strBarcode);
         }
 
         [Fact]

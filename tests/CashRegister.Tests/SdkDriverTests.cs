@@ -56,5 +56,13 @@ namespace CashRegister.Tests
             Assert.Equal(1, second.ZNumber);
             Assert.Equal(2, second.ReceiptNumber);
         }
+
+        [Fact]
+        public void Profilo_opens_the_drawer_before_any_sale()
+        {
+            var result = new Profilo.ProfiloS900(Samples.Model(CashRegisterType.Profilo)).CashDrawerOpen();
+
+            Assert.True(result.Successful, result.Message);
+        }
     }
 }
