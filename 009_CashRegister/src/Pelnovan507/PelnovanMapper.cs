@@ -426,12 +426,12 @@ namespace CashRegister.Pelnovan507
 
                     // A cash payment matches the receipt by type and amount only. The change
                     // amount is set after the lookup, so it does not take part in matching.
-                    var xdPayment = receipt.Payments.FirstOrDefault(x =>
+                    var receiptPayment = receipt.Payments.FirstOrDefault(x =>
                         x.PaymentType == payment.PaymentType && x.Amount == payment.Amount);
-                    if (xdPayment != null)
+                    if (receiptPayment != null)
                     {
-                        payment.ReferansId = xdPayment.ReferansId;
-                        payment.ReferansName = xdPayment.ReferansName;
+                        payment.ReferansId = receiptPayment.ReferansId;
+                        payment.ReferansName = receiptPayment.ReferansName;
                     }
 
                     payment.ChangeAmount = item.CashPayment?.ChangeAmount ?? 0;
@@ -453,21 +453,21 @@ namespace CashRegister.Pelnovan507
 
                     payments.Add(payment);
 
-                    var xdPayment = receipt.Payments.FirstOrDefault(x =>
+                    var receiptPayment = receipt.Payments.FirstOrDefault(x =>
                         x.PaymentType == payment.PaymentType && x.Amount == payment.Amount && x.BankId == bankId);
 
-                    if (xdPayment == null)
+                    if (receiptPayment == null)
                     {
                         // If no External line matches that bank, an ExternalFoodCard line of the
                         // same amount is used instead.
-                        xdPayment = receipt.Payments.FirstOrDefault(x =>
+                        receiptPayment = receipt.Payments.FirstOrDefault(x =>
                             x.PaymentType == PaymentType.ExternalFoodCard && x.Amount == payment.Amount );
                     }
 
-                    if (xdPayment != null)
+                    if (receiptPayment != null)
                     {
-                        payment.ReferansId = xdPayment.ReferansId;
-                        payment.ReferansName = xdPayment.ReferansName;
+                        payment.ReferansId = receiptPayment.ReferansId;
+                        payment.ReferansName = receiptPayment.ReferansName;
                     }
                 }
                 else
@@ -495,13 +495,13 @@ namespace CashRegister.Pelnovan507
 
                             payments.Add(payment);
 
-                            var xdPayment = receipt.Payments.FirstOrDefault(x =>
+                            var receiptPayment = receipt.Payments.FirstOrDefault(x =>
                                 x.PaymentType == payment.PaymentType && x.Amount == payment.Amount);
 
-                            if (xdPayment != null)
+                            if (receiptPayment != null)
                             {
-                                payment.ReferansId = xdPayment.ReferansId;
-                                payment.ReferansName = xdPayment.ReferansName;
+                                payment.ReferansId = receiptPayment.ReferansId;
+                                payment.ReferansName = receiptPayment.ReferansName;
                             }
 
                             continue;
@@ -519,13 +519,13 @@ namespace CashRegister.Pelnovan507
 
                             payments.Add(payment);
 
-                            var xdPayment = receipt.Payments.FirstOrDefault(x =>
+                            var receiptPayment = receipt.Payments.FirstOrDefault(x =>
                                 x.PaymentType == payment.PaymentType && x.Amount == payment.Amount);
 
-                            if (xdPayment != null)
+                            if (receiptPayment != null)
                             {
-                                payment.ReferansId = xdPayment.ReferansId;
-                                payment.ReferansName = xdPayment.ReferansName;
+                                payment.ReferansId = receiptPayment.ReferansId;
+                                payment.ReferansName = receiptPayment.ReferansName;
                             }
 
                             continue;
@@ -545,20 +545,20 @@ namespace CashRegister.Pelnovan507
 
                             payments.Add(payment);
 
-                            var xdPayment = receipt.Payments.FirstOrDefault(x =>
+                            var receiptPayment = receipt.Payments.FirstOrDefault(x =>
                                 x.PaymentType == payment.PaymentType && x.Amount == payment.Amount &&
                                 x.BankId == item.PaymentMediatorId);
 
-                            if (xdPayment == null)
+                            if (receiptPayment == null)
                             {
-                                xdPayment = receipt.Payments.FirstOrDefault(x =>
+                                receiptPayment = receipt.Payments.FirstOrDefault(x =>
                                     x.PaymentType == PaymentType.ExternalFoodCard && x.Amount == payment.Amount);
                             }
 
-                            if (xdPayment != null)
+                            if (receiptPayment != null)
                             {
-                                payment.ReferansId = xdPayment.ReferansId;
-                                payment.ReferansName = xdPayment.ReferansName;
+                                payment.ReferansId = receiptPayment.ReferansId;
+                                payment.ReferansName = receiptPayment.ReferansName;
                             }
 
                             continue;
@@ -578,17 +578,17 @@ namespace CashRegister.Pelnovan507
 
                         // ExternalCreditCard lines are tried first, then CreditCard lines of the
                         // same amount.
-                        var xdPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.ExternalCreditCard && x.Amount == payment.Amount);
+                        var receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.ExternalCreditCard && x.Amount == payment.Amount);
 
-                        if (xdPayment == null)
+                        if (receiptPayment == null)
                         {
-                            xdPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.CreditCard && x.Amount == payment.Amount);
+                            receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.CreditCard && x.Amount == payment.Amount);
                         }
 
-                        if (xdPayment != null)
+                        if (receiptPayment != null)
                         {
-                            payment.ReferansId = xdPayment.ReferansId;
-                            payment.ReferansName = xdPayment.ReferansName;
+                            payment.ReferansId = receiptPayment.ReferansId;
+                            payment.ReferansName = receiptPayment.ReferansName;
                         }
                     }
                     else if (item.PaymentMediatorId == 10)
@@ -600,18 +600,18 @@ namespace CashRegister.Pelnovan507
                         };
 
                         payments.Add(payment);
-                        var xdPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.ExternalFoodCard && x.Amount == payment.Amount);
+                        var receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.ExternalFoodCard && x.Amount == payment.Amount);
 
-                        if (xdPayment == null) // erpde dış yemek kartı yoksa yedke kartı olarak eşleştir
+                        if (receiptPayment == null) // erpde dış yemek kartı yoksa yedke kartı olarak eşleştir
                         {
-                            xdPayment = receipt.Payments.FirstOrDefault(x =>
+                            receiptPayment = receipt.Payments.FirstOrDefault(x =>
                                 x.PaymentType == PaymentType.FoodCard && x.Amount == payment.Amount);
                         }
 
-                        if (xdPayment != null)
+                        if (receiptPayment != null)
                         {
-                            payment.ReferansId = xdPayment.ReferansId;
-                            payment.ReferansName = xdPayment.ReferansName;
+                            payment.ReferansId = receiptPayment.ReferansId;
+                            payment.ReferansName = receiptPayment.ReferansName;
                         }
                     }
                     else if (item.PaymentMediatorId == 29)
