@@ -458,18 +458,14 @@ namespace CashRegister.Pelnovan507
 
         private Result<string> _sale()
         {
-            Result<string> _rs;
             var jsonString = JsonConvert.SerializeObject(new { TransactionHandle = getTransactionHandle(1), Sale = sale }, new JsonSerializerSettings() { NullValueHandling = NullValueHandling.Ignore });
-            _rs = Execute("/CompleteSale", jsonString);
-            return _rs;
+            return Execute("/CompleteSale", jsonString);
         }
 
         private Result<string> _externalPay(PelnovanExternalPay.Sale sale)
         {
-            Result<string> _rs;
             var jsonString = JsonConvert.SerializeObject(new { TransactionHandle = getTransactionHandle(1), Sale = sale }, new JsonSerializerSettings() { NullValueHandling = NullValueHandling.Ignore });
-            _rs = Execute("/CurrentSale", jsonString);
-            return _rs;
+            return Execute("/CurrentSale", jsonString);
         }
 
         private void setSaleInfo(ReceiptModel receipt, SaleResult saleResult)
@@ -507,9 +503,9 @@ namespace CashRegister.Pelnovan507
                 {
                     httpClient.BaseAddress = new Uri(RouteAddresses.FlutterBaseAddress);
                     StringContent contents = new StringContent(data, Encoding.UTF8, "application/json");
-                    HttpResponseMessage resalt = httpClient.PostAsync(prefix, contents).Result;
-                    string resData = resalt.Content.ReadAsStringAsync().Result;
-                    if (resalt.StatusCode != HttpStatusCode.OK)
+                    HttpResponseMessage response = httpClient.PostAsync(prefix, contents).Result;
+                    string resData = response.Content.ReadAsStringAsync().Result;
+                    if (response.StatusCode != HttpStatusCode.OK)
                     {
                         _rs = Result<string>.Fail("_EndReceipt-\n" + resData);
                     }
