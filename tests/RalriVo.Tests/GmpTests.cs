@@ -37,6 +37,19 @@ public class GmpTests
     }
 
     [Fact]
+    public void InvoiceSale_PackedFrame_ReadsBackTheInvoiceDate()
+    {
+        var sale = new OKCSalesInfo { SalesType = SalesTYPE.Fatura };
+        sale.InvoiceInfo = new OKCInvoiceInfo { InvoiceNo = "A1", InvoiceDate = new System.DateTime(2021, 3, 5), VKNo = "1234567890" };
+
+        LocalErrors parse;
+        var request = new PaymentRequest { Message = SendAndRead(GMPPacker.GetSales(sale, null), out parse) };
+
+        Assert.Equal(LocalErrors.ER_SUCCESS, parse);
+        Assert.Equal(new System.DateTime(2021, 3, 5), request.InvoiceDate);
+    }
+
+    [Fact]
     public void Reply_WithDeviceErrorCode_IsAnError()
     {
         var reply = new GMP_Message { MesageType = MessageTypes.MT_EXTInitMessage };
