@@ -12,11 +12,10 @@ namespace RalriVo.TLVV
     {
         internal static GMP_Message GetEco(List<TLV> fields)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.MesageType = MessageTypes.MT_INTEcho;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.HasTPDU = false;
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.MesageType = MessageTypes.MT_INTEcho;
             GMP.AddStandartFields();
             GMP.AddFields(fields);
             return GMP;
@@ -24,11 +23,10 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetEco(byte[] kcv, string extSerialNo, string extDriverVersion)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.MesageType = MessageTypes.MT_EXTEcho;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.HasTPDU = false;
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.MesageType = MessageTypes.MT_EXTEcho;
             GMP.AddStandartFields();
             // Pairing fields are sent only when a KCV of exactly LEN_KCV_Close bytes is present;
             // otherwise a bare echo goes out.
@@ -43,11 +41,10 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetUnique(int nDeviceIndex, byte[] kcv, string extSerialNo, string extDriverVersion, int adisyonid)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.MesageType = MessageTypes.MT_INTGetUniqueNo;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.HasTPDU = false;
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.MesageType = MessageTypes.MT_INTGetUniqueNo;
             // Unlike GetEco, the KCV is added here without a length or null check. The device
             // index is 1 BCD byte, so only 0 to 99 fit, and the sale id is 4 BCD bytes (8 digits).
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCEX_KCV, kcv, GMP3Const.LEN_KCV_Close).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_DriverVersion, HexUtil.GetBytes(extDriverVersion), Math.Min(extDriverVersion.Length, GMP3Const.MAXLEN_DriverVers)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevSeriNo, HexUtil.GetBytes(extSerialNo), GMP3Const.LEN_VendorSerial).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_DeviceIndex, HexUtil.IntToBcd(nDeviceIndex, 1), 1).TAGAdd(TLV_MSGFIELDS.MF_ESSaleID, HexUtil.IntToBcd(adisyonid, 4), 4);
@@ -56,11 +53,10 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetUniqueStatus(int nUniqueId, int nDeviceIndex, string extSerialNo, string extDriverVersion)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.MesageType = MessageTypes.MT_INTGetUniqueNoStatus;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.HasTPDU = false;
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.MesageType = MessageTypes.MT_INTGetUniqueNoStatus;
             // The unique id is written as a 4-byte binary int, not BCD, matching the UniqueID tag
             // in GetSales.
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_ESUniqueID, HexUtil.Int2byte(nUniqueId), 4).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_DriverVersion, HexUtil.GetBytes(extDriverVersion), Math.Min(extDriverVersion.Length, GMP3Const.MAXLEN_DriverVers)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevSeriNo, HexUtil.GetBytes(extSerialNo), GMP3Const.LEN_VendorSerial).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_DeviceIndex, HexUtil.IntToBcd(nDeviceIndex, 1), 1);
@@ -69,11 +65,10 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetEndDay(int nEndDayType, List<TLV> fields)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.MesageType = MessageTypes.MT_INTEndDay;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.HasTPDU = false;
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.MesageType = MessageTypes.MT_INTEndDay;
             // The end-of-day type travels in the AppIsSilent tag as 1 BCD byte.
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCAppIsSilent, HexUtil.IntToBcd(nEndDayType, 1), 1);
             GMP.AddFields(fields);
@@ -82,11 +77,10 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetOpenMenu()
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.MesageType = MessageTypes.MT_INTOpenMenuUser;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.HasTPDU = false;
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.MesageType = MessageTypes.MT_INTOpenMenuUser;
             GMP.AddStandartFields();
             return GMP;
         }
@@ -96,11 +90,10 @@ namespace RalriVo.TLVV
             // The buffer holds 16 bytes: batch 3, STAN 3, acquirer id 2, auth code 7. That is 15
             // bytes used, so Offset ends at 15.
             ArrHelp help = new ArrHelp(0x10);
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.MesageType = MessageTypes.MT_INTCancel;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.HasTPDU = false;
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.MesageType = MessageTypes.MT_INTCancel;
             GMP.AddStandartFields();
             // The Z and receipt reference is sent only when both numbers are positive. Bank data
             // is sent only when both batch and STAN are positive; either, both or neither may be
@@ -125,12 +118,11 @@ namespace RalriVo.TLVV
         internal static GMP_Message GetSales(OKCSalesInfo salesInfo, List<TLV> fields)
         {
             byte[] productBytes = salesInfo.Products.GetByte();
-            GMP_Message gMP_Message = new GMP_Message();
+            GMP_Message GMP = new GMP_Message();
             byte[] salesTypeBytes = new byte[] { (byte) salesInfo.SalesType };
-            gMP_Message.HasTPDU = false;
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.MesageType = MessageTypes.MT_INTOKCSales;
-            GMP_Message GMP = gMP_Message;
+            GMP.HasTPDU = false;
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.MesageType = MessageTypes.MT_INTOKCSales;
             // Money goes out as whole hundredths in 6 BCD bytes; 12.345 becomes 1234 because the
             // int cast truncates instead of rounding. The product count is cast to one byte, so
             // counts above 255 wrap.
@@ -216,30 +208,27 @@ namespace RalriVo.TLVV
             {
                 GMP.TAGAdd(TLV_MSGFIELDS.MF_OKCProductDesc, extByte, extByte.Length);
             }
-            // Caller fields go last, after every standard and sale tag. This is the same object as
-            // GMP.
-            gMP_Message.AddFields(fields);
-            return gMP_Message;
+            // Caller fields go last, after every standard and sale tag.
+            GMP.AddFields(fields);
+            return GMP;
         }
 
         internal static GMP_Message GetOKCStatus(int procType)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTOKCMHState;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTOKCMHState;
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCEX_OprType, HexUtil.IntToBcd(procType, 1), 1);
             return GMP;
         }
 
         internal static GMP_Message GetCompleteLastProc()
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTComleteLastOpr;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTComleteLastOpr;
             GMP.AddStandartFields();
             return GMP;
         }
@@ -250,22 +239,20 @@ namespace RalriVo.TLVV
             // the truncating int casts in GetSales. Amounts above about 21.4 million overflow and
             // throw.
             int num = Convert.ToInt32((decimal) (amount * 100M));
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTPrntCustDisplay;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTPrntCustDisplay;
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCCustLCDData, HexUtil.IntToBcd(num, 4), 4);
             return GMP;
         }
 
         internal static GMP_Message GetPrintZXRep(bool isXrep, List<TLV> fields)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTTakeZOrxRep;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTTakeZOrxRep;
             // Report type 1 is an X report and 0 is a Z report.
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCReportType, HexUtil.IntToBcd(isXrep ? 1 : 0, 1), 1);
             GMP.AddFields(fields);
@@ -281,12 +268,11 @@ namespace RalriVo.TLVV
         internal static GMP_Message GetPrintInfReceipt(InfReceiptType infType, decimal dAmount, string printData, HeaderPrnFmt headerFormat, int nHeaderLogoNumber)
         {
             int num = Convert.ToInt32((decimal) (dAmount * 100M));
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTPrntInfReceipt;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTPrntInfReceipt;
             byte[] printBytes = HexUtil.TREncoding.GetBytes(printData);
-            GMP_Message GMP = gMP_Message;
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCINFRecpData, printBytes, printBytes.Length).TAGAdd(TLV_MSGFIELDS.MF_OKCInfRecpType, new byte[] { (byte) ((int) infType & 0xff) }, 1).TAGAdd(TLV_MSGFIELDS.MF_OKCAmount, HexUtil.IntToBcd(num, 6), 6);
             if (headerFormat != HeaderPrnFmt.Normal)
             {
@@ -301,11 +287,10 @@ namespace RalriVo.TLVV
         public static GMP_Message GetPrintInfReceipt(InfReceiptType infType, decimal dAmount)
         {
             int num = Convert.ToInt32((decimal) (dAmount * 100M));
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTPrntInfReceipt;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTPrntInfReceipt;
             // A single 0x23 byte stands in as the print data when no text is given.
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCINFRecpData, new byte[] { 0x23 }, 1).TAGAdd(TLV_MSGFIELDS.MF_OKCInfRecpType, new byte[] { (byte) ((int) infType & 0xff) }, 1).TAGAdd(TLV_MSGFIELDS.MF_OKCAmount, HexUtil.IntToBcd(num, 6), 6);
             return GMP;
@@ -313,22 +298,20 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetLastZRep()
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTGetLastZRep;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTGetLastZRep;
             GMP.AddStandartFields();
             return GMP;
         }
 
         internal static GMP_Message GetZReportWithZNo(int nZNo)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTZRepWithZNo;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTZRepWithZNo;
             // Here the Z number takes 4 BCD bytes, while cancel and copy receipt use 2.
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCZNo, HexUtil.IntToBcd(nZNo, 4), 4);
             return GMP;
@@ -336,11 +319,10 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetFirmInfoMessage()
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTGetFirmInfo;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTGetFirmInfo;
             GMP.AddStandartFields();
             return GMP;
         }
@@ -352,11 +334,10 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetAPPList(bool onlyPayApps)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTDownloadApplist;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTDownloadApplist;
             GMP.AddStandartFields();
             if (onlyPayApps)
             {
@@ -369,22 +350,20 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetGPRSStatus(int status)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTGPRSStatus;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTGPRSStatus;
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCGPRSStatus, HexUtil.IntToBcd(status, 1), 1);
             return GMP;
         }
 
         internal static GMP_Message GetCustomMsg(int nMessageType, List<TLV> fields)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = nMessageType;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = nMessageType;
             GMP.AddStandartFields();
             GMP.AddFields(fields);
             return GMP;
@@ -392,22 +371,20 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetPrintCopyReceipt(int nZNo, int nReceiptNo)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTPrintCopyReceipt;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTPrintCopyReceipt;
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCZNo, HexUtil.IntToBcd(nZNo, 2), 2).TAGAdd(TLV_MSGFIELDS.MF_OKCReceiptNo, HexUtil.IntToBcd(nReceiptNo, 3), 3);
             return GMP;
         }
 
         internal static GMP_Message GetLastCounters()
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTGetOKCCounters;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTGetOKCCounters;
             GMP.AddStandartFields();
             return GMP;
         }
@@ -430,44 +407,40 @@ namespace RalriVo.TLVV
                 // The limit is in hundredths and truncated, in 6 BCD bytes; 150.999 becomes 15099.
                 help.Copy(HexUtil.IntToBcd((int) (lstKISIM[i].LimitValue * 100M), 6), 6);
             }
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTUpdateDEP;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTUpdateDEP;
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCVatGroups, help.Data, help.Offset);
             return GMP;
         }
 
         internal static GMP_Message GetKISIMList()
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTGetDEP;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTGetDEP;
             GMP.AddStandartFields();
             return GMP;
         }
 
         internal static GMP_Message GetProductGroupList()
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTGetPrdGrpList;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTGetPrdGrpList;
             GMP.AddStandartFields();
             return GMP;
         }
 
         internal static GMP_Message GetProductList(int nLastPrdId)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTGetProductList;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTGetProductList;
             // The product id is a 4-byte binary int, so the list resumes after the last id the
             // caller received.
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCPrdContent, HexUtil.Int2byte(nLastPrdId), 4);
@@ -480,11 +453,10 @@ namespace RalriVo.TLVV
             // PackProductDefList starts at nStartIx and reports through nLastIx the last index it
             // packed. Callers loop from nLastIx to send large lists in several messages.
             byte[] productBytes = products.PackProductDefList(nStartIx, ref nLastIx, ref packedLength);
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTUpdateProdList;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTUpdateProdList;
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCPrdContent, productBytes, packedLength);
             if (resetBeforeUpdate)
             {
@@ -516,11 +488,10 @@ namespace RalriVo.TLVV
                 help.Copy(HexUtil.GetBytes(groupList[i].GrCode, 0, 4), 4);
                 help.Copy(HexUtil.IntToBcd(groupList[i].KISIMNo, 1), 1);
             }
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_INTUpdatePrdGrpList;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_INTUpdatePrdGrpList;
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCProductGroups, help.Data, help.Offset);
             if (resetBeforeUpdate)
             {
@@ -531,14 +502,13 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetInitMessage(string sVendorName, string sVendorModel, string sVendorSerial, byte[] randomBytes, string sDriverVersion)
         {
-            GMP_Message gMP_Message = new GMP_Message();
+            GMP_Message GMP = new GMP_Message();
             // The init message restarts transaction numbering, so it must be built before any
             // other message in a session. Every later builder takes the next number.
             TransNo.ResetTransNo();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_EXTInitMessage;
-            GMP_Message GMP = gMP_Message;
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_EXTInitMessage;
             // The serial is read with LEN_VendorModel characters but tagged with LEN_VendorSerial
             // bytes. The driver version is sent unclamped, unlike in the echo and unique messages.
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevVendorNm, HexUtil.GetBytes(sVendorName, 0, GMP3Const.LEN_VendorName), GMP3Const.LEN_VendorName).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevModel, HexUtil.GetBytes(sVendorModel, 0, GMP3Const.LEN_VendorModel), GMP3Const.LEN_VendorModel).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevSeriNo, HexUtil.GetBytes(sVendorSerial, 0, GMP3Const.LEN_VendorModel), GMP3Const.LEN_VendorSerial).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevRandomBytes, randomBytes, GMP3Const.LEN_RandomBytes).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_DriverVersion, HexUtil.GetBytes(sDriverVersion), sDriverVersion.Length);
@@ -547,11 +517,10 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetKeyReqMessage(string sVendorName, string sVendorModel, string sVendorSerial, string sOKCVendorName, string sOKCModel, string sOKCSerial, byte[] cryptogramB, int nDeviceIndex)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_EXTKeyReqMessage;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_EXTKeyReqMessage;
             // Each name, model and serial length is clamped to its field size, so a null string
             // throws here.
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevVendorNm, HexUtil.GetBytes(sVendorName, 0, GMP3Const.LEN_VendorName), Math.Min(sVendorName.Length, GMP3Const.LEN_VendorName)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevModel, HexUtil.GetBytes(sVendorModel, 0, GMP3Const.LEN_VendorModel), Math.Min(sVendorModel.Length, GMP3Const.LEN_VendorModel)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevSeriNo, HexUtil.GetBytes(sVendorSerial, 0, GMP3Const.LEN_VendorModel), Math.Min(sVendorSerial.Length, GMP3Const.LEN_VendorSerial)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ECRVendorNm, HexUtil.GetBytes(sOKCVendorName, 0, GMP3Const.LEN_VendorName), Math.Min(sOKCVendorName.Length, GMP3Const.LEN_VendorName)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ECRModel, HexUtil.GetBytes(sOKCModel, 0, GMP3Const.LEN_VendorModel), Math.Min(sOKCModel.Length, GMP3Const.LEN_VendorModel)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ECRSeriNo, HexUtil.GetBytes(sOKCSerial, 0, GMP3Const.LEN_VendorSerial), Math.Min(sOKCSerial.Length, GMP3Const.LEN_VendorSerial)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_Cryptogram, cryptogramB, GMP3Const.LEN_Cryptogram).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_DeviceIndex, HexUtil.IntToBcd(nDeviceIndex, 1), 1);
@@ -560,11 +529,10 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetCloseMessage(string sVendorName, string sVendorModel, string sVendorSerial, string sOKCVendorName, string sOKCModel, string sOKCSerial, byte[] kcv, int nDeviceIndex, byte[] sPairUniqueValue)
         {
-            GMP_Message gMP_Message = new GMP_Message();
-            gMP_Message.TransNo = TransNo.GetNewTransNo();
-            gMP_Message.HasTPDU = false;
-            gMP_Message.MesageType = MessageTypes.MT_EXTCloseMessage;
-            GMP_Message GMP = gMP_Message;
+            GMP_Message GMP = new GMP_Message();
+            GMP.TransNo = TransNo.GetNewTransNo();
+            GMP.HasTPDU = false;
+            GMP.MesageType = MessageTypes.MT_EXTCloseMessage;
             // This matches the key request layout, with the KCV and pair unique value replacing
             // the cryptogram.
             GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevVendorNm, HexUtil.GetBytes(sVendorName, 0, GMP3Const.LEN_VendorName), Math.Min(sVendorName.Length, GMP3Const.LEN_VendorName)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevModel, HexUtil.GetBytes(sVendorModel, 0, GMP3Const.LEN_VendorModel), Math.Min(sVendorModel.Length, GMP3Const.LEN_VendorModel)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ExtDevSeriNo, HexUtil.GetBytes(sVendorSerial, 0, GMP3Const.LEN_VendorModel), Math.Min(sVendorSerial.Length, GMP3Const.LEN_VendorSerial)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ECRVendorNm, HexUtil.GetBytes(sOKCVendorName, 0, GMP3Const.LEN_VendorName), Math.Min(sOKCVendorName.Length, GMP3Const.LEN_VendorName)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ECRModel, HexUtil.GetBytes(sOKCModel, 0, GMP3Const.LEN_VendorModel), Math.Min(sOKCModel.Length, GMP3Const.LEN_VendorModel)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_ECRSeriNo, HexUtil.GetBytes(sOKCSerial, 0, GMP3Const.LEN_VendorSerial), Math.Min(sOKCSerial.Length, GMP3Const.LEN_VendorSerial)).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_KCV, kcv, GMP3Const.LEN_KCV_Close).TAGAdd(TLV_MSGFIELDS.MF_OKCEX_DeviceIndex, HexUtil.IntToBcd(nDeviceIndex, 1), 1).TAGAdd(TLV_MSGFIELDS.MF_OKCEXN_PairUniqueVal, sPairUniqueValue, GMP3Const.LEN_PairUniq);
