@@ -359,9 +359,6 @@ namespace RalriVo
         /// <returns></returns>
         public static DateTime Bcd2DateTime(this byte[] bcdDate, int startIx, bool shortYear)
         {
-            //bcd to ascii
-            string s_date = string.Empty;
-            byte[] dest = new byte[16];
             byte[] temp = new byte[7];
             if (shortYear)
             {
@@ -370,8 +367,7 @@ namespace RalriVo
                 temp[0] = 0x20;
             }
             else
-                Array.Copy(bcdDate, startIx, temp, shortYear ? 1 : 0, shortYear ? 6 : 7);
-            temp.BcdToAsc(dest, 0, 14);
+                Array.Copy(bcdDate, startIx, temp, 0, 7);
             return new DateTime(
                 temp.BcdToInt(0, 2),
                 temp.BcdToInt(2, 1),
@@ -414,7 +410,6 @@ namespace RalriVo
         /// </summary>
         public static string Bcd2FmtDate(this byte[] bcdDate, int startIx)
         {
-            string sdate = string.Empty;
             byte[] dest = new byte[9];
             byte[] temp = new byte[4];
             Array.Copy(bcdDate, startIx, temp, 0, 4);
@@ -429,7 +424,6 @@ namespace RalriVo
         /// </summary>
         public static string BcdShrt2FmtDate(this byte[] bcdDate, int startIx)
         {
-            string sdate = string.Empty;
             byte[] dest = new byte[9];
             byte[] temp = new byte[4];
             Array.Copy(bcdDate, startIx, temp, 1, 3);
