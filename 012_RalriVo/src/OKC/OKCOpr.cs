@@ -430,9 +430,7 @@ namespace RalriVo.OKC
             int nActualLen = 0;
             int nLen = 0;
 
-            bool bIsFirstRead = false;
-
-            bIsFirstRead = true;
+            bool bIsFirstRead = true;
             // The buffer is twice the maximum message length; declared lengths that would overflow
             // it are rejected with ER_COMREAD.
             response = new byte[GMPConst.MAX_MSG_LEN * 2];
