@@ -69,9 +69,36 @@ public class XmlProcessorTests : IClassFixture<FakeRegister>
     [InlineData(0xFF8E0C, "08", FcrError.InvalidCashierId)]
     [InlineData(0xFF8E0C, "1A", FcrError.CommError)]
     [InlineData(0xFF8E05, "00", FcrError.UnexpectedMessageId)]
+    [InlineData(0xFF8E0C, "0A", FcrError.InvalidMessagePacket)]
     public void Login_ReplyErrors_ComeBackAsTheErrorCode(int replyId, string respCode, FcrError expected)
     {
         register.Answer = req => FakeRegister.Frame(replyId, respCode);
         Assert.Equal((int)expected, Process(XmlCommand.Login, Xml(new LoginData { UserId = 1, Password = "1111" })).ErrorCode);
+    }
+
+    private byte[] SaleRequest(SaleData sale)
+    {
+        Process(XmlCommand.TrySale, Xml(sale));
+        return register.LastRequest;
+    }
+
+    [Fact]
+    public void TrySale_SaleFlags_SitInTheirDocumentedBits()
+    {
+        byte[] req = SaleRequest(new SaleData { PluBarcode = ActivePassive.Active });
+        int at = Enumerable.Range(0, req.Length - 4).First(i => req[i] == 0xDF && req[i + 1] == 0xE0 && req[i + 2] == 0x2E);
+        Assert.Equal(0x41, req[at + 5]); // PLU barcode bit 6, cashier status bit 0
+    }
+
+    [Fact]
+    public void TrySale_ZeroBankPayment_IsNeitherCountedNorWritten()
+    {
+        var paid = new SaleData();
+        paid.SaleBlock.AddBankPayment(new BankPayment(1, 0, 0, 0m, 949, 10m));
+        var withZero = new SaleData();
+        withZero.SaleBlock.AddBankPayment(new BankPayment(1, 0, 0, 0m, 949, 10m));
+        withZero.SaleBlock.AddBankPayment(new BankPayment(2, 0, 0, 0m, 949, 0m));
+
+        Assert.Equal(SaleRequest(paid).Length, SaleRequest(withZero).Length);
     }
 }
