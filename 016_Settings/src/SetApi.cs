@@ -225,7 +225,7 @@ namespace Settings
             }
             if (errorCode == 0)
             {
-                Utils.SerializeToXml(PATH_SEC, typeof(SectionTable), this.sectTable);
+                errorCode = Utils.SerializeToXml(PATH_SEC, typeof(SectionTable), this.sectTable);
             }
             return errorCode;            
         }
@@ -251,7 +251,7 @@ namespace Settings
             }
             if (errorCode == 0)
             {
-                Utils.SerializeToXml(PATH_VAT, typeof(VatTable), this.vatTable);
+                errorCode = Utils.SerializeToXml(PATH_VAT, typeof(VatTable), this.vatTable);
             }
             return errorCode;           
         }
@@ -276,7 +276,7 @@ namespace Settings
                     if (lines[i].LineNo <= MAX_HEADLINE_COUNT)
                         this.otherSettings.HeadLines.Add(lines[i]);
                 }
-                Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
+                errorCode = Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
             }
             return errorCode;           
         }
@@ -295,7 +295,7 @@ namespace Settings
                     if (lines[i].LineNo <= MAX_FOOTLINE_COUNT)
                         this.otherSettings.FootLines.Add(lines[i]);
                 }
-                Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
+                errorCode = Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
             }
             return errorCode;           
         }
@@ -314,7 +314,7 @@ namespace Settings
                     if (cashiers[i].Id <= MAX_CASHIER_COUNT)
                         this.otherSettings.Cashiers.Add(cashiers[i]);
                 }
-                Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
+                errorCode = Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
             }
             return errorCode;
         }
@@ -333,7 +333,7 @@ namespace Settings
                     if (exchanges[i].Id <= MAX_EXCHANGE_COUNT)
                         this.otherSettings.Exchanges.Add(exchanges[i]);
                 }
-                Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
+                errorCode = Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
             }
             return errorCode;
         }
@@ -352,7 +352,7 @@ namespace Settings
                     if (otherPayments[i].Id <= MAX_OTHER_PAYMENT_COUNT)
                         this.otherSettings.OtherPayments.Add(otherPayments[i]);
                 }
-                Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
+                errorCode = Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
             }
             return errorCode;
         }
@@ -510,9 +510,8 @@ namespace Settings
                                 int specBrcdAmount,
                                 int specBrcdCount)
         {
-            // Returns -1 only if assigning or formatting throws; SerializeToXml catches its own
-            // errors and reports them through a return value that is ignored here, so a failed
-            // file write still returns 0.
+            // Returns -1 if assigning or formatting throws, or when SerializeToXml reports a failed
+            // file write.
             int retVal = 0;
 
             try
@@ -530,7 +529,7 @@ namespace Settings
                 this.otherSettings.SpecialBarcodeScale = string.Format("{0:D4}", specBrcdScale);
                 this.otherSettings.SpecialBarcodeAmount = string.Format("{0:D4}", specBrcdAmount);
                 this.otherSettings.SpecialBarcodeCount = string.Format("{0:D4}", specBrcdCount);
-                Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
+                retVal = Utils.SerializeToXml(PATH_OTH, typeof(OtherSettings), this.otherSettings);
             }
             catch { retVal = -1; }
             return retVal;
