@@ -75,7 +75,7 @@ namespace Settings
             }
 
             if (ret == 0)
-                Utils.SerializeToXml("VatGroups.xml", typeof(VatTable), vatTable);
+                ret = Utils.SerializeToXml("VatGroups.xml", typeof(VatTable), vatTable);
 
             return ret;
         }
@@ -107,7 +107,7 @@ namespace Settings
             }
 
             if (ret == 0)
-                Utils.SerializeToXml("Sections.xml", typeof(SectionTable), sectTable);
+                ret = Utils.SerializeToXml("Sections.xml", typeof(SectionTable), sectTable);
 
             return ret;
         }
@@ -140,7 +140,7 @@ namespace Settings
             }
 
             if (ret == 0)
-                 Utils.SerializeToXml("Products.xml", typeof(ProductTable), prdTable);
+                 ret = Utils.SerializeToXml("Products.xml", typeof(ProductTable), prdTable);
 
             return ret;
         }
@@ -159,7 +159,7 @@ namespace Settings
             if (ret == 0)
             {
                 otherSettings.HeadLines.Add(new LineInfo(lineNo, lineText));
-                Utils.SerializeToXml("OtherSettings.xml", typeof(OtherSettings), otherSettings);
+                ret = Utils.SerializeToXml("OtherSettings.xml", typeof(OtherSettings), otherSettings);
             }
 
             return ret;
