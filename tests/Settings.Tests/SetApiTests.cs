@@ -96,5 +96,37 @@ namespace Settings.Tests
             Assert.Equal(3, api.GetAllVatgroups().Count);
             Assert.Equal(18, api.GetAllVatgroups().Find(g => g.VatGrpNo == 2).VatRate);
         }
+
+        [Fact]
+        public void ABarcodeFindsItsOwnProductNotALongerOneHoldingIt()
+        {
+            var api = SetApi.Instance();
+            api.SaveAllProducts(new List<Product> {
+                new Product(1, "ELMA", 3, "8690012345", 12.30m, 256m, true),
+                new Product(2, "ARMUT", 3, "12345", 9.75m, 100m, true) }, 2);
+
+            Assert.Equal("ARMUT", api.SearchProductByBarcode("12345").Name);
+        }
+
+        [Fact]
+        public void AProductFileThatCannotBeWrittenIsReported()
+        {
+            var api = SetApi.Instance();
+            File.Delete("Products.xml");
+            Directory.CreateDirectory("Products.xml");   // the writer cannot open it, even as root
+
+            Assert.Equal(-1, api.SaveAllProducts(new List<Product>(), 2));
+        }
+
+        [Fact]
+        public void ASettingsFileThatDoesNotLoadIsNotOverwrittenWithDefaults()
+        {
+            string text = File.ReadAllText("Sections.xml").Replace("<Price>1.25</Price>", "<Price>1,25</Price>");
+            File.WriteAllText("Sections.xml", text);
+
+            Reload();
+
+            Assert.Equal(text, File.ReadAllText("Sections.xml"));
+        }
     }
 }
