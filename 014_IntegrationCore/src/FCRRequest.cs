@@ -544,8 +544,7 @@ namespace IntegrationCore
                     paymentsList.AddRange(UtilGMP.ConvertDecimalToBCD(bankPaym.PointsToUse, 2, 6));
                     paymentsList.AddRange(UtilGMP.ConvertIntToBCD(bankPaym.CurrencyCode, 2));
                     paymentsList.AddRange(UtilGMP.ConvertDecimalToBCD(bankPaym.Amount, 2, 6));
-                    if (bankPaym.Amount > 0)
-                        nonZeroPayments++;
+                    nonZeroPayments++;
                 }
             }
 
