@@ -232,6 +232,7 @@ public sealed class Tr
             case "HOST_NAME": return Lit(Environment.MachineName);
             case "APP_NAME": return Lit(S.App);
             case "SERVERPROPERTY": return "NULL";
+            case "DATABASE_PRINCIPAL_ID": return "NULL"; // database users are accepted, not kept
             case "@@ROWCOUNT": return Global(name);
         }
         return "tsql_udf(" + Lit(f.FunctionName.Value) + (a.Count > 0 ? ", " + All() : "") + ")";
