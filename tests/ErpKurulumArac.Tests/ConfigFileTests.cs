@@ -24,7 +24,7 @@ namespace ErpKurulumArac.Tests
                 doc.Load(Path.Combine(klasor, "erp12.exe.config"));
                 XmlElement root = doc.DocumentElement;
                 Assert.Equal("configuration", root.Name);
-                Assert.Equal(new[] { "configSections", "connectionStrings", "appSettings", "system.diagnostics", "sys.web" },
+                Assert.Equal(new[] { "configSections", "connectionStrings", "appSettings", "system.diagnostics", "system.web" },
                     new[] { root.ChildNodes[0].Name, root.ChildNodes[1].Name, root.ChildNodes[2].Name, root.ChildNodes[3].Name, root.ChildNodes[4].Name });
                 XmlNode add = root.SelectSingleNode("connectionStrings/add");
                 Assert.Equal("MERKEZ", add.Attributes["name"].Value);
