@@ -12,8 +12,7 @@ namespace ErpKurulumArac.Tests
             var sunucu = Environment.GetEnvironmentVariable("ERP_SQLSERVER") ?? "127.0.0.1,1433";
             DataLayer.masterDB = new DatabaseInfo(DatabaseInfo.databasetype.MsSQL, sunucu, "sa", "Erp.12345", "master");
 
-            // On SQL Server the first run reports its DROP USER of the users not made yet; from the second run on
-            // each database's user is dropped and made again without an error.
+            // The first run makes each database's user; from the second run on each is dropped and made again.
             DataLayer.RaporUserEkle();
             Assert.True(DataLayer.RaporUserEkle(), DataLayer.HataMesaj?.Message);
             Assert.Equal(1, DataLayer.SQLInt32("SELECT COUNT(*) FROM sys.syslogins WHERE name = 'rapor'", -1, DataLayer.masterDB));
