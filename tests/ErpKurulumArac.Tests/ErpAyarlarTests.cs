@@ -115,5 +115,20 @@ namespace ErpKurulumArac.Tests
             Assert.Contains("POS_LOCAL", Baglanti("P_POS.exe.Config", "LOCAL").Attributes["connectionString"].Value);
             Assert.Contains(@"SRV01\SQL2019", File.ReadAllText(Yedekler("P_POS.exe.Config").Single()));
         }
+
+        [Fact]
+        public void KaydetKeepsThePosConfigsOtherConnections()
+        {
+            string pos = Path.Combine(Klasor, "P_POS.exe.Config");
+            File.WriteAllText(pos, File.ReadAllText(pos).Replace("  </connectionStrings>",
+                "    <add name=\"FRNCSM\" connectionString=\"Data Source=SRV03;Initial Catalog=FRANCHISE\" />\r\n  </connectionStrings>"));
+            ErpAyarlar ayarlar = new ErpAyarlar();
+            ayarlar.PCPosDbDegisti = true;
+
+            ayarlar.Kaydet();
+
+            Assert.Equal("Data Source=SRV03;Initial Catalog=FRANCHISE", Baglanti("P_POS.exe.Config", "FRNCSM").Attributes["connectionString"].Value);
+            Assert.Contains("POS_LOCAL", Baglanti("P_POS.exe.Config", "LOCAL").Attributes["connectionString"].Value);
+        }
     }
 }
