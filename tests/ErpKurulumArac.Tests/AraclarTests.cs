@@ -166,6 +166,22 @@ namespace ErpKurulumArac.Tests
         }
 
         [Fact]
+        public void PriceListCopy_ToTheNewPriceEntry_WritesNoPrices()
+        {
+            Calistir(Arac,
+                "INSERT INTO STOK (ID, AD) VALUES (1151, N'Defter')",
+                "INSERT INTO STOK_STOK_BIRIM (ID, STOK, CARPAN, VARSAYILAN) VALUES (1161, 1151, 1, 1)");
+
+            Sec(0, "Fiyat Listesi Kopyala");
+            // the new-price entry's name prompt is closed, as a cancel does; then the job is started
+            Kapat(() => SecId(Bul<ComboBox>("cmbHedefFiyat"), 900000000000000000));
+            Bul<RadioButton>("rbBosFiyat").Checked = true;
+            Assert.Equal(1, Kapat(() => Tikla(Bul<Button>("btnBaslat"))));
+
+            Assert.Equal(0, Convert.ToInt32(Deger(Arac, "SELECT COUNT(*) FROM STOK_STOK_BIRIM_FIYAT WHERE STOK_FIYAT_AD = 0")));
+        }
+
+        [Fact]
         public void Barcodes_GiveEachUnitWithoutOneTheNextCodeOfItsKind_OnlyOnce()
         {
             Calistir(Barkod,
@@ -185,6 +201,22 @@ namespace ErpKurulumArac.Tests
             Alan<ListBox>("lstIslemler").SelectedIndex = -1;
             Assert.Equal(1, Sec(1, "Barkodsuzlara Barkod Üret"));
             Assert.Equal(4, Satirlar(Barkod, barkodlar).Length);
+        }
+
+        [Fact]
+        public void Barcodes_GiveAUnitOfSeveralTheBarcodeOfItsSingleUnitAsInnerBarcode()
+        {
+            const string katalog = "ERPKURULUM_ICBARKOD";
+            Sema.Katalog(katalog);
+            Calistir(katalog,
+                "INSERT INTO STOK_BIRIM (ID, AD) VALUES (1501, N'Adet')",
+                "INSERT INTO STOK (ID, AD) VALUES (1501, N'Su')",
+                "INSERT INTO STOK_STOK_BIRIM (ID, STOK, STOK_BIRIM, CARPAN, VARSAYILAN) VALUES (1511, 1501, 1501, 1, 1), (1512, 1501, 1501, 12, 0)",
+                "INSERT INTO STOK_BARKOD (ID, STOK_STOK_BIRIM, BARKOD) VALUES (1521, 1511, N'8690000000017')");
+
+            Assert.Equal(1, Kapat(() => new EkIslemler(new DatabaseInfo(DatabaseInfo.databasetype.MsSQL, "127.0.0.1,1433", "sa", "Erp.12345", katalog)).BarkodUret()));
+
+            Assert.Equal("8690000000017", Deger(katalog, "SELECT IC_BARKOD FROM STOK_BARKOD WHERE STOK_STOK_BIRIM = 1512"));
         }
 
         [Fact]
