@@ -477,10 +477,9 @@ namespace ErpKurulumArac
                 return;
             }
 
-            int kaynakFiyatAdId;
-            // IDs are bigint in the database, but the source ID is parsed as int here. A value
-            // outside int range, or a missing one, becomes 0.
-            if (!(int.TryParse(cmbKaynakFiyat.SelectedValue.ToString(), out kaynakFiyatAdId)))
+            long kaynakFiyatAdId;
+            // IDs are bigint in the database. A missing source ID becomes 0.
+            if (!(long.TryParse(cmbKaynakFiyat.SelectedValue.ToString(), out kaynakFiyatAdId)))
                 kaynakFiyatAdId = 0;
 
             long hedefFiyatAdId;
