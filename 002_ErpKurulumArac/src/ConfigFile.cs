@@ -85,12 +85,12 @@ namespace ErpKurulumArac
                     {
                         string[] Atribselement = item.Split('=');
 
-                        XmlAttribute att = Icerik.CreateAttribute(Atribselement[0].ToString());
+                        XmlAttribute att = Icerik.CreateAttribute(Atribselement[0]);
 
                         // Split only decides whether a value exists; the value itself is cut from
                         // the first '=' so values containing '=' stay whole.
                         if (Atribselement.Length > 1)
-                            att.Value = item.Substring(item.IndexOf("=", (int)0) + 1, (item.Length - item.IndexOf("=", (int)0)-1));
+                            att.Value = item.Substring(item.IndexOf("=", 0) + 1, (item.Length - item.IndexOf("=", 0)-1));
                         else
                             att.Value = "";
 
