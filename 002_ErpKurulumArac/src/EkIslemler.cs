@@ -134,7 +134,7 @@ namespace ErpKurulumArac
                         sfDialog.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Personal);
                         // FileNameClear has already removed '!' and '.', so only the space removal
                         // changes anything here.
-                        sfDialog.FileName = dosyaadi.Replace("..!", "").Replace(" ", ""); ;
+                        sfDialog.FileName = dosyaadi.Replace("..!", "").Replace(" ", "");
                         if (sfDialog.ShowDialog() == DialogResult.OK)
                         {
                             dosya = sfDialog.FileName;
