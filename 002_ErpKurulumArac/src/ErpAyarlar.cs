@@ -110,13 +110,10 @@ namespace ErpKurulumArac
         {
           
              
-            string VTadi = string.Empty;
-
             foreach (XmlNode ND in icerik["configuration"]["connectionStrings"].ChildNodes)
             {
                 if (ND.Attributes == null || ND.Attributes["name"] == null) continue;
                 DataBaseEkle(ND);
-                VTadi = VTadi + ND.Attributes["name"].Value.ToString() + "\r\n";
                 
                 
             }
@@ -129,8 +126,8 @@ namespace ErpKurulumArac
         private void DataBaseEkle(XmlNode ND)
         {
             DatabaseInfo DB = new DatabaseInfo();
-            DB.Text = ND.Attributes["name"].Value.ToString();
-            DB.ConnectionString = ND.Attributes["connectionString"].Value.ToString();
+            DB.Text = ND.Attributes["name"].Value;
+            DB.ConnectionString = ND.Attributes["connectionString"].Value;
             DBList.Add(DB);
         }
         public bool ListedeServerVarmi(string serverName)
