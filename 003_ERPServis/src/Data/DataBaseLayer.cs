@@ -152,8 +152,8 @@ namespace ERPServis.Data
         }
 
         /// <summary>
-        /// True only if some row's first column reads "TRUE" case-insensitively; otherwise
-        /// defaultValue.
+        /// True if the first row's first column reads "TRUE" case-insensitively, false for any
+        /// other value; defaultValue when there is no row.
         /// </summary>
         public bool GetBool(dbItem dbi, string CommandText, bool defaultValue)
         {
@@ -167,9 +167,7 @@ namespace ERPServis.Data
                         SqlDataReader dr = cmd.ExecuteReader();
                         while (dr.Read())
                         {
-                            // Rows are scanned until a true value is found, so any matching row
-                            // wins, not just the first.
-                            if (dr[0].ToString().ToUpper() == "TRUE") { return true; }
+                            return dr[0].ToString().ToUpper() == "TRUE";
                         }
                         return defaultValue;
                     }
