@@ -56,13 +56,20 @@ namespace ERPServis
                     
                     // When the shared Basic.threadTaskControl has stopped, the task name and the
                     // password-free connection string are logged before Abort and Start are called
-                    // on that thread.
+                    // on that thread; a failed restart is logged and the loop goes on.
                     if (Basic.threadTaskControl != null)
                         if (Basic.threadTaskControl.ThreadState == ThreadState.Stopped)
                         {
                             Log.Add(this.Name, selectdb.GetConnectionStringNoPassword());
-                            Basic.threadTaskControl.Abort();
-                            Basic.threadTaskControl.Start();
+                            try
+                            {
+                                Basic.threadTaskControl.Abort();
+                                Basic.threadTaskControl.Start();
+                            }
+                            catch (Exception ex)
+                            {
+                                Log.Add("Hata", Name, ex.Message);
+                            }
                         }
                     if (Basic.DL.ConnectionTest(selectdb))
                     {
