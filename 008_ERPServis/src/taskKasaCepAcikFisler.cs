@@ -87,12 +87,19 @@ END
                 while (!taskStop)
                 {
                     // A stopped Basic.threadTaskControl has Abort and then Start called on it, as
-                    // in the general task.
+                    // in the general task; a failed restart is logged and the loop goes on.
                     if (Basic.threadTaskControl != null)
                         if (Basic.threadTaskControl.ThreadState == ThreadState.Stopped)
                         {
-                            Basic.threadTaskControl.Abort();
-                            Basic.threadTaskControl.Start();
+                            try
+                            {
+                                Basic.threadTaskControl.Abort();
+                                Basic.threadTaskControl.Start();
+                            }
+                            catch (Exception ex)
+                            {
+                                Log.Add("Hata", Name, ex.Message);
+                            }
                         }
                     if (Basic.DL.ConnectionTest(selectdb))
                     {
