@@ -52,8 +52,15 @@ namespace ERPServis
                     {
                         if (Basic.threadTaskControl.ThreadState == System.Threading.ThreadState.Stopped)
                         {
-                            Basic.threadTaskControl.Abort();
-                            Basic.threadTaskControl.Start();
+                            try
+                            {
+                                Basic.threadTaskControl.Abort();
+                                Basic.threadTaskControl.Start();
+                            }
+                            catch (Exception ex)
+                            {
+                                Log.Add("Hata", Name, ex.Message);
+                            }
                         }
                     }
 
