@@ -368,8 +368,8 @@ namespace ERPServis
         /// <summary>
         /// Runs the procedure with the exclusion list and checks that all eight expected columns
         /// came back. If any column is missing, the procedure is dropped, recreated from
-        /// ProcedureControl's text, and the call repeats recursively, so a table that is returned
-        /// always has those columns.
+        /// ProcedureControl's text, and the call is repeated once; if columns are still missing,
+        /// null is returned.
         /// </summary>
         private DataTable GetTableEFatura(string gonderilemeyenFisler)
         {
@@ -383,7 +383,9 @@ namespace ERPServis
                 {
                     Basic.DL.Exec(selectdb, "DROP PROCEDURE E_FATURA_MOBIL_GONDERILMEMIS");
                     ProcedureControl();
-                    return GetTableEFatura(gonderilemeyenFisler);
+                    tb = new System.Data.DataTable("EFATURA");
+                    Basic.DL.DataTableFill(selectdb, ref tb, " EXEC E_FATURA_MOBIL_GONDERILMEMIS @IDLER='" + gonderilemeyenFisler.Trim() + "'");
+                    return columsName.All(c => tb.Columns.Contains(c)) ? tb : null;
                 }
             }
             return tb;
