@@ -141,6 +141,7 @@ END";
                                                 }
                                                 if (kontrol && Basic.DL.GetString(selectdb, "EXEC AS_E_BELGE_NO_VER @GUID='" + UID + "',@NERDEN='SERVIS'", "").ExEmpty())
                                                 {
+                                                    errList.Add(ID.ToString());
                                                     Log.Add("Hata", "Belge no alınamadı, Komut : EXEC AS_E_BELGE_NO_VER '" + UID + "'", "");
                                                     continue;
                                                 }
@@ -171,6 +172,9 @@ END";
                                                     }
 
                                                     break;
+                                                default:
+                                                    errList.Add(ID.ToString());
+                                                    break;
                                             }
 
                                         }
@@ -188,7 +192,7 @@ END";
                                     }
                                 }
                             }
-                            dt.Dispose();
+                            dt?.Dispose();
                             dt = null;
                         }
                     }
@@ -204,13 +208,16 @@ END";
             System.Data.DataTable dt = new System.Data.DataTable("EFATURA");
 
             Basic.DL.DataTableFill(selectdb, ref dt, " EXEC E_IRSALIYE_MOBIL_GONDERILMEMIS @IDLER='" + gonderilmeyecekFisler + "'");
-            foreach (var col in new string[] { "ID", "FIS_BASIM_TIPI", "E_FATURA_GIDIS_KODU", "NAME", "ALIAS", "E_FATURA_BELGE_NO_GEICICI", "E_FATURA_GIDIS_KODU_GECICI", "BELGENO" })
+            var columns = new string[] { "ID", "FIS_BASIM_TIPI", "E_FATURA_GIDIS_KODU", "NAME", "ALIAS", "E_FATURA_BELGE_NO_GEICICI", "E_FATURA_GIDIS_KODU_GECICI", "BELGENO" };
+            foreach (var col in columns)
             {
                 if (!dt.Columns.Contains(col))
                 {
                     Basic.DL.Exec(selectdb, "DROP PROCEDURE E_IRSALIYE_MOBIL_GONDERILMEMIS");
                     ProcedureControl();
-                    return GetTableEIrsaliye(gonderilmeyecekFisler);
+                    dt = new System.Data.DataTable("EFATURA");
+                    Basic.DL.DataTableFill(selectdb, ref dt, " EXEC E_IRSALIYE_MOBIL_GONDERILMEMIS @IDLER='" + gonderilmeyecekFisler + "'");
+                    return Array.TrueForAll(columns, c => dt.Columns.Contains(c)) ? dt : null;
                 }
             }
 
