@@ -98,7 +98,7 @@ namespace ERPServis
                                 if (tbFatura != null && tbFatura.Rows.Count > 0)
                                 {
                                     // Only print type 13 is sent; rows of other types are passed
-                                    // over and stay pending.
+                                    // over and join the failed list.
                                     var efaturaFisBasimTipleri = new int[1] { 13 };
                                     foreach (DataRow rowFatura in tbFatura.Rows)
                                     {
@@ -182,6 +182,8 @@ namespace ERPServis
 
                                                     }
                                                 }
+                                                else
+                                                    list_GonderilememisFiller.Add(fisId.ToString());
                                             }
                                         }
                                         catch (Exception ex)
