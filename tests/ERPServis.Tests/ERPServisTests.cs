@@ -310,5 +310,20 @@ namespace ERPServis.Tests
             }
             Assert.Equal(new[] { 100, 100, 50, 0 }, sizes.ToArray());
         }
+
+        [Fact]
+        public void EDocumentTasks_AProcedureThatKeepsFailingGivesNoTable()
+        {
+            // The database does not answer, so the procedure's result never has its columns; a small
+            // stack, as an endless rebuild would overflow it.
+            foreach (var task in new object[] { new taskEMustahsilGonder { selectdb = Db("7") }, new taskEFaturaGonder { selectdb = Db("5") } })
+            {
+                object tb = "none";
+                var t = new Thread(() => { try { tb = Call(task, "GetTableEFatura", ""); } catch (Exception e) { tb = e; } }, 256 * 1024);
+                t.Start();
+                Assert.True(t.Join(30000));
+                Assert.Null(tb);
+            }
+        }
     }
 }
