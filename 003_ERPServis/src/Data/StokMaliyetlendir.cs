@@ -138,7 +138,6 @@ namespace ERPServis.Data
                     kalanStokId = int.Parse(r["STOK"].ToString());
                     ct++;
                 }
-                ct = 1;
             }
         }
 
