@@ -27,12 +27,12 @@ namespace ERPServis.Data
                 }
                 catch (SqlException e)
                 {
-                    Log.Add("Bağlantı Kurulamadı. Veri Tabanı : " + dbi.Name, e.Message.ToString(), "");
+                    Log.Add("Bağlantı Kurulamadı. Veri Tabanı : " + dbi.Name, e.Message, "");
                     return false;
                 }
                 catch (Exception e)
                 {
-                    Log.Add("Bağlantı Kurulamadı. Veri Tabanı : " + dbi.Name, e.Message.ToString(), "");
+                    Log.Add("Bağlantı Kurulamadı. Veri Tabanı : " + dbi.Name, e.Message, "");
                     return false;
                 }
 
@@ -60,12 +60,12 @@ namespace ERPServis.Data
                 }
                 catch (SqlException e)
                 {
-                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message.ToString());
+                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message);
                     return false;
                 }
                 catch (Exception e)
                 {
-                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message.ToString());
+                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message);
                     return false;
                 }
 
@@ -107,12 +107,12 @@ namespace ERPServis.Data
                 }
                 catch (SqlException e)
                 {
-                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message.ToString());
+                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message);
                     return null;
                 }
                 catch (Exception e)
                 {
-                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message.ToString());
+                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message);
                     return null;
                 }
 
@@ -145,12 +145,12 @@ namespace ERPServis.Data
                 }
                 catch (SqlException e)
                 {
-                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message.ToString());
+                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message);
                     return defaultValue;
                 }
                 catch (Exception e)
                 {
-                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message.ToString());
+                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message);
                     return null;
                 }
 
@@ -182,12 +182,12 @@ namespace ERPServis.Data
                 }
                 catch (SqlException e)
                 {
-                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message.ToString());
+                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message);
                     return false;
                 }
                 catch (Exception e)
                 {
-                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message.ToString());
+                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message);
                     return false;
                 }
 
@@ -206,7 +206,7 @@ namespace ERPServis.Data
                     con.Open();
                     using (SqlCommand comm = new SqlCommand(CommandText, con))
                     {
-                        if (CommandText.ToString().StartsWith("EXEC") && CommandText.Substring(4).Trim().IndexOfAny(new[] { ' ', '\t', '\r', '\n' }) < 0)
+                        if (CommandText.StartsWith("EXEC") && CommandText.Substring(4).Trim().IndexOfAny(new[] { ' ', '\t', '\r', '\n' }) < 0)
                         {
                             comm.CommandType = CommandType.StoredProcedure;
                             comm.CommandText = CommandText.Substring(4).Trim();
@@ -223,12 +223,12 @@ namespace ERPServis.Data
                 }
                 catch (SqlException e)
                 {
-                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message.ToString());
+                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message);
                     return false;
                 }
                 catch (Exception e)
                 {
-                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message.ToString());
+                    Log.Add("Komut Çalışmadı : " + dbi.Name, CommandText, e.Message);
                     return false;
                 }
 
