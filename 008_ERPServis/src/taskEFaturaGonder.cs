@@ -371,7 +371,7 @@ namespace ERPServis
         /// ProcedureControl's text, and the call is repeated once; if columns are still missing,
         /// null is returned.
         /// </summary>
-        private DataTable GetTableEFatura(string gonderilemeyenFisler)
+        private DataTable GetTableEFatura(string gonderilemeyenFisler, bool yenidenKuruldu = false)
         {
             var tb = new System.Data.DataTable("EFATURA");
             Basic.DL.DataTableFill(selectdb, ref tb, " EXEC E_FATURA_MOBIL_GONDERILMEMIS @IDLER='" + gonderilemeyenFisler.Trim() + "'");
@@ -381,11 +381,10 @@ namespace ERPServis
             {
                 if (!tb.Columns.Contains(colName))
                 {
+                    if (yenidenKuruldu) return null;
                     Basic.DL.Exec(selectdb, "DROP PROCEDURE E_FATURA_MOBIL_GONDERILMEMIS");
                     ProcedureControl();
-                    tb = new System.Data.DataTable("EFATURA");
-                    Basic.DL.DataTableFill(selectdb, ref tb, " EXEC E_FATURA_MOBIL_GONDERILMEMIS @IDLER='" + gonderilemeyenFisler.Trim() + "'");
-                    return columsName.All(c => tb.Columns.Contains(c)) ? tb : null;
+                    return GetTableEFatura(gonderilemeyenFisler, true);
                 }
             }
             return tb;

@@ -214,7 +214,7 @@ namespace ERPServis
         /// columns. If one is missing, the procedure is dropped, rebuilt by ProcedureControl, and
         /// the call is repeated once; if columns are still missing, null is returned.
         /// </summary>
-        DataTable GetTableEFatura(string GonderilmeyecekFisler)
+        DataTable GetTableEFatura(string GonderilmeyecekFisler, bool yenidenKuruldu = false)
         {
             var tb = new System.Data.DataTable("EFATURA");
             Basic.DL.DataTableFill(selectdb, ref tb, " EXEC E_MUSTAHSIL_MOBIL_GONDERILMEMIS @IDLER='" + GonderilmeyecekFisler + "'");
@@ -224,11 +224,10 @@ namespace ERPServis
             {
                 if (!tb.Columns.Contains(colName))
                 {
+                    if (yenidenKuruldu) return null;
                     Basic.DL.Exec(selectdb, "DROP PROCEDURE E_MUSTAHSIL_MOBIL_GONDERILMEMIS");
                     ProcedureControl();
-                    tb = new System.Data.DataTable("EFATURA");
-                    Basic.DL.DataTableFill(selectdb, ref tb, " EXEC E_MUSTAHSIL_MOBIL_GONDERILMEMIS @IDLER='" + GonderilmeyecekFisler + "'");
-                    return columsName.All(c => tb.Columns.Contains(c)) ? tb : null;
+                    return GetTableEFatura(GonderilmeyecekFisler, true);
                 }
             }
             return tb;

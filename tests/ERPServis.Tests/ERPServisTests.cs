@@ -319,7 +319,7 @@ namespace ERPServis.Tests
             foreach (var task in new object[] { new taskEMustahsilGonder { selectdb = Db("7") }, new taskEFaturaGonder { selectdb = Db("5") } })
             {
                 object tb = "none";
-                var t = new Thread(() => { try { tb = Call(task, "GetTableEFatura", ""); } catch (Exception e) { tb = e; } }, 256 * 1024);
+                var t = new Thread(() => { try { tb = Call(task, "GetTableEFatura", "", false); } catch (Exception e) { tb = e; } }, 256 * 1024);
                 t.Start();
                 Assert.True(t.Join(30000));
                 Assert.Null(tb);

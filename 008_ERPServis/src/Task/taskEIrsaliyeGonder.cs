@@ -203,21 +203,19 @@ END";
 
 
 
-        private System.Data.DataTable GetTableEIrsaliye(string gonderilmeyecekFisler)
+        private System.Data.DataTable GetTableEIrsaliye(string gonderilmeyecekFisler, bool yenidenKuruldu = false)
         {
             System.Data.DataTable dt = new System.Data.DataTable("EFATURA");
 
             Basic.DL.DataTableFill(selectdb, ref dt, " EXEC E_IRSALIYE_MOBIL_GONDERILMEMIS @IDLER='" + gonderilmeyecekFisler + "'");
-            var columns = new string[] { "ID", "FIS_BASIM_TIPI", "E_FATURA_GIDIS_KODU", "NAME", "ALIAS", "E_FATURA_BELGE_NO_GEICICI", "E_FATURA_GIDIS_KODU_GECICI", "BELGENO" };
-            foreach (var col in columns)
+            foreach (var col in new string[] { "ID", "FIS_BASIM_TIPI", "E_FATURA_GIDIS_KODU", "NAME", "ALIAS", "E_FATURA_BELGE_NO_GEICICI", "E_FATURA_GIDIS_KODU_GECICI", "BELGENO" })
             {
                 if (!dt.Columns.Contains(col))
                 {
+                    if (yenidenKuruldu) return null;
                     Basic.DL.Exec(selectdb, "DROP PROCEDURE E_IRSALIYE_MOBIL_GONDERILMEMIS");
                     ProcedureControl();
-                    dt = new System.Data.DataTable("EFATURA");
-                    Basic.DL.DataTableFill(selectdb, ref dt, " EXEC E_IRSALIYE_MOBIL_GONDERILMEMIS @IDLER='" + gonderilmeyecekFisler + "'");
-                    return Array.TrueForAll(columns, c => dt.Columns.Contains(c)) ? dt : null;
+                    return GetTableEIrsaliye(gonderilmeyecekFisler, true);
                 }
             }
 
