@@ -288,23 +288,12 @@ namespace IntegrationCore
         }
 
         /// <summary>
-        /// Same as PrepareResponse. Only the TrySettingsUpload reply uses it.
+        /// Same as PrepareResponse, which now also reads the buffer as UTF-8. Only the
+        /// TrySettingsUpload reply uses it.
         /// </summary>
         private string PrepareUtf8Response(FcrError fcrError, string strXmlResponse)
         {
-            string retValue = "";
-
-            XmlResponse resp = new XmlResponse();
-            resp.ErrorCode = (int)fcrError;
-            resp.XmlDetail = strXmlResponse;
-
-            byte[] outBuf = new byte[8192];
-            System.IO.MemoryStream outMs = new System.IO.MemoryStream(outBuf);
-            XmlSerializer ds = new XmlSerializer(typeof(XmlResponse));
-            ds.Serialize(outMs, resp);
-            retValue = System.Text.Encoding.UTF8.GetString(outBuf);
-            retValue = retValue.TrimEnd(new char[] { '\0' });
-            return retValue;
+            return PrepareResponse(fcrError, strXmlResponse);
         }
     }
 }
