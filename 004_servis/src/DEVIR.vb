@@ -192,8 +192,10 @@ Public Class DEVIR
                                 CLS.Clear()
                             End If
                         Next R
-                        Dim Sql1 As String = "DELETE FROM " & TD & " WHERE ID IN(" & String.Join(",", CLS.ToArray) & ")"
-                        _dbl.SaveRow(Sql1, YENI.Text)
+                        If CLS.Count > 0 Then
+                            Dim Sql1 As String = "DELETE FROM " & TD & " WHERE ID IN(" & String.Join(",", CLS.ToArray) & ")"
+                            _dbl.SaveRow(Sql1, YENI.Text)
+                        End If
                     ElseIf TD = "SERI_NO" Then
                         ' With this constraint in place, a SERI_NO row whose FIS is absent from
                         ' the new database would stop the bulk insert. It is dropped only when
@@ -389,7 +391,12 @@ Public Class DEVIR
                         d.Add("IS", "S")
                         CLS.Add(d)
                     Next i1
+                    _dbl.HataDurumu = ""
                     _dbl.Save(CLS, "", YENI.Text)
+                    If _dbl.HataDurumu = "E" Then
+                        BILGI.Items.Add("Stok sayım fişi ALINAMADI LOKASYON=" & DT.Rows(ix).Item("ID").ToString)
+                    End If
+                    _dbl.HataDurumu = ""
                 End If
             Next ix
             YAP.Items.Add("+++Stok sayım fişleri oluşturuldu")
