@@ -226,7 +226,7 @@ Public Class DataLayer
                 Try
                     Dim ilk As Boolean = True
                     For i As Integer = 0 To sqlDizisi.Count - 1
-                        ht.Clear()
+                        ht = New Hashtable
                         Dim sqlmetni As String = ""
                         ht = sqlDizisi(i)
                         If ht("IS").ToString = "S" Then 'ekleme ve güncelleme
@@ -286,6 +286,9 @@ Public Class DataLayer
                         If number = 0 Then
                             sqlmetni = "SELECT COLUMN_NAME,ISNULL(CHARACTER_MAXIMUM_LENGTH,0) AS COLUM_SIZE ,DATA_TYPE FROM INFORMATION_SCHEMA.COLUMNS  WHERE TABLE_NAME ='" & ht("TABLO").ToString.Replace("'", "''") & "'"
                             dtkolonlar = GetDataTable(sqlmetni, firma)
+                            If IsNothing(dtkolonlar) Then
+                                Throw New Exception("COLUMNS=NOTHING")
+                            End If
                             number = SCHEMA.KimNerde.Count + 1
                             SCHEMA.KimNerde.Add(ht("TABLO").ToString, number)
                             SCHEMA.KimIcerik.Add(dtkolonlar)
