@@ -123,7 +123,9 @@ Public Class ISLEMLER
                             p.PerformStep()
                             p.Update()
                         End If
-                    Catch
+                    Catch ex As Exception
+                        Sonuc = False
+                        RaiseEvent Mesaj(ex.Message)
                     End Try
                 End If
             Next
@@ -155,6 +157,7 @@ Public Class ISLEMLER
     End Sub
     Public Function DemoDatayiBosalt(Optional p As ProgressBarControl = Nothing) As Boolean
         Dim dosya As String = "demo_bosalt.txt"
+        Dim hata As Boolean = False
         If DosyayiNettenIndir(dosya) Then
             If System.IO.File.Exists(Application.StartupPath + "/" + dosya) Then
                 Dim dbl As New DataLayer
@@ -182,11 +185,13 @@ Public Class ISLEMLER
                                         p.PerformStep()
                                         p.Update()
                                     End If
-                                Catch
+                                Catch ex As Exception
+                                    hata = True
+                                    RaiseEvent Mesaj(ex.Message)
                                 End Try
                             End If
                         Next
-                        RaiseEvent Mesaj("*** Demo data boşaltıldı ***")
+                        If Not hata Then RaiseEvent Mesaj("*** Demo data boşaltıldı ***")
                     Catch ex As Exception
                         RaiseEvent Mesaj(ex.Message)
                     End Try
@@ -198,7 +203,7 @@ Public Class ISLEMLER
                     End If
                     sayfa = sayfa + 1
                 End While
-                Return True
+                Return Not hata
             Else
                 Return False
             End If
@@ -208,6 +213,7 @@ Public Class ISLEMLER
     End Function
     Public Function TumDatayiBosalt(ByVal bosaltilacakTablolar As List(Of String), Optional p As ProgressBarControl = Nothing) As Boolean
         Dim dosya As String = "demo_bosalt.txt"
+        Dim hata As Boolean = False
         If DosyayiNettenIndir(dosya) Then
             If System.IO.File.Exists(Application.StartupPath + "/" + dosya) Then
                 Dim dbl As New DataLayer
@@ -235,11 +241,13 @@ Public Class ISLEMLER
                                         p.PerformStep()
                                         p.Update()
                                     End If
-                                Catch
+                                Catch ex As Exception
+                                    hata = True
+                                    RaiseEvent Mesaj(ex.Message)
                                 End Try
                             End If
                         Next
-                        RaiseEvent Mesaj("*** Demo data boşaltıldı ***")
+                        If Not hata Then RaiseEvent Mesaj("*** Demo data boşaltıldı ***")
                         sayi = 0
                         For Each tablo In bosaltilacakTablolar
                             If tablo.Trim <> "" Then
@@ -251,11 +259,13 @@ Public Class ISLEMLER
                                         p.PerformStep()
                                         p.Update()
                                     End If
-                                Catch
+                                Catch ex As Exception
+                                    hata = True
+                                    RaiseEvent Mesaj(ex.Message)
                                 End Try
                             End If
                         Next
-                        RaiseEvent Mesaj("*** Tüm data boşaltıldı ***")
+                        If Not hata Then RaiseEvent Mesaj("*** Tüm data boşaltıldı ***")
                     Catch ex As Exception
                         RaiseEvent Mesaj(ex.Message)
                     End Try
@@ -267,7 +277,7 @@ Public Class ISLEMLER
                     End If
                     sayfa = sayfa + 1
                 End While
-                Return True
+                Return Not hata
             Else
                 Return False
             End If
