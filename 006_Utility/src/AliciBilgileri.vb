@@ -43,6 +43,9 @@ Public Class AliciBilgileri
         ' The procedure must return at least one row, because Rows(0) throws on an empty result.
         With DataLayer.GetInstance.GetDataTable(sorgu).Value.Rows(0)
             Adi = .Item("AD").ToString.Trim
+            WebAddress = .Item("WEB").ToString
+            TicariSicilNo = .Item("TICARI_SICILNO").ToString
+            MersisNo = .Item("MERSIS_NO").ToString
 
             ' A name on the document replaces the record's name only when it is longer than five
             ' characters.
@@ -61,9 +64,6 @@ Public Class AliciBilgileri
             Ilce = .Item("ILCE").ToString
             Il = .Item("IL").ToString
             PostaKodu = .Item("POSTA_KODU").ToString
-            WebAddress = .Item("WEB").ToString
-            TicariSicilNo = .Item("TICARI_SICILNO").ToString
-            MersisNo = .Item("MERSIS_NO").ToString
             EFaturaVar = CBool(.Item("EFATURA"))
             EIrsaliyeVar = CBool(.Item("EIRSALIYE"))
             PasaportNo = fis.PasaportNo
