@@ -318,9 +318,9 @@ Public Class Belge
                 PayableAmount = TaxInclusiveAmount - KdvToplam - OtvToplam - TefkifatToplam
                 PayableAmount = Aritmetik.GetInstance.Yuvarla(PayableAmount)
                 ' The amount in words uses the same amount as PayableAmount in both branches.
-                Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({PayableAmount},1,{DovizAdId})").Value
+                Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({PayableAmount.ToString(System.Globalization.CultureInfo.InvariantCulture)},1,{DovizAdId})").Value
             Else
-                Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({Aritmetik.GetInstance.Yuvarla(Geneltoplam)},1,{DovizAdId})").Value
+                Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({Aritmetik.GetInstance.Yuvarla(Geneltoplam).ToString(System.Globalization.CultureInfo.InvariantCulture)},1,{DovizAdId})").Value
             End If
 
         End Using
@@ -395,15 +395,15 @@ Public Class Belge
                 If FisAltTipi = 5 Then
                     PayableAmount = TaxInclusiveAmount - KdvToplam - OtvToplam - TefkifatToplam
                     PayableAmount = Aritmetik.GetInstance.Yuvarla(PayableAmount)
-                    Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({PayableAmount},1,{DovizAdId})").Value
+                    Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({PayableAmount.ToString(System.Globalization.CultureInfo.InvariantCulture)},1,{DovizAdId})").Value
                 Else
-                    Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({Aritmetik.GetInstance.Yuvarla(Geneltoplam)},1,{DovizAdId})").Value
+                    Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({Aritmetik.GetInstance.Yuvarla(Geneltoplam).ToString(System.Globalization.CultureInfo.InvariantCulture)},1,{DovizAdId})").Value
                 End If
 
                 'sevkiyat bilgileri
                 Dim personel = .Item("SEVK_PERSONEL_AD").ToString.Trim.Split(" ")
                 SevkPersonelSoyadi = personel(personel.Length - 1)
-                SevkPersonelAdi = If(personel.Length > 1, .Item("SEVK_PERSONEL_AD").ToString.Substring(0, .Item("SEVK_PERSONEL_AD").ToString.Length - SevkPersonelSoyadi.Length), personel(0)).Trim()
+                SevkPersonelAdi = If(personel.Length > 1, .Item("SEVK_PERSONEL_AD").ToString.Trim.Substring(0, .Item("SEVK_PERSONEL_AD").ToString.Trim.Length - SevkPersonelSoyadi.Length), personel(0)).Trim()
                 SevkPersonelTckn = .Item("SEVK_PERSONEL_TCKN").ToString
                 SevkAracPlaka = .Item("SEVK_ARAC_PLAKA").ToString
                 SevkDorsePlaka = .Item("SEVK_DORSE_PLAKA").ToString
@@ -497,9 +497,9 @@ Public Class Belge
                 If FisAltTipi = 5 Then
                     PayableAmount = TaxInclusiveAmount - KdvToplam - OtvToplam - TefkifatToplam
                     PayableAmount = Aritmetik.GetInstance.Yuvarla(PayableAmount)
-                    Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({PayableAmount},1,{DovizAdId})").Value
+                    Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({PayableAmount.ToString(System.Globalization.CultureInfo.InvariantCulture)},1,{DovizAdId})").Value
                 Else
-                    Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({Aritmetik.GetInstance.Yuvarla(Geneltoplam)},1,{DovizAdId})").Value
+                    Yaziyla = DataLayer.GetInstance.GetString($"SELECT [dbo].[RAKAMYAZIYA] ({Aritmetik.GetInstance.Yuvarla(Geneltoplam).ToString(System.Globalization.CultureInfo.InvariantCulture)},1,{DovizAdId})").Value
                 End If
 
                 ' These are taken from the header row as stored, each rounded once, and are not
