@@ -54,7 +54,7 @@ Public Class BurdanbiOrderInfo
         If addressFloorNumber.NotEmpty Then addList = addList & " Kat :" & addressFloorNumber
         If addressDoorNumber.NotEmpty Then addList = addList & " Daire :" & addressDoorNumber
         If addressDescription.NotEmpty Then addList = addList & " Tarif :" & addressDescription
-        If region.NotEmpty Then addList = addList & region
+        If region.NotEmpty Then addList = addList & " / " & region
         If city.NotEmpty Then addList = addList & " / " & city
         Return addList
     End Function
