@@ -29,6 +29,7 @@ Public Class BurdanbiStatus
     ''' </summary>
     Async Sub SetStatus(ByVal id As Long, ByVal status As Enumlar.BurdanbiStatus, Optional ByVal paketciId As Long = 0, Optional ByVal paketciAd As String = "",
                         Optional redSebebi As String = "")
+        Try
         Dim statusModel = New StatusModel With {
             .id = id,
             .storeId = LoginModel.GetInstance.LoginInfo.s
@@ -70,6 +71,9 @@ Public Class BurdanbiStatus
         If url.NotEmpty Then
             Await Execute(url, statusModel)
         End If
+        Catch ex As Exception
+            LogFile.GetInstance.Log("BurdanbiStatus : " & id, ex.Message)
+        End Try
     End Sub
 
     Private Async Function Execute(ByVal url As String, ByVal body As Object) As Task
