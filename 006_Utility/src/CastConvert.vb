@@ -35,7 +35,7 @@ Partial Public Class CastConvert
 
         Dim sw As String = CastConvert.GetInstance.CString_(deger, "0")
         For a As Integer = 1 To sw.Length
-            If Integer.TryParse(Microsoft.VisualBasic.Mid(sw, a, 1), 0) OrElse
+            If (Integer.TryParse(Microsoft.VisualBasic.Mid(sw, a, 1), 0) AndAlso Microsoft.VisualBasic.Mid(sw, a, 1) <> "0") OrElse
                 (Microsoft.VisualBasic.Mid(sw, a, 1) = "0" AndAlso tel <> "0") Then
                 tel &= Microsoft.VisualBasic.Mid(sw, a, 1)
             End If
@@ -206,7 +206,7 @@ Partial Public Class CastConvert
     Public Function CDateToString(ByVal rDate As Date, ByVal rval As String) As String
         Dim ret As String = rDate.Day & TheSeparator & rDate.Month & TheSeparator & rDate.Year
 
-        If ret = "01.01.1" Then
+        If rDate = Date.MinValue Then
 #If DEBUG Then
             Throw New UtilityException("CDateToString ye zaman gitmiş : " & rDate.ToString)
 #Else
@@ -345,7 +345,7 @@ Partial Public Class CastConvert
         End If
 
         If Microsoft.VisualBasic.Right(Microsoft.VisualBasic.Trim(s), 1) = "," Then
-            s = Microsoft.VisualBasic.Left(Microsoft.VisualBasic.Trim(s), s.Length - 1)
+            s = Microsoft.VisualBasic.Left(Microsoft.VisualBasic.Trim(s), Microsoft.VisualBasic.Trim(s).Length - 1)
         End If
 
         s = CTString_vecrgulSil(s)
@@ -361,7 +361,7 @@ Partial Public Class CastConvert
         End If
 
         If Microsoft.VisualBasic.Right(Microsoft.VisualBasic.Trim(s), 1) = "," Then
-            s = Microsoft.VisualBasic.Left(Microsoft.VisualBasic.Trim(s), s.Length - 1)
+            s = Microsoft.VisualBasic.Left(Microsoft.VisualBasic.Trim(s), Microsoft.VisualBasic.Trim(s).Length - 1)
         End If
         'Return olan String için bir ondalık karakteri olur. Ayrıca . olursa kontrol edilmesi lazım
         If s.Contains(",") = False Then
