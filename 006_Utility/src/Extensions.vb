@@ -76,10 +76,11 @@ Module Extensions
     <System.Runtime.CompilerServices.Extension>
     Public Function [ToBoolen](Of T)(ByVal value As T, Optional ByVal defaultValue As Boolean = False) As Boolean
         If Not IsNothing(value) Then
-            ' Only boxed Integer 0 and 1 match here. The string "1" and the Long 1L fall through
-            ' to the text checks and end at the default.
-            If (IsNumeric(value) AndAlso value.Equals(0)) Or value.Equals(1) Then
-                ToBoolen = CBool(value.ToString)
+            ' Any numeric 0 or 1, whether text or a numeric type, matches here. Other numbers fall
+            ' through to the text checks and end at the default.
+            Dim sayi As Double
+            If IsNumeric(value) AndAlso Double.TryParse(value.ToString, sayi) AndAlso (sayi = 0 OrElse sayi = 1) Then
+                ToBoolen = (sayi = 1)
             ElseIf value.ToString.ToUpper.Equals("FALSE".ToUpper) Then
                 ToBoolen = False
             ElseIf value.ToString.ToUpper.Equals("TRUE".ToUpper) Then
