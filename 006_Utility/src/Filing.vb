@@ -90,8 +90,8 @@ Public Class Filing
     End Function
 
     Public Function SaveXml(ebelgeUid As String, icerik As Byte()) As String
-        ' The uid is trimmed for the file name, while UblExistGet and UblPathGet use it as given,
-        ' so only a trimmed uid finds the same file.
+        ' The uid is trimmed for the file name, as in UblExistGet and UblPathGet,
+        ' so the same uid finds the same file.
         Dim dosya As String = _xmlPathGet & "\" & ebelgeUid.Trim & ".xml"
         If My.Computer.FileSystem.FileExists(dosya) Then My.Computer.FileSystem.DeleteFile(dosya)
         IO.File.WriteAllBytes(dosya, icerik)
@@ -99,11 +99,11 @@ Public Class Filing
     End Function
 
     Public Function UblExistGet(ebelgeUid As String) As Boolean
-        Return IO.File.Exists(_xmlPathGet & "\" & ebelgeUid & ".xml")
+        Return IO.File.Exists(_xmlPathGet & "\" & ebelgeUid.Trim & ".xml")
     End Function
 
     Public Function UblPathGet(ebelgeUid As String) As String
-        Return _xmlPathGet & "\" & ebelgeUid & ".xml"
+        Return _xmlPathGet & "\" & ebelgeUid.Trim & ".xml"
     End Function
 
     Public Function DeleteFile(fileName As String)
