@@ -26,7 +26,7 @@ Public Class GetirLog
         ' throws to the caller.
         Try
             Call LogFile.GetInstance.Log(hatan, nerden)
-            If hatan.ToLower.In("token", "expired") Then
+            If hatan.ToLower.Contains("token") OrElse hatan.ToLower.Contains("expired") Then
                 'token veya expired falanda oturumu kapat
                 If Not IsNothing(GetirLogin.GetInstance.Login) Then
                     GetirLogin.GetInstance.Login = Nothing
