@@ -71,6 +71,7 @@ Public Class GetirLogin
                     If IsNothing(Login) OrElse Login.token.IsEmpty Then
                         IsError = "App.config ten getir bilgilerini kotrol ediniz"
                         Log.GetInstance.cv(IsError, "GetirLogin")
+                        Login = Nothing
                     End If
                 Else
                     Log.GetInstance.cv("Getir Login : " & If(cevap.NotEmpty, cevap, ""))
