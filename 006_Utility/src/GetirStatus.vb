@@ -59,10 +59,10 @@ Public Class GetirStatus
         If orderId.IsEmpty() OrElse IsIleriTarihli(orderId) Then Exit Sub
         IslemBekleyenSiparisler.Add(orderId)
 
-        ' This pause runs on the caller's thread before the first Await, so it blocks that thread
-        ' for 61 seconds. For that time and during the request, the order is listed in
+        ' This pause is awaited, so the caller's thread is not blocked during the 61 seconds.
+        ' For that time and during the request, the order is listed in
         ' IslemBekleyenSiparisler.
-        Threading.Thread.Sleep(61000)
+        Await Threading.Tasks.Task.Delay(61000)
         Await Execute(_baseUrl + orderId + "/prepare")
         ' The order is removed whatever the result, because Execute reports failure as False and
         ' does not throw.
@@ -169,6 +169,7 @@ Public Class GetirStatus
                             Else
                                 deger = Await response.Content.ReadAsStringAsync()
                                 Log.GetInstance.cv("Getir Status : " + If(Not IsNothing(deger), deger, ""), "")
+                                Return False
                             End If
                         End Using
                     Else
