@@ -86,7 +86,7 @@ Public Class HttpDownloader
           Sub(state As Object)
               Dim args As ProgressEventArgs = DirectCast(state, ProgressEventArgs)
               RaiseEvent DownloadProgress(Me, args)
-          End Sub, New ProgressEventArgs(bReceived, bTotal, 0, "Download Progress"))
+          End Sub, New ProgressEventArgs(bReceived, bTotal, If(bTotal > 0, CalculatePercentage(bReceived, bTotal), 0), "Download Progress"))
     End Sub
 
     Protected Sub OnDownloadComplete(ByVal errorText As String, ByVal cancelled As Boolean)
@@ -94,15 +94,19 @@ Public Class HttpDownloader
         _asyncOps.PostOperationCompleted(
           Sub(state As Object)
               Dim args As System.ComponentModel.AsyncCompletedEventArgs = DirectCast(state, System.ComponentModel.AsyncCompletedEventArgs)
+              ClearStatus()
               RaiseEvent DownloadComplete(Me, args)
           End Sub, New System.ComponentModel.AsyncCompletedEventArgs(ex, cancelled, Nothing))
     End Sub
 #End Region
 
+    Private _errorText As String
+
     Private Sub ClearStatus()
         _active = False
         _hasMoreData = False
         _breakDef = False
+        _errorText = Nothing
     End Sub
 
     ''' <summary>
@@ -140,13 +144,13 @@ Public Class HttpDownloader
     Private Sub DownloadFileWorker(ByVal obj As Object)
         DownloadFileWorker()
         ' Always raise a completion event.
-        OnDownloadComplete(Nothing, False)
+        OnDownloadComplete(_errorText, _breakDef)
     End Sub
 
     Private Sub DownloadFileWorker()
         Dim chunkSize As Integer = 1024
         ' Create Web proxy.
-        Dim wp As New WebProxy(_proxyServer, _proxyPort)
+        Dim wp As WebProxy = If(_proxyServer <> "", New WebProxy(_proxyServer, _proxyPort), Nothing)
         ' Create the request object using the document Uri.
         Dim webRequestDoc As HttpWebRequest = DirectCast(HttpWebRequest.Create(Me.DocumentUri), HttpWebRequest)
 
@@ -187,8 +191,8 @@ Public Class HttpDownloader
                 End Using
             End Using
         Catch wEx As System.Net.WebException
-            ' An error occurred, so we should raise the completed event
-            Me.OnDownloadComplete(wEx.Message, False)
+            ' An error occurred, so keep it for the completed event
+            _errorText = wEx.Message
         End Try
     End Sub
 
