@@ -26,10 +26,7 @@ Public Class LuceneEngine
 
     Private ReadOnly _analyzer As Analyzer
     Private _indexWriter As IndexWriter
-    Private _indexSearcher As IndexSearcher
     Private _document As Lucene.Net.Documents.Document
-    Private _queryParser As QueryParser
-    Private _query As Query
     Private ReadOnly _directory As Directory
 
     Private Shared _instance As LuceneEngine
@@ -88,7 +85,7 @@ Public Class LuceneEngine
         Dim ldir As Directory = FSDirectory.Open("C:\LuceneIndexTemp")
         ' Disposed by the Using below before the directories are swapped, so its files are
         ' released first.
-        _indexWriter = New IndexWriter(ldir, _analyzer, IndexWriter.MaxFieldLength.UNLIMITED)
+        _indexWriter = New IndexWriter(ldir, _analyzer, True, IndexWriter.MaxFieldLength.UNLIMITED)
         Using _indexWriter
             For Each product As Product In producs
                 _document = New Lucene.Net.Documents.Document()
@@ -128,16 +125,16 @@ Public Class LuceneEngine
 
     Public Function Search([field] As String, keyword As String) As List(Of Long)
         If keyword.NotEmpty Then
-            _queryParser = New QueryParser(Lucene.Net.Util.Version.LUCENE_30, [field], _analyzer)
-            _query = _queryParser.Parse(keyword.ToLower().Trim)
+            Dim locParser As New QueryParser(Lucene.Net.Util.Version.LUCENE_30, [field], _analyzer)
+            Dim locQuery As Query = locParser.Parse(keyword.ToLower().Trim)
             ' A new read-only searcher per call opens whatever index is on disk at that moment.
-            _indexSearcher = New IndexSearcher(_directory, True)
-            Using _indexSearcher
+            Dim locSearcher As New IndexSearcher(_directory, True)
+            Using locSearcher
                 Dim locResult As New List(Of Long)
                 ' At most 100 hits are returned, best score first.
-                For Each hit As ScoreDoc In _indexSearcher.Search(_query, 100).ScoreDocs
-                    _document = _indexSearcher.Doc(hit.Doc)
-                    locResult.Add(CType(_document.Get("Id"), Long))
+                For Each hit As ScoreDoc In locSearcher.Search(locQuery, 100).ScoreDocs
+                    Dim locDocument As Lucene.Net.Documents.Document = locSearcher.Doc(hit.Doc)
+                    locResult.Add(CType(locDocument.Get("Id"), Long))
                 Next
                 Return locResult
             End Using
@@ -228,7 +225,7 @@ Public Class LuceneEngine
                         End If
                     End If
                     If SessizHarfler.IndexOf(value.Substring(i, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
-                        Dim a = value.Substring(j - 1, 4)
+                        Dim a = value.Substring(j - 1, Math.Min(4, value.Length - j + 1))
                         locResult.Append(a)
                         locResult.Append("-")
                         j += 4

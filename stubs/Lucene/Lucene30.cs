@@ -122,10 +122,10 @@ namespace Lucene.Net.Index
 
         private readonly N.Index.IndexWriter _inner;
 
-        /// <summary>Opens the index in the directory, creating it when there is none.</summary>
-        public IndexWriter(Directory d, Analyzer a, MaxFieldLength mfl)
+        /// <summary>Opens the index in the directory: a new, empty one when create is true, else the one there (created when there is none).</summary>
+        public IndexWriter(Directory d, Analyzer a, bool create, MaxFieldLength mfl)
         {
-            var config = new N.Index.IndexWriterConfig(V48.LUCENE_48, a.Inner) { OpenMode = N.Index.OpenMode.CREATE_OR_APPEND };
+            var config = new N.Index.IndexWriterConfig(V48.LUCENE_48, a.Inner) { OpenMode = create ? N.Index.OpenMode.CREATE : N.Index.OpenMode.CREATE_OR_APPEND };
             _inner = new N.Index.IndexWriter(d.Inner, config);
         }
 
