@@ -23,6 +23,7 @@ Public Class OrdersGetir
                                 Siparisler = JsonConvert.DeserializeObject(Of List(Of GetirOrderInfo))(result)
                             Else
                                 Log.GetInstance.Log("Getir Login : " & If(Not IsNothing(result), result, ""), "")
+                                Return False
                             End If
                         End Using
                     Else
