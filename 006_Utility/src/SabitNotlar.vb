@@ -31,7 +31,7 @@ Public Class SabitNotlar
         sorgu = "SELECT ACIKLAMA FROM E_FATURA_NOT"
         tabl = DataLayer.GetInstance.GetDataTable(sorgu).Value
         Using tabl
-            If tabl.Rows.Count > 0 Then
+            If tabl IsNot Nothing AndAlso tabl.Rows.Count > 0 Then
                 For Each row As DataRow In tabl.Rows
                     ' Empty notes are skipped; duplicates are kept, unlike the user-defined notes.
                     If row("ACIKLAMA").ToString.NotEmpty Then
