@@ -67,7 +67,7 @@ Public Class Taksitci
 
     ''' <summary>
     ''' Builds dd.MM.yyyy text that is implicitly converted to Date, placing the due date on day
-    ''' taksitGunu of taksitTarihi's month. February is capped at 28.
+    ''' taksitGunu of taksitTarihi's month, or on its last day if the month is shorter. February is capped at 28.
     ''' </summary>
     Private Function TaksitTarihiCheck(ByVal taksitTarihi As Date, ByVal taksitGunu As Integer) As Date
 
@@ -75,7 +75,7 @@ Public Class Taksitci
         If taksitTarihi.Month = 2 AndAlso taksitGunu > 28 Then
             Return "28." & taksitTarihi.Month.ToString().PadLeft(2, "0") & "." & taksitTarihi.Year
         Else
-            Return taksitGunu.ToString.PadLeft(2, "0") & "." & taksitTarihi.Month.ToString.PadLeft(2, "0") & "." & taksitTarihi.Year
+            Return Math.Min(taksitGunu, Date.DaysInMonth(taksitTarihi.Year, taksitTarihi.Month)).ToString.PadLeft(2, "0") & "." & taksitTarihi.Month.ToString.PadLeft(2, "0") & "." & taksitTarihi.Year
         End If
     End Function
 
@@ -279,9 +279,9 @@ Public Class Taksitci
 
             Dim sqlTop As String
             If sekil = 2 Then
-                sqlTop = "SELECT TOP " & gecis & " GUNAY From S_TATILMI  WHERE (GUNAY >" & Sabitler.Conv.CDateToString_(baslangigTarihi.ToString) & ") And TATILMI=0"
+                sqlTop = "SELECT TOP " & gecis & " GUNAY From S_TATILMI  WHERE (GUNAY >" & Sabitler.Conv.CDateToString_(baslangigTarihi.ToString) & ") And TATILMI=0 ORDER BY GUNAY"
             Else
-                sqlTop = "SELECT TOP " & gecis & " GUNAY From S_TATILMI  WHERE (GUNAY >" & Sabitler.Conv.CDateToString_(baslangigTarihi.ToString) & ")"
+                sqlTop = "SELECT TOP " & gecis & " GUNAY From S_TATILMI  WHERE (GUNAY >" & Sabitler.Conv.CDateToString_(baslangigTarihi.ToString) & ") ORDER BY GUNAY"
             End If
 
             Return Sabitler.Conv.StringToDate(_dbl.GetStringLastRow(sqlTop).Value)
@@ -323,7 +323,7 @@ Public Class Taksitci
             ' A start on the cut-off day itself counts as after it here, unlike the > check in
             ' TaksitKrediKarti.
             If baslangigTarihi.Day >= kesimGunu Then
-                If ay = 1 And sonOdemeGunu > 28 Then sonOdemeGunu = 28
+                If (ay = 1 Or ay = 2) And sonOdemeGunu > 28 Then sonOdemeGunu = 28
                 taksitTarihi = CDate(sonOdemeGunu & "." & ay & "." & yıl).AddMonths(1)
                 If sonOdemeGunu31 = 31 Then
                     taksitTarihi = taksitTarihi.AddDays(1)
