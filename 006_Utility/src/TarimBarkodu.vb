@@ -82,7 +82,7 @@ Public Class TarimBarkodu
                                 IndexList.Sort()
 
                                 Lot = Mid(_tmp, 1, IndexList.Item(0) - 1)
-                                _tmp = _tmp.Replace(Lot, "")
+                                _tmp = Mid(_tmp, Lot.Length + 1)
 
 
                                 ' Drops the leading "10" tag and keeps at most 22 characters.
@@ -102,9 +102,9 @@ Public Class TarimBarkodu
                                 Dim ay As Integer = _tmp.Substring(4, 2).ToInteger(0)
                                 Dim yil As Integer = ("20" & _tmp.Substring(6, 2)).ToInteger(0)
                                 SonKullanimTarihi = New Date(yil, ay, gun)
-                                ' After the expiry field, only the next 22 characters are
+                                ' After the expiry field, the rest of the text is
                                 ' kept.
-                                _tmp = Mid(_tmp, 9, 22)
+                                _tmp = Mid(_tmp, 9)
                             Case "21"
 
                                 Dim lotIndex As Integer = InStr(_tmp, "10")
@@ -120,7 +120,7 @@ Public Class TarimBarkodu
                                 ' The serial is cut the same way as the lot, ending at the
                                 ' first 10, 11 or 17 tag.
                                 Seri = Mid(_tmp, 1, IndexList.Item(0) - 1)
-                                _tmp = _tmp.Replace(Seri, "")
+                                _tmp = Mid(_tmp, Seri.Length + 1)
 
                                 Seri = Mid(Seri, 3, 22)
                         End Select
