@@ -31,13 +31,11 @@ Public Class TrendYolExecute
         End Get
     End Property
     ''' <summary>
-    ''' The restaurant list is cached after the first successful read. If that read fails, the
-    ''' field stays Nothing and the next call tries again.
+    ''' The restaurant list is read again on every call, so the working status is current. If
+    ''' that read fails, the field becomes Nothing and Nothing is returned.
     ''' </summary>
     Public Async Function GetStatusRestoranAsync() As Task(Of String)
-        If IsNothing(_restorantInfo) Then
-            Await GetRestoranInfoAsync()
-        End If
+        Await GetRestoranInfoAsync()
 
         If IsNothing(_restorantInfo) Then
             Return Nothing
@@ -81,12 +79,12 @@ Public Class TrendYolExecute
     End Function
 
     ''' <summary>
-    ''' When the package cannot be read, no cancel request is sent and True is returned.
+    ''' When the package cannot be read, no cancel request is sent and False is returned.
     ''' </summary>
     Public Async Function SetStatusIptal(id As String, iptalSebebi As TrendYolIptalSebebi) As Task(Of Boolean)
         Dim c As Content = Await GetPackage(id)
         If IsNothing(c) Then
-            Return True
+            Return False
         End If
 
         ' Every item on every line is listed, so the whole package is cancelled and not just
