@@ -135,10 +135,10 @@ Public Class Content
     Public Property deliveryType As String
     Public Property packageCreationDate
         Set(value)
-            ' The value is read as milliseconds since 1970-01-01 and stored as formatted text, so
-            ' the getter returns a string. For example, 86400000 gives "1970-01-02 00:00:00". No
-            ' time zone conversion is applied.
-            _packageCreationDate = New Date(1970, 1, 1).AddMilliseconds(Sabitler.Conv.Clng_(value, 0L)).ToString("yyyy-MM-dd HH:mm:ss")
+            ' The value is read as milliseconds since 1970-01-01 UTC, converted to local time and
+            ' stored as formatted text, so the getter returns a string. For example, 86400000 gives
+            ' "1970-01-02 00:00:00" on a machine whose time zone is UTC.
+            _packageCreationDate = New Date(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc).AddMilliseconds(Sabitler.Conv.Clng_(value, 0L)).ToLocalTime().ToString("yyyy-MM-dd HH:mm:ss")
         End Set
         Get
             Return _packageCreationDate
