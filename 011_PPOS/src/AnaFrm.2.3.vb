@@ -100,6 +100,9 @@ Partial Public Class AnaFrm
             Dim hMutex As New Mutex(False, "SINGLE_INSTANCE_APP_MUTEX")
             If Not hMutex.WaitOne(0, False) Then
                 hMutex.Close()
+                SplashScreenManagerr.CloseSplashScreen()
+                Application.Exit()
+                Exit Sub
             End If
 
             ZAMAN.Text = DateTime.Now.ToShortDateString & Chr(13) & Chr(10) & DateTime.Now.ToShortTimeString
@@ -190,6 +193,7 @@ Partial Public Class AnaFrm
                     Application.DoEvents()
                     SplashScreenManagerr.CloseSplashScreen()
                     Application.ExitThread()
+                    Exit Sub
                 End If
             Else
                 SplashScreenManagerr.SetDescriptionSplashScreen(Sabitler.Dil.Cevir("PC_ID_ALINIYOR", False))
@@ -306,12 +310,12 @@ Partial Public Class AnaFrm
                 GONDER_TIMMER.Enabled = True
                 ' Caller ID needs both phone-order and delivery permission; the control runs
                 ' hidden. VoIP is attempted only when all three files exist. The paths are
-                ' relative, so they resolve against the current directory, not StartupPath.
+                ' resolved against StartupPath, not the current directory.
                 If Sabitler.Yetki.TelefonSiparisiAlir AndAlso Sabitler.Yetki.PaketServis Then
                     Arayanlari_listele()
                     AxCIDv51.Hide()
                     AxCIDv51.Start()
-                    If File.Exists("Devexpress.cip.dll") AndAlso File.Exists("didreg.bat") AndAlso File.Exists("SIPVoipSDK.dll") Then
+                    If File.Exists(Application.StartupPath & "\Devexpress.cip.dll") AndAlso File.Exists(Application.StartupPath & "\didreg.bat") AndAlso File.Exists(Application.StartupPath & "\SIPVoipSDK.dll") Then
                         DidTelekom()
                     End If
 
