@@ -35,6 +35,8 @@ Partial Public Class AnaFrm
 
     Private _silinecekAramalar As New ArrayList
 
+    Private _tekOrnekMutex As Threading.Mutex
+
 
     ''' <summary>
     ''' Starts True and is set to False only when no local database is found, just before
@@ -129,8 +131,7 @@ Partial Public Class AnaFrm
 
         MasalarImageChange()
         ' Turns False only when the password dialog is not confirmed or EbelgeZorunluluklar
-        ' returns False. It decides whether Finally shows KAPAT and disposes localDl, and whether
-        ' the form closes.
+        ' returns False. It decides whether Finally shows KAPAT, and whether the form closes.
         Dim girmePozisyonu As Boolean = True
         GetEszamanlamaPriyot()
         aktifKasaAdi.Text = String.Empty
@@ -236,7 +237,11 @@ Partial Public Class AnaFrm
             Dim onex As New Threading.Mutex(False, "SINGLE_INSTANCE_APP_MUTEX")
             If Not onex.WaitOne(0, False) Then
                 onex.Close()
+                WaitingMessage.BekleyiciMessageClose()
+                Application.Exit()
+                Exit Sub
             End If
+            _tekOrnekMutex = onex
 
             SetDateTimeValue()
 
@@ -479,17 +484,19 @@ Partial Public Class AnaFrm
 
             End If
         Catch ex As Exception
-            ' An exception is only logged. Execution then continues past the Try block into the
-            ' integration start and the opening screen.
+            ' An exception is logged and the form closes. Exit Sub skips the integration start
+            ' and the opening screen.
             Sabitler.GetLog(GetType(AnaFrm).ToString).WriteError(ex)
+            Me.Close()
+            Exit Sub
         Finally
             If girmePozisyonu Then
                 If KAPAT.Visible = False Then
                     KAPAT.Visible = True
                 End If
                 BekleyiciReset()
-                localDl.Dispose()
             End If
+            localDl.Dispose()
             ' Always pairs with the SuspendLayout at the start of Load, whichever path was taken.
             Me.ResumeLayout()
         End Try
