@@ -279,6 +279,7 @@ ZKapat:
         Catch ex As Exception
             GetLog(GetType(AnaFrm).ToString).WriteError(ex)
             e.Result = Nothing
+            Gelen = Nothing
         Finally
             e.Result = Gelen
         End Try
@@ -339,6 +340,11 @@ ZKapat:
     End Sub
 
     Private Sub SERVERDEN_AL_WORK_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles SERVERDEN_AL_WORK.RunWorkerCompleted
+        If Not IsNothing(e.Error) Then
+            GetLog(GetType(AnaFrm).ToString).WriteError(e.Error)
+            BILGI_ALIM_DURUMU.Text = SabitText.MerkezBaglantisiYok
+            Exit Sub
+        End If
         Dim Sonuc = CType(e.Result, ServerdanAl)
         BILGI_ALIM_DURUMU.Text = Sonuc.Durum
 
