@@ -360,9 +360,9 @@ Partial Public Class AnaFrm
             End If
 
 
-            ' Rows are matched by KARTID only when the Tag's string form is a non-zero number.
+            ' Rows are matched by KARTID only when the tile's card id is non-zero.
             ' Otherwise every row with that phone number is marked.
-            If IsNumeric(tarihCikar.Tag.ToString) AndAlso tarihCikar.Tag.ToString <> "0" Then
+            If bilgi.KartId <> 0 Then
                 Sabitler.DblLocal.SaveRow("UPDATE POS_ARAYAN SET DURUM=1 WHERE KARTID =" & bilgi.KartId, True)
             Else
                 ' Single quotes are doubled to keep the literal intact; O'Neil becomes 'O''Neil'.
