@@ -174,7 +174,7 @@ Partial Public Class AnaFrm
 
     Private Sub MERKEZ_PAKET_WORK_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles MERKEZ_PAKET_WORK.RunWorkerCompleted
         ' Reading e.Result on a cancelled run throws, so the result is read only in this branch.
-        If Not e.Cancelled Then
+        If Not e.Cancelled AndAlso e.Error Is Nothing Then
             MERKEZ_PAKET_TIMMER.Interval = 40000
             Dim forms = DirectCast(e.Result, MerkeziPaket)
 
@@ -297,7 +297,7 @@ Partial Public Class AnaFrm
     End Sub
 
     Private Sub NorsatiaPaketBck_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles NorsatiaPaketBck.RunWorkerCompleted
-        Dim p As NorsatiaPaketBaslik = DirectCast(e.Result, NorsatiaPaketBaslik)
+        Dim p As NorsatiaPaketBaslik = If(e.Error Is Nothing, DirectCast(e.Result, NorsatiaPaketBaslik), Nothing)
         If Not IsNothing(p) Then
             ' A durum 1 packet opens the call form only when NORSATIA_PAKET_ALINDIMI finds no local
             ' record of its id. Any durum other than 1 or 7 is ignored.
@@ -343,7 +343,7 @@ Partial Public Class AnaFrm
         Try
             If My.Computer.Network.IsAvailable AndAlso Not YEMEK_SEPETI_WORK.CancellationPending Then
                 Dim YsSiparisler = DirectCast(e.Argument, Dictionary(Of Integer, YsSiparis))
-                Dim t = New IntegrationSoapClient()
+                Using t As New IntegrationSoapClient()
                 For i As Integer = 0 To Sabitler.YemekSepetiDukkans.Count - 1
                     ' One YsSiparis exists per shop. If a message holds several order elements,
                     ' the attributes of the last one remain.
@@ -389,6 +389,7 @@ Partial Public Class AnaFrm
                         End Using
                     End If
                 Next
+                End Using
                 e.Result = YsSiparisler
             Else
                 e.Result = Nothing
@@ -439,7 +440,7 @@ Partial Public Class AnaFrm
 
                     ' YSDurum takes the state of any shop that answers "OK", so one success is
                     ' enough to move the tiles. If none answers "OK", it stays -1, no tile
-                    ' changes, and -1 is written to Status.
+                    ' changes, and Status is left as it was.
                     Dim YSDurum As Integer = -1
                     Dim sonuc As String
 
@@ -480,7 +481,9 @@ Partial Public Class AnaFrm
                             YS_KAPALI.Checked = False
                             YS_YOGUN.Checked = False
                     End Select
+                    If YSDurum <> -1 Then
                     Sabitler.DblLocal.SaveRow("UPDATE YS_RestaurantList SET Status = " & YSDurum & " FROM YS_RestaurantList AS Y INNER JOIN LOKASYON AS L ON Y.ID =L.YS_RestaurantList WHERE L.ID=" & Sabitler.Lokasyon, True)
+                    End If
 
                 End If
             End Using
