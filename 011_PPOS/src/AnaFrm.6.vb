@@ -12,6 +12,7 @@ Partial Public Class AnaFrm
     Inherits System.Windows.Forms.Form
 
     Private oldYear As Integer = Date.Now.Year
+    Private Shared tekOrnekMutex As Mutex
 
     Public Sub New()
 
@@ -170,7 +171,11 @@ Partial Public Class AnaFrm
             Dim m = New System.Threading.Mutex(False, "SINGLE_INSTANCE_APP_MUTEX")
             If Not m.WaitOne(0, False) Then
                 m.Close()
+                BekleyiciMessageClose()
+                Application.Exit()
+                Exit Sub
             End If
+            tekOrnekMutex = m
 
             SetDateTimeValue()
             Dim LokasyonSecimi_ = System.Configuration.ConfigurationManager.AppSettings("LokasyonSecimi")
@@ -290,7 +295,7 @@ Partial Public Class AnaFrm
             Using sifre = New SifreGirisFrm(False)
                 sifre.ShowDialog()
                 ' Any result other than OK leads to Me.Close below. The Finally then skips the
-                ' KAPAT, BekleyiciReset and Dispose steps.
+                ' KAPAT and BekleyiciReset steps.
                 If sifre.DialogResult = Windows.Forms.DialogResult.OK Then
                     SifreYetkiKotrol()
                 Else
@@ -363,17 +368,18 @@ Partial Public Class AnaFrm
             End If
 
         Catch ex As Exception
-            ' Exceptions are only logged. Unless an Exit Sub ran first, execution continues after
-            ' End Try, so integrations and the opening screen still start after a failed startup.
+            ' Exceptions are logged and startup stops here, so integrations and the opening
+            ' screen do not start after a failed startup.
             GetLog(GetType(AnaFrm).ToString).WriteError(ex)
+            Exit Sub
         Finally
             If goster Then
                 If KAPAT.Visible = False Then
                     KAPAT.Visible = True
                 End If
                 BekleyiciReset()
-                dlocal.Dispose()
             End If
+            dlocal.Dispose()
             Me.ResumeLayout()
         End Try
         ManageEntegrasyon.GetInstance.Baslat()
