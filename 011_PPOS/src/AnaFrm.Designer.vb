@@ -1,5 +1,4 @@
 Partial Class AnaFrm
-    Inherits System.Windows.Forms.Form
 
     Friend WithEvents WorkerTarihAlici As System.ComponentModel.BackgroundWorker
     Friend WithEvents Tile_Control As DevExpress.XtraEditors.TileControl
