@@ -87,7 +87,8 @@ Partial Public Class AramaFrm
                 Else
                     EskiSiparisler(DBE)
                 End If
-            Catch
+            Catch ex As Exception
+                MessageBox.Show(Me, ex.Message)
             End Try
         End Using
     End Sub
@@ -148,7 +149,7 @@ Partial Public Class AramaFrm
         ' The navigation handlers read columns by position: 0 is the order id, 1 the closed flag,
         ' 2 the address id.
         _dtSiparisle = dbl.GetDataTable("EXEC POS_CARININ_SIPARISLERI @CARI=" & _cariId)
-        If _dtSiparisle.Rows.Count > 0 Then
+        If Not IsNothing(_dtSiparisle) AndAlso _dtSiparisle.Rows.Count > 0 Then
             If IsNothing(YemekSepeti) AndAlso IsNothing(NorsatiaPaket) Then
                 AdresiIddenAl(Sabitler.Clng_(_dtSiparisle.Rows(0)("CARI_ADRES"), 0))
             End If
@@ -389,9 +390,15 @@ Partial Public Class AramaFrm
                 f.telefonCepTxt.Text = TELEFON_TXT.Text
 
                 If Not IsNothing(YemekSepeti) Then
-                    YemekSepetiAdresBilgileri()
+                    f.cariAd.Text = YemekSepeti.CustomerName.ToString
+                    f.adres2.Text = "Yemek sepeti".ToString
+                    f.adresText2.Text = YemekSepeti.Address.ToString & " / ".ToString & YemekSepeti.AddressDescription.ToString & "/".ToString & YemekSepeti.Region & " / ".ToString & YemekSepeti.City
+                    f.adres2.Select()
                 ElseIf Not IsNothing(NorsatiaPaket) Then
-                    NorsatiaPaketAdresBilgileri()
+                    f.cariAd.Text = NorsatiaPaket.musteri_ad
+                    f.adres2.Text = "Norsatia paket".ToString
+                    f.adresText2.Text = NorsatiaPaket.adres & " / ".ToString & If(NorsatiaPaket.adres_tarifi <> String.Empty, NorsatiaPaket.adres_tarifi & " / ".ToString, "") & NorsatiaPaket.ilce_il_ad
+                    f.adres2.Select()
                 End If
             End If
             f.ShowDialog()
