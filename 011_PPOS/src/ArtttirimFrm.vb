@@ -88,7 +88,7 @@ Partial Public Class ArtttirimFrm
     Private Sub Me_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Nothing here sets e.Cancel, so bad input is turned into "0" and the form still closes.
         If Not IsNumeric(tutar.Text) Then tutar.Text = "0" : Exit Sub
-        If Sabitler.CDec_(tutar.Text, 0D) < 0D Then tutar.Text = "0" : Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "EKSI_ARTIRIM_YAPILAMAZ", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
+        If Sabitler.CDec_(tutar.Text, 0D) < 0D Then tutar.Text = "0" : Yuzde = Nothing : Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "EKSI_ARTIRIM_YAPILAMAZ", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
     End Sub
     'YUZDE OLARAK ARTTIR BUTONU TIKALANDIĞINDA
     Private Sub YUZDE_ARTIR_Click(sender As Object, e As EventArgs) Handles YUZDE_ARTIR.Click
