@@ -93,7 +93,7 @@ Public Class AyarlarFrm
 
         ' When the box is hidden it is forced off, and the save handler then writes 0 over
         ' whatever was stored.
-        If IPTAL_FISI_COMA_GONDER.Visible Then
+        If YazarkasaMarkalariEctensions.NoKasa(YazarKasaUtil.Marka) OrElse FactoryFatura.GetInstance.Gonderici.EFis Then
             Me.IPTAL_FISI_COMA_GONDER.Checked = CBool_(ini.GetString("ANA", "IPTAL_FISI_COMA_GONDER", "0"), False)
         Else
             Me.IPTAL_FISI_COMA_GONDER.Checked = False
@@ -226,21 +226,23 @@ Public Class AyarlarFrm
     End Sub
 
     Private Sub RM_DOSYA_YOLU_ButtonClick(sender As Object, e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles RM_DOSYA_YOLU.ButtonClick
-        Dim fbd As New FolderBrowserDialog
-        ' The dialog always starts at the program folder, not at the path currently in the box.
-        fbd.SelectedPath = Application.StartupPath
+        Using fbd As New FolderBrowserDialog
+            ' The dialog always starts at the program folder, not at the path currently in the box.
+            fbd.SelectedPath = Application.StartupPath
 
-        If (DialogResult.OK = fbd.ShowDialog()) Then
-            RM_DOSYA_YOLU.Text = fbd.SelectedPath.ToString()
-        End If
+            If (DialogResult.OK = fbd.ShowDialog()) Then
+                RM_DOSYA_YOLU.Text = fbd.SelectedPath.ToString()
+            End If
+        End Using
     End Sub
     Private Sub BIZERBA_YOL_ButtonClick(sender As Object, e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles BIZERBA_YOL.ButtonClick
-        Dim fbd As New FolderBrowserDialog
-        fbd.SelectedPath = Application.StartupPath
+        Using fbd As New FolderBrowserDialog
+            fbd.SelectedPath = Application.StartupPath
 
-        If (DialogResult.OK = fbd.ShowDialog()) Then
-            BIZERBA_YOL.Text = fbd.SelectedPath.ToString()
-        End If
+            If (DialogResult.OK = fbd.ShowDialog()) Then
+                BIZERBA_YOL.Text = fbd.SelectedPath.ToString()
+            End If
+        End Using
     End Sub
 
     Private Sub AYARLAR_FRM_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
