@@ -87,7 +87,8 @@ Public Class BagliUrun
                 urunPanel.Visible = True
             End Using
         Catch ex As Exception
-            GetLog(GetType(GrupUrunYerlesim).ToString()).WriteError(ex)
+            GetLog(GetType(BagliUrun).ToString()).WriteError(ex)
+            urunPanel.Visible = True
         End Try
     End Sub
     Private Sub UrunClick(sender As Object, e As EventArgs)
