@@ -6,11 +6,13 @@ Partial Public Class BarkodlaPaketciSecimi
     Private Sub Barkod_KeyDown(sender As Object, e As KeyEventArgs) Handles Barkod.KeyDown
         If e.KeyCode = Keys.Enter Then
             Dim fis = DataDapper.GetValue(Of IdAdTutarDto)("EXEC POS_BARKODDAN_PAKETCI_ATAMA @ID=" & Conv.Clng_(Barkod.Text, 0), False, 120, "LOCAL")
-            ' There is no duplicate check, so scanning the same package twice adds it twice.
+            ' An order already in the list is not added again when its package is scanned twice.
             If Not IsNothing(fis) Then
-                OkunanBarkodlar.Add(fis)
-                Barkod.Text = ""
-                EkranaAl(fis)
+                If Not OkunanBarkodlar.Exists(Function(x) x.Id = fis.Id) Then
+                    OkunanBarkodlar.Add(fis)
+                    Barkod.Text = ""
+                    EkranaAl(fis)
+                End If
             Else
                 Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "PAKET_BULUNAMADI", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
             End If
