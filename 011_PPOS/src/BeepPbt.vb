@@ -22,6 +22,7 @@ Public Class BeepPbt
     Public Sub Buzzer()
         Dim workeralert As New BackgroundWorker
         AddHandler workeralert.DoWork, AddressOf Workercalis
+        AddHandler workeralert.RunWorkerCompleted, AddressOf Completed
         workeralert.RunWorkerAsync()
     End Sub
     Private Sub Workercalis(sender As Object, e As DoWorkEventArgs)
