@@ -22,7 +22,11 @@ Public Class BekleyenlerFrm
     End Function
     Private Sub FisYerlestir(ByVal bekleyenler As List(Of BekleyenDto))
         Try
-            If ExNotEmptyList(Of BekleyenDto)(bekleyenler) = False Then Return
+            If ExNotEmptyList(Of BekleyenDto)(bekleyenler) = False Then
+                GridTemizle()
+                oldListe = Nothing
+                Return
+            End If
             If Not Degistimi(bekleyenler) Then Return
             ' The helper's text is split on "-": the first part is the column count and the second
             ' the row count. A part that does not parse gives 0.
@@ -45,7 +49,7 @@ Public Class BekleyenlerFrm
             For i As Integer = 1 To satirSayisi
                 tbl.RowStyles.Add(New RowStyle(SizeType.Percent, 100))
             Next
-            ANA_GRUPLAR.Controls.Clear()
+            GridTemizle()
             ANA_GRUPLAR.Controls.Add(tbl, 0, 0)
             For Each row As BekleyenDto In bekleyenler
                 Dim btn As New Button
@@ -69,6 +73,21 @@ Public Class BekleyenlerFrm
         Catch ex As Exception
             GetLog("BekleyenlerFrm / FisYerlestir").WriteError(ex)
         End Try
+    End Sub
+    Private Sub GridTemizle()
+        Dim eskiler(ANA_GRUPLAR.Controls.Count - 1) As Control
+        ANA_GRUPLAR.Controls.CopyTo(eskiler, 0)
+        ANA_GRUPLAR.Controls.Clear()
+        For Each eski As Control In eskiler
+            Dim fontlar As New List(Of Font)
+            For Each alt As Control In eski.Controls
+                If TypeOf alt Is Button Then fontlar.Add(alt.Font)
+            Next
+            eski.Dispose()
+            For Each f As Font In fontlar
+                f.Dispose()
+            Next
+        Next
     End Sub
     Private Sub FisClick(sender As Object, e As EventArgs)
         ' The form is disabled while the ticket is reopened so that a second tap cannot start
