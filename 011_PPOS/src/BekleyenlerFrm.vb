@@ -69,7 +69,15 @@ Partial Public Class BekleyenlerFrm
                     table.RowStyles.Add(New RowStyle(SizeType.Percent, 100))
                 Next
 
+                Dim eskiler(ANA_GRUPLAR.Controls.Count - 1) As Control
+                ANA_GRUPLAR.Controls.CopyTo(eskiler, 0)
                 ANA_GRUPLAR.Controls.Clear()
+                For Each eski As Control In eskiler
+                    For Each c As Control In eski.Controls
+                        If TypeOf c Is Button AndAlso c.Font IsNot eski.Font Then c.Font.Dispose()
+                    Next
+                    eski.Dispose()
+                Next
                 ANA_GRUPLAR.Controls.Add(table, 0, 0)
                 For Each fis As BekleyenDto In bekleyenler
                     Dim btn As New Button()
