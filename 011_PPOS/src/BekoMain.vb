@@ -400,6 +400,10 @@ Public Class BekoMain
                                     itmx.price = Sabitler.CDbl_(itm.Value, 0)
                                     itmx.section = Sabitler.CInt_(itm.Key)
                                     _status = _beko.addItem2Basket(_referansNumarasi, itmx)
+                                    If _status <> 0 Then
+                                        HataGosterCiksinMi(String.Format(MSG_URUN_EKLENEMEDI, 6), _status)
+                                        Return False
+                                    End If
                                 End If
                             Next
                         End If
@@ -408,7 +412,7 @@ Public Class BekoMain
                         Return False
                     End If
 
-                    If _beko.isBasketEmpty(_referansNumarasi) Then
+                    If _beko.isBasketEmpty(_referansNumarasi) = False Then
                         _status = _beko.printProductItems(_referansNumarasi)
                     End If
 
@@ -475,7 +479,7 @@ yenidendene:
                                                 GoTo yenidendene
                                             End If
                                         End If
-                                        HataGosterCiksinMi(MSG_KREDI_KARTI_TAHSILATI_ALINAMADI, _status)
+                                        HataGosterCiksinMi(MSG_KREDI_KARTI_TAHSILATI_ALINAMADI, _callbackStatus)
                                         _beko.printReceiptVoid()
                                         Return False
                                     End If
@@ -524,6 +528,7 @@ nakitdene:
                                     Dim rs = New ReceiptStatus
                                     If _beko.queryReceiptStatus(_referansNumarasi, rs) = 0 Then
                                         If rs.statusCode = 5 Then
+                                            _status = 0
                                             GoTo nakitbitti
                                         End If
                                     End If
@@ -812,6 +817,7 @@ nakitbitti:
         _status = _beko.getVATsTable(kdvTable)
         If _status <> 0 Then
             HataGosterCiksinMi("Kdvler kasadan okunamadı", _status)
+            Return False
         End If
         ' Maps each VAT rate to the register's vat id. Hashtable.Add throws if two rates are
         ' equal.
