@@ -121,10 +121,11 @@ Public Class BelgeDizayn
                     DotmatriXYaz(report)
                     Sabitler.DblServer.SaveRow("UPDATE FIS SET YAZILDI=1 WHERE ID=" & islemId, True)
             End Select
-            report.Dispose()
         Catch ex As Exception
             Sabitler.GetLog(GetType(BelgeDizayn).ToString).WriteError(ex)
             MsgBox(ex.Message)
+        Finally
+            report.Dispose()
         End Try
     End Sub
 
@@ -195,9 +196,9 @@ Public Class BelgeDizayn
         dataSet.Merge(dtReport)
         dataSet.Tables(dataSet.Tables.Count - 1).TableName = "RaporBilgi"
 
+        Dim _report As New Report
         Try
             Dim strReportLocal As String = Sabitler.DblServer.Degerver("SELECT DOSYA FROM RAPOR_BELGE  WHERE ID=" & dizaynId)
-            Dim _report As New Report
             Dim con As New FastReport.Data.MsSqlDataConnection
             If Not String.IsNullOrWhiteSpace(strReportLocal) Then
                 _report.LoadFromString(strReportLocal)
@@ -262,10 +263,11 @@ Public Class BelgeDizayn
                     End If
                     _report.Print()
             End Select
-            _report.Dispose()
         Catch ex As Exception
             Sabitler.GetLog(GetType(BelgeDizayn).ToString).WriteError(ex)
             MsgBox(ex.Message)
+        Finally
+            _report.Dispose()
         End Try
     End Sub
 
@@ -282,11 +284,11 @@ Public Class BelgeDizayn
         dataSet.Merge(dtReport)
         dataSet.Tables(dataSet.Tables.Count - 1).TableName = "RaporBilgi"
 
+        Dim _report As New Report
         Try
 
             Dim strReportLocal As String = dbl.GetString("SELECT DOSYA FROM RAPOR_BELGE  WHERE ID=" & dizaynId)
             Dim con As New FastReport.Data.MsSqlDataConnection
-            Dim _report As New Report
             If Not String.IsNullOrWhiteSpace(strReportLocal) Then
                 _report.LoadFromString(strReportLocal)
                 If _report.Dictionary.Connections.Count = 0 Then
@@ -369,11 +371,11 @@ Public Class BelgeDizayn
                         _report.Print()
                     Next
             End Select
-            _report.Dispose()
         Catch ex As Exception
             Sabitler.GetLog(GetType(BelgeDizayn).ToString).WriteError(ex)
             MsgBox(ex.Message)
         Finally
+            _report.Dispose()
             dbl.Dispose()
         End Try
     End Sub
