@@ -169,10 +169,11 @@ Public Class BelgeDizayn
                     Sabitler.DblServer.SaveRow("UPDATE FIS SET YAZILDI=1 WHERE ID=" & islemId, True)
                     Exit Select
             End Select
-            fastReport.Dispose()
         Catch ex As Exception
             Sabitler.GetLog.Item(GetType(BelgeDizayn).ToString).WriteError(ex)
             MsgBox(ex.Message)
+        Finally
+            fastReport.Dispose()
         End Try
     End Sub
 
@@ -424,11 +425,11 @@ Public Class BelgeDizayn
             dataSet.Merge(dtRaporBilgi)
             dataSet.Tables(dataSet.Tables.Count - 1).TableName = "RaporBilgi"
 
+            Dim fastReport = New Report
             Try
                 Dim b64 As String = lData.GetString("SELECT DOSYA FROM RAPOR_BELGE  WHERE ID=" & DizaynNo(dizaynId))
 
                 Dim mssqlDataConnection As New MsSqlDataConnection
-                Dim fastReport = New Report
                 If Not String.IsNullOrWhiteSpace(b64) Then
 
                     fastReport.LoadFromString(b64)
@@ -532,10 +533,11 @@ Public Class BelgeDizayn
                         Next
 
                 End Select
-                fastReport.Dispose()
             Catch ex As Exception
                 Sabitler.GetLog.Item(GetType(BelgeDizayn).ToString).WriteError(ex)
                 MsgBox(ex.Message)
+            Finally
+                fastReport.Dispose()
             End Try
         End Using
     End Sub
@@ -579,7 +581,7 @@ Public Class BelgeDizayn
                                     Dim arrList As New ArrayList
 
                                     For Each el In mls
-                                        If el.Trim <> mls(0).Trim Then
+                                        If el.Trim <> mls(0).Trim AndAlso Not String.IsNullOrWhiteSpace(el) Then
                                             arrList.Add(el.Trim)
                                         End If
                                     Next
