@@ -59,11 +59,11 @@ Public Class BelgeNotuFrm
         Dil.Change(Me)
         SetLocationTop(Me, 1)
         Me.Height = ScreenH - 1
-        Listele()
         _notBelge = Notlar.GetBelgeNotu(PosId)
         If Not IsNothing(_notBelge) Then nottext.Text = _notBelge.ToString
         _notTahsilat = Notlar.GetTahsilatNotu(PosId)
         If Not IsNothing(_notTahsilat) Then tahsilatNotu.Text = _notTahsilat.ToString
+        Listele()
         nx(nottext)
     End Sub
 
