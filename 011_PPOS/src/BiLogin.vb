@@ -41,10 +41,10 @@ Public Class BiLogin
                 Exit Function
             End If
 
-            ' A login whose changedAt is already in the past is reused without a request. A POST
-            ' is sent only when no login is held or its changedAt is later than now.
+            ' A login whose changedAt is still in the future is reused without a request. A POST
+            ' is sent when no login is held or its changedAt is not later than now.
             If Not IsNothing(Login) AndAlso
-                            Login.changedAt < DateTime.Now Then
+                            Login.changedAt > DateTime.Now Then
                 Exit Function
             End If
             Dim info As LooginInfo = LoginModel.GetInstance.LoginInfo
