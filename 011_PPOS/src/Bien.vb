@@ -21,6 +21,7 @@ Public Class Bien
     ''' </summary>
     Private Shared _client As BienService.BasicIntegrationClient
     Private Shared _userInfo As BienService.UserInformation
+    Private Shared _invoiceSerializer As XmlSerializer
     Private ReadOnly _gonderici As GondericiInfo
     ''' <summary>
     ''' Holds the result of TestConnection. It is checked only while False, so once it is True the
@@ -115,7 +116,8 @@ Public Class Bien
                         .Namespace = "urn:oasis:names:specification:ubl:schema:xsd:Invoice-2",
                         .IsNullable = False
                     }
-                Dim serilizer As New XmlSerializer(GetType(InvoiceType), root)
+                If IsNothing(_invoiceSerializer) Then _invoiceSerializer = New XmlSerializer(GetType(InvoiceType), root)
+                Dim serilizer As XmlSerializer = _invoiceSerializer
                 Dim invoiceType As InvoiceType = TryCast(serilizer.Deserialize(GetStream(xmlRes.Xml)), InvoiceType)
                 ' One invoice is sent per call, so Value(0) in the response belongs to this
                 ' receipt.
