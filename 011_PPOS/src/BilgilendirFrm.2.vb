@@ -82,6 +82,7 @@ Public Class BilgilendirFrm
                     Me.metinLabel.Text += "<br>" + Me.SonDorttenBarkod.Ad + "</size></color>"
                     Exit Sub
                 End If
+                Me.SonDorttenBarkod = Nothing
             End If
         End If
 
