@@ -96,6 +96,7 @@ Partial Public Class BilgilendirFrm
                         metinLabel.Text &= "<br>" & SonDorttenBarkod.Ad & "</size></color>"
                         Exit Sub
                     End If
+                    SonDorttenBarkod = Nothing
                 End If
             End If
             ' The checks run in order (barcode defined, barcode active, item active, price
