@@ -56,9 +56,9 @@ Partial Public Class Browser
                 btnGonder.Enabled = False
             End If
         Catch ex As Exception
-            ' When the login response was parsed, its own error text is shown in place of the
-            ' exception message.
-            If Not IsNothing(_girisResult) Then
+            ' When the login response was parsed and carries its own error text, that text is
+            ' shown in place of the exception message.
+            If Not IsNothing(_girisResult) AndAlso _girisResult.HataMesaji.ExNotEmpty Then
                 Msg.ShowMessage(Mesajci.MesajTuru.HATA, _girisResult.HataMesaji)
             Else
                 Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
@@ -81,7 +81,12 @@ Partial Public Class Browser
             alisverisBilgi.sifre = Sabitler.TekkartSifre
             alisverisBilgi.gsm = txtGsm.Text.Trim
             alisverisBilgi.tutar = GetTutar()
-            _alisverisBilgiResult = New AlisverisBilgiResult(TekkartService(alisverisBilgi, "AlisverisBilgi"))
+            Try
+                _alisverisBilgiResult = New AlisverisBilgiResult(TekkartService(alisverisBilgi, "AlisverisBilgi"))
+            Catch ex As Exception
+                Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
+                Return
+            End Try
             If _alisverisBilgiResult.HataMesaji.ExEmpty AndAlso _alisverisBilgiResult.UyeMi Then
                 txtAd.Text = _alisverisBilgiResult.Ad
                 txtSoyad.Text = _alisverisBilgiResult.Soyad
@@ -158,15 +163,18 @@ Partial Public Class Browser
         requestStream.Write(postByte, 0, postByte.Length)
         requestStream.Close()
         'get respose from web service
-        Dim responseRequest As WebResponse = request.GetResponse()
-        'read data from web service
-        Dim dataStream As Stream = responseRequest.GetResponseStream()
-        Dim reader = New StreamReader(dataStream)
-        Dim responseFromServer As String = reader.ReadToEnd()
+        Dim responseFromServer As String
+        Using responseRequest As WebResponse = request.GetResponse()
+            'read data from web service
+            Dim dataStream As Stream = responseRequest.GetResponseStream()
+            Using reader = New StreamReader(dataStream)
+                responseFromServer = reader.ReadToEnd()
 
-        reader.Close()
-        requestStream.Close()
-        responseRequest.Close()
+                reader.Close()
+                requestStream.Close()
+                responseRequest.Close()
+            End Using
+        End Using
 
         Return responseFromServer
     End Function
