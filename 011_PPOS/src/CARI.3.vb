@@ -107,6 +107,7 @@ Public Class Cari
     End Property
 
     Private Function OzelGunVarmi() As String
+        _ozelGunMesaji = String.Empty
         ' Checked in this order: meeting day, birthday, wedding day, and the first match wins. A
         ' date counts only when its day and month match today but the full date does not, so a
         ' date set to today never triggers. A 29 February date matches only in leap years.
