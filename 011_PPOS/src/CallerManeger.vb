@@ -168,6 +168,8 @@ Public Class CallerManeger
         If IsNothing(size) OrElse (size.Width = 250 AndAlso size.Height = 125) Then
             comingForm.Size = size
             comingForm.SetSizeMin()
+        ElseIf Not size.IsEmpty Then
+            comingForm.Size = size
         End If
 
         comingForm.TELEFON_TXT.Text = telefon
