@@ -214,6 +214,7 @@ Public Class Cari
                 Return _ozelGunMesaji
             End If
         End If
+        _ozelGunMesaji = String.Empty
         Return _ozelGunMesaji
     End Function
     Public ReadOnly Property OzelGun As String
@@ -273,12 +274,13 @@ Public Class Cari
                         _onODemebakiyesi = 0
                         _risk = Sabitler.CDec_(dt.Rows(0)("RISK"))
                         Kartno = dt.Rows(0)("KARTNO").ToString
-                        _dogumgunu = CDate(dt.Rows(0)("DOGUMGUNU"))
-                        _evlilikgunu = CDate(dt.Rows(0)("EVLILIKGUNU"))
-                        _tanismagunu = CDate(dt.Rows(0)("TANISMAGUNU"))
+                        _dogumgunu = If(IsDBNull(dt.Rows(0)("DOGUMGUNU")), Date.Now, CDate(dt.Rows(0)("DOGUMGUNU")))
+                        _evlilikgunu = If(IsDBNull(dt.Rows(0)("EVLILIKGUNU")), Date.Now, CDate(dt.Rows(0)("EVLILIKGUNU")))
+                        _tanismagunu = If(IsDBNull(dt.Rows(0)("TANISMAGUNU")), Date.Now, CDate(dt.Rows(0)("TANISMAGUNU")))
                         PuanKartTuru = Sabitler.Clng_(dt.Rows(0)("FK_PUAN_KART_TURU"))
                         OnOdemeliKart = Sabitler.CBool_(dt.Rows(0)("ON_ODEMELI_KART"))
                         _clientCariId = dt.Rows(0)("CLIENT_ID").ToString
+                        _clientAdresId = String.Empty
                         ToplamaUrunPromosyonundanYararlanir = Sabitler.CBool_(dt.Rows(0)("TOPLAM_PROMASYONLARINDAN_YARALANIR"))
                         UruneUrunPromasyonundanYararlanir = Sabitler.CBool_(dt.Rows(0)("URUN_PROMASYONUNDAN_YARALANIR"))
                         ' When discount definitions are in use, the customer's own discount string
@@ -332,14 +334,16 @@ Public Class Cari
                         VeresiyeVerilmez = Sabitler.CBool_(dt.Rows(0)("VERESIYE_VERILMEZ"))
 
 
-                        dt = Sabitler.DblLocal.GetDataTable("EXEC POS_CARI_VARSAYILAN_ADRES @CARI=" & Me.Id).Value
-                        ' If no default address comes back, the address id and text keep their
-                        ' earlier values.
-                        If Not IsNothing(dt) AndAlso dt.Rows.Count > 0 Then
-                            _adresString = dt.Rows(0)("ADRES").ToString
-                            _cariAdresId = Sabitler.Clng_(dt.Rows(0)("ID"))
-                            TelefonSms = dt.Rows(0)("TELEFON_SMS").ToString
-                        End If
+                        Using adresResult = Sabitler.DblLocal.GetDataTable("EXEC POS_CARI_VARSAYILAN_ADRES @CARI=" & Me.Id)
+                            dt = adresResult.Value
+                            ' If no default address comes back, the address id and text keep their
+                            ' earlier values.
+                            If Not IsNothing(dt) AndAlso dt.Rows.Count > 0 Then
+                                _adresString = dt.Rows(0)("ADRES").ToString
+                                _cariAdresId = Sabitler.Clng_(dt.Rows(0)("ID"))
+                                TelefonSms = dt.Rows(0)("TELEFON_SMS").ToString
+                            End If
+                        End Using
 
                         ' These balance and risk values replace the RISK read from the main row,
                         ' but only when rows come back.
