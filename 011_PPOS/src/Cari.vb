@@ -187,11 +187,11 @@ Public Class Cari
     ''' Checks the meeting day, then the birthday, then the anniversary, and the first match wins.
     ''' For example, a birthday of 1990-03-14 on 2024-03-14 matches on day and month, differs in
     ''' full date, and so sets the birthday message. A date on 29 February matches only in leap
-    ''' years. With no match, the method returns the message left from an earlier call.
+    ''' years. With no match, the method returns empty.
     ''' </summary>
     Private Function OzelGunVarmi() As String
-        ' When special-day messages are disabled by permission, the method returns empty and
-        ' leaves _ozelGunMesaji untouched.
+        ' When special-day messages are disabled by permission, the method returns empty.
+        _ozelGunMesaji = String.Empty
         If Sabitler.Yetki.OzelGunMesajlariniGosterme Then Return String.Empty
         If Tanismagunu.Date <> Date.Now.Date Then
             If Tanismagunu.Day = Date.Now.Day And Tanismagunu.Month = Date.Now.Month Then
@@ -273,19 +273,23 @@ Public Class Cari
 
     ''' <summary>
     ''' Loads one row from POS_CARI_BILGI, then the default address, risk balance, contract prices
-    ''' and excluded groups and products. If the query errors or returns no rows, the method exits
-    ''' with _id already changed but every other field still holding the previous customer's values.
-    ''' An exception at any step is caught and ignored, which leaves whatever was assigned before
-    ''' it.
+    ''' and excluded groups and products. If the query errors or returns no rows, or an exception
+    ''' occurs at any step, the object is reset to the default customer.
     ''' </summary>
     Private Sub CariBilgilerinial()
         Try
 
 
             Using cariDt As ResultDataTable = DblLocal.GetDataTable($"EXEC POS_CARI_BILGI @CARI={Id},@KARTNO='{If(Kartno, String.Empty).Replace("'", "''")}'")
-                If cariDt.IsError Then Exit Sub
+                If cariDt.IsError Then
+                    Id = VarsayilanCari
+                    Exit Sub
+                End If
                 With cariDt.Value
-                    If .Rows.Count <= 0 Then Exit Sub
+                    If .Rows.Count <= 0 Then
+                        Id = VarsayilanCari
+                        Exit Sub
+                    End If
                     _ad = .Rows(0)("AD").ToString
                     ' The balance is zeroed here and set later from CariRiskBakiyesi. RISK from
                     ' this row is kept only if that lookup returns no rows.
@@ -293,11 +297,11 @@ Public Class Cari
                     _onODemebakiyesi = 0
                     _risk = CDec_(.Rows(0)("RISK"), 0)
                     Kartno = .Rows(0)("KARTNO").ToString
-                    ' CDate throws on a DBNull date. The exception ends the load at this point, so
-                    ' none of the later fields are filled.
-                    _dogumgunu = CDate(.Rows(0)("DOGUMGUNU"))
-                    _evlilikgunu = CDate(.Rows(0)("EVLILIKGUNU"))
-                    _tanismagunu = CDate(.Rows(0)("TANISMAGUNU"))
+                    ' A DBNull date takes today's date as a placeholder, which never counts as a
+                    ' special day.
+                    _dogumgunu = If(IsDBNull(.Rows(0)("DOGUMGUNU")), Date.Now, CDate(.Rows(0)("DOGUMGUNU")))
+                    _evlilikgunu = If(IsDBNull(.Rows(0)("EVLILIKGUNU")), Date.Now, CDate(.Rows(0)("EVLILIKGUNU")))
+                    _tanismagunu = If(IsDBNull(.Rows(0)("TANISMAGUNU")), Date.Now, CDate(.Rows(0)("TANISMAGUNU")))
                     Me.PuanKartTuru = Clng_(.Rows(0)("FK_PUAN_KART_TURU"), 0)
                     Me.OnOdemeliKart = CBool_(.Rows(0)("ON_ODEMELI_KART"), False)
                     Me._clientCariId = .Rows(0)("CLIENT_ID").ToString
@@ -374,6 +378,7 @@ Public Class Cari
                     Me.VeresiyeVerilmez = CBool_(.Rows(0)("VERESIYE_VERILMEZ"), False)
                     ' If no default address row comes back, _cariAdresId, _adresString and
                     ' TelefonSms keep their earlier values.
+                    _clientAdresId = String.Empty
                     Dim dtAdres As DataTable = DblLocal.GetDataTable($"EXEC POS_CARI_VARSAYILAN_ADRES @CARI={Id}").Value
                     If Not IsNothing(dtAdres) AndAlso dtAdres.Rows.Count > 0 Then
                         _adresString = dtAdres.Rows(0)("ADRES").ToString
@@ -399,6 +404,7 @@ Public Class Cari
                 End With
             End Using
         Catch ex As Exception
+            Id = VarsayilanCari
         Finally
         End Try
     End Sub
