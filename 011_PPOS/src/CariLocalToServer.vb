@@ -31,7 +31,7 @@ Public Class CariLocalToServer
             If (Not IsNothing(_localCari)) Then
                 _localCari.Cari = DataDapper.GetValue(Of IdClientId)("SELECT ID As Id , CLIENT_ID As ClientId FROM CARI WHERE ID=" & _localCari.PosCari)
 
-                If (_localCari.Cari.Id <> Sabitler.VarsayilanCari) Then
+                If (Not IsNothing(_localCari.Cari) AndAlso _localCari.Cari.Id <> Sabitler.VarsayilanCari) Then
 
 
                     ' A PosAdres of 0 or less means the sale has no address, so Id 0 with an empty
@@ -46,8 +46,10 @@ Public Class CariLocalToServer
             End If
         Else
             _localCari = DataDapper.GetValue(Of LocalCari)("SELECT CARI AS PosCari FROM POS_GECICI_IPTAL WHERE ID=" & _posGecici)
-            _localCari.Cari = DataDapper.GetValue(Of IdClientId)("SELECT ID As Id , CLIENT_ID As ClientId FROM CARI WHERE ID=" & _localCari.PosCari)
-            _localCari.CariAdres = New IdClientId With {.Id = 0, .ClientId = ""}
+            If (Not IsNothing(_localCari)) Then
+                _localCari.Cari = DataDapper.GetValue(Of IdClientId)("SELECT ID As Id , CLIENT_ID As ClientId FROM CARI WHERE ID=" & _localCari.PosCari)
+                _localCari.CariAdres = New IdClientId With {.Id = 0, .ClientId = ""}
+            End If
         End If
     End Sub
 
