@@ -219,7 +219,7 @@ Public Class CariSecFrm
 
             Dim toplam = tblHarfler.Rows.Count
             Dim satirsayisi As Integer
-            If CInt_(toplam / 2, 0) = toplam Then
+            If toplam Mod 2 = 0 Then
                 satirsayisi = CInt_(toplam / 2, 0)
             Else
                 satirsayisi = CInt_((toplam + 1) / 2, 0)
@@ -323,9 +323,9 @@ Public Class CariSecFrm
 
                     ' Lets pending window messages run before the database calls, so this handler
                     ' can be entered again by another focus change.
-                    Application.DoEvents()
                     ' Only the first 30 characters of the name are shown in front of the balance.
                     Dim Ad = Mid(CARI_GW.GetRowCellValue(CARI_GW.FocusedRowHandle, "AD").ToString, 1, 30).Trim
+                    Application.DoEvents()
                     BAKIYE.Text = String.Empty
 
                     Try
@@ -519,14 +519,14 @@ Public Class CariSecFrm
     Private Sub FK_TAHSILAT_Click(sender As Object, e As EventArgs) Handles FK_TAHSILAT.Click
         Dim dr = CARI_GW.GetDataRow(CARI_GW.FocusedRowHandle)
         If IsNothing(dr) Then Exit Sub
-        Id = Clng_(dr("ID"), 0)
-        If IsNothing(Id) Then Exit Sub
+        Dim kartId = Clng_(dr("ID"), 0)
+        If kartId <= 0 Then Exit Sub
 
         Using frm As New FinasFrm
             frm.ISLEM_TIPI.ForeColor = FK_TAHSILAT.BackColor
             frm.FinansTipi = 0
             frm.ISLEM_TIPI.Text = FK_TAHSILAT.Text
-            frm.KartIdTxt.EditValue = Id
+            frm.KartIdTxt.EditValue = kartId
             frm.ShowDialog()
             CariBakiyesiniGoster()
         End Using
