@@ -190,6 +190,7 @@ Public Class CariSecFrm
             ' Only the first 30 characters of the name go into the balance line.
             Dim CariHucreAdi As String = Mid(CARI_GW.GetRowCellValue(CARI_GW.FocusedRowHandle, "AD").ToString, 1, 30).Trim()
             BAKIYE.Text = ""
+            SON_TAHSILAT_X.Text = ""
             Try
                 Dim dListe As DataTable = DblLocal.GetDataTable("POS_CARI_RISK_BAKIYESI", New Hashtable From {{"CARI", cariID}})
                 If Not IsNothing(dListe) Then
@@ -319,8 +320,9 @@ Public Class CariSecFrm
             Dim drow As DataRow = CARI_GW.GetDataRow(CARI_GW.FocusedRowHandle)
             If IsNothing(drow) Then Exit Sub
             Me.Id = Clng_(drow.Item("ID"), 0)
-            ' Unlike OK_Click, AdresId is not updated here.
-            If Not IsNothing(Me.Id) Then Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.AdresId = Clng_(drow.Item("ADRES_ID"), 0)
+            ' As in OK_Click, AdresId is updated and the dialog closes with OK only for a positive ID.
+            If Me.Id > 0 Then Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
 
@@ -355,13 +357,15 @@ Public Class CariSecFrm
     End Sub
 
     Private Sub YENILE_Click(sender As Object, e As EventArgs) Handles YENILE.Click
+        Dim seciliCari As Long = SonCariVer()
         Listele()
-        Konumlan(SonCariVer())
+        Konumlan(seciliCari)
     End Sub
 
     Private Sub FK_YENILE_Click(sender As Object, e As EventArgs) Handles FK_YENILE.Click
+        Dim seciliCari As Long = SonCariVer()
         Listele()
-        Konumlan(SonCariVer())
+        Konumlan(seciliCari)
 
     End Sub
     ''' <summary>
