@@ -238,7 +238,7 @@ Partial Public Class CariSecFrm
     ''' <summary>
     ''' On Error Resume Next means a failing step is skipped and the following ones still run. Rows
     ''' = ceil(count/2), which fills two equal columns. For 7 letters, (7+1)/2 gives 4 rows. The
-    ''' first branch is taken only when recCount is 0. Buttons added without a cell position flow
+    ''' first branch is taken when recCount is even. Buttons added without a cell position flow
     ''' left to right, then top to bottom.
     ''' </summary>
     Private Sub HarfleriYerlestir()
@@ -255,7 +255,7 @@ Partial Public Class CariSecFrm
         HARFLER.CellBorderStyle = TableLayoutPanelCellBorderStyle.None
         Dim recCount As Integer = dtHars.Rows.Count
         Dim RowsCount As Integer
-        If Sabitler.CInt_(recCount / 2, 0) = recCount Then
+        If recCount Mod 2 = 0 Then
             RowsCount = Sabitler.CInt_(recCount / 2, 0)
         Else
             RowsCount = Sabitler.CInt_((recCount + 1) / 2, 0)
