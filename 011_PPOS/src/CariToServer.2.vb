@@ -192,7 +192,7 @@ Public Class CariToServer
         ' Only a lookup that succeeded but found no row defers the receipt. A read error just
         ' exits and is tried again on the next run.
         If localCariCilentId.IsErrorOrNotHas() Then
-            If localCariCilentId.Has = False Then
+            If localCariCilentId.IsError = False AndAlso localCariCilentId.Has = False Then
                 Dim mesaj As String = _posCari.Value.CARI & " : CARI LOCALDA/SERVARDA YOKTU ****** ERTELENDI ******"
                 Ertele(mesaj)
                 Sabitler.GetLog("CariToServer").WriteError(mesaj)
