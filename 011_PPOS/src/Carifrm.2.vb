@@ -61,14 +61,15 @@ Public Class Carifrm
             ' AdresiSec and the text-changed handlers.
             Bul(-1)
             ' A new account gets the first card type in the table. Rows(0) needs at least one row;
-            ' otherwise the exception reaches the empty Catch and the permission steps below are
-            ' skipped.
+            ' otherwise the exception reaches the empty Catch. The permission steps still run in
+            ' Finally.
             If Id = 0 Then
                 Me.PUAN_KART_TURU.EditValue = TryCast(Me.PUAN_KART_TURU.Properties.DataSource, DataTable).Rows(0)(0)
                 Me.TOPLAM_PROMASYONLARINDAN_YARALANIR.Checked = True
                 Me.URUN_PROMASYONUNDAN_YARALANIR.Checked = True
             End If
-
+        Catch ex As Exception
+        Finally
             If Sabitler.Yetki.Veresiye Then
                 btnTaksitBilgileri.Enabled = Sabitler.Ts
             Else
@@ -76,8 +77,6 @@ Public Class Carifrm
             End If
             riskDavranisiTxt.Enabled = Not Sabitler.Yetki.RiskLimitiniDegistiremez
             riskTxt.Enabled = Not Sabitler.Yetki.RiskLimitiniDegistiremez
-        Catch ex As Exception
-        Finally
             Me.cariAd.Focus()
             Me.ResumeLayout()
         End Try
@@ -171,7 +170,7 @@ Public Class Carifrm
                             ' the fifth are ignored. Birthday, anniversary and card type come from
                             ' the first row only.
                             Using ozelgunPerek = Sabitler.DblLocal.GetDataTable("SELECT ID,KARTNO,DOGUMGUNU,EVLILIKGUNU,FK_PUAN_KART_TURU FROM CARI_PERAKENDE WHERE KARTNO NOT Like '%Kapalı%' AND CARI=" & Id & " ORDER BY ID")
-                                If (ozelgunPerek.NotNothing) Then
+                                If (ozelgunPerek.NotNothing) AndAlso ozelgunPerek.Value.Rows.Count > 0 Then
 
                                     Dim kartNo As String = GetKartNo(ozelgunPerek, 0)
                                     ' An empty result leaves the box and its Tag untouched, so no
@@ -548,7 +547,9 @@ Public Class Carifrm
                     Id = ct.KayitDurumu.Id
 
                     ' Adres comes from the selected radio's Tag, which only Bul fills.
-                    AdresSecIndexten(AdresSeciliinIndexi)
+                    Dim seciliAdresIndexi As Integer = AdresSeciliinIndexi()
+                    Bul(seciliAdresIndexi)
+                    AdresSecIndexten(seciliAdresIndexi)
                     Bilgi = New CariBilgi With {.Id = Id, .Adres = AdresSecilininIdsi, .Ad = cariAd.Text.Trim}
                     If yeniagirildiMi Then
                         ' The instalment screen opens right after creation only when the chosen
@@ -769,11 +770,11 @@ Public Class Carifrm
     End Sub
     'bu yordam adres seçenekleri degistirilmeyip, ilk girilen adres en üstte kullaniyor olmak için yapildi
     Private Function AdresIlkDoluOlaninIndexi() As Integer
-        If Not String.IsNullOrWhiteSpace(adres0.Text) Then
+        If Not String.IsNullOrWhiteSpace(adresText0.Text) Then
             Return 0
-        ElseIf Not String.IsNullOrWhiteSpace(adres1.Text) Then
+        ElseIf Not String.IsNullOrWhiteSpace(adresText1.Text) Then
             Return 1
-        ElseIf Not String.IsNullOrWhiteSpace(adres2.Text) Then
+        ElseIf Not String.IsNullOrWhiteSpace(adresText2.Text) Then
             Return 2
         End If
         Return 0
