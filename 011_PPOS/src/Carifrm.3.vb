@@ -140,8 +140,8 @@ Public Class Carifrm
                                 If dtAdres.Rows.Count > 0 Then
                                     kartNoTxt.Tag = dtAdres.Rows(0).Item("ID").ToString
                                     kartNoTxt.Text = dtAdres.Rows(0).Item("KARTNO").ToString
-                                    dogumGunuTxt.EditValue = CType(dtAdres.Rows(0).Item("DOGUMGUNU"), Date)
-                                    evlilikGunuTxt.EditValue = CType(dtAdres.Rows(0).Item("EVLILIKGUNU"), Date)
+                                    dogumGunuTxt.EditValue = If(IsDBNull(dtAdres.Rows(0).Item("DOGUMGUNU")), Nothing, CObj(CType(dtAdres.Rows(0).Item("DOGUMGUNU"), Date)))
+                                    evlilikGunuTxt.EditValue = If(IsDBNull(dtAdres.Rows(0).Item("EVLILIKGUNU")), Nothing, CObj(CType(dtAdres.Rows(0).Item("EVLILIKGUNU"), Date)))
                                     PUAN_KART_TURU.EditValue = Sabitler.Clng_(dtAdres.Rows(0).Item("FK_PUAN_KART_TURU"))
                                 End If
 
@@ -328,7 +328,7 @@ Public Class Carifrm
         Using dtGrupVarsayilan As DataTable = Sabitler.DblLocal.GetDataTable("EXEC POS_CARI_GRUP_VARSAYILANLARINI_VER @GRUP =" & Sabitler.Clng_(cariGrupTxt.EditValue, 0).ToString)
             ' With no group defaults, VADE, VADE_SECENEKLERI and the typed risk are the only extra
             ' fields.
-            If Not IsNothing(dtGrupVarsayilan) AndAlso dtGrupVarsayilan.Rows.Count = 0 Then
+            If IsNothing(dtGrupVarsayilan) OrElse dtGrupVarsayilan.Rows.Count = 0 Then
                 grupVarsayilamlari.Add("VADE", "0"c)
                 grupVarsayilamlari.Add("VADE_SECENEKLERI", 17)
                 grupVarsayilamlari.Add("RISK", riskTxt.Text.Trim)
@@ -427,7 +427,7 @@ Public Class Carifrm
             Case "yyyy/mm/dd"
                 Return Date.Now.Year & Date.Now.Month.ToString().PadLeft(2, "0"c) & Date.Now.Day.ToString.PadLeft(2, "0"c) & tarihSeri
             Case "hm"
-                Return Date.Now.Hour.ToString.PadLeft(2, "0"c) & Date.Now.Second.ToString().PadLeft(2, "0"c) & tarihSeri
+                Return Date.Now.Hour.ToString.PadLeft(2, "0"c) & Date.Now.Minute.ToString().PadLeft(2, "0"c) & tarihSeri
 
             Case Else
                 Return seri
@@ -510,11 +510,11 @@ Public Class Carifrm
     End Sub
 
     Private Function AdresIlkDoluOlaninIndexi() As Int32
-        If adres0.Text.Trim <> "" Then
+        If adresText0.Text.Trim <> "" Then
             Return 0
-        ElseIf adres1.Text.Trim <> "" Then
+        ElseIf adresText1.Text.Trim <> "" Then
             Return 1
-        ElseIf adres2.Text.Trim <> "" Then
+        ElseIf adresText2.Text.Trim <> "" Then
             Return 2
         End If
         Return 0
