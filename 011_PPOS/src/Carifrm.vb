@@ -137,6 +137,10 @@ Partial Public Class Carifrm
             riskDavranisiTxt.Enabled = Not Sabitler.Yetki.RiskLimitiniDegistiremez
             riskTxt.Enabled = Not Sabitler.Yetki.RiskLimitiniDegistiremez
         Catch ex As Exception
+            btnTaksitBilgileri.Enabled = Sabitler.Yetki.Veresiye AndAlso Sabitler.Ts
+            riskDavranisiTxt.Enabled = Not Sabitler.Yetki.RiskLimitiniDegistiremez
+            riskTxt.Enabled = Not Sabitler.Yetki.RiskLimitiniDegistiremez
+            Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
         Finally
             cariAd.Focus()
             ResumeLayout()
