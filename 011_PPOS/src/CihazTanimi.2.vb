@@ -12,6 +12,7 @@ Public Class CihazTanimi
     ''' input saves.
     ''' </summary>
     Public YazarkasaMarkasi As Markalar = Markalar.None
+    Private yukluYemekCekleri As String = ""
 
 
     Private Sub CihazTanimi_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -65,6 +66,7 @@ Public Class CihazTanimi
         If YazarkasaMarkasi = Markalar.Vera Then
             YemekCekiFirmalari()
             KullanilanYemekCekleriniSec(drw("YUKLU_YEMEK_CEKLERI").ToString) ' Veritabanından oku seç
+            yukluYemekCekleri = drw("YUKLU_YEMEK_CEKLERI").ToString
         End If
         If YazarkasaMarkasi = Markalar.Sybeno Then
             B1.Text = "Firma ismi 1".ToString
@@ -524,8 +526,8 @@ Public Class CihazTanimi
 
     Private Function KullanilacakYemekCekleriniVer() As String
         ' The panel starts disabled and is enabled only by clicking the label. A save made without
-        ' that click writes an empty list and clears YUKLU_YEMEK_CEKLERI.
-        If YemekCekiPanel.Enabled = False Then Return ""
+        ' that click keeps the YUKLU_YEMEK_CEKLERI value loaded with the form.
+        If YemekCekiPanel.Enabled = False Then Return yukluYemekCekleri
         Dim yemekCekleri = New List(Of String)
         For Each control As DevExpress.XtraEditors.CheckEdit In YemekCekiPanel.Controls
             If control.Checked Then yemekCekleri.Add(control.Tag.ToString)
@@ -534,8 +536,8 @@ Public Class CihazTanimi
     End Function
 
     ''' <summary>
-    ''' Each click toggles the panel, so a second click disables it again and the next save clears
-    ''' the list.
+    ''' Each click toggles the panel, so a second click disables it again and the next save keeps
+    ''' the list loaded with the form.
     ''' </summary>
     Private Sub YemekCekiUygulamalari_Click(sender As Object, e As EventArgs) Handles yemekCekiUygulamalari.Click
         YemekCekiPanel.Enabled = Not YemekCekiPanel.Enabled
