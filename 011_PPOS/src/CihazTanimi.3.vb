@@ -7,6 +7,7 @@ Partial Public Class CihazTanimi
     ''' is required on save, and 0 is written back to YAZARKASA_MARKASI.
     ''' </summary>
     Public YazarkasaMarkasiTxt As Integer = 0
+    Private YukluYemekCekleri As String = ""
 
     Private Sub CihazTanimi_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim row As DataRow
@@ -46,7 +47,8 @@ Partial Public Class CihazTanimi
         ' stays empty.
         If YazarkasaMarkasiTxt = 1 Then
             YemekCekiFirmalari()
-            KullanilanYemekCekleriniSec(row("YUKLU_YEMEK_CEKLERI").ToString)
+            YukluYemekCekleri = row("YUKLU_YEMEK_CEKLERI").ToString
+            KullanilanYemekCekleriniSec(YukluYemekCekleri)
         End If
 
 
@@ -488,9 +490,9 @@ Partial Public Class CihazTanimi
     End Sub
     Private Function KullanilacakYemekCekleriniVer() As String
         ' The panel is disabled at design time and is enabled only by clicking the caption. Until
-        ' then, saving writes an empty list and replaces any stored selections.
+        ' then, saving writes back the selections that were loaded.
         If YemekCekiPanel.Enabled = False Then
-            Return ""
+            Return YukluYemekCekleri
         End If
         Dim cek As New List(Of String)
         For Each chckPanel As CheckEdit In YemekCekiPanel.Controls
