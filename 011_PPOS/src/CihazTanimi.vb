@@ -845,9 +845,9 @@ Public Class CihazTanimi
     ''' Builds the stored list from the ticked boxes' Tag values.
     ''' </summary>
     Private Function KullanilacakYemekCekleriniVer() As String
-        ' The panel starts disabled and is enabled only by clicking its heading, so a save made
-        ' without that click writes an empty YUKLU_YEMEK_CEKLERI.
-        If YemekCekiPanel.Enabled = False Then Return ""
+        ' The panel starts disabled and is enabled only by clicking its heading; the ticked boxes
+        ' are read either way, and an empty panel writes an empty YUKLU_YEMEK_CEKLERI.
+        If YemekCekiPanel.Controls.Count = 0 Then Return ""
         Dim yeliste As New List(Of String)
         For Each C As DevExpress.XtraEditors.CheckEdit In YemekCekiPanel.Controls
             If C.Checked Then
@@ -857,8 +857,8 @@ Public Class CihazTanimi
         Return ListToString(yeliste)
     End Function
     ''' <summary>
-    ''' Each click flips the panel between locked and editable, and this also decides whether
-    ''' KullanilacakYemekCekleriniVer returns the ticked IDs or an empty string.
+    ''' Each click flips the panel between locked and editable; KullanilacakYemekCekleriniVer
+    ''' returns the ticked IDs in either state.
     ''' </summary>
     Private Sub YemekCekiUygulamalari_Click(sender As Object, e As EventArgs) Handles yemekCekiUygulamalari.Click
         YemekCekiPanel.Enabled = Not YemekCekiPanel.Enabled
