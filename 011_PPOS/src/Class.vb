@@ -208,7 +208,7 @@ Public Class UrunPromosyonu
 
     Public Property HediyeUrunBarkodu As String
         Get
-            Return _hediyeUrunBarkodu.Trim
+            Return If(_hediyeUrunBarkodu, String.Empty).Trim
         End Get
         Set(Value As String)
             _hediyeUrunBarkodu = Value
@@ -259,7 +259,7 @@ Public Class DataUtil
                     cmd.Parameters.AddWithValue("@" & columName, Int64.Parse(columValue.Trim.Replace(",", "")))
                 Case "int"
                     cmd.Parameters.AddWithValue("@" & columName, Int32.Parse(columValue.Trim.Replace(",", "")))
-                Case "smallInt"
+                Case "smallint"
                     cmd.Parameters.AddWithValue("@" & columName, Int16.Parse(columValue.Trim.Replace(",", "")))
                 Case "tinyint"
                     cmd.Parameters.AddWithValue("@" & columName, Byte.Parse(columValue.Trim))
