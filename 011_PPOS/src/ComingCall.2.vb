@@ -237,9 +237,6 @@ Public Class ComingCall
         If _cariId Then
             ' Single quotes are doubled so the name can sit inside the SQL string literal.
             Dim UpdateSQL = "UPDATE CARI SET AD ='" & Replace(ad, "'", "''") & "' WHERE ID=" & _cariId
-            If Sabitler.HasEszamanlama Then
-                Sabitler.DblLocal.SaveRow(UpdateSQL, True)
-            End If
             Sabitler.DblLocal.SaveRow(UpdateSQL, True)
         End If
     End Sub
