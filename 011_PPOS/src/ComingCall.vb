@@ -320,9 +320,6 @@ Partial Public Class ComingCall
             Exit Sub
         End If
         Dim query As String = "UPDATE CARI SET AD ='" & Replace(ad, "'", "''") & "' WHERE ID=" & _cariId
-        If Sabitler.HasEszamanlama Then
-            Sabitler.DblLocal.SaveRow(query, True)
-        End If
         Sabitler.DblLocal.SaveRow(query, True)
     End Sub
 
@@ -385,19 +382,21 @@ Partial Public Class ComingCall
 
     ''' <summary>
     ''' With On Error Resume Next, a failing step is skipped and the next one runs. Err.Clear resets
-    ''' the error state at the end. The address always comes from the selected radio, even for a
-    ''' customer created just now.
+    ''' the error state at the end. The address comes from the customer form when a customer is
+    ''' created here, and from the selected radio otherwise.
     ''' </summary>
     Private Sub PaketAktarEvent()
         On Error Resume Next
+        Dim adresId As Long
         If _cariId = 0 Then
             Dim carInf = CariBilgiAl()
             _cariId = carInf.Id
-            Dim adres = carInf.Adres
+            adresId = carInf.Adres
             cariAdi.Text = carInf.Ad
+        Else
+            adresId = SeciliAdresinIdisiniVer()
         End If
 
-        Dim adresId = SeciliAdresinIdisiniVer()
         ArayaniKaydet(1)
         If _cariId <> 0 Then
             Pos_ekrani.Yeni(Nothing, _cariId, adresId, -1)
