@@ -812,7 +812,7 @@ Public Class DataBase
         If varsayilan <> 0 Then
             nesne.EditValue = varsayilan
         Else
-            If ilkDegeriSec AndAlso CType(nesne.Properties.DataSource, DataTable).Rows.Count > 0 Then
+            If ilkDegeriSec AndAlso nesne.Properties.DataSource IsNot Nothing AndAlso CType(nesne.Properties.DataSource, DataTable).Rows.Count > 0 Then
                 nesne.EditValue = CType(nesne.Properties.DataSource, DataTable).Rows(0)(0)
             End If
         End If
