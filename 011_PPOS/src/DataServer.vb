@@ -19,7 +19,7 @@ Partial Public Class DataServer
 
     Public Function IsNumeric(ByVal gelentip As String) As Boolean
         Select Case gelentip
-            Case "int", "real,", "bigint", "decimal", "money", "tinyint", "smallInt", "float", "bit"
+            Case "int", "real", "bigint", "decimal", "money", "tinyint", "smallint", "smallInt", "float", "bit"
                 Return True
             Case Else
                 Return False
@@ -126,7 +126,7 @@ Partial Public Class DataServer
                 arrS = TryCast(Sabitler.Sehemalar(tablo), ArrayList)
             Else
                 FillDataSehemaLocal(tablo, arrS)
-                Sabitler.Sehemalar.Add(tablo, arrS)
+                If arrS.Count > 0 Then Sabitler.Sehemalar.Add(tablo, arrS)
             End If
 
             If tablo = "STOK_BARKOD" Then
@@ -211,8 +211,8 @@ Partial Public Class DataServer
                 AddFirstRunSql("DELETE FROM HATIRLATICI WHERE CARI = " & id)
                 AddFirstRunSql("DELETE FROM CARI_TELEFON WHERE CARI_ADRES IN (SELECT ID FROM CARI_ADRES WHERE CARI = " & id & ")")
             ElseIf row("TABLO_SIL").ToString.Trim = "FIS" AndAlso row("ALAN_SIL").ToString.Trim = "ID" Then
-                Ek_sorgual("DELETE FROM FINANS_DETAY WHERE FIS=" & id)
-                Ek_sorgual("DELETE FROM FINANS WHERE FIS=" & id)
+                AddFirstRunSql("DELETE FROM FINANS_DETAY WHERE FIS=" & id)
+                AddFirstRunSql("DELETE FROM FINANS WHERE FIS=" & id)
             End If
             hs.Add("ALAN", row("ALAN_SIL").ToString)
             hs.Add("ID", id)
@@ -447,11 +447,7 @@ Partial Public Class DataServer
                 Catch ex As SqlClient.SqlException
                     myTransaction.Rollback()
                     Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(1.ToString, ex)
-                    If Err.Number <> 5 Then
-                        Return New ReturnSaveLocal With {.IsSave = False, .ErrorMessage = Sabitler.SabitText.AlinanBilgideHata & " / " & ex.Message, .ErrorKod = Err.Number}
-                    Else
-                        Return New ReturnSaveLocal With {.IsSave = True, .ErrorMessage = Sabitler.SabitText.AlinanBilgideHata & " / " & ex.Message, .ErrorKod = Err.Number}
-                    End If
+                    Return New ReturnSaveLocal With {.IsSave = False, .ErrorMessage = Sabitler.SabitText.AlinanBilgideHata & " / " & ex.Message, .ErrorKod = ex.Number}
                 Catch ex As Exception
                     myTransaction.Rollback()
                     Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(2.ToString, ex)
@@ -756,7 +752,7 @@ Partial Public Class DataServer
                     Try
                         myTransaction.Rollback()
                     Catch ex1 As Exception
-                        Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(2.ToString, ex)
+                        Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(2.ToString, ex1)
                     End Try
                 Catch ex As Exception
                     _hataDurumu.Id = -1
