@@ -7,7 +7,7 @@ Public Class DataUtil
     ''' Adds one parameter named "@" plus columName to cmd, converting the text columValue according
     ''' to the SQL type name in columType. Type names are compared exactly as written in each Case,
     ''' and anything unmatched is sent as trimmed text. A conversion error is logged with the column
-    ''' and value and swallowed, leaving cmd without that parameter.
+    ''' and value and then rethrown to the caller.
     ''' </summary>
     Public Shared Sub AddParameter(hstbl As Hashtable, cmd As SqlCommand, columName As String, columType As String, columValue As String)
         Try
@@ -70,6 +70,7 @@ Public Class DataUtil
             End Select
         Catch ex As Exception
             Sabitler.GetLog("DataUtil").WriteError("AddParameter :" & columName & " " & columValue, ex)
+            Throw
         End Try
 
     End Sub
