@@ -33,6 +33,9 @@ Public Module DatabaseConnector
         End If
 
         ' Postgres, or a Store name with no match, leaves this Nothing.
+        If _currentDatabase Is Nothing Then
+            Throw New InvalidOperationException("No SQL Server database is configured for connection type " & cnType.ToString() & ".")
+        End If
         Return New SqlConnection(_currentDatabase.ConStr)
     End Function
 
