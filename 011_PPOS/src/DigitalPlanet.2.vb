@@ -61,7 +61,7 @@ Public Class DigitalPlanet
                 ' row and all FINANS rows of the same receipt get the same document number.
                 Sabitler.DblServer.SaveRow("UPDATE FIS SET E_FATURA_GIDIS_ZAMANI=GETDATE(),E_FATURA_GIDIS_KODU='" & Replace(result.Uid, "'", "''") & "',BELGENO='" & Replace(result.BelgeNo, "'", "''") & "' WHERE ID=" & fis.ToString)
                 Sabitler.DblServer.SaveRow("UPDATE FINANS SET BELGENO='" & Replace(result.BelgeNo, "'", "''") & "' WHERE FIS=" & fis.ToString)
-            Else
+            ElseIf Not IsNothing(response) Then
                 result.Uid = response.ErrorCode & "//" & response.ServiceResultDescription
             End If
         End If
