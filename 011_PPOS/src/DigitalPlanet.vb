@@ -11,7 +11,7 @@ Public Class DigitalPlanet
     Implements IEfatura
 
     Private ReadOnly _client As IntegrationServiceSoapClient
-    Private ReadOnly _ticket As String
+    Private _ticket As String
     Private ReadOnly _gonderici As GondericiInfo
     Private Shared Lazy As Lazy(Of DigitalPlanet) = Nothing
     ''' <summary>
@@ -29,8 +29,8 @@ Public Class DigitalPlanet
             _gonderici = gonderici
             _client = New IntegrationServiceSoapClient()
 
-            ' The ticket is fetched once here and reused by every send; it is never requested
-            ' again. If this fails, the error is logged and _ticket stays Nothing.
+            ' A ticket is fetched here, and every send requests a fresh one. If this fails,
+            ' the error is logged and _ticket stays Nothing until the next send.
             _ticket = _client.GetFormsAuthenticationTicket(_gonderici.FaturaFirmaKodu,
                                                            _gonderici.FaturaKullaniciAdi,
                                                            _gonderici.FaturaSifre)
@@ -40,13 +40,20 @@ Public Class DigitalPlanet
 
     End Sub
 
+    Private Function GetTicket() As String
+        _ticket = _client.GetFormsAuthenticationTicket(_gonderici.FaturaFirmaKodu,
+                                                       _gonderici.FaturaKullaniciAdi,
+                                                       _gonderici.FaturaSifre)
+        Return _ticket
+    End Function
+
     Public Function SendFatura(fis As Long, firmaAlias As String) As EbelgeDonus Implements IEfatura.SendFatura
         Dim res As New EbelgeDonus
         Try
             Dim xmlRes As XmlDonus = CreateXml.GetInstance.Fatura(fis, _gonderici)
             If Not IsNothing(xmlRes) AndAlso Not IsNothing(xmlRes.Xml) Then
                 Dim resData As EnvelopeStateResult =
-                    _client.SendInvoiceData(_ticket, File.UBL,
+                    _client.SendInvoiceData(GetTicket(), File.UBL,
                                             Encoding.UTF8.GetBytes(xmlRes.Xml),
                                             _gonderici.FaturaFirmaKodu, String.Empty, firmaAlias)
                 ' Only ErrorCode 0 counts as success. Invoices(0) is the single document sent.
@@ -90,7 +97,7 @@ Public Class DigitalPlanet
 
             If Not IsNothing(xmlRes) AndAlso Not IsNothing(xmlRes.Xml) Then
                 Dim resData As EArchiveStateResult =
-                    _client.SendEArchiveData(_ticket, File.UBL,
+                    _client.SendEArchiveData(GetTicket(), File.UBL,
                                              Encoding.UTF8.GetBytes(xmlRes.Xml),
                                              _gonderici.FaturaFirmaKodu, String.Empty)
 
