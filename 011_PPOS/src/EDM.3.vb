@@ -73,7 +73,7 @@ Public Class Edm
             ' A Nothing XML for a non-invoice type makes this line throw, so that case ends in the
             ' catch.
             invc.CONTENT.Value = Encoding.UTF8.GetBytes(xmlStr)
-            Dim invoices(1) As INVOICE
+            Dim invoices(0) As INVOICE
             invoices(0) = invc
             sendInvoce.INVOICE = invoices
             Dim s As SendInvoiceResponse = _service.SendInvoice(sendInvoce)
