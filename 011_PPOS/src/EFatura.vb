@@ -4,7 +4,7 @@ Imports System.Net.Http.Headers
 
 
 Public Class FactoryEFatura
-    Public Shared Firma As String = System.Configuration.ConfigurationManager.AppSettings("EfaturaFirmasi").ToString
+    Public Shared Firma As String = If(System.Configuration.ConfigurationManager.AppSettings("EfaturaFirmasi"), "digitalplanet")
     Public Shared BelgeNoSabiti As String = Nothing
     Public Shared Signature As New List(Of String)
     Public Shared EArsivExtensionContent As String = "<n4:auto-generated_for_wildcard/>"
