@@ -54,6 +54,7 @@ Public Class Edm
             _requestHeader.SESSION_ID = login.SESSION_ID
         Catch ex As Exception
             MsgBox(ex.Message)
+            Lazy = Nothing
         End Try
     End Sub
 
@@ -92,6 +93,8 @@ Public Class Edm
                     EUtil.UpdateFinans(donus, fis)
                     donus.ErrorCode = 0
                 Catch ex As Exception
+                    Sabitler.HataYaz.Log(ex, Me.GetType.Name & "/SendFatura/")
+                    donus.Hata(ex.Message)
                     donus.Uid = ex.Message
                     donus.ErrorCode = -100
                 End Try
@@ -145,6 +148,8 @@ Public Class Edm
                     EUtil.UpdateFinans(donus, fis)
                     donus.ErrorCode = 0
                 Catch ex As Exception
+                    Sabitler.HataYaz.Log(ex, Me.GetType.Name & "/SendArsiv/")
+                    donus.Hata(ex.Message)
                     donus.Uid = ex.Message
                     donus.ErrorCode = -100
                 End Try
