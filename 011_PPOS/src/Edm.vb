@@ -20,7 +20,7 @@ Public Class Edm
     Private ReadOnly _requestHeader As REQUEST_HEADERType
     ''' <summary>
     ''' Stays Nothing until the first GetInstance call, then holds the single Edm for the rest of
-    ''' the process.
+    ''' the process, unless its login failed.
     ''' </summary>
     Private Shared Lazy As Lazy(Of Edm) = Nothing
 
@@ -36,8 +36,8 @@ Public Class Edm
     End Function
 
     ''' <summary>
-    ''' Builds the client and header, then logs in. Failures only show a message box, so the
-    ''' instance still gets created.
+    ''' Builds the client and header, then logs in. Failures show a message box; the instance is
+    ''' still created but is not kept for later calls.
     ''' </summary>
     Private Sub New(ByVal gonderici As GondericiInfo)
         Try
@@ -49,7 +49,7 @@ Public Class Edm
             login.SECRET_KEY = "YOUR_EDM_SECRET_KEY"
 
             ' Session ID starts at "0" and is replaced after a successful login. If the login
-            ' throws, it stays "0" for every later request.
+            ' throws, the cached instance is dropped so the next GetInstance call logs in again.
             _requestHeader = New REQUEST_HEADERType With {
                 .SESSION_ID = "0",
                 .CLIENT_TXN_ID = Guid.NewGuid.ToString,
@@ -68,6 +68,7 @@ Public Class Edm
             _requestHeader.SESSION_ID = loginResponseDocument.SESSION_ID
         Catch ex As Exception
             MsgBox(ex.Message)
+            Lazy = Nothing
         End Try
     End Sub
 
@@ -102,7 +103,7 @@ Public Class Edm
                     document.HEADER = headerDocument
                     document.CONTENT = New base64Binary
                     document.CONTENT.Value = Text.Encoding.UTF8.GetBytes(ds.Xml)
-                    sendInvoiceRequest.INVOICE = New INVOICE(1) {}
+                    sendInvoiceRequest.INVOICE = New INVOICE(0) {}
                     sendInvoiceRequest.INVOICE(0) = document
 
                     Dim response As SendInvoiceResponse = _service.SendInvoice(sendInvoiceRequest)
@@ -168,7 +169,7 @@ Public Class Edm
                     document.HEADER = headerDocument
                     document.CONTENT = New base64Binary
                     document.CONTENT.Value = Text.Encoding.UTF8.GetBytes(ds.Xml)
-                    sendInvoiceRequest.INVOICE = New INVOICE(1) {}
+                    sendInvoiceRequest.INVOICE = New INVOICE(0) {}
                     sendInvoiceRequest.INVOICE(0) = document
 
                     Dim response As SendInvoiceResponse = _service.SendInvoice(sendInvoiceRequest)
