@@ -1,7 +1,7 @@
 Imports System.Text.RegularExpressions
 
 Public Class EmailValidator
-    Private Shared ReadOnly EmailPattern As String = "^[A-Z0-9._%+-]+@[A-Z0-9.-]+.(com|org|net|edu|gov|mil|biz|info|mobi)(.[A-Z]{2})?$"
+    Private Shared ReadOnly EmailPattern As String = "^[A-Z0-9._%+-]+@[A-Z0-9.-]+\.(com|org|net|edu|gov|mil|biz|info|mobi)(\.[A-Z]{2})?$"
     ''' <summary>
     ''' Case is ignored. A Nothing input makes Regex.IsMatch throw.
     ''' </summary>
