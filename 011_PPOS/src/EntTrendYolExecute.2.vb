@@ -45,7 +45,7 @@ Public Class EntTrendYolExecute
     Public Async Function Iptal(id As String, iptalSebebi As TrendYolIptalSebebi) As Task(Of Boolean)
 
         ' GetPackage returns Nothing on any fetch failure. In that case no cancel request is sent
-        ' and True is returned.
+        ' and False is returned.
         Dim content = Await GetPackage(id)
         If Not IsNothing(content) Then
             Dim items As List(Of String) = New List(Of String)
@@ -59,7 +59,7 @@ Public Class EntTrendYolExecute
             Dim status As New Trendyol.PackageStatusIptal With {.packageId = id, .reasonId = iptalSebebi.Id, .itemIdList = items}
             Return Await ExecuteAsync("/packages/unsupplied", status)
         End If
-        Return True
+        Return False
     End Function
 
     Public Async Function GetPackages() As Task(Of Trendyol.Package)
