@@ -27,8 +27,8 @@ Public Class EntTrendYolExecute
     Private ReadOnly IptalPath As String
     Private ReadOnly _loginModel As Trendyol.TrendyolLoginModel
     ''' <summary>
-    ''' Filled only by GetRestoranInfoAsync and never cleared, so once a fetch succeeds, later
-    ''' status reads reuse that first response.
+    ''' Filled only by GetRestoranInfoAsync and cleared after a successful SetStatusAsync, so
+    ''' status reads reuse the cached response until the status is changed.
     ''' </summary>
     Private _restorantInfo As Trendyol.RestorantInfo
     Private ReadOnly _auth As String
@@ -85,6 +85,7 @@ Public Class EntTrendYolExecute
         If isOpen Then obj.status = "OPEN" Else obj.status = "CLOSED"
 
         Dim result = Await ExecuteAsync(SetStatusAsyncPath, obj)
+        If result Then _restorantInfo = Nothing
 
         Return result
     End Function
@@ -118,9 +119,9 @@ Public Class EntTrendYolExecute
     Public Async Function Iptal(id As String, iptalSebebi As TrendYolIptalSebebi) As Task(Of Boolean)
         Dim package = Await GetPackage(id)
         ' GetPackage returns Nothing on any failed or non-200 read, so in that case this reports
-        ' True without sending a cancel request.
+        ' False without sending a cancel request.
         If IsNothing(package) Then
-            Return True
+            Return False
         End If
         Dim itemIdList As New List(Of String)
         For Each line As Trendyol.Line In package.lines
