@@ -48,7 +48,7 @@ Public Class EntTypeDto
                     Sabitler.DblLocal.SaveRow("UPDATE Pos_Ent_Firma SET Status = 2 WHERE Id = " & Id, True)
                 End If
         End Select
-        Return True
+        Return sonuc
     End Function
 
     Public Async Function GetStatus() As Threading.Tasks.Task
