@@ -165,7 +165,8 @@ Public Class OtomatiKayit
     End Function
 
     ''' <summary>
-    ''' Performs the whole save, tagging and printing. Any False or exception makes Kaydet roll back
+    ''' Performs the whole save, tagging and printing. Any False or exception before the platform
+    ''' acceptance makes Kaydet roll back
     ''' using _id and _satirlar, so _id must be set before any line or note is written.
     ''' </summary>
     Private Function SiparisiAl(valueArray As ArrayList, kabulDakikasi As Integer, Optional yaz As Boolean = True) As Boolean
@@ -259,6 +260,7 @@ Public Class OtomatiKayit
             ' Recalculates the totals for the saved order. Inside this block, the notes are copied
             ' into NOTU and, when yaz is set, the order is printed and the recalculated result is
             ' sent to the mobile till.
+            Try
             Using hesap As New YenidenHesapla(_id, True)
                 Dim notlar As String = P_POS.Notlar.GetNots(_id).Replace("'", "")
                 If notlar.ExNotEmpty Then Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET NOTU='" & notlar & "' WHERE ID=" & _id, True)
@@ -270,6 +272,9 @@ Public Class OtomatiKayit
                     MobilKasaManage.Instance.MobilPosaGonder(hesap)
                 End If
             End Using
+            Catch ex As Exception
+                Sabitler.HataYaz.Log(ex, "OtomatikKaydet-SiparisiAl")
+            End Try
             Return True
         Catch ex As Exception
             Sabitler.HataYaz.Log(ex, "OtomatikKaydet-SiparisiAl")
