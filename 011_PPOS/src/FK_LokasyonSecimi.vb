@@ -15,6 +15,7 @@ Public Class FK_LokasyonSecimi
 
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Sabitler.Dil.Change(Me)
+        Me.KeyPreview = True
         ' Up to 12 locations use the standard height; more, or a Nothing list, make the form fill
         ' the screen less a 50 pixel border.
         If Not IsNothing(Lokasyonlar) AndAlso Lokasyonlar.Count <= 12 Then
