@@ -17,19 +17,19 @@ Public Class FK_olivettiFormu
                 MesajYaz(drm, "SetModeLogin")
                 drm = FPUFuctions.Instance.ZReport()
                 MesajYaz(drm, "Z raporu", False)
+                Dim zHata = drm.ErrorCode.ToString()
 
                 drm = FPUFuctions.Instance.ChangeECRMode(1)
                 MesajYaz(drm, "ChangeECRMode", False)
-                ' The local Z record is written only when ChangeECRMode returns 0. A failed
-                ' ZReport is only listed in DURUM and does not by itself block the record.
-                If drm.ErrorCode.ToString() = "0" Then
+                ' The local Z record is written only when both ZReport and ChangeECRMode return 0.
+                If drm.ErrorCode.ToString() = "0" AndAlso zHata = "0" Then
                     ' Quotes in KullaniciAd are doubled so the name stays inside its SQL literal.
                     DblLocal.SaveRow("EXEC POS_Z_RAPORU_AL @PC_ID = " & PcId & ",@LOKASYON = " & Lokasyon & ",@KULLANICI ='" & Replace(KullaniciAd, "'", "''") & "'", True)
                 End If
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             ' The label and enabled state are restored on both success and error.
             Z.Text = oncekiMetin
@@ -51,7 +51,7 @@ Public Class FK_olivettiFormu
             drm = FPUFuctions.Instance.ChangeECRMode(1)
             MesajYaz(drm, "ChangeECRMode", False)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             RAPOR_AL.Text = oncekiMetin
             RAPOR_AL.Enabled = True
@@ -68,7 +68,7 @@ Public Class FK_olivettiFormu
                 MesajYaz(drm, "X Raporu")
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             X.Text = oncekiMetin
             X.Enabled = True
@@ -161,8 +161,8 @@ Public Class FK_olivettiFormu
                 drm = FPUFuctions.Instance.SetModeLogin("0000")
 
             Catch ex As Exception
-                MesajYaz(drm, "SetModeLogin")
             End Try
+            MesajYaz(drm, "SetModeLogin")
 
             drm = FPUFuctions.Instance.SettingTaxRate(kdvs(0), kdvs(1), kdvs(2), kdvs(3),
                                                       kdvs(4), kdvs(5), kdvs(6), kdvs(7))
@@ -268,7 +268,7 @@ Public Class FK_olivettiFormu
               ,BANKA_VARMI=" & banka & " WHERE ID=" & PcId
             DblLocal.SaveRow(guncelle, True)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             YAZ.Text = oncekiMetin
             YAZ.Enabled = True
@@ -337,7 +337,7 @@ Public Class FK_olivettiFormu
             drm = FPUFuctions.Instance.ChangeECRMode(1)
             MesajYaz(drm, "ChangeECRMode", False)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             FK_RAPOR_AL.Text = oncekiMetin
             FK_RAPOR_AL.Enabled = True
