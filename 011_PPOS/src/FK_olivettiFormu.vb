@@ -23,16 +23,18 @@ Partial Public Class FK_olivettiFormu
                 MesajYaz(drm, "SetModeLogin")
                 drm = PBTFrontOfficeProject.FPUFuctions.Instance.ZReport
                 MesajYaz(drm, "Z raporu", False)
+                Dim zAlindi As Boolean = (drm.ErrorCode = 0)
                 drm = PBTFrontOfficeProject.FPUFuctions.Instance.ChangeECRMode(1)
                 Call MesajYaz(drm, "ChangeECRMode", False)
-                ' This checks the mode change result, not the Z report result.
-                If drm.ErrorCode = 0 Then
+                ' This checks the Z report result, not the mode change result.
+                If zAlindi Then
                     Call KasadanZRaporuAlindiPostanRaporAl()
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
-            ' Runs even after an exception, which the empty Catch swallows, so the button caption
+            ' Runs even after an exception, which the Catch shows in a message box, so the button caption
             ' and state always come back.
             Z_Raporu.Text = txt
             Z_Raporu.Enabled = True
@@ -121,6 +123,8 @@ Partial Public Class FK_olivettiFormu
                                 Return False
                             End If
                         Catch es As Exception
+                            MsgBox(es.Message)
+                            Return False
                         End Try
                     End If
                 End With
@@ -166,13 +170,15 @@ Partial Public Class FK_olivettiFormu
             Dim drm As New PBTFrontOfficeProject.FPUResult
             Try
                 drm = PBTFrontOfficeProject.FPUFuctions.Instance.SetModeLogin("0000")
-            Catch ex As Exception
                 MesajYaz(drm, "SetModeLogin")
+            Catch ex As Exception
+                MsgBox(ex.Message)
+                Return
             End Try
             drm = PBTFrontOfficeProject.FPUFuctions.Instance.SettingTaxRate(Kdvler.Item(0), Kdvler.Item(1), Kdvler.Item(2), Kdvler.Item(3), Kdvler.Item(4), Kdvler.Item(5), Kdvler.Item(6), Kdvler.Item(7))
             MesajYaz(drm, "Kdv gönder ", False)
             ' Index 0 is left unset, so STOK_KDV_SIRA maps 1..8 to A..H. A value above 8 throws,
-            ' and the outer Catch ends the rest of the write silently.
+            ' and the outer Catch ends the rest of the write and shows the message.
             Dim harfler(8) As String
             harfler(1) = "A"
             harfler(2) = "B"
@@ -265,7 +271,7 @@ Partial Public Class FK_olivettiFormu
             ' register returned.
             DblLocal.SaveRow(sorgu, True)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             YAZ.Text = txt
             YAZ.Enabled = True
@@ -340,6 +346,7 @@ Partial Public Class FK_olivettiFormu
             drm = PBTFrontOfficeProject.FPUFuctions.Instance.ChangeECRMode(1)
             Call MesajYaz(drm, "ChangeECRMode", False)
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             FK_RAPOR_AL.Text = txt
             FK_RAPOR_AL.Enabled = True
