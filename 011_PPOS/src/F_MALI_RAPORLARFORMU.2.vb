@@ -164,6 +164,7 @@ Public Class F_MALI_RAPORLARFORMU
 
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             Z_Raporu.Enabled = True
         End Try
@@ -197,7 +198,7 @@ Public Class F_MALI_RAPORLARFORMU
 
 #Region "MX"
                 Case Markalar.Mx
-                    If Z1.ToString.Length > 0 AndAlso Z2.ToString.Length > 0 Then
+                    If Z1.Text.Length > 0 AndAlso Z2.Text.Length > 0 Then
                         Dim raporz = VerifonMxMain.GetInstance.RaporZAralikli(CInt_(Z1.Text, 0), CInt_(Z2.Text, 0), CBool_(D1.Checked, False))
                     Else
                         Msg.ShowMessage(Mesajci.MesajTuru.BOSGECILEMEZ, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
@@ -215,7 +216,7 @@ Public Class F_MALI_RAPORLARFORMU
 
             End Select
             If Marka.IsGeneric Then
-                If Z1.ToString.Length > 0 AndAlso Z2.ToString.Length > 0 Then
+                If Z1.Text.Length > 0 AndAlso Z2.Text.Length > 0 Then
                     GenericCashRegister.GetInstance.ZReportNumberBetween(CInt_(Z1.Value, 0), CInt_(Z2.Value, 0))
                 Else
                     Msg.ShowMessage(Mesajci.MesajTuru.BOSGECILEMEZ, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
@@ -232,6 +233,10 @@ Public Class F_MALI_RAPORLARFORMU
     Private Sub FK_RAPOR_AL_Click(sender As Object, e As EventArgs) Handles FK_RAPOR_AL.Click
         Try
             FK_RAPOR_AL.Enabled = False
+            If (Marka = Markalar.Hugin OrElse Marka = Markalar.Sybeno) AndAlso Not (IsDate(T1.EditValue) AndAlso IsDate(T2.EditValue)) Then
+                Msg.ShowMessage(Mesajci.MesajTuru.BOSGECILEMEZ, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
+                Exit Sub
+            End If
             Select Case Marka
 #Region "Hugin"
 
