@@ -5,8 +5,8 @@ Public Class F_MALI_RAPORLARFORMU
     Private Sub X_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles X.Click
         Try
             ' The button stays disabled while the register works, so a second tap cannot send
-            ' another report. Finally turns it back on even if the driver throws, and Catch hides
-            ' the error from the user.
+            ' another report. Finally turns it back on even if the driver throws, and Catch shows
+            ' the error to the user.
             X.Enabled = False
             SorMesajciFrm.MesajMetni = "X_ALMAK_ISTIYORMUSUNUZ"
             If SorMesajciFrm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
@@ -34,6 +34,7 @@ Public Class F_MALI_RAPORLARFORMU
                 End Select
             End If
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         Finally
             X.Enabled = True
         End Try
@@ -68,6 +69,7 @@ Public Class F_MALI_RAPORLARFORMU
                 End Select
             End If
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         Finally
             Z.Enabled = True
         End Try
@@ -89,7 +91,7 @@ Public Class F_MALI_RAPORLARFORMU
                     Arcelik.Raporlar(4, CInt_(Z1.Value, 0), CInt_(Z2.Value, 0), False, Nothing, Nothing)
                 Case 5 'Verifon mx 915
                     If IsNothing(VerifonMx915) Then VerifonMx915 = New VerifonMxMain
-                    If Z1.ToString.Length > 0 AndAlso Z2.ToString.Length > 0 Then
+                    If Z1.Text.Length > 0 AndAlso Z2.Text.Length > 0 Then
                         VerifonMx915.RaporZAralikli(CInt_(Z1.Text, 0), CInt_(Z2.Text, 0), CBool_(D1.Checked, False))
                     Else
                         Msg.Mesajiver(Mesajci.MesajTuru.Bosgecilemez, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
@@ -102,6 +104,7 @@ Public Class F_MALI_RAPORLARFORMU
                     Infotext.RaporZAralikli(CInt_(Z1.Text, 0), CInt_(Z2.Text, 0), CBool_(D1.Checked, False))
             End Select
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         Finally
             RAPOR_AL.Enabled = True
         End Try
@@ -150,6 +153,7 @@ Public Class F_MALI_RAPORLARFORMU
                     End If
             End Select
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         Finally
             FK_RAPOR_AL.Enabled = True
         End Try
