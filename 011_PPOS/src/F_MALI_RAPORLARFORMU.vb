@@ -73,7 +73,7 @@ Partial Public Class F_MALI_RAPORLARFORMU
                 End If
             End If
         Catch ex As Exception
-
+            Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
         Finally
             X_Raporu.Enabled = True
         End Try
@@ -180,6 +180,7 @@ Partial Public Class F_MALI_RAPORLARFORMU
 
             End If
         Catch ex As Exception
+            Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
         Finally
             Z_Raporu.Enabled = True
         End Try
@@ -224,7 +225,7 @@ Partial Public Class F_MALI_RAPORLARFORMU
                     ' Shows the register's message only on failure; a success is silent.
                     KasaHatasiniGoster(sonuc)
 
-                    If YazarKasaUtil.Marka = YazarKasaUtil.Markalar.AzerNba Then
+                    If YazarKasaUtil.Marka = YazarKasaUtil.Markalar.AzerNba AndAlso sonuc.Successful AndAlso Not IsNothing(sonuc.Data) Then
                         DblLocal.SaveRow("INSERT INTO NBA (PC_ID,TUR,VALUE) VALUES(" & PcId & ",'B',N'" & Replace(sonuc.Data, "'", "''") & "')", True)
                         FastreportClas.GetInstance.NbaB(d.Checked)
                     End If
@@ -276,7 +277,7 @@ Partial Public Class F_MALI_RAPORLARFORMU
                     oHugin.Hugin(HuginMaliRapor.RaporTipi.Z_NOLU, CInt_(Z1.Value, 0), CInt_(Z2.Value, 0), Nothing, Nothing, D1.Checked)
 
                 Case YazarKasaUtil.Markalar.Mx
-                    If Z1.ToString.Length > 0 AndAlso Z2.ToString.Length > 0 Then
+                    If Z1.Text.Length > 0 AndAlso Z2.Text.Length > 0 Then
                         VerifonMxMain.GetInstance.RaporZAralikli(CInt_(Z1.Text, 0), CInt_(Z2.Text, 0), CBool_(D1.Checked, False))
                     Else
                         Msg.ShowMessage(Mesajci.MesajTuru.BOSGECILEMEZ, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
@@ -285,7 +286,7 @@ Partial Public Class F_MALI_RAPORLARFORMU
             End Select
 
             If YazarkasaMarkalariEctensions.IsGeneric(YazarKasaUtil.Marka) Then
-                If Z1.ToString.Length > 0 AndAlso Z2.ToString.Length > 0 Then
+                If Z1.Text.Length > 0 AndAlso Z2.Text.Length > 0 Then
 
                     ' The values are read into locals before the call, so the lambda uses the
                     ' values shown when the button was pressed.
@@ -380,7 +381,7 @@ Partial Public Class F_MALI_RAPORLARFORMU
                 End If
             End If
         Catch ex As Exception
-
+            Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
         Finally
             NativeMethods.BirikmisDokunuslariAt()
             FK_RAPOR_AL.Enabled = True
@@ -679,9 +680,17 @@ Partial Public Class F_MALI_RAPORLARFORMU
 
         If YazarkasaMarkalariEctensions.IsGeneric(YazarKasaUtil.Marka) AndAlso YazarKasaUtil.Marka = YazarKasaUtil.Markalar.AzerNba Then
 
-            Dim sonuc = GenericCashRegister.GetInstance.ZReportNumberBetween(0, 0, False)
-            DblLocal.SaveRow("INSERT INTO NBA (PC_ID,TUR,VALUE) VALUES(" & PcId & ",'NL',N'" & Replace(sonuc.Data, "'", "''") & "')", True)
-            FastreportClas.GetInstance.NbaNL(d.Checked)
+            Try
+                Dim sonuc = GenericCashRegister.GetInstance.ZReportNumberBetween(0, 0, False)
+                If sonuc.Successful AndAlso Not IsNothing(sonuc.Data) Then
+                    DblLocal.SaveRow("INSERT INTO NBA (PC_ID,TUR,VALUE) VALUES(" & PcId & ",'NL',N'" & Replace(sonuc.Data, "'", "''") & "')", True)
+                    FastreportClas.GetInstance.NbaNL(d.Checked)
+                Else
+                    Msg.ShowMessage(Mesajci.MesajTuru.HATA, sonuc.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
+                End If
+            Catch ex As Exception
+                Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
+            End Try
         End If
     End Sub
 
