@@ -57,8 +57,8 @@ Public Class FactoryFatura
     Private Shared ReadOnly Lazy As New Lazy(Of FactoryFatura)(Function() New FactoryFatura())
     ''' <summary>
     ''' Picks the client by Gonderici.Entegrator, and unrecognised values fall back to the first
-    ''' case's client. One case and any exception both return Nothing without logging, so callers
-    ''' must handle Nothing.
+    ''' case's client. One case returns Nothing without logging, and any exception is logged before
+    ''' Nothing is returned, so callers must handle Nothing.
     ''' </summary>
     Public Function Instance() As IEfatura
         Try
@@ -83,6 +83,7 @@ Public Class FactoryFatura
                     Return DigitalPlanet.GetInstance(Gonderici)
             End Select
         Catch ex As Exception
+            HataYaz.Log(ex, NameOf(FactoryFatura) & "/" & NameOf(Instance) & "/")
             Return Nothing
         End Try
     End Function
