@@ -96,6 +96,7 @@ Public Class FactoryFatura
         Else
             Sabitler.FillEfaturaTipleriData("0,2,3,4,5,7,8")
         End If
+        SetSayiFormat()
         BilgilendirEbelgeTanimlariKotrol()
     End Sub
 
