@@ -56,17 +56,9 @@ Public Class FastreportClas
                     ' Data for all printers is collected first and printed afterwards. The other
                     ' kitchen methods print each printer as soon as its query returns.
                     If YaziciYaziciIdleri.Count > 0 Then
-                        If dizayn = False Then
-                            ' The lines are marked YAZILDI = 1 after every printer's data has been
-                            ' read but before any page is printed. If a later print throws, those
-                            ' lines stay marked. Design mode never marks them.
-                            DblLocal.SaveRow("UPDATE POS_GECICI_DETAY SET YAZILDI = 1 WHERE YAZILDI=0 AND POS_GECICI = " & id, True)
-                            kayit = True
-                        End If
-
                         For Each de As DictionaryEntry In YaziciYaziciIdleri
                             Dim ds As DataSet = TryCast(de.Value, DataSet)
-                            Dim FrxReport As New Report()
+                            Using FrxReport As New Report()
                             FrxReport.Load(Dosya)
                             FrxReport.RegisterData(ds)
                             For Each dt1 As DataTable In ds.Tables
@@ -87,13 +79,21 @@ Public Class FastreportClas
                                 FrxReport.Design()
                             Else
                                 ' The copy count comes from MutfakKopyaSayisi. With a value of 0
-                                ' or less the loop does not run and nothing is printed, but the
-                                ' lines above are already marked.
+                                ' or less the loop does not run, nothing is printed and the
+                                ' lines are not marked.
                                 For i As Integer = 1 To MutfakKopyaSayisi
                                     FrxReport.Print()
+                                    kayit = True
                                 Next
                             End If
+                            End Using
                         Next
+                        If kayit Then
+                            ' The lines are marked YAZILDI = 1 only after the printers have
+                            ' printed. If a print throws, they are not marked. Design mode never
+                            ' marks them.
+                            DblLocal.SaveRow("UPDATE POS_GECICI_DETAY SET YAZILDI = 1 WHERE YAZILDI=0 AND POS_GECICI = " & id, True)
+                        End If
                     End If
                     YaziciYaziciIdleri.Clear()
                 End If
@@ -216,6 +216,7 @@ Public Class FastreportClas
                             FrxReport.Design()
                         Else
                             FrxReport.Print()
+                            Return True
                         End If
                     End If
                 End If
@@ -494,9 +495,9 @@ Public Class FastreportClas
                         End If
                         If yazdiran = 0 Then yazdiran = Kullanici
                         ' The print is recorded as a whole bill (PARCALI_ADISYON = 0) by yazdiran,
-                        ' or by Kullanici when yazdiran is 0. This runs after Design as well as
-                        ' after printing.
-                        DblLocal.SaveRow("EXEC ADISYON_YAZILDI @PARCALI_ADISYON = 0, @ID=" & id & ",@KULLANICI=" & yazdiran, True)
+                        ' or by Kullanici when yazdiran is 0. This runs only after printing, not
+                        ' after Design.
+                        If Not dizayn Then DblLocal.SaveRow("EXEC ADISYON_YAZILDI @PARCALI_ADISYON = 0, @ID=" & id & ",@KULLANICI=" & yazdiran, True)
                         Return True
                     End If
                     Return False
@@ -576,8 +577,8 @@ Public Class FastreportClas
                                 FrxReport.Export(textExport, Dosya2)
 
                                 Dim str As String = System.IO.File.ReadAllText(Dosya2)
-                                str = str.Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "i").Replace("Ğ", "G").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g")
-                                System.IO.File.WriteAllText(Dosya2, str, System.Text.Encoding.UTF8)
+                                str = str.Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "I").Replace("Ğ", "G").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g")
+                                System.IO.File.WriteAllText(Dosya2, str, New System.Text.UTF8Encoding(False))
                                 ' In this path the user picks the printer from a dialog, the
                                 ' chosen Printer id is not used, and one copy is sent. Cancelling
                                 ' the dialog prints nothing.
@@ -1010,7 +1011,7 @@ Public Class FastreportClas
                 yenimiktar = yenimiktar * 1000
                 ' Mid keeps only the first five characters, so 123.456 becomes 123456 and is cut
                 ' to "12345".
-                Dim cevir As String = Mid(yenimiktar.ToString, 1, 5).PadLeft(5, "0"c)
+                Dim cevir As String = Mid(CLng(yenimiktar).ToString, 1, 5).PadLeft(5, "0"c)
                 barkod = Barkod_Checksum(barkod & cevir, 13)
 
             ElseIf IsNumeric(barkod) AndAlso bitimi = Terazitutarbayragi Then
@@ -1021,8 +1022,8 @@ Public Class FastreportClas
                 barkod = Barkod_Checksum(barkod & cevir, 13)
 
             ElseIf IsNumeric(barkod) AndAlso bitimi = Teraziadetbayragi Then
-                ' For a count-coded barcode the fiyat value is used as it is, not the quantity.
-                yenimiktar = fiyat
+                ' For a count-coded barcode the quantity is used as it is.
+                yenimiktar = CDbl_(miktari, 0)
                 Dim cevir As String = Mid(yenimiktar.ToString, 1, 5).PadLeft(5, "0"c)
                 barkod = Barkod_Checksum(barkod & cevir, 13)
             End If
