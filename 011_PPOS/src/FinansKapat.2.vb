@@ -6,11 +6,11 @@ Public Class FinansKapat : Implements IDisposable
     Private _disposed As Boolean = False
 
     Sub Basla()
-        ' The join returns one row per qualifying collection, so a slip with several such
-        ' collections is passed to FinansKayit once for each.
+        ' The query returns one row per slip that has at least one qualifying collection, so
+        ' each slip is passed to FinansKayit once.
         Dim dtFinans As DataTable = Sabitler.DblLocal.GetDataTable("SELECT POS_GECICI.ID,POS_GECICI.CARI,dbo.POS_GECICI.TARIH,dbo.POS_GECICI.NOTU,ISNULL(dbo.POS_GECICI.CARI_ADRES,0) AS CARI_ADRES  
-                         FROM POS_GECICI  INNER JOIN POS_TAHSILATLAR  ON POS_GECICI.ID = POS_TAHSILATLAR.POS_GECICI
-                         WHERE  (PC_ID=" & Sabitler.PcId & ") AND  (ISNULL(POS_TAHSILATLAR.FINANS_ISLEM_TURU, 0) <> 0) AND (POS_GECICI.ANA_DATAYA_ISLENDI = 0)")
+                         FROM POS_GECICI
+                         WHERE EXISTS (SELECT 1 FROM POS_TAHSILATLAR WHERE POS_GECICI.ID = POS_TAHSILATLAR.POS_GECICI AND (PC_ID=" & Sabitler.PcId & ") AND  (ISNULL(POS_TAHSILATLAR.FINANS_ISLEM_TURU, 0) <> 0)) AND (POS_GECICI.ANA_DATAYA_ISLENDI = 0)")
         If Not IsNothing(dtFinans) Then
             For Each dr As DataRow In dtFinans.Rows
                 If IsNumeric(dr("ID")) Then
