@@ -30,6 +30,7 @@ Partial Public Class FisIcerigi
         InitializeComponent()
 
         ' InitializeComponent() çağrısından sonra başlangıç kodunuzu ekleyin.
+        Me.KeyPreview = True
 
     End Sub
 
