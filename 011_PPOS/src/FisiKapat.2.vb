@@ -1736,6 +1736,9 @@ Public Class FisiKapat
                 Dim dahilFiyat As Decimal = 0
                 Dim satirSira As Long = serverData.GetSatirNo
                 Dim carpan As Decimal = Sabitler.CDec_(row("FIYAT_CARPANI"))
+                If carpan = 0 Then
+                    carpan = 1
+                End If
                 Dim miktar As Decimal = Sabitler.CDec_(row("MIKTAR")) * carpan
                 ' Because of Math.Abs, a negative line is written like a positive one; it is not
                 ' turned into receipt discount as in KaydetFis.
@@ -2177,7 +2180,6 @@ Public Class FisiKapat
                         {"IS", "S"},
                         {"TABLO", "FINANS"}
                     }
-                    valueArray.Add(finans)
 
 
                     For Each row As DataRow In result.Value.Rows
@@ -2383,7 +2385,11 @@ Public Class FisiKapat
 
             For Each row As DataRow In posGeciciDetay.Rows
                 Dim fiyat As Decimal = 0
-                Dim miktar As Decimal = Sabitler.CDec_(row("MIKTAR")) * Sabitler.CDec_(row("FIYAT_CARPANI"))
+                Dim carpan As Decimal = Sabitler.CDec_(row("FIYAT_CARPANI"))
+                If carpan = 0 Then
+                    carpan = 1
+                End If
+                Dim miktar As Decimal = Sabitler.CDec_(row("MIKTAR")) * carpan
                 miktar = Math.Abs(miktar)
                 Dim isk As Decimal
                 Dim satirIskonto As Decimal = Sabitler.CDec_(row("ISKONTO_TUTAR")) + Sabitler.CDec_(row("PROMASYON"))
@@ -2473,7 +2479,7 @@ Public Class FisiKapat
             Dim sString As String = "DELETE FROM POS_FIS_TOPLAMLAR WHERE POS_GECICI=" & id.ToString
             Sabitler.DblLocal.SaveRow(sString, True)
             sString = "INSERT INTO POS_FIS_TOPLAMLAR(POS_GECICI,SATIRLAR_TOPLAM,SATIR_ISKONTO_TOPLAM,FIS_ISKONTO_TOPLAM,KDV_TOPLAM,GENEL_TOPLAM,YUVARLAMA)
-                         VALUES (" & id.ToString & "," & Sabitler.BolgeselSayi(toplam) & "," & Sabitler.BolgeselSayi(foh) & "," & Sabitler.BolgeselSayi(cariIndirimToplami) & "," & Sabitler.BolgeselSayi(kdvToplami) & "," & Sabitler.BolgeselSayi(genelToplamHesaplama) & "," & yuvarlamaHesaplama & ")"
+                         VALUES (" & id.ToString & "," & Sabitler.BolgeselSayi(toplam) & "," & Sabitler.BolgeselSayi(foh) & "," & Sabitler.BolgeselSayi(cariIndirimToplami) & "," & Sabitler.BolgeselSayi(kdvToplami) & "," & Sabitler.BolgeselSayi(genelToplamHesaplama) & "," & Sabitler.BolgeselSayi(yuvarlamaHesaplama) & ")"
             Sabitler.DblLocal.SaveRow(sString, True)
         Catch ex As Exception
             Sabitler.GetLog(GetType(FisiKapat).ToString()).WriteError(ex)
