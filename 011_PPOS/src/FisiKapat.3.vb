@@ -1780,7 +1780,6 @@ Public Class FisiKapat
                                             {"FIS", "FOREGEN_KEY"},
                                             {"IS", "S"},
                                             {"TABLO", "FINANS"}}
-            lsFinansDetay.Add(htFinans)
             For Each tr As DataRow In dt.Rows
                 Dim kartId As Long = Clng_(tr.Item("KART_ID"), 0)
                 Dim htFinansDetayAlacak As New Hashtable
