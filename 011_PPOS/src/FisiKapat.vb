@@ -2673,8 +2673,10 @@ Public Class FisiKapat
                 Dim cariIskontolariDusulmusBirimFiyat As Decimal = 0
 
                 ' The quantity is made absolute and negative lines are not zeroed, unlike
-                ' KaydetFis. A multiplier of 0 gives quantity 0.
-                Dim toplamMiktar As Decimal = CDec_(posGeciciDeyatRow("MIKTAR"), 0) * CDec_(posGeciciDeyatRow("FIYAT_CARPANI"), 0)
+                ' KaydetFis. As in KaydetFis, a missing or zero multiplier counts as 1.
+                Dim fiyatCarpani As Decimal = CDec_(posGeciciDeyatRow("FIYAT_CARPANI"), 0)
+                If fiyatCarpani = 0 Then fiyatCarpani = 1
+                Dim toplamMiktar As Decimal = CDec_(posGeciciDeyatRow("MIKTAR"), 0) * fiyatCarpani
 
                 toplamMiktar = Math.Abs(toplamMiktar)
 
@@ -2771,10 +2773,10 @@ Public Class FisiKapat
             Dim strSql = "DELETE FROM POS_FIS_TOPLAMLAR WHERE POS_GECICI=" & id
             Sabitler.DblLocal.SaveRow(strSql, True)
 
-            ' Every total goes through Sabitler.BolgeselSayi before it is placed in the SQL text,
-            ' while YUVARLAMA is inserted as it is.
+            ' Every total, YUVARLAMA included, is written with a point as decimal separator,
+            ' whatever the culture.
             strSql = "INSERT INTO POS_FIS_TOPLAMLAR(POS_GECICI,SATIRLAR_TOPLAM,SATIR_ISKONTO_TOPLAM,FIS_ISKONTO_TOPLAM,KDV_TOPLAM,GENEL_TOPLAM,YUVARLAMA)
-                         VALUES (" & id & "," & Sabitler.BolgeselSayi(CStr(satirKdvMatrahToplam)) & "," & Sabitler.BolgeselSayi(CStr(fisIskontoToplam)) & "," & Sabitler.BolgeselSayi(CStr(satirIskontoToplam)) & "," & Sabitler.BolgeselSayi(CStr(kdvtoplam)) & "," & Sabitler.BolgeselSayi(CStr(genelToplam)) & "," & yuvarlama & ")"
+                         VALUES (" & id & "," & satirKdvMatrahToplam.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & fisIskontoToplam.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & satirIskontoToplam.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & kdvtoplam.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & genelToplam.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & yuvarlama.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
             Sabitler.DblLocal.SaveRow(strSql, True)
         Catch ex As Exception
             Sabitler.GetLog(GetType(FisiKapat).ToString()).WriteError(ex)
