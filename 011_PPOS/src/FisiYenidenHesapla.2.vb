@@ -126,6 +126,7 @@ Public Class FisiYenidenHesapla
                 End If
 
                 If _promasyonVarmiToplam Then
+                    ToplamAl()
                     hs.Add("TUTAR", Me._toplamlar.Tutar)
                     Dim DT As DataTable = _dbl.GetDataTable("POS_PROMASYONLAR_ALT", hs)
                     If Not IsNothing(DT) AndAlso DT.Rows.Count > 0 Then
@@ -163,8 +164,8 @@ Public Class FisiYenidenHesapla
             End If
             Return True
         Catch ex As Exception
-            ' False only on an exception; the caller then skips Kaydet.
-            Return False
+            ' The exception is passed on to the caller, so Kaydet is skipped.
+            Throw
         End Try
     End Function
     Private Sub ToplamAl()
