@@ -72,7 +72,9 @@ Public Class FisiYenidenHesapla
                         ' AltToplamAl returns False on any exception, so a failed recalculation is
                         ' never saved as a receipt.
                         If AltToplamAl() Then
-                            Kaydet()
+                            If Not Kaydet() Then
+                                Throw New InvalidOperationException("Receipt header could not be saved.")
+                            End If
                         End If
                     End If
                 End If
@@ -138,8 +140,9 @@ Public Class FisiYenidenHesapla
                 End If
 
                 If _promasyonVarmiToplam Then
-                    ' When item promotions were applied, ToplamAl has already run, so the basket
-                    ' promotion lookup sees the total after those discounts.
+                    ' ToplamAl runs first, so the basket promotion lookup sees the total after any
+                    ' item discounts.
+                    ToplamAl()
                     ht.Add("TUTAR", _toplamlar.Tutar)
                     Dim dt As DataTable = _dbl.GetDataTable("POS_PROMASYONLAR_ALT", ht)
                     If Not IsNothing(dt) Then
@@ -244,7 +247,7 @@ Public Class FisiYenidenHesapla
             htKur.Add(ht)
             _toplamlar.GetTahsilatIsSave(htKur)
             _dbl.Save(htKur, "FIS", Nothing)
-            ' Hesapla ignores this result, so a failed save is only visible through KayitDurumu.
+            ' Hesapla throws when this returns False, so a failed save reaches the caller.
             If _dbl.KayitDurumu.Hatavarmi Then
                 Return False
             End If
