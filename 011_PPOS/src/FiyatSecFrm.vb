@@ -14,7 +14,7 @@ Partial Public Class FiyatSecFrm
     End Sub
 
     Private Sub fiyatlari_listele()
-        On Error Resume Next
+        On Error GoTo Hata
         Dim dt As DataTable
         Dim toplamkayit As Integer, reminder, ikiBölümBöl() As String
         Dim H, W As Integer
@@ -81,6 +81,12 @@ Partial Public Class FiyatSecFrm
         ugrp.Visible = True
 
 
+        Err.Clear()
+        Exit Sub
+
+Hata:
+        ugrp.Visible = True
+        MessageBox.Show(Err.Description, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Err.Clear()
 
     End Sub
