@@ -378,9 +378,10 @@ Public Class GenericCashRegister
     End Function
 
     Public Function BankaYenidenDene() As BankErrorRefreshType
-        Dim banka = New SorBankaYeniden()
-        banka.ShowDialog()
-        Return banka.RefreshType
+        Using banka = New SorBankaYeniden()
+            banka.ShowDialog()
+            Return banka.RefreshType
+        End Using
     End Function
 
     ''' <summary>
