@@ -292,7 +292,7 @@ Public Class GenericCashRegister
                                              .Roundding = Function(gelen) YuvarlaSatir(gelen)
                                              }
 
-        MapperPosSatirToCashRegister.MapBelgeData(fis, New BelgeTipi, receiptModel, False)
+        MapperPosSatirToCashRegister.MapBelgeData(fis, belge, receiptModel, False)
 
         Try
             WaitingMessage.BekleyiciMessageOpen(Sabitler.Dil.Cevir("kasayazdiriliyor", False))
@@ -315,12 +315,12 @@ Public Class GenericCashRegister
             Else
                 ' Error number 9001 passes tahsilatiSil = False, so that receipt's payments are
                 ' kept. Any other error deletes them.
-                HatayiGoster(kasaResult.Message, Pos_ekrani.Id, kasaResult.ErrorNumber <> 9001)
+                HatayiGoster(kasaResult.Message, posGecici, kasaResult.ErrorNumber <> 9001)
             End If
 
 
         Catch ex As Exception
-            HatayiGoster(ex.Message, Pos_ekrani.Id)
+            HatayiGoster(ex.Message, posGecici)
         Finally
             WaitingMessage.BekleyiciMessageClose()
         End Try
@@ -720,7 +720,7 @@ Public Class GenericCashRegister
                 End If
                 Dim notHeader As String() = notMetni.Split(":"c)
                 Dim notDeger = notHeader(1).Trim()
-                Dim notTur As Integer
+                Dim notTur As Integer = 0
                 If notHeader.Length = 2 Then
                     If notHeader(0).StartsWith("Para") Then
                         notTur = 22
@@ -1112,13 +1112,14 @@ Public Class GenericCashRegister
     ''' type, and Cancel also clears the stored document number.
     ''' </summary>
     Public Function BankaYenidenDene(message As String) As BankErrorRefreshType
-        Dim karar = New SorBankaYeniden(message)
-        karar.ShowDialog()
-        If karar.RefreshType = BankErrorRefreshType.Cancel Then
-            RemoveRefText()
-        End If
+        Using karar = New SorBankaYeniden(message)
+            karar.ShowDialog()
+            If karar.RefreshType = BankErrorRefreshType.Cancel Then
+                RemoveRefText()
+            End If
 
-        Return karar.RefreshType
+            Return karar.RefreshType
+        End Using
     End Function
 
     Private Sub RemoveRefText()
