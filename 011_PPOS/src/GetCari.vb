@@ -162,7 +162,7 @@ Public Class GetCari
                 Dim tel = PhoneFormat(_siparis.CustomerPhone2)
                 ' A second phone that starts with 5 or 05 is treated as the mobile number, and the
                 ' first phone then goes to TELEFON.
-                If _siparis.CustomerPhone2.StartsWith("5") OrElse _siparis.CustomerPhone2.StartsWith("05") Then
+                If _siparis.CustomerPhone2 IsNot Nothing AndAlso (_siparis.CustomerPhone2.StartsWith("5") OrElse _siparis.CustomerPhone2.StartsWith("05")) Then
                     mobil = PhoneFormat(_siparis.CustomerPhone2)
                     tel = PhoneFormat(_siparis.CustomerPhone)
                 End If
