@@ -63,7 +63,7 @@ Public Class GetirLogin
                     Else
                         Utility.Log.GetInstance.Log("Getir Login : " & If(content.ExNotEmpty, content, ""), "")
                         Dim ex = Newtonsoft.Json.JsonConvert.DeserializeObject(Of Getir.GetirError)(content)
-                        If (Not IsNothing(ex) AndAlso ex.code = 4) OrElse ex.message.Trim = "Restaurant Secret Key Not Active" Then
+                        If Not IsNothing(ex) AndAlso (ex.code = 4 OrElse ex.message.Trim = "Restaurant Secret Key Not Active") Then
                             entInfo.ApiSecret = String.Empty
                             Throw New Exception("RestaurantSecretKeyNotActive")
                         End If
