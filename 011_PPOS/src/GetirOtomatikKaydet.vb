@@ -173,7 +173,7 @@ Public Class GetirOtomatikKaydet
                                 Dim ek As New UrunEki With {.Ind = 0, .Ad = opt.name.tr, .Fiyat = opt.price}
                                 satir.Urunekleri.Add(ek)
                             Else
-                                AddItem(opt.Barkod, miktar, opt.price, opt.optionCategories, opt.TanimsizUrunAd, urunNotu)
+                                If Not AddItem(opt.Barkod, miktar, opt.price, opt.optionCategories, opt.TanimsizUrunAd, urunNotu) Then Return False
                             End If
                         Next
                     Next
