@@ -190,6 +190,10 @@ Public Class GetirStatus
     Public Async Function Prepare(ByVal orderId As String) As Task
         Await Verify(orderId)
         Dim stat As OrderStatus = GetStatus(orderId)
+        ' Stops here when the preparing step is not recorded locally.
+        If IsNothing(stat) OrElse stat.Status.IntValue < EntStatus.Hazirlaniyor.IntValue Then
+            Return
+        End If
         ' Scheduled orders are not prepared here. Orders already at or past Hazirlandi are
         ' skipped.
         If stat.IleriTarihli.ExTrue OrElse stat.Status.IntValue >= EntStatus.Hazirlandi.IntValue Then
@@ -214,6 +218,10 @@ Public Class GetirStatus
     Public Async Sub Delivery(ByVal orderId As String)
         Await Prepare(orderId)
         Dim stat As OrderStatus = GetStatus(orderId)
+        ' Stops here when the preparing step is not recorded locally.
+        If IsNothing(stat) OrElse stat.Status.IntValue < EntStatus.Hazirlaniyor.IntValue Then
+            Return
+        End If
         If stat.HasChangeAtt Then
             Bekle(stat)
             stat = GetStatus(orderId)
