@@ -87,7 +87,7 @@ Public NotInheritable Class GiderPusulasiHesabi
 
             Dim IskontoyuzdesiYuzde = CDec_(Util.IndirimYuzdesi(sat!ISKONTO.ToString), 0)
             ' Rows with zero MIKTAR keep all prices at 0, so they add nothing to any total.
-            If CDec_(sat!MIKTAR, 0) <> 0D Then
+            If miktar <> 0D Then
                 Dim kdvDahilMi = CBool_(sat!KDV_DAHILMI, False)
                 ' Without amount discounts the unit price is TUTAR divided by quantity; a
                 ' VAT-inclusive price is reduced to net, e.g. 118 at 18% gives 118/118*100 = 100.
