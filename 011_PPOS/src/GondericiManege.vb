@@ -52,11 +52,11 @@ Public Class GondericiManege
     End Function
 
     ''' <summary>
-    ''' Needs at least one loaded sender, because it takes index 0 directly.
+    ''' Takes the first loaded sender, or an empty GondericiInfo when none is loaded.
     ''' </summary>
     Public Shared Function WithCustomer() As GondericiManege
         Dim manage As New GondericiManege
-        manage.Gonderici = GondericiList(0)
+        manage.Gonderici = If(GondericiList.Count > 0, GondericiList(0), New GondericiInfo)
         Return manage
     End Function
 
@@ -69,26 +69,22 @@ Public Class GondericiManege
 
                 Dim adresList = DataDapper.GetList(Of GondericiAdresInfo)("SELECT * FROM EBELGE_FIRMA_ADRES")
 
-                ' When EBELGE_FIRMA_ADRES has no rows, no sender is added. The list stays empty,
-                ' so the next new instance tries loading again.
-                If Not IsNothing(adresList) AndAlso adresList.Count > 0 Then
-                    For Each kayit In data
-                        ' Rows with LOKASYON 0 take their address fields from the first address
-                        ' row. All other rows keep their own.
-                        If kayit.LOKASYON = 0 Then
-                            kayit.ADRES = adresList(0).ADRES
-                            kayit.POSTA_KODU = adresList(0).POSTA_KODU
-                            kayit.TELEFON = adresList(0).TELEFON
-                            kayit.FAX = adresList(0).FAX
-                            kayit.EMAIL = adresList(0).EMAIL
-                            kayit.ILCE = adresList(0).ILCE
-                            kayit.IL = adresList(0).IL
-                        End If
-                        Dim dto = New GondericiInfo(kayit, False)
-                        SetSeriler(dto)
-                        GondericiList.Add(dto)
-                    Next
-                End If
+                For Each kayit In data
+                    ' Rows with LOKASYON 0 take their address fields from the first address
+                    ' row, when there is one. All other rows keep their own.
+                    If kayit.LOKASYON = 0 AndAlso Not IsNothing(adresList) AndAlso adresList.Count > 0 Then
+                        kayit.ADRES = adresList(0).ADRES
+                        kayit.POSTA_KODU = adresList(0).POSTA_KODU
+                        kayit.TELEFON = adresList(0).TELEFON
+                        kayit.FAX = adresList(0).FAX
+                        kayit.EMAIL = adresList(0).EMAIL
+                        kayit.ILCE = adresList(0).ILCE
+                        kayit.IL = adresList(0).IL
+                    End If
+                    Dim dto = New GondericiInfo(kayit, False)
+                    SetSeriler(dto)
+                    GondericiList.Add(dto)
+                Next
             End If
             ' This sits inside the reload block, so locations are only read again when senders
             ' are.
