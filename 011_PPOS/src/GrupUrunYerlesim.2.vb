@@ -384,6 +384,7 @@ Public Class GrupUrunYerlesim
                             UrunYerlestir(AktifGrup)
                     End Select
                 Catch ex As Exception
+                    Sabitler.GetLog("GrupUrunYerlesim").WriteError(ex)
                 Finally
                     Pos_ekrani.URUN_PANEL.Visible = True
                 End Try
@@ -779,7 +780,7 @@ Public Class GrupUrunYerlesim
                 End If
                 _altGrupVeUrunPanel.Visible = True
                 _urunPanel.Visible = True
-                Pos_ekrani.URUN_PANEL.Controls.Clear()
+                UrunPaneliniTemizle()
                 Pos_ekrani.URUN_PANEL.Controls.Add(_altGrupVeUrunPanel)
             End If
             restLokasyonSatilamayanilar.Clear()
