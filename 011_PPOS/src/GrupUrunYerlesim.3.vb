@@ -142,9 +142,9 @@ Partial Public Class GrupUrunYerlesim
                         Else
                             btnGrup.BackColor = Color.Black
                         End If
-                        ' A new grid row starts every xXy buttons, so iRow is passed as the column
-                        ' index and row as the row index in both orientations.
-                        If i Mod xXy = 0 Then
+                        ' A new grid row starts every ColumnCount buttons, so iRow is passed as the
+                        ' column index and row as the row index in both orientations.
+                        If i Mod _anaGruplar.ColumnCount = 0 Then
                             iRow = 0
                             row += 1
                         End If
@@ -251,7 +251,7 @@ Partial Public Class GrupUrunYerlesim
         End If
         Dim tlp As New TableLayoutPanel With {.BackColor = Color.White, .Dock = DockStyle.Fill, .Margin = New Padding(0), .Padding = New Padding(0), .TabStop = False}
         tlp.RowStyles.Add(New RowStyle(SizeType.Percent, 100))
-        Dim dosyStr(5000) As String
+        Dim dosyStr() As String = {}
         Dim arr2 As New ArrayList
         If System.IO.Directory.Exists("C:\Market\bekleyen\") Then
             dosyStr = System.IO.Directory.GetFiles("C:\Market\bekleyen\")
@@ -533,7 +533,7 @@ Partial Public Class GrupUrunYerlesim
         If IsNothing(AktifGrup) OrElse Clng_(TryCast(sender, Button).Tag, 0) <> Clng_(AktifGrup.Tag, 0) OrElse (Not IsNothing(AktifAltGrup)) Then
             Pos_ekrani.URUN_PANEL.Visible = False
 
-            ' Exceptions are dropped without logging, and the Finally block still shows the panel.
+            ' Exceptions are logged, and the Finally block still shows the panel.
             Try
                 AktifGrup = TryCast(sender, Button)
                 AktifAltGrup = Nothing
@@ -567,7 +567,7 @@ Partial Public Class GrupUrunYerlesim
                     End If
                 End If
             Catch ex As Exception
-
+                GetLog(GetType(GrupUrunYerlesim).ToString).WriteError(ex)
             Finally
                 Pos_ekrani.URUN_PANEL.Visible = True
             End Try
@@ -1035,10 +1035,10 @@ Partial Public Class GrupUrunYerlesim
 
     Protected Overridable Sub Dispose(disposing As Boolean)
         If _disposed Then
-            ini = Nothing
             Return
         End If
 
+        ini = Nothing
         _disposed = True
     End Sub
 
