@@ -145,16 +145,16 @@ Public Class GrupUrunYerlesim
                 ' on the same Gruplar buttons.
                 RemoveHandler grup.Click, AddressOf GrupClick
                 AddHandler grup.Click, AddressOf GrupClick
-                ' Only the first group is made active and has its products laid out. The rest are
-                ' just added to the grid.
+                ' Only the first group is made active and has its products laid out once it sits
+                ' in the grid. The rest are just added to the grid.
                 If sayi = 0 Then
                     AktifGrup = grup
-                    UrunYerlestir(AktifGrup)
                 End If
                 sayi += 1
             Next
 
             _anaGruplar.Controls.AddRange(grupButonlari.ToArray)
+            If sayi > 0 Then UrunYerlestir(AktifGrup)
             ' The right panel is replaced only when at least one group button exists. With no
             ' groups, its previous content stays.
             If _anaGruplar.Controls.Count > 0 Then
@@ -396,12 +396,14 @@ Public Class GrupUrunYerlesim
                 StateProductPrice.GetInstance.PriceControl()
                 Sabitler.TakipliUrunlerEkrandaki.Clear()
                 Pos_ekrani.URUN_PANEL.Visible = False
+                Dim oncekiGrup As MyGrupButton = AktifGrup
+                Dim oncekiAltGrup As MyGrupButton = AktifAltGrup
                 Try
                     AktifGrup = grup
                     AktifAltGrup = Nothing
                     ' Groups whose caption is DIGI or BIZERBA show pending scale receipts instead
-                    ' of products. Exceptions here are swallowed, but Finally still re-shows the
-                    ' product panel.
+                    ' of products. Exceptions here are logged and the previous group is kept
+                    ' active, and Finally still re-shows the product panel.
                     Select Case AktifGrup.Text
                         Case "DIGI".ToString
                             DigiBekleyenleriYerlestir()
@@ -411,7 +413,9 @@ Public Class GrupUrunYerlesim
                             UrunYerlestir(AktifGrup)
                     End Select
                 Catch ex As Exception
-
+                    AktifGrup = oncekiGrup
+                    AktifAltGrup = oncekiAltGrup
+                    Sabitler.GetLog("GrupUrunYerlesim").WriteError(ex)
                 Finally
                     Pos_ekrani.URUN_PANEL.Visible = True
                 End Try
