@@ -31,6 +31,9 @@ Public Class Gruplar
         ' stays on screen.
         Pos_ekrani.URUN_PANEL.Controls.Clear()
         Pos_ekrani.SAG_PANEL.Controls.Clear()
+        For Each eskiGrup As MyGrupButton In Grups
+            eskiGrup.Dispose()
+        Next
         Grups.Clear()
         CreateGrups()
         Pos_ekrani.YenimiAcildi = True
@@ -84,6 +87,7 @@ Public Class Gruplar
             End Using
 
         Catch exce As Exception
+            System.Diagnostics.Trace.TraceError(exce.ToString())
         Finally
             ini.Dispose()
         End Try
