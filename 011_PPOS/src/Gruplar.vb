@@ -99,7 +99,7 @@ Public Class Gruplar
             End Using
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         Finally
             ' The ini reader is disposed on every path. Any exception during loading is caught, so
             ' Grups keeps only the buttons added before the failure.
