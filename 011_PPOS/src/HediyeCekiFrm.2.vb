@@ -104,7 +104,8 @@ Public Class HediyeCekiFrm
                             DRM.Text = Dil.Cevir("CEK_NO_BULUNAMADI")
                         End If
                     End Using
-                Catch
+                Catch ex As Exception
+                    DRM.Text = ex.Message
                 End Try
             Else
                 DRM.Text = Dil.Cevir("CEK_NO_GIRINIZ")
