@@ -10,6 +10,7 @@ Public Class HediyeCekiFrm
     Private Sub HEDIYE_CEKI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SetLocation(Me)
         Dil.Change(Me)
+        Me.KeyPreview = True
     End Sub
 
     Private Sub SEC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SEC.Click
@@ -59,6 +60,7 @@ Public Class HediyeCekiFrm
                     End Using
 
                 Catch ex As Exception
+                    DRM.Text = ex.Message
                 End Try
 
             Else
