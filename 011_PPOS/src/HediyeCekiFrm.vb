@@ -151,7 +151,8 @@ Partial Public Class HediyeCekiFrm
                             DRM.Text = Sabitler.Dil.Cevir("CEK_NO_BULUNAMADI", False)
                         End If
                     End Using
-                Catch
+                Catch ex As Exception
+                    DRM.Text = Sabitler.Dil.Cevir("CEK_NO_BULUNAMADI", False) & " " & ex.Message
                 End Try
             Else
                 DRM.Text = Sabitler.Dil.Cevir("CEK_NO_GIRINIZ", False)
