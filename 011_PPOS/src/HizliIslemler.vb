@@ -45,7 +45,7 @@ Partial Public Class HizliIslemler
     Private Sub Listele()
         Dim sutun As Integer
         Using dt = DblLocal.GetDataTable("SELECT ID,AD FROM POS_GARSON_NOTLARI   WHERE NOT AD IS NULL")
-            If Not IsNothing(dt) And dt.Rows.Count > 0 Then
+            If Not IsNothing(dt) AndAlso dt.Rows.Count > 0 Then
 
                 Dim ilk As Integer
 
