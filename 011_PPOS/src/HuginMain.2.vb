@@ -157,7 +157,7 @@ Public Class HuginMain
                             Dim urunIndirim As New Adjustment() With {.Amount = promasyon}
                             urun.Adj = urunIndirim
                         End If
-                        If Not KasayaUrunYazildi(urun) Then Return False
+                        If Not KasayaUrunYazildi(urun) Then KasadanFisiIptalEdildi() : Return False
                     Else
                         yemekceki += Math.Abs(stok.Tutar)
                     End If
@@ -173,8 +173,8 @@ Public Class HuginMain
                                         .Amount = YuvarlaSatir(indirim)}
                         ' The subtotal is printed first, so the receipt-level discount comes
                         ' after all item lines.
-                        If Not KasayaAraToplamYazildi() Then Return False
-                        If Not KasayaIndirimYazildi(adjustment) Then Return False
+                        If Not KasayaAraToplamYazildi() Then KasadanFisiIptalEdildi() : Return False
+                        If Not KasayaIndirimYazildi(adjustment) Then KasadanFisiIptalEdildi() : Return False
                     End If
                     Dim nakittahsilat As Decimal = 0
                     Dim kredikartitahsilat As Decimal = 0
@@ -208,7 +208,7 @@ Public Class HuginMain
                                         .PaidTotal = nakittahsilat,
                                         .Type = 0
                                        }
-                        If Not KasayaTahsilatYazildi(nakittahsilatke) Then Return False
+                        If Not KasayaTahsilatYazildi(nakittahsilatke) Then KasadanFisiIptalEdildi() : Return False
                     End If
                     If kredikartitahsilat > 0 Then
                         ' Without the banking application, all card payments go as one summed
@@ -220,7 +220,7 @@ Public Class HuginMain
                                     .Type = 1
                                    }
                             If Mid(YazarKasaUtil.Serino, 1, 2) = "FO" Then kredikartitahsilatke.viaByEFT = True
-                            If Not KasayaTahsilatYazildi(kredikartitahsilatke) Then Return False
+                            If Not KasayaTahsilatYazildi(kredikartitahsilatke) Then KasadanFisiIptalEdildi() : Return False
                         Else
                             If (onlineKredi.ExNotEmptyList) Then
                                 For Each item In onlineKredi
@@ -235,7 +235,7 @@ Public Class HuginMain
                                     ' Any other card needs EFT authorisation on the register,
                                     ' and a refusal voids the whole receipt.
                                     If (YazarKasaUtil.IsMobilPos(item.KartId)) Then
-                                        If Not KasayaTahsilatYazildi(tahsilatke2) Then Return False
+                                        If Not KasayaTahsilatYazildi(tahsilatke2) Then KasadanFisiIptalEdildi() : Return False
                                     Else
                                         If Not KasadanOnlineKrediTahsilatiAlindi(item.Alacak) Then
                                             KasadanFisiIptalEdildi()
@@ -256,7 +256,7 @@ Public Class HuginMain
                                        .PaidTotal = yemekTahsilat,
                                        .Type = 0
                                       }
-                            If Not KasayaTahsilatYazildi(nakittahsilatke) Then Return False
+                            If Not KasayaTahsilatYazildi(nakittahsilatke) Then KasadanFisiIptalEdildi() : Return False
                         Else
                             Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "Hugin ile yemek çeki tahsilatı yapılamaz", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
                             Return False
@@ -308,16 +308,18 @@ Public Class HuginMain
     ''' from statusFis, which is the header step's status, not from the close reply.
     ''' </summary>
     Private Function FisiKapat(belgeBilgi As BelgeTipi, ByRef statusFis As HuginStatus) As Boolean
+        Dim kapandi As Boolean = True
         Try
             Dim f = HuginError.GetInstance.Status(HPrinter.CloseReceipt(False), "", False, True, True)
+            If f.HasError Then kapandi = False
         Finally
-            If Not IsNothing(statusFis) Then
+            If kapandi AndAlso Not IsNothing(statusFis) Then
                 MaliBilgileriPosGeciciyeYaz(statusFis)
                 Pos_ekrani.YazarKasaBelgesiniBitir(belgeBilgi, False, Nothing)
             End If
         End Try
 
-        Return True
+        Return kapandi
     End Function
 
     Public Function GetStatus() As HuginStatus
