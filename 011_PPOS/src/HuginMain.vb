@@ -279,7 +279,7 @@ Public Class HuginMain
                     If YemekCeki > 0 Then
                         Dim YemekCekiNo As Long = Math.Abs(Pos_ekrani.Toplamlar.Ozet.YemekCeki.Id)
                         If YazarKasaUtil.IsNakitKesilecekYemekCeki(YemekCekiNo) Then 'nakit yemek ceki
-                            Dim yemekceki_ As New PaymentInfo With {.Index = 0, .PaidTotal = NakitNormal, .Type = 0}
+                            Dim yemekceki_ As New PaymentInfo With {.Index = 0, .PaidTotal = YemekCeki, .Type = 0}
                             If Not KasayaTahsilatYazildi(yemekceki_) Then
                                 Return False
                             End If
