@@ -53,7 +53,7 @@ Public Class HuginMaliRapor
                 If PortMi Then
                     If Not HuginMain.GetInstance.HPrinter.Connect(HuginMain.GetInstance.HuginPort, HuginSettings) Then
                         Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "Eşleme yapılamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
-                        HuginMain.GetInstance.ClientHugin.Close()
+                        HuginMain.GetInstance.HuginPort.Close()
                         HuginMain.GetInstance.HPrinter = Nothing
                         Exit Sub
                     End If
@@ -83,6 +83,7 @@ Public Class HuginMaliRapor
                     Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "CONFIG_AYARLARI_EKSIK_OLABILIR", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
             End Select
 
+            If HuginMain.GetInstance.ClientHugin IsNot Nothing Then HuginMain.GetInstance.ClientHugin.Close()
             HuginMain.GetInstance.HPrinter = Nothing
         End Try
     End Sub
