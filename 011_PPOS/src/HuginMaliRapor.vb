@@ -87,7 +87,7 @@ Public Class HuginMaliRapor
                 Else
                     If HuginMain.GetInstance.HPrinter.Connect(HuginMain.GetInstance.HuginPort, DeviceInfo1) = False Then
                         Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "Eşleme yapılamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
-                        HuginMain.GetInstance.ClientHugin.Close()
+                        HuginMain.GetInstance.HuginPort.Close()
                         HuginMain.GetInstance.HPrinter = Nothing
 
                         Exit Sub
@@ -113,6 +113,9 @@ Public Class HuginMaliRapor
                 Case 91
                     Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "CONFIG_AYARLARI_EKSIK_OLABILIR", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
             End Select
+            If Not IsNothing(HuginMain.GetInstance.ClientHugin) Then
+                HuginMain.GetInstance.ClientHugin.Close()
+            End If
             HuginMain.GetInstance.HPrinter = Nothing
             Exit Sub
         End Try
