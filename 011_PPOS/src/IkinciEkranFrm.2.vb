@@ -35,7 +35,7 @@ Public Class IkinciEkranFrm
                 ' With the timer stopped, the product photo stays until ZamanlayiciReset restarts
                 ' the rotation.
                 Zamanyayici.Stop()
-                resim.BackgroundImage = Image.FromFile(resimPath)
+                ResimDegistir(Image.FromFile(resimPath))
             Else
                 ZamanlayiciReset()
             End If
@@ -45,10 +45,16 @@ Public Class IkinciEkranFrm
     Private Sub ZamanlayiciReset()
         ' Only restarts an idle timer, so a rotation already running keeps its place.
         If _isImage AndAlso Not Zamanyayici.Enabled Then
-            resim.BackgroundImage = Nothing
+            ResimDegistir(Nothing)
             Zamanyayici.Interval = 1
             Zamanyayici.Start()
         End If
+    End Sub
+
+    Private Sub ResimDegistir(yeniResim As Image)
+        Dim eskiResim As Image = resim.BackgroundImage
+        resim.BackgroundImage = yeniResim
+        If eskiResim IsNot Nothing Then eskiResim.Dispose()
     End Sub
 
     Private Sub UrunlerPanelReset()
@@ -206,7 +212,7 @@ Public Class IkinciEkranFrm
 
         ' A happy-hour picture replaces the ad rotation for that tick and holds for at least 60 s.
         If HapyHouse.HapyHousVarmiIkinciEkranIcin Then
-            resim.BackgroundImage = Image.FromFile(hHouseResimPath)
+            ResimDegistir(Image.FromFile(hHouseResimPath))
             If Zamanyayici.Interval < 60000 Then
                 Zamanyayici.Interval = 60000
             End If
@@ -220,7 +226,7 @@ Public Class IkinciEkranFrm
     Private Sub ResimGoster()
         Dim resimPath As String = Path.Combine(Application.StartupPath, "REKLAM_RESIM", "REKLAM" & CStr(_a) & ".jpg")
         If File.Exists(resimPath) Then
-            resim.BackgroundImage = Image.FromFile(resimPath)
+            ResimDegistir(Image.FromFile(resimPath))
             ' Only raises the interval. A longer happy-hour interval is kept until HapyHouseGoster
             ' sets it back to 1.
             If Zamanyayici.Interval < 10000 Then
@@ -296,8 +302,13 @@ Public Class IkinciEkranFrm
 
     Public Sub UrunlerIptal()
         If URUNLER.Controls.Count < 1 Then Exit Sub
-        ' Clear raises ControlRemoved for each row but does not dispose them.
+        ' Clear raises ControlRemoved for each row but does not dispose them, so they are disposed after.
+        Dim satirlar(URUNLER.Controls.Count - 1) As Control
+        URUNLER.Controls.CopyTo(satirlar, 0)
         URUNLER.Controls.Clear()
+        For Each satir As Control In satirlar
+            satir.Dispose()
+        Next
     End Sub
 
     Public Sub ParaUstu(value As Decimal)
