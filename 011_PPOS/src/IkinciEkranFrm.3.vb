@@ -154,7 +154,11 @@ Public Class IkinciEkranFrm
         ' A missing file drops the interval to 1 ms so the next index is tried at once. A found
         ' file is shown for 10 seconds.
         If File.Exists(Application.StartupPath & "\REKLAM_RESIM\REKLAM" & _a & ".jpg") Then
+            Dim eskiResim = resim.Image
             resim.Image = Image.FromFile(Application.StartupPath & "\REKLAM_RESIM\REKLAM" & _a & ".jpg")
+            If eskiResim IsNot Nothing Then
+                eskiResim.Dispose()
+            End If
             If Zamanyayici.Interval < 10000 Then
                 Zamanyayici.Interval = 10000
             End If
