@@ -175,12 +175,17 @@ Class InposMain
             ' payment recording. The slip's payment type is meal voucher first, then card, then
             ' cash.
             If belge.Tipi = BelgeTipi.Tip.GIDER_PUSULASI Then
+                Dim slipErr As Inpos.InposExtError
                 If Pos_ekrani.Toplamlar.Ozet.YemekCeki.Tutar > 0 Then
-                    Inpos.InposExt.EndSaleWithReturnedItemsSlip(Inpos.PaymentType.InposPaymentTypeMealVoucher)
+                    slipErr = Inpos.InposExt.EndSaleWithReturnedItemsSlip(Inpos.PaymentType.InposPaymentTypeMealVoucher)
                 ElseIf Pos_ekrani.Toplamlar.Ozet.KrediKartlari.Count > 0 Then
-                    Inpos.InposExt.EndSaleWithReturnedItemsSlip(Inpos.PaymentType.InposPaymentTypeCreditCard)
+                    slipErr = Inpos.InposExt.EndSaleWithReturnedItemsSlip(Inpos.PaymentType.InposPaymentTypeCreditCard)
                 Else
-                    Inpos.InposExt.EndSaleWithReturnedItemsSlip(Inpos.PaymentType.InposPaymentTypeCash)
+                    slipErr = Inpos.InposExt.EndSaleWithReturnedItemsSlip(Inpos.PaymentType.InposPaymentTypeCash)
+                End If
+                If slipErr <> Inpos.InposExtError.InposExtErrorNone Then
+                    ShowError(slipErr)
+                    Return False
                 End If
 
                 ' The flag is cleared before finishing so the document is not printed again as a
@@ -198,7 +203,6 @@ Class InposMain
                         FisSatirlariniIptalEt()
                         Return False
                     End If
-                    Return True
                 Else
                     FisSatirlariniIptalEt()
                     Return False
@@ -511,12 +515,13 @@ Class InposMain
                     miktarBirimi = Inpos.Unit.InposUnitKilogram
                 End If
 
-                ' carpan was taken from the original quantity above, so setting miktar to 1 here
-                ' does not change the multiplier sent. Only the unit price and the name change.
+                ' The line is then sent as a single unit priced at the line total, so the
+                ' multiplier is reset to one unit as well.
                 ' The name gets a "quantityxname" prefix when the quantity is not 1.
                 If brimFiyat <> satirbrimFiyat Then
                     brimFiyat = sat_ir.Tutar + iskonto
                     miktar = 1
+                    carpan = 1000
                     If sat_ir.Miktar <> 1 Then
                         adi = "{0}{1}{2}"
                         adi = String.Format(adi, sat_ir.MiktarLabel, "x", sat_ir.AdLabel)
@@ -697,7 +702,7 @@ Class InposMain
                 Return True
             Else
                 If d = 5 Then
-                    ShowError(bilgi_err)
+                    HataMesajiGoster(bilgi_err)
                 End If
                 KasiyerGirisiYapildi = False
             End If
