@@ -539,10 +539,11 @@ Public Class DigitalPlanet
     Private Shared Lazy As Lazy(Of DigitalPlanet) = Nothing
 
     ''' <summary>
-    ''' As in Bien, only the first gonderici is used.
+    ''' As in Bien, only the first gonderici is used, unless its ticket could not be obtained, in
+    ''' which case the instance is built again with the current gonderici.
     ''' </summary>
     Public Shared Function GetInstance(gonderici As GondericiInfo) As IEfatura
-        If IsNothing(Lazy) Then
+        If IsNothing(Lazy) OrElse (Lazy.IsValueCreated AndAlso IsNothing(Lazy.Value._ticket)) Then
             Lazy = New Lazy(Of DigitalPlanet)(Function() New DigitalPlanet(gonderici))
         End If
         Return Lazy.Value
@@ -587,7 +588,7 @@ Public Class DigitalPlanet
 
     ''' <summary>
     ''' The e-archive version uses the same print-type gate as Bien.SendArsiv and sends no alias. On
-    ''' failure, only Uid carries the "code//description" text.
+    ''' failure, Uid carries the "code//description" text and the service's ErrorCode is copied.
     ''' </summary>
     Public Function SendArsiv(fis As Long, belgeBasimTipi As Integer) As EbelgeDonus Implements IEfatura.SendArsiv
         Dim result As New EbelgeDonus
@@ -611,6 +612,7 @@ Public Class DigitalPlanet
                     EUtil.UpdateFinans(result, fis)
                 Else
                     result.Uid = value.ErrorCode & "//" & value.ServiceResultDescription
+                    result.ErrorCode = value.ErrorCode
                 End If
             Else
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "Xml oluşturulamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
