@@ -31,7 +31,7 @@ Public Class IptalIstekleri
     ''' </summary>
     Public Sub Start()
         ' Skips polling while an existing message has not yet been marked Kapandi.
-        If (Not Sabitler.Re OrElse Not IsNothing(_mesaj)) AndAlso Not _mesaj.Kapandi Then Return
+        If Not Sabitler.Re OrElse (Not IsNothing(_mesaj) AndAlso Not _mesaj.Kapandi) Then Return
         Dim sr As GorsonIptalIstegi
         _count += 1
         If _count Mod _mod <> 0 Then Return
