@@ -98,22 +98,27 @@ Public Class ManageAzer
                 Dim ss As TaxManager.Response.MBAResponse = _taxOperation.Sale(saleRequest)
 
                 If ss.IsSucces = True Then
-                    ' ResponseString is parsed a second time to reach the shift and receipt
-                    ' numbers kept in its data object.
-                    Dim aa As AzerResult = JsonConvert.DeserializeObject(Of AzerResult)(ss.ResponseString)
-                    ' Single quotes are doubled because the value is spliced into the SQL
-                    ' text. A missing FiscalNumber is stored as an empty string.
-                    Dim fiscalNumber As String = If(ss.FiscalNumber, "").Replace("'", "''")
-                    ' KASA_LOG = 1 flags the row as sent to the tax service. The id is the
-                    ' caller's local sale row.
-                    Sabitler.DblLocal.SaveRow($"UPDATE POS_GECICI SET KASA_LOG = 1 ,OMNI='{fiscalNumber}' , KASA_Z={aa.data.shift_document_number},KASA_FIS={aa.data.document_number} WHERE ID ={id.ToString}", True)
+                    Try
+                        ' ResponseString is parsed a second time to reach the shift and receipt
+                        ' numbers kept in its data object.
+                        Dim aa As AzerResult = JsonConvert.DeserializeObject(Of AzerResult)(ss.ResponseString)
+                        ' Single quotes are doubled because the value is spliced into the SQL
+                        ' text. A missing FiscalNumber is stored as an empty string.
+                        Dim fiscalNumber As String = If(ss.FiscalNumber, "").Replace("'", "''")
+                        ' KASA_LOG = 1 flags the row as sent to the tax service. The id is the
+                        ' caller's local sale row.
+                        Sabitler.DblLocal.SaveRow($"UPDATE POS_GECICI SET KASA_LOG = 1 ,OMNI='{fiscalNumber}' , KASA_Z={aa.data.shift_document_number},KASA_FIS={aa.data.document_number} WHERE ID ={id.ToString}", True)
+                    Catch exLocal As Exception
+                        ' The sale is already registered with the tax service, so its
+                        ' response is returned even when the local row is not updated.
+                    End Try
                 End If
 
                 Return ss
             End With
 
         Catch ex As Exception
-            MsgBox(ex.InnerException)
+            MsgBox(ex.InnerException?.Message)
 
             ' An exception becomes a failed response carrying its message, so callers check
             ' IsSucces in one place.
@@ -169,9 +174,9 @@ Public Class ManageAzer
             Dim a As New TaxManager.Requests.RollBackRequest With {
            .Sum = P_POS.Pos_ekrani.Toplamlar.GenelToplam,
             .CashSum = ozet.Nakit,
-            .CashlessSum = 0,
+            .CashlessSum = ozet.Kredi,
             .PrepaymentSum = ozet.Veresiye,
-            .CreditSum = ozet.Kredi,
+            .CreditSum = 0,
             .BonusSum = ozet.Puan,
                 .CashierName = Sabitler.KullaniciAd,
             .ParentFiscalId = parenFiscalIdlong,
