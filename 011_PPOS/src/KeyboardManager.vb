@@ -8,6 +8,7 @@ Public Class KeyboardManager
     Private _osk As String = Nothing
     Public Declare Function Wow64DisableWow64FsRedirection Lib "kernel32" (ByRef oldvalue As Int64) As Boolean
     Public Declare Function Wow64EnableWow64FsRedirection Lib "kernel32" (ByRef oldvalue As Int64) As Boolean
+    Private Declare Function Wow64RevertWow64FsRedirection Lib "kernel32" (ByVal oldvalue As IntPtr) As Boolean
 
     Public Sub LaunchOnScreenKeyboard(Optional arguments As String = "false 7 erp12")
         ' The Language setting must exist, or Trim throws. Only tr-TR uses Keyboard.exe, and only
@@ -43,7 +44,7 @@ Public Class KeyboardManager
             ' g.
             If Wow64DisableWow64FsRedirection(g) = True Then
                 System.Diagnostics.Process.Start(_osk)
-                Wow64EnableWow64FsRedirection(g)
+                Wow64RevertWow64FsRedirection(New IntPtr(g))
             Else
                 System.Diagnostics.Process.Start(_osk)
             End If
@@ -73,7 +74,7 @@ Public Class KeyboardManager
             If Environment.Is64BitOperatingSystem Then
                 If Wow64DisableWow64FsRedirection(g) = True Then
                     pr.Start()
-                    Wow64EnableWow64FsRedirection(g)
+                    Wow64RevertWow64FsRedirection(New IntPtr(g))
                 Else
                     pr.Start()
                 End If
