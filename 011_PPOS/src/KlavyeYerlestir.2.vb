@@ -1,8 +1,8 @@
 Module KlavyeYerlestir
     Dim _konumlan As TextBox
     ''' <summary>
-    ''' Only the most recently registered textbox is remembered, so every keyboard button targets
-    ''' that one.
+    ''' Only the most recently registered textbox is remembered; KlavyeClick targets the textbox
+    ''' that holds the clicked button.
     ''' </summary>
     Public Sub klavye_yerlestir(ByVal ara As TextBox)
         Dim klv As New Button With {.Height = ara.Height + 3, .Width = 80, .Image = Image.FromFile(Application.StartupPath & "\resim\keyboard.png"), .ImageAlign = ContentAlignment.MiddleCenter, .Tag = 0}
@@ -18,8 +18,10 @@ Module KlavyeYerlestir
 
     Public Sub KlavyeClick(sender As Object, e As EventArgs)
         ' The textbox name goes on the keyboard's arguments. Focus then returns to the textbox.
-        KlavyeButon.LaunchOnScreenKeyboard("false 7 " & _konumlan.Name)
-        _konumlan.Focus()
+        Dim hedef As TextBox = TryCast(TryCast(sender, Control)?.Parent, TextBox)
+        If hedef Is Nothing Then hedef = _konumlan
+        KlavyeButon.LaunchOnScreenKeyboard("false 7 " & hedef.Name)
+        hedef.Focus()
 
     End Sub
 
