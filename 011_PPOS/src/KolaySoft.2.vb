@@ -49,11 +49,12 @@ Public Class KolaySoft
                 ' while the scope is current, before the first call on the channel.
                 Dim client As New KolayEfatura.InvoiceWSClient()
                 Dim scope As New OperationContextScope(client.InnerChannel)
+                Try
                 OperationContext.Current.OutgoingMessageProperties(
                     HttpRequestMessageProperty.Name) = _prop
                 ' documentId is left empty. The provider assigns the number and returns it in
                 ' documentID.
-                Dim invoiceArr As KolayEfatura.InputDocument() = New KolayEfatura.InputDocument(1) {}
+                Dim invoiceArr As KolayEfatura.InputDocument() = New KolayEfatura.InputDocument(0) {}
                 Dim doc As New KolayEfatura.InputDocument() With {.destinationUrn = firmaAlias,
                     .sourceUrn = _gonderici.FaturaFirmaKodu,
                     .xmlContent = xmlDonus.Xml,
@@ -92,6 +93,10 @@ Public Class KolaySoft
                     donus.Uid = controlResult.code & "//" & controlResult.cause
                     donus.ErrorCode = Sabitler.Conv.CInt_(controlResult.code, 0)
                 End If
+                Finally
+                    scope.Dispose()
+                    If client.State = CommunicationState.Faulted Then client.Abort() Else client.Close()
+                End Try
 
             Else
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "Xml oluşturulamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
@@ -121,8 +126,9 @@ Public Class KolaySoft
             If Not IsNothing(xmlDonus) AndAlso Not IsNothing(xmlDonus.Xml) Then
                 Dim client = New KolayEarsive.EArchiveInvoiceWSClient()
                 Dim scope As New OperationContextScope(client.InnerChannel)
+                Try
                 OperationContext.Current.OutgoingMessageProperties(HttpRequestMessageProperty.Name) = _prop
-                Dim invoiceArr As KolayEarsive.InputDocument() = New KolayEarsive.InputDocument(1) {}
+                Dim invoiceArr As KolayEarsive.InputDocument() = New KolayEarsive.InputDocument(0) {}
                 ' E-archive documents are addressed to the buyer's email, not to an alias.
                 Dim doc As New KolayEarsive.InputDocument() With {.destinationUrn = xmlDonus.Email,
                     .sourceUrn = _gonderici.FaturaFirmaKodu,
@@ -157,6 +163,10 @@ Public Class KolaySoft
                     donus.Uid = controlResult.code & "//" & controlResult.cause
                     donus.ErrorCode = Sabitler.Conv.CInt_(controlResult.code, 0)
                 End If
+                Finally
+                    scope.Dispose()
+                    If client.State = CommunicationState.Faulted Then client.Abort() Else client.Close()
+                End Try
             Else
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "Xml oluşturulamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
                 donus.Hata("Xml oluşturulamadı")
