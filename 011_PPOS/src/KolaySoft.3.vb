@@ -40,11 +40,12 @@ Public Class KolaySoft
         ' checks false.
         If Not IsNothing(xmlStr) AndAlso Not IsNothing(xmlStr.Xml) Then
             Dim client As New EArchiveInvoiceWSClient
+            Try
             Using scope As New OperationContextScope(client.InnerChannel)
                 ' The headers must be attached inside the scope of this client's channel. Both
                 ' service calls below run inside it and carry them.
                 OperationContext.Current.OutgoingMessageProperties(HttpRequestMessageProperty.Name) = prop
-                Dim model(1) As InputDocument
+                Dim model(0) As InputDocument
                 Dim inputDoc As InputDocument = New InputDocument
                 ' The customer's e-mail from the XML result is used as the destination.
                 inputDoc.destinationUrn = xmlStr.Email
@@ -89,6 +90,13 @@ Public Class KolaySoft
                 End If
 
             End Using
+            Finally
+                If client.State = CommunicationState.Faulted Then
+                    client.Abort()
+                Else
+                    client.Close()
+                End If
+            End Try
         End If
         Return result
 
