@@ -18,8 +18,7 @@ Partial Public Class AyarlarFrm
 
 
     ''' <summary>
-    ''' The order matters here. The cancel-receipt checkbox must get its visibility before the check
-    ''' further down reads it. The group and section checkboxes must exist before
+    ''' The order matters here. The group and section checkboxes must exist before
     ''' KullanilacakGruplariSec and KullanilacakBolumleriSec tick them. The port lists must be
     ''' filled before saved ports are assigned as EditValue.
     ''' </summary>
@@ -113,9 +112,9 @@ Partial Public Class AyarlarFrm
         CARI_KAYITTA_ADRE_ZORUNLU_DEGIL.Checked = CBool_(iniDosya.GetString("ANA", "CARI_KAYITTA_ADRE_ZORUNLU_DEGIL", "0"), False)
         GELEN_TELEFONLARI_AGA_YOLLA.Checked = CBool_(iniDosya.GetString("ANA", "GELEN_TELEFONLARI_AGA_YOLLA", "0"), False)
         TEREZIYI_EKRANSIZ_KULLAN.Checked = CBool_(iniDosya.GetString("ANA", "TEREZIYI_EKRANSIZ_KULLAN", "0"), False)
-        ' The saved value is honoured only when the checkbox was made visible. Otherwise it is
+        ' The saved value is honoured only where the checkbox is offered. Otherwise it is
         ' forced off, so the next save writes 0 for it.
-        If IPTAL_FISI_COMA_GONDER.Visible Then
+        If NoKasa(YazarKasaUtil.Marka) OrElse FactoryFatura.GetInstance.Gonderici.EFis Then
             IPTAL_FISI_COMA_GONDER.Checked = CBool_(iniDosya.GetString("ANA", "IPTAL_FISI_COMA_GONDER", "0"), False)
         Else
             IPTAL_FISI_COMA_GONDER.Checked = False
