@@ -39,7 +39,7 @@ Partial Public Class BekleyenlerFrm
 
     Private Sub FisYerlestir(bekleyenler As List(Of BekleyenDto))
         Try
-            ' An empty list returns at once, so the buttons already shown stay on screen.
+            ' An empty list clears the buttons shown before.
             If (bekleyenler.ExNotEmptyList) Then
                 If Not (Degistimi(bekleyenler)) Then Exit Sub
 
@@ -69,15 +69,7 @@ Partial Public Class BekleyenlerFrm
                     table.RowStyles.Add(New RowStyle(SizeType.Percent, 100))
                 Next
 
-                Dim eskiler(ANA_GRUPLAR.Controls.Count - 1) As Control
-                ANA_GRUPLAR.Controls.CopyTo(eskiler, 0)
-                ANA_GRUPLAR.Controls.Clear()
-                For Each eski As Control In eskiler
-                    For Each c As Control In eski.Controls
-                        If TypeOf c Is Button AndAlso c.Font IsNot eski.Font Then c.Font.Dispose()
-                    Next
-                    eski.Dispose()
-                Next
+                GridTemizle()
                 ANA_GRUPLAR.Controls.Add(table, 0, 0)
                 For Each fis As BekleyenDto In bekleyenler
                     Dim btn As New Button()
@@ -101,11 +93,26 @@ Partial Public Class BekleyenlerFrm
 
                     AddHandler btn.Click, AddressOf FisClick
                 Next
+            Else
+                GridTemizle()
+                oldListe = Nothing
             End If
         Catch ex As Exception
             Sabitler.GetLog("BekleyenlerFrm / FisYerlestir").WriteError(ex)
         End Try
 
+    End Sub
+
+    Private Sub GridTemizle()
+        Dim eskiler(ANA_GRUPLAR.Controls.Count - 1) As Control
+        ANA_GRUPLAR.Controls.CopyTo(eskiler, 0)
+        ANA_GRUPLAR.Controls.Clear()
+        For Each eski As Control In eskiler
+            For Each c As Control In eski.Controls
+                If TypeOf c Is Button AndAlso c.Font IsNot eski.Font Then c.Font.Dispose()
+            Next
+            eski.Dispose()
+        Next
     End Sub
 
     Private Sub FisClick(sender As Object, e As EventArgs)
