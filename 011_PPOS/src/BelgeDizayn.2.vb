@@ -415,7 +415,7 @@ Public Class BelgeDizayn
                                 If InStr(sendingMailAdress, ";") > 0 Then
                                     Dim arrList = New ArrayList()
                                     For Each addr As String In gonderilecekAdresLISTE
-                                        If addr.Trim <> gonderilecekAdresLISTE(0).Trim Then arrList.Add(addr.Trim)
+                                        If addr.Trim <> gonderilecekAdresLISTE(0).Trim AndAlso Not String.IsNullOrWhiteSpace(addr) Then arrList.Add(addr.Trim)
                                     Next
                                     If arrList.Count > 0 Then eMail.CC = arrList.ToArray(GetType(String))
                                 End If
