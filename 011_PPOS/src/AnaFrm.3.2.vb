@@ -388,7 +388,7 @@ Partial Public Class AnaFrm
                 Else
                     Msg.ShowMessage(Mesajci.MesajTuru.HATA, "FileNotFound", "12CallerId", False, 2000, "", "", "", Mesajci.MesajKonumu.ORTADA, "", Nothing, Nothing)
                 End If
-                If File.Exists("Devexpress.cip.dll") AndAlso File.Exists("didreg.bat") AndAlso File.Exists("SIPVoipSDK.dll") AndAlso File.Exists("Interop.SIPVoipSDK.dll") Then
+                If File.Exists(Application.StartupPath & "\Devexpress.cip.dll") AndAlso File.Exists(Application.StartupPath & "\didreg.bat") AndAlso File.Exists(Application.StartupPath & "\SIPVoipSDK.dll") AndAlso File.Exists(Application.StartupPath & "\Interop.SIPVoipSDK.dll") Then
                     DidTelekom()
                 End If
             End If
