@@ -450,6 +450,11 @@ Partial Public Class AnaFrm
     End Sub
 
     Private Sub WorkerServerdanAl_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles WorkerServerdanAl.RunWorkerCompleted
+        If Not IsNothing(e.Error) Then
+            Sabitler.GetLog(GetType(AnaFrm).ToString).WriteError(e.Error)
+            BILGI_ALIM_DURUMU.Text = Sabitler.SabitText.MerkezBaglantisiYok
+            Exit Sub
+        End If
         If IsNothing(e.Result) Then Exit Sub
         Dim durum = DirectCast(e.Result, ServerdanAlDurum)
         BILGI_ALIM_DURUMU.Text = durum.Durum
