@@ -927,4 +927,25 @@ Public Class MasalarTests
             Assert.Contains(liste, Function(r) r("KART").ToString() = "" AndAlso CInt(r("DURUM")) = 1)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub HeldReceipts_ASearchThatFindsNone_LeavesNoReceiptToTake()
+        OturumAc()
+        Dim id = YeniId()
+        Sql("INSERT INTO POS_GECICI (ID, PC_ID, KAPANDI, PARK, MASA) VALUES (@p0, @p1, 0, 0, 0)", id, Sabitler.PcId)
+        Sql("INSERT INTO POS_BEKLEYENLER (POS_GECICI, NOTU, PC_ID, TUTAR) VALUES (@p0, N'ARAMA BEKLEYEN', @p1, 5)", id, Sabitler.PcId)
+        Try
+            Using f As New BekleyenlerFrm()
+                Goster(f)
+                Dim izgara = Uzerinde(f, "ANA_GRUPLAR")
+                Assert.Contains(izgara.Controls(0).Controls.OfType(Of Button), Function(b) CLng(b.Tag) = id)
+                ' Typed text that no held receipt holds: no button is left to take one.
+                f.txtArama.Text = "yokboyle"
+                Assert.Empty(izgara.Controls.Cast(Of Control).SelectMany(Function(c) c.Controls.OfType(Of Button)))
+            End Using
+        Finally
+            Sql("DELETE FROM POS_BEKLEYENLER WHERE POS_GECICI = @p0", id)
+            Sql("UPDATE POS_GECICI SET KAPANDI=1 WHERE ID=@p0", id)
+        End Try
+    End Sub
 End Class
