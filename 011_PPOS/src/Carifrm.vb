@@ -844,13 +844,13 @@ Partial Public Class Carifrm
         End If
     End Sub
     ''' <summary>
-    ''' Tests the radio captions, not the address texts, and returns the first non-blank one, or 0
-    ''' if all are blank.
+    ''' Tests the address texts and returns the index of the first non-blank one, or 0 if all are
+    ''' blank.
     ''' </summary>
     Private Function AdresIlkDoluOlaninIndexi() As Integer
-        If Not String.IsNullOrWhiteSpace(adres0.Text) Then Return 0
-        If Not String.IsNullOrWhiteSpace(adres1.Text) Then Return 1
-        If Not String.IsNullOrWhiteSpace(adres2.Text) Then Return 2
+        If Not String.IsNullOrWhiteSpace(adresText0.Text) Then Return 0
+        If Not String.IsNullOrWhiteSpace(adresText1.Text) Then Return 1
+        If Not String.IsNullOrWhiteSpace(adresText2.Text) Then Return 2
         Return 0
     End Function
     ''' <summary>
