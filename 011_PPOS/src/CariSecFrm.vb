@@ -358,11 +358,12 @@ Partial Public Class CariSecFrm
                 EXTRE.Enabled = True
                 EXTREDETAY.Enabled = True
             End If
-            Application.DoEvents()
             ' Only the first 30 characters of the name are shown, trimmed, to keep the label
             ' short.
             Dim CariAdi As String = Mid(CARI_GW.GetRowCellValue(CARI_GW.FocusedRowHandle, "AD").ToString(), 1, 30).Trim
+            Application.DoEvents()
             BAKIYE.Text = String.Empty
+            SON_TAHSILAT_X.Text = String.Empty
             Try
                 Dim dt As DataTable = Sabitler.CariRiskBakiyesi(cariId)
                 If Not IsNothing(dt) Then
@@ -394,9 +395,8 @@ Partial Public Class CariSecFrm
                     End If
                     ' Reads only the first row of POS_SON_TAHSILAT for this customer. It shows
                     ' name, date as dd-MM-yyyy, rounded amount and the translated currency name.
-                    ' This label is only refreshed when the risk query returned a table.
+                    ' This label is only filled when the risk query returned a row.
                     Dim dts As DataTable = Sabitler.DblLocal.GetDataTable("POS_SON_TAHSILAT", New Hashtable From {{"KART", cariId}}).Value
-                    SON_TAHSILAT_X.Text = String.Empty
                     If Not IsNothing(dts) Then
                         If dts.Rows.Count > 0 Then
                             SON_TAHSILAT_X.Text = Sabitler.Dil.Cevir("SON_TAHSILAT", False) & "   ".ToString() & dts.Rows(0).Item("AD").ToString() & "    ".ToString() & Format(CDate(dts.Rows(0).Item("TARIH")), "dd-MM-yyyy").ToString() & "   ".ToString() & Sabitler.YuvarlaSatir(Sabitler.CDec_(dts.Rows(0).Item("TUTAR"), 0)).ToString() & " ".ToString() & Sabitler.Dil.Cevir(dts.Rows(0).Item("DOVIZ_AD").ToString(), False)
@@ -551,13 +551,13 @@ Partial Public Class CariSecFrm
     Private Sub FK_TAHSILAT_Click(sender As Object, e As System.EventArgs) Handles FK_TAHSILAT.Click
         Dim drow As DataRow = CARI_GW.GetDataRow(CARI_GW.FocusedRowHandle)
         If Not IsNothing(drow) Then
-            Id = Sabitler.Clng_(drow.Item("ID"), 0)
-            If Not IsNothing(Id) Then
+            Dim kartId As Long = Sabitler.Clng_(drow.Item("ID"), 0)
+            If kartId > 0 Then
                 Using form As New FinasFrm
                     form.ISLEM_TIPI.ForeColor = FK_TAHSILAT.BackColor
                     form.FinansTipi = 0 'Tahsilat
                     form.ISLEM_TIPI.Text = FK_TAHSILAT.Text
-                    form.KartIdTxt.EditValue = Id
+                    form.KartIdTxt.EditValue = kartId
                     form.ShowDialog()
                     CariBakiyesiniGoster()
                 End Using
