@@ -363,11 +363,15 @@ Public Class Cari
                         ' Loaded last, because both use Me.Id, which is already set.
                         AnlasmaliUrunleriAl()
                         Me.SatisDisiGrupVeUrunler()
+                    Else
+                        Id = Sabitler.VarsayilanCari
                     End If
+                Else
+                    Id = Sabitler.VarsayilanCari
                 End If
             End Using
         Catch ex As Exception
-
+            Id = Sabitler.VarsayilanCari
         End Try
     End Sub
     Private Sub SatisDisiGrupVeUrunler()
