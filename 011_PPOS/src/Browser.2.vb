@@ -45,7 +45,7 @@ Public Class Browser
                 btnGonder.Enabled = False
             End If
         Catch ex As Exception
-            If Not IsNothing(_girisResult) Then
+            If Not IsNothing(_girisResult) AndAlso _girisResult.HataMesaji.ExNotEmpty Then
                 Msg.ShowMessage(Mesajci.MesajTuru.HATA, _girisResult.HataMesaji)
             Else
                 Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
@@ -65,7 +65,13 @@ Public Class Browser
             AlisverisBilgi.sifre = Sabitler.TekkartSifre
             AlisverisBilgi.gsm = txtGsm.Text.Trim
             AlisverisBilgi.tutar = GetTutar()
-            Dim Alisverisresult As String = TekkartService(AlisverisBilgi, "AlisverisBilgi")
+            Dim Alisverisresult As String
+            Try
+                Alisverisresult = TekkartService(AlisverisBilgi, "AlisverisBilgi")
+            Catch ex As Exception
+                Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
+                Return
+            End Try
             _alisverisBilgiResult = New AlisverisBilgiResult(Alisverisresult)
 
             If _alisverisBilgiResult.HataMesaji.ExEmpty AndAlso _alisverisBilgiResult.UyeMi Then
@@ -151,15 +157,18 @@ Public Class Browser
 
         Dim objResponseReader As System.IO.StreamReader
 
+        Dim Result As String
         objResponse = wrGeturl.GetResponse()
-        objResponseStream = objResponse.GetResponseStream()
+        Using objResponse
+            objResponseStream = objResponse.GetResponseStream()
 
-        objResponseReader = New System.IO.StreamReader(objResponseStream)
-        Dim Result As String = objResponseReader.ReadToEnd()
+            objResponseReader = New System.IO.StreamReader(objResponseStream)
+            Using objResponseReader
+                Result = objResponseReader.ReadToEnd()
+            End Using
+        End Using
 
-        objResponseReader.Close()
         stPostData.Close()
-        objResponse.Close()
         Return Result
     End Function
 
