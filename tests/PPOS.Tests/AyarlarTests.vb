@@ -835,4 +835,36 @@ Public Class AyarlarTests
             End Try
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CihazTanimi_SavedWithoutOpeningTheVoucherList_KeepsTheStoredVouchers()
+        OturumAc()
+        Yerel("INSERT INTO CARI (KOD, AD, AKTIF, BANAK_AQ) VALUES ('AYR-Y3', N'AYR Yemek Kartı C', 1, '903')")
+        Dim cek = YerelDeger("SELECT MAX(ID) FROM CARI WHERE KOD = 'AYR-Y3'")
+        Dim onceki = YerelDeger("SELECT ISNULL(CAST(YAZARKASA_MARKASI AS NVARCHAR(10)), 'NULL') FROM PC_AD WHERE ID = " & Sabitler.PcId)
+        Try
+            Yerel("UPDATE PC_AD SET YUKLU_YEMEK_CEKLERI = '" & cek & "' WHERE ID = " & Sabitler.PcId)
+            Dim f As CihazTanimi
+            Using satis As New Pos_ekrani()
+                satis.Yeni(Nothing, 0, 0, -1, "", "")
+                Goster(satis)
+                MesajlariKapat(Sub() satis.Aranan.Text = "9002032077-VERA", satis)
+                f = Application.OpenForms.OfType(Of CihazTanimi)().Single()
+            End Using
+            Try
+                ' The stored voucher shows ticked; the list stays closed and the register is saved.
+                Assert.True(f.YemekCekiPanel.Controls.Cast(Of DevExpress.XtraEditors.CheckEdit)().Single(Function(c) CStr(c.Tag) = cek).Checked)
+                f.IP_txt.Text = "127.0.0.1"
+                f.PORT_txt.Text = "5555"
+                f.YAZARKASA_SERINO_txt.Text = "VR0000012345"
+                MesajlariKapat(Sub() f.Kaydet.PerformClick(), f)
+            Finally
+                f.Dispose()
+            End Try
+            Assert.Equal("1|" & cek, YerelDeger("SELECT CAST(YAZARKASA_MARKASI AS NVARCHAR(10)) + '|' + YUKLU_YEMEK_CEKLERI FROM PC_AD WHERE ID = " & Sabitler.PcId))
+        Finally
+            Yerel("UPDATE PC_AD SET YAZARKASA_MARKASI = " & If(onceki = "NULL", "NULL", onceki) & ", IP = NULL, PORT = NULL, YAZARKASA_SERINO = NULL, BANKA_VARMI = NULL, YUKLU_YEMEK_CEKLERI = NULL WHERE ID = " & Sabitler.PcId)
+            Giris.GirisKontrol()
+        End Try
+    End Sub
 End Class

@@ -506,4 +506,34 @@ Public Class CariTests
             Assert.Equal({0D, 150D, -150D}, Sayilar(Satir(ekstre, "Pos TAHSILAT " & Ek), 3))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub OzelGun_TheNextCustomerWithoutOne_GetsNeitherItsDiscountNorItsGreeting()
+        OturumAc()
+        Dim ozel = YeniId("CARI"), sade = YeniId("CARI")
+        Assert.True(Sabitler.DblLocal.SaveRow("INSERT INTO CARI (ID, AD, AKTIF, ISKONTO) VALUES (" & ozel & ", 'DOGUM GUNU " & Ek & "', 1, ''), (" & sade & ", 'SADE " & Ek & "', 1, '')"))
+        ' Born on this day thirty years ago.
+        Assert.True(Sabitler.DblLocal.SaveRow("INSERT INTO CARI_PERAKENDE (ID, CARI, DOGUMGUNU, KARTNO) VALUES (" & YeniId("CARI_PERAKENDE") & ", " & ozel & ", '" & Date.Today.AddYears(-30).ToString("yyyyMMdd") & "', 'DG" & Ek & "')"))
+        Dim cari As New Cari
+        Dim tebrikler = 0
+        ' The greeting's text as a language table holds it (the shipped rows translate it to nothing).
+        Dim metin = Sabitler.SabitText.DogumGunu
+        Sabitler.SabitText.DogumGunu = "DOGUM GUNU"
+        Try
+            Diyaloglar(Sub()
+                           cari.Id = ozel
+                           Assert.Equal(2, cari.Iskonto.Count(Function(c) c = "+"c))
+                           cari.Id = sade
+                       End Sub, Isle(Of BilgilendirFrm)(Sub(b)
+                                                            tebrikler += 1
+                                                            b.Close()
+                                                        End Sub))
+        Finally
+            Sabitler.SabitText.DogumGunu = metin
+        End Try
+        Assert.Equal(1, tebrikler)
+        Assert.Equal(sade, cari.Id)
+        Assert.Equal("+0", cari.Iskonto)
+        Assert.Equal(String.Empty, cari.OzelGun)
+    End Sub
 End Class
