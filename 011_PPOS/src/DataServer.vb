@@ -418,7 +418,7 @@ Partial Public Class DataServer
                                             com.Parameters.AddWithValue("@" & COLUMN_NAME, Long.Parse(Veri.Trim().Replace(",", "")))
                                         Case "int"
                                             com.Parameters.AddWithValue("@" & COLUMN_NAME, Integer.Parse(Veri.Trim().Replace(",", "")))
-                                        Case "smallInt"
+                                        Case "smallint"
                                             com.Parameters.AddWithValue("@" & COLUMN_NAME, Short.Parse(Veri.Trim().Replace(",", "")))
                                         Case "tinyint"
                                             com.Parameters.AddWithValue("@" & COLUMN_NAME, Byte.Parse(Veri.Trim()))
@@ -582,7 +582,7 @@ Partial Public Class DataServer
                                             com.Parameters.AddWithValue("@" & COLUMN_NAME, Long.Parse(Veri.Trim().Replace(",", "")))
                                         Case "int"
                                             com.Parameters.AddWithValue("@" & COLUMN_NAME, Integer.Parse(Veri.Trim().Replace(",", "")))
-                                        Case "smallInt"
+                                        Case "smallint"
                                             com.Parameters.AddWithValue("@" & COLUMN_NAME, Short.Parse(Veri.Trim().Replace(",", "")))
                                         Case "tinyint"
                                             com.Parameters.AddWithValue("@" & COLUMN_NAME, Byte.Parse(Veri.Trim()))
@@ -714,7 +714,7 @@ Partial Public Class DataServer
                                                 com.Parameters.AddWithValue("@" & COLUMN_NAME, Long.Parse(Veri.Trim().Replace(",", "")))
                                             Case "int"
                                                 com.Parameters.AddWithValue("@" & COLUMN_NAME, Integer.Parse(Veri.Trim().Replace(",", "")))
-                                            Case "smallInt"
+                                            Case "smallint"
                                                 com.Parameters.AddWithValue("@" & COLUMN_NAME, Short.Parse(Veri.Trim().Replace(",", "")))
                                             Case "tinyint"
                                                 com.Parameters.AddWithValue("@" & COLUMN_NAME, Byte.Parse(Veri.Trim()))
