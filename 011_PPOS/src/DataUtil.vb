@@ -40,7 +40,7 @@ Public Class DataUtil
                 Case "int"
                     cmd.Parameters.AddWithValue("@" & columName, Int32.Parse((columValue.Trim().Replace(",", ""))))
                     Exit Select
-                Case "smallInt"
+                Case "smallint"
                     cmd.Parameters.AddWithValue("@" & columName, Short.Parse(columValue.Trim().Replace(",", "")))
                     Exit Select
                 Case "tinyint"
