@@ -523,10 +523,8 @@ Public Class ServerDataLayer
                 AddFirstRunSql("DELETE FROM HATIRLATICI WHERE CARI = " & row.ID)
                 AddFirstRunSql("DELETE FROM CARI_TELEFON WHERE CARI_ADRES IN (SELECT ID FROM CARI_ADRES WHERE CARI = " & row.ID & ")")
             ElseIf row.TABLO_SIL = "FIS" AndAlso row.ALAN_SIL = "ID" Then
-                ' These two deletes go to the list that LocalToServer runs after its rows. They
-                ' are not in the pre-delete list that ServerToLocal runs for this change.
-                AddLastRunSql("DELETE FROM FINANS_DETAY WHERE FIS=" & row.ID)
-                AddLastRunSql("DELETE FROM FINANS WHERE FIS=" & row.ID) 'Fise bagli finans silinmiyor buyuk patlaması
+                AddFirstRunSql("DELETE FROM FINANS_DETAY WHERE FIS=" & row.ID)
+                AddFirstRunSql("DELETE FROM FINANS WHERE FIS=" & row.ID) 'Fise bagli finans silinmiyor buyuk patlaması
             End If
             ' ALAN becomes the WHERE column in ServerToLocal's DELETE, compared with @ID, which is
             ' bound from ID.
@@ -759,11 +757,7 @@ Public Class ServerDataLayer
                 Catch ex As SqlException
                     sqlTran.Rollback()
                     GetLog(Me.GetType.Name).WriteError(1.ToString, ex)
-                    If Err.Number <> 5 Then
-                        Return New ReturnSaveLocal With {.IsSave = False, .ErrorMessage = SabitText.AlinanBilgideHata & " / " & ex.Message, .ErrorKod = Err.Number}
-                    Else
-                        Return New ReturnSaveLocal With {.IsSave = True, .ErrorMessage = SabitText.AlinanBilgideHata & " / " & ex.Message, .ErrorKod = Err.Number}
-                    End If
+                    Return New ReturnSaveLocal With {.IsSave = False, .ErrorMessage = SabitText.AlinanBilgideHata & " / " & ex.Message, .ErrorKod = ex.Number}
                 Catch ex As Exception
                     sqlTran.Rollback()
                     GetLog(Me.GetType.Name).WriteError(2.ToString, ex)
@@ -1048,7 +1042,7 @@ Public Class ServerDataLayer
                     Try
                         sqlTran.Rollback()
                     Catch ex2 As Exception
-                        GetLog(Me.GetType.Name).WriteError(2.ToString, ex)
+                        GetLog(Me.GetType.Name).WriteError(2.ToString, ex2)
                     End Try
                 Catch ex As Exception
                     _kayitDurumu.Id = -1
