@@ -356,8 +356,8 @@ Partial Public Class ServerDataLayer
                 AddFirstRunSql("DELETE FROM CARI_TELEFON WHERE CARI_ADRES IN (SELECT ID FROM CARI_ADRES WHERE CARI = " & row.ID & ")")
             ElseIf row.TABLO_SIL = "FIS" AndAlso row.ALAN_SIL = "ID" Then
 
-                AddLastRunSql("DELETE FROM FINANS_DETAY WHERE FIS=" & row.ID)
-                AddLastRunSql("DELETE FROM FINANS WHERE FIS=" & row.ID)
+                AddFirstRunSql("DELETE FROM FINANS_DETAY WHERE FIS=" & row.ID)
+                AddFirstRunSql("DELETE FROM FINANS WHERE FIS=" & row.ID)
             End If
             htSil.Add("ALAN", row.ALAN_SIL)
             htSil.Add("ID", row.ID)
