@@ -228,7 +228,7 @@ Public Class ToplamPromasyonu
 
     Public Property HediyeUrunBarkodu As String
         Get
-            Return _hediyeUrunBarkodu.Trim
+            Return If(_hediyeUrunBarkodu, String.Empty).Trim
         End Get
         Set(Value As String)
             _hediyeUrunBarkodu = Value
