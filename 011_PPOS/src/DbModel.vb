@@ -432,7 +432,7 @@ Public Class ToplamPromasyonu
     Public Property Adet As Decimal = 0
     Public Property HediyeUrunBarkodu As String
         Get
-            Return _hediyeUrunBarkodu.Trim()
+            Return If(_hediyeUrunBarkodu, String.Empty).Trim()
         End Get
         Set(value As String)
             _hediyeUrunBarkodu = value
@@ -460,7 +460,7 @@ Public Class UrunPromosyonu
 
     Public Property HediyeUrunBarkodu As String
         Get
-            Return _hediyeUrunBarkodu.Trim()
+            Return If(_hediyeUrunBarkodu, String.Empty).Trim()
         End Get
         Set(value As String)
             _hediyeUrunBarkodu = value
