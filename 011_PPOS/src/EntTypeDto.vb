@@ -33,16 +33,17 @@ Public Class EntTypeDto
     ''' <summary>
     ''' The service is asked for the new state first; only when it reports success are the in-memory
     ''' status and Pos_Ent_Firma.Status updated, as 0 closed, 1 open, 2 busy. Closing needs the
-    ''' user's confirmation, and declining returns False; every other path returns True even when
-    ''' the service call failed.
+    ''' user's confirmation, and declining returns False; otherwise the service's answer is
+    ''' returned.
     ''' </summary>
     Public Async Function SetStatus(status As EntegrasyonStatus) As Task(Of Boolean)
         Dim controlStatus = status
+        Dim _response As Boolean = False
         Select Case controlStatus
             Case EntegrasyonStatus.Closed
                 Dim mayKapat = SorSoru("Bu entegrasyonu kapatmak istediğinize emin misiniz?", "Kapatma Onayı", 4, False, False, True, "EVET", "HAYIR", 0, False)
                 If Not mayKapat Then Return False
-                Dim _response = Await ManageEntegrasyon.GetInstance.Kapat(Id)
+                _response = Await ManageEntegrasyon.GetInstance.Kapat(Id)
                 If _response Then
                     Me.Status = 0
                     DblLocal.SaveRow($"UPDATE Pos_Ent_Firma SET Status = 0 WHERE Id = {Me.Id}", True)
@@ -50,20 +51,20 @@ Public Class EntTypeDto
                     GetLog("ManageEntegrasyon").WriteError($"{KullaniciAd}{EntAlan.EntInfo.Name} : Entagrasyonu kapattı")
                 End If
             Case EntegrasyonStatus.Open
-                Dim _response = Await ManageEntegrasyon.GetInstance.Ac(Id)
+                _response = Await ManageEntegrasyon.GetInstance.Ac(Id)
                 If _response Then
                     Me.Status = 1
                     DblLocal.SaveRow($"UPDATE Pos_Ent_Firma SET Status = 1 WHERE Id = {Me.Id}", True)
                 End If
             Case EntegrasyonStatus.Busy
-                Dim _response = Await ManageEntegrasyon.GetInstance.Yogun(Id)
+                _response = Await ManageEntegrasyon.GetInstance.Yogun(Id)
                 If _response Then
                     Me.Status = 2
                     DblLocal.SaveRow($"UPDATE Pos_Ent_Firma SET Status = 2 WHERE Id = {Me.Id}", True)
                 End If
 
         End Select
-        Return True
+        Return _response
     End Function
 
     ''' <summary>
