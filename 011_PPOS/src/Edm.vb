@@ -74,9 +74,9 @@ Public Class Edm
 
     ''' <summary>
     ''' Builds the invoice XML from the receipt, sends it as UTF-8 bytes, and stores the returned
-    ''' number and UUID through EUtil.UpdateFinans. Errors from the send step set ErrorCode -100 and
-    ''' put the exception text into Uid without showing anything. Errors outside it are shown,
-    ''' logged and recorded through Hata.
+    ''' number and UUID through EUtil.UpdateFinans. Errors from the send step are logged, set
+    ''' ErrorCode -100 and put the exception text into Uid and ErrorMesage without showing anything.
+    ''' Errors outside it are shown, logged and recorded through Hata.
     ''' </summary>
     Public Function SendFatura(ByVal fis As Long, ByVal firmaAlias As String) As EbelgeDonus Implements IEfatura.SendFatura
         Dim donus = New EbelgeDonus
@@ -118,6 +118,8 @@ Public Class Edm
                 Catch ex As Exception
                     ' On failure, Uid carries the error text instead of an identifier, and callers
                     ' must check ErrorCode to tell the two apart.
+                    HataYaz.Log(ex, Me.GetType.Name & "/SendFatura/")
+                    donus.Hata(ex.Message)
                     donus.Uid = ex.Message
                     donus.ErrorCode = -100
                 End Try
@@ -178,6 +180,8 @@ Public Class Edm
                     EUtil.UpdateFinans(donus, fis)
                     donus.ErrorCode = 0
                 Catch ex As Exception
+                    HataYaz.Log(ex, Me.GetType.Name & "/SendArsiv/")
+                    donus.Hata(ex.Message)
                     donus.Uid = ex.Message
                     donus.ErrorCode = -100
                 End Try
