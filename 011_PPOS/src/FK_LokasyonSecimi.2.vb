@@ -7,6 +7,7 @@ Public Class FK_LokasyonSecimi
 
     Private Sub Me_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dil.Change(Me)
+        Me.KeyPreview = True
 
         ' Up to 12 locations keep the standard height. More fill the screen minus 50 px on each
         ' side.
