@@ -5,6 +5,7 @@ Partial Public Class FK_LokasyonSecimi
 
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dil.Change(Me)
+        Me.KeyPreview = True
         ' Up to 12 locations fit the standard dialog height; more rows, or no table at all,
         ' stretch the form to the screen minus 50 px per side.
         If Not IsNothing(Dt) AndAlso Dt.Rows.Count <= 12 Then
