@@ -30,6 +30,7 @@ Public Class FisIcerigi
 
     Private Sub FisIcerigi_Load(sender As Object, e As EventArgs) Handles Me.Load
         Dil.Change(Me)
+        Me.KeyPreview = True
 
         If FactoryFatura.GetInstance.Gonderici.EFis OrElse Not _fisiEkranaAlma OrElse YazarKasaUtil.Marka.IsKasa Then
             FisiEkranaAl.Enabled = False
