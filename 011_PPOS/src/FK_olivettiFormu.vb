@@ -59,7 +59,7 @@ Partial Public Class FK_olivettiFormu
             drm = PBTFrontOfficeProject.FPUFuctions.Instance.ChangeECRMode(1)
             Call MesajYaz(drm, "ChangeECRMode", False)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             RAPOR_AL.Text = txt
             RAPOR_AL.Enabled = True
@@ -79,6 +79,7 @@ Partial Public Class FK_olivettiFormu
                 MesajYaz(drm, "X Raporu")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             X_Raporu.Text = txt
             X_Raporu.Enabled = True
