@@ -2447,21 +2447,6 @@ Public Class FisiKapat
                 If result.NotNothing() Then
                     Dim valueArray = New ArrayList
 
-                    ' The returned list begins with its own FINANS header row. The caller appends
-                    ' it after its own header.
-                    Dim hashTable As Hashtable = New Hashtable()
-                    hashTable.Add("ID", 0)
-                    hashTable.Add("PROJE", Sabitler.VarsayilanProje)
-                    hashTable.Add("LOKASYON", Sabitler.Lokasyon)
-                    hashTable.Add("KASA_AD", Sabitler.KullaniciKasasi)
-                    hashTable.Add("BELGENO", belgeBilgileri.BelgeNo)
-                    hashTable.Add("TARIH", belgeBilgileri.Tarih)
-                    hashTable.Add("FIS", "FOREGEN_KEY")
-                    hashTable.Add("IS", "S")
-                    hashTable.Add("TABLO", "FINANS")
-                    Dim hash = hashTable
-                    valueArray.Add(hash)
-
                     For Each posGeciciRow As DataRow In result.Value.Rows()
 
                         ' Amounts are taken as absolute values, so a -50 payment counts and is
