@@ -972,12 +972,12 @@ Public Class FastreportClas
 
                 Dim txt As String = File.ReadAllText(txtPath)
                 ' Each listed accented capital and small letter is replaced by a plain ASCII
-                ' letter before sending; both İ and ı become lowercase i.
+                ' letter before sending; İ becomes I and ı becomes i.
                 txt = txt _
                         .Replace("Ü", "U") _
                         .Replace("Ş", "S") _
                         .Replace("Ç", "C") _
-                        .Replace("İ", "i") _
+                        .Replace("İ", "I") _
                         .Replace("Ğ", "G") _
                         .Replace("Ö", "O") _
                         .Replace("ü", "u") _
@@ -1625,7 +1625,7 @@ Public Class FastreportClas
                 miktari_ *= 1000
                 ' Mid keeps at most the first five characters of the number's text: 123.456 × 1000
                 ' = 123456 keeps "12345".
-                Dim barkodMiktar As String = Mid(miktari_.ToString, 1, 5).PadLeft(5, "0"c)
+                Dim barkodMiktar As String = Mid(CLng(miktari_).ToString, 1, 5).PadLeft(5, "0"c)
                 barkod = SetCheckDigitBarkod(barkod & barkodMiktar, 13)
             ElseIf IsNumeric(barkod) AndAlso bayrak = TeraziTutarBayragi Then
                 miktari_ = fiyat * 1000
