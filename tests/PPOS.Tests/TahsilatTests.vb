@@ -574,4 +574,30 @@ Public Class TahsilatTests
         ' at its first opening (power-cut recovery).
         Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
     End Sub
+
+    <Fact>
+    Public Sub FisToplamlari_CarpaniSifirSatirla_VirgulluKulturde_Yazilir()
+        OturumAc()
+        Dim f = Ekran("TAH-TOPLAM", 12.5D, 2D)
+        Dim id = f.Id
+        Try
+            ' A line whose price multiplier is 0 counts as multiplier 1, as when the receipt is sent; the totals are
+            ' written on a machine whose culture writes a decimal comma.
+            Sorgu("LOCAL", "UPDATE POS_GECICI_DETAY SET FIYAT_CARPANI = 0 WHERE POS_GECICI = @p0", id)
+            Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                FisiKapat.GetInstance.SaveFisToplamlar(id)
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = kultur
+            End Try
+            ' The line's 25 is its net amount and its tax.
+            Dim toplam = Sorgu("LOCAL", "SELECT SATIRLAR_TOPLAM + KDV_TOPLAM FROM POS_FIS_TOPLAMLAR WHERE POS_GECICI = @p0", id)
+            Assert.Equal(1, toplam.Rows.Count)
+            Assert.True(Math.Abs(CDec(toplam.Rows(0)(0)) - 25D) < 0.05D, CStr(toplam.Rows(0)(0)))
+        Finally
+            ' The receipt left open is closed afterwards, as in EksikOdeme_FisKapanmaz.
+            Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
+        End Try
+    End Sub
 End Class
