@@ -189,7 +189,7 @@ Public Class GrupUrunYerlesim
         Dim biz As New BizerbaManage
         biz.Manege()
         ' The panel is cleared before the count check, so with no waiting receipts it stays empty.
-        Pos_ekrani.URUN_PANEL.Controls.Clear()
+        UrunPaneliniTemizle()
         If biz.BizerbaDtos.Count > 0 Then
             If Not IsNothing(btn) Then
                 For Each mygrup As MyGrupButton In _anaGruplar.Controls
@@ -595,7 +595,7 @@ Public Class GrupUrunYerlesim
         tLayout.Visible = True
         urunPaneli.Visible = True
         tLayout.Controls.Add(urunPaneli, 0, 0)
-        Pos_ekrani.URUN_PANEL.Controls.Clear()
+        UrunPaneliniTemizle()
         Pos_ekrani.URUN_PANEL.Controls.Add(tLayout)
         Err.Clear()
     End Sub
