@@ -46,14 +46,12 @@ Public Class GondericiManege
     End Function
     Public Shared Function WithCustomer() As GondericiManege
         Dim giden As New GondericiManege
-        ' Always takes the first profile. It throws if the list is empty.
-        giden.Gonderici = GondericiList(0)
+        ' Takes the first profile, or an empty one when none is loaded.
+        giden.Gonderici = If(GondericiList.Count > 0, GondericiList(0), New GondericiInfo)
         Return giden
     End Function
 
     Private Sub ReadData()
-        ' If EBELGE_FIRMA_ADRES has no rows, no profile is added. The list stays empty and loading
-        ' is tried again on the next construction.
         If IsNothing(GondericiList) OrElse GondericiList.Count = 0 Then
             GondericiList = New List(Of GondericiInfo)
             Dim liste = DataDapper.GetList(Of GondericiDto)("SELECT * FROM EBELGE")
@@ -62,25 +60,22 @@ Public Class GondericiManege
 
                 Dim adresListesi = DataDapper.GetList(Of GondericiAdresInfo)("SELECT * FROM EBELGE_FIRMA_ADRES")
 
-                If Not IsNothing(adresListesi) AndAlso adresListesi.Count > 0 Then
-
-                    For Each gonderici In liste
-                        ' Only the location-0 default profile takes the first company address row.
-                        ' Other profiles keep their own address fields.
-                        If gonderici.LOKASYON = 0 Then
-                            gonderici.ADRES = adresListesi(0).ADRES
-                            gonderici.POSTA_KODU = adresListesi(0).POSTA_KODU
-                            gonderici.TELEFON = adresListesi(0).TELEFON
-                            gonderici.FAX = adresListesi(0).FAX
-                            gonderici.EMAIL = adresListesi(0).EMAIL
-                            gonderici.ILCE = adresListesi(0).ILCE
-                            gonderici.IL = adresListesi(0).IL
-                        End If
-                        Dim uu As New GondericiInfo(gonderici, False)
-                        SetSeriler(uu)
-                        GondericiList.Add(uu)
-                    Next
-                End If
+                For Each gonderici In liste
+                    ' Only the location-0 default profile takes the first company address row,
+                    ' when there is one. Other profiles keep their own address fields.
+                    If gonderici.LOKASYON = 0 AndAlso Not IsNothing(adresListesi) AndAlso adresListesi.Count > 0 Then
+                        gonderici.ADRES = adresListesi(0).ADRES
+                        gonderici.POSTA_KODU = adresListesi(0).POSTA_KODU
+                        gonderici.TELEFON = adresListesi(0).TELEFON
+                        gonderici.FAX = adresListesi(0).FAX
+                        gonderici.EMAIL = adresListesi(0).EMAIL
+                        gonderici.ILCE = adresListesi(0).ILCE
+                        gonderici.IL = adresListesi(0).IL
+                    End If
+                    Dim uu As New GondericiInfo(gonderici, False)
+                    SetSeriler(uu)
+                    GondericiList.Add(uu)
+                Next
             End If
 
             ' Locations load only inside the profile reload branch, so SetNull refreshes both
