@@ -4,6 +4,7 @@ Partial Public Class GarsonDevirFrm
 
 
     Private Sub FK_GARSON_DEVIR_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.KeyPreview = True
         DblLocal.SetControlData("EXEC POS_GARSONLAR_AKTIF @LOKASYON =" & Lokasyon, KIMIN_TXT, Kullanici)
         DblLocal.SetControlData("EXEC POS_GARSONLAR_DEGIS @LOKASYON =" & Lokasyon, KIME_TXT, 0L)
         Dil.Change(Me)
