@@ -45,6 +45,7 @@ Partial Public Class HediyeCekiFrm
     End Sub
 
     Private Sub HEDIYE_CEKI_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Me.KeyPreview = True
         If (_hediyeCekiniKullananKartId = 0) Then
             Sabitler.SetLocationProductListTop(Me)
         Else
