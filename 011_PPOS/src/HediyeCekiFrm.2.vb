@@ -20,6 +20,7 @@ Public Class HediyeCekiFrm
     End Sub
 
     Private Sub HEDIYE_CEKI_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.KeyPreview = True
         ' Card id 0 means a normal sale: the cancel-all button stays. Otherwise it is hidden and
         ' the keyboard button takes its column.
         If _hediyeCekiniKullananKartId = 0 Then
