@@ -123,14 +123,14 @@ Public Class GrupUrunYerlesim
                     RemoveHandler myGrupButon.Click, AddressOf GrupClick
                     AddHandler myGrupButon.Click, AddressOf GrupClick
                     ' The first group becomes active and its products are laid out as the screen
-                    ' opens.
+                    ' opens, once it sits in the grid.
                     If sayac = 0 Then
                         AktifGrup = myGrupButon
-                        UrunYerlestir(AktifGrup)
                     End If
                     sayac = sayac + 1
                 Next
                 _anaGruplar.Controls.AddRange(MyGrupButons.ToArray)
+                If sayac > 0 Then UrunYerlestir(AktifGrup)
                 ' With no groups, SAG_PANEL keeps its earlier content.
                 If _anaGruplar.Controls.Count > 0 Then
                     _anaGruplar.Visible = True
