@@ -600,4 +600,50 @@ Public Class TahsilatTests
             Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub KasayaNakit_YazilamayanFis_EkrandakiFisinTahsilatiKalir()
+        OturumAc()
+        Dim cari = CLng(Sorgu("LOCAL", "INSERT INTO CARI (AD, AKTIF) OUTPUT INSERTED.ID VALUES ('TAH-NAKIT-MUSTERI', 1)").Rows(0)(0))
+        Dim yazilan, ekrandaki, odeme As Long
+        KasaIle(YazarKasaUtil.Markalar.HuginS1, "127.0.0.1", BosPort(),
+                Sub()
+                    ' A customer's receipt left open (as a package order waits), then another receipt on the sale screen with a
+                    ' payment stored.
+                    yazilan = Ekran("TAH-NAKIT-PAKET", 15D, 1D, cari).Id
+                    ekrandaki = Ekran("TAH-NAKIT-EKRAN", 10D, 1D).Id
+                    odeme = YeniId("POS_TAHSILATLAR")
+                    Sorgu("LOCAL", "INSERT INTO POS_TAHSILATLAR (ID, POS_GECICI, KART_ID, AD, ALACAK, KUR_ALACAK) VALUES (@p0, @p1, @p2, 'Nakit', 10, 1)", odeme, ekrandaki, Sabitler.KullaniciKasasi)
+                    ' The first receipt printed in cash (PirintCash, as the package list does); the register does not answer.
+                    Pencerelerle(Sub() GenericCashRegister.GetInstance.PirintCash(yazilan))
+                End Sub)
+        Assert.Equal(1, CInt(Sorgu("LOCAL", "SELECT COUNT(*) FROM POS_TAHSILATLAR WHERE ID = @p0", odeme).Rows(0)(0)))
+        Assert.Equal(0, CInt(Sorgu("LOCAL", "SELECT ISNULL(KASA_LOG, 0) FROM POS_GECICI WHERE ID = @p0", yazilan).Rows(0)(0)))
+        ' The receipts left open are closed afterwards, as Satista closes the job's receipts.
+        Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID IN (@p0, @p1)", yazilan, ekrandaki)
+    End Sub
+
+    <Fact>
+    Public Sub GiderPusulasiHesabi_CarpaniBosSatir_HesapYapilir()
+        ' A voucher's lines as the closing reads them: one of 30, one whose price multiplier is empty.
+        Dim baslik = Sorgu("LOCAL", "SELECT * FROM POS_GECICI WHERE 1 = 0")
+        Dim satirlar = Sorgu("LOCAL", "SELECT * FROM POS_GECICI_DETAY WHERE 1 = 0")
+        For Each c As DataColumn In baslik.Columns.Cast(Of DataColumn).Concat(satirlar.Columns.Cast(Of DataColumn))
+            c.ReadOnly = False
+            c.AllowDBNull = True
+        Next
+        Dim fis = baslik.Rows.Add()
+        fis("FIS_TIPI") = 7
+        fis("TUTAR") = 30D
+        Dim satir = satirlar.Rows.Add()
+        satir("MIKTAR") = 1D
+        satir("FIYAT_CARPANI") = 1D
+        satir("TUTAR") = 30D
+        satir = satirlar.Rows.Add()
+        satir("MIKTAR") = 2D
+        satir("TUTAR") = 0D
+        Dim hesap = GiderPusulasiHesabi.Hesapla(fis, satirlar, 0D)
+        Assert.Equal(2, hesap.Satirlar.Count)
+        Assert.Equal(30D, hesap.Geneltoplam)
+    End Sub
 End Class
