@@ -198,9 +198,10 @@ Public Class HuginMain
                             Dim yeniindirim As New Adjustment With {.Amount = indirim}
                             yeniurun.Adj = yeniindirim
                         End If
-                        ' The first item the device rejects stops the sale, leaving the receipt
-                        ' open on the device.
+                        ' The first item the device rejects stops the sale, and the receipt is
+                        ' voided on the device.
                         If Not KasayaUrunYazildi(yeniurun) Then
+                            KasadanFisiIptalEdildi()
                             Return False
                         End If
                     Else
@@ -216,9 +217,11 @@ Public Class HuginMain
                     If ToplamIndirimTutar > 0 AndAlso ToplamIndirimTutar > 0 Then
                         Dim indirimyap As New Adjustment With {.Type = Adjustment.AdjustmentType.Discount, .Amount = Sabitler.YuvarlaSatir(ToplamIndirimTutar)}
                         If Not KasayaAraToplamYazildi() Then
+                            KasadanFisiIptalEdildi()
                             Return False
                         End If
                         If Not KasayaIndirimYazildi(indirimyap) Then
+                            KasadanFisiIptalEdildi()
                             Return False
                         End If
                     End If
@@ -259,6 +262,7 @@ Public Class HuginMain
                             ' "FO".
                             If Mid(YazarKasaUtil.Serino, 1, 2) = "FO" Then kredit.viaByEFT = True
                             If Not KasayaTahsilatYazildi(kredit) Then
+                                KasadanFisiIptalEdildi()
                                 Return False
                             End If
                         Else
@@ -281,11 +285,13 @@ Public Class HuginMain
                         If YazarKasaUtil.IsNakitKesilecekYemekCeki(YemekCekiNo) Then 'nakit yemek ceki
                             Dim yemekceki_ As New PaymentInfo With {.Index = 0, .PaidTotal = YemekCeki, .Type = 0}
                             If Not KasayaTahsilatYazildi(yemekceki_) Then
+                                KasadanFisiIptalEdildi()
                                 Return False
                             End If
                         ElseIf YazarKasaUtil.YemekCekiUygulamasiYuklu Then
                             Dim yemekceki_ As New PaymentInfo With {.Index = 4, .PaidTotal = YemekCeki, .Type = 5}
                             If Not KasayaTahsilatYazildi(yemekceki_) Then
+                                KasadanFisiIptalEdildi()
                                 Return False
                             End If
                         Else
@@ -296,12 +302,14 @@ Public Class HuginMain
                     If NakitNormal > 0 Then
                         Dim normaln As New PaymentInfo With {.Index = 0, .PaidTotal = NakitNormal, .Type = 0}
                         If Not KasayaTahsilatYazildi(normaln) Then
+                            KasadanFisiIptalEdildi()
                             Return False
                         End If
                     End If
                     If Banka_ATMler > 0 Then
                         Dim cari As New PaymentInfo With {.Index = 0, .PaidTotal = Banka_ATMler, .Type = 2}
                         If Not KasayaTahsilatYazildi(cari) Then
+                            KasadanFisiIptalEdildi()
                             Return False
                         End If
                     End If
@@ -345,22 +353,23 @@ Public Class HuginMain
     ''' <summary>
     ''' Closing the receipt is attempted once, and any device error is reported by HuginError. The
     ''' Finally still stores the fiscal data and finishes the POS document even when CloseReceipt
-    ''' throws. The function returns True whenever no exception escapes.
+    ''' throws. A device error on the close returns False and finishes nothing.
     ''' </summary>
     Private Function FisiKapat(belgeBilgi As BelgeTipi, ByRef statusFis As HuginStatus) As Boolean
+        Dim kapandi As Boolean = True
         Try
 
-            HuginError.GetInstance.Status(HPrinter.CloseReceipt(False), "", False, True, True)
+            If HuginError.GetInstance.Status(HPrinter.CloseReceipt(False), "", False, True, True).HasError Then kapandi = False
 
         Finally
             ' statusFis is the header result captured in Fis, so the receipt number written comes
             ' from that response.
-            If Not IsNothing(statusFis) Then
+            If kapandi AndAlso Not IsNothing(statusFis) Then
                 MaliBilgileriPosGeciciyeYaz(statusFis)
                 Pos_ekrani.YazarKasaBelgesiniBitir(belgeBilgi, False, Nothing, DateTime.MinValue)
             End If
         End Try
-        Return True
+        Return kapandi
     End Function
 
     ''' <summary>
