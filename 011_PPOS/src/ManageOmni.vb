@@ -401,7 +401,10 @@ Public Class OmniResultSucces
     Public ReadOnly Property CodeMessage As ResultCodeMessage
         Get
             If ResponseString.ExNotEmpty AndAlso ResponseString.Contains("id") Then
-                Return JsonConvert.DeserializeObject(Of ResultCodeMessage)(ResponseString)
+                Try
+                    Return JsonConvert.DeserializeObject(Of ResultCodeMessage)(ResponseString)
+                Catch ex As JsonException
+                End Try
             End If
             Return New ResultCodeMessage With {.Code = -1, .Message = "not found message"}
         End Get
@@ -422,7 +425,7 @@ Public Class OmniResultSucces
     End Sub
 
     Public Sub New(responseString As String, errorMessage As String)
-        Success = Success
+        Success = True
         Me.ResponseString = responseString
         Me.ErrorMessage = errorMessage
     End Sub
@@ -440,7 +443,10 @@ Public Class OmniResultError
     Public ReadOnly Property CodeMessage As ResultCodeMessage
         Get
             If ResponseString.ExNotEmpty AndAlso ResponseString.Contains("id") Then
-                Return JsonConvert.DeserializeObject(Of ResultCodeMessage)(ResponseString)
+                Try
+                    Return JsonConvert.DeserializeObject(Of ResultCodeMessage)(ResponseString)
+                Catch ex As JsonException
+                End Try
             End If
             Return New ResultCodeMessage With {.Code = -1, .Message = "not found message"}
         End Get
