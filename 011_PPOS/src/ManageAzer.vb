@@ -55,17 +55,22 @@ Public Class ManageAzer
                 Dim saleRequest As New SaleRequest() With {.CashierName = Sabitler.KullaniciAd, .PaymentData = New PaymentDataWithBonus With {.Sum = .Toplamlar.GenelToplam, .CashSum = ozet.Nakit, .CashlessSum = ozet.Kredi, .PrepaymentSum = ozet.Veresiye, .CreditSum = 0, .BonusSum = ozet.Puan}, .Items = documentItems, .VATDatas = vats}
                 Dim response As Response.MBAResponse = _taxOperation.Sale(saleRequest)
                 If response.IsSucces Then
-                    ' The shift and document numbers come only from the raw JSON, not from the
-                    ' typed response.
-                    Dim azerResult As AzerResult = JsonConvert.DeserializeObject(Of AzerResult)(response.ResponseString)
-                    ' Single quotes are doubled so the fiscal number stays inside the SQL string
-                    ' literal.
-                    Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET KASA_LOG = 1 ,OMNI='" & Replace(response.FiscalNumber, "'", "''") & "' , KASA_Z=" & azerResult.data.shift_document_number & ",KASA_FIS=" & azerResult.data.document_number & " WHERE ID =" & id, True)
+                    Try
+                        ' The shift and document numbers come only from the raw JSON, not from the
+                        ' typed response.
+                        Dim azerResult As AzerResult = JsonConvert.DeserializeObject(Of AzerResult)(response.ResponseString)
+                        ' Single quotes are doubled so the fiscal number stays inside the SQL string
+                        ' literal.
+                        Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET KASA_LOG = 1 ,OMNI='" & Replace(response.FiscalNumber, "'", "''") & "' , KASA_Z=" & azerResult.data.shift_document_number & ",KASA_FIS=" & azerResult.data.document_number & " WHERE ID =" & id, True)
+                    Catch exLocal As Exception
+                        ' The sale is already registered with the tax service, so its response
+                        ' is returned even when the local row is not updated.
+                    End Try
                 End If
                 Return response
             End With
         Catch ex As Exception
-            MsgBox(ex.InnerException)
+            MsgBox(ex.InnerException?.Message)
             Return New Response.MBAResponse With {.IsSucces = False, .Mesage = ex.Message}
         End Try
     End Function
@@ -100,7 +105,7 @@ Public Class ManageAzer
                 AddVat(urn, vatList)
             Next
             Dim ozet = .Toplamlar.Ozet
-            Dim rollbackReq As New RollBackRequest With {.Sum = .Toplamlar.GenelToplam, .CashSum = ozet.Nakit, .CashlessSum = 0, .PrepaymentSum = ozet.Veresiye, .CreditSum = ozet.Kredi, .BonusSum = ozet.Puan, .CashierName = Sabitler.KullaniciAd, .ParentFiscalId = parenFiscalIdlong, .VATDatas = vatList}
+            Dim rollbackReq As New RollBackRequest With {.Sum = .Toplamlar.GenelToplam, .CashSum = ozet.Nakit, .CashlessSum = ozet.Kredi, .PrepaymentSum = ozet.Veresiye, .CreditSum = 0, .BonusSum = ozet.Puan, .CashierName = Sabitler.KullaniciAd, .ParentFiscalId = parenFiscalIdlong, .VATDatas = vatList}
             ' Only the service call is guarded; errors while building the request propagate.
             Try
                 Return _taxOperation.Rollback(rollbackReq)
