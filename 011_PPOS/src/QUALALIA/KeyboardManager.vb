@@ -49,7 +49,7 @@ Public Class KeyboardManager
             ' System32. If disabling fails, nothing starts.
             If Wow64DisableWow64FsRedirection(oldValue) Then
                 Process.Start(_osk)
-                Wow64EnableWow64FsRedirection(oldValue)
+                Wow64RevertWow64FsRedirection(New IntPtr(oldValue))
             End If
         Else
             Process.Start(_osk)
@@ -84,7 +84,7 @@ Public Class KeyboardManager
             If Environment.Is64BitOperatingSystem Then
                 If Wow64DisableWow64FsRedirection(oldValue) Then
                     proc1.Start()
-                    Wow64EnableWow64FsRedirection(oldValue)
+                    Wow64RevertWow64FsRedirection(New IntPtr(oldValue))
                 End If
             Else
                 proc1.Start()
@@ -119,7 +119,7 @@ Public Class KeyboardManager
     End Sub
 
     ''' <summary>
-    ''' oldvalue holds the token that the matching Enable call restores.
+    ''' oldvalue holds the token that the matching Revert call restores.
     ''' </summary>
     <DllImport("kernel32", SetLastError:=True)>
     Public Shared Function Wow64DisableWow64FsRedirection(ByRef oldvalue As Long) As Boolean
@@ -127,6 +127,10 @@ Public Class KeyboardManager
 
     <DllImport("kernel32", SetLastError:=True)>
     Public Shared Function Wow64EnableWow64FsRedirection(ByRef oldvalue As Long) As Boolean
+    End Function
+
+    <DllImport("kernel32", SetLastError:=True)>
+    Private Shared Function Wow64RevertWow64FsRedirection(ByVal oldvalue As IntPtr) As Boolean
     End Function
 End Class
 End Namespace
