@@ -24,6 +24,7 @@ Public Class IkramSebebiFrm
     End Sub
 
     Private Sub belgeNotu_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Me.KeyPreview = True
         SetLocationTop(Me, 1)
         Me.Height = ScreenH - 1
         Dil.Change(Me)
