@@ -20,6 +20,7 @@ Public Class IkramSebebiFrm
     End Sub
 
     Private Sub belgeNotu_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Me.KeyPreview = True
         Sabitler.SetLocationTop(Me, 1)
         Me.Height = Sabitler.ScreenH - 1
         Sabitler.Dil.Change(Me)
