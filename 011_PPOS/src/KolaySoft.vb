@@ -68,12 +68,13 @@ Partial Public Class KolaySoft
                 ' Setting the HTTP request property on it therefore adds the Username and Password
                 ' headers to the calls made on efaturaClient.
                 OperationContextScope = New OperationContextScope(efaturaClient.InnerChannel)
+                Try
 
                 Dim context As OperationContext
                 context = OperationContext.Current
                 context.OutgoingMessageProperties(HttpRequestMessageProperty.Name) = _prop
 
-                Dim inputs(1) As KolayEfatura.InputDocument
+                Dim inputs(0) As KolayEfatura.InputDocument
 
                 ' The first slot carries the document. documentId is sent empty, and the number
                 ' comes back as documentID in the response.
@@ -125,6 +126,10 @@ Partial Public Class KolaySoft
                     result.Uid = reCheck.code & "//" & reCheck.cause
                     result.ErrorCode = Conv.CInt_(reCheck.code)
                 End If
+                Finally
+                    OperationContextScope.Dispose()
+                    If efaturaClient.State = CommunicationState.Faulted Then efaturaClient.Abort() Else efaturaClient.Close()
+                End Try
             Else
                 Sabitler.Msg.ShowMessage(MesajTuru.HATA, "Xml oluşturulamadı")
                 result.Hata("Xml oluşturulamadı")
@@ -161,12 +166,13 @@ Partial Public Class KolaySoft
 
                 Dim OperationContextScope As OperationContextScope
                 OperationContextScope = New OperationContextScope(earsivClient.InnerChannel)
+                Try
 
                 Dim context As OperationContext
                 context = OperationContext.Current
                 context.OutgoingMessageProperties(HttpRequestMessageProperty.Name) = _prop
 
-                Dim inputs(1) As KolayEarsive.InputDocument
+                Dim inputs(0) As KolayEarsive.InputDocument
 
                 Dim input As New KolayEarsive.InputDocument
                 ' E-archive documents are addressed to the e-mail carried in the generated XML
@@ -210,6 +216,10 @@ Partial Public Class KolaySoft
                     result.Uid = reCheck.code & "//" & reCheck.cause
                     result.ErrorCode = Conv.CInt_(reCheck.code)
                 End If
+                Finally
+                    OperationContextScope.Dispose()
+                    If earsivClient.State = CommunicationState.Faulted Then earsivClient.Abort() Else earsivClient.Close()
+                End Try
             Else
                 Sabitler.Msg.ShowMessage(MesajTuru.HATA, "Xml oluşturulamadı")
                 result.Hata("Xml oluşturulamadı")
