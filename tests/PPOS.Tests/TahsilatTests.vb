@@ -646,4 +646,37 @@ Public Class TahsilatTests
         Assert.Equal(2, hesap.Satirlar.Count)
         Assert.Equal(30D, hesap.Geneltoplam)
     End Sub
+
+    <Fact>
+    Public Sub Azer_VergiHizmetiKabulEderse_SatisBasariliDoner()
+        OturumAc()
+        ' The tax service's local web service on 127.0.0.1, which TokenConfig.json beside the program names; it accepts the sale and
+        ' answers without the data object.
+        Dim port = BosPort()
+        Dim dinleyici As New Net.HttpListener()
+        dinleyici.Prefixes.Add("http://127.0.0.1:" & port & "/")
+        dinleyici.Start()
+        Dim ayar = AppDomain.CurrentDomain.BaseDirectory & "TokenConfig.json"
+        IO.File.WriteAllText(ayar, "{""Url"":""http://127.0.0.1:" & port & "/"",""Token"":""T""}")
+        Dim id As Long
+        Try
+            dinleyici.BeginGetContext(Sub(s)
+                                          Dim c = dinleyici.EndGetContext(s)
+                                          Dim b = Text.Encoding.UTF8.GetBytes("{""code"":0,""message"":""OK""}")
+                                          c.Response.ContentType = "application/json"
+                                          c.Response.OutputStream.Write(b, 0, b.Length)
+                                          c.Response.Close()
+                                      End Sub, Nothing)
+            Dim f = Ekran("TAH-AZER", 10D, 1D)
+            id = f.Id
+            Dim sonuc As TaxManager.Response.MBAResponse = Nothing
+            Pencerelerle(Sub() sonuc = ManageAzer.GetInstance.Order(id))
+            ' The sale is registered with the tax service, so it is not reported as failed (a retry would register it again).
+            Assert.True(sonuc.IsSucces, sonuc.Mesage)
+        Finally
+            IO.File.Delete(ayar)
+            dinleyici.Close()
+            Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
+        End Try
+    End Sub
 End Class
