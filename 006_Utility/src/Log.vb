@@ -24,9 +24,8 @@ Public Class Log
         ' Any exception raised while logging is swallowed, and the method always returns False.
         Try
             LogFile.GetInstance.Log(hatan, nerden)
-            ' The login is cleared only when the whole lowercased message is exactly "token" or
-            ' "expired", because In tests for equality and not for a substring.
-            If hatan.ToLower.[In]("token", "expired") AndAlso Not IsNothing(GetirLogin.GetInstance.Login) Then GetirLogin.GetInstance.Login = Nothing
+            ' The login is cleared when the lowercased message contains "token" or "expired".
+            If (hatan.ToLower.Contains("token") OrElse hatan.ToLower.Contains("expired")) AndAlso Not IsNothing(GetirLogin.GetInstance.Login) Then GetirLogin.GetInstance.Login = Nothing
         Catch ex As Exception
         End Try
         Return False
