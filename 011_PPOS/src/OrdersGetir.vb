@@ -38,14 +38,14 @@ Public Class OrdersGetir
                         login.DeleteFile()
                         login.Login = Nothing
                     End If
+                    Return False
                 End If
             End Using
         Catch ex As Exception
             Log.GetInstance.Log(ex.Message, "GetOrders : " & If(Not IsNothing(Value), Value, ""))
             Return False
         End Try
-        ' True only means no exception was raised. A non-OK reply also returns True and leaves
-        ' Siparisler unchanged.
+        ' True only for an OK reply; a non-OK reply returns False and leaves Siparisler unchanged.
         Return True
     End Function
 
