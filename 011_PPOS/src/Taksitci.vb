@@ -52,7 +52,7 @@ Public Class Taksitci
                 If baslangigTarihi.Day >= kartKesimGunu Then
                     ' This cap persists for all later instalments because sonOdemeGunu is not
                     ' reset inside the loop.
-                    If ay = 1 And sonOdemeGunu > 28 Then
+                    If (ay = 1 Or ay = 2) And sonOdemeGunu > 28 Then
                         sonOdemeGunu = 28
                     End If
                     ' The date is parsed from day.month.year text, so it relies on the current
@@ -175,7 +175,7 @@ Public Class Taksitci
                 End If
                 yil = baslangigTarihi.Year
                 If baslangigTarihi.Day >= kartKesimGunu Then
-                    If ay = 1 And sonOdemeGunu > 28 Then
+                    If (ay = 1 Or ay = 2) And sonOdemeGunu > 28 Then
                         sonOdemeGunu = 28
                     End If
                     tarih = CDate(sonOdemeGunu & "." & ay & "." & yil)
@@ -294,7 +294,7 @@ Public Class Taksitci
         yil = Date.Now.Year
 
         If Date.Now.Day >= kartKesimGunu Then
-            If ay = 1 And sonOdemeGunu > 28 Then
+            If (ay = 1 Or ay = 2) And sonOdemeGunu > 28 Then
                 sonOdemeGunu = 28
             End If
 
