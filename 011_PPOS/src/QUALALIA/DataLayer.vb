@@ -197,6 +197,9 @@ Public Class DataLayer
                             Dim kim As Integer = CInt_(Schema.KimNerde(hsh.Item("TABLO").ToString), 0)
                             If (kim = 0) Then
                                 data = GetDataTable("EXEC INFORMATION_SCHEMA_VER @TABLO='" & hsh.Item("TABLO").ToString & "'")
+                                If IsNothing(data) Then
+                                    Throw New Exception("COLUMNS=NOTHING")
+                                End If
                                 kim = Schema.KimNerde.Count + 1
                                 Schema.KimNerde.Add(hsh.Item("TABLO").ToString, kim)
                                 Schema.KimIcerik.Add(data)
@@ -358,6 +361,9 @@ Public Class DataLayer
                                 Dim kim As Integer = CInt_(Schema.KimNerde(hsh.Item("TABLO").ToString), 0)
                                 If (kim = 0) Then
                                     data = GetDataTable("EXEC INFORMATION_SCHEMA_VER @TABLO='" & hsh.Item("TABLO").ToString & "'")
+                                    If IsNothing(data) Then
+                                        Throw New Exception("COLUMNS=NOTHING")
+                                    End If
                                     kim = Schema.KimNerde.Count + 1
                                     Schema.KimNerde.Add(hsh.Item("TABLO").ToString, kim)
                                     Schema.KimIcerik.Add(data)
