@@ -25,4 +25,10 @@ Public Class LuceneEngineTests
         Assert.Empty(LuceneEngine.GetInstance.Search("Name", "kalem"))
     End Sub
 
+    <Fact>
+    Public Sub Ogren_IndexesANameEndingInATwoConsonantWord()
+        Ogret(New Product With {.Id = 11, .Name = "domates kg"})
+        Assert.Equal({11L}, LuceneEngine.GetInstance.Search("Name", "domates").ToArray())
+    End Sub
+
 End Class

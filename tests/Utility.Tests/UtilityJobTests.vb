@@ -34,6 +34,20 @@ Public Class UtilityJobTests
     End Sub
 
     <Fact>
+    Public Sub TaksitCari_PutsDay31OnTheLastDayOfShorterMonths()
+        ' The due dates are written day first, as in the product's Turkish culture.
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("tr-TR")
+        Try
+            Dim taksitler = New Taksitci().TaksitCari(New TaksitCariParametre With {
+                .Tutar = 90D, .BaslangigTarihi = New Date(2025, 2, 10), .FisTarihi = New Date(2025, 2, 10), .Gunu = 31, .Sayi = 3, .Periyot = "AY"})
+            Assert.Equal({New Date(2025, 2, 28), New Date(2025, 3, 31), New Date(2025, 4, 30)}, taksitler.Select(Function(t) t.Tarih).ToArray())
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = kultur
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Taksitci_DayPeriodCountsFromStart()
         Dim taksitler = New Taksitci().TaksitCariYeniden(2, New Date(2025, 1, 1), 10D, "GUN", 10, 0D)
         Assert.Equal({New Date(2025, 1, 11), New Date(2025, 1, 21)}, taksitler.Select(Function(t) t.Tarih).ToArray())

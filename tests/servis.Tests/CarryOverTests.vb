@@ -120,4 +120,23 @@ Public Class CarryOverTests
         Assert.Equal("E", dbl.HataDurumu)
         Assert.Equal(sayi, Oku("YENI", "SELECT COUNT(*) FROM FINANS"))
     End Sub
+
+    <Fact>
+    Public Sub Save_LeavesTheCallersRecords_SoTheSameBatchSavesAgain()
+        SemaHazir()
+        Dim dbl As New DataLayer
+        Dim parti As New ArrayList From {
+            New Hashtable From {{"ID", 0}, {"BELGENO", "DEVIR-TEKRAR"}, {"TARIH", ""}, {"IS", "S"}, {"TABLO", "FINANS"}},
+            New Hashtable From {{"ID", 0}, {"FINANS", "FOREGEN_KEY"}, {"TUTAR", "10"}, {"IS", "S"}, {"TABLO", "FINANS_DETAY"}}}
+
+        dbl.Save(parti, "", "YENI")
+        Dim id = dbl.HataDurumu
+        Assert.Equal("DEVIR-TEKRAR", DirectCast(parti(0), Hashtable)("BELGENO"))
+
+        ' Saved again, the records now carry their IDs and are updated.
+        DirectCast(parti(0), Hashtable)("BELGENO") = "DEVIR-TEKRAR-2"
+        dbl.Save(parti, "", "YENI")
+        Assert.Equal(id, dbl.HataDurumu)
+        Assert.Equal({"DEVIR-TEKRAR-2"}, Oku("YENI", "SELECT BELGENO FROM FINANS WHERE ID = " & id))
+    End Sub
 End Class
