@@ -226,7 +226,6 @@ Public Class DataLayer
                 Try
                     Dim ilk As Boolean = True
                     For i As Integer = 0 To sqlDizisi.Count - 1
-                        ht = New Hashtable
                         Dim sqlmetni As String = ""
                         ht = sqlDizisi(i)
                         If ht("IS").ToString = "S" Then 'ekleme ve güncelleme

@@ -100,13 +100,10 @@ Public Class HttpDownloader
     End Sub
 #End Region
 
-    Private _errorText As String
-
     Private Sub ClearStatus()
         _active = False
         _hasMoreData = False
         _breakDef = False
-        _errorText = Nothing
     End Sub
 
     ''' <summary>
@@ -142,21 +139,21 @@ Public Class HttpDownloader
 
     ' This is the thread pool's worker method.
     Private Sub DownloadFileWorker(ByVal obj As Object)
-        DownloadFileWorker()
         ' Always raise a completion event.
-        OnDownloadComplete(_errorText, _breakDef)
+        OnDownloadComplete(DownloadFileWorker(), _breakDef)
     End Sub
 
-    Private Sub DownloadFileWorker()
+    ''' <summary>
+    ''' Returns the error text of a failed request, or Nothing.
+    ''' </summary>
+    Private Function DownloadFileWorker() As String
         Dim chunkSize As Integer = 1024
-        ' Create Web proxy.
-        Dim wp As WebProxy = If(_proxyServer <> "", New WebProxy(_proxyServer, _proxyPort), Nothing)
         ' Create the request object using the document Uri.
         Dim webRequestDoc As HttpWebRequest = DirectCast(HttpWebRequest.Create(Me.DocumentUri), HttpWebRequest)
 
         ' If proxy should be used, assign to Web request.
         If _proxyServer <> "" Then
-            webRequestDoc.Proxy = wp
+            webRequestDoc.Proxy = New WebProxy(_proxyServer, _proxyPort)
         End If
         If Not _requestCredentials Is Nothing Then
             webRequestDoc.Credentials = _requestCredentials
@@ -185,16 +182,17 @@ Public Class HttpDownloader
                             totalBytesRead += amountRead
                             Me.OnDownloadProgress(totalBytesRead, webResponseDoc.ContentLength)
                             Threading.Thread.Sleep(1000 \ 30) ' 30 fps
-                            If _breakDef Then Exit Sub
+                            If _breakDef Then Return Nothing
                         Loop Until amountRead = 0
                     End Using
                 End Using
             End Using
         Catch wEx As System.Net.WebException
-            ' An error occurred, so keep it for the completed event
-            _errorText = wEx.Message
+            ' An error occurred, so it goes to the completed event
+            Return wEx.Message
         End Try
-    End Sub
+        Return Nothing
+    End Function
 
     ''' <summary>
     ''' Checks to see if a download is already in progress.

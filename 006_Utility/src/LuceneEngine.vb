@@ -128,8 +128,7 @@ Public Class LuceneEngine
             Dim locParser As New QueryParser(Lucene.Net.Util.Version.LUCENE_30, [field], _analyzer)
             Dim locQuery As Query = locParser.Parse(keyword.ToLower().Trim)
             ' A new read-only searcher per call opens whatever index is on disk at that moment.
-            Dim locSearcher As New IndexSearcher(_directory, True)
-            Using locSearcher
+            Using locSearcher As New IndexSearcher(_directory, True)
                 Dim locResult As New List(Of Long)
                 ' At most 100 hits are returned, best score first.
                 For Each hit As ScoreDoc In locSearcher.Search(locQuery, 100).ScoreDocs

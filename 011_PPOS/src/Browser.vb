@@ -169,10 +169,7 @@ Partial Public Class Browser
             Dim dataStream As Stream = responseRequest.GetResponseStream()
             Using reader = New StreamReader(dataStream)
                 responseFromServer = reader.ReadToEnd()
-
-                reader.Close()
                 requestStream.Close()
-                responseRequest.Close()
             End Using
         End Using
 

@@ -125,6 +125,9 @@ Partial Public Class Carifrm
             End If
 
 
+        Catch ex As Exception
+            Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
+        Finally
             ' The installment button needs the credit-sale permission and the Ts flag; without the
             ' permission it is always disabled.
             If Sabitler.Yetki.Veresiye Then
@@ -136,12 +139,6 @@ Partial Public Class Carifrm
             ' edit them.
             riskDavranisiTxt.Enabled = Not Sabitler.Yetki.RiskLimitiniDegistiremez
             riskTxt.Enabled = Not Sabitler.Yetki.RiskLimitiniDegistiremez
-        Catch ex As Exception
-            btnTaksitBilgileri.Enabled = Sabitler.Yetki.Veresiye AndAlso Sabitler.Ts
-            riskDavranisiTxt.Enabled = Not Sabitler.Yetki.RiskLimitiniDegistiremez
-            riskTxt.Enabled = Not Sabitler.Yetki.RiskLimitiniDegistiremez
-            Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
-        Finally
             cariAd.Focus()
             ResumeLayout()
         End Try

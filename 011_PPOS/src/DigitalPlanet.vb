@@ -31,9 +31,7 @@ Public Class DigitalPlanet
 
             ' A ticket is fetched here, and every send requests a fresh one. If this fails,
             ' the error is logged and _ticket stays Nothing until the next send.
-            _ticket = _client.GetFormsAuthenticationTicket(_gonderici.FaturaFirmaKodu,
-                                                           _gonderici.FaturaKullaniciAdi,
-                                                           _gonderici.FaturaSifre)
+            GetTicket()
         Catch ex As Exception
             HataYaz.Log(ex, "DigitalPlanet/New/")
         End Try
