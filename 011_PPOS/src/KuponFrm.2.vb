@@ -2,6 +2,7 @@ Public Class KuponFrm
 
 Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
     Sabitler.Dil.Change(Me)
+    Me.KeyPreview = True
 End Sub
 
 Private _kupon As Long
@@ -31,10 +32,10 @@ Private Sub SEC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handl
         If KUPON_KODU > 0 Then
             DRM.Text = ""
             Try
-                ' Codes below 8000000000000000000 get a prefix chosen by Pos_ekrani.Id, e.g. 123
+                ' Codes below 6000000000000000000 get a prefix chosen by Pos_ekrani.Id, e.g. 123
                 ' is sent as 6000000000000000123, or 8000000000000000123 when the Id is above
                 ' 8000000000000000000.
-                If KUPON_KODU < 8000000000000000000 Then
+                If KUPON_KODU < 6000000000000000000 Then
                     If Pos_ekrani.Id > 8000000000000000000 Then
                         KUPON_KODU += 8000000000000000000
                     Else
@@ -66,8 +67,10 @@ Private Sub SEC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handl
                     Me.Tutar = Nothing
                     DRM.Text = Sabitler.Dil.Cevir("KULLANILDIGI_BELGE", False) & "  : " & Sabitler.DblServer.GetString("EXEC POS_KUPON_BELGENO @KUPON=" & KUPON_KODU)
                 End If
-            Catch
-
+            Catch ex As Exception
+                Me.Kupon = Nothing
+                Me.Tutar = Nothing
+                DRM.Text = ex.Message
             End Try
         Else
             DRM.Text = Sabitler.Dil.Cevir("KUPON_NO_GIRINIZ", False)

@@ -37,6 +37,7 @@ Partial Public Class KuponFrm
 
     Private Sub Me_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dil.Change(Me)
+        Me.KeyPreview = True
     End Sub
 
     Private Sub SEC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SEC.Click
@@ -58,12 +59,12 @@ Partial Public Class KuponFrm
                 ' Any exception from the lookups is caught and ignored, leaving DRM empty and the
                 ' form open.
                 Try
-                    ' Plain numbers get an offset that depends on Pos_ekrani.Id: "42" becomes
+                    ' Codes below 6000000000000000000 get an offset chosen by Pos_ekrani.Id: "42" becomes
                     ' 8000000000000000042 when that Id exceeds 8000000000000000000, otherwise
                     ' 6000000000000000042.
-                    If kuponId < 8000000000000000000 AndAlso Pos_ekrani.Id > 8000000000000000000 Then
+                    If kuponId < 6000000000000000000 AndAlso Pos_ekrani.Id > 8000000000000000000 Then
                         kuponId = kuponId + 8000000000000000000
-                    ElseIf kuponId < 8000000000000000000 Then
+                    ElseIf kuponId < 6000000000000000000 Then
                         kuponId = kuponId + 6000000000000000000
                     End If
                     Dim Kupon_Durum As Long = DblServer.GetLong("EXEC POS_KUPON_KOTROL @KUPON=" & kuponId)

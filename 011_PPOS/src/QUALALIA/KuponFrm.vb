@@ -34,6 +34,7 @@ Public Class KuponFrm
 
     Private Sub Me_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Sabitler.Dil.Change(Me)
+        Me.KeyPreview = True
     End Sub
 
     Private Sub SEC_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SEC.Click
