@@ -56,8 +56,8 @@ Partial Public Class KuponFrm
             ' Zero or negative results keep the form open and show the entry prompt.
             If kuponId > 0 Then
                 DRM.Text = ""
-                ' Any exception from the lookups is caught and ignored, leaving DRM empty and the
-                ' form open.
+                ' Any exception from the lookups is caught, clearing both results, showing the
+                ' error in DRM and leaving the form open.
                 Try
                     ' Codes below 6000000000000000000 get an offset chosen by Pos_ekrani.Id: "42" becomes
                     ' 8000000000000000042 when that Id exceeds 8000000000000000000, otherwise
@@ -98,7 +98,10 @@ Partial Public Class KuponFrm
                         DRM.Text = Dil.Cevir("KULLANILDIGI_BELGE", False) & "  : " & DblServer.GetString("EXEC POS_KUPON_BELGENO @KUPON=" & kuponId)
                     End If
 
-                Catch
+                Catch ex As Exception
+                    Me.Kupon = 0
+                    Me.Tutar = 0
+                    DRM.Text = ex.Message
                 End Try
             Else
                 DRM.Text = Dil.Cevir("KUPON_NO_GIRINIZ", False)
