@@ -93,7 +93,13 @@ Public Class Kuruhal
             Dim connection As New System.Data.SqlClient.SqlConnectionStringBuilder(frn) With {.ConnectTimeout = 5}
             ' her dosya için işlem yap
             For Each dosya As String In dosyalar
-                Dim table As ArrayList = FromJson(dosya)
+                Dim table As ArrayList = Nothing
+                ' A file that cannot be parsed is kept and skipped, so the remaining files are still sent.
+                Try
+                    table = FromJson(dosya)
+                Catch ex As JsonException
+                    Continue For
+                End Try
 
                 ' A new ServerDataLayer is created and disposed for each file.
                 Using server As New ServerDataLayer
