@@ -64,13 +64,13 @@ Public Class Language
             If str.ExNotEmpty Then
                baslik.Items(i).Text = str
                Dim tsmi = TryCast(baslik.Items(i), ToolStripMenuItem)
-               If tsmi.DropDownItems.Count > 0 Then
+               If tsmi IsNot Nothing AndAlso tsmi.DropDownItems.Count > 0 Then
                   For k = 0 To tsmi.DropDownItems.Count - 1 Step 1
                      strTT = Cevir(Temiz(tsmi.DropDownItems(k).Name.ToString) & "_TT")
                      If Not String.IsNullOrWhiteSpace(strTT) Then _
                         tsmi.DropDownItems(k).ToolTipText = strTT
                      str = Cevir(tsmi.DropDownItems(k).Name.ToString)
-                     tsmi.DropDownItems(k).Text = str
+                     If str.ExNotEmpty Then tsmi.DropDownItems(k).Text = str
                   Next
                End If
             End If
@@ -108,7 +108,7 @@ Public Class Language
             Dim DE As XtraEditors.DateEdit = TryCast(denetim, XtraEditors.DateEdit)
             ' Only date fields tagged with one of these names get the future-date guard. Other
             ' DateEdits get no required-field or mask handling.
-            If DE.Tag.ToString.Trim.In("FIS_TARIHI", "FINANS_TARIH_TXT", "BELGE_TARIH_TXT", "PASAPORT_TARIHI") Then _
+            If DE.Tag IsNot Nothing AndAlso DE.Tag.ToString.Trim.In("FIS_TARIHI", "FINANS_TARIH_TXT", "BELGE_TARIH_TXT", "PASAPORT_TARIHI") Then _
                AddHandler DE.TextChanged, AddressOf TARIH_BUYUK_OLAMAZ
 
          ElseIf TypeOf denetim Is XtraEditors.TextEdit Then
@@ -346,6 +346,7 @@ Public Class Language
          RemoveHandler gv.CustomDrawCell, AddressOf Alternatif_satirRengi_CustomDrawCell
          AddHandler gv.CustomDrawCell, AddressOf Alternatif_satirRengi_CustomDrawCell
 
+         RemoveHandler gv.RowStyle, AddressOf GridViewRowStyle
          AddHandler gv.RowStyle, AddressOf GridViewRowStyle
       Next
 

@@ -59,7 +59,7 @@ Partial Public Class Language
                         'ALt menüler
                         Dim altMenu As ToolStripMenuItem = TryCast(mnu.Items(i), ToolStripMenuItem)
                         ' Submenus are only visited when the parent item has a translation.
-                        If (altMenu.DropDownItems.Count > 0) Then
+                        If altMenu IsNot Nothing AndAlso altMenu.DropDownItems.Count > 0 Then
                             For k As Integer = 0 To altMenu.DropDownItems.Count - 1
                                 tt = Cevir(Me.Temiz(altMenu.DropDownItems(k).Name.ToString) & "_TT")
                                 If tt.Trim <> "" Then
@@ -314,6 +314,7 @@ Partial Public Class Language
                 RemoveHandler gridView.CustomDrawCell, AddressOf Alternatif_satirRengi_CustomDrawCell
                 AddHandler gridView.CustomDrawCell, AddressOf Alternatif_satirRengi_CustomDrawCell
 
+                RemoveHandler gridView.RowStyle, AddressOf GridViewRowStyle
                 AddHandler gridView.RowStyle, AddressOf GridViewRowStyle
 
             Next

@@ -106,7 +106,7 @@ Public Class Language
                     toolStrip.Items.Item(i).Text = basliktxt
                     Dim s As System.Windows.Forms.ToolStripMenuItem
                     s = TryCast(toolStrip.Items.Item(i), System.Windows.Forms.ToolStripMenuItem)
-                    If s.DropDownItems.Count > 0 Then
+                    If s IsNot Nothing AndAlso s.DropDownItems.Count > 0 Then
                         For Altitem As Integer = 0 To s.DropDownItems.Count - 1
                             _toolTipText = Cevir(Temiz(s.DropDownItems.Item(Altitem).Name.ToString) & "_TT")
                             If Not String.IsNullOrWhiteSpace(_toolTipText) Then
@@ -571,10 +571,10 @@ Public Class Language
                     If Not String.IsNullOrWhiteSpace(baslik.ToString) Then
                         grd.ViewCaption = baslik
                     End If
-                    ' Remove-then-add keeps a single CustomDrawCell subscription. RowStyle has no
-                    ' removal and relies on DilUygulandi to be attached only once.
+                    ' Remove-then-add keeps a single CustomDrawCell and RowStyle subscription.
                     RemoveHandler grd.CustomDrawCell, New DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventHandler(AddressOf Alternatif_satirRengi_CustomDrawCell)
                     AddHandler grd.CustomDrawCell, New DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventHandler(AddressOf Alternatif_satirRengi_CustomDrawCell)
+                    RemoveHandler grd.RowStyle, AddressOf GridViewRowStyle
                     AddHandler grd.RowStyle, AddressOf GridViewRowStyle
 
                 Next
