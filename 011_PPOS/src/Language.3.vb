@@ -67,7 +67,9 @@ Partial Public Class Language
                                 End If
 
                                 metin = Cevir(altMenu.DropDownItems(k).Name.ToString)
-                                altMenu.DropDownItems(k).Text = metin
+                                If metin.Trim <> String.Empty Then
+                                    altMenu.DropDownItems(k).Text = metin
+                                End If
                             Next
                         End If
                     End If
@@ -116,7 +118,7 @@ Partial Public Class Language
 
             ElseIf TypeOf control Is DevExpress.XtraEditors.DateEdit Then
                 Dim item As DevExpress.XtraEditors.DateEdit = TryCast(control, DevExpress.XtraEditors.DateEdit)
-                If item.Tag.ToString.Trim = "FIS_TARIHI" Or item.Name.ToString = "FINANS_TARIH_TXT" Or item.Name.ToString = "BELGE_TARIH_TXT" Then
+                If Convert.ToString(item.Tag).Trim = "FIS_TARIHI" Or item.Name.ToString = "FINANS_TARIH_TXT" Or item.Name.ToString = "BELGE_TARIH_TXT" Then
                     AddHandler item.TextChanged, AddressOf TARIH_BUYUK_OLAMAZ
                 End If
             ElseIf TypeOf control Is DevExpress.XtraEditors.TextEdit Then
@@ -268,9 +270,9 @@ Partial Public Class Language
 
                     tempFieldName = gridView.Columns.Item(i).FieldName
                     If tempFieldName = "" Then
-                        ' An empty field name ends the whole method, so later columns, later
-                        ' views, the view caption and both row handlers are skipped for this grid.
-                        Exit Sub
+                        ' An empty field name skips only this column; the rest of the grid is
+                        ' still processed.
+                        Continue For
                     End If
                     caption = Cevir(tempFieldName.ToString)
                     If caption.ToString.Trim <> "" Then
