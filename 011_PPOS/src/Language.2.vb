@@ -124,7 +124,7 @@ Public Class Language
 
 
          ElseIf TypeOf denetim Is DevExpress.XtraGrid.GridControl Then
-            ChangeDEvexGrid(CType(TryCast(denetim, DevExpress.XtraGrid.GridControl), MyGridControl))
+            If TypeOf denetim Is MyGridControl Then ChangeDEvexGrid(DirectCast(denetim, MyGridControl))
          ElseIf TypeOf denetim Is TreeList Then
             ChangDevexTreeList(TryCast(denetim, TreeList))
 
@@ -197,7 +197,8 @@ Public Class Language
             T.Properties.ShowNullValuePromptWhenFocused = True
 
          ElseIf Not String.IsNullOrWhiteSpace(T.Properties.NullValuePrompt.ToString) Then
-            T.Properties.NullValuePrompt = Cevir(T.Properties.NullValuePrompt.ToString.Trim)
+            Dim istem = Cevir(T.Properties.NullValuePrompt.ToString.Trim)
+            If istem.ExNotEmpty Then T.Properties.NullValuePrompt = istem
             T.Properties.NullValuePromptShowForEmptyValue = True
             T.Properties.ShowNullValuePromptWhenFocused = True
          End If

@@ -202,7 +202,8 @@ Partial Public Class Language
             ElseIf devex.Properties.NullValuePrompt.ToString.Trim <> "" Then ' HER ZORUNLU OLMASADA METIN UZUN ISE BURASI CALISIR ESKI ALANLARIN CEVRILMESI ICIN
                 ' The translated prompt replaces its own key, so a second pass looks up the
                 ' translated text instead.
-                devex.Properties.NullValuePrompt = Cevir(devex.Properties.NullValuePrompt.ToString.Trim)
+                Dim istem As String = Cevir(devex.Properties.NullValuePrompt.ToString.Trim)
+                If istem.Trim <> "" Then devex.Properties.NullValuePrompt = istem
                 devex.Properties.NullValuePromptShowForEmptyValue = True
                 devex.Properties.ShowNullValuePromptWhenFocused = True
             ElseIf devex.ToolTipTitle = "MASK_ALT".ToString Then ' TOPLAM TARAFINDAKI FORMATA SAHIP FIYAT TEXTBOXLARI

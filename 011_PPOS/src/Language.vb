@@ -112,10 +112,9 @@ Public Class Language
                             If Not String.IsNullOrWhiteSpace(_toolTipText) Then
                                 s.DropDownItems.Item(Altitem).ToolTipText = _toolTipText
                             End If
-                            ' Sub-item captions are assigned whatever Cevir returns, including an
-                            ' empty string when no key matches.
+                            ' Sub-item captions keep their text when no key matches.
                             basliktxt = Cevir(s.DropDownItems.Item(Altitem).Name.ToString)
-                            s.DropDownItems.Item((Altitem)).Text = basliktxt
+                            If basliktxt.ExNotEmpty Then s.DropDownItems.Item((Altitem)).Text = basliktxt
                         Next
                     End If
                 Next
@@ -162,7 +161,7 @@ Public Class Language
                 d = TryCast(nesne, DevExpress.XtraEditors.DateEdit)
                 ' Date editors get no prompt or mask handling. The future-date check is attached
                 ' only when Tag is one of these four keys.
-                If d.Tag.ToString.Trim.In({"FIS_TARIHI", "FINANS_TARIH_TXT", "BELGE_TARIH_TXT", "PASAPORT_TARIHI"}) Then
+                If d.Tag IsNot Nothing AndAlso d.Tag.ToString.Trim.In({"FIS_TARIHI", "FINANS_TARIH_TXT", "BELGE_TARIH_TXT", "PASAPORT_TARIHI"}) Then
                     AddHandler d.TextChanged, AddressOf TARIH_BUYUK_OLAMAZ
                 End If
             ElseIf TypeOf nesne Is DevExpress.XtraEditors.TextEdit Then
@@ -186,7 +185,7 @@ Public Class Language
 
             ElseIf TypeOf nesne Is DevExpress.XtraGrid.GridControl Then
 
-                ChangeDEvexGrid(nesne)
+                If TypeOf nesne Is DXSample.MyGridControl Then ChangeDEvexGrid(DirectCast(nesne, DXSample.MyGridControl))
 
 
             ElseIf TypeOf nesne Is DevExpress.XtraTreeList.TreeList Then
@@ -298,9 +297,10 @@ Public Class Language
 
             Else
                 ' Otherwise a prompt set in the designer is itself used as a resource key and
-                ' replaced by its translation, which is empty when no key matches.
+                ' replaced by its translation when one exists.
                 If Not String.IsNullOrWhiteSpace(txt.Properties.NullValuePrompt.ToString) Then
-                    txt.Properties.NullValuePrompt = Cevir(txt.Properties.NullValuePrompt.ToString.Trim)
+                    Dim istem = Cevir(txt.Properties.NullValuePrompt.ToString.Trim)
+                    If istem.ExNotEmpty Then txt.Properties.NullValuePrompt = istem
                     txt.Properties.NullValuePromptShowForEmptyValue = True
                     txt.Properties.ShowNullValuePromptWhenFocused = True
                 End If
@@ -514,9 +514,8 @@ Public Class Language
                         grd.Columns(l).AppearanceHeader.Font = Sabitler.FontBuyuk
                         grd.Columns(l).AppearanceCell.Font = Sabitler.FontGrid
                         sutunadi = grd.Columns(l).FieldName
-                        ' An empty FieldName returns from the whole method. Later columns, later
-                        ' views, the view caption and the event hookup below are then skipped.
-                        If String.IsNullOrWhiteSpace(sutunadi) Then Return
+                        ' An empty FieldName skips only this column's caption and formatting.
+                        If String.IsNullOrWhiteSpace(sutunadi) Then Continue For
                         baslik = Cevir(sutunadi.ToString)
 
                         If Not String.IsNullOrWhiteSpace(baslik.ToString) Then
