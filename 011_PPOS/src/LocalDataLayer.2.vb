@@ -654,7 +654,10 @@ Public Class LocalDataLayer
                     If Not IsNothing(binaryValue) Then
                         Using ms As New MemoryStream(binaryValue, 0, binaryValue.Length)
                             ms.Write(binaryValue, 0, binaryValue.Length)
-                            pictureEdit.BackgroundImage = Image.FromStream(ms, True)
+                            ms.Position = 0
+                            Using img As Image = Image.FromStream(ms, True)
+                                pictureEdit.BackgroundImage = New Bitmap(img)
+                            End Using
                         End Using
                     Else
                         pictureEdit.BackgroundImage = Nothing
@@ -686,7 +689,7 @@ Public Class LocalDataLayer
                             pictureEdit.Image = Image.FromStream(ms, True)
                         End Using
                     Else
-                        pictureEdit.BackgroundImage = Nothing
+                        pictureEdit.Image = Nothing
                     End If
 
                 End Using
@@ -716,9 +719,11 @@ Public Class LocalDataLayer
                             ' Rows with a negative ID are advert images written as REKLAM plus the
                             ' ID, so ID -3 becomes REKLAM-3.jpg. The REKLAM_RESIM folder must
                             ' already exist, and any error ends the method silently.
-                            Using fs As New FileStream(Application.StartupPath + "\REKLAM_RESIM\REKLAM" + w("ID").ToString + ".jpg", FileMode.Create)
-                                fs.Write(binaryValue, 0, binaryValue.Length)
-                            End Using
+                            If Not IsNothing(binaryValue) Then
+                                Using fs As New FileStream(Application.StartupPath + "\REKLAM_RESIM\REKLAM" + w("ID").ToString + ".jpg", FileMode.Create)
+                                    fs.Write(binaryValue, 0, binaryValue.Length)
+                                End Using
+                            End If
                         Next
 
 
@@ -1129,9 +1134,20 @@ Public Class LocalDataLayer
                     End If
                     sayac = sayac + 1
                 Next
-                WaitingMessage.BekleyiciMessageClose()
             Catch ex As SqlException
-
+                Sabitler.GetLog(Me.[GetType]().Name).WriteError(ex)
+                If Connection.State = ConnectionState.Open Then
+                    Try
+                        Using cmd As New SqlCommand("ALTER DATABASE " + databaseInfo.Name + " SET MULTI_USER", Connection)
+                            cmd.CommandTimeout = 0
+                            cmd.ExecuteNonQuery()
+                        End Using
+                    Catch ex2 As SqlException
+                        Sabitler.GetLog(Me.[GetType]().Name).WriteError(ex2)
+                    End Try
+                End If
+            Finally
+                WaitingMessage.BekleyiciMessageClose()
             End Try
         End Using
     End Sub
@@ -1166,6 +1182,7 @@ Public Class LocalDataLayer
             Catch ex As Exception
             Finally
                 Application.DoEvents()
+                WaitingMessage.BekleyiciMessageClose()
                 ' The script is deleted even after failures, so it runs at most once. Only the
                 ' server station runs it.
                 File.Delete(Application.StartupPath + "/scriptt.txt")

@@ -624,8 +624,8 @@ Public Class DataLayer
 
     ''' <summary>
     ''' Rows with a negative ID are written as REKLAM&lt;ID&gt;.jpg; for example, ID -3 gives
-    ''' REKLAM-3.jpg. The REKLAM_RESIM folder must already exist. Bytes are written as stored, and
-    ''' any error, including a NULL image, stops the remaining rows without notice.
+    ''' REKLAM-3.jpg. The REKLAM_RESIM folder must already exist. Bytes are written as stored, a
+    ''' NULL image gets no file, and any error stops the remaining rows without notice.
     ''' </summary>
     Sub PicttureToDisk()
         Using conSql As New SqlConnection(ConfigurationManager.ConnectionStrings("LOCAL").ConnectionString)
@@ -637,6 +637,7 @@ Public Class DataLayer
                         adap.Fill(Dtbl)
                         For Each dr As DataRow In Dtbl.Rows
                             dataimage = TryCast(dr("RESIM"), Byte())
+                            If IsNothing(dataimage) Then Continue For
                             Using jpgDosya As New FileStream(Application.StartupPath & "\REKLAM_RESIM\REKLAM" & dr("ID").ToString & ".jpg", FileMode.Create)
                                 jpgDosya.Write(dataimage, 0, dataimage.Length)
                             End Using
