@@ -414,6 +414,7 @@ Public Class LocalDataLayer
 
     Public Sub SaveCari(sqlDizisi As ArrayList)
         _hataDurumu = New KayitDurumu()
+        Dim ekSayisi As Integer = _ekSorgular.Count
         Dim foregenKey As Long = 0
         Using connection As New SqlConnection(Me._connectionStringBuilder.ConnectionString)
             Try
@@ -568,6 +569,8 @@ Public Class LocalDataLayer
                         Sabitler.GetLog(Me.[GetType]().Name).WriteError(4.ToString, ex2)
                     End Try
                 Finally
+                    ' The audit inserts this call queued are dropped, so a later save does not run them again.
+                    _ekSorgular.RemoveRange(ekSayisi, _ekSorgular.Count - ekSayisi)
                     connection.Close()
                 End Try
             Catch ex As Exception
@@ -667,9 +670,11 @@ Public Class LocalDataLayer
             Catch ex As SqlException
                 Sabitler.GetLog(Me.[GetType]().Name).WriteError(ex)
                 pictureEdit.Image = Nothing
+                pictureEdit.BackgroundImage = Nothing
             Catch ex As Exception
                 Sabitler.GetLog(Me.[GetType]().Name).WriteError(ex)
                 pictureEdit.Image = Nothing
+                pictureEdit.BackgroundImage = Nothing
             End Try
         End Using
     End Sub
@@ -686,7 +691,10 @@ Public Class LocalDataLayer
                     If Not IsNothing(binaryValue) Then
                         Using ms As New MemoryStream(binaryValue, 0, binaryValue.Length)
                             ms.Write(binaryValue, 0, binaryValue.Length)
-                            pictureEdit.Image = Image.FromStream(ms, True)
+                            ms.Position = 0
+                            Using img As Image = Image.FromStream(ms, True)
+                                pictureEdit.Image = New Bitmap(img)
+                            End Using
                         End Using
                     Else
                         pictureEdit.Image = Nothing
@@ -1016,9 +1024,8 @@ Public Class LocalDataLayer
         Catch ex As Exception
             Return False
         End Try
-        ' When sys.databases has no row for the name, control falls through to here and the result
-        ' is True. False comes only from a listed database in another state, or from an error.
-        Return True
+        ' When sys.databases has no row for the name, the database is not online either.
+        Return False
     End Function
     ''' <summary>
     ''' sysDatabases dan master bagliyor MASTER database i tablodaki database i buluyor ismini CATALOG da yerine koyup o database icerisindeki tablolar kullaniliyor
@@ -1061,8 +1068,8 @@ Public Class LocalDataLayer
         Catch ex As Exception
             Return False
         End Try
-        ' As with the online check, a missing row ends here and gives True.
-        Return True
+        ' As with the online check, a missing row ends here and gives False.
+        Return False
     End Function
 
     Public Function IsFindDatabase() As Boolean

@@ -12,8 +12,9 @@ Partial Public Class LocalDataLayer
     ''' <summary>
     ''' Text statements that run after all rows of Save or SaveCari, inside the same transaction. In
     ''' each one, the text FOREGEN_KEY_2 and FOREGEN_KEY is replaced with the saved ids before it
-    ''' runs. SaveCari also appends its own audit inserts to this list. Neither save method empties
-    ''' the list, so entries stay queued for every later save made through the same instance.
+    ''' runs. SaveCari also appends its own audit inserts to this list and removes them again when
+    ''' it ends. Neither save method empties the entries queued by callers, so those stay queued for
+    ''' every later save made through the same instance.
     ''' </summary>
     Private _ekSorgular As New ArrayList
     ''' <summary>
@@ -484,6 +485,7 @@ Partial Public Class LocalDataLayer
     ''' </summary>
     Public Sub SaveCari(sqlDizisi As ArrayList)
         _hataDurumu = New KayitDurumu
+        Dim lEkSayisi As Integer = _ekSorgular.Count
         Dim lId As New Int64
         Using lConnection = New SqlConnection(_connectionStringBuilder.ConnectionString)
             Try
@@ -633,6 +635,7 @@ Partial Public Class LocalDataLayer
                         Sabitler.GetLog(Me.GetType.Name).WriteError(4.ToString, exp)
                     End Try
                 Finally
+                    _ekSorgular.RemoveRange(lEkSayisi, _ekSorgular.Count - lEkSayisi)
                     lConnection.Close()
                 End Try
             Catch ex As Exception
@@ -742,7 +745,10 @@ Partial Public Class LocalDataLayer
                     If Not IsNothing(recordObject) Then
                         Using memoryStream = New MemoryStream(recordObject, 0, recordObject.Length)
                             memoryStream.Write(recordObject, 0, recordObject.Length)
-                            pictureEdit.BackgroundImage = Image.FromStream(memoryStream, True)
+                            memoryStream.Position = 0
+                            Using img As Image = Image.FromStream(memoryStream, True)
+                                pictureEdit.BackgroundImage = New Bitmap(img)
+                            End Using
                         End Using
                     Else
                         pictureEdit.BackgroundImage = Nothing
@@ -750,12 +756,14 @@ Partial Public Class LocalDataLayer
                 End Using
 
             Catch sx As SqlException
-                ' On failure the error is logged and the control's Image is cleared.
+                ' On failure the error is logged and the control's Image and background image are cleared.
                 Sabitler.GetLog(Me.GetType.Name).WriteError(sx)
                 pictureEdit.Image = Nothing
+                pictureEdit.BackgroundImage = Nothing
             Catch ex As Exception
                 Sabitler.GetLog(Me.GetType.Name).WriteError(ex)
                 pictureEdit.Image = Nothing
+                pictureEdit.BackgroundImage = Nothing
             End Try
         End Using
     End Sub
@@ -777,7 +785,10 @@ Partial Public Class LocalDataLayer
                     If Not IsNothing(recordObject) Then
                         Using memoryStream = New MemoryStream(recordObject, 0, recordObject.Length)
                             memoryStream.Write(recordObject, 0, recordObject.Length)
-                            pictureEdit.Image = Image.FromStream(memoryStream, True)
+                            memoryStream.Position = 0
+                            Using img As Image = Image.FromStream(memoryStream, True)
+                                pictureEdit.Image = New Bitmap(img)
+                            End Using
                         End Using
                     Else
                         pictureEdit.Image = Nothing
@@ -809,9 +820,11 @@ Partial Public Class LocalDataLayer
                         da.Fill(dt)
                         For Each row As DataRow In dt.Rows
                             Dim data As Byte() = TryCast(row("RESIM"), Byte())
-                            Using stream As New FileStream(Application.StartupPath & "\REKLAM_RESIM\REKLAM" & row("ID").ToString & ".jpg", FileMode.Create)
-                                stream.Write(data, 0, data.Length)
-                            End Using
+                            If Not IsNothing(data) Then
+                                Using stream As New FileStream(Application.StartupPath & "\REKLAM_RESIM\REKLAM" & row("ID").ToString & ".jpg", FileMode.Create)
+                                    stream.Write(data, 0, data.Length)
+                                End Using
+                            End If
                         Next
                     End Using
                 End Using
@@ -1180,7 +1193,7 @@ Partial Public Class LocalDataLayer
         Catch ex As Exception
             Return False
         End Try
-        Return True
+        Return False
     End Function
 
     ''' <summary>
@@ -1238,7 +1251,7 @@ Partial Public Class LocalDataLayer
         Catch ex As Exception
             Return False
         End Try
-        Return True
+        Return False
     End Function
 
     ''' <summary>
@@ -1304,7 +1317,8 @@ Partial Public Class LocalDataLayer
     ''' <summary>
     ''' Runs each statement in order on a master connection with no timeout, after replacing
     ''' XX-XX-XX with the database name, while a waiting message is shown. A SqlException stops at
-    ''' the failing statement; later statements do not run and the error is not reported.
+    ''' the failing statement; later statements do not run, the error is only logged and
+    ''' MULTI_USER access is restored.
     ''' </summary>
     Private Sub ExecuteSqlString(k As ArrayList)
         Dim sql As String
@@ -1338,7 +1352,19 @@ Partial Public Class LocalDataLayer
 
                 WaitingMessage.BekleyiciMessageClose()
             Catch ex As SqlException
-
+                WaitingMessage.BekleyiciMessageClose()
+                Sabitler.GetLog(Me.GetType.Name).WriteError(ex)
+                ' A failed step must not leave the database in single-user mode.
+                If gtConn.State = ConnectionState.Open Then
+                    Try
+                        Using sc = New SqlCommand("ALTER DATABASE " & dbInfo.Name & " SET MULTI_USER", gtConn)
+                            sc.CommandTimeout = 0
+                            sc.ExecuteNonQuery()
+                        End Using
+                    Catch ex2 As SqlException
+                        Sabitler.GetLog(Me.GetType.Name).WriteError(ex2)
+                    End Try
+                End If
             End Try
         End Using
     End Sub
@@ -1378,7 +1404,8 @@ Partial Public Class LocalDataLayer
 
                 Catch ex As Exception
                 Finally
-                    ' DoEvents lets the waiting message repaint before the file is deleted.
+                    WaitingMessage.BekleyiciMessageClose()
+                    ' DoEvents lets the screen repaint after the waiting message closes, before the file is deleted.
                     Application.DoEvents()
                     File.Delete(Application.StartupPath & "/scriptt.txt")
                 End Try
