@@ -11,8 +11,8 @@ Public Class MacToIp
     Private Shared _list As List(Of IpAndMac)
 
     ''' <summary>
-    ''' Returns the redirected output without waiting for the process; the caller reads it to the
-    ''' end.
+    ''' Waits for the process and returns its redirected output as a reader; the caller reads it to
+    ''' the end.
     ''' </summary>
     Private Shared Function ExecuteCommandLine(ByVal file As String, Optional ByVal arguments As String = "") As System.IO.StreamReader
         Dim process As New Process
@@ -25,7 +25,10 @@ Public Class MacToIp
         processStartInfo.Arguments = arguments
         process.StartInfo = processStartInfo
         process.Start()
-        Return process.StandardOutput
+        Dim output As String = process.StandardOutput.ReadToEnd()
+        process.WaitForExit()
+        process.Dispose()
+        Return New System.IO.StreamReader(New System.IO.MemoryStream(System.Text.Encoding.UTF8.GetBytes(output)))
     End Function
 
     Private Shared Sub InitializeGetIPsAndMac()
@@ -38,6 +41,7 @@ Public Class MacToIp
                 Dim line As String = result.ReadLine().Trim
                 result1.Add(line)
             End While
+            result.Close()
             ' Keeps only entry lines, marked dynamic or static; the first column is the IP and the
             ' second the MAC.
             _list = (From x In result1 Where Not String.IsNullOrEmpty(x) AndAlso (x.Contains("dynamic") OrElse x.Contains("static")) Let parts = x.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries) Select New IpAndMac With {.Ip = parts(0).Trim, .Mac = parts(1).Trim}).ToList

@@ -21,7 +21,12 @@ Public Class MacToIp
             .Arguments = arguments
             }
 
-        Return Process.Start(startInfo).StandardOutput
+        ' The output is read whole and the process waited for and released, so no handle stays open.
+        Using proc As Process = Process.Start(startInfo)
+            Dim text As String = proc.StandardOutput.ReadToEnd()
+            proc.WaitForExit()
+            Return New StreamReader(New MemoryStream(System.Text.Encoding.UTF8.GetBytes(text)))
+        End Using
     End Function
 
     Private Shared Sub InitializeGetIPsAndMac()
@@ -34,6 +39,7 @@ Public Class MacToIp
                 Dim line As String = output.ReadLine().Trim()
                 lines.Add(line)
             End While
+            output.Close()
 
             ' Only entry lines have the type column "dynamic" or "static". On those lines the
             ' first token is the IP and the second is the MAC.
