@@ -63,7 +63,7 @@ Public Class MalirRapor
                 If IsCom Then
                     If Not HPrinter.Connect(HuginPort, DeviceConfig) Then
                         Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, "Eşleme yapılamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
-                        Client.Close()
+                        HuginPort.Close()
                         HPrinter = Nothing
                         Exit Sub
                     End If
@@ -95,6 +95,7 @@ Public Class MalirRapor
                 Case 91 ' PRİNTER NOTHING
                     Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, "CONFIG_AYARLARI_EKSIK_OLABILIR", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
             End Select
+            If Client IsNot Nothing Then Client.Close()
             HPrinter = Nothing
         End Try
 
@@ -145,6 +146,9 @@ Public Class MalirRapor
                         ' closed.
                         DblLocal.SaveRow("EXEC POS_Z_RAPORU_AL @PC_ID = " & PcId & ",@LOKASYON = " & Lokasyon & ",@KULLANICI ='" & Replace(KullaniciAd, "'", "''") & "'", True)
 
+                    Else
+                        HPrinter.CloseFM()
+                        Return False
                     End If
 
                 Case RaporTipi.Z_NOLU
