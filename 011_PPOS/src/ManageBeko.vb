@@ -131,8 +131,8 @@ Public Class ManageBeko
     ''' <summary>
     ''' Builds a local-currency receipt line with a rate of 1 on both sides that credits the given
     ''' account with the amount and is flagged MobilKasa. It is handed to toplamlar through its
-    ''' SetTahsilat property. Tutar is assigned the single amount on every call, and FisiKapat later
-    ''' reads Tutar back to compare it with the ticket.
+    ''' SetTahsilat property. Each call adds the amount to Tutar, whose setter keeps a running sum,
+    ''' and FisiKapat later reads Tutar back to compare it with the ticket.
     ''' </summary>
     Private Sub SetTahsilat(toplamlar As Toplamlar, idAd As IdAdDto, tutar As Decimal)
         Dim tahsilat = New Tahsilat With {
@@ -317,16 +317,17 @@ Public Class ManageBeko
                 Dim fisTip = 0
                 Dim musteriAd = ""
                 Dim vergiNo = ""
-                ' Here 9005 gives 1, 9006 gives 4 and 9007 gives 3. Any other value leaves it at
+                ' Here 9005 gives 1, 9006 gives 3 and 9007 gives 4. Any other value leaves it at
                 ' 0.
                 If response.Result.Sale.DocumentType = 9005 Then
                     fisTip = 1
                 ElseIf response.Result.Sale.DocumentType = 9006 Then
-                    fisTip = 4
-                ElseIf response.Result.Sale.DocumentType = 9007 Then
                     fisTip = 3
+                ElseIf response.Result.Sale.DocumentType = 9007 Then
+                    fisTip = 4
                 End If
 
+                If Not IsNothing(response.Result.Sale.CustomerInfo) Then vergiNo = response.Result.Sale.CustomerInfo.taxID
                 If vergiNo.ExNotEmpty Then musteriAd = UtilitiyMobileManage.GetCustomerName(vergiNo)
 
                 If posGeciciTutar = toplamIndirimiz Then
@@ -634,8 +635,8 @@ Public Class ManageBeko
         If Not FisSiliebilir(value.PosGecicId) Then Return False
         Dim response = Await _deleteApi(Of ApiResponse)("/dtokc/integration/v1/basket/" & value.Beko)
         If Not IsNothing(response) AndAlso response.Status = 0 Then
-            ' On status 0 the stored basket id is cleared on the row whose id is Pos_ekrani.Id.
-            Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET BEKO_ID = '' WHERE ID = " & Pos_ekrani.Id)
+            ' On status 0 the stored basket id is cleared on the row whose id is value.PosGecicId.
+            Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET BEKO_ID = '' WHERE ID = " & value.PosGecicId)
         End If
         Return True
     End Function
