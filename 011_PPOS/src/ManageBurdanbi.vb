@@ -81,7 +81,8 @@ Public Class ManageBurdanbi
         Dim urun As New EntUrun With {.Id = Item.barkod, .Barkod = GetBarkod(save), .Ad = Item.adi, .Miktar = Item.miktar, .Fiyat = Item.fiyat, .Note = Item.musteriNotu}
         If Not IsNothing(Item.birlikteSatilanlar) AndAlso Item.birlikteSatilanlar.Count > 0 Then
             For Each birliktesatilan In Item.birlikteSatilanlar
-                Dim urunbs As New EntUrun With {.Id = birliktesatilan.barkod, .Barkod = GetBarkod(save), .Miktar = birliktesatilan.miktar, .Ad = birliktesatilan.adi, .Fiyat = birliktesatilan.fiyat}
+                Dim saveBs = New SaveProduct(birliktesatilan.barkod, birliktesatilan.adi, Sabitler.Conv.CDec_(birliktesatilan.fiyat, 0D), "", EntFirma.Burdanbi, EntInfo.Name)
+                Dim urunbs As New EntUrun With {.Id = birliktesatilan.barkod, .Barkod = GetBarkod(saveBs), .Miktar = birliktesatilan.miktar, .Ad = birliktesatilan.adi, .Fiyat = birliktesatilan.fiyat}
                 urun.BirlikteSatilanlar.Add(urunbs)
             Next
         End If
@@ -110,10 +111,10 @@ Public Class ManageBurdanbi
     Public Sub Durdur() Implements IEntegrasyon.Durdur
 
     End Sub
-    Public Function Kabul(siparisId As String, Optional kabulDakikasi As Integer = 30, Optional ileriZamanli As Boolean = False, Optional messageId As String = "") As Task(Of Boolean) Implements IEntegrasyon.Kabul
-        ' A non-numeric id becomes 0. The result is always True, whatever SetStatus does.
-        Call BurdanbiStatus.GetInstance.SetStatus(Sabitler.Conv.Clng_(siparisId, 0L), Enumlar.BurdanbiStatus.Onaylandı, 0L, "", "")
-        Return Task.FromResult(True)
+    Public Async Function Kabul(siparisId As String, Optional kabulDakikasi As Integer = 30, Optional ileriZamanli As Boolean = False, Optional messageId As String = "") As Task(Of Boolean) Implements IEntegrasyon.Kabul
+        ' A non-numeric id becomes 0. A failing SetStatus reaches the caller through the awaited task.
+        Await BurdanbiStatus.GetInstance.SetStatus(Sabitler.Conv.Clng_(siparisId, 0L), Enumlar.BurdanbiStatus.Onaylandı, 0L, "", "")
+        Return True
     End Function
 
     Public Function GetStatus() As Task(Of ResultEntegrasyonStatus) Implements IEntegrasyon.GetStatus
