@@ -126,6 +126,7 @@ Public Class ManageEntegrasyon
     ''' Kabul, Red, Yolda, TeslimEdildi or Iptal call.
     ''' </summary>
     Private Shared _basarisizCevaplar As New List(Of BasarisizCevap)
+    Private Shared _yenidenGonderiliyor As Integer = 0
 
     ''' <summary>
     ''' Each entry with this order id marks itself and every older entry of the same order and
@@ -175,7 +176,7 @@ Public Class ManageEntegrasyon
                 If s.EntInfo.Id = entId Then
                     Dim kabulSonuc As Boolean = Await s.Kabul(siparisId, kabulDakikasi, ileriZamanli, messageId)
                     If Not kabulSonuc.ExTrue Then
-                        _basarisizCevaplar.Add(New KabulEdildi(s) With {.entId = entId, .siparisId = siparisId, .IleriZamanli = ileriZamanli, .MesssageId = messageId})
+                        _basarisizCevaplar.Add(New KabulEdildi(s) With {.entId = entId, .siparisId = siparisId, .KabulDakikasi = kabulDakikasi, .IleriZamanli = ileriZamanli, .MesssageId = messageId})
                     Else
                         BasarisizCevaplardanSil(siparisId)
                     End If
@@ -198,7 +199,7 @@ Public Class ManageEntegrasyon
                 If s.EntInfo.Id = entId Then
                     Dim redSonuc As Boolean = Await s.Red(siparisId, cancelDto, messsageId)
                     If Not redSonuc.ExTrue Then
-                        _basarisizCevaplar.Add(New RedEdildi(s) With {.entId = entId, .siparisId = siparisId, .CancelDto = cancelDto})
+                        _basarisizCevaplar.Add(New RedEdildi(s) With {.entId = entId, .siparisId = siparisId, .CancelDto = cancelDto, .MesssageId = messsageId})
                     Else
                         ' After a successful reject, Getir and Trendyol also get a status read.
                         ' Its result is not used here.
@@ -409,6 +410,8 @@ Public Class ManageEntegrasyon
     ''' example, an entry starting at 2 is tried at 2, 1 and 0, then dropped on the next pass at -1.
     ''' </summary>
     Private Async Sub BasarisizCevaplariYenidenGonder()
+        If Threading.Interlocked.Exchange(_yenidenGonderiliyor, 1) = 1 Then Return
+        Try
         Dim basarililar As New List(Of BasarisizCevap)
         Dim basarisizlar As New List(Of BasarisizCevap)
         basarisizlar.AddRange(_basarisizCevaplar)
@@ -417,6 +420,7 @@ Public Class ManageEntegrasyon
             If basarililar.Contains(cevap) Then Continue For
             If cevap.DenemeSayisi >= 0 Then
                 Dim basarili As Boolean = False
+                Try
                 If TypeOf cevap Is KabulEdildi Then
                     ' A retried accept is sent with an empty message id.
                     basarili = Await cevap.Entagrasyon.Kabul(cevap.siparisId, cevap.KabulDakikasi, cevap.IleriZamanli, "")
@@ -429,6 +433,9 @@ Public Class ManageEntegrasyon
                 ElseIf TypeOf cevap Is IptalEdildi Then
                     basarili = Await cevap.Entagrasyon.Iptal(cevap.siparisId, cevap.CancelDto)
                 End If
+                Catch x As Exception
+                    GetLog(NameOf(ManageEntegrasyon)).WriteError($"{_getFirma(cevap.entId)} BasarisizCevaplariYenidenGonder : {cevap.siparisId}", x)
+                End Try
 
                 ' The count is lowered even after success. The entry is already marked for removal
                 ' by then.
@@ -444,6 +451,11 @@ Public Class ManageEntegrasyon
             ' above are kept.
             _basarisizCevaplar = _basarisizCevaplar.Except(basarililar).ToList()
         End If
+        Catch x As Exception
+            GetLog(NameOf(ManageEntegrasyon)).WriteError("BasarisizCevaplariYenidenGonder", x)
+        Finally
+            Threading.Interlocked.Exchange(_yenidenGonderiliyor, 0)
+        End Try
     End Sub
 
     Public Async Function SaveProducts(entId As Long) As Task(Of Boolean)
