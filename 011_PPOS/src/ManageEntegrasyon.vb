@@ -27,6 +27,11 @@ Public Class ManageEntegrasyon
     ''' </summary>
     Private Shared _basarisizCevaplar As List(Of BasarisizCevap) = New List(Of BasarisizCevap)
 
+    ''' <summary>
+    ''' True while a BasarisizCevaplariYenidenGonder pass is running.
+    ''' </summary>
+    Private Shared _yenidenGonderiliyor As Boolean
+
 
     Public Shared ReadOnly Property GetInstance As ManageEntegrasyon
         Get
@@ -188,6 +193,7 @@ Public Class ManageEntegrasyon
                         _basarisizCevaplar.Add(New KabulEdildi(ent) With {
                                         .entId = entId,
                                     .siparisId = siparisId,
+                                    .KabulDakikasi = kabulDakikasi,
                                     .IleriZamanli = ileriZamanli,
                                     .MesssageId = messageId
                                     })
@@ -222,7 +228,8 @@ Public Class ManageEntegrasyon
                         _basarisizCevaplar.Add(New RedEdildi(ent) With {
                                         .entId = entId,
                                     .siparisId = siparisId,
-                                     .CancelDto = cancelDto
+                                     .CancelDto = cancelDto,
+                                     .MesssageId = messsageId
                                     })
                     Else
                         ' For Trendyol the status is fetched again after a successful reject. The
@@ -527,8 +534,11 @@ Public Class ManageEntegrasyon
 
     ''' <summary>
     ''' Each call makes one retry attempt for every queued response that still has attempts left.
+    ''' A call made while an earlier pass is still running returns at once.
     ''' </summary>
     Private Async Sub BasarisizCevaplariYenidenGonder()
+        If _yenidenGonderiliyor Then Exit Sub
+        _yenidenGonderiliyor = True
         Dim basarisizlar As List(Of BasarisizCevap) = New List(Of BasarisizCevap)()
         Dim basarisizlarHelper = New List(Of BasarisizCevap)()
         ' Works on a snapshot because the awaits below let other action methods add to or replace
@@ -547,6 +557,7 @@ Public Class ManageEntegrasyon
                     ' Reset for each entry, so an entry of a type not listed below counts as
                     ' failed instead of inheriting the previous result.
                     success = False
+                    Try
                     If TypeOf basarisiz Is KabulEdildi Then
                         success = Await basarisiz.Entagrasyon.Kabul(basarisiz.siparisId, basarisiz.KabulDakikasi, basarisiz.IleriZamanli, "")
                     ElseIf TypeOf basarisiz Is RedEdildi Then
@@ -560,6 +571,10 @@ Public Class ManageEntegrasyon
                     ElseIf TypeOf basarisiz Is IptalEdildi Then
                         success = Await basarisiz.Entagrasyon.Iptal(basarisiz.siparisId, basarisiz.CancelDto)
                     End If
+                    Catch ex As Exception
+                        Sabitler.GetLog("ManageEntegrasyon").WriteError(_getFirma(basarisiz.entId) & " BasarisizCevaplariYenidenGonder : " & basarisiz.siparisId, ex)
+                        success = False
+                    End Try
 
                     ' A success removes this entry together with older ones for the same order and
                     ' integration, namely those whose Sira is not above it.
@@ -573,6 +588,7 @@ Public Class ManageEntegrasyon
 
         ' Skipped when nothing was collected, so the shared list is left as is.
         If basarisizlar.Count > 0 Then _basarisizCevaplar = _basarisizCevaplar.Except(basarisizlar).ToList()
+        _yenidenGonderiliyor = False
     End Sub
 
     ''' <summary>
