@@ -433,12 +433,13 @@ Public Class ManageInpos
                 httpClient.DefaultRequestHeaders.Add("Authorization", "Bearer " + _loginResponse.AccessToken)
                 Dim response As HttpResponseMessage = Await httpClient.PostAsync(Sabitler.InposMobilInfo.BaseUrl + url, content)
                 If Not response.StatusCode = HttpStatusCode.OK Then
+                    If response.StatusCode = HttpStatusCode.Unauthorized Then _loginResponse = Nothing
                     posStr = Await response.Content.ReadAsStringAsync
 
                     ' On a non-200 reply the body is read as ApiError, and details ending in
                     ' CLOSED or LOCKED are shown to the cashier.
                     Dim err = JsonConvert.DeserializeObject(Of ApiError)(posStr)
-                    If Not IsNothing(err) AndAlso err.Detail.EndsWith("CLOSED") OrElse err.Detail.EndsWith("LOCKED") Then
+                    If Not IsNothing(err) AndAlso Not IsNothing(err.Detail) AndAlso (err.Detail.EndsWith("CLOSED") OrElse err.Detail.EndsWith("LOCKED")) Then
                         Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.DIGER, err.Detail, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
                     End If
                     Return Nothing
@@ -488,6 +489,7 @@ Public Class ManageInpos
                 posStr = Await response.Content.ReadAsStringAsync
 
                 If Not response.StatusCode = HttpStatusCode.OK Then
+                    If response.StatusCode = HttpStatusCode.Unauthorized Then _loginResponse = Nothing
                     Log.GetInstance.Log("ManageInpos_getApi:" & If(Not IsNothing(posStr), posStr, ""), "")
                     Return Nothing
                 End If
