@@ -150,7 +150,6 @@ Public Class ManageMigrosYemek
                 ' therefore added only under the first product that carries it.
                 If Not result.Kotrol.Contains(w) Then
                     Dim headerProduct = New EntUrun With {.Id = "", .Barkod = "", .Miktar = CDec(z.quantity), .Ad = z.headerName, .Fiyat = Conv.CDec_(z.primaryPrice, 0)}
-                    myOrderProduct.BirlikteSatilanlar.Add(headerProduct)
                     If z.excluded Or z.optionType = "INGREDIENT" Then
                         myOrderProduct.BirlikteSatilanlarCikarilacaklar.Add(headerProduct)
                     Else
@@ -192,7 +191,7 @@ Public Class ManageMigrosYemek
         ' Returns True only when a response arrives with success set, and False otherwise. The
         ' same applies to the other status calls below.
         Dim result = Await Execute.ExecuteStatusSyncAsync(MigrosYemek.StatusEnum.ACCEPTED, siparisId.ExId.ToLong(0), Nothing)
-        If Not IsNothing(result) AndAlso result.success Then
+        If Not IsNothing(result) Then
             If result.success Then Return True
             Log.GetInstance.Log(result.Message, "ManageMigrosYemek/Kabul")
         End If
@@ -201,7 +200,7 @@ Public Class ManageMigrosYemek
     Public Async Function Red(siparisId As String, cancelDto As CancelDto, messsageId As String) As Task(Of Boolean) Implements IEntegrasyon.Red
         ' Sends the reason's description (Ad), not its Id, as the cancellation text.
         Dim result = Await Execute.ExecuteStatusSyncAsync(MigrosYemek.StatusEnum.CANCELLED, siparisId.ExId.ToLong(0), cancelDto.Ad)
-        If Not IsNothing(result) AndAlso result.success Then
+        If Not IsNothing(result) Then
             If result.success Then Return True
             Log.GetInstance.Log(result.Message, "ManageMigrosYemek/Red")
         End If
@@ -210,7 +209,7 @@ Public Class ManageMigrosYemek
 
     Public Async Function Yolda(siparisId As String, Optional paketciId As Long = 0) As Task(Of Boolean) Implements IEntegrasyon.Yolda
         Dim result = Await Execute.ExecuteStatusSyncAsync(MigrosYemek.StatusEnum.COURIER_ON_WAY, siparisId.ExId.ToLong(0), Nothing)
-        If Not IsNothing(result) AndAlso result.success Then
+        If Not IsNothing(result) Then
             If result.success Then Return True
             Log.GetInstance.Log(result.Message, "ManageMigrosYemek/Yolda")
         End If
@@ -219,7 +218,7 @@ Public Class ManageMigrosYemek
 
     Public Async Function TeslimEdildi(siparisId As String) As Task(Of Boolean) Implements IEntegrasyon.TeslimEdildi
         Dim result = Await Execute.ExecuteStatusSyncAsync(MigrosYemek.StatusEnum.DELIVERED, siparisId.ExId.ToLong(0), Nothing)
-        If Not IsNothing(result) AndAlso result.success Then
+        If Not IsNothing(result) Then
             If result.success Then Return True
             Log.GetInstance.Log(result.Message, "ManageMigrosYemek/TeslimEdildi")
         End If
@@ -229,7 +228,7 @@ Public Class ManageMigrosYemek
         ' This call takes the order id as the raw string, without the ExId/ToLong conversion used
         ' by the other status calls.
         Dim result = Await Execute.ExecuteStatusCancelSyncAsync(siparisId, Nothing)
-        If Not IsNothing(result) AndAlso result.success Then
+        If Not IsNothing(result) Then
             If result.success Then Return True
             Log.GetInstance.Log(result.Message, "ManageMigrosYemek/Iptal")
 
@@ -239,7 +238,7 @@ Public Class ManageMigrosYemek
 
     Public Async Function Hazirlaniyor(siparisId As String) As Task(Of Boolean) Implements IEntegrasyon.Hazirlaniyor
         Dim result = Await Execute.ExecuteStatusSyncAsync(MigrosYemek.StatusEnum.PREPARED, siparisId.ExId.ToLong(0), Nothing)
-        If Not IsNothing(result) AndAlso result.success Then
+        If Not IsNothing(result) Then
             If result.success Then Return True
             Log.GetInstance.Log(result.Message, "ManageMigrosYemek/Hazirlaniyor")
         End If
@@ -248,7 +247,7 @@ Public Class ManageMigrosYemek
 
     Public Async Function Ac() As Task(Of Boolean) Implements IEntegrasyon.Ac
         Dim result = Await Execute.ExecuteOpenStatusRestoranAsync
-        If Not IsNothing(result) AndAlso result.success Then
+        If Not IsNothing(result) Then
             If result.success Then Return True
             Log.GetInstance.Log(result.Message, "ManageMigrosYemek/Ac")
         End If
@@ -258,7 +257,7 @@ Public Class ManageMigrosYemek
 
     Public Async Function Kapat() As Task(Of Boolean) Implements IEntegrasyon.Kapat
         Dim result = Await Execute.ExecuteCloseStatusRestoranAsync
-        If Not IsNothing(result) AndAlso result.success Then
+        If Not IsNothing(result) Then
             If result.success Then Return True
             Log.GetInstance.Log(result.Message, "ManageMigrosYemek/Kapat")
         End If
@@ -283,7 +282,7 @@ Public Class ManageMigrosYemek
                 Return ResultEntegrasyonStatus.Success(EntegrasyonStatus.KAPALI)
             End If
         ElseIf Not IsNothing(result) Then
-            Log.GetInstance.Log(result.data.status, "ManageMigrosYemek/GetStatus")
+            Log.GetInstance.Log(result.data?.status, "ManageMigrosYemek/GetStatus")
         End If
 
         Return ResultEntegrasyonStatus.Fail()
