@@ -120,7 +120,7 @@ Public Class ManageNorsatiaPaket
                     Dim birunu = New EntUrun()
                     birunu.Id = birt.barkod
                     birunu.Barkod = birt.barkod
-                    birunu.Miktar = birunu.Miktar
+                    birunu.Miktar = item.miktar
                     birunu.Ad = birt.ad
                     birunu.Fiyat = birt.fiyat
                     ut.BirlikteSatilanlar.Add(birunu)
