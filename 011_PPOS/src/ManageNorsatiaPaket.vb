@@ -152,7 +152,7 @@ Public Class ManageNorsatiaPaket
                     .Id = b.barkod,
                     .Barkod = b.barkod
                 }
-                birlikte.Miktar = birlikte.Miktar
+                birlikte.Miktar = item.miktar
                 birlikte.Ad = b.ad
                 birlikte.Fiyat = b.fiyat
                 urun.BirlikteSatilanlar.Add(birlikte)
