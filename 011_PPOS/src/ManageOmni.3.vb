@@ -238,7 +238,7 @@ Public Class Data
             ' Share of the receipt-level discount per unit of undiscounted value. For example, a
             ' discount of 10 with a discounted total of 90 gives 10 / (90 + 10) = 0.1, so a line
             ' of 20 takes 2.
-            Dim xc As Decimal = CariIndirim / (.Toplamlar.GenelToplamTahsilatIndirimli + CariIndirim)
+            Dim xc As Decimal = If(.Toplamlar.GenelToplamTahsilatIndirimli + CariIndirim = 0D, 0D, CariIndirim / (.Toplamlar.GenelToplamTahsilatIndirimli + CariIndirim))
             Dim JamiIndirim As Decimal = CariIndirim
             ' With no rows, Items and VatAmounts stay empty and all payment sums keep their
             ' default of 0.
