@@ -350,9 +350,11 @@ Public Class ManagePelnovanCloud
                 ' partial payment saves the collections, refreshes the screen and returns Devam.
                 If orjnalTutar = toplamIndirimsizTutar Then
 
-                    Dim fisData = response.Data.FinancialDocuments(0)
+                    Dim fisData = If(IsNothing(response.Data.FinancialDocuments), Nothing, response.Data.FinancialDocuments(0))
+                    Dim faturaNo As String = If(IsNothing(fisData), "", fisData.InvoiceNo)
+                    Dim belgeNo As String = If(IsNothing(fisData), "", fisData.DocumentNo)
 
-                    connection.AddFirstRunSql("UPDATE POS_GECICI SET  ADISYON_GONDERILE_BILIR = 1 ,BELGE_NUMARASI='" & SqlMetni(fisData.InvoiceNo) & "', MF='" & SqlMetni(fisData.DocumentNo) & "' , MUSTERI_AD ='" & SqlMetni(Musteri_ad) & "' , VERGI_NUMARASI='" & SqlMetni(VergiNumarasi) & "',  FIS_TIPI = " & fisTipi & ", PC_ID=" & Sabitler.PcId & ", KAPANIS_TARIHI=GETDATE(), KAPANDI = 1  WHERE ID=" & posGeciciId)
+                    connection.AddFirstRunSql("UPDATE POS_GECICI SET  ADISYON_GONDERILE_BILIR = 1 ,BELGE_NUMARASI='" & SqlMetni(faturaNo) & "', MF='" & SqlMetni(belgeNo) & "' , MUSTERI_AD ='" & SqlMetni(Musteri_ad) & "' , VERGI_NUMARASI='" & SqlMetni(VergiNumarasi) & "',  FIS_TIPI = " & fisTipi & ", PC_ID=" & Sabitler.PcId & ", KAPANIS_TARIHI=GETDATE(), KAPANDI = 1  WHERE ID=" & posGeciciId)
 
                     connection.Save(belgetipleri, "PELNOVAN_MOBIL_KAPAT", Nothing)
 

@@ -290,13 +290,13 @@ Public Class ManagePelnovanCloud
                 ' Exact equality is required: for a stored TUTAR of 150, paid totals of 100 or
                 ' 150.01 both take the partial branch.
                 If tutar = toplam Then
-                    Dim fatura = response.Data.FinancialDocuments(0)
+                    Dim fatura = If(IsNothing(response.Data.FinancialDocuments), Nothing, response.Data.FinancialDocuments(0))
 
                     ' Single quotes in each inserted value are doubled for the SQL literal, so
                     ' O'Neil is written as O''Neil; the update marks the bill closed with the
                     ' invoice data, this PC id and the current date.
-                    DbLocal.AddFirstRunSql("UPDATE POS_GECICI SET  ADISYON_GONDERILE_BILIR = 1," & "BELGE_NUMARASI='" & Replace(fatura.InvoiceNo, "'", "''") & "', MF='" &
-                                      Replace(fatura.DocumentNo, "'", "''") &
+                    DbLocal.AddFirstRunSql("UPDATE POS_GECICI SET  ADISYON_GONDERILE_BILIR = 1," & "BELGE_NUMARASI='" & Replace(fatura?.InvoiceNo, "'", "''") & "', MF='" &
+                                      Replace(fatura?.DocumentNo, "'", "''") &
                                            "' , MUSTERI_AD ='" & Replace(exTaxCode, "'", "''") & "' , VERGI_NUMARASI='" & Replace(ekZkod, "'", "''") & "',KASA_Z=''" & " ,KASA_FIS='',  FIS_TIPI = " & fisTipi & ", PC_ID=" & Sabitler.PcId & ", KAPANIS_TARIHI=GETDATE(), KAPANDI = 1  WHERE ID=" & posGeciciId)
                     DbLocal.Save(listSave, "PELNOVAN_MOBIL_KAPAT", Nothing)
                     ' Kabul is returned only when the save reports no error; a failed save drops
@@ -373,10 +373,10 @@ Public Class ManagePelnovanCloud
                         ekZkod = CType(response.Data, CashRegister.Pelnovan507.Sale).CustomerParty.TaxNumber
                     End If
                 End If
-                Dim fatura = response.Data.FinancialDocuments(0)
+                Dim fatura = If(IsNothing(response.Data.FinancialDocuments), Nothing, response.Data.FinancialDocuments(0))
 
-                DbLocal.AddFirstRunSql("UPDATE POS_GECICI SET  ADISYON_GONDERILE_BILIR = 1," & "BELGE_NUMARASI='" & Replace(fatura.InvoiceNo, "'", "''") & "', MF='" &
-                                  Replace(fatura.DocumentNo, "'", "''") &
+                DbLocal.AddFirstRunSql("UPDATE POS_GECICI SET  ADISYON_GONDERILE_BILIR = 1," & "BELGE_NUMARASI='" & Replace(fatura?.InvoiceNo, "'", "''") & "', MF='" &
+                                  Replace(fatura?.DocumentNo, "'", "''") &
                                        "' , MUSTERI_AD ='" & Replace(exTaxCode, "'", "''") & "' , VERGI_NUMARASI='" & Replace(ekZkod, "'", "''") & "',KASA_Z=''" & " ,KASA_FIS='',  FIS_TIPI = " & fisTipi & ", PC_ID=" & Sabitler.PcId & ", KAPANIS_TARIHI=GETDATE(), KAPANDI = 1  WHERE ID=" & posGeciciId)
                 DbLocal.Save(listSave, "PELNOVAN_MOBIL_KAPAT_ONLINE", Nothing)
             End Using
