@@ -130,6 +130,7 @@ Public Class ManagePelnovanCloud
                 response = Await client.PostAsync(Sabitler.PelnovanAuth.BasePath & url, content)
 
                 If response.StatusCode <> Net.HttpStatusCode.OK Then
+                    If response.StatusCode = Net.HttpStatusCode.Unauthorized Then PelnovanAuth.PelnovanAuthResponse = Nothing
                     jsonResult = Await response.Content.ReadAsStringAsync
                     Return Nothing
                 End If

@@ -319,7 +319,7 @@ Public Class ManagePelnovanCloud
     End Function
 
     ''' <summary>
-    ''' Non-interactive closing: it maps fewer payment kinds than FisiKapat, applies no StatusId
+    ''' Non-interactive closing: it maps fewer payment kinds than FisiKapat, applies the same StatusId
     ''' filter, and closes only when the net total matches the stored amount exactly.
     ''' </summary>
     Private Sub FisiKapatOnline(posGeciciId As Long, response As PelnovanCloud.PelnovanPaymentResponse)
@@ -327,6 +327,7 @@ Public Class ManagePelnovanCloud
         For Each item In response.Data.AddedPayments
             Dim d = item.PaymentAmount
             If d = 0 Then Continue For
+            If Not item.StatusId = 2 AndAlso Not item.StatusId = 10 Then Continue For
             ' Cash payments and the open-account and fixed-key cases handled by FisiKapat are not
             ' mapped here, so a bill paid with them never reaches the close.
             If Not IsNothing(item.OnlinePayment) Then
@@ -499,6 +500,7 @@ Public Class ManagePelnovanCloud
                 istemci.DefaultRequestHeaders.Add("Authorization", "Bearer " + Sabitler.PelnovanCloudInfo.PelnovanAuthResponse.AccessToken)
                 Dim response = Await istemci.PostAsync(Sabitler.PelnovanCloudInfo.BasePath + url, content)
                 If response.StatusCode <> Net.HttpStatusCode.OK Then
+                    If response.StatusCode = Net.HttpStatusCode.Unauthorized Then Sabitler.PelnovanCloudInfo.PelnovanAuthResponse = Nothing
                     errorBody = Await response.Content.ReadAsStringAsync()
                     Return Nothing
                 End If
