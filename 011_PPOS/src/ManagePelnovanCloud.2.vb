@@ -336,7 +336,7 @@ Public Class ManagePelnovanCloud
                 ' When the screen's discounted total exceeds the stored TUTAR, the screen total is
                 ' used for the comparison.
                 If Pos_ekrani.Toplamlar.GenelToplamTahsilatIndirimli > orjnalTutar Then
-                    orjnalTutar = Pos_ekrani.Toplamlar.Tutar
+                    orjnalTutar = Pos_ekrani.Toplamlar.GenelToplamTahsilatIndirimli
                 End If
 
                 Dim fisTipi As Integer

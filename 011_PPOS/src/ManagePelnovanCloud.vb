@@ -271,9 +271,9 @@ Public Class ManagePelnovanCloud
                 Dim toplam = yeniToplamlar.Tutar - yeniToplamlar.CariIndirimTutari - yeniToplamlar.GetTahsilatIndirimiVeHediyecekiTotal
                 Dim tutar = DbLocal.GetDecimal("SELECT TUTAR FROM POS_GECICI WHERE ID = " & posGeciciId)
                 Dim tutar2 = Pos_ekrani.Toplamlar.GenelToplamTahsilatIndirimli
-                ' When the screen's discounted grand total exceeds the stored TUTAR, the screen's
-                ' gross total is used for the comparison instead.
-                If tutar2 > tutar Then tutar = Pos_ekrani.Toplamlar.Tutar
+                ' When the screen's discounted grand total exceeds the stored TUTAR, that total
+                ' is used for the comparison instead.
+                If tutar2 > tutar Then tutar = tutar2
                 Dim fisTipi = 0
                 Dim ekZkod As String = ""
                 Dim exTaxCode As String = ""

@@ -153,7 +153,7 @@ Public Class ManageSybenoMobil
                 ' Only the cashier-confirmed path may raise the comparison total to the screen
                 ' amount. The automatic path always compares against the stored TUTAR.
                 If otomatik = False AndAlso ekranToplami > clc Then
-                    clc = Pos_ekrani.Toplamlar.Tutar
+                    clc = ekranToplami
                 End If
                 Dim efisTipi = 0
                 Dim vergino = ""
@@ -246,6 +246,7 @@ Public Class ManageSybenoMobil
         Dim timer = TryCast(sender, Timer)
         timer.Stop()
         Await Work(timer)
+        timer.Start()
     End Sub
 
     Private Async Function Work(timer As Timer) As Task
@@ -477,7 +478,7 @@ Public Class ManageSybenoMobil
         If Await _postApi("/adisyon", BillInfo) Then
             ' ING_MOBIL_FIS_NO is written only after the service accepts the bill. This column is
             ' what makes the bill visible to polling and to TahsilatKotrol.
-            Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = " & MobilFisNo & " WHERE ID = " & FisNo)
+            Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = " & BillInfo.BillNr & " WHERE ID = " & fis.Id)
         Else
             Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.DIGER, "Adisyon kasaya gönderilemedi")
         End If
@@ -540,7 +541,7 @@ Public Class ManageSybenoMobil
         End If
 
         If Await _postApi("/adisyon", BillInfo) Then
-            Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = " & MobilFisNo & " WHERE ID = " & posFisNo)
+            Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = " & BillInfo.BillNr & " WHERE ID = " & posFisNo)
         Else
             Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.DIGER, "Adisyon kasaya gönderilemedi")
         End If

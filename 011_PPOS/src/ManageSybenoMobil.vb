@@ -233,12 +233,12 @@ Public Class ManageSybenoMobil
                 Dim y = _toplamlar.Tutar - _toplamlar.CariIndirimTutari - _toplamlar.GetTahsilatIndirimiVeHediyecekiTotal
                 Dim s As Decimal = ld.GetDecimal($"SELECT TUTAR FROM POS_GECICI WHERE ID = {fisId}")
                 ' In the manual path, when the screen's discounted total exceeds the stored
-                ' amount, the screen's Tutar is compared instead. This checks a receipt edited on
+                ' amount, that total is compared instead. This checks a receipt edited on
                 ' screen against its current amount. The timer path (otomatik True) always uses
                 ' the stored amount.
                 Dim u = pos_ekrani.Toplamlar.GenelToplamTahsilatIndirimli
                 If Not otomatik AndAlso u > s Then
-                    s = pos_ekrani.Toplamlar.Tutar
+                    s = u
                 End If
                 Dim fisTipi As Int32 = 0
                 Dim vergiNo As String = ""
