@@ -174,8 +174,8 @@ Public Class ManageSybenoMobil
                     End If
                 End If
                 ' The bill is closed only when the confirmed payments equal the stored total
-                ' exactly. Otherwise the payments are saved as a partial payment and the bill
-                ' stays open (KAPANDI = 0), so polling keeps picking it up.
+                ' exactly. Otherwise, unless otomatik, the payments are saved as a partial payment
+                ' and the bill stays open (KAPANDI = 0), so polling keeps picking it up.
                 If clc = genelToplam Then
                     ' Single quotes are doubled because these values are concatenated into a SQL
                     ' string literal. KAPANDI = 1 takes the bill out of both GetList and
@@ -199,7 +199,7 @@ Public Class ManageSybenoMobil
                     If db.KayitDurumu.Hatavarmi Then Return TahsilatCevap.Devam
                     UtilitiyMobilManage.EkranlariYenile()
                     Return TahsilatCevap.Kabul
-                Else
+                ElseIf Not otomatik Then
                     db.Save(sqls, "SYBENO_MOBIL_KAPAT")
                     If db.KayitDurumu.Hatavarmi Then Return TahsilatCevap.Devam
                     Pos_ekrani.Toplamlar.SetTahsilatToDataRefres(fisId)
@@ -263,8 +263,8 @@ Public Class ManageSybenoMobil
                         For Each serialized As ReceiptsSerialized In adisyon.ReceiptsSerialized_
                             If serialized.PaymentList.ExNotEmptyList = False Then Continue For
                             ' Automatic close: no confirmation dialog is shown and the return
-                            ' value is ignored. Closing or partial saving happens without the
-                            ' cashier.
+                            ' value is ignored. Closing happens without the cashier; partial
+                            ' payments are not saved on this path.
                             FisiKapat(masa, serialized, True)
                         Next
                     Next
@@ -350,6 +350,7 @@ Public Class ManageSybenoMobil
                 respons = Await Client.PostAsync(basepath & url, content)
                 If respons.StatusCode = HttpStatusCode.OK Then Return True
                 mesaj = Await respons.Content.ReadAsStringAsync
+                _token = String.Empty
                 Return False
             End Using
         Catch ex As Exception
@@ -406,6 +407,7 @@ Public Class ManageSybenoMobil
                     Return Newtonsoft.Json.JsonConvert.DeserializeObject(Of T)(mesaj)
                 End If
                 Utility.Log.GetInstance.Log("ManageSybenoMobil:" & If(Not IsNothing(mesaj), mesaj, ""))
+                _token = String.Empty
                 Return Nothing
             End Using
         Catch ex As Exception

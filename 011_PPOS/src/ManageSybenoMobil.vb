@@ -196,7 +196,7 @@ Public Class ManageSybenoMobil
     ''' Turns the payments of receipt j into collections for local receipt i plus the offset and
     ''' saves them. Only card payments, cash, meal vouchers with a nonzero BankBKMID, and type 8192
     ''' while a non-default customer is on screen can become collections. When the collections equal
-    ''' the receipt amount, the receipt is closed and Kabul is returned; otherwise they are saved as
+    ''' the receipt amount, the receipt is closed and Kabul is returned; otherwise, unless otomatik, they are saved as
     ''' partial and the screen totals are refreshed. Every other outcome, including nothing mappable
     ''' or a failed save, returns Devam.
     ''' </summary>
@@ -271,7 +271,7 @@ Public Class ManageSybenoMobil
                         UtilitiyMobileManage.EkranlariYenile()
                         Return TahsilatCevap.Kabul
                     End If
-                Else
+                ElseIf Not otomatik Then
                     ld.Save(a, $"SYBENO_MOBIL_KAPAT")
                     If Not ld.KayitDurumu.Hatavarmi Then
                         ' Partial payments are reloaded into the screen totals so the cashier can
@@ -390,6 +390,7 @@ Public Class ManageSybenoMobil
         time.Stop()
         ' An Async Sub passes no exception back to the timer, so Work catches and logs its own.
         Await Work(time)
+        time.Start()
     End Sub
     ''' <summary>
     ''' One polling pass: for each open receipt with a bill number, it fetches the paid status and
@@ -516,6 +517,7 @@ Public Class ManageSybenoMobil
                 response = Await client.PostAsync($"{basepath}{url}", mediaData)
                 If response.StatusCode <> HttpStatusCode.OK Then
                     resultJson = Await response.Content.ReadAsStringAsync()
+                    _token = String.Empty
                     Return False
                 Else
                     Return True
@@ -576,6 +578,7 @@ Public Class ManageSybenoMobil
                 If response.StatusCode <> HttpStatusCode.OK Then
                     Dim err As String = $"ManageSybenoMobil:{If(Not IsNothing(resultJson), resultJson, "")}"
                     Utility.Log.GetInstance.Log(err, "")
+                    _token = String.Empty
                     Return Nothing
                 Else
 
@@ -615,6 +618,8 @@ Public Class ManageSybenoMobil
         FisNo = fis.Id
         ' Uses the same offset rule as the field: ID 8000000000000000123 gives bill 123.
         MobilFisNo = Conv.CInt_(fis.Id - MobilFisNoSabiti, 0)
+        Dim gonderilenFisNo As Int64 = FisNo
+        Dim gonderilenMobilFisNo As Int32 = MobilFisNo
         Dim bill As New BillSummary With {
                         .Detail = New BillDetail,
                         .BillNr = MobilFisNo,
@@ -677,7 +682,7 @@ Public Class ManageSybenoMobil
         If a1 Then
             ' Marks the receipt as sent; GetList and the TahsilatKotrol methods only pick up
             ' receipts whose column is above 0.
-            DblLocal.SaveRow($"UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = {MobilFisNo} WHERE ID = {FisNo}", True)
+            DblLocal.SaveRow($"UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = {gonderilenMobilFisNo} WHERE ID = {gonderilenFisNo}", True)
         Else
             Msg.ShowMessage(Mesajci.MesajTuru.DIGER, "Adisyon kasaya gönderilemedi")
         End If
@@ -685,7 +690,7 @@ Public Class ManageSybenoMobil
     ''' <summary>
     ''' Same as AddAsync(fis), but it reads the receipt, customer, table button and product rows
     ''' from the POS screen. It tells the cashier when neither a table nor a customer is set. Rows
-    ''' with a negative amount are not sent as items but added to ekranToplamlar.CariIndirimTutari,
+    ''' with a negative amount are not sent as items but added to the sent customer discount,
     ''' and so end up in the single bill-level discount.
     ''' </summary>
     Public Async Function AddAsync() As Task Implements IMobilPos.AddAsync
@@ -721,11 +726,12 @@ Public Class ManageSybenoMobil
         bill.Detail.Discounts = New List(Of Discount)
         bill.Detail.TicketType = 1
         bill.Detail.SaleItems = New List(Of SaleItem)
+        Dim satirIndirimi As Decimal = 0
         For Each urunSatiri As Satir In pos_ekrani.urunlerPanel.Controls
             If urunSatiri.IkramOncesiFiyat > 0 Then Continue For
             If urunSatiri.Tutar < 0 Then
                 ' For example, a row of -5.00 adds 5.00 to the discount sent below.
-                ekranToplamlar.CariIndirimTutari += urunSatiri.Tutar * -1
+                satirIndirimi += urunSatiri.Tutar * -1
                 Continue For
             End If
             If urunSatiri.Tutar = 0 Then Continue For
@@ -747,8 +753,9 @@ Public Class ManageSybenoMobil
                                   })
         Next
         ' Checked after the loop so that the negative rows collected above are included.
-        If ekranToplamlar.CariIndirimTutari > 0 Then
-            bill.Detail.Discounts.Add(New Discount With {.ItemIndex = 65535, .Type = "0", .Value = Conv.Clng_(ekranToplamlar.CariIndirimTutari * 100, 0)})
+        Dim indirimToplami As Decimal = ekranToplamlar.CariIndirimTutari + satirIndirimi
+        If indirimToplami > 0 Then
+            bill.Detail.Discounts.Add(New Discount With {.ItemIndex = 65535, .Type = "0", .Value = Conv.Clng_(indirimToplami * 100, 0)})
         End If
         If _token.ExEmpty Then
             Dim l = Await _login()
@@ -758,7 +765,7 @@ Public Class ManageSybenoMobil
         End If
         Dim a1 As Boolean = Await _postApi($"/adisyon", bill)
         If a1 Then
-            DblLocal.SaveRow("UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = " & MobilFisNo & " WHERE ID = " & fisId, True)
+            DblLocal.SaveRow("UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = " & bill.BillNr & " WHERE ID = " & fisId, True)
         Else
             Msg.ShowMessage(Mesajci.MesajTuru.DIGER, "Adisyon kasaya gönderilemedi")
         End If
