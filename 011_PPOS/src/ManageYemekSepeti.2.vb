@@ -156,7 +156,7 @@ Public Class ManageYemekSepeti
     Public Async Function Red(siparisId As String, cancelBody As CancelDto, messsageId As String) As Task(Of Boolean) Implements IEntegrasyon.Red
         ' The reason is the cancel entry's name. Iptal sends the same reject call without a
         ' reason.
-        Dim url As String = EntInfo.Path & "reject/" & EntInfo.RestoranId & "?ids=" & siparisId & "&reason=" & cancelBody.Ad
+        Dim url As String = EntInfo.Path & "reject/" & EntInfo.RestoranId & "?ids=" & siparisId & "&reason=" & Uri.EscapeDataString(If(cancelBody.Ad, ""))
         Return Await _setApi(url)
     End Function
 

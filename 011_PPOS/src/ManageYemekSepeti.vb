@@ -305,7 +305,7 @@ Public Class ManageYemekSepeti
     ''' Rejects the order, passing the cancel reason's name as the reason parameter.
     ''' </summary>
     Public Async Function Red(siparisId As String, cancelBody As CancelDto, messsageId As String) As Task(Of Boolean) Implements IEntegrasyon.Red
-        Dim apiEndpoint = EntInfo.Path & "reject/" & Me.EntInfo.RestoranId & "?ids=" & siparisId & "&reason=" & cancelBody.Ad
+        Dim apiEndpoint = EntInfo.Path & "reject/" & Me.EntInfo.RestoranId & "?ids=" & siparisId & "&reason=" & Uri.EscapeDataString(If(cancelBody.Ad, ""))
         Return Await _setApi(apiEndpoint)
     End Function
 
