@@ -211,11 +211,11 @@ Public Class MapperPosSatirToCashRegister
                         Throw New Exception($"Kdv'si % {Sabitler.YemekCekiKdvOrani} Dışındakı ürünler için Yemek çeki ile tahsilat yapılamaz.")
                     Else
                         Dim yemekCekiInfo = Sabitler.YemekCekiInfo(Pos_ekrani.Toplamlar.Ozet.YemekCeki.Id)
-                        ' The voucher pays the whole Total, not its own Tutar. It is sent as
+                        ' The voucher pays its own Tutar. It is sent as
                         ' YemekCeki when its info says Yuklumu, and as Ticket otherwise.
                         receiptModel.Payments.Add(New CashRegister.PaymentItem With {
                                                   .PaymentType = If(yemekCekiInfo.Yuklumu, CashRegister.PaymentType.YemekCeki, CashRegister.PaymentType.Ticket),
-                                                  .Amount = receiptModel.Total,
+                                                  .Amount = yemekCekiTotal,
                                                   .ReferansId = Pos_ekrani.Toplamlar.Ozet.YemekCeki.Id,
                                                   .ReferansName = Pos_ekrani.Toplamlar.Ozet.YemekCeki.Ad,
                                                    .BankId = yemekCekiInfo.Aq,

@@ -283,15 +283,15 @@ Public Class MapperPosSatirToCashRegister
             Else
                 ' Mixed VAT only shows an error message for 3000 ms here, and DoEvents lets it
                 ' paint. Mapping then goes on, where MapBelgeData throws instead. The payment
-                ' covers the whole total, as Yuklu or Yemekceki depending on Yuklumu, with BankId
-                ' from Aq.
+                ' is the voucher's own amount, as Yuklu or Yemekceki depending on Yuklumu, with
+                ' BankId from Aq.
                 Dim yemekceki As Sabitler.YemekCekiId = Sabitler.YemekCekiInfo(Pos_ekrani.Toplamlar.Ozet.YemekCeki.Id)
                 If hepsiKdvYemekCekiOrani = False Then
                     Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "Kdv'si % " & Sabitler.YemekCekiKdvOrani & " Dışındakı ürünler için Yemek çeki ile tahsilatı.", "", False, 3000, "", "", "", Mesajci.MesajKonumu.ORTADA, "", Nothing, Nothing, Nothing)
                     Application.DoEvents()
                 End If
                 receiptModel.Payments.Add(New PaymentItem With {.PaymentType = If(yemekceki.Yuklumu, PaymentType.Yuklu, PaymentType.Yemekceki),
-                                                                .Amount = receiptModel.Total,
+                                                                .Amount = yemekCekiTutar,
                                                                 .ReferansId = Pos_ekrani.Toplamlar.Ozet.YemekCeki.Id,
                                                                 .ReferansName = Pos_ekrani.Toplamlar.Ozet.YemekCeki.Ad,
                                                                 .BankId = yemekceki.Aq,
@@ -535,7 +535,7 @@ Public Class MapperPosSatirToCashRegister
             Else
                 Dim yemekceki As Sabitler.YemekCekiId = Sabitler.YemekCekiInfo(fis.Toplamlar.Ozet.YemekCeki.Id)
                 receiptModel.Payments.Add(New PaymentItem With {.PaymentType = If(yemekceki.Yuklumu, PaymentType.Yuklu, PaymentType.Yemekceki),
-                                                                .Amount = receiptModel.Total,
+                                                                .Amount = yemekCekiTutar,
                                                                 .ReferansId = fis.Toplamlar.Ozet.YemekCeki.Id,
                                                                 .ReferansName = fis.Toplamlar.Ozet.YemekCeki.Ad,
                                                                 .BankId = yemekceki.Aq,
