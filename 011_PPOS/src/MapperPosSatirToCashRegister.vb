@@ -159,7 +159,7 @@ Public Class MapperPosSatirToCashRegister
             ' prices and no item discount. Example: unit 10, quantity 2, discount 4 gives unit 8
             ' and discount 0.
             If receiptModel.ReceiptType = ReceiptType.CashReturn AndAlso discountTotal > 0 Then
-                birimFiyat = birimFiyat - (discountTotal / urun.Miktar)
+                birimFiyat = birimFiyat - (discountTotal / miktar)
                 discountTotal = 0
             End If
 
