@@ -2,6 +2,7 @@ Partial Public Class MasaSandalyeleri
     Private Sub MeLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MASA_SANDALYE.Text = Baslik
         Me.StartPosition = Windows.Forms.FormStartPosition.CenterParent
+        Me.KeyPreview = True
         SesVer("ding.wav")
         SandalyeleriListele()
     End Sub

@@ -12,6 +12,7 @@ Partial Public Class MasaSandalyeleri
     Private Sub MeLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MASA_SANDALYE.Text = Baslik
         StartPosition = FormStartPosition.CenterParent
+        KeyPreview = True
         SesVerEnt.GetInstance.SesVerDing()
         SandalyeleriListele()
     End Sub
