@@ -125,10 +125,10 @@ Public Class MasalarFrm
                 txtArama.Focus()
             End If
 
-            ' If keyboard.png is missing, FromFile throws and the Catch skips the
-            ' CloseHandleEkleCikar call below.
-            KlavyeButonuYetlerstir()
+            ' The exit handlers are attached first, so a missing keyboard.png, which makes
+            ' FromFile throw, does not leave them detached.
             Call CloseHandleEkleCikar(True)
+            KlavyeButonuYetlerstir()
         Catch ex As Exception
             GetLog(Me.GetType.Name).WriteError(ex)
         End Try
@@ -266,9 +266,10 @@ Public Class MasalarFrm
                     YenidenListele()
                 End If
             Catch ex As Exception
+                GetLog(Me.GetType.Name).WriteError(ex)
             Finally
                 ' Reset in Finally so one failed search does not block every later one. Errors in
-                ' this block are swallowed.
+                ' this block are logged.
                 _aramaBitti = True
 
             End Try
@@ -670,7 +671,8 @@ Public Class MasalarFrm
             Else
                 Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "MASA_BOS", , False, 2000, , , , Mesajci.MesajKonumu.USTTE, , Nothing)
             End If
-        Catch
+        Catch ex As Exception
+            GetLog(Me.GetType.Name).WriteError(ex)
         Finally
             ADISYON_X.BackColor = Color.Crimson
         End Try
@@ -1131,9 +1133,9 @@ Public Class MasalarFrm
         End If
     End Sub
     ''' <summary>
-    ''' Both timers are switched off while the worker runs. They come back on only through
+    ''' Both timers are switched off while the worker runs. They come back on through
     ''' MasalariYenile or BolumuYenile. When DoWork returns Nothing, Completed is skipped and
-    ''' nothing here turns them back on.
+    ''' the completed handler turns them back on unless a cancel is pending.
     ''' </summary>
     Private Sub YenidenListele()
         If Not WB.IsBusy Then
@@ -1177,6 +1179,8 @@ Public Class MasalarFrm
                 GetLog(Me.GetType.Name).WriteError(ex)
             End Try
 
+        ElseIf Not WB.CancellationPending Then
+            SetTimerStatus(True)
         End If
     End Sub
     Private Sub Completed(p As DoluMasalar)
@@ -1185,9 +1189,9 @@ Public Class MasalarFrm
 
         ' Index 0 refreshes every section and the open-tables slots. A higher index refreshes only
         ' that one section. With no selected tab (-1), neither branch runs.
-        If masalarTabControl.SelectedTabPageIndex = 0 Then
+        If p.TabpageIndex = 0 Then
             MasalariYenile(p)
-        ElseIf masalarTabControl.SelectedTabPageIndex > 0 Then
+        ElseIf p.TabpageIndex > 0 Then
             BolumuYenile(p)
         End If
 
@@ -1287,8 +1291,9 @@ Public Class MasalarFrm
     Private Sub MASALARTAB_SelectedIndexChanged(sender As Object, e As EventArgs) Handles _
             masalarTabControl.SelectedPageChanged
 
-        ' If the worker is busy, no new refresh starts for the newly selected tab.
-        If Not WB.IsBusy Then
+        ' If the worker is busy, or edits are not saved yet, no new refresh starts for the newly
+        ' selected tab.
+        If Not WB.IsBusy AndAlso _kayitYapildi Then
 
             YenidenListele()
 
@@ -1438,6 +1443,9 @@ Public Class MasalarFrm
 
     End Sub
     Private Sub KlavyeButonuYetlerstir()
+        For Each c As Control In txtArama.Controls
+            If TypeOf c Is Button Then Exit Sub
+        Next
         Dim keyButton As Button = New Button() With {.Height = 28, .Width = 40, .Image = System.Drawing.Image.FromFile(Application.StartupPath & "\resim\keyboard.png"), .ImageAlign = ContentAlignment.MiddleCenter, .Tag = 0}
         keyButton.Location = New Point(txtArama.Width - 42, 1)
         keyButton.Margin = New Padding(1, 1, 1, 2)

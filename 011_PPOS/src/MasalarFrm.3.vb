@@ -187,10 +187,11 @@ Partial Public Class MasalarFrm
 
             End If
 
-            KlavyeButonuYetlerstir()
             ' The exit click and the Escape key are attached only after loading, so neither can
-            ' close the form mid-build.
+            ' close the form mid-build, and before the keyboard button, whose missing picture
+            ' makes FromFile throw.
             CloseHandleEkleCikar(True)
+            KlavyeButonuYetlerstir()
 
         Catch ex As Exception
 
@@ -1829,7 +1830,7 @@ Partial Public Class MasalarFrm
 #Region "MASALAR TAB SELECTED INDEX CHANGED"
     Private Sub MASALARTAB_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles masalarTabControl.SelectedPageChanged
 
-        If Not WB.IsBusy Then YenidenListele()
+        If Not WB.IsBusy AndAlso _kayitYapildi Then YenidenListele()
 
         BolumResminiDegis()
 
@@ -1994,6 +1995,9 @@ Partial Public Class MasalarFrm
     ''' is missing.
     ''' </summary>
     Private Sub KlavyeButonuYetlerstir()
+        For Each c As Control In txtArama.Controls
+            If TypeOf c Is Button Then Exit Sub
+        Next
         Dim txt As New Button With {.Height = 28, .Width = 40, .Image = Image.FromFile(Application.StartupPath + "\resim\keyboard.png"), .ImageAlign = ContentAlignment.MiddleCenter, .Tag = 0}
         txt.Location = New Point((txtArama.Width - 40), 1)
         txt.Margin = New Padding(1, 1, 1, 2)
