@@ -451,7 +451,7 @@ Partial Public Class MasalarFrm
 
                             End If
 
-                            If Not IsDBNull(dataTable.Rows(0).Item("TARIH")) Then
+                            If Not IsDBNull(rowDonen(0).Item("TARIH")) Then
 
                                 ' Minutes since the order opened and since the last item went out.
                                 ' Saat shows both, e.g. 95 and 10 give SaatToDakika(95) & "/" &
@@ -582,7 +582,7 @@ Partial Public Class MasalarFrm
 
                     End If
 
-                    If Not IsDBNull(dtm.Rows(0).Item("TARIH")) Then
+                    If Not IsDBNull(rliste(0).Item("TARIH")) Then
                         Dim yazilmasiGerekenSaat As Long = DateDiff(DateInterval.Minute, CDate(rliste(0).Item("TARIH").ToString), Date.Now)
                         Dim sonSaat As Long = DateDiff(DateInterval.Minute, CDate(rliste(0).Item("SON_TARIH").ToString), Date.Now)
                         masaBtn.SonUrunGidis = sonSaat
@@ -794,6 +794,7 @@ Partial Public Class MasalarFrm
                     WB.CancelAsync()
 
                     While WB.IsBusy
+                        Application.DoEvents()
                     End While
 
                     Me.Close()
@@ -933,6 +934,8 @@ Partial Public Class MasalarFrm
             End If
 
         Catch ex As Exception
+
+            Sabitler.GetLog.Item(GetType(MasalarFrm).ToString).WriteError(ex)
 
         Finally
 
@@ -1080,6 +1083,8 @@ Partial Public Class MasalarFrm
             End If
 
         Catch ex As Exception
+
+            Sabitler.GetLog.Item(GetType(MasalarFrm).ToString).WriteError(ex)
 
         End Try
 
@@ -1335,8 +1340,8 @@ Partial Public Class MasalarFrm
                     y2 = -1
 
                     sayac = 0
-                    bBolum.Width = bolumH_
-                    bBolum.Height = bolumW_
+                    bBolum.Width = bolumW_
+                    bBolum.Height = bolumH_
                     BolumW = bBolum.Width \ x
                     If otomatikDuzenlemeYapArac Then
                         bolumH = bBolum.Height \ y
@@ -1547,8 +1552,8 @@ Partial Public Class MasalarFrm
                     e.Cancel = True
                 End If
             Catch ex As Exception
-                MsgBox(ex.ToString)
                 Sabitler.GetLog.Item(GetType(MasalarFrm).ToString).WriteError(ex)
+                Me.BeginInvoke(New MethodInvoker(Sub() MsgBox(ex.ToString)))
             End Try
         Else
 
@@ -1628,6 +1633,10 @@ Partial Public Class MasalarFrm
 
                 End Try
             End Try
+
+        ElseIf Not WB.CancellationPending Then
+
+            TimerEnable(True)
 
         End If
 
@@ -1783,6 +1792,7 @@ Partial Public Class MasalarFrm
         WB.CancelAsync()
 
         While WB.IsBusy
+            Application.DoEvents()
         End While
 
         Me.Close()
@@ -1813,6 +1823,7 @@ Partial Public Class MasalarFrm
         WB.CancelAsync()
 
         While WB.IsBusy
+            Application.DoEvents()
         End While
 
         ' Acts only from the sales screen and returns a table with ID 0 whose Adi is "BOSALT".
