@@ -1140,11 +1140,12 @@ Public Class MasalarFrm
     Private Sub YenidenListele()
         If Not WB.IsBusy Then
             SetTimerStatus(False)
-            WB.RunWorkerAsync(New DoluMasalar)
+            WB.RunWorkerAsync(New DoluMasalar With {.TabpageIndex = masalarTabControl.SelectedTabPageIndex})
         End If
     End Sub
     Public Sub Listele(Optional p As DoluMasalar = Nothing)
         If IsNothing(p) Then p = New DoluMasalar
+        p.TabpageIndex = masalarTabControl.SelectedTabPageIndex
         Call Work(p)
         Call Completed(p)
     End Sub
@@ -1164,9 +1165,9 @@ Public Class MasalarFrm
         End If
     End Sub
     Private Sub Work(p As DoluMasalar)
-        ' The selected tab index is stored in p when the query starts, so Completed refreshes that
-        ' tab even if the user switches tabs meanwhile. Index 0 is ACIKMASALAR.
-        p.TabpageIndex = masalarTabControl.SelectedTabPageIndex
+        ' The callers store the selected tab index in p on the UI thread before the query starts,
+        ' so Completed refreshes that tab even if the user switches tabs meanwhile. Index 0 is
+        ' ACIKMASALAR.
         DblLocal.GetDoluMasalar(p)
     End Sub
     Private Sub WB_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _

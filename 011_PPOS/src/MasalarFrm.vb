@@ -184,11 +184,11 @@ Partial Public Class MasalarFrm
 
             ' The focus goes to the search box only when the occupied-tables tab is selected.
             If masalarTabControl.SelectedTabPageIndex = 0 Then txtArama.Focus()
-            Me.KlavyeButonuYetlerstir()
 
             ' CIKIS.Click and the Escape/Enter key handling become active only after loading has
-            ' finished.
+            ' finished, and before the keyboard button, whose missing picture makes FromFile throw.
             CloseHandleEkleCikar(True)
+            Me.KlavyeButonuYetlerstir()
         Catch ex As Exception
             GetLog(Me.GetType.Name).WriteError(ex)
         End Try
@@ -798,6 +798,7 @@ Partial Public Class MasalarFrm
                 Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "MASA_BOS")
             End If
         Catch ex As Exception
+            GetLog(Me.GetType.Name).WriteError(ex)
         Finally
             ADISYON_X.BackColor = Color.Crimson
         End Try
@@ -974,7 +975,7 @@ Partial Public Class MasalarFrm
                 Call Otomatikdiz()
             End If
         Catch ex As Exception
-
+            GetLog(Me.GetType.Name).WriteError(ex)
         End Try
     End Sub
 
@@ -1347,7 +1348,9 @@ Partial Public Class MasalarFrm
         If WB.IsBusy Then Return
 
         MasaControl.Enabled = False
-        WB.RunWorkerAsync(New DoluMasalar)
+        Dim p As New DoluMasalar
+        p.TabpageIndex = masalarTabControl.SelectedTabPageIndex
+        WB.RunWorkerAsync(p)
     End Sub
 
     ''' <summary>
@@ -1356,6 +1359,7 @@ Partial Public Class MasalarFrm
     ''' </summary>
     Public Sub Listele(Optional p As DoluMasalar = Nothing)
         If IsNothing(p) Then p = New DoluMasalar()
+        p.TabpageIndex = masalarTabControl.SelectedTabPageIndex
         Work(p)
         Completed(p)
     End Sub
@@ -1380,12 +1384,11 @@ Partial Public Class MasalarFrm
     End Sub
 
     ''' <summary>
-    ''' The selected tab index is recorded in p so that BolumuYenile later updates the page the data
-    ''' was fetched for. GetDoluMasalar fills p's occupied tables, reservations, guest count and
-    ''' total.
+    ''' The caller records the selected tab index in p on the UI thread, so that BolumuYenile later
+    ''' updates the page the data was fetched for. GetDoluMasalar fills p's occupied tables,
+    ''' reservations, guest count and total.
     ''' </summary>
     Private Sub Work(p As DoluMasalar)
-        p.TabpageIndex = masalarTabControl.SelectedTabPageIndex
         DblLocal.GetDoluMasalar(p)
     End Sub
 
@@ -1423,9 +1426,9 @@ Partial Public Class MasalarFrm
     Private Sub Completed(p As DoluMasalar)
         KISI.Text = "<size=16>" & Dil.Cevir("KISI") & "</size></br><size=8>" & Dil.Cevir("TOPLAM") & ":</size><size=11>" & MasalarToplamKisiSayisi & "</br><size=8>" & Dil.Cevir("DOLU") & ":</size><size=11>" & p.KisiSayisi & "</size>"
         MASA.Text = "<size=16>" & Dil.Cevir("MASA") & "</size></br><size=8>" & Dil.Cevir("TOPLAM") & ":</size><size=11>" & MasalarToplamMasaSayisi & "</br><size=8>" & Dil.Cevir("DOLU") & ":</size><size=11>" & p.Liste.Count & "</size>"
-        If masalarTabControl.SelectedTabPageIndex = 0 Then
+        If p.TabpageIndex = 0 Then
             MasalariYenile(p)
-        ElseIf masalarTabControl.SelectedTabPageIndex > 0 Then
+        ElseIf p.TabpageIndex > 0 Then
             BolumuYenile(p)
         End If
         If Yetki.MasadaTutarGozuksun AndAlso TUTARR.Visible Then
@@ -1556,12 +1559,15 @@ Partial Public Class MasalarFrm
     Private _acikMasalarListesi As List(Of AcikMasaBilgi)
 
     ''' <summary>
-    ''' Switching tabs starts a listing for the newly selected page unless one is running, and then
-    ''' updates the tab icons and the search box.
+    ''' Switching tabs starts a listing for the newly selected page, or marks one to follow when a
+    ''' listing is running, unless edits are not saved yet, and then updates the tab icons and the
+    ''' search box.
     ''' </summary>
     Private Sub MASALARTAB_SelectedIndexChanged(sender As Object, e As TabPageChangedEventArgs) Handles masalarTabControl.SelectedPageChanged
-        If Not WB.IsBusy Then
+        If _kayitYapildi AndAlso Not WB.IsBusy Then
             YenidenListele()
+        ElseIf _kayitYapildi Then
+            _yenidenListeleBekliyor = True
         End If
         BolumResminiDegis()
     End Sub
@@ -1747,11 +1753,15 @@ Partial Public Class MasalarFrm
         End If
     End Sub
 
+    Private _klavyeButonuEklendi As Boolean = False
+
     ''' <summary>
     ''' Places a keyboard button inside the right edge of the search box, 42 pixels from its end.
     ''' The picture is loaded from the resim folder under the startup path.
     ''' </summary>
     Private Sub KlavyeButonuYetlerstir()
+        If _klavyeButonuEklendi Then Return
+        _klavyeButonuEklendi = True
         Dim masalarKlavyeButton As New Button With {.Height = 28, .Width = 40, .Image = Image.FromFile(Application.StartupPath & "\resim\keyboard.png"), .ImageAlign = Drawing.ContentAlignment.MiddleCenter, .Tag = 0}
         With masalarKlavyeButton
             .Location = New System.Drawing.Point(txtArama.Width - 42, 1)
