@@ -238,7 +238,7 @@ Public Class Mesajci
         ElseIf _konum = MesajKonumu.Ortada Then
             e.Location = New Point((Screen.PrimaryScreen.Bounds.Width - 100) \ 2, (Screen.PrimaryScreen.Bounds.Height - 100) \ 2)
         Else
-            e.Location = New Point((Screen.PrimaryScreen.Bounds.Height - 100), (Screen.PrimaryScreen.Bounds.Width - 100) \ 2)
+            e.Location = New Point((Screen.PrimaryScreen.Bounds.Width - 100) \ 2, (Screen.PrimaryScreen.Bounds.Height - 100))
         End If
         Application.DoEvents()
     End Sub
