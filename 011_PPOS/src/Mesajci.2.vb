@@ -177,7 +177,7 @@ Public Class Mesajci
             ' mesajEki is translated first and then used as the format string. Format arguments
             ' count only in order: with sFormat0 set, sFormat1 empty and sFormat2 set, only {0} is
             ' filled. A {1} or {2} left in the text then throws a FormatException, and the outer
-            ' Catch drops the whole alert.
+            ' Catch logs it and drops the whole alert.
             If mesajEki <> "" Then
                 mesajEki = Sabitler.Dil.Cevir(mesajEki, True)
                 If sFormat0 = "" Then
@@ -220,7 +220,7 @@ Public Class Mesajci
             Sabitler.GetLog(GetType(Mesajci).ToString).WriteLog(Sabitler.HtmlToPlainText(sBaslik & " -  " & sAdd & " - " & mesajEki & " - " & ekMesaj))
 
         Catch ex As Exception
-
+            Sabitler.GetLog(GetType(Mesajci).ToString).WriteLog(ex.ToString)
         End Try
     End Sub
     Private Sub MesajaDokundu(ByVal sender As Object, ByVal e As DevExpress.XtraBars.Alerter.AlertClickEventArgs)

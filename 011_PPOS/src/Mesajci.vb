@@ -199,6 +199,7 @@ Public Class Mesajci
             ' The log gets the same text as the pop-up, with HTML stripped.
             Sabitler.GetLog(GetType(Mesajci).ToString()).WriteLog(Sabitler.HtmlToPlainText(baslik & " -  " & mesaj & " - " & mesajEki & " - " & ekMesaj, True))
         Catch ex As Exception
+            Sabitler.GetLog(GetType(Mesajci).ToString()).WriteLog(ex.ToString())
         End Try
     End Sub
 
@@ -238,7 +239,7 @@ Public Class Mesajci
             ' Keeps a 40 px margin from the top and right edges, using the real form width.
             e.Location = New Point(Screen.PrimaryScreen.Bounds.Width - e.AlertForm.Width - 40, 40)
         Else
-            e.Location = New Point(Screen.PrimaryScreen.Bounds.Height - 100, (Screen.PrimaryScreen.Bounds.Width - 100) \ 2)
+            e.Location = New Point((Screen.PrimaryScreen.Bounds.Width - 100) \ 2, Screen.PrimaryScreen.Bounds.Height - 100)
         End If
         Application.DoEvents()
     End Sub
