@@ -206,7 +206,7 @@ Public Class MigrosExecute
 
     Public Async Function GetProductsAsync() As Task(Of MigrosYemek.ResponseMenuProuct)
         Dim storeMenures As MigrosYemek.ResponseStoreMenu = Await ExecuteStoreMenusByStoreIdsAsync()
-        If Not IsNothing(storeMenures) AndAlso storeMenures.success = True Then
+        If Not IsNothing(storeMenures) AndAlso storeMenures.success = True AndAlso storeMenures.data.ExNotEmptyList Then
             Dim menuid As Long = storeMenures.data.Item(0).menuId
             Return Await ExecuteAsync(Of MigrosYemek.ResponseMenuProuct)("/Menu/GetMenuItems", GetMenusProductJson(menuid))
         End If

@@ -264,7 +264,7 @@ Public Class MigrosExecute
     Public Async Function GetProductsAsync() As Task(Of ResponseMenuProuct)
 
         Dim menuStore = Await ExecuteStoreMenusByStoreIdsAsync()
-        If Not IsNothing(menuStore) AndAlso menuStore.success Then
+        If Not IsNothing(menuStore) AndAlso menuStore.success AndAlso menuStore.data.ExNotEmptyList Then
             Dim menuid = menuStore.data(0).menuId
             Dim products = Await ExecuteAsync(Of ResponseMenuProuct)("/Menu/GetMenuItems",
                                                                   GetMenusProductJson(menuid))
