@@ -114,6 +114,7 @@ Public Class MyButton : Inherits Button
 
     Dim _controlSize As Size = New Size
     Dim hesaplananYaziRenci As Color
+    Dim _resimsizYazi As String
 
     Protected Overrides Sub OnSizeChanged(e As System.EventArgs)
         MyBase.OnSizeChanged(e)
@@ -131,12 +132,17 @@ Public Class MyButton : Inherits Button
                 Dim _altSinir As Double = _resimVarsaIsim.Height * 1.5
                 Dim buyukButon As Boolean = Me.Size.Height > _altSinir
                 If buyukButon AndAlso Not IsNothing(Resim) Then
-                    Me.Image = GetThumbnailImage(Image.FromFile(Resim), Me.Size, ustteMi)
+                    Dim _eskiResim As Image = Me.Image
+                    Using _dosyaResim As Image = Image.FromFile(Resim)
+                        Me.Image = GetThumbnailImage(New Bitmap(_dosyaResim), Me.Size, ustteMi)
+                    End Using
+                    If Not IsNothing(_eskiResim) Then _eskiResim.Dispose()
                     If ustteMi Then
                         Me.ImageAlign = ContentAlignment.TopCenter
                     End If
                     ' With a picture shown, the name is carried by the strip, so the button
                     ' text is cleared.
+                    If Not Me.Text.IsEmpty Then _resimsizYazi = Me.Text
                     Me.Text = ""
                     Exit Sub
                 ElseIf Me.Controls.Count > 0 Then
@@ -145,6 +151,10 @@ Public Class MyButton : Inherits Button
                     ' and the button falls back to its color and sized text.
                     Me.Controls.RemoveAt(0)
                     Me.BackColor = BckColor
+                    Dim _eskiResim As Image = Me.Image
+                    Me.Image = Nothing
+                    If Not IsNothing(_eskiResim) Then _eskiResim.Dispose()
+                    If Me.Text.IsEmpty AndAlso Not IsNothing(_resimsizYazi) Then Me.Text = _resimsizYazi
                     SizeLabelFont()
                     Exit Sub
                 End If
@@ -180,16 +190,25 @@ Public Class MyButton : Inherits Button
                 Dim _altSinir As Double = _resimVarsaIsim.Height * 1.5
                 Dim buyukButon As Boolean = Me.Size.Height > _altSinir
                 If buyukButon AndAlso Not IsNothing(Resim) Then
-                    Me.Image = GetThumbnailImage(Image.FromFile(Resim), Me.Size, ustteMi)
+                    Dim _eskiResim As Image = Me.Image
+                    Using _dosyaResim As Image = Image.FromFile(Resim)
+                        Me.Image = GetThumbnailImage(New Bitmap(_dosyaResim), Me.Size, ustteMi)
+                    End Using
+                    If Not IsNothing(_eskiResim) Then _eskiResim.Dispose()
                     If ustteMi Then
                         Me.ImageAlign = ContentAlignment.TopCenter
                     End If
+                    If Not Me.Text.IsEmpty Then _resimsizYazi = Me.Text
                     Me.Text = ""
                     Exit Sub
                 ElseIf Me.Controls.Count > 0 Then
                     _controlSize = Me.Size
                     Me.Controls.RemoveAt(0)
                     Me.BackColor = BckColor
+                    Dim _eskiResim As Image = Me.Image
+                    Me.Image = Nothing
+                    If Not IsNothing(_eskiResim) Then _eskiResim.Dispose()
+                    If Me.Text.IsEmpty AndAlso Not IsNothing(_resimsizYazi) Then Me.Text = _resimsizYazi
                     SizeLabelFont()
                     Exit Sub
                 End If
@@ -244,8 +263,10 @@ Public Class MyButton : Inherits Button
             _graphics.CompositingQuality = CompositingQuality.HighQuality
             _graphics.InterpolationMode = InterpolationMode.High
             _graphics.DrawImage(originalImage, New Rectangle(0, 0, _thumbnail.Width, _thumbnail.Height), 0, 0, originalImage.Width, originalImage.Height, GraphicsUnit.Pixel)
+            _graphics.Dispose()
 
             'orjinal resmin rame serbest bırak
+            originalImage.Dispose()
             originalImage = Nothing
             If _thumbnail.Height >= butonSize.Height - 40 Then
                 isTop = True
@@ -296,6 +317,7 @@ Public Class MyButton : Inherits Button
 
 #Region "DecreaseMemoryUsage"
     Private Sub MyButton_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        If Not IsNothing(Me.Image) Then Me.Image.Dispose()
         Me.Image = Nothing
     End Sub
 #End Region
