@@ -47,13 +47,13 @@ Public Class MyGrupButton
             ' is split at "-" and "+".
             Dim textformat As String = Sabitler.TemizleGetsize(Text).Replace(" ", vbCrLf)
             Using g As Graphics = CreateGraphics()
-                ' The first size from 10 to 12 whose measured text reaches the button's width or
-                ' height is kept. If none does, 12 is used.
+                ' The size just below the first size from 10 to 12 whose measured text reaches the
+                ' button's width or height is kept, never below 10. If none does, 12 is used.
                 For fontsize As Integer = 10 To 12
                     Using f As New Font(Font.FontFamily, fontsize, FontStyle.Bold)
                         Dim newSize As SizeF = g.MeasureString(textformat, f)
                         If newSize.Width >= Width OrElse newSize.Height >= Height Then
-                            Font = New Font(Font.FontFamily, fontsize, FontStyle.Bold)
+                            Font = New Font(Font.FontFamily, Math.Max(10, fontsize - 1), FontStyle.Bold)
                             Text = Text.Replace("-", vbCrLf).Replace("+", vbCrLf)
                             Return
                         End If
