@@ -68,7 +68,7 @@ Public Class MyGrupButton
         ' Also stores the current size as the baseline that OnSizeChanged compares against.
         ForeColor = YaziRengi(BackColor)
         _controlSize = Size
-        If Name = Color.Red.Name OrElse Name = Color.Crimson.Name Then
+        If BackColor.ToArgb = Color.Red.ToArgb OrElse BackColor.ToArgb = Color.Crimson.ToArgb Then
             FlatAppearance.MouseOverBackColor = Color.Black
         Else
             FlatAppearance.MouseOverBackColor = Color.Crimson

@@ -35,7 +35,7 @@ Public Class MyGrupButton
         _controlSize = Size
         ' Red and crimson buttons get a black hover colour, since a crimson hover would not show
         ' against them.
-        If Name = Color.Red.Name OrElse Name = Color.Crimson.Name Then
+        If BackColor.ToArgb = Color.Red.ToArgb OrElse BackColor.ToArgb = Color.Crimson.ToArgb Then
             FlatAppearance.MouseOverBackColor = Color.Black
         Else
             FlatAppearance.MouseOverBackColor = Color.Crimson

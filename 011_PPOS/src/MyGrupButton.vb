@@ -73,7 +73,7 @@ Public Class MyGrupButton : Inherits Button
         Me.ForeColor = Sabitler.YaziRengi(Me.BackColor)
         ' Records the current size, so a later OnSizeChanged with the same size skips refitting.
         _controlSize = Me.Size
-        If Me.Name = Color.Red.Name OrElse Me.Name = Color.Crimson.Name Then
+        If Me.BackColor.ToArgb = Color.Red.ToArgb OrElse Me.BackColor.ToArgb = Color.Crimson.ToArgb Then
             Me.FlatAppearance.MouseOverBackColor = Color.Black
         Else
             Me.FlatAppearance.MouseOverBackColor = Color.Crimson
