@@ -8,9 +8,10 @@ Public Class MyNumericLabelControl
     Private Shared defaultMinFont As Font
     Private Shared defaultFont As Font
     Private oldTextLength As Integer = 0
+    Private measuredFont As Font
 
     Public Sub New()
-        defaultFont = New Font("Segoe UI Semibold", 40, FontStyle.Bold)
+        If defaultFont Is Nothing Then defaultFont = New Font("Segoe UI Semibold", 40, FontStyle.Bold)
     End Sub
 
     Public Property NumericValue As Decimal
@@ -65,7 +66,10 @@ Public Class MyNumericLabelControl
                     Using newFont As New Font("Segoe UI Semibold", I, FontStyle.Bold)
                         Dim size As SizeF = g.MeasureString(Text, newFont)
                         If size.Width <= Width AndAlso size.Height <= Height Then
-                            Font = New Font("Segoe UI Semibold", I + 2, FontStyle.Bold)
+                            Dim fittedFont As New Font("Segoe UI Semibold", I, FontStyle.Bold)
+                            Font = fittedFont
+                            If measuredFont IsNot Nothing Then measuredFont.Dispose()
+                            measuredFont = fittedFont
                             Exit Sub
                         End If
                     End Using
