@@ -22,13 +22,14 @@ Public Class StateProductPrice
         Dim tbl = DblLocal.GetDataTable("POS_DEGISEN_FIYATLAR", ht)
         _oldChangeDate = loadTime
         If tbl.NotNothing Then
+            Dim seen As New HashSet(Of String)
             For Each row As DataRow In tbl.Value.Rows
                 Dim barkod = row("BARKOD").ToString.Trim
                 Dim fiyat = Conv.CDec_(row("FIYAT"))
                 If fiyat > 0 AndAlso barkod.ExNotEmpty Then
-                    ' A barcode that is already waiting keeps its first price. Later rows for it
-                    ' are ignored until GetPrice takes it out.
-                    If _list.ContainsKey(barkod) = False Then _list.Add(barkod, fiyat)
+                    ' Within one load the first row for a barcode wins. A later load replaces a
+                    ' price that is still waiting until GetPrice takes it out.
+                    If seen.Add(barkod) Then _list(barkod) = fiyat
                 End If
             Next
             ' Raised on the thread-pool thread that runs this method, and only while at least one
@@ -128,12 +129,22 @@ Public Class MyUrunButon
         End If
     End Sub
     Private Sub StateProductPrice_ChangePrice()
+        If InvokeRequired Then
+            BeginInvoke(New MethodInvoker(AddressOf StateProductPrice_ChangePrice))
+            Return
+        End If
         Dim price = SateProductPrice.GetPrice(Barkod)
         ' -1 means no price is waiting for this barcode. An unchanged price causes no redraw.
         If price >= 0 AndAlso price <> _urun.Fiyat Then
             _urun.Fiyat = price
             Ekran()
         End If
+    End Sub
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing AndAlso SateProductPrice IsNot Nothing Then
+            RemoveHandler SateProductPrice.PriceChanged, AddressOf StateProductPrice_ChangePrice
+        End If
+        MyBase.Dispose(disposing)
     End Sub
     Public Property Satilamaz As Boolean
         Get
@@ -177,6 +188,11 @@ Public Class MyUrunButon
         If _urun.ResimPostaGozukurmu AndAlso File.Exists(_urun.GetResim) Then
             BackColor = Color.White
             Text = ""
+            If _resimVarsaIsim IsNot Nothing Then
+                Dim eskiFont = _resimVarsaIsim.Font
+                _resimVarsaIsim.Dispose()
+                eskiFont.Dispose()
+            End If
             _resimVarsaIsim = New MyResimliButonYazi With {
                 .FlatStyle = FlatStyle.Flat,
                 .Font = New Font("Segoe UI Semibold", 9, FontStyle.Bold),
@@ -260,7 +276,14 @@ Public Class MyUrunButon
                 If Height > 60 AndAlso File.Exists(_urun.GetResim) Then
                     _controlSize = Size
                     If Not IsNothing(_urun.GetResim) Then
-                        Image = GetThumbnailImage(Image.FromFile(_urun.GetResim), Size, isTop)
+                        Dim eskiResim = Image
+                        Using dosyaResim = Image.FromFile(_urun.GetResim)
+                            Dim kaynak As Image = dosyaResim
+                            Dim yeniResim = GetThumbnailImage(kaynak, Size, isTop)
+                            If yeniResim Is dosyaResim Then yeniResim = New Bitmap(dosyaResim)
+                            Image = yeniResim
+                        End Using
+                        If eskiResim IsNot Nothing Then eskiResim.Dispose()
                         If isTop Then ImageAlign = ContentAlignment.TopCenter
                         Text = ""
                     Else
