@@ -39,7 +39,7 @@ Public Class NorsatiaPaketSync
                 Dim json As String = JsonConvert.SerializeObject(New JsonPaketKotrol() With {.QrCode = Sabitler.NorsatiaPaketKod})
                 Dim content = New StringContent(json, Encoding.UTF8, "application/json")
 
-                Dim httpClient = New HttpClient With {.Timeout = TimeSpan.FromSeconds(10)}
+                Using httpClient As New HttpClient With {.Timeout = TimeSpan.FromSeconds(10)}
                 httpClient.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
 
                 ' .Result blocks the calling thread until the reply arrives or the 10-second
@@ -51,6 +51,7 @@ Public Class NorsatiaPaketSync
                     Return JsonConvert.DeserializeObject(Of NorsatiaPaketInfo)(Result.Content.ReadAsStringAsync.Result)
                 End If
                 httpClient.CancelPendingRequests()
+                End Using
             End If
         Catch ex As Exception
         End Try
@@ -111,9 +112,10 @@ Public Class NorsatiaPaketSync
                 ' Every request carries Sabitler.NorsatiaPaketKod as QrCode.
                 Dim json As String = JsonConvert.SerializeObject(New JsonPaketStatus() With {.QrCode = Sabitler.NorsatiaPaketKod, .Id = Bilgiler.Id, .Status = Bilgiler.Status, .RedSebebi = Bilgiler.RedSebebi, .Paketci = Bilgiler.Paketci})
                 Dim content = New StringContent(json, Encoding.UTF8, "application/json")
-                Dim httpClient = New HttpClient With {.Timeout = TimeSpan.FromSeconds(25)}
+                Using httpClient As New HttpClient With {.Timeout = TimeSpan.FromSeconds(25)}
                 httpClient.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
-                Dim Result = httpClient.PostAsync(New Uri("https://www.paketservis.example/" & ConfigurationManager.AppSettings("emexpaket") & "/Classes/Data/set_approve_basket_status.php"), content)
+                Dim Result = httpClient.PostAsync(New Uri("https://www.paketservis.example/" & ConfigurationManager.AppSettings("emexpaket") & "/Classes/Data/set_approve_basket_status.php"), content).Result
+                End Using
 
 
             End If
@@ -141,10 +143,11 @@ Public Class NorsatiaPaketSync
             If Not IsNothing(System.Configuration.ConfigurationManager.AppSettings("emexpaket")) Then
                 Dim json As String = JsonConvert.SerializeObject(New JsonCompanyStatus() With {.QrCode = Sabitler.NorsatiaPaketKod, .Status = status})
                 Dim content = New StringContent(json, Encoding.UTF8, "application/json")
-                Dim httpClient = New HttpClient With {.Timeout = TimeSpan.FromSeconds(25)}
+                Using httpClient As New HttpClient With {.Timeout = TimeSpan.FromSeconds(25)}
                 httpClient.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
                 Dim Result = httpClient.PostAsync(New Uri("https://www.paketservis.example/" & ConfigurationManager.AppSettings("emexpaket") & "/Classes/Data/set_company_status.php"), content).Result
                 Return Result.StatusCode = System.Net.HttpStatusCode.OK
+                End Using
             End If
         Catch ex As Exception
             Return False
