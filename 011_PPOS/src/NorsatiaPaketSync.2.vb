@@ -80,7 +80,7 @@ Public Class NorsatiaPaketSync
 
     ''' <summary>
     ''' Runs the request on a BackgroundWorker, so the caller returns at once and gets no success or
-    ''' failure back. The overloads pass "" and 0 when no reason or courier is given.
+    ''' failure back; a failed post is logged. The overloads pass "" and 0 when no reason or courier is given.
     ''' </summary>
     Private Sub SentToStatus(id As Integer, status As Status, Optional redSebebi As String = "", Optional paketci As Long = 0)
         Using Worker = New BackgroundWorker
@@ -115,11 +115,13 @@ Public Class NorsatiaPaketSync
                 Using httpClient As New HttpClient With {.Timeout = TimeSpan.FromSeconds(25)}
                 httpClient.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
                 Dim Result = httpClient.PostAsync(New Uri("https://www.paketservis.example/" & ConfigurationManager.AppSettings("emexpaket") & "/Classes/Data/set_approve_basket_status.php"), content).Result
+                Result.EnsureSuccessStatusCode()
                 End Using
 
 
             End If
         Catch ex As Exception
+            Sabitler.GetLog(GetType(NorsatiaPaketSync).Name).WriteError(ex)
         End Try
     End Sub
 

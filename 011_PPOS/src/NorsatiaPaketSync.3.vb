@@ -34,7 +34,7 @@ Public Class NorsatiaPaketSync
         Try
             If Not IsNothing(ConfigurationManager.AppSettings("emexpaket")) Then
                 Dim contents As HttpContent = New StringContent(Newtonsoft.Json.JsonConvert.SerializeObject(New JsonPaketKotrol With {.QrCode = Sabitler.NorsatiaPaketKod}), Encoding.UTF8, "application/json")
-                Dim client As HttpClient = New HttpClient() With {.Timeout = TimeSpan.FromSeconds(10)}
+                Using client As HttpClient = New HttpClient() With {.Timeout = TimeSpan.FromSeconds(10)}
                 client.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
                 Dim postMessage = client.PostAsync(New Uri("http://www.erp-host.example/" + ConfigurationManager.AppSettings("emexpaket") + "/Classes/Data/get_approve_basket.php"), contents)
 
@@ -44,6 +44,7 @@ Public Class NorsatiaPaketSync
                     Case Else
                         client.CancelPendingRequests()
                 End Select
+                End Using
             End If
         Catch ex As Exception
 
@@ -72,11 +73,14 @@ Public Class NorsatiaPaketSync
             If Not IsNothing(ConfigurationManager.AppSettings("emexpaket")) Then
                 Dim sendWorker As SendWorker = CType(e.Argument, SendWorker)
                 Dim contents As HttpContent = New StringContent(Newtonsoft.Json.JsonConvert.SerializeObject(New JsonPaketStatus With {.QrCode = Sabitler.NorsatiaPaketKod, .Id = sendWorker.Id, .Status = sendWorker.Status, .RedSebebi = sendWorker.RedSebebi, .Paketci = sendWorker.Paketci}), Encoding.UTF8, "application/json")
-                Dim client As HttpClient = New HttpClient() With {.Timeout = TimeSpan.FromSeconds(25)}
+                Using client As HttpClient = New HttpClient() With {.Timeout = TimeSpan.FromSeconds(25)}
                 client.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
                 Dim postMessage = client.PostAsync(New Uri("http://www.erp-host.example/" + ConfigurationManager.AppSettings("emexpaket") + "/Classes/Data/set_approve_basket_status.php"), contents)
+                postMessage.Result.EnsureSuccessStatusCode()
+                End Using
             End If
         Catch ex As Exception
+            Sabitler.GetLog(GetType(NorsatiaPaketSync).Name).WriteError(ex)
 
         End Try
     End Sub
@@ -96,7 +100,7 @@ Public Class NorsatiaPaketSync
         Try
             If Not IsNothing(ConfigurationManager.AppSettings("emexpaket")) Then
                 Dim contents As HttpContent = New StringContent(Newtonsoft.Json.JsonConvert.SerializeObject(New JsonCompanyStatus With {.QrCode = Sabitler.NorsatiaPaketKod, .Status = status}), Encoding.UTF8, "application/json")
-                Dim client As HttpClient = New HttpClient() With {.Timeout = TimeSpan.FromSeconds(25)}
+                Using client As HttpClient = New HttpClient() With {.Timeout = TimeSpan.FromSeconds(25)}
                 client.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
                 Dim postMessage = client.PostAsync(New Uri("http://www.erp-host.example/" + ConfigurationManager.AppSettings("emexpaket") + "/Classes/Data/set_company_status.php"), contents)
 
@@ -104,6 +108,7 @@ Public Class NorsatiaPaketSync
                     Case HttpStatusCode.OK
                         Return True
                 End Select
+                End Using
             End If
             Return False
         Catch ex As Exception

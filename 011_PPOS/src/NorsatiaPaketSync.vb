@@ -82,12 +82,12 @@ Public Class NorsatiaPaketSync
                 Dim json = JsonConvert.SerializeObject(jsonData)
                 Dim httpContent As HttpContent = New StringContent(json, Text.Encoding.UTF8, "application/json")
 
-                Dim client As New HttpClient With {
+                Using client As New HttpClient With {
                     .Timeout = TimeSpan.FromSeconds(10)
                 }
                 client.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
                 ' The URL is the fixed host, then the setting value, then the endpoint path.
-                Dim response = client.PostAsync(New Uri("https://www.erp-cloud.example/" & ConfigurationManager.AppSettings("emexpaket") & "/Classes/Data/get_approve_basket.php"), httpContent).Result
+                Using response = client.PostAsync(New Uri("https://www.erp-cloud.example/" & ConfigurationManager.AppSettings("emexpaket") & "/Classes/Data/get_approve_basket.php"), httpContent).Result
                 If response.StatusCode = HttpStatusCode.OK Then
                     Dim responseJson = response.Content.ReadAsStringAsync().Result
                     ' The reply is read as a single basket object. Newtonsoft matches JSON keys to
@@ -97,6 +97,8 @@ Public Class NorsatiaPaketSync
                 Else
                     client.CancelPendingRequests()
                 End If
+                End Using
+                End Using
             End If
             Return Nothing
 
@@ -141,7 +143,7 @@ Public Class NorsatiaPaketSync
 
     ''' <summary>
     ''' Builds JsonPaketStatus from the SendWorker argument and posts it with a 25-second timeout.
-    ''' Any exception raised here is swallowed, so failures are invisible to callers.
+    ''' A failed or refused post is logged; the caller still gets no result.
     ''' </summary>
     Private Sub StatusWorker(sender As Object, e As DoWorkEventArgs)
         Try
@@ -158,12 +160,16 @@ Public Class NorsatiaPaketSync
                 Dim json = JsonConvert.SerializeObject(jsonData)
                 Dim httpContent As HttpContent = New StringContent(json, Text.Encoding.UTF8, "application/json")
 
-                Dim client As New HttpClient With {
+                Using client As New HttpClient With {
                     .Timeout = TimeSpan.FromSeconds(25)}
                 client.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
-                Dim response = client.PostAsync(New Uri("https://www.erp-cloud.example/" & ConfigurationManager.AppSettings("emexpaket") & "/Classes/Data/set_approve_basket_status.php"), httpContent)
+                Using response = client.PostAsync(New Uri("https://www.erp-cloud.example/" & ConfigurationManager.AppSettings("emexpaket") & "/Classes/Data/set_approve_basket_status.php"), httpContent).Result
+                    response.EnsureSuccessStatusCode()
+                End Using
+                End Using
             End If
         Catch ex As Exception
+            Sabitler.GetLog(GetType(NorsatiaPaketSync).Name).WriteError(ex)
         End Try
     End Sub
     Private Sub StatusWorkerWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
@@ -190,11 +196,13 @@ Public Class NorsatiaPaketSync
                 Dim json = JsonConvert.SerializeObject(jsonData)
                 Dim httpContent As HttpContent = New StringContent(json, Text.Encoding.UTF8, "application/json")
 
-                Dim client As New HttpClient With {
+                Using client As New HttpClient With {
                     .Timeout = TimeSpan.FromSeconds(25)}
                 client.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
-                Dim response = client.PostAsync(New Uri("https://www.erp-cloud.example/" & ConfigurationManager.AppSettings("emexpaket") & "/Classes/Data/set_company_status.php"), httpContent).Result
+                Using response = client.PostAsync(New Uri("https://www.erp-cloud.example/" & ConfigurationManager.AppSettings("emexpaket") & "/Classes/Data/set_company_status.php"), httpContent).Result
                 If response.StatusCode = HttpStatusCode.OK Then Return True
+                End Using
+                End Using
             End If
             Return False
         Catch ex As Exception
