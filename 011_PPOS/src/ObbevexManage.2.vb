@@ -62,12 +62,12 @@ Public Class ObbevexManage
 				If res.StatusCode = Net.HttpStatusCode.OK Then
 					Dim dto As List(Of ObbevexDto)
 					dto = JsonConvert.DeserializeObject(Of List(Of ObbevexDto))(Json)
-					If Not IsNothing(dto) AndAlso dto.Count > 0 AndAlso dto(0).UYEDURUM = "AKTİF" Then
+					If Not IsNothing(dto) AndAlso dto.Count > 0 Then
 						Dim liste As New List(Of ApiCariDto)
 						For Each cari In dto
 							If cari.UYEDURUM = "AKTİF" Then liste.Add(New ApiCariDto With {.Indirim = cari.INDIRIMORAN, .AidatBorcu = Sabitler.Yuvarla(cari.AIDATBORCU), .Adi = $"{cari.ADI} {cari.SOYAD}", .UyeNo = cari.UYENO.ToString})
 						Next
-						Return liste
+						If liste.Count > 0 Then Return liste
 					End If
 				Else
 					Utility.Log.GetInstance.Log(Of String)($"ObbevexManage : {If(Not IsNothing(Json), Json, "")}", "")

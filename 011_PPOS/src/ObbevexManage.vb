@@ -71,7 +71,7 @@ Public Class ObbevexManage : Implements IApiCari
 
     ''' <summary>
     ''' Returns Nothing when the key or query is empty, on a non-OK status, on an empty list, when
-    ''' the first record is not active, or on any exception.
+    ''' no record is active, or on any exception.
     ''' </summary>
     Public Async Function GetApiCari(value As String) As Task(Of List(Of ApiCariDto)) Implements IApiCari.GetApiCari
         If Key.ExEmpty OrElse value.ExEmpty Then Return Nothing
@@ -93,9 +93,9 @@ Public Class ObbevexManage : Implements IApiCari
                 responCont = Await response.Content.ReadAsStringAsync()
                 If response.StatusCode = HttpStatusCode.OK Then
                     Dim degerler As List(Of ObbevexDto) = Newtonsoft.Json.JsonConvert.DeserializeObject(Of List(Of ObbevexDto))(responCont)
-                    ' The first record decides the outcome: if it is not "AKTİF", the method
-                    ' returns Nothing even when later records are active.
-                    If Not IsNothing(degerler) AndAlso degerler.Count > 0 AndAlso degerler(0).UYEDURUM = "AKTİF" Then
+                    ' Every "AKTİF" record in the list is returned; the method returns Nothing
+                    ' only when no record is active.
+                    If Not IsNothing(degerler) AndAlso degerler.Count > 0 Then
                         Dim sonuc As New List(Of ApiCariDto)
                         For Each dgr As ObbevexDto In degerler
                             If dgr.UYEDURUM = "AKTİF" Then
@@ -103,7 +103,7 @@ Public Class ObbevexManage : Implements IApiCari
                                 sonuc.Add(New ApiCariDto With {.Indirim = dgr.INDIRIMORAN, .AidatBorcu = Yuvarla(dgr.AIDATBORCU), .Adi = dgr.ADI & " " & dgr.SOYAD, .UyeNo = dgr.UYENO.ToString})
                             End If
                         Next
-                        Return sonuc
+                        If sonuc.Count > 0 Then Return sonuc
                     End If
                 Else
                     Utility.Log.GetInstance.Log("ObbevexManage : " & If(Not IsNothing(responCont), responCont, ""), "")
