@@ -14,6 +14,7 @@ Public Class OlivettiPbtMain
             Return True
         End If
         Dim klink As PBTFrontOfficeProject.FPUResult = New PBTFrontOfficeProject.FPUResult
+        Dim fisAcildi As Boolean = False
         ' The screen is disabled and the splash shown for the whole device conversation. The
         ' Finally block restores both on every return path.
         Pos_ekrani.Enabled = False
@@ -97,6 +98,7 @@ Public Class OlivettiPbtMain
                     Return False
                 End If
             End If
+            fisAcildi = True
             SplashScreenManagerr.SetDescriptionSplashScreen("Ürünler yazılıyor")
 
             For Each Satir As Satir In Pos_ekrani.urunlerPanel.Controls
@@ -136,7 +138,7 @@ Public Class OlivettiPbtMain
                     ' it nets to zero. Example: 25 registered, 25 discounted.
                     If Satir.Fiyat = 0 And Satir.IkramOncesiFiyat > 0 Then
                         tutarKask = Satir.IkramOncesiFiyat
-                        issk = Satir.IkramOncesiFiyat
+                        issk = Satir.IkramOncesiFiyat * miktar
                     End If
                     klink = FPUFuctions.Instance.Registeringsale(ad, "", barkod, "", deptNumara, deptNumara, 1, tutarKask, 0, miktar)
                     If klink.ErrorCode <> 0 Then
@@ -318,8 +320,11 @@ Public Class OlivettiPbtMain
                 Return True
             End If
         Catch ex As Exception
-            ' This shows the message of the last device result, not the exception's own message.
-            Msg.Mesajiver(Mesajci.MesajTuru.Hata, klink.ErrorMessage.ToString, "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
+            ' An open receipt is cancelled on the device and the exception's own message is shown.
+            If fisAcildi Then
+                FPUFuctions.Instance.CancelFiscalReceipt()
+            End If
+            Msg.Mesajiver(Mesajci.MesajTuru.Hata, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
             Return False
         Finally
             SplashScreenManagerr.CloseSplashScreen()
@@ -360,7 +365,7 @@ Public Class OlivettiPbtMain
                                 ' 25 so the columns line up.
                                 Dim mkt As String = CDbl(sahte.Tables(0).Rows(sahteDon).Item("MIKTAR")).ToString.PadLeft(5, " "c)
                                 mkt += " " & Mid(sahte.Tables(0).Rows(sahteDon).Item("STOK").ToString, 1, 25).Trim
-                                FPUFuctions.Instance.PrintNonFiscalFreeText(mkt.Trim)
+                                FPUFuctions.Instance.PrintNonFiscalFreeText(mkt.TrimEnd)
                             Next
                             FPUFuctions.Instance.PrintNonFiscalFreeText("- - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - ")
                             If fisNo.Trim <> "" Then

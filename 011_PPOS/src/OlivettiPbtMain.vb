@@ -425,7 +425,7 @@ Public Class OlivettiPbtMain
                                     ' name is cut to 25.
                                     str = CDbl(ds.Tables(0).Rows(j).Item("MIKTAR")).ToString.PadLeft(5, " ")
                                     str = str + " " + Microsoft.VisualBasic.Mid$(ds.Tables(0).Rows(j).Item("STOK").ToString, 1, 25).Trim
-                                    PBTFrontOfficeProject.FPUFuctions.Instance.PrintNonFiscalFreeText(str.Trim)
+                                    PBTFrontOfficeProject.FPUFuctions.Instance.PrintNonFiscalFreeText(str.TrimEnd)
                                 Next
                                 PBTFrontOfficeProject.FPUFuctions.Instance.PrintNonFiscalFreeText("- - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - ")
                                 If String.IsNullOrWhiteSpace(fisNo) = False Then
