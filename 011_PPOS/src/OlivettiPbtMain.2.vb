@@ -48,6 +48,7 @@ Public Class OlivettiPbtMain
                             nkt += Toplam.Alacak
                         ElseIf Toplam.KartId < -1 Then
                             perTop = Pos_ekrani.Toplamlar.GetFisTotal
+                            nkt = 0 : krd = 0
                             Exit For
                         ElseIf Toplam.KartId <> Sabitler.PuanKartId Then
                             krd += Toplam.Alacak

@@ -54,6 +54,8 @@ Public Class OlivettiPbtMain
                             ' document type 5 and payment type 3.
                             If tahsilat.KartId < -2 AndAlso tahsilat.Muafiyet = False Then
                                 kkMiktar = Pos_ekrani.Toplamlar.GenelToplam
+                                nakit = 0
+                                kredi = 0
                                 Exit For
                             End If
 
@@ -166,7 +168,7 @@ Public Class OlivettiPbtMain
                     ' discount, so the net is zero but the item still shows.
                     If gelenSatir.Fiyat = 0 And gelenSatir.IkramOncesiFiyat > 0 Then
                         fiyat = gelenSatir.IkramOncesiFiyat
-                        iskonto = gelenSatir.IkramOncesiFiyat
+                        iskonto = gelenSatir.IkramOncesiFiyat * miktar
                     End If
 
                     _operationResult = PBTFrontOfficeProject.FPUFuctions.Instance.Registeringsale(urunAciklamaStr, "", barkod, "", departmant, departmant, 1, fiyat, 0, miktar)
@@ -372,8 +374,9 @@ Public Class OlivettiPbtMain
             End If
 
         Catch ex As Exception
-            ' This shows the message of the last register result, not the exception text.
-            Msg.Mesajiver(Mesajci.MesajTuru.HATA, _operationResult.ErrorMessage.ToString)
+            ' Any receipt left open is cancelled and the exception text is shown.
+            PBTFrontOfficeProject.FPUFuctions.Instance.CancelFiscalReceipt()
+            Msg.Mesajiver(Mesajci.MesajTuru.HATA, ex.Message)
             Return False
         Finally
             Call WaitingMessage.BekleyiciMessageClose()
