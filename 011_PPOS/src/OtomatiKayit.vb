@@ -111,15 +111,19 @@ Public Class OtomatiKayit
             If _order.TahsilatTuru.ExNotEmpty Then Call New Notlar().NewSave(_id, _order.TahsilatTuru, Notlar.Tip.TAHSILAT)
             If _order.DeliveryType.ExNotEmpty Then Call New Notlar().NewSave(_id, _order.DeliveryType, Notlar.Tip.BELGE_NOTU)
             ManageEntegrasyon.GetInstance.Kabul(_iEntagrasyon.EntInfo.Id, _order.Id, kabulDakikasi, _order.Teslimat.ExNotEmpty, _order.Kod)
-            Using ykd As New YenidenHesapla(_id)
-                Dim snot = Notlar.GetNots(_id).Replace("'", "")
-                If snot.ExNotEmpty Then DblLocal.SaveRow("UPDATE POS_GECICI SET NOTU='" & snot & "' WHERE ID=" & _id, True)
-                If yaz Then
-                    PrintFastReport.MutfagaYaz(_id, False, 0)
-                    PrintFastReport.AdisyonYaz(_id, 0, False, True, False, Kullanici, 0)
-                    PrintFastReport.MobilPosaGonder(ykd)
-                End If
-            End Using
+            Try
+                Using ykd As New YenidenHesapla(_id)
+                    Dim snot = Notlar.GetNots(_id).Replace("'", "")
+                    If snot.ExNotEmpty Then DblLocal.SaveRow("UPDATE POS_GECICI SET NOTU='" & snot & "' WHERE ID=" & _id, True)
+                    If yaz Then
+                        PrintFastReport.MutfagaYaz(_id, False, 0)
+                        PrintFastReport.AdisyonYaz(_id, 0, False, True, False, Kullanici, 0)
+                        PrintFastReport.MobilPosaGonder(ykd)
+                    End If
+                End Using
+            Catch ex As Exception
+                HataYaz.Log(ex, "OtomatikKaydet-SiparisiAl")
+            End Try
             Return True
         Catch ex As Exception
             HataYaz.Log(ex, "OtomatikKaydet-SiparisiAl")
@@ -205,7 +209,7 @@ Public Class OtomatiKayit
                 ent.Miktar = str.Miktar
                 ent.IskontoOran = 0
                 ent.IskontoTutar = 0
-                AddItem(ent)
+                If Not AddItem(ent) Then Throw New InvalidOperationException("Birlikte satılan ürün eklenemedi : " & ent.Barkod)
             End If
         Next
     End Sub
