@@ -10,8 +10,8 @@ Public Class OtomatikZRaporuAl
     Private Shared _otomatikZYazdirilirMi As Boolean
     Private Shared _otomatikZDizaynId As Long
     ''' <summary>
-    ''' This is an instance field on the one instance, and nothing shown resets it. Once True,
-    ''' BugunuKotrolEt does nothing for the rest of the process.
+    ''' This is an instance field on the one instance, and GetInstance resets it when the Z time
+    ''' moves to another day. Once True, BugunuKotrolEt does nothing until then.
     ''' </summary>
     Private _bugunKiOtomatikZAlinmis As Boolean = False
 
@@ -114,6 +114,7 @@ Public Class OtomatikZRaporuAl
     ''' instance.
     ''' </summary>
     Public Shared Function GetInstance(ByVal otomatikZSaati As DateTime, ByVal otomatikZYazdirilirMi As Boolean, ByVal otomatikZDizaynId As Long) As OtomatikZRaporuAl
+        If otomatikZSaati.Date <> _otomatikZSaati.Date Then Instance._bugunKiOtomatikZAlinmis = False
         _otomatikZSaati = otomatikZSaati
         _otomatikZYazdirilirMi = otomatikZYazdirilirMi
         _otomatikZDizaynId = otomatikZDizaynId
