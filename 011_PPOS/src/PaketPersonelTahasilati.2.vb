@@ -257,7 +257,7 @@ Public Class PaketPersonelTahasilati
             Dim fisId As Long = Clng_(row("ID"), 0)
             _tahsilatlar.GetTahsilatIsSave(tahsilatIslermi, fisId)
             ' Both updates are queued to run first, inside the same Save as the payment rows.
-            ldb.AddFirstRunSql("UPDATE POS_GECICI SET  PC_ID=" & PcId & ",ODENEN_TUTAR = ODENEN_TUTAR + " & _tahsilatlar.Tutar & " WHERE ID=" & fisId)
+            ldb.AddFirstRunSql("UPDATE POS_GECICI SET  PC_ID=" & PcId & ",ODENEN_TUTAR = ODENEN_TUTAR + " & _tahsilatlar.Tutar.ToString(System.Globalization.CultureInfo.InvariantCulture) & " WHERE ID=" & fisId)
             If kapandi Then
                 ldb.AddFirstRunSql("UPDATE POS_GECICI SET  PC_ID=" & PcId & ", KAPANIS_TARIHI=GETDATE(), KAPANDI = 1  WHERE ID=" & fisId)
             End If
