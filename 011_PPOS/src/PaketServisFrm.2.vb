@@ -19,7 +19,7 @@ Partial Public Class PaketServisFrm
     ''' <summary>
     ''' Steps inside the YenimiAcildi blocks run only on the first load, because the flag is cleared
     ''' at the end of the second block; the rest runs on every load. Every exception is caught here
-    ''' and dropped, so a failing step skips the steps after it without a message.
+    ''' and its message is shown, and a failing step skips the steps after it.
     ''' </summary>
     Private Sub Paket_frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -100,6 +100,7 @@ Partial Public Class PaketServisFrm
             CevapsizAramaYazisi()
             SetDateTimeValue()
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
         End Try
     End Sub
@@ -305,14 +306,15 @@ Partial Public Class PaketServisFrm
     ''' Nothing as cancel. Enabled is set back to True after the modal dialog.
     ''' </summary>
     Private Function GetKart(ByVal butons As List(Of TahsilatButonInfo), ByVal captionName As String) As MyTahsilatButon
-        Dim ekButonlar As TahsilatEkButonlar = New TahsilatEkButonlar() With {
+        Using ekButonlar As TahsilatEkButonlar = New TahsilatEkButonlar() With {
             .StartPosition = FormStartPosition.CenterScreen
         }
-        ekButonlar.BASLIK.Name = captionName
-        ekButonlar.Butonlar = butons
-        ekButonlar.ShowDialog()
-        Enabled = True
-        Return ekButonlar.Kart
+            ekButonlar.BASLIK.Name = captionName
+            ekButonlar.Butonlar = butons
+            ekButonlar.ShowDialog()
+            Enabled = True
+            Return ekButonlar.Kart
+        End Using
     End Function
 
     ''' <summary>
