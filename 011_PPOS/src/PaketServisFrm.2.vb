@@ -332,8 +332,6 @@ Partial Public Class PaketServisFrm
                 If Not (Sabitler.CDec_(row("TUTAR"), 0D) <> 0D AndAlso Not Sabitler.CBool_(row("ON_ODEMELI_KART"), False)) OrElse Not btn.Info.DovizId = Sabitler.DovizAdId Then
                     EkranaAl(row)
                 Else
-                    ' Packets already delivered are skipped.
-                    If PaketTeslimEdildi(row) Then Continue For
                     Dim fisId As Long = Sabitler.Clng_(row("ID"), 0L)
                     Dim entFirmaId As Long = Sabitler.Clng_(row("ENT_FIRMA_ID"), 0L)
                     ' A refused meal voucher or an online-paid order shows a message and leaves
@@ -345,6 +343,8 @@ Partial Public Class PaketServisFrm
                         Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "BU_TAHSILAT_TURU_ILE_ONLINE_BIR_BELGEYI_KAPATAMAZSINIZ", "", False, 4000, "", "", "", Mesajci.MesajKonumu.ORTADA, "", Nothing, Nothing, Nothing)
                         Return
                     End If
+                    ' Packets already delivered are skipped.
+                    If PaketTeslimEdildi(row) Then Continue For
 
                     ' One Tahsilat covers the full amount in the default currency at rate 1, with
                     ' no discount. Toplamlar turns it into save statements in liste for the order

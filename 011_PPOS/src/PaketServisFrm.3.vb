@@ -106,6 +106,8 @@ Partial Public Class PaketServisFrm
             CevapsizAramaYazisi()
             SetDateTimeValue()
         Catch ex As Exception
+            GetLog("PaketServisFrm / Paket_frm_Load").WriteError(ex)
+            WaitingMessage.BekleyiciMessageClose()
         End Try
     End Sub
 
@@ -329,13 +331,14 @@ Partial Public Class PaketServisFrm
     End Sub
 
     Private Function GetKart(ByVal butons As List(Of TahsilatButonInfo), ByVal captionName As String) As MyTahsilatButon
-        Dim butonlar As New TahsilatEkButonlar With {.StartPosition = FormStartPosition.CenterScreen}
+        Using butonlar As New TahsilatEkButonlar With {.StartPosition = FormStartPosition.CenterScreen}
 
-        butonlar.BASLIK.Name = captionName
-        butonlar.Butonlar = butons
-        butonlar.ShowDialog()
-        Enabled = True
-        Return butonlar.Kart
+            butonlar.BASLIK.Name = captionName
+            butonlar.Butonlar = butons
+            butonlar.ShowDialog()
+            Enabled = True
+            Return butonlar.Kart
+        End Using
     End Function
 
     Private Sub Tahsilat(ByVal btn As MyTahsilatButon)
@@ -355,10 +358,6 @@ Partial Public Class PaketServisFrm
                 EkranaAl(row)
                 Continue For
             End If
-
-            ' This call starts the delivered notice for integration orders. PaketTeslimEdildi
-            ' returns False in every case, so it never skips a row here.
-            If PaketTeslimEdildi(row) Then Continue For
 
             Dim id = Clng_(row.Item("ID"))
             Dim firmaId = Clng_(row.Item("ENT_FIRMA_ID"))
@@ -400,6 +399,10 @@ Partial Public Class PaketServisFrm
                 Exit Sub
 
             End If
+
+            ' This call starts the delivered notice for integration orders. PaketTeslimEdildi
+            ' returns False in every case, so it never skips a row here.
+            If PaketTeslimEdildi(row) Then Continue For
 
             Dim nToplam As New Toplamlar
 
@@ -1296,7 +1299,6 @@ Partial Public Class PaketServisFrm
         'Paket Sipariş ekranında eğer personele tahsilat yapılması için personel seçimi yapıldıysa o personelin sadece ve sadece kendisine ait paketlerin tahsilat işlemlerinin gerçekleştirilmesi için geçici bir işlem yapıyor.
 
 
-        _procedureEk = "_PAKETCININ"
 
         Dim paketciId As Long
         Dim paketciAdi As String = String.Empty
@@ -1328,6 +1330,7 @@ Partial Public Class PaketServisFrm
                                "", Nothing, Nothing)
         End If
 
+        _procedureEk = "_PAKETCININ"
         BaslikTextSet(paketciAdi)
 
         Listele(paketciId)
