@@ -200,7 +200,7 @@ Partial Public Class PastaFormu
 
         Dim file = New OpenFileDialog With {
         .Title = Dil.Cevir("RESIM_SEC", False),
-        .InitialDirectory = "C\",
+        .InitialDirectory = "C:\",
        .Filter = "Image Files (*.bmp, *.jpg,*.png)|*.bmp;*.jpg;*.png".ToString,
         .FilterIndex = 2,
         .RestoreDirectory = True}
