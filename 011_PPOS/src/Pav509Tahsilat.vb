@@ -101,9 +101,9 @@ Friend Class KasaDonus
             If Not String.IsNullOrWhiteSpace(value) Then
                 Dim donus = value.ToString.Split("|"c)
                 Hata = Sabitler.CBool_(donus(0), False)
-                Mesaj = donus(1).ToString
+                Mesaj = If(donus.Length > 1, donus(1).ToString, String.Empty)
 
-                If Not IsNothing(donus(2)) AndAlso Not String.IsNullOrWhiteSpace(donus(2)) Then
+                If donus.Length > 2 AndAlso Not IsNothing(donus(2)) AndAlso Not String.IsNullOrWhiteSpace(donus(2)) Then
                     Odemeler = New List(Of String)(donus(2).Split(";"c).Where(Function(item) Not String.IsNullOrWhiteSpace(item)))
                 End If
             End If
