@@ -20,6 +20,7 @@ Public Partial Class PersonelSecimiFrm
         _dt = dt
         _baslik = baslik
         InitializeComponent()
+        Me.KeyPreview = True
 
     End Sub
 
