@@ -35,6 +35,7 @@ Partial Public Class PersonelSecimiFrm
         Me._baslik = baslik
         ' This call is required by the designer.
         Me.InitializeComponent()
+        Me.KeyPreview = True
     End Sub
     Private Sub MeLoad(sender As Object, e As EventArgs) Handles MyBase.Load
         Sabitler.Dil.Change(Me)
