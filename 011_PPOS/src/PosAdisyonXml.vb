@@ -64,10 +64,11 @@ Public Class PosAdisyonXml
 
         ' Fatura benzersiz bilgileri belirle.
         Dim sUuid As String = Guid.NewGuid().ToString
-        ' Date and time are read by two separate Date.Now calls and stored as strings, so the same
+        ' Date and time are read from a single Date.Now call and stored as strings, so the same
         ' values go into XmlDonus and into the IssueDate and IssueTime elements.
-        Dim sTarih As String = Date.Now.ToString("yyyy-MM-dd")
-        Dim sSaat As String = Date.Now.ToString("HH:mm:ss")
+        Dim simdi As Date = Date.Now
+        Dim sTarih As String = simdi.ToString("yyyy-MM-dd")
+        Dim sSaat As String = simdi.ToString("HH:mm:ss")
 
         Dim xmlDonus = New XmlDonus With {
             .FisId = posGeciciId,
@@ -203,12 +204,12 @@ Public Class PosAdisyonXml
         _rowFile.Add("<cac:Party>")
         If masaAdi.ExNotEmpty Then
             _rowFile.Add("<cac:PartyIdentification>")
-            _rowFile.Add("<cbc:ID schemeID='MASA_NO'>" & masaAdi & ".</cbc:ID>")
+            _rowFile.Add("<cbc:ID schemeID='MASA_NO'>" & XmlTemizle(masaAdi) & ".</cbc:ID>")
             _rowFile.Add("</cac:PartyIdentification>")
         End If
 
         _rowFile.Add("<cac:PartyName>")
-        _rowFile.Add("<cbc:Name>" & _gonderici.Ad & "</cbc:Name>")
+        _rowFile.Add("<cbc:Name>" & XmlTemizle(_gonderici.Ad) & "</cbc:Name>")
         _rowFile.Add("</cac:PartyName>")
 
         _rowFile.Add("<cac:PostalAddress>")
@@ -226,13 +227,13 @@ Public Class PosAdisyonXml
 
         ' LegalMonetaryTotal
         _rowFile.Add("<cac:LegalMonetaryTotal>")
-        ' Totals are written with the Decimal's default string conversion, using the figures
+        ' Totals are written with the invariant culture's string conversion, using the figures
         ' computed after the first loop.
-        _rowFile.Add("<cbc:LineExtensionAmount currencyID='" & dovizAd & "'>" & kdvliHMTL & "</cbc:LineExtensionAmount>")
-        _rowFile.Add("<cbc:TaxExclusiveAmount currencyID='" & dovizAd & "'>" & kdvsizHMTL & "</cbc:TaxExclusiveAmount>")
-        _rowFile.Add("<cbc:TaxInclusiveAmount currencyID='" & dovizAd & "'>" & kdvliSTI & "</cbc:TaxInclusiveAmount>")
-        _rowFile.Add("<cbc:AllowanceTotalAmount currencyID='" & dovizAd & "'>" & iskontoTutar & "</cbc:AllowanceTotalAmount>")
-        _rowFile.Add("<cbc:PayableAmount currencyID='" & dovizAd & "'>" & odenecekTUTARi & "</cbc:PayableAmount>")
+        _rowFile.Add("<cbc:LineExtensionAmount currencyID='" & dovizAd & "'>" & kdvliHMTL.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</cbc:LineExtensionAmount>")
+        _rowFile.Add("<cbc:TaxExclusiveAmount currencyID='" & dovizAd & "'>" & kdvsizHMTL.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</cbc:TaxExclusiveAmount>")
+        _rowFile.Add("<cbc:TaxInclusiveAmount currencyID='" & dovizAd & "'>" & kdvliSTI.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</cbc:TaxInclusiveAmount>")
+        _rowFile.Add("<cbc:AllowanceTotalAmount currencyID='" & dovizAd & "'>" & iskontoTutar.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</cbc:AllowanceTotalAmount>")
+        _rowFile.Add("<cbc:PayableAmount currencyID='" & dovizAd & "'>" & odenecekTUTARi.ToString(System.Globalization.CultureInfo.InvariantCulture) & "</cbc:PayableAmount>")
         _rowFile.Add("</cac:LegalMonetaryTotal>")
 
         ' Fatura satırları
@@ -350,7 +351,7 @@ Public Class PosAdisyonXml
         _rowFile.Add("</cac:PartyIdentification>")
 
         _rowFile.Add("<cac:PartyName>")
-        _rowFile.Add("<cbc:Name>" & _gonderici.Ad & "</cbc:Name>")
+        _rowFile.Add("<cbc:Name>" & XmlTemizle(_gonderici.Ad) & "</cbc:Name>")
         _rowFile.Add("</cac:PartyName>")
 
         _rowFile.Add("<cac:PostalAddress>")
@@ -417,7 +418,7 @@ Public Class PosAdisyonXml
 
         _rowFile.Add("<cac:PostalAddress>")
         _rowFile.Add("<cbc:ID/>")
-        _rowFile.Add("<cbc:StreetName>" & If(carii.AdresString.ExNotEmpty, carii.AdresString, "") & "</cbc:StreetName>")
+        _rowFile.Add("<cbc:StreetName>" & XmlTemizle(If(carii.AdresString.ExNotEmpty, carii.AdresString, "")) & "</cbc:StreetName>")
         _rowFile.Add("<cbc:BuildingNumber></cbc:BuildingNumber>")
         ' District and city are written as a single space, not as empty elements.
         _rowFile.Add("<cbc:CitySubdivisionName> </cbc:CitySubdivisionName>")
@@ -447,8 +448,8 @@ Public Class PosAdisyonXml
             Dim lastname = If(adParts.Length > 1, String.Join(" ", adParts.Skip(1)), " ")
 
             _rowFile.Add("<cac:Person>")
-            _rowFile.Add("<cbc:FirstName>" & firstname & "</cbc:FirstName>")
-            _rowFile.Add("<cbc:FamilyName>" & lastname & "</cbc:FamilyName>")
+            _rowFile.Add("<cbc:FirstName>" & XmlTemizle(firstname) & "</cbc:FirstName>")
+            _rowFile.Add("<cbc:FamilyName>" & XmlTemizle(lastname) & "</cbc:FamilyName>")
             _rowFile.Add("</cac:Person>")
         End If
 
