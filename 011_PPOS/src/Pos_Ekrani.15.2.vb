@@ -631,9 +631,7 @@ Partial Public Class Pos_ekrani
             End If
 
             If Sabitler.HasEszamanlama Then
-                If Sabitler.DblServer.HasConnectDatabase() Then
-                    fisStok = Sabitler.DblServer.GetDecimal("EXEC POS_FIS_STOK_KOTROL @LOKASYON = " & Sabitler.Lokasyon & ",@BARKOD = '" & Replace(icBarkod, "'", "''") & "'")
-                Else
+                If Not Sabitler.DblServer.HasConnectDatabase() Then
                     ' If synchronisation is on and the server is unreachable, the sale is allowed
                     ' unchecked.
                     Return True
@@ -650,6 +648,7 @@ Partial Public Class Pos_ekrani
                     miktarCarpani = seviye.Carpan
                 End If
 
+                fisStok = Sabitler.DblServer.GetDecimal("EXEC POS_FIS_STOK_KOTROL @LOKASYON = " & Sabitler.Lokasyon & ",@BARKOD = '" & Replace(icBarkod, "'", "''") & "'")
                 masaStok = Sabitler.DblLocal.GetDecimal("EXEC POS_STOK_KOTROL @BARKOD='" & Replace(barkod, "'", "''") & "'")
             Else
                 Dim seviye As StokSeviye
