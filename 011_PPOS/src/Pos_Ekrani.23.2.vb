@@ -25,6 +25,7 @@ Partial Public Class Pos_ekrani
 
     Private Async Sub TahsilatIslemi(buton As Button, Optional varayilanBasimTipi As Integer = 0, Optional tahsilatiOtomatikKapatanKart As Long = 0)
         Application.DoEvents()
+        Dim butonKilitlendi As Boolean = False
         Try
             If Not TahsilataGidebilirmi() Then Return
             Select Case MobilTahsilatCheck()
@@ -34,11 +35,12 @@ Partial Public Class Pos_ekrani
                 Case TahsilatCevap.Red
                     Return
             End Select
-            ' The disabled button stops a second click from starting another payment. Every exit,
-            ' including the earlier returns, passes through Finally, which enables the button
-            ' again.
+            ' The disabled button stops a second click from starting another payment. Every exit
+            ' passes through Finally, which enables the button again only when this call disabled
+            ' it.
             If buton.Enabled = True Then
                 buton.Enabled = False
+                butonKilitlendi = True
             Else
                 Return
             End If
@@ -301,7 +303,7 @@ Partial Public Class Pos_ekrani
             ' Errors are logged and not rethrown. Finally still restores the button.
             Sabitler.GetLog(Me.GetType.Name).WriteError(ex)
         Finally
-            buton.Enabled = True
+            If butonKilitlendi Then buton.Enabled = True
             Me.VeresiyeButonKotrol()
             ArananFocus()
         End Try
