@@ -472,9 +472,10 @@ Partial Public Class Pos_ekrani
                                                 ' The line's quantity is added before deletion, so
                                                 ' iptalMiktar holds what is still left to cancel on
                                                 ' older lines.
-                                                iptalMiktar += eskistr.Miktar
+                                                Dim silinenMiktar = eskistr.Miktar
+                                                iptalMiktar += silinenMiktar
                                                 If eskistr.Sil(New DeleteInfo("azalt", "BarkoddanAra")) Then
-                                                    AzaltIptal("- Miktar girilerek", iptalMiktar, eskistr)
+                                                    AzaltIptal("- Miktar girilerek", -silinenMiktar, eskistr)
                                                     UrunDispose(eskistr)
                                                 End If
                                             Else
@@ -686,6 +687,9 @@ Partial Public Class Pos_ekrani
                     If SorSoru("FIS_LIMITI_ASILDI_ONAY", "", "", False, False, True, "EVET", "HAYIR", 0) = False Then
                         If urn.Sil(New DeleteInfo("FisLimitiAsimi", "BarkoddanAra")) Then
                             UrunDispose(urn)
+                            AltToplamAlGoster(True, True, 1, True)
+                            BarkodTemizle(arananTextiniTemizle)
+                            Exit Sub
                         End If
                         AltToplamAlGoster(True, True, 1, True)
                     Else

@@ -933,6 +933,9 @@ Partial Public Class Pos_ekrani
                             If Not Sabitler.SorSoru("FIS_LIMITI_ASILDI_ONAY", "", "", False, False, True, "EVET", "HAYIR", 0, True) Then
                                 If urun.Sil(New DeleteInfo("FisLimitiAsimi", "BarkoddanAra")) Then
                                     .UrunDispose(urun)
+                                    .AltToplamAlGoster(True, True, 1, True)
+                                    .BarkodTemizle(arananTextiniTemizle)
+                                    Exit Sub
                                 End If
                                 .AltToplamAlGoster(True, True, 1, True)
                             Else
@@ -940,8 +943,6 @@ Partial Public Class Pos_ekrani
                             End If
                         End If
 
-                        ' The scan sound plays even when the new line was removed by the
-                        ' receipt-limit check just above.
                         SesVerEnt.GetInstance.SesverBarkodOkundu()
 
                         '----------------------------------------------
