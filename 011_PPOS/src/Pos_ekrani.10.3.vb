@@ -387,27 +387,26 @@ Partial Public Class Pos_ekrani
 
             ' satirdakimiktar is only read in sync mode; otherwise it stays 0.
             If Sabitler.EszamanlamaVarmi Then
-                If Sabitler.DblServer.IsConnetDatabase Then
-                    ' Single quotes are doubled so the barcode stays inside the SQL string
-                    ' literal.
-                    ambardakimiktar = Sabitler.DblServer.GetDecimal("EXEC POS_FIS_STOK_KOTROL @LOKASYON = " & Lokasyon & ",@BARKOD = '" & Replace(tempbarkod, "'", "''") & "'")
-                Else
+                If Sabitler.DblServer.IsConnetDatabase = False Then
                     ' Returns True without checking when the server is unreachable.
                     Return True
                 End If
                 Using StokTable As DataTable = Sabitler.DblLocal.GetDataTable("EXEC POS_STOK_SEVIYE_KOTROL_IC_BARKODLAR @BARKOD='" & Replace(barkod, "'", "''") & "'")
-                    If IsNothing(StokTable) = False And StokTable.Rows.Count > 0 Then
+                    If IsNothing(StokTable) = False AndAlso StokTable.Rows.Count > 0 Then
                         If StokTable.Rows(0)("IC_BARKOD").ToString.Trim <> "" Then
                             tempbarkod = StokTable.Rows(0)("IC_BARKOD").ToString.Trim
                         End If
                         carpan = Sabitler.CDec_(StokTable.Rows(0)("CARPAN"), 1)
                     End If
                 End Using
+                ' Single quotes are doubled so the barcode stays inside the SQL string
+                ' literal.
+                ambardakimiktar = Sabitler.DblServer.GetDecimal("EXEC POS_FIS_STOK_KOTROL @LOKASYON = " & Lokasyon & ",@BARKOD = '" & Replace(tempbarkod, "'", "''") & "'")
                 ' Lines are counted under the scanned barcode, not the inner one.
                 satirdakimiktar = Sabitler.DblLocal.GetDecimal("EXEC POS_STOK_KOTROL @BARKOD='" & Replace(barkod, "'", "''") & "'")
             Else
                 Using StokTable As DataTable = Sabitler.DblLocal.GetDataTable("EXEC POS_STOK_SEVIYE_KOTROL_IC_BARKODLAR @BARKOD='" & Replace(barkod, "'", "''") & "'")
-                    If IsNothing(StokTable) = False And StokTable.Rows.Count > 0 Then
+                    If IsNothing(StokTable) = False AndAlso StokTable.Rows.Count > 0 Then
                         If StokTable.Rows(0)("IC_BARKOD").ToString.Trim <> "" Then
                             tempbarkod = StokTable.Rows(0)("IC_BARKOD").ToString.Trim
                         End If
