@@ -627,9 +627,10 @@ Partial Public Class Pos_ekrani
                                             ' line is deleted leaving -2, and the older line is
                                             ' reduced to 1.
                                             If .urunlerPanel.Controls.Count > 1 Then
+                                                Dim silinenAdet As Decimal = -r.Miktar
                                                 iptalAdet += r.Miktar
                                                 If r.Sil(New DeleteInfo("azalt", "BarkoddanAra")) Then
-                                                    .AzaltIptal("- Miktar girilerek", iptalAdet, r)
+                                                    .AzaltIptal("- Miktar girilerek", silinenAdet, r)
                                                     .UrunDispose(r)
                                                 End If
                                             Else
