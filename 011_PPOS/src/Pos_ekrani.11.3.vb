@@ -235,7 +235,7 @@ Partial Public Class Pos_ekrani
 
     Private Function IsCari(ByVal barkod As String) As Boolean
         ' An empty card prefix setting turns customer card detection off.
-        If MusteriKartBaslangici.Length > 0 AndAlso barkod.Length > 3 AndAlso barkod.StartsWith(MusteriKartBaslangici.Trim) Then
+        If MusteriKartBaslangici.Trim.Length > 0 AndAlso barkod.Length > 3 AndAlso barkod.StartsWith(MusteriKartBaslangici.Trim) Then
             Return True
         End If
         Return False
