@@ -601,7 +601,7 @@ Partial Public Class Pos_ekrani
         ADET.SetOne()
         FiyatCarpaniText("1".ToString)
         If Aranan.Text.Trim.Length > 0 Then
-            Aranan.Text = Mid(Aranan.Text, 1, Aranan.Text.Trim.Length - 1)
+            Aranan.Text = Mid(Aranan.Text, 1, Aranan.Text.Length - 1)
         End If
 
     End Sub

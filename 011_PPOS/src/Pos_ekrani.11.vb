@@ -680,7 +680,7 @@ Partial Public Class Pos_ekrani
         ' removed.
         ADET.SetOne()
         FiyatCarpaniText("1".ToString())
-        If Aranan.Text.Trim.Length > 0 Then Aranan.Text = Mid(Aranan.Text, 1, Aranan.Text.Trim.Length - 1)
+        If Aranan.Text.Trim.Length > 0 Then Aranan.Text = Mid(Aranan.Text, 1, Aranan.Text.Length - 1)
     End Sub
 
 #End Region
