@@ -518,10 +518,10 @@ Partial Public Class Pos_ekrani
         Next
 
         ' menuButton is added to both lists only when a second menu exists, so each menu can
-        ' switch to the other. CIKIS is also put on the second menu.
+        ' switch to the other. CIKIS is also put on the second menu when it is visible.
         If _isVisibleMenuButonTahsilat.Count > 0 Then
             _isVisibleMenuButonTahsilat.Add(menuButton)
-            _isVisibleMenuButonTahsilat.Add(CIKIS)
+            If CIKIS.GorunurMu Then _isVisibleMenuButonTahsilat.Add(CIKIS)
             _isVisibleDefautButonTahsilat.Add(menuButton)
         End If
 

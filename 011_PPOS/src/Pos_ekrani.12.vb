@@ -598,11 +598,11 @@ Partial Public Class Pos_ekrani
         Next
 
         ' The menu button is added only when there is a secondary page. It appears on both pages
-        ' so the user can switch back and forth. CIKIS is appended to the secondary page without
-        ' checking its visibility flag.
+        ' so the user can switch back and forth. CIKIS is appended to the secondary page when it
+        ' is visible.
         If _isVisibleMenuButonTahsilat.Count > 0 Then
             _isVisibleMenuButonTahsilat.Add(menuButton)
-            _isVisibleMenuButonTahsilat.Add(CIKIS)
+            If CIKIS.GorunurMu Then _isVisibleMenuButonTahsilat.Add(CIKIS)
             _isVisibleDefautButonTahsilat.Add(menuButton)
         End If
         ' The default page is laid out first. TahsilatMenuDegis switches pages afterwards.

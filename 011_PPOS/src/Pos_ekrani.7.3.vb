@@ -409,10 +409,10 @@ Partial Public Class Pos_ekrani
         Next
 
         ' The menu is only switchable when at least one button moved to the secondary set. That
-        ' set also gets CIKIS so the screen can still be closed from it.
+        ' set also gets CIKIS, when it is visible, so the screen can still be closed from it.
         If _isVisibleMenuButonTahsilat.Count > 0 Then
             _isVisibleMenuButonTahsilat.Add(menuButton)
-            _isVisibleMenuButonTahsilat.Add(CIKIS)
+            If CIKIS.Visible Then _isVisibleMenuButonTahsilat.Add(CIKIS)
             _isVisibleDefautButonTahsilat.Add(menuButton)
         End If
         TahsilatMenuYerlestir(_isVisibleDefautButonTahsilat)
