@@ -142,8 +142,9 @@ Partial Public Class Pos_ekrani
             Aranan.Focus()
 
         Catch ex As Exception
-            ' The exception is logged and not rethrown, and the function still returns True.
+            ' The exception is logged and not rethrown, and the function returns False.
             Sabitler.GetLog(GetType(Pos_ekrani).ToString()).WriteError(ex)
+            Return False
         Finally
             ' Always runs, so the chair filter applies to one load only.
             _urunlerAdd = True
