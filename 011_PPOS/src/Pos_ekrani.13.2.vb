@@ -194,7 +194,7 @@ Partial Public Class Pos_ekrani
             ' _urunlerRemove stays false while rows are cleared and is set back in Finally, even
             ' if clearing throws.
             _urunlerRemove = False
-            urunlerPanel.Controls.Clear()
+            SatirlariTemizle()
             urunlerPanel.SeciliUrunSayisi = 0
             XIkinciEkrandanUrunleriTemizle()
         Catch ex As Exception
