@@ -60,6 +60,7 @@ Partial Public Class Pos_ekrani
 
     Private Sub Cevapsiz_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles CEVAPSIZ.RunWorkerCompleted
         ' If DoWork threw, reading e.Result raises that error here on the UI thread.
+        If e.Error IsNot Nothing Then Exit Sub
         _cevapsizSayisi = DirectCast(e.Result, Integer)
         If _cevapsizSayisi > 0 Then
             ' Three unanswered calls show as "(3)" on a green button, and zero restores the plain
@@ -575,7 +576,11 @@ Partial Public Class Pos_ekrani
                 If Not DL.KayitDurumu.Hatavarmi Then
 
                 Else
-
+                    Using tmpBilgilendirFrm As New BilgilendirFrm
+                        tmpBilgilendirFrm.EkAcikalama = "PUAN"
+                        tmpBilgilendirFrm.METIN.Text = "save_error".ToString
+                        tmpBilgilendirFrm.ShowDialog()
+                    End Using
                 End If
             End Using
         End If

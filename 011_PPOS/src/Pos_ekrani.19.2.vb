@@ -278,7 +278,7 @@ Partial Public Class Pos_ekrani
 
                     DblLocal.Save(MTable, "PUAN", Nothing)
 
-                    Dim Hata = DblLocal.KayitDurumu.Hatavarmi
+                    If DblLocal.KayitDurumu.Hatavarmi Then Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILA_MADI, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
 
 
                 End Using

@@ -281,7 +281,7 @@ Partial Public Class Pos_ekrani
                 Dim kayit = New ArrayList From {Puan}
 
                 Dl.Save(kayit, "PUAN", Nothing)
-                If Dl.KayitDurumu.Hatavarmi Then Exit Sub
+                If Dl.KayitDurumu.Hatavarmi Then Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILA_MADI, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
 
             End Using
         End If
