@@ -81,7 +81,9 @@ Partial Public Class Pos_ekrani
 
     Private Sub CariResminiGoster()
         CariSecBtn.Image = Nothing
+        Dim eskiResim As Image = CariSecBtn.BackgroundImage
         CariSecBtn.BackgroundImage = Image.FromFile(Application.StartupPath & "\URUN_RESIM\" & Carii.Id.ToString & ".jpg")
+        If eskiResim IsNot Nothing Then eskiResim.Dispose()
         ' The first row grows from 50 to 75 to fit the picture. CariResmiGosterVarsayilan sets it
         ' back.
         SATIS_PANEL.RowStyles(0).Height = 75
@@ -92,7 +94,9 @@ Partial Public Class Pos_ekrani
     Private Sub CariResmiGosterVarsayilan()
         CariSecBtn.TextAlign = ContentAlignment.MiddleCenter
         SATIS_PANEL.RowStyles(0).Height = 50
+        Dim eskiResim As Image = CariSecBtn.BackgroundImage
         CariSecBtn.BackgroundImage = Nothing
+        If eskiResim IsNot Nothing Then eskiResim.Dispose()
         CariSecBtn.Image = My.Resources.cari
     End Sub
 
