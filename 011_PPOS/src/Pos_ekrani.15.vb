@@ -579,9 +579,7 @@ Partial Public Class Pos_ekrani
             ' receipts, read by POS_STOK_KOTROL, is subtracted because the server does not see it
             ' yet.
             If Sabitler.HasEszamanlama Then
-                If Sabitler.DblServer.HasConnectDatabase() Then
-                    stokSayisi = Sabitler.DblServer.GetDecimal("EXEC POS_FIS_STOK_KOTROL @LOKASYON = " & Sabitler.Lokasyon & ",@BARKOD = '" & Replace(icBarkod, "'", "''") & "'")
-                Else
+                If Not Sabitler.DblServer.HasConnectDatabase() Then
                     Return True
                 End If
                 'entegrasyon ve farklı database
@@ -592,6 +590,7 @@ Partial Public Class Pos_ekrani
                     If stokSeviye.IcBarkod.ExNotEmpty Then icBarkod = stokSeviye.IcBarkod.Trim
                     carpan = stokSeviye.Carpan
                 End If
+                stokSayisi = Sabitler.DblServer.GetDecimal("EXEC POS_FIS_STOK_KOTROL @LOKASYON = " & Sabitler.Lokasyon & ",@BARKOD = '" & Replace(icBarkod, "'", "''") & "'")
                 stokMiktari = Sabitler.DblLocal.GetDecimal("EXEC POS_STOK_KOTROL @BARKOD='" & Replace(barkod, "'", "''") & "'") 'eşzamanlama çalışmıyorsa online kontrol edecek,satış eklendikten sonra cari isleyis  stok drop ediyor  
             Else
                 'entegrasyon ama eş zamanlama yoksa; siparişte eğer varsa fişte netleşmemiştir bu sebeple fişteki miktar bilgisinide  kontrol ederek 
