@@ -156,7 +156,7 @@ Partial Public Class Pos_ekrani
     End Function
 
     Private Function IsCari(barkod As String) As Boolean
-        If Sabitler.MusteriKartBaslangici.Length > 0 AndAlso barkod.Length > 3 AndAlso barkod.StartsWith(Sabitler.MusteriKartBaslangici.Trim) Then
+        If Sabitler.MusteriKartBaslangici.Trim.Length > 0 AndAlso barkod.Length > 3 AndAlso barkod.StartsWith(Sabitler.MusteriKartBaslangici.Trim) Then
             Return True
         End If
         Return False
