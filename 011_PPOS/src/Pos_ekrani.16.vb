@@ -245,7 +245,7 @@ Partial Public Class Pos_ekrani
     ''' prefix; an empty prefix setting never matches.
     ''' </summary>
     Private Function IsCari(barkod As String) As Boolean
-        If Sabitler.MusteriKartBaslangici.Length > 0 Then
+        If Sabitler.MusteriKartBaslangici.Trim.Length > 0 Then
             If barkod.Length > 3 Then
                 If barkod.StartsWith(Sabitler.MusteriKartBaslangici.Trim) Then
                     Return True
