@@ -161,14 +161,10 @@ Partial Public Class Pos_ekrani
         ' ticket open for further payments.
         If CDbl(LabelKalan.NumericValue) <= 0.02 Then
 
-            ' Only named customers take part. An expense voucher calls KaydetPuan with -1; any
-            ' other document calls it with 1.
-            If Carii.Id <> Sabitler.VarsayilanCari Then
-                If belgeBilgi.Tipi = BelgeTipi.Tip.GIDER_PUSULASI Then
-                    KaydetPuan(-1D)
-                Else
-                    KaydetPuan(1D)
-                End If
+            ' Only named customers take part. An expense voucher has already taken its points back
+            ' in GiderPusulasiIslem; any other document calls KaydetPuan with 1.
+            If Carii.Id <> Sabitler.VarsayilanCari AndAlso belgeBilgi.Tipi <> BelgeTipi.Tip.GIDER_PUSULASI Then
+                KaydetPuan(1D)
             End If
             belgeBilgi.YazarKasa = True
 
@@ -205,12 +201,17 @@ Partial Public Class Pos_ekrani
 
 #End Region
 
+    Private _giderPusulasiId As Long = -1
+
     ''' <summary>
     ''' Turns the ticket into an expense voucher. Every row whose IslemDurumu is not 1 becomes a
     ''' return, and each payment's discount changes sign. A second run would flip the discounts
-    ''' back, so this must run once per document.
+    ''' back, so it runs once per saved document.
     ''' </summary>
     Private Sub GiderPusulasiIslem()
+
+        If Id > 0 AndAlso _giderPusulasiId = Id Then Exit Sub
+        _giderPusulasiId = Id
 
         If Carii.Id <> Sabitler.VarsayilanCari Then KaydetPuan(-1D)
 
@@ -838,7 +839,7 @@ Partial Public Class Pos_ekrani
 
             rm = Sabitler.CInt_(Mid(gelen, 3, 5), 0)
 
-            If Sabitler.CInt_(Microsoft.VisualBasic.Strings.Right(Replace(baranR(1), ".csv", "").Trim, 5), 0) = rm Then
+            If baranR.Length > 1 AndAlso Sabitler.CInt_(Microsoft.VisualBasic.Strings.Right(Replace(baranR(1), ".csv", "").Trim, 5), 0) = rm Then
                 Rm60(dizi(i))
                 Exit For
             End If
@@ -848,11 +849,12 @@ Partial Public Class Pos_ekrani
     End Sub
 
     Public Sub Rm60(dosyam As String)
-        ' Errors are skipped statement by statement, and the file is still queued for deletion
-        ' when lines failed.
+        ' Errors are skipped statement by statement and logged, and the file is not queued for
+        ' deletion when lines failed.
         On Error Resume Next
 
         Dim s As String
+        Dim hataVar As Boolean
 
 
 
@@ -862,7 +864,7 @@ Partial Public Class Pos_ekrani
 
             While Not IsNothing(s)
                 Dizi = Split(s, ",")
-                If Dizi.Count() <= 31 Then
+                If Dizi.Count() > 27 AndAlso Dizi.Count() <= 31 Then
                     ' Only lines whose field 27 is "51" become sales. Field 25 equal to "0" marks
                     ' a weighed item.
                     If Dizi(27).ToString.Trim = "51" Then
@@ -880,9 +882,20 @@ Partial Public Class Pos_ekrani
                     End If
                 End If
 
+                If Err.Number <> 0 Then
+                    Sabitler.GetLog(Me.GetType.Name).WriteError(Err.GetException())
+                    hataVar = True
+                    Err.Clear()
+                End If
+
                 s = binaryReader.ReadLine
             End While
         End Using
+
+        If hataVar OrElse Err.Number <> 0 Then
+            Err.Clear()
+            Exit Sub
+        End If
 
 
         If IsNothing(_silinecekDosyalar) Then

@@ -167,15 +167,11 @@ Partial Public Class Pos_ekrani
         Dim kalan As Decimal = LabelKalan.NumericValue
         ' A remaining amount of 0.02 still closes the receipt; 0.03 does not.
         If kalan <= 0.02 Then
-            ' No points are recorded for the default customer. An expense voucher takes points
-            ' away (-1) and every other document adds them (1). For an expense voucher,
-            ' GiderPusulasiIslem has already made one KaydetPuan(-1) call before this one.
-            If Carii.Id <> VarsayilanCari Then
-                If belgeBilgi.Tipi = BelgeTipi.Tip.GIDER_PUSULASI Then
-                    KaydetPuan(-1)
-                Else
-                    KaydetPuan(1)
-                End If
+            ' No points are recorded for the default customer. Every document other than an
+            ' expense voucher adds them (1); an expense voucher has already taken them away (-1) in
+            ' GiderPusulasiIslem.
+            If Carii.Id <> VarsayilanCari AndAlso belgeBilgi.Tipi <> BelgeTipi.Tip.GIDER_PUSULASI Then
+                KaydetPuan(1)
             End If
             belgeBilgi.YazarKasa = True
             If Kaydet(1, belgeBilgi, "KasaBelgesiniBitir", financialDocument, kapanisTarihi, False) Then
@@ -206,12 +202,17 @@ Partial Public Class Pos_ekrani
         Return True
     End Function
 
+    Private _giderPusulasiId As Long = -1
+
     ''' <summary>
     ''' Turns the receipt into an expense voucher. Every row whose IslemDurumu is not 1 is reversed
     ''' through Iade, and each collection entry's Indirim changes sign. Because the discount is only
-    ''' negated, a second call on the same Toplamlar would bring the original sign back.
+    ''' negated, a second call would bring the original sign back, so it runs once per saved
+    ''' receipt.
     ''' </summary>
     Private Sub GiderPusulasiIslem()
+        If Id > 0 AndAlso _giderPusulasiId = Id Then Exit Sub
+        _giderPusulasiId = Id
         If Carii.Id <> VarsayilanCari Then
             KaydetPuan(-1)
         End If

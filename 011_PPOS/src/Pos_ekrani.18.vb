@@ -17,6 +17,7 @@ Partial Public Class Pos_ekrani
 
     Public Sub Rm60(ByVal dosyam As String)
         On Error Resume Next
+        Dim hataVar As Boolean
 
         ' Both scale readers guard against loading a slip twice. A path already in
         ' _silinecekDosyalar has been read into the current ticket. A key in _islenemeyenDosyalar
@@ -39,7 +40,7 @@ Partial Public Class Pos_ekrani
             End Using
         Else
 
-            ' Each line of the slip is comma-separated. Only lines with at most 31 fields are
+            ' Each line of the slip is comma-separated. Only lines with 28 to 31 fields are
             ' used. Within those, field 27 selects the record kind, and only kind "51" adds a
             ' product.
             Using myfile As New System.IO.StreamReader(dosyam)
@@ -50,11 +51,11 @@ Partial Public Class Pos_ekrani
                 Do Until IsNothing(iMyString)
                     myArr = Split(iMyString, ",")
 
-                    If myArr.Count <= 31 Then
+                    If myArr.Count > 27 AndAlso myArr.Count <= 31 Then
 
                         ' Under On Error Resume Next, a failing statement is skipped rather than
-                        ' aborting the sub. The file is therefore still recorded as loaded at the
-                        ' end, even if some lines could not be read.
+                        ' aborting the sub. The error is logged below, and the file is then not
+                        ' recorded as loaded, so it is not deleted.
                         Select Case myArr(27).ToString.Trim
                             Case "51"
                                 ' Field 25 equal to "0" marks a weighed item. The barcode is the
@@ -75,9 +76,20 @@ Partial Public Class Pos_ekrani
                         End Select
                     End If
 
+                    If Err.Number <> 0 Then
+                        Sabitler.GetLog(Me.GetType.Name).WriteError(Err.GetException())
+                        hataVar = True
+                        Err.Clear()
+                    End If
+
                     iMyString = myfile.ReadLine
                 Loop
             End Using
+
+            If hataVar OrElse Err.Number <> 0 Then
+                Err.Clear()
+                Exit Sub
+            End If
 
             ' Recording the path here makes the duplicate guard at the top reject this file next
             ' time. It also makes the next Bizerba call ask about merging.
