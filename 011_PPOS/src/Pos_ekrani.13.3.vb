@@ -27,6 +27,7 @@ Partial Public Class Pos_ekrani
         For i = 0 To UBound(FileArray)
             Dim FileName() As String
             FileName = Split(FileArray(i).ToString, "-")
+            If FileName.Length < 2 Then Continue For
             ' Mid(gelen, 3, 5) is compared with the last 5 characters of the part after the first
             ' '-' in each file name. Only the first matching file is removed.
             Dim x As Integer = Sabitler.CInt_(Mid(gelen, 3, 5), 0)

@@ -814,6 +814,7 @@ Partial Public Class Pos_ekrani
         For i As Integer = 0 To UBound(stDosyalar)
             ' Dosya adındaki FuncID parçasını alıyoruz
             Dim AyirilanAd() = Split(stDosyalar(i).ToString, "-")
+            If AyirilanAd.Length < 2 Then Continue For
             gelencek = CInt_(Mid(gelen, 3, 5), 0)
             ' FuncID numarasını alıyoruz
 
