@@ -598,7 +598,7 @@ Partial Public Class Pos_ekrani
                     If Not ld.KayitDurumu.Hatavarmi() Then
                         Id = ld.KayitDurumu.Id
 
-                        If FactoryFatura.GetInstance.Gonderici.EFatura Then
+                        If Not IsNothing(FactoryFatura.GetInstance.Gonderici) AndAlso FactoryFatura.GetInstance.Gonderici.EFatura Then
                             FisiKapat.GetInstance.SaveFisToplamlar(Id)
                         End If
 
