@@ -371,10 +371,10 @@ Partial Public Class Pos_ekrani
                         BILGILENDIR.METIN.Text = Metin
 
                         BILGILENDIR.ShowDialog()
+                        Dim masaKontrol As Long = DL.GetLong("SELECT MASA FROM POS_GECICI WHERE ID=" & Id)
                         'bu sorguyu burada yapma sebebi aç tan ekleme ıle bakılarak minuse düşebiliyordu
                         Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET MASA=0 WHERE Id=" & Id, True)
                         Dim _masaBtn As New masaBtn
-                        Dim masaKontrol As Long = DL.GetLong("SELECT MASA FROM POS_GECICI WHERE ID=" & Id)
                         If masaKontrol <> _masa.GetId Then _masaBtn.SetId(masaKontrol)
                         MasayiSec(_masaBtn)
                     End Using

@@ -34,9 +34,11 @@ Partial Public Class Pos_ekrani
             Exit Sub
         End If
 
-        ' This only shows a message. The read below then fails, dto stays Nothing, and no lines
-        ' are added.
-        If Not File.Exists(dosya) Then Msg.ShowMessage(Mesajci.MesajTuru.HATA, "DOSYA_BULUNAMADI", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
+        ' A missing file shows a message and is not recorded.
+        If Not File.Exists(dosya) Then
+            Msg.ShowMessage(Mesajci.MesajTuru.HATA, "DOSYA_BULUNAMADI", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
+            Exit Sub
+        End If
 
         ' A second file joins lines already on screen, so the user must confirm the merge;
         ' declining leaves the receipt and the list unchanged.
@@ -47,9 +49,14 @@ Partial Public Class Pos_ekrani
         End If
 
 
+        Err.Clear()
         Dim datalar As String = My.Computer.FileSystem.ReadAllText(dosya)
 
         Dim dto = JsonConvert.DeserializeObject(Of BizerbaDto)(datalar)
+        If Err.Number <> 0 Then
+            Err.Clear()
+            Exit Sub
+        End If
 
 
         If Not IsNothing(dto) Then
@@ -623,11 +630,11 @@ Partial Public Class Pos_ekrani
                                 frm.metinLabel.Text = metin
                                 frm.ShowDialog()
 
+                                Dim yeniMasa = ld.GetLong("SELECT MASA FROM POS_GECICI WHERE ID=" & Id)
+
                                 DblLocal.SaveRow("UPDATE POS_GECICI SET MASA=0 WHERE Id=" & Id, True)
 
                                 Dim m = New masaBtn
-
-                                Dim yeniMasa = ld.GetLong("SELECT MASA FROM POS_GECICI WHERE ID=" & Id)
 
                                 If yeniMasa <> _masa.GetId Then
                                     m.SetId(yeniMasa)

@@ -117,10 +117,10 @@ Partial Public Class Pos_ekrani
                 msg.ShowDialog()
             End Using
         Else
-            ' A missing file only produces a timed message. Execution continues to the read below,
-            ' and its error is skipped by On Error Resume Next.
+            ' A missing file produces a timed message and is not recorded.
             If Not (System.IO.File.Exists(dosya)) Then
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "DOSYA_BULUNAMADI", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
+                Exit Sub
             End If
             ' When slips have already been loaded into this ticket, the cashier must confirm
             ' merging. Answering no exits before the file is read or recorded.
@@ -128,11 +128,16 @@ Partial Public Class Pos_ekrani
                 If Sabitler.SorSoru("FISLER_BIRLESTIRILSIN_MI", Sabitler.Dil.Cevir("DIKKAT", False), "", False, False, True, "EVET", "HAYIR", 0, False) = False Then Exit Sub
             End If
 
+            Err.Clear()
             Dim header As String
             header = My.Computer.FileSystem.ReadAllText(dosya)
             ' The whole file is one JSON document deserialized into BizerbaDto. A null result
             ' skips the lines but still records the file.
             Dim bizerbaDto As BizerbaDto = JsonConvert.DeserializeObject(Of BizerbaDto)(header)
+            If Err.Number <> 0 Then
+                Err.Clear()
+                Exit Sub
+            End If
 
             If Not IsNothing(bizerbaDto) Then
 
@@ -697,7 +702,7 @@ Partial Public Class Pos_ekrani
                     If db.KayitDurumu.Hatavarmi = False Then
                         '***MAGIC***
                         Id = db.KayitDurumu.Id
-                        If FactoryFatura.GetInstance.Gonderici.EFatura Then
+                        If IsNothing(FactoryFatura.GetInstance.Gonderici) = False AndAlso FactoryFatura.GetInstance.Gonderici.EFatura Then
                             FisiKapat.GetInstance.SaveFisToplamlar(Id)
                         End If
                         Toplamlar.SetTahsilatToDataRefres(Id)
@@ -716,9 +721,9 @@ Partial Public Class Pos_ekrani
                                 Dim metin As String = String.Format(Sabitler.Dil.Cevir("SECTIGINIZ_MASAYA_BASKA_BIR_KULLANICI_ISLEM_YAPTI", False), _masa.ToString, islemYapan)
                                 msg.metinLabel.Text = metin
                                 msg.ShowDialog()
+                                Dim bulunanMasa As Long = db.GetLong("SELECT MASA FROM POS_GECICI WHERE ID=" & Id)
                                 Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET MASA=0 WHERE Id=" & Id, True)
                                 Dim m As New masaBtn
-                                Dim bulunanMasa As Long = db.GetLong("SELECT MASA FROM POS_GECICI WHERE ID=" & Id)
                                 If bulunanMasa <> _masa.GetId Then
                                     m.SetId(bulunanMasa)
                                 End If
