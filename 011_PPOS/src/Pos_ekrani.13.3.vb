@@ -534,12 +534,12 @@ Partial Public Class Pos_ekrani
 
     Private Sub KaydetBirlestirilenMasalariSil()
         If Not IsNothing(_birlestirilenMasalar) AndAlso _birlestirilenMasalar.Count > 0 Then
-            Dim result As Boolean = False
+            Dim result As Boolean = True
             For Each masaId In _birlestirilenMasalar
-                result = Sabitler.DblLocal.SaveRow("EXEC BIRLESTIRELEN_MASALARI_SIL @ID_TASINAN =" & masaId & " ,@ID_TASINILAN=" & Id, True)
+                result = Sabitler.DblLocal.SaveRow("EXEC BIRLESTIRELEN_MASALARI_SIL @ID_TASINAN =" & masaId & " ,@ID_TASINILAN=" & Id, True) AndAlso result
             Next
 
-            ' Only the last procedure call's result decides whether the list is cleared.
+            ' The list is cleared only when every procedure call succeeded.
             If result Then
                 _birlestirilenMasalar.Clear()
             End If

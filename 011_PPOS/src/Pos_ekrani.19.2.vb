@@ -101,10 +101,10 @@ Partial Public Class Pos_ekrani
                 If ExNotEmpty(iptalBilgi.ENT_ID) Then
 
                     MHTable.Add("ENT_ORDER_STATUS_CHANGE_ATT", DblLocal.GetDate("SELECT ISNULL(ENT_ORDER_STATUS_CHANGE_ATT,'') FROM POS_GECICI  WHERE ID=" & Id))
-                    MHTable.Add("ENT_ORDER_STATUS", DblLocal.GetDate("SELECT ISNULL(ENT_ORDER_STATUS,'') FROM POS_GECICI  WHERE ID=" & Id))
+                    MHTable.Add("ENT_ORDER_STATUS", DataDapper.GetValue(Of String)("SELECT ISNULL(ENT_ORDER_STATUS,'') FROM POS_GECICI  WHERE ID=" & Id, False, 120, "LOCAL"))
                 End If
 
-                Dim SmarketReceipt = secReceiptModel("SEC_MARKET")
+                Dim SmarketReceipt = If(IsNothing(secReceiptModel), Nothing, secReceiptModel("SEC_MARKET"))
 
                 If Not IsNothing(SmarketReceipt) Then
 
@@ -225,12 +225,12 @@ Partial Public Class Pos_ekrani
 
     Private Sub KaydetBirlestirilenMasalariSil()
         If Not IsNothing(_birlestirilenMasalar) AndAlso _birlestirilenMasalar.Count > 0 Then
-            Dim hata As Boolean = False
+            Dim hata As Boolean = True
             For Each masaId In _birlestirilenMasalar
-                ' hata is overwritten on each pass, so only the result of the last call decides
-                ' whether the list is cleared.
+                ' hata stays True only when every call succeeds, and only then is the list
+                ' cleared.
                 Dim result As Boolean = DblLocal.SaveRow("EXEC BIRLESTIRELEN_MASALARI_SIL @ID_TASINAN =" & masaId & " ,@ID_TASINILAN=" & Id, True)
-                hata = result
+                hata = hata AndAlso result
             Next
             If hata Then
                 _birlestirilenMasalar.Clear()
@@ -427,7 +427,9 @@ Partial Public Class Pos_ekrani
     Private Sub CariResminiGoster()
         CariSecBtn.Image = Nothing
         ' Image.FromFile keeps the file open for as long as the image exists.
+        Dim eskiResim = CariSecBtn.BackgroundImage
         CariSecBtn.BackgroundImage = Image.FromFile(Application.StartupPath + "\URUN_RESIM\" + Carii.Id.ToString + ".jpg")
+        If Not IsNothing(eskiResim) Then eskiResim.Dispose()
         SATIS_PANEL.RowStyles(0).Height = 75
         CariSecBtn.TextAlign = ContentAlignment.BottomCenter
         CariSecBtn.Text = Carii.Ad
@@ -436,7 +438,9 @@ Partial Public Class Pos_ekrani
     Private Sub CariResmiGosterVarsayilan()
         CariSecBtn.TextAlign = ContentAlignment.MiddleCenter
         SATIS_PANEL.RowStyles(0).Height = 50
+        Dim eskiResim = CariSecBtn.BackgroundImage
         CariSecBtn.BackgroundImage = Nothing
+        If Not IsNothing(eskiResim) Then eskiResim.Dispose()
         CariSecBtn.Image = My.Resources.cari
     End Sub
 
@@ -722,6 +726,7 @@ Partial Public Class Pos_ekrani
 
         Catch ex As Exception
             Sabitler.GetLog("Pos_Ekrani / DepoSevfineGonder").WriteError(ex)
+            Return False
         Finally
             DEPO_SEVK.Enabled = True
         End Try

@@ -226,14 +226,13 @@ Partial Public Class Pos_ekrani
 
     ''' <summary>
     ''' Runs the merged-table removal procedure once per merged table, with this receipt as the
-    ''' target. The list is cleared only when the last call reports success, since sonuc is
-    ''' overwritten on each pass.
+    ''' target. The list is cleared only when every call reports success.
     ''' </summary>
     Private Sub KaydetBirlestirilenMasalariSil()
         If IsNothing(_birlestirilenMasalar) = False AndAlso _birlestirilenMasalar.Count > 0 Then
-            Dim sonuc = False
+            Dim sonuc = True
             For Each masa As Int64 In _birlestirilenMasalar
-                sonuc = Sabitler.DblLocal.SaveRow("EXEC BIRLESTIRELEN_MASALARI_SIL @ID_TASINAN =" & masa & " ,@ID_TASINILAN=" & Id, True)
+                sonuc = Sabitler.DblLocal.SaveRow("EXEC BIRLESTIRELEN_MASALARI_SIL @ID_TASINAN =" & masa & " ,@ID_TASINILAN=" & Id, True) AndAlso sonuc
             Next
             If sonuc Then _birlestirilenMasalar.Clear()
         End If
