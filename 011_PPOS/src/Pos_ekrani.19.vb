@@ -117,7 +117,7 @@ Partial Public Class Pos_ekrani
                 ' integration, which is when ENT_ID is not empty.
                 If Iptal.ENT_ID.ExNotEmpty Then
                     fis.Add("ENT_ORDER_STATUS_CHANGE_ATT", Dl.GetDate("SELECT ISNULL(ENT_ORDER_STATUS_CHANGE_ATT,'') FROM POS_GECICI  WHERE ID=" & Id))
-                    fis.Add("ENT_ORDER_STATUS", Dl.GetDate("SELECT ISNULL(ENT_ORDER_STATUS,'') FROM POS_GECICI  WHERE ID=" & Id))
+                    fis.Add("ENT_ORDER_STATUS", DataDapper.GetValue(Of String)("SELECT ISNULL(ENT_ORDER_STATUS,'') FROM POS_GECICI  WHERE ID=" & Id, False, 120, "LOCAL"))
                 End If
 
                 If secReceiptModel IsNot Nothing Then
@@ -483,7 +483,11 @@ Partial Public Class Pos_ekrani
     Private Sub CariResminiGoster()
 
         CariSecBtn.Image = Nothing
-        CariSecBtn.BackgroundImage = Image.FromFile(Application.StartupPath & "\URUN_RESIM\" & Carii.Id.ToString() & ".jpg")
+        Dim eskiResim = CariSecBtn.BackgroundImage
+        Using dosyaResmi = Image.FromFile(Application.StartupPath & "\URUN_RESIM\" & Carii.Id.ToString() & ".jpg")
+            CariSecBtn.BackgroundImage = New Bitmap(dosyaResmi)
+        End Using
+        If eskiResim IsNot Nothing Then eskiResim.Dispose()
         ' The first panel row is made taller, from 50 to 75, to fit the picture with the name
         ' shown at the bottom. CariResmiGosterVarsayilan sets it back.
         SATIS_PANEL.RowStyles(0).Height = 75
@@ -495,7 +499,9 @@ Partial Public Class Pos_ekrani
 
         CariSecBtn.TextAlign = ContentAlignment.MiddleCenter
         SATIS_PANEL.RowStyles(0).Height = 50
+        Dim eskiResim = CariSecBtn.BackgroundImage
         CariSecBtn.BackgroundImage = Nothing
+        If eskiResim IsNot Nothing Then eskiResim.Dispose()
         CariSecBtn.Image = PosResimleri.Cari
 
     End Sub
@@ -765,6 +771,7 @@ Partial Public Class Pos_ekrani
 
         Catch ex As Exception
             Sabitler.GetLog("Pos_Ekrani / DepoSevfineGonder").WriteError(ex)
+            Return False
         Finally
             DEPO_SEVK.Enabled = True
         End Try
