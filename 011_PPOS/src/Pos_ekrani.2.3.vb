@@ -252,7 +252,8 @@ Partial Public Class Pos_ekrani
             Aranan.Focus()
 
         Catch ex As Exception
-
+            TAHSILAT_PANEL.Enabled = True
+            MessageBox.Show(Me, ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
