@@ -259,7 +259,7 @@ Partial Public Class Pos_ekrani
                     Case YazarKasaUtil.Markalar.Mx
                         VerifonMxMain.GetInstance().ParaCekmecesiniAc()
                         CekmeceAcildi()
-                End Select
+                    Case Else
                 ' On a generic register with a drawer, a failed register command falls back to
                 ' opening the drawer directly.
                 If YazarKasaUtil.Marka.IsGeneric() AndAlso YazarKasaUtil.Marka.HasCekmece() Then
@@ -272,6 +272,7 @@ Partial Public Class Pos_ekrani
                     CashBoxOpen()
                     CekmeceAcildi()
                 End If
+                End Select
             End If
         Else
             Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "YETKI_KISITI", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
