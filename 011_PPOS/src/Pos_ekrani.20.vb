@@ -471,8 +471,8 @@ Partial Public Class Pos_ekrani
                     Case YazarKasaUtil.Markalar.Mx
                         VerifonMxMain.GetInstance.ParaCekmecesiniAc()
                         CekmeceAcildi()
-                End Select
-                ' This block also runs after the brand Select above. A generic register with a
+                    Case Else
+                ' This block runs only when no brand above matched. A generic register with a
                 ' drawer is tried first and Sabitler.CashBoxOpen is the fallback when it fails;
                 ' any other case uses CashBoxOpen directly.
                 If YazarKasaUtil.Marka.IsGeneric AndAlso YazarKasaUtil.Marka.HasCekmece Then
@@ -485,6 +485,7 @@ Partial Public Class Pos_ekrani
                     Sabitler.CashBoxOpen()
                     CekmeceAcildi()
                 End If
+                End Select
             End If
         Else
             Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "YETKI_KISITI", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
