@@ -104,6 +104,7 @@ Partial Public Class Pos_ekrani
     End Function
 
     Private Async Sub FisiEptalEt(buton As Button)
+        Dim butonKapatildi As Boolean = False
         Try
             ' An empty receipt with no positive total needs no permission check or fiscal record,
             ' so the screen is only reset.
@@ -124,8 +125,14 @@ Partial Public Class Pos_ekrani
 
             ' Disabling the button stops a second click from starting a parallel cancel while the
             ' awaits below are pending. If the button is already disabled the call returns at
-            ' once, and the Finally block re-enables it on every exit path.
-            If buton.Enabled Then buton.Enabled = False Else Exit Sub
+            ' once, and the Finally block re-enables it on every exit path of the call that
+            ' disabled it.
+            If buton.Enabled Then
+                buton.Enabled = False
+                butonKapatildi = True
+            Else
+                Exit Sub
+            End If
 
             ' A remaining amount below the total means part of the receipt is already paid, so the
             ' whole receipt cannot be cancelled.
@@ -246,7 +253,7 @@ Partial Public Class Pos_ekrani
                 End If
             End If
         Finally
-            buton.Enabled = True
+            If butonKapatildi Then buton.Enabled = True
         End Try
 
     End Sub
