@@ -162,6 +162,7 @@ Partial Public Class Pos_ekrani
                 TahsilatIslemi(Me.GIDER_PUSULASI, 2, 0)
             End If
         Catch ex As Exception
+            Windows.Forms.MessageBox.Show(ex.Message)
         Finally
             KT_TAHSILAT.Enabled = True
             If ikinciTahsilataGerekYok Then

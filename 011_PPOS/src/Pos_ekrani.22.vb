@@ -342,7 +342,7 @@ Partial Public Class Pos_ekrani
 
                     ' With items present, the same table and bill checks as cancellation apply,
                     ' plus the open-table check. Collection then starts on GIDER_PUSULASI with
-                    ' mode 2, and any exception is swallowed.
+                    ' mode 2, and any exception is shown to the user.
                     Dim belgeDurumu = BelgeDurumuOku()
                     If KontrolMasaKapandi(belgeDurumu) Then
                         Exit Sub
@@ -362,7 +362,7 @@ Partial Public Class Pos_ekrani
                     TahsilatIslemi(GIDER_PUSULASI, 2, 0)
                 End If
             Catch ex As Exception
-
+                Windows.Forms.MessageBox.Show(ex.Message)
             End Try
         Finally
 
