@@ -354,7 +354,8 @@ Partial Public Class Pos_ekrani
             Aranan.Focus()
 
         Catch ex As Exception
-
+            Sabitler.GetLog(Me.GetType().Name).WriteError(ex)
+            TAHSILAT_PANEL.Enabled = True
         Finally
             ' The snapshot is cleared at the start of load and rebuilt here, so it exists after
             ' load even when a step above fails.
