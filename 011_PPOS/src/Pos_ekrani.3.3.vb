@@ -9,8 +9,9 @@ Partial Public Class Pos_ekrani
 
     Private Sub Miktar_Arttir()
         If KontrolBelgeIslemeKapadi(True) Then Exit Sub
-        ' Empty or unparsable text gives 0, which the checks and the increase treat as one unit.
+        ' Empty, unparsable or negative text gives 0, which the checks and the increase treat as one unit.
         Dim carpan As Decimal = Sabitler.CDec_(Aranan.Text.Replace("+", ""), 0D)
+        If carpan < 0 Then carpan = 0D
 
         For Each secilisatir As Satir In urunlerPanel.Controls
             If Not secilisatir.PostaTutarSuredenHesaplanir AndAlso secilisatir.Secilimi Then

@@ -64,6 +64,7 @@ Partial Public Class Pos_ekrani
     Private Sub Miktar_Arttir()
         If KontrolBelgeIslemeKapadi(True) Then Exit Sub
         Dim miktar As Decimal = CDec_(Aranan.Text.Replace("+", ""))
+        If miktar < 0 Then miktar = 0
         ' Every control in urunlerPanel must be a Satir, because For Each converts each item and
         ' any other control type throws InvalidCastException.
         For Each urun As Satir In urunlerPanel.Controls

@@ -21,9 +21,10 @@ Partial Public Class Pos_ekrani
             Exit Sub
         End If
 
-        ' A text that fails to parse yields 0, which the checks below and the reassignment further
-        ' down treat as a quantity of 1.
+        ' A text that fails to parse, or a negative one, yields 0, which the checks below and the
+        ' reassignment further down treat as a quantity of 1.
         Dim miktar As Decimal = Sabitler.CDec_(Aranan.Text.Replace("+", ""), 0)
+        If miktar < 0 Then miktar = 0
         For Each urun As Satir In urunlerPanel.Controls
             If Not urun.PostaTutarSuredenHesaplanir AndAlso urun.Secilimi Then
                 ' In restaurant mode, a line already written to the kitchen cannot be increased
