@@ -156,7 +156,7 @@ Partial Public Class Pos_ekrani
                     If dec > 0 Then
                         ' Single quotes in the barcode are doubled because it is placed inside a
                         ' quoted SQL literal.
-                        Dim s = "EXEC POS_FIYAT_DEGIS @BARKOD='" & If(bul.Barkod, "").Replace("'", "''") & "',@STOK_FIYAT_AD=" & KullaniciFiyatId & ",@YENI_FIYAT=" & dec & ",@KULLANICI=" & Kullanici & ",@PC_AD=" & PcId
+                        Dim s = "EXEC POS_FIYAT_DEGIS @BARKOD='" & If(bul.Barkod, "").Replace("'", "''") & "',@STOK_FIYAT_AD=" & KullaniciFiyatId & ",@YENI_FIYAT=" & dec.ToString(System.Globalization.CultureInfo.InvariantCulture) & ",@KULLANICI=" & Kullanici & ",@PC_AD=" & PcId
                         ' The server is written first. The local copy is written only after a
                         ' server success and only when synchronisation is on.
                         If DblServer.SaveRow(s, True) = True Then
@@ -465,7 +465,7 @@ Partial Public Class Pos_ekrani
             ' Without the flag, a receipt with no table and the default customer is not reloaded.
             If masaIceriginiBaskasiDegistirdiKoroluBekleyenYap = False AndAlso _masa.GetId() = 0 AndAlso Carii.Id = VarsayilanCari Then Exit Sub
             ' The current total is sent along. An empty result leaves the screen unchanged.
-            Dim yeni = DataDapper.GetList(Of PosSatir)("EXEC PosSatirBaskasiDegismis @POS_GECICI=" & Id & ",@TUTAR=" & Toplamlar.Tutar)
+            Dim yeni = DataDapper.GetList(Of PosSatir)("EXEC PosSatirBaskasiDegismis @POS_GECICI=" & Id & ",@TUTAR=" & Convert.ToString(Toplamlar.Tutar, System.Globalization.CultureInfo.InvariantCulture))
             If IsNothing(yeni) OrElse yeni.Count = 0 Then Exit Sub
             Dim t = yeni(0).GeciciGarsoniye
             ' A service charge of zero from the reload keeps the value already on screen.
@@ -474,7 +474,11 @@ Partial Public Class Pos_ekrani
             ' second screen has been refilled.
             _urunlerRemove = False
             _urunlerAdd = False
+            Dim eskiSatirlar = urunlerPanel.Controls.Cast(Of Control)().ToArray()
             urunlerPanel.Controls.Clear()
+            For Each eski In eskiSatirlar
+                eski.Dispose()
+            Next
             urunlerPanel.SeciliUrunSayisi = 0
             Dim arr As New List(Of Satir)
 
@@ -674,7 +678,7 @@ Partial Public Class Pos_ekrani
                 _geciciGarsoniye = ArananDecimal
                 ' The service charge is stored on the temporary receipt so a reload brings it
                 ' back.
-                DblLocal.SaveRow("UPDATE POS_GECICI SET GECICI_GARSONIYE=" & _geciciGarsoniye & " WHERE ID=" & Id.ToString, True)
+                DblLocal.SaveRow("UPDATE POS_GECICI SET GECICI_GARSONIYE=" & Convert.ToString(_geciciGarsoniye, System.Globalization.CultureInfo.InvariantCulture) & " WHERE ID=" & Id.ToString, True)
                 AltToplamAlGoster(False, True, CInt_(Aranan.Text, 0), True)
             Else
                 Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "PARCALI_TAHSILAT_VAR_GARSONIYE_DEGISTIRILEMEZ", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)

@@ -468,7 +468,7 @@ Partial Public Class Pos_ekrani
     Private Sub MasaIceriginiBaskasiDegistirmisIseIcerigiYenidenAl()
         If (Sabitler.IsRestorant OrElse masaIceriginiBaskasiDegistirdiKoroluBekleyenYap) AndAlso Not Id = 0 Then
             If masaIceriginiBaskasiDegistirdiKoroluBekleyenYap OrElse Not (_masa.GetId = 0 AndAlso Carii.Id = VarsayilanCari) Then
-                Dim posSatirs = DataDapper.GetList(Of PosSatir)("EXEC PosSatirBaskasiDegismis @POS_GECICI=" & Id & ",@TUTAR=" & Toplamlar.Tutar)
+                Dim posSatirs = DataDapper.GetList(Of PosSatir)("EXEC PosSatirBaskasiDegismis @POS_GECICI=" & Id & ",@TUTAR=" & Convert.ToString(Toplamlar.Tutar, System.Globalization.CultureInfo.InvariantCulture))
 
                 If Not IsNothing(posSatirs) AndAlso posSatirs.Count > 0 Then
                     Dim garsoniye = posSatirs(0).GeciciGarsoniye
