@@ -29,7 +29,7 @@ Partial Public Class Pos_ekrani
                         If IsNothing(ctrl) Then Continue For
                         If Not ctrl.Secilimi Then Continue For
                         If ctrl.TahsilEdildi Then Continue For
-                        If ctrl.Barkod = PosGarsoniyeUrunu Then Continue For
+                        If ctrl.Barkod.Trim = PosGarsoniyeUrunu Then Continue For
                         If ctrl.IslemDurumu = Satir.SatirIslemDurumu.Mustereden_Istendi Then Continue For
                         If ctrl.IslemDurumu = Satir.SatirIslemDurumu.KOD_Verildi Then Continue For
 
@@ -589,8 +589,8 @@ Partial Public Class Pos_ekrani
 
             AltToplamAlGoster(True, True, 1, True)
         Finally
-            _urunlerAdd = False
-            _urunlerRemove = False
+            _urunlerAdd = True
+            _urunlerRemove = True
             Bolunenler.Clear()
             SonaKonumlan()
         End Try
@@ -717,7 +717,7 @@ Partial Public Class Pos_ekrani
 
             AltToplamAlGoster(True, True, 1, True)
         Finally
-            ' Unlike ParcalaSorarak, which leaves both flags False, this leaves them True.
+            ' Like ParcalaSorarak, this leaves both flags True.
             _urunlerAdd = True
             _urunlerRemove = True
             Bolunenler.Clear()
