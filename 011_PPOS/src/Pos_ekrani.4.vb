@@ -117,7 +117,7 @@ Partial Public Class Pos_ekrani
                     ' Single quotes in the barcode are doubled so the value stays inside the
                     ' string literal; the user's KullaniciFiyatId is sent, not the temporary
                     ' GeciciFiyatId.
-                    Dim cmd = "EXEC POS_FIYAT_DEGIS @BARKOD='" & Replace(SeciliUrun.Barkod, "'", "''") & "',@STOK_FIYAT_AD=" & KullaniciFiyatId & ",@YENI_FIYAT=" & deger & ",@KULLANICI=" & Sabitler.Kullanici & ",@PC_AD=" & PcId
+                    Dim cmd = "EXEC POS_FIYAT_DEGIS @BARKOD='" & Replace(SeciliUrun.Barkod, "'", "''") & "',@STOK_FIYAT_AD=" & KullaniciFiyatId & ",@YENI_FIYAT=" & deger.ToString(System.Globalization.CultureInfo.InvariantCulture) & ",@KULLANICI=" & Sabitler.Kullanici & ",@PC_AD=" & PcId
                     Dim result = Sabitler.DblServer.SaveRow(cmd, True)
                     If result Then
                         If Sabitler.HasEszamanlama Then
@@ -716,7 +716,7 @@ Partial Public Class Pos_ekrani
 
             If LabelKalan.NumericValue = LabelToplam.NumericValue Then
                 _geciciGarsoniye = ArananDecimal
-                DblLocal.SaveRow("UPDATE POS_GECICI SET GECICI_GARSONIYE=" & _geciciGarsoniye & " WHERE ID=" & Id.ToString, True)
+                DblLocal.SaveRow("UPDATE POS_GECICI SET GECICI_GARSONIYE=" & Convert.ToString(_geciciGarsoniye, System.Globalization.CultureInfo.InvariantCulture) & " WHERE ID=" & Id.ToString, True)
                 AltToplamAlGoster(False, True, Sabitler.CInt_(Aranan.Text, 0), True)
             Else
                 Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "PARCALI_TAHSILAT_VAR_GARSONIYE_DEGISTIRILEMEZ", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)

@@ -468,7 +468,7 @@ Partial Public Class Pos_ekrani
                 _geciciGarsoniye = Sabitler.CDec_(Aranan.Text)
                 ' It is stored on POS_GECICI so a reload through
                 ' MasaIceriginiBaskasiDegistirmisseIcerigiYenidenAl keeps it.
-                Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET GECICI_GARSONIYE=" & _geciciGarsoniye & " WHERE ID=" & Id.ToString, True)
+                Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET GECICI_GARSONIYE=" & Convert.ToString(_geciciGarsoniye, System.Globalization.CultureInfo.InvariantCulture) & " WHERE ID=" & Id.ToString, True)
                 AltToplamAlGoster(False, True, Sabitler.CInt_(Aranan.Text, 0))
             Else
                 Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Kisitli, "PARCALI_TAHSILAT_VAR_GARSONIYE_DEGISTIRILEMEZ")
