@@ -213,7 +213,7 @@ Partial Public Class Pos_ekrani
         ' barcode clear and total refresh do not run.
         Dim duzeletmeyetkisivarmi As Integer
         For Each urun As Satir In urunlerPanel.Controls
-            If NoktasizBirim.GetInstance.IsContinue(urun) = False AndAlso miktar0 <> CInt_(miktar0) Then
+            If urun.Secilimi AndAlso NoktasizBirim.GetInstance.IsContinue(urun) = False AndAlso miktar0 <> CInt_(miktar0) Then
                 Msg.ShowMessage(Mesajci.MesajTuru.HATA, "NOKTASIZ_BIRIM")
                 Exit Sub
             End If
