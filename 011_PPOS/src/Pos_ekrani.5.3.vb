@@ -241,7 +241,6 @@ Partial Public Class Pos_ekrani
 
         Dim tempid As Long = Carii.Id
         Dim gecicisk As Decimal = Carii.GeciciIskonto
-        Notlar.Delete(Id, Notlar.Tip.CARI_FIS_NOTU)
         Carii = KontrolRiskLimitiAsimiVarmiGunlukAylik(secilenCari, tempid, kartno)
         If adresId > 0 AndAlso Carii.CariAdres <> adresId Then
             Carii.CariAdres = adresId
@@ -250,6 +249,7 @@ Partial Public Class Pos_ekrani
         ' yields the previous customer, nothing below runs.
         If tempid <> Carii.Id Then
             FIYAT_SEC.Text = Carii.StokFiyatAd
+            Notlar.Delete(Id, Notlar.Tip.CARI_FIS_NOTU)
             If Carii.CariPosFisNotu.Trim <> String.Empty Then
                 Call New Notlar().NewSave(Id, Carii.CariPosFisNotu, Notlar.Tip.CARI_FIS_NOTU)
             End If

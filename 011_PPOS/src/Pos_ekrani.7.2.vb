@@ -197,8 +197,8 @@ Partial Public Class Pos_ekrani
             ' compared or reapplied below.
             Dim oncekiCariId = Carii.Id
             Dim oncekiGeciciIskonto = Carii.GeciciIskonto
-            Notlar.Delete(Me.Id, Notlar.Tip.CARI_FIS_NOTU)
             Carii = KontrolRiskLimitiAsimiVarmiGunlukAylik(secilenCari, oncekiCariId, kartno)
+            If oncekiCariId <> Carii.Id Then Notlar.Delete(Me.Id, Notlar.Tip.CARI_FIS_NOTU)
             ' For a prepaid card the open amount is total minus customer discount minus what is
             ' already collected; e.g. 100 - 10 - 20 = 70 against a 50 balance is refused, the
             ' default customer is restored and the method exits before totals or screens are

@@ -210,8 +210,9 @@ Partial Public Class Pos_ekrani
     End Sub
 
     ''' <summary>
-    ''' Order: permission, remember the old customer and temporary discount, delete the receipt's
-    ''' customer note, load the new customer through the risk-limit check, prepaid check, address.
+    ''' Order: permission, remember the old customer and temporary discount, load the new customer
+    ''' through the risk-limit check, delete the receipt's customer note if it changed, prepaid
+    ''' check, address.
     ''' Only if the customer actually changed does it reprice, apply discounts, refresh totals and
     ''' display, save and look for pending orders; otherwise it only refreshes the button name.
     ''' </summary>
@@ -219,12 +220,11 @@ Partial Public Class Pos_ekrani
         If Not CariDegistirmeIzni(secilenCari) Then Exit Sub
         Dim eskiCari As Long = Carii.Id
         Dim gIskonto As Decimal = Carii.GeciciIskonto
-        ' The note is deleted before any check below, so it is gone even when the prepaid check
-        ' then rejects the customer.
-        Notlar.Delete(Id, Notlar.Tip.CARI_FIS_NOTU)
         ' Carii takes the value returned by the limit check, so the change test below compares
         ' eskiCari with that customer rather than with secilenCari.
         Carii = KontrolRiskLimitiAsimiVarmiGunlukAylik(secilenCari, eskiCari, kartno)
+        ' The note goes only when the customer changes, before the prepaid check can reject it.
+        If eskiCari <> Carii.Id Then Notlar.Delete(Id, Notlar.Tip.CARI_FIS_NOTU)
         If Carii.OnOdemeliKart Then
             ' Remaining amount = total - customer discount - payments taken. Example: 150 - 10 -
             ' 40 = 100; with a prepaid balance of 80, 100 > 80 shows the limit warning, sets the
