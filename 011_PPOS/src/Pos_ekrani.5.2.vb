@@ -355,7 +355,7 @@ Partial Public Class Pos_ekrani
         For Each urun As Satir In urunlerPanel.Controls
             If urun.PostaTutarSuredenHesaplanir Then Continue For
             If urun.Secilimi Then
-                Dim marked As Boolean
+                Dim marked As Boolean = False
                 ' The quantity is taken before Azalt so the add-on dialog gets the quantity before
                 ' the decrease.
                 Dim oncekimiktar As Integer = urun.MiktarInt

@@ -195,9 +195,9 @@ Partial Public Class Pos_ekrani
             Dim miktarKontrolluMu As Ortak.Enums.EBoolean
             For Each urun As Satir In urunlerPanel.Controls
                 ' This check and the zero-total check below run before the selection test, so any
-                ' line in the panel can stop the edit. Their Exit Sub also skips the final clear
+                ' selected line can stop the edit. Their Exit Sub also skips the final clear
                 ' and totals refresh.
-                If Not NoktasizBirim.GetInstance().IsContinue(urun) AndAlso Sabitler.CInt_(miktarc, 0) <> miktarc Then
+                If urun.Secilimi AndAlso Not NoktasizBirim.GetInstance().IsContinue(urun) AndAlso Sabitler.CInt_(miktarc, 0) <> miktarc Then
                     Msg.ShowMessage(Mesajci.MesajTuru.HATA, "NOKTASIZ_BIRIM")
                     Exit Sub
                 End If
@@ -205,7 +205,7 @@ Partial Public Class Pos_ekrani
                 ' Example: a price of 0 gives a line total of 0, and the edit stops for every
                 ' line.
                 Dim satirtoplam = Sabitler.YuvarlaSatir(urun.Fiyat * miktarc)
-                If satirtoplam <= 0 Then
+                If urun.Secilimi AndAlso satirtoplam <= 0 Then
                     Msg.ShowMessage(Mesajci.MesajTuru.HATA, "TUTAR_SIFIR_OLAMAZ")
                     Exit Sub
                 End If
@@ -381,7 +381,7 @@ Partial Public Class Pos_ekrani
                 Dim oncekiMiktar = urun.MiktarInt
                 ' Declared inside the loop for each line, so Degisti and the add-on handling run
                 ' only for lines actually lowered.
-                Dim sepettekMiktarAzaltildi As Boolean
+                Dim sepettekMiktarAzaltildi As Boolean = False
 
                 If IsRestorant Then
                     If Not urun.Yazildi Then
