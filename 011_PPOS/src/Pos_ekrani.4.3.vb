@@ -143,7 +143,7 @@ Partial Public Class Pos_ekrani
                                         ' Increase percent is (new - list) x 100 / list. A list
                                         ' price of 50 raised to 60 gives 20%, which must not
                                         ' exceed _geciciPosArtirimUstLimit.
-                                        If ((CDec_(kullaniciTanimFiyat, 0) - ctrl.ListeFiyati) * 100 / ctrl.ListeFiyati) <=
+                                        If ctrl.ListeFiyati = 0 OrElse ((CDec_(kullaniciTanimFiyat, 0) - ctrl.ListeFiyati) * 100 / ctrl.ListeFiyati) <=
                                            _geciciPosArtirimUstLimit Then
                                             ctrl.Arttirim = 0
                                             ctrl.Yenifiyat = CDec_(Aranan.Text.Trim, 0)
@@ -153,7 +153,7 @@ Partial Public Class Pos_ekrani
                                         End If
                                     End If
                                 Else
-                                    If ((CDec_(kullaniciTanimFiyat, 0) - ctrl.ListeFiyati) * 100 / ctrl.ListeFiyati) <=
+                                    If ctrl.ListeFiyati = 0 OrElse ((CDec_(kullaniciTanimFiyat, 0) - ctrl.ListeFiyati) * 100 / ctrl.ListeFiyati) <=
                                        _geciciPosArtirimUstLimit Then
                                         ctrl.Arttirim = 0
                                         ctrl.Yenifiyat = CDec_(Aranan.Text.Trim, 0)
@@ -163,7 +163,7 @@ Partial Public Class Pos_ekrani
                                     End If
                                 End If
                             Else
-                                If ((CDec_(kullaniciTanimFiyat, 0) - ctrl.ListeFiyati) * 100 / ctrl.ListeFiyati) <=
+                                If ctrl.ListeFiyati = 0 OrElse ((CDec_(kullaniciTanimFiyat, 0) - ctrl.ListeFiyati) * 100 / ctrl.ListeFiyati) <=
                                    _geciciPosArtirimUstLimit Then
                                     ctrl.Arttirim = 0
                                     ctrl.Yenifiyat = CDec_(Aranan.Text.Trim, 0)

@@ -139,7 +139,7 @@ Partial Public Class Pos_ekrani
                                             ' Markup percent = (new - list) * 100 / list. Example:
                                             ' list 40, new 50 gives 25, compared with
                                             ' _geciciPosArtirimUstLimit.
-                                            If (((CDec_(_geciciDecimalFiyat, 0) - urun.ListeFiyati) * 100) / urun.ListeFiyati) <= _geciciPosArtirimUstLimit Then
+                                            If urun.ListeFiyati = 0 OrElse (((CDec_(_geciciDecimalFiyat, 0) - urun.ListeFiyati) * 100) / urun.ListeFiyati) <= _geciciPosArtirimUstLimit Then
                                                 urun.Arttirim = 0
                                                 urun.Yenifiyat = ArananDecimal
                                                 urun.Degisti(False)
@@ -148,7 +148,7 @@ Partial Public Class Pos_ekrani
                                             End If
                                         End If
                                     Else
-                                        If (((CDec_(_geciciDecimalFiyat, 0) - urun.ListeFiyati) * 100) / urun.ListeFiyati) <= _geciciPosArtirimUstLimit Then
+                                        If urun.ListeFiyati = 0 OrElse (((CDec_(_geciciDecimalFiyat, 0) - urun.ListeFiyati) * 100) / urun.ListeFiyati) <= _geciciPosArtirimUstLimit Then
                                             urun.Arttirim = 0
                                             urun.Yenifiyat = ArananDecimal
                                             urun.Degisti(False)
@@ -157,7 +157,7 @@ Partial Public Class Pos_ekrani
                                         End If
                                     End If
                                 Else
-                                    If (((CDec_(_geciciDecimalFiyat, 0) - urun.ListeFiyati) * 100) / urun.ListeFiyati) <= _geciciPosArtirimUstLimit Then
+                                    If urun.ListeFiyati = 0 OrElse (((CDec_(_geciciDecimalFiyat, 0) - urun.ListeFiyati) * 100) / urun.ListeFiyati) <= _geciciPosArtirimUstLimit Then
                                         urun.Arttirim = 0
                                         urun.Yenifiyat = ArananDecimal
                                         urun.Degisti(False)
@@ -433,7 +433,7 @@ Partial Public Class Pos_ekrani
             Next
             AltToplamAlGoster(True, True, 1, True)
         Finally
-            _urunlerAdd = False : _urunlerRemove = False
+            _urunlerAdd = True : _urunlerRemove = True
             Sabitler.Bolunenler.Clear()
             SonaKonumlan()
         End Try

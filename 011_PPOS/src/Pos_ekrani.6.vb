@@ -139,7 +139,7 @@ Partial Public Class Pos_ekrani
                                             ' price. Example: list 50, typed 60 gives (60 - 50) *
                                             ' 100 / 50 = 20, which is compared with the markup
                                             ' cap.
-                                            If ((Sabitler.CDec_(tt, 0) - p.ListeFiyati) * 100) / p.ListeFiyati <= _geciciPosArtirimUstLimit Then
+                                            If p.ListeFiyati = 0 OrElse ((Sabitler.CDec_(tt, 0) - p.ListeFiyati) * 100) / p.ListeFiyati <= _geciciPosArtirimUstLimit Then
                                                 p.Arttirim = 0
                                                 p.Yenifiyat = ArananDecimal
                                                 p.Degisti()
@@ -148,7 +148,7 @@ Partial Public Class Pos_ekrani
                                             End If
                                         End If
                                     Else
-                                        If ((Sabitler.CDec_(tt, 0) - p.ListeFiyati) * 100) / p.ListeFiyati <= _geciciPosArtirimUstLimit Then
+                                        If p.ListeFiyati = 0 OrElse ((Sabitler.CDec_(tt, 0) - p.ListeFiyati) * 100) / p.ListeFiyati <= _geciciPosArtirimUstLimit Then
                                             p.Arttirim = 0
                                             p.Yenifiyat = ArananDecimal
                                             p.Degisti()
@@ -157,7 +157,7 @@ Partial Public Class Pos_ekrani
                                         End If
                                     End If
                                 Else
-                                    If ((Sabitler.CDec_(tt, 0) - p.ListeFiyati) * 100) / p.ListeFiyati <= _geciciPosArtirimUstLimit Then
+                                    If p.ListeFiyati = 0 OrElse ((Sabitler.CDec_(tt, 0) - p.ListeFiyati) * 100) / p.ListeFiyati <= _geciciPosArtirimUstLimit Then
                                         p.Arttirim = 0
                                         p.Yenifiyat = ArananDecimal
                                         p.Degisti()
@@ -470,8 +470,8 @@ Partial Public Class Pos_ekrani
             AltToplamAlGoster(True)
         Finally
             ' The flags and the split list are reset even when the method returned early.
-            _urunlerAdd = False
-            _urunlerRemove = False
+            _urunlerAdd = True
+            _urunlerRemove = True
             Sabitler.Bolunenler.Clear()
             SonaKonumlan()
         End Try
@@ -561,7 +561,7 @@ Partial Public Class Pos_ekrani
 
             AltToplamAlGoster(True)
         Finally
-            ' Unlike ParcalaSorarak, this method leaves both flags set True when it finishes.
+            ' Like ParcalaSorarak, this method leaves both flags set True when it finishes.
             _urunlerAdd = True
             _urunlerRemove = True
             Sabitler.Bolunenler.Clear()
