@@ -159,9 +159,9 @@ Partial Public Class Pos_ekrani
 		Dim SecilenSatirSayisi As Integer
 		' The seat comes from the search text, then from the button text, then 0.
 		Dim Sandalye As Integer = Sabitler.CInt_(Aranan.Text.Trim, Sabitler.CInt_(SANDALYE_X.Text, 0))
-		Dim SandalyeAdiMetni As String = Sabitler.DblLocal.GetString("EXEC POS_GECICI_SANDALYE_TANIMLIMI @POS_GECICI=" & Id & ",@SANDALYE=" & Sandalye)
+		Dim SandalyeAdiMetni As String = If(Sandalye > 0, Sabitler.DblLocal.GetString("EXEC POS_GECICI_SANDALYE_TANIMLIMI @POS_GECICI=" & Id & ",@SANDALYE=" & Sandalye), String.Empty)
 		' An unnamed seat prompts for a name before the closed-document check below.
-		If SandalyeAdiMetni.Trim = String.Empty Then
+		If Sandalye > 0 AndAlso SandalyeAdiMetni.Trim = String.Empty Then
 			Using My.Forms.SandalyeAdi
 				My.Forms.SandalyeAdi.PosGecici = Id
 				My.Forms.SandalyeAdi.Sandalye = Sandalye
