@@ -313,7 +313,8 @@ Partial Public Class Pos_ekrani
         End If
     End Sub
     Private Function SonsatirBilgiKisalt(value As String) As String
-        ' Always appends " ..." after the first 40 characters, even for shorter names.
+        ' Appends " ..." after the first 40 characters only when the name is longer.
+        If Len(value) <= 40 Then Return Mid(value, 1, 40)
         Return Mid(value, 1, 40) + " ..."
     End Function
 

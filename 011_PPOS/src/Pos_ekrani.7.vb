@@ -351,9 +351,10 @@ Partial Public Class Pos_ekrani
     End Sub
 
     ''' <summary>
-    ''' Keeps the first 40 characters and always appends " ...", even when the name is shorter.
+    ''' Keeps the first 40 characters and appends " ..." only when the name is longer.
     ''' </summary>
     Private Function SonsatirBilgiKisalt(value As String) As String
+        If Len(value) <= 40 Then Return Mid(value, 1, 40)
         Return Mid(value, 1, 40) & " ..."
     End Function
 
