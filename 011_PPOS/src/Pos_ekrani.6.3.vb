@@ -160,7 +160,8 @@ Partial Public Class Pos_ekrani
 		' The seat comes from the search text, then from the button text, then 0.
 		Dim Sandalye As Integer = Sabitler.CInt_(Aranan.Text.Trim, Sabitler.CInt_(SANDALYE_X.Text, 0))
 		Dim SandalyeAdiMetni As String = If(Sandalye > 0, Sabitler.DblLocal.GetString("EXEC POS_GECICI_SANDALYE_TANIMLIMI @POS_GECICI=" & Id & ",@SANDALYE=" & Sandalye), String.Empty)
-		' An unnamed seat prompts for a name before the closed-document check below.
+		If KontrolBelgeIslemeKapadi(True) Then Exit Sub
+		' An unnamed seat prompts for a name.
 		If Sandalye > 0 AndAlso SandalyeAdiMetni.Trim = String.Empty Then
 			Using My.Forms.SandalyeAdi
 				My.Forms.SandalyeAdi.PosGecici = Id
@@ -170,7 +171,6 @@ Partial Public Class Pos_ekrani
 				SandalyeAdlariniGuncelle(Sandalye, SandalyeAdiMetni)
 			End Using
 		End If
-		If KontrolBelgeIslemeKapadi(True) Then Exit Sub
 		If Sandalye > 0 Then
 			SANDALYE_X.Text = Sandalye.ToString
 			If urunlerPanel.SeciliUrunSayisi > 0 Then

@@ -225,6 +225,11 @@ Partial Public Class Pos_ekrani
             Exit Sub
         End If
         If Me.Id > 0 Then
+            If gecicifisId > 0 AndAlso
+                Sabitler.MasaTasimadaAcikMasaKontrolu AndAlso
+                Sabitler.KontrolMasaAcikVeDolu(masa.GetId, masa.ToString, "") Then
+                Exit Sub
+            End If
             If KontrolAdisyonYazdirildiMiMasalardanSecilen(gecicifisId) = True Then
                 Exit Sub
             End If
@@ -454,10 +459,13 @@ Partial Public Class Pos_ekrani
 
         Dim sandalyaAd As String = Sabitler.DblLocal.GetString("EXEC POS_GECICI_SANDALYE_TANIMLIMI @POS_GECICI=" & Id & ",@SANDALYE=" & sandalye)
         Dim secimSayisi As Integer
+        If KontrolBelgeIslemeKapadi(True) Then
+            Exit Sub
+        End If
 
         ' A seat with no name yet asks for one. The name is applied to that seat's rows straight
         ' away.
-        If sandalyaAd.ExEmpty Then
+        If sandalyaAd.ExEmpty AndAlso sandalye > 0 Then
             Using Sandalyeadi
                 Sandalyeadi.PosGecici = Id
                 Sandalyeadi.Sandalye = sandalye
@@ -465,9 +473,6 @@ Partial Public Class Pos_ekrani
                 sandalyaAd = Sandalyeadi.AD.Text.Trim
                 SandalyeAdlariniGuncelle(sandalye, sandalyaAd)
             End Using
-        End If
-        If KontrolBelgeIslemeKapadi(True) Then
-            Exit Sub
         End If
         ' Seat 0 only clears the selection.
         If sandalye > 0 Then

@@ -249,6 +249,7 @@ Partial Public Class Pos_ekrani
             If fis Then Exit Sub
 
             If Id > 0 Then
+                If acik_masaId > 0 AndAlso MasaTasimadaAcikMasaKontrolu AndAlso KontrolMasaAcikVeDolu(MasaSecilen.GetId, MasaSecilen.ToString, "") Then Exit Sub
                 If KontrolAdisyonYazdirildiMiMasalardanSecilen(acik_masaId) Then Exit Sub
             End If
 
@@ -538,9 +539,10 @@ Partial Public Class Pos_ekrani
         Dim sandalyeSecimi As Integer = CInt_(Aranan.Text.Trim, CInt_(SANDALYE_X.Text, 0))
         Dim sandalyeAd As String = DblLocal.GetString("EXEC POS_GECICI_SANDALYE_TANIMLIMI @POS_GECICI=" & Id &
                                                       ",@SANDALYE=" & sandalyeSecimi)
+        If KontrolBelgeIslemeKapadi(True) Then Exit Sub
         ' When the database returns no name for this seat in this document, the name dialog runs.
         ' The typed name is then applied to lines already on that seat.
-        If sandalyeAd.ExEmpty Then
+        If sandalyeAd.ExEmpty AndAlso sandalyeSecimi > 0 Then
             Using SandalyeAdi
                 SandalyeAdi.PosGecici = Id
                 SandalyeAdi.Sandalye = sandalyeSecimi
@@ -550,9 +552,6 @@ Partial Public Class Pos_ekrani
             End Using
         End If
 
-        ' Naming happens before the closed-document check, so a seat name can be stored even
-        ' though the method then exits.
-        If KontrolBelgeIslemeKapadi(True) Then Exit Sub
         Dim urunSecildi As Integer
 
         If sandalyeSecimi > 0 Then
