@@ -767,7 +767,9 @@ artirim_yapilamadi:
             MasaIceriginiBaskasiDegistirmisseIcerigiYenidenAl()
 
             TahsilatIslemi(GIDER_PUSULASI, 2, False)
-        Catch
+        Catch ex As Exception
+            GetLog(GetType(Pos_ekrani).ToString()).WriteError(ex)
+            Msg.Mesajiver(Mesajci.MesajTuru.Kayityapilamadi, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
         Finally
             ' The payment button is re-enabled on every exit, including the early ones.
             KT_TAHSILAT.Enabled = True
