@@ -469,6 +469,7 @@ Partial Public Class Pos_ekrani
         ParkKapat(cik)
       End If
     Catch ex As Exception
+      Sabitler.GetLog(GetType(Pos_ekrani).ToString).WriteError(ex)
     Finally
       ' Both buttons were disabled at the start. They come back on every path, including the early
       ' exits.
