@@ -42,8 +42,8 @@ Public Class Printt
                 Exit For
             End If
         Next
+        Dim PictureBox1 As PictureBox = Nothing
         If My.Computer.FileSystem.FileExists(Application.StartupPath + "\resim\logo.jpg") Then
-            Dim PictureBox1 As PictureBox
             PictureBox1 = New PictureBox
             PictureBox1.Load(Application.StartupPath + "\resim\logo.jpg")
             objPrinter.PaintPicture(PictureBox1.Image, 0, 0)
@@ -55,6 +55,8 @@ Public Class Printt
             objPrinter.Print(" " + vbCrLf)
         End If
         Dim fnt As Font = Nothing
+        Dim ilkFont As Font = objPrinter.Font
+        Dim fontlar As New List(Of Font)
         Dim satirlarr As New ArrayList
         For Each sat As YaziciSatiri In _satirlar
             ' For an unknown TextWeight, fnt keeps the previous line's font, or the printer's
@@ -63,7 +65,7 @@ Public Class Printt
                 Case "B"
                     fnt = New Font("Courier New", sat.Boy, FontStyle.Bold)
                 Case "R"
-                    fnt = New Font("Courier New", sat.Boy, FontStyle.Bold)
+                    fnt = New Font("Courier New", sat.Boy, FontStyle.Regular)
                 Case "U"
                     fnt = New Font("Courier New", sat.Boy, FontStyle.Underline)
                 Case "I"
@@ -72,6 +74,7 @@ Public Class Printt
 
             If Not IsNothing(fnt) Then
                 objPrinter.Font = fnt
+                If Not fontlar.Contains(fnt) Then fontlar.Add(fnt)
             End If
             ' The saved copy is plain text, without fonts or the logo.
             satirlarr.Add(sat.Text)
@@ -79,6 +82,15 @@ Public Class Printt
         Next
 
         objPrinter.EndDoc()
+        ' The printer may come from Printers and outlive this call, so it keeps no disposed font.
+        objPrinter.Font = ilkFont
+        For Each f As Font In fontlar
+            f.Dispose()
+        Next
+        If Not IsNothing(PictureBox1) Then
+            If Not IsNothing(PictureBox1.Image) Then PictureBox1.Image.Dispose()
+            PictureBox1.Dispose()
+        End If
         ' Saved only when zNo is numeric, after EndDoc has returned. The file Z_ler\<zNo>.txt is
         ' overwritten for a repeated number.
         If Not String.IsNullOrWhiteSpace(zNo) AndAlso IsNumeric(zNo) Then
