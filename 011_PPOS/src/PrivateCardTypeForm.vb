@@ -17,6 +17,7 @@ Partial Public Class PrivateCardTypeForm
     ''' Holds the service's ProcessId from the last successful scan.
     ''' </summary>
     Public CekiId As Long
+    Private _taramaSuruyor As Boolean
     Public Sub New(hediyeCekiniKullananKartId As Long, kalan As Decimal)
         InitializeComponent()
         _hediyeCekiniKullananKartId = hediyeCekiniKullananKartId
@@ -29,6 +30,7 @@ Partial Public Class PrivateCardTypeForm
             SetLocationCenter(Me)
         End If
         Dil.Change(Me)
+        Me.KeyPreview = True
     End Sub
 
     Private Sub TahsilatIsle()
@@ -81,6 +83,8 @@ Partial Public Class PrivateCardTypeForm
         Await HediyeCekiileTahsilat()
     End Sub
     Private Async Function HediyeCekiileTahsilat() As Task
+        If _taramaSuruyor Then Return
+        _taramaSuruyor = True
         Try
             ' The Try has no Catch, so errors from the scan or from CLng leave this method; the
             ' Finally still runs.
@@ -98,6 +102,7 @@ Partial Public Class PrivateCardTypeForm
                 DRM.Text = hediyeceki.Message
             End If
         Finally
+            _taramaSuruyor = False
             SCAN.Focus()
             ' Selecting all lets the next scan or typed number replace the old text.
             SCAN.SelectAll()
