@@ -3,7 +3,7 @@ Imports Newtonsoft.Json.Linq
 Imports Extensions
 
 ''' <summary>
-''' Caches product descriptions by product id in one lazily created shared instance. GetDesciription
+''' Caches product descriptions by store, partner and product id in one lazily created shared instance. GetDesciription
 ''' checks the dictionary first, and on a miss runs a stored procedure with store, partner and id,
 ''' doubling single quotes, then caches non-empty results through Add.
 ''' </summary>
@@ -27,16 +27,16 @@ Public Class ProductData
 
 
     Public Function GetDesciription(saveProduct As SaveProduct) As String
-        ' The key is only the id, so a later call with another store or partner still gets the
-        ' first cached text.
-        If Liste.ContainsKey(saveProduct.Id) Then
-            Return Liste(saveProduct.Id)
+        ' The key combines store, partner and id, so each store and partner gets its own cached text.
+        Dim key As String = saveProduct.Magaza & ChrW(0) & saveProduct.Firma & ChrW(0) & saveProduct.Id
+        If Liste.ContainsKey(key) Then
+            Return Liste(key)
         Else
             Dim value As String = Sabitler.DblLocal.GetString("EXEC ENT_Product_des @MAGAZA='" & Replace(saveProduct.Magaza, "'", "''") & "', @ENT_NAME = '" & Replace(saveProduct.Firma, "'", "''") & "' , @ID='" & Replace(saveProduct.Id, "'", "''") & "'")
 
             ' Empty results are not cached, so the next call queries again.
             If value.ExNotEmpty Then
-                Add(saveProduct.Id, value)
+                Add(key, value)
             End If
             Return value
         End If
