@@ -88,6 +88,8 @@ Partial Public Class AramaFrm
                     EskiSiparisler(DBE)
                 End If
             Catch ex As Exception
+                ONCEKI_SIPARIS.Enabled = False
+                SONRAKI_SIPARIS.Enabled = False
                 MessageBox.Show(Me, ex.Message)
             End Try
         End Using

@@ -57,7 +57,8 @@ Public Class AramaFrm
 
     ''' <summary>
     ''' Looks up the caller by TELEFON_TXT, so that text must be set before Load. Any exception is
-    ''' swallowed, and the controls keep whatever was filled before it.
+    ''' swallowed; the order browser buttons are turned off and the other controls keep whatever
+    ''' was filled before it.
     ''' </summary>
     Public Sub Bul()
 
@@ -108,6 +109,8 @@ Public Class AramaFrm
                 End If
 
             Catch
+                ONCEKI_SIPARIS.Enabled = False
+                SONRAKI_SIPARIS.Enabled = False
             End Try
         End Using
 
@@ -654,9 +657,15 @@ Public Class AramaFrm
                     cariForm.telefonCepTxt.Text = TELEFON_TXT.Text
 
                     If Not IsNothing(YemekSepeti) Then
-                        YemekSepetiAdresBilgileri()
+                        cariForm.cariAd.Text = YemekSepeti.CustomerName.ToString()
+                        cariForm.adres2.Text = "Yemek sepeti".ToString()
+                        cariForm.adresText2.Text = YemekSepeti.Address.ToString() & " / ".ToString() & YemekSepeti.AddressDescription.ToString() & "/".ToString() & YemekSepeti.Region & " / ".ToString() & YemekSepeti.City
+                        cariForm.adres2.Select()
                     ElseIf Not IsNothing(NorsatiaPaket) Then
-                        NorsatiaPaketAdresBilgileri()
+                        cariForm.cariAd.Text = NorsatiaPaket.musteri_ad
+                        cariForm.adres2.Text = "Norsatia paket".ToString()
+                        cariForm.adresText2.Text = NorsatiaPaket.adres & " / ".ToString() & If(NorsatiaPaket.adres_tarifi.NotEmpty(), NorsatiaPaket.adres_tarifi & " / ".ToString(), "") & NorsatiaPaket.ilce_il_ad
+                        cariForm.adres2.Select()
                     End If
 
                 End If
