@@ -38,6 +38,7 @@ Public Class BeepPbt
     Public Sub Buzzer()
         Dim bw As New BackgroundWorker()
         AddHandler bw.DoWork, AddressOf Workercalis
+        AddHandler bw.RunWorkerCompleted, AddressOf Completed
 
         bw.RunWorkerAsync()
     End Sub
