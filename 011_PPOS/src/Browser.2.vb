@@ -158,7 +158,13 @@ Public Class Browser
         Dim objResponseReader As System.IO.StreamReader
 
         Dim Result As String
-        objResponse = wrGeturl.GetResponse()
+        Try
+            objResponse = wrGeturl.GetResponse()
+        Catch ex As System.Net.WebException
+            ' An error reply holds its connection until it is closed.
+            If ex.Response IsNot Nothing Then ex.Response.Close()
+            Throw
+        End Try
         Using objResponse
             objResponseStream = objResponse.GetResponseStream()
 
@@ -209,6 +215,7 @@ Public Class Browser
         ' is only set by sorgula_Click, so Onayla needs a query first. Every failure is thrown,
         ' shown by btnGonder_Click, and leaves the dialog open.
         If _girisResult.HataMesaji = String.Empty Then
+            If _alisverisBilgiResult Is Nothing Then Throw New Exception("Lütfen önce telefon numarasını sorgulayınız")
             If _alisverisBilgiResult.HataMesaji = String.Empty Then
                 ' A number the query reported as not a member is registered and SMS-confirmed
                 ' first, then the purchase goes on in the same call.

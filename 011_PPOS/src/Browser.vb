@@ -164,14 +164,20 @@ Partial Public Class Browser
         requestStream.Close()
         'get respose from web service
         Dim responseFromServer As String
-        Using responseRequest As WebResponse = request.GetResponse()
-            'read data from web service
-            Dim dataStream As Stream = responseRequest.GetResponseStream()
-            Using reader = New StreamReader(dataStream)
-                responseFromServer = reader.ReadToEnd()
-                requestStream.Close()
+        Try
+            Using responseRequest As WebResponse = request.GetResponse()
+                'read data from web service
+                Dim dataStream As Stream = responseRequest.GetResponseStream()
+                Using reader = New StreamReader(dataStream)
+                    responseFromServer = reader.ReadToEnd()
+                    requestStream.Close()
+                End Using
             End Using
-        End Using
+        Catch ex As WebException
+            ' An error reply holds its connection until it is closed.
+            If ex.Response IsNot Nothing Then ex.Response.Close()
+            Throw
+        End Try
 
         Return responseFromServer
     End Function
@@ -215,6 +221,7 @@ Partial Public Class Browser
     ''' </summary>
     Private Function Islem() As IslemDonus
         If _girisResult.HataMesaji = String.Empty Then
+            If _alisverisBilgiResult Is Nothing Then Throw New Exception("Lütfen önce telefon numarasını sorgulayınız")
             If _alisverisBilgiResult.HataMesaji = String.Empty Then
                 ' A non-member is enrolled first with UyeKayit, then the SMS code goes to
                 ' UyeKayitSmsOnay. Any failure throws, so a purchase is never recorded for an

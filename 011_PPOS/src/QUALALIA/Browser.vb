@@ -43,9 +43,9 @@ Public Class Browser
                 Me.btnGonder.Enabled = False
             End If
         Catch ex As Exception
-            ' If the login reply was already parsed, its error text is shown instead of the
-            ' exception's message.
-            If Not IsNothing(_girisResult) Then
+            ' If the login reply was already parsed and carries an error text, that text is shown
+            ' instead of the exception's message.
+            If Not IsNothing(_girisResult) AndAlso _girisResult.HataMesaji <> String.Empty Then
                 Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, _girisResult.HataMesaji, "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
             Else
                 Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
@@ -131,13 +131,24 @@ Public Class Browser
         stream1.Write(data, 0, data.Length)
         stream1.Close()
 
-        Dim response As WebResponse = request.GetResponse()
-        Dim dataStream As Stream = response.GetResponseStream()
-        Dim reader As New StreamReader(dataStream)
-        Dim responseFromServer As String = reader.ReadToEnd()
-        reader.Close()
-        stream1.Close()
-        response.Close()
+        Dim response As WebResponse = Nothing
+        Dim responseFromServer As String = Nothing
+        Try
+            response = request.GetResponse()
+            Dim dataStream As Stream = response.GetResponseStream()
+            Dim reader As New StreamReader(dataStream)
+            Try
+                responseFromServer = reader.ReadToEnd()
+            Finally
+                reader.Close()
+            End Try
+        Catch ex As WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
+            Throw
+        Finally
+            stream1.Close()
+            If response IsNot Nothing Then response.Close()
+        End Try
         Return responseFromServer
     End Function
 
@@ -173,6 +184,7 @@ Public Class Browser
          ' _alisverisBilgiResult is set only by sorgula_Click, so the phone query must run before
          ' confirming.
          If _girisResult.HataMesaji = String.Empty
+             If _alisverisBilgiResult Is Nothing Then Throw New Exception("Lütfen önce telefon numarasını sorgulayınız")
              If  _alisverisBilgiResult.HataMesaji = String.Empty
                ' An unknown customer must first be registered and confirmed by SMS. Any failure
                ' throws, so the purchase is never recorded.
@@ -216,7 +228,7 @@ Public Class Browser
                         .tutar =GetTutar,
                         .sektorID =GetSektorId,
                         .kartID =0,
-                        .puan =GetTutar(),
+                        .puan =GetPuan(),
                         .odemetip =0}
                        ' This asks the service to send the customer an SMS code. It must succeed
                        ' before the code is prompted for.
