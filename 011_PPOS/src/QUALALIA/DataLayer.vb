@@ -222,7 +222,7 @@ Public Class DataLayer
                                 If hsh.ContainsKey(colonName) Then
                                     ' Boolean True/False become 1/0 before the string form is
                                     ' taken, so bit columns accept both Booleans and numbers.
-                                    If colonType = "bit" Then
+                                    If colonType = "bit" AndAlso Not IsNothing(hsh.Item(colonName)) Then
                                         If hsh.Item(colonName).ToString = "True" Then
                                             hsh.Item(colonName) = 1
                                         ElseIf hsh.Item(colonName).ToString = "False" Then
@@ -283,7 +283,7 @@ Public Class DataLayer
                                             sql.Parameters.AddWithValue("@" & colonName, (Long.Parse(deger.Trim.Replace(",", ""))))
                                         Case "int"
                                             sql.Parameters.AddWithValue("@" & colonName, (Integer.Parse(deger.Trim.Replace(",", ""))))
-                                        Case "smallInt"
+                                        Case "smallint"
                                             sql.Parameters.AddWithValue("@" & colonName, (Short.Parse(deger.Trim.Replace(",", ""))))
                                         Case "tinyint"
                                             ' Byte.Parse accepts only 0 to 255; anything outside
@@ -379,7 +379,7 @@ Public Class DataLayer
                                     colonSize = CInt_(dataRow("COLUM_SIZE").ToString, 0)
                                     colonType = dataRow("DATA_TYPE").ToString
                                     If hsh.ContainsKey(colonName) Then
-                                        If colonType = "bit" Then
+                                        If colonType = "bit" AndAlso Not IsNothing(hsh.Item(colonName)) Then
                                             If hsh.Item(colonName).ToString = "True" Then
                                                 hsh.Item(colonName) = 1
                                             ElseIf hsh.Item(colonName).ToString = "False" Then
@@ -425,7 +425,7 @@ Public Class DataLayer
                                                 sql.Parameters.AddWithValue("@" & colonName, (Long.Parse(deger.Trim.Replace(",", ""))))
                                             Case "int"
                                                 sql.Parameters.AddWithValue("@" & colonName, (Integer.Parse(deger.Trim.Replace(",", ""))))
-                                            Case "smallInt"
+                                            Case "smallint"
                                                 sql.Parameters.AddWithValue("@" & colonName, (Short.Parse(deger.Trim.Replace(",", ""))))
                                             Case "tinyint"
                                                 sql.Parameters.AddWithValue("@" & colonName, (Byte.Parse(deger.Trim)))
@@ -536,7 +536,7 @@ Public Class DataLayer
     ''' </summary>
     Function IsNumericType(gelentip As String) As Boolean
         Select Case gelentip
-            Case "decimal", "float", "real", "money", "bigint", "int", "smallInt", "tinyint", "bit"
+            Case "decimal", "float", "real", "money", "bigint", "int", "smallint", "tinyint", "bit"
                 Return True
         End Select
         Return False
@@ -606,7 +606,10 @@ Public Class DataLayer
                     If Not img Is Nothing Then
                         Using ms As New System.IO.MemoryStream(img, 0, img.Length)
                             ms.Write(img, 0, img.Length)
-                            pictureEdit.Image = System.Drawing.Image.FromStream(ms, True)
+                            ms.Position = 0
+                            Using kaynak As System.Drawing.Image = System.Drawing.Image.FromStream(ms, True)
+                                pictureEdit.Image = New System.Drawing.Bitmap(kaynak)
+                            End Using
                         End Using
                     Else
                         pictureEdit.Image = Nothing
@@ -1033,15 +1036,16 @@ Public Class DataLayer
                 End Using
                 ' After the third command, the check in repair mode, the splash switches to the
                 ' power warning for the remaining steps. A SqlException stops the remaining
-                ' commands and is swallowed, so the caller is not told.
+                ' commands and is logged; the caller checks the database state again afterwards.
                 If esk >= 2 Then
                     SplashScreenManagerr.SetDescriptionSplashScreen(Dil.Cevir("CIHAZINIZIN_ELEKTIRIGINI_KESMEYIN", False))
                 End If
                 esk = esk + 1
             Next
-            SplashScreenManagerr.CloseSplashScreen()
         Catch exs As SqlException
+            GetLog(GetType(DataLayer).ToString).WriteError(exs)
         Finally
+            SplashScreenManagerr.CloseSplashScreen()
             sqlCon?.Dispose()
         End Try
     End Sub
