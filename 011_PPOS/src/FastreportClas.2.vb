@@ -1074,7 +1074,7 @@ Public Class FastreportClas
                         Dim prm As FastReport.Data.Parameter
                         Dim oneMore As FastReport.Data.Parameter
 
-                        prm = New FastReport.Data.Parameter With {.Name = "BARKOD", .Expression = barkod}
+                        prm = New FastReport.Data.Parameter With {.Name = "BARKOD", .Expression = """" & barkod & """"}
                         oneMore = New FastReport.Data.Parameter With {.Name = "ID", .Expression = id.ToString}
 
                         FrxReport.Dictionary.Parameters.Add(prm)

@@ -553,11 +553,11 @@ Public Class FastreportClas
     ''' <summary>
     ''' Reprints lines for posGecici and id to the printers from POS_MUTFAK_TEKRAR_YAZICILAR and
     ''' returns the distinct printer numbers printed, in first-print order. The design comes from
-    ''' the "Etiket" key, the same cached list the private EtiketYaz uses. A missing design shows
-    ''' the message and returns an empty list, while cancel and exceptions return Nothing.
+    ''' the "MutfakTekrar" key. A missing design shows the message and returns an empty list, while
+    ''' cancel and exceptions return Nothing.
     ''' </summary>
     Public Function MutfagaYazTekrar(id As String, posGecici As Long, Optional dizayn As Boolean = False) As List(Of Integer)
-        Dim dizayn_ As DizaynSecim = DizaynSec("Etiket")
+        Dim dizayn_ As DizaynSecim = DizaynSec("MutfakTekrar")
         If dizayn_.Vazgec Then
             Return Nothing
         End If
@@ -888,6 +888,7 @@ Public Class FastreportClas
                     If ds.ExNotEmptyDataSet Then
                         Using fastReport = GetFastReport(dosya)
                             SetDataSet(fastReport, ds)
+                            SetPrinter(fastReport, yazicilar.ToString)
                             ' Dot-matrix handling follows DotmatrixMaliAdisyon, and the copy count
                             ' is AdisyonKopyaSayisi even for package records.
                             Yaz(dizayn, fastReport, DotmatrixMaliAdisyon, AdisyonKopyaSayisi)
@@ -1676,10 +1677,10 @@ Public Class FastreportClas
                             SetDataSet(fReport, ds)
                             SetPrinter(fReport, yazici)
                             ' Every parameter defined in the design is removed first, leaving only
-                            ' BARKOD and ID. Both expressions are unquoted text, so FastReport
-                            ' evaluates them as expressions rather than string literals.
+                            ' BARKOD and ID. The barcode is quoted so it stays text (leading zeros,
+                            ' letters); the ID is a plain number.
                             fReport.Dictionary.Parameters.Clear()
-                            Dim bar As New FastReport.Data.Parameter With {.Name = "BARKOD", .Expression = barkod}
+                            Dim bar As New FastReport.Data.Parameter With {.Name = "BARKOD", .Expression = """" & barkod & """"}
                             Dim _id As New FastReport.Data.Parameter With {.Name = "ID", .Expression = id.ToString}
                             fReport.Dictionary.Parameters.Add(bar)
                             fReport.Dictionary.Parameters.Add(_id)

@@ -546,7 +546,7 @@ Public Class FastreportClas
 
     Public Function MutfagaYazTekrar(id As String, posGecici As Long, Optional dizayn As Boolean = False) As List(Of Integer)
 
-        Dim dizaynSecim = DizaynSec("Etiket")
+        Dim dizaynSecim = DizaynSec("MutfakTekrar")
         If dizaynSecim.Vazgec Then
             Return Nothing
         End If
@@ -896,6 +896,7 @@ Public Class FastreportClas
 
                         Using fastReport = GetFastReport(dosya)
                             SetDataSet(fastReport, dataset)
+                            SetPrinter(fastReport, yazici.ToString)
                             Yaz(dizayn, fastReport, DotmatrixMaliAdisyon, AdisyonKopyaSayisi)
                         End Using
 
@@ -973,9 +974,9 @@ Public Class FastreportClas
         Dim contents As List(Of String) = StringToListf(IO.File.ReadAllText(yaztxt).Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "i").Replace("Ğ", "G").Replace("Ö", "O").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g").Replace("ö", "o"))
 
 
-        ' Counts the lines still to be sent after the current one. With 10 lines and a form feed
-        ' on the 4th, 9 - 4 = 5 remain, so the operator is asked to load sheet 2. A form feed on
-        ' the 9th or 10th line leaves 0 or -1, so no prompt appears.
+        ' The text export ends every page with a form feed line, so the last element is only the
+        ' line break after the last form feed and is not counted. A form feed with more lines
+        ' after it asks for the next sheet; the last page's form feed leaves 0 and does not.
         Dim satirsayisi As Integer = contents.Count - 1
         Dim prn As New RawPrinterHelper
         prn.OpenPrint(yazici)
@@ -1579,7 +1580,7 @@ Public Class FastreportClas
                             fastReport.Dictionary.Parameters.Clear()
                             Dim barkodParameter As FastReport.Data.Parameter = New FastReport.Data.Parameter
                             barkodParameter.Name = "BARKOD"
-                            barkodParameter.Expression = barkod
+                            barkodParameter.Expression = """" & barkod & """"
 
                             Dim idParameter As FastReport.Data.Parameter = New FastReport.Data.Parameter
                             idParameter.Name = "ID"
