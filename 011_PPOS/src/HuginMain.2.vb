@@ -127,10 +127,10 @@ Public Class HuginMain
                         ' A free item (price 0 with a price before it was given away) is
                         ' printed at that earlier price with an equal discount, so it appears
                         ' on the receipt but nets to zero. For example, an earlier price of 15
-                        ' prints a line of 15 and a discount of 15.
+                        ' and Miktar 2 print a line of 30 and a discount of 30.
                         If stok.Fiyat = 0 And stok.IkramOncesiFiyat > 0 Then
                             fiyat = YuvarlaSatir(stok.IkramOncesiFiyat)
-                            promasyon = fiyat
+                            promasyon = YuvarlaSatir(fiyat * stok.Miktar)
                         Else
                             ' The unit price includes each unit's share of add-ons and bundled
                             ' items. For example, Fiyat 10, multiplier 1, add-ons 4, bundled 2

@@ -172,11 +172,12 @@ Public Class HuginMain
                         Dim iskontolu_urun_fiyat As Decimal
                         Dim indirim As Decimal
                         ' A row with price 0 but a positive IkramOncesiFiyat is printed at that
-                        ' earlier price, with a discount of the same amount. The line therefore
-                        ' nets to zero on the receipt while still showing the item.
+                        ' earlier price, with a discount of the line's amount (price times
+                        ' quantity). The line therefore nets to zero on the receipt while still
+                        ' showing the item.
                         If yeterzamaninkalmadi.Fiyat = 0 And yeterzamaninkalmadi.IkramOncesiFiyat > 0 Then
                             iskontolu_urun_fiyat = Sabitler.YuvarlaSatir(yeterzamaninkalmadi.IkramOncesiFiyat)
-                            indirim = iskontolu_urun_fiyat
+                            indirim = Sabitler.YuvarlaSatir(iskontolu_urun_fiyat * yeterzamaninkalmadi.Miktar)
                         Else
                             ' The unit price includes the row's share of extras. Example: Fiyat
                             ' 10, FiyatCarpani 1, UruneklerininTutari 2, BirliketeSatilanlatTutari

@@ -83,7 +83,7 @@ Public Class HuginMain
                             ' discount, so it nets to zero.
                             If O.Fiyat = 0 And O.IkramOncesiFiyat > 0 Then
                                 A = YuvarlaSatir(O.IkramOncesiFiyat)
-                                mFiyatToplama = A
+                                mFiyatToplama = YuvarlaSatir(A * O.Miktar)
                             Else
                                 ' Unit price spreads extras over the quantity: Fiyat 10,
                                 ' multiplier 1, extras 6, Miktar 2 gives 13.
@@ -281,9 +281,14 @@ Public Class HuginMain
                     End If
                 End If
             End If
-            ' This result is overwritten; only the SignInCashier outcome is kept.
+            ' Sign-in runs only after validation succeeds; a refusal from either leaves HPrinter Nothing.
             Dim huginErrorCode = New HuginHataKodlari(HPrinter.CheckCashierIsValid(9, "14710"), "", False)
-            huginErrorCode = New HuginHataKodlari(HPrinter.SignInCashier(9, "14710"), "", False)
+            If huginErrorCode.Errorr = 0 Then huginErrorCode = New HuginHataKodlari(HPrinter.SignInCashier(9, "14710"), "", False)
+            If huginErrorCode.Errorr > 0 Then
+                If Not IsNothing(Client) Then Client.Close()
+                If Not IsNothing(HPrinter) Then HPrinter = Nothing
+                Exit Sub
+            End If
         Catch ex As Exception
             Select Case Err.Number
                 Case 5, 57, 91
