@@ -64,7 +64,10 @@ Public Class KuponFrm
                         Me.Tutar = Nothing
                         DRM.Text = Sabitler.Dil.Cevir("KUPON_NO_BULUNAMADI", False)
                     End If
-                Catch
+                Catch ex As Exception
+                    Me.Kupon = Nothing
+                    Me.Tutar = Nothing
+                    DRM.Text = ex.Message
                 End Try
             Else
                 DRM.Text = Sabitler.Dil.Cevir("KUPON_NO_GIRINIZ", False)
