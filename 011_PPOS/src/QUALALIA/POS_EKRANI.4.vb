@@ -7,6 +7,8 @@ Partial Public Class Pos_ekrani
     Public YemekSepetiDukkan As Integer
     Public NorsatiaPaket As NorsatiaPaketBaslik
     Private _promasyonVarmi, _promasyonVarmiToplam As Boolean
+    Private _norsatiaUrunHatasi As Boolean
+    Private _yemekSepetiUrunEklendi As Boolean
 
     Friend WithEvents FIYAT_CARPANI As Button
     Friend WithEvents ToplamPanel As TableLayoutPanel
@@ -107,9 +109,14 @@ Partial Public Class Pos_ekrani
     Public Sub NorsatiaPaketSiparisiniAl()
         ' All lines are added first, then the package is marked approved, then the note is saved
         ' and totals refreshed.
+        _norsatiaUrunHatasi = False
         For Each norsatiaUrun In NorsatiaPaket.Urunler
             NorsatiaPaketUrunEkle(norsatiaUrun)
         Next
+        If _norsatiaUrunHatasi Then
+            AltToplamAlGoster()
+            Exit Sub
+        End If
         NorsatiaPaketSync.GetInstance.PaketStatusDegistir(NorsatiaPaketId, NorsatiaPaketSync.Status.Onaylandi, "", 0)
         Dim belgeNotu As New Notlar
         belgeNotu.NewSave(Id, NorsatiaPaket.Notu, Notlar.Tip.NORSATIA_PAKET_NOTU)
@@ -197,6 +204,7 @@ Partial Public Class Pos_ekrani
 
         Catch ex As Exception
             ' Errors are only logged. The user gets no message.
+            _norsatiaUrunHatasi = True
             If Err.Number <> 0 Then
                 GetLog.Item(GetType(Pos_ekrani).ToString).WriteError(ex)
             End If
@@ -218,6 +226,10 @@ Partial Public Class Pos_ekrani
                 Using dt As DataTable = DblLocal.GetDataTable("YS_Products_S", New Hashtable From {{"YSID", urun.ProductId}})
                     If Not IsNothing(dt) AndAlso dt.Rows.Count > 0 Then
                         YemekSepetiUrunEkle(dt.Rows(0).Item("FK_STOK_BARKOD").ToString, urun.Quantity, urun.Price, urun.Options)
+                        If Not _yemekSepetiUrunEklendi Then
+                            AltToplamAlGoster()
+                            Exit Sub
+                        End If
                     Else
                         Msg.Mesajiver(Mesajci.MesajTuru.Hata, "YEMEK_SEPETI_URUN_BULUNAMADI", "", True, 4000, "", "", "", Mesajci.MesajKonumu.Ustte)
                         AltToplamAlGoster()
@@ -237,6 +249,7 @@ Partial Public Class Pos_ekrani
         YemekSepet.Instance(YemekSepetiDukkan).KabulEdildi(fis.OrderId)
     End Sub
     Public Sub YemekSepetiUrunEkle(barkod As String, miktar As Decimal, yeniFiyat As Decimal, urunNotu As String)
+        _yemekSepetiUrunEklendi = False
         Try
             Dim dt As DataTable = DblLocal.GetDataTable(PosStokArama, New Hashtable From {{"FIYAT_AD", VarsayilanFiyatId}, {"BARKOD", barkod}, {"SUREDEN", 0}})
             Dim degistirilecekYazicilar As Hashtable
@@ -286,6 +299,7 @@ Partial Public Class Pos_ekrani
                 End If
                 If urunSetir.Id <> 0 Then
                     urunlerPanel.Controls.Add(urunSetir)
+                    _yemekSepetiUrunEklendi = True
                 Else
                     Msg.Mesajiver(Mesajci.MesajTuru.Kayityapilamadi, "", "", True, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
                     BarkodTemizle()
@@ -517,6 +531,7 @@ Partial Public Class Pos_ekrani
                         Dim urunSetir = New Satir
                         If garson > 0 Then urunSetir.Garson = garson
                         If garsonAd <> "" Then urunSetir.GarsonAd = garsonAd
+                        Dim kaydedildi As Boolean
                         Using syrParam As New SatirYeniParameter
                             syrParam.Data = dt
                             syrParam.Miktar = 1
@@ -525,10 +540,14 @@ Partial Public Class Pos_ekrani
                             syrParam.FiyatCarpani = CDec_(FIYAT_CARPANI.Text, 1)
                             syrParam.Sandalye = 0
                             syrParam.Masa = _masa.GetId
-                            urunSetir.Yeni(syrParam)
+                            kaydedildi = urunSetir.Yeni(syrParam)
                         End Using
-                        UrunEvent(urunSetir)
-                        urunlerPanel.Controls.Add(urunSetir)
+                        If kaydedildi Then
+                            UrunEvent(urunSetir)
+                            urunlerPanel.Controls.Add(urunSetir)
+                        Else
+                            Msg.Mesajiver(Mesajci.MesajTuru.Kayityapilamadi, "", "", True, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
+                        End If
                     Else
                         Msg.Mesajiver(Mesajci.MesajTuru.Hata, "GARSONIYE_URUNU_BULUNAMADI", barkod, False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
                     End If
