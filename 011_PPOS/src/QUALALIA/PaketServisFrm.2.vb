@@ -161,8 +161,8 @@ Partial Public Class PaketServisFrm
                 For Each dr As DataRow In dtx.Value.Rows
                     Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET YEMEK_SEPETI_STATUS_DEGISTI = 0 WHERE ID=" & dr("ID").ToString, True)
                 Next
-                ' Returns True as soon as a result is present, whatever the number of rows. A True
-                ' here makes the timer reload the list.
+                ' NotNothing holds only when at least one row came back, so True means rows were
+                ' returned. A True here makes the timer reload the list.
                 Return True
             End If
         End Using
@@ -203,6 +203,7 @@ Partial Public Class PaketServisFrm
             For i = 0 To PAKET_SERVIS_GW.RowCount - 1
 
                 Dim drw As DataRow = PAKET_SERVIS_GW.GetDataRow(i)
+                If IsNothing(drw) Then Continue For
 
                 Dim adisyonYazildi As Boolean = Sabitler.CBool_(drw("ADISYON_YAZILDI"), False)
 
@@ -506,6 +507,7 @@ Partial Public Class PaketServisFrm
             For i = 0 To PAKET_SERVIS_GW.RowCount - 1
 
                 Dim drw As DataRow = PAKET_SERVIS_GW.GetDataRow(i)
+                If IsNothing(drw) Then Continue For
                 If Not Sabitler.CBool_(drw("SECIM"), False) Then Continue For
 
                 Dim id = Sabitler.Clng_(drw("ID"), 0)
