@@ -679,4 +679,22 @@ Public Class TahsilatTests
             Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Coupon_EnteredWithItsFullCode_IsAccepted()
+        OturumAc()
+        ' A coupon as a return paid by coupon leaves it, in the database the coupon screen asks (Sabitler.DblServer): one row
+        ' of type 119 carrying its code, here the full code of a till whose ids run under the 6000000000000000000 prefix, as
+        ' its slip prints it.
+        Dim kod = 6000000000000000000L + YeniId("FINANS_DETAY") Mod 1000000000000L
+        Sorgu(Sabitler.DblServer.Server, "INSERT INTO FINANS_DETAY (ID, FINANS_ISLEM_TURU, TUTAR, unboundKUPON) VALUES (@p0, 119, -25, @p0)", kod)
+        Using f As New KuponFrm With {.TahsilatTutari = 100D}
+            Goster(f)
+            f.KUPON_NO.Text = kod.ToString()
+            MesajlariKapat(Sub() Tikla(f.SEC), f)
+            Assert.Equal("", f.DRM.Text)
+            Assert.Equal(kod, f.Kupon)
+            Assert.Equal(25D, f.Tutar)
+        End Using
+    End Sub
 End Class
