@@ -70,7 +70,7 @@ Public Class ManageAzer
                 Return response
             End With
         Catch ex As Exception
-            MsgBox(ex.InnerException?.Message)
+            MsgBox(If(ex.InnerException, ex).Message)
             Return New Response.MBAResponse With {.IsSucces = False, .Mesage = ex.Message}
         End Try
     End Function
