@@ -118,7 +118,7 @@ Public Class ManageAzer
             End With
 
         Catch ex As Exception
-            MsgBox(ex.InnerException?.Message)
+            MsgBox(If(ex.InnerException, ex).Message)
 
             ' An exception becomes a failed response carrying its message, so callers check
             ' IsSucces in one place.
