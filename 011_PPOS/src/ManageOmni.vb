@@ -316,9 +316,9 @@ Public Class ManageOmni
     End Function
 
     ''' <summary>
-    ''' Returns True only when the omni key holds non-empty text that parses. A missing key or any
-    ''' exception, such as malformed JSON, leaves a default OmniConnectionInfo. A present but empty
-    ''' key leaves the field Nothing, which Execute also rejects.
+    ''' Returns True only when the omni key holds non-empty text that parses. A missing key, a
+    ''' present but empty key or any exception, such as malformed JSON, leaves a default
+    ''' OmniConnectionInfo.
     ''' </summary>
     Private Function ReadConfig() As Boolean
         Try
@@ -327,6 +327,8 @@ Public Class ManageOmni
                 If strSetting.ExNotEmpty Then
                     _omniConnectionInfo = JsonConvert.DeserializeObject(Of OmniConnectionInfo)(strSetting)
                     Return True
+                Else
+                    _omniConnectionInfo = New OmniConnectionInfo()
                 End If
             Else
                 _omniConnectionInfo = New OmniConnectionInfo()
