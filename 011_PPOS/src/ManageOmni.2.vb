@@ -292,8 +292,7 @@ Public Class ManageOmni
 
     ''' <summary>
     ''' Returns True only when the "omni" setting holds non-empty JSON that deserializes. An empty
-    ''' value leaves the field Nothing. A missing key or a parse exception leaves an empty
-    ''' OmniConnectionInfo instead.
+    ''' value, a missing key or a parse exception leaves an empty OmniConnectionInfo instead.
     ''' </summary>
     Private Function ReadConfig() As Boolean
 
@@ -303,6 +302,7 @@ Public Class ManageOmni
                 Dim json = ConfigurationManager.AppSettings("omni").ToString()
 
                 If Not json.ExNotEmpty Then
+                    _omniConnectionInfo = New OmniConnectionInfo
                     Return False
                 End If
 
