@@ -206,6 +206,16 @@ Public Class SatisTests
             Assert.Empty(Satirlar(f))
         End Sub)
     End Sub
+
+    <Fact>
+    Public Sub OmniReceipt_OfAnEmptyTill_IsEmpty()
+        Satista(Sub(f)
+            ' The fiscal register's receipt body (ManageOmni's sale document), built from the empty screen: zero totals.
+            Dim d As New P_POS.Data()
+            Assert.Empty(d.Items)
+            Assert.Equal(0R, d.Sum)
+        End Sub)
+    End Sub
 End Class
 
 ''' <summary>Keys, settings and logins the sale-screen jobs need, each through the program's own code.</summary>
