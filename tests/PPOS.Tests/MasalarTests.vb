@@ -948,4 +948,23 @@ Public Class MasalarTests
             Sql("UPDATE POS_GECICI SET KAPANDI=1 WHERE ID=@p0", id)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TablesScreen_IsLeftWithItsExitButton_AsSoonAsItOpens()
+        OturumAc()
+        Dim no = Numara()
+        Dim masalar = Bolum("CIKIS " & no, "C1")
+        Dim bolumId = Sabitler.DblLocal.GetLong("SELECT USTID FROM POS_MASA WHERE ID = " & masalar(0))
+        Personel("GARSON E " & no, "91" & no, 0, bolumId, "MASALAR", "ACIK_MASALARI_GORUR")
+        Oturumla("91" & no, True,
+            Sub()
+                Using f As New MasalarFrm With {.FormaNerdenGeldi = MasalarFrm.FormNerdengeldi.MASALAR_EKRANINDAN_GELDI}
+                    Goster(f)
+                    ' Opened and left at once, no table tapped (the keyboard picture beside the search box is not installed here).
+                    Tikla(f.CIKIS, True)
+                    Application.DoEvents()
+                    Assert.False(f.Visible)
+                End Using
+            End Sub)
+    End Sub
 End Class
