@@ -589,6 +589,21 @@ Public Class MasalarTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub MigrosYemekProducts_AStoreWithNoMenu_SaveNothing_WithoutAnError()
+        ' Migros Yemek's service: the store has no menu (an empty list).
+        Using migros As New Platform()
+            migros.Cevap = Function(istek) If(istek = "POST /Menu/GetStoreMenusByStoreIds", "{""success"":true,""data"":[]}", "{}")
+            ' The product download that the account's start runs while none of its products is saved.
+            Dim ent As New ManageMigrosYemek With {.EntInfo = New Entegrasyon.EntFirmaInfo With {.Firma = Entegrasyon.EntFirma.MigrosYemek, .Name = "MIGROS " & Numara(),
+                                                                                              .Path = migros.Adres, .ApiKey = "k", .ApiSecret = "0123456789abcdef", .StoreId = "900"}}
+            Dim kayit = ent.SaveProducts()
+            Bekle(Function() kayit.IsCompleted, "the menus answered")
+            Assert.Contains(migros.Istekler, Function(i) i.StartsWith("POST /Menu/GetStoreMenusByStoreIds "))
+            Assert.False(kayit.Result)
+        End Using
+    End Sub
+
     ''' <summary>The courier's tile on the staff picker.</summary>
     Private Shared Function KuryeKutusu(k As Form, kurye As Long) As Control
         Return Uzerinde(k, "personelPanel").Controls.Cast(Of Control).First(Function(c) DirectCast(c.Tag, PersonelSecimiFrm.TagValue).Id = kurye)

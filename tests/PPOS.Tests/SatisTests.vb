@@ -216,6 +216,22 @@ Public Class SatisTests
             Assert.Equal(0R, d.Sum)
         End Sub)
     End Sub
+
+    <Fact>
+    Public Sub Total_ALongAmount_IsShownInAFontThatFitsTheTotalLabel()
+        Dim b = YeniBarkod()
+        Urun(b, "SATIS KOLYE", 12345678.9D)
+        Satista(Sub(f)
+            Okut(f, b)
+            Dim l = f.LabelToplam
+            Assert.Equal(12345678.9D, l.NumericValue)
+            ' Measured as the label measures the sizes it tries.
+            Using g = l.CreateGraphics()
+                Dim olcu = g.MeasureString(l.Text, l.Font)
+                Assert.True(olcu.Width <= l.Width AndAlso olcu.Height <= l.Height, l.Text & " in " & l.Font.Size & " pt is " & olcu.ToString() & ", the label " & l.Size.ToString())
+            End Using
+        End Sub)
+    End Sub
 End Class
 
 ''' <summary>Keys, settings and logins the sale-screen jobs need, each through the program's own code.</summary>
