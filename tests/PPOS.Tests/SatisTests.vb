@@ -364,6 +364,27 @@ Public Class SatisBarkodTests
     End Sub
 
     <Fact>
+    Public Sub NegativeQuantity_OverTwoLines_RecordsEachLinesCancelledQuantity()
+        Dim b = YeniBarkod()
+        Urun(b, "SATIS SABUN", 5D)
+        ' Lines of one product kept apart (POSTA_SATIR_BIRLESTIRME off; empty, it merges them).
+        Ayarlarla("UPDATE FIRMASABITLERI SET POSTA_SATIR_BIRLESTIRME=0", "UPDATE FIRMASABITLERI SET POSTA_SATIR_BIRLESTIRME=NULL",
+                  Sub()
+                      Satista(Sub(f)
+                          ' 2, then 3 of the product, then -4, each typed and set by the quantity button before the barcode.
+                          For Each m In {"2", "3", "-4"}
+                              f.Aranan.Text = m
+                              Tikla(f.ADET, True)
+                              Okut(f, b)
+                          Next
+                          ' The newer line of 3 is deleted and the older one drops to 1: 3 and 1 are recorded as cancelled.
+                          Assert.Equal(1D, Assert.Single(Satirlar(f)).Miktar)
+                          Assert.Equal(4D, CDec(Sql("SELECT SUM(MIKTAR) FROM POS_GECICI_DETAY_IPTAL WHERE POS_GECICI=@p0 AND BARKOD=@p1", f.Id, b)))
+                      End Sub)
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PriceLookUpMode_ShowsThePrice_AndSellsNothing()
         Dim b = YeniBarkod()
         Urun(b, "SATIS CAY", 25D)

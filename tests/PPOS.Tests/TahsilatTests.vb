@@ -502,6 +502,24 @@ Public Class TahsilatTests
     End Sub
 
     <Fact>
+    Public Sub OtomatikZ_ErtesiGunSaatiGelinceYineAlinir()
+        OturumAc()
+        ' The program ran past midnight: yesterday's automatic Z time came and was checked.
+        OtomatikZRaporuAl.GetInstance(Date.Now.AddDays(-1), False, 0).BugunuKotrolEt()
+        Try
+            Dim f = Ekran("TAH-OTOMATIK-Z-ERTESI", 15D, 1D)
+            Dim id = f.Id
+            Ode(f, Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT)))
+            ' The settings read again (a login) give today's Z time, which has come.
+            OtomatikZRaporuAl.GetInstance(Date.Now, False, 0).BugunuKotrolEt()
+            Assert.True(CInt(Sorgu("LOCAL", "SELECT Z_NO FROM POS_GECICI WHERE ID = @p0", id).Rows(0)(0)) > 0)
+        Finally
+            ' Today's check is left to the other jobs: the Z time read last is another day's.
+            OtomatikZRaporuAl.GetInstance(Date.Now.AddDays(-1), False, 0)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Fatura_SeriVeNumarasiylaBelgeOlur()
         OturumAc()
         Dim f = Ekran("TAH-FATURA", 100D, 1D)
