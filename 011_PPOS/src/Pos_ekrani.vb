@@ -576,7 +576,8 @@ Partial Public Class Pos_ekrani
             OpenKartOkuyucu()
             Aranan.Focus()
         Catch ex As Exception
-
+            Sabitler.GetLog(Me.GetType().Name).WriteError(ex)
+            TAHSILAT_PANEL.Enabled = True
         Finally
             _personelIcinDegisimKotrol = New FisDegisti With {.Tutar = Toplamlar.Tutar, .Kotrol = True}
         End Try
