@@ -594,6 +594,20 @@ Public Class SatisSatirTests
             Assert.Null(Sql("SELECT ID FROM POS_GECICI WHERE ID=@p0", id))
         End Sub)
     End Sub
+
+    <Fact>
+    Public Sub ReceiptCancel_OfAPlatformOrder_RecordsTheOrdersStatus()
+        IkiSatirla(Sub(f, s)
+            Dim id = f.Id
+            ' The receipt came from an ordering platform (ENT_ID), its order at status 3.
+            Sql("UPDATE POS_GECICI SET ENT_ID=@p0, ENT_ORDER_STATUS=3 WHERE ID=@p1", "SATIS-" & id, id)
+            Kapatarak(Sub()
+                          Tikla(f.FIS_IPTAL, True)
+                          Bekle(Function() Satirlar(f).Count = 0)
+                      End Sub, AddressOf EvetDe)
+            Assert.Equal("3", CStr(Sql("SELECT ENT_ORDER_STATUS FROM POS_GECICI_IPTAL WHERE POS_GECICI=@p0", id)))
+        End Sub)
+    End Sub
 End Class
 
 Public Class SatisBirlikteTests
