@@ -608,6 +608,40 @@ Public Class SatisSatirTests
             Assert.Equal("3", CStr(Sql("SELECT ENT_ORDER_STATUS FROM POS_GECICI_IPTAL WHERE POS_GECICI=@p0", id)))
         End Sub)
     End Sub
+
+    <Fact>
+    Public Sub QuantityIncrease_ANegativeTypedNumber_AddsOneUnit()
+        IkiSatirla(Sub(f, s)
+            ' -3 typed, then the increase key on the line of 10: one more, as with an empty box.
+            Sec(s(0))
+            Kapatarak(Sub()
+                          f.Aranan.Text = "-3"
+                          Tikla(f.ARTIR, True)
+                      End Sub)
+            Assert.Equal(2D, s(0).Miktar)
+            Assert.Equal(40D, f.LabelToplam.NumericValue)
+            Assert.Equal(20D, Kayitli(s(0)))
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QuantitySet_AComplimentaryLineNotSelected_DoesNotStopIt()
+        IkiSatirla(Sub(f, s)
+            ' The line of 20 given free, then 3 typed as the quantity of the line of 10.
+            Sec(s(1))
+            Kapatarak(Sub() Tikla(f.IKRAM, True), AddressOf EvetDe)
+            Assert.False(s(1).Secilimi)
+            Sec(s(0))
+            Dim m = Kapatarak(Sub()
+                                  f.Aranan.Text = "3"
+                                  Tikla(f.MIKTAR_DUZELT, True)
+                              End Sub)
+            Assert.Empty(m)
+            Assert.Equal(3D, s(0).Miktar)
+            Assert.Equal(30D, f.LabelToplam.NumericValue)
+            Assert.Equal(30D, Kayitli(s(0)))
+        End Sub)
+    End Sub
 End Class
 
 Public Class SatisBirlikteTests
