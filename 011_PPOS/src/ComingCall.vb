@@ -138,11 +138,13 @@ Partial Public Class ComingCall
     ''' Phone calls are looked up by the normalized number and platform orders by the customer's
     ''' card number. Each returned row is one saved address of the same customer, and no result
     ''' leads to AdresBilgileri(False). Any exception is swallowed, so the form still opens with
-    ''' blank fields. DUZELET_Click calls this again after an edit.
+    ''' blank fields. The order browser buttons stay off until EskiSiparisler loads a list.
+    ''' DUZELET_Click calls this again after an edit.
     ''' </summary>
     Public Sub Bul()
         Using dblLocal = New LocalDataLayer
             Try
+                OncekiSonrakiButtonImage()
                 Dim stored = "POS_TELEFONDAN_ARA"
                 ' For platform orders the whole Hashtable is replaced, so the phone number is not
                 ' sent with the card lookup.
@@ -713,8 +715,8 @@ Partial Public Class ComingCall
 
     ''' <summary>
     ''' An existing customer is opened by ID. Otherwise the editor gets the phone number, and for
-    ''' platform orders AdresEnt refreshes this form's labels. Cancel restores TopMost and leaves
-    ''' everything unchanged.
+    ''' platform orders also the order's customer name and address. Cancel restores TopMost and
+    ''' leaves everything unchanged.
     ''' </summary>
     Private Sub DUZELET_Click(sender As Object, e As EventArgs) Handles DUZELET.Click
         Dim adresId As Long
@@ -726,7 +728,11 @@ Partial Public Class ComingCall
             Else
                 TopMost = False
                 cariForm.telefonCepTxt.Text = TELEFON_TXT.Text
-                If Not IsNothing(EntOrder) Then AdresEnt()
+                If Not IsNothing(EntOrder) Then
+                    cariForm.cariAd.Text = EntOrder.Order.Custemer.CustomerName
+                    cariForm.adresText2.Text = EntOrder.Order.Custemer.Adres
+                    cariForm.adres2.Select()
+                End If
             End If
             cariForm.ShowDialog()
 
