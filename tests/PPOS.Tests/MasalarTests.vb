@@ -944,6 +944,31 @@ Public Class MasalarTests
     End Sub
 
     <Fact>
+    Public Sub IncomingCall_AnUnknownCaller_HasNoPastOrdersToBrowse()
+        OturumAc()
+        Dim no = Numara()
+        For Each f In AcikFormlar(Of ComingCall)()
+            f.Dispose()
+        Next
+        Try
+            CallerManeger.GetInstance.Open("0216311" & no, False)
+            Dim arama = Assert.Single(AcikFormlar(Of ComingCall)())
+            Application.DoEvents()
+            ' No customer, so no past orders: the order browser is off, and its buttons change nothing.
+            Assert.False(arama.ONCEKI_SIPARIS.Enabled)
+            Assert.False(arama.SONRAKI_SIPARIS.Enabled)
+            MesajlariKapat(Sub()
+                               Tikla(arama.ONCEKI_SIPARIS)
+                               Tikla(arama.SONRAKI_SIPARIS)
+                           End Sub, arama)
+        Finally
+            For Each f In AcikFormlar(Of ComingCall)()
+                f.Dispose()
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub HeldReceipts_ASearchThatFindsNone_LeavesNoReceiptToTake()
         OturumAc()
         Dim id = YeniId()

@@ -415,6 +415,49 @@ Public Class TahsilatTests
     End Sub
 
     <Fact>
+    Public Sub Yazarkasa_Hugin_IkramSatiriFisteSifirlanir()
+        OturumAc()
+        Dim b = YeniBarkod()
+        Urun(b, "TAH-HUGIN-IKRAM", 5D)
+        ' The Hugin register over TCP on 127.0.0.1 (a listener that takes the connection).
+        Dim kasa As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        kasa.Start()
+        Try
+            KasaIle(YazarKasaUtil.Markalar.Hugin, "127.0.0.1", CType(kasa.LocalEndpoint, Net.IPEndPoint).Port,
+                    Sub()
+                        ' Paired and signed in as KasayaBaglan leaves it: its own pairing reads the board serial
+                        ' through WMI, which Mono lacks, so the register is handed over already paired.
+                        Dim soket As New Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp)
+                        soket.Connect(kasa.LocalEndpoint)
+                        Dim yazici As New Hugin.POS.CompactPrinter.FP300.CompactPrinter With {.FiscalRegisterNo = YazarKasaUtil.Serino}
+                        Assert.True(yazici.Connect(soket, New Hugin.Common.DeviceInfo With {.Brand = "HUGIN", .IP = Net.IPAddress.Loopback}))
+                        yazici.SignInCashier(HuginMain.GetInstance.HuginKasiyer, HuginMain.GetInstance.HuginSifre)
+                        HuginMain.GetInstance.HPrinter = yazici
+
+                        Dim f = Ekran("TAH-HUGIN-ODENEN", 10D, 1D)
+                        Sat(f, 0, Tuple.Create(b, 3D))
+                        ' Three given free: the receipt is the 10 of the first line.
+                        Sec(Satirlar(f)(1))
+                        Kapatarak(Sub() Tikla(f.IKRAM, True), AddressOf EvetDe)
+                        Assert.Equal(10D, f.LabelToplam.NumericValue)
+                        ' Paid 10 in cash: the register's receipt comes to 10 as well and closes.
+                        Ode(f, Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT)))
+                        Dim tahsilat = Varsayilan(Of TahsilatFrm)()
+                        For Each t In tahsilat.Tahsilatlar
+                            f.Toplamlar.SetTahsilat = t
+                        Next
+                        Dim sonuc = False
+                        Pencerelerle(Sub() sonuc = HuginMain.GetInstance.Fis(tahsilat.BelgeBilgi))
+                        Assert.True(sonuc)
+                        Assert.Equal(0L, f.Id)
+                    End Sub)
+        Finally
+            HuginMain.GetInstance.HPrinter = Nothing
+            kasa.Stop()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Yazarkasa_Cevapsiz_FisAcikKalir()
         OturumAc()
         Dim id As Long
