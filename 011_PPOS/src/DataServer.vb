@@ -374,7 +374,7 @@ Partial Public Class DataServer
                                 Dim COLUM_SIZE As Integer = CInt_(row("COLUM_SIZE").ToString, 0)
                                 Dim DATA_TYPE As String = row("DATA_TYPE").ToString
                                 If hs.ContainsKey(COLUMN_NAME) Then
-                                    If DATA_TYPE = "bit" Then
+                                    If DATA_TYPE = "bit" AndAlso Not IsNothing(hs(COLUMN_NAME)) Then
                                         If hs(COLUMN_NAME).ToString = "True" Then
                                             hs(COLUMN_NAME) = 1
                                         ElseIf hs(COLUMN_NAME).ToString = "False" Then
@@ -538,7 +538,7 @@ Partial Public Class DataServer
                                 Dim COLUM_SIZE As Integer = CInt_(row("COLUM_SIZE").ToString, 0)
                                 Dim DATA_TYPE As String = row("DATA_TYPE").ToString
                                 If hs.ContainsKey(COLUMN_NAME) Then
-                                    If DATA_TYPE = "bit" Then
+                                    If DATA_TYPE = "bit" AndAlso Not IsNothing(hs(COLUMN_NAME)) Then
                                         If hs(COLUMN_NAME).ToString = "True" Then
                                             hs(COLUMN_NAME) = 1
                                         ElseIf hs(COLUMN_NAME).ToString = "False" Then
@@ -667,7 +667,7 @@ Partial Public Class DataServer
                                     Dim COLUM_SIZE As Integer = CInt_(row("COLUM_SIZE").ToString, 0)
                                     Dim DATA_TYPE As String = row("DATA_TYPE").ToString
                                     If hs.ContainsKey(COLUMN_NAME) Then
-                                        If DATA_TYPE = "bit" Then
+                                        If DATA_TYPE = "bit" AndAlso Not IsNothing(hs(COLUMN_NAME)) Then
                                             If hs(COLUMN_NAME).ToString = "True" Then
                                                 hs(COLUMN_NAME) = 1
                                             ElseIf hs(COLUMN_NAME).ToString = "False" Then

@@ -172,7 +172,7 @@ Public Class LocalDataLayer
                                             ' Bit values arrive as "True" or "False" text and are
                                             ' stored back into the hashtable as 1 or 0. Other
                                             ' values are passed on unchanged.
-                                            If sc.Current.DATA_TYPE = "bit" Then
+                                            If sc.Current.DATA_TYPE = "bit" AndAlso Not IsNothing(hatm(sc.Current.COLUMN_NAME)) Then
                                                 If hatm(sc.Current.COLUMN_NAME).ToString = "True" Then
                                                     hatm(sc.Current.COLUMN_NAME) = 1
                                                 Else
@@ -273,7 +273,7 @@ Public Class LocalDataLayer
                                     Using sc As IEnumerator(Of SchemaType) = sh.GetEnumerator()
                                         While sc.MoveNext()
                                             If hatm.ContainsKey(sc.Current.COLUMN_NAME) Then
-                                                If sc.Current.DATA_TYPE = "bit" Then
+                                                If sc.Current.DATA_TYPE = "bit" AndAlso Not IsNothing(hatm(sc.Current.COLUMN_NAME)) Then
                                                     If hatm(sc.Current.COLUMN_NAME).ToString = "True" Then
                                                         hatm(sc.Current.COLUMN_NAME) = 1
                                                     Else
@@ -490,7 +490,7 @@ Public Class LocalDataLayer
                             Using sc As IEnumerator(Of SchemaType) = sh.GetEnumerator()
                                 While sc.MoveNext()
                                     If hat.ContainsKey(sc.Current.COLUMN_NAME) Then
-                                        If sc.Current.DATA_TYPE = "bit" Then
+                                        If sc.Current.DATA_TYPE = "bit" AndAlso Not IsNothing(hat(sc.Current.COLUMN_NAME)) Then
                                             If hat(sc.Current.COLUMN_NAME).ToString = "True" Then
                                                 hat(sc.Current.COLUMN_NAME) = 1
                                             Else

@@ -227,7 +227,7 @@ Partial Public Class LocalDataLayer
                                         ' Boolean values are rewritten as 1 or 0 in the caller's
                                         ' own hashtable, so the caller sees the converted values
                                         ' after the save.
-                                        If sch.DATA_TYPE = "bit" Then
+                                        If sch.DATA_TYPE = "bit" AndAlso Not IsNothing(row.Item(sch.COLUMN_NAME)) Then
                                             If row.Item(sch.COLUMN_NAME).ToString = "True" Then
                                                 row.Item(sch.COLUMN_NAME) = 1
                                             ElseIf row.Item(sch.COLUMN_NAME).ToString = "False" Then
@@ -326,7 +326,7 @@ Partial Public Class LocalDataLayer
                                         Dim lsch As IList(Of SchemaType) = Schema.GetSchemaLocal(row.Item("TABLO").ToString)
                                         For Each sch As SchemaType In lsch
                                             If row.ContainsKey(sch.COLUMN_NAME) Then
-                                                If sch.DATA_TYPE = "bit" Then
+                                                If sch.DATA_TYPE = "bit" AndAlso Not IsNothing(row.Item(sch.COLUMN_NAME)) Then
                                                     If row.Item(sch.COLUMN_NAME).ToString = "True" Then
                                                         row.Item(sch.COLUMN_NAME) = 1
                                                     ElseIf row.Item(sch.COLUMN_NAME).ToString = "False" Then
@@ -564,7 +564,7 @@ Partial Public Class LocalDataLayer
                             Dim lsch As IList(Of SchemaType) = Schema.GetSchemaLocal(row.Item("TABLO").ToString)
                             For Each sch As SchemaType In lsch
                                 If row.ContainsKey(sch.COLUMN_NAME) Then
-                                    If sch.DATA_TYPE = "bit" Then
+                                    If sch.DATA_TYPE = "bit" AndAlso Not IsNothing(row.Item(sch.COLUMN_NAME)) Then
                                         If row.Item(sch.COLUMN_NAME).ToString = "True" Then
                                             row.Item(sch.COLUMN_NAME) = 1
                                         ElseIf row.Item(sch.COLUMN_NAME).ToString = "False" Then

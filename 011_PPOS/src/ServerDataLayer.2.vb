@@ -493,7 +493,7 @@ Partial Public Class ServerDataLayer
                             Dim schemas = Schema.GetSchemaServer(ht("TABLO").ToString)
                             For Each schemaType In schemas
                                 If ht.ContainsKey(schemaType.COLUMN_NAME) Then
-                                    If schemaType.DATA_TYPE = "bit" Then
+                                    If schemaType.DATA_TYPE = "bit" AndAlso Not IsNothing(ht(schemaType.COLUMN_NAME)) Then
                                         If ht(schemaType.COLUMN_NAME).ToString = True.ToString Then
                                             ht(schemaType.COLUMN_NAME) = 1
                                         ElseIf ht(schemaType.COLUMN_NAME).ToString = False.ToString Then
@@ -621,7 +621,7 @@ Partial Public Class ServerDataLayer
                             Dim schemas = Schema.GetSchemaServer(ht("TABLO").ToString)
                             For Each schemaType In schemas
                                 If ht.ContainsKey(schemaType.COLUMN_NAME) Then
-                                    If schemaType.DATA_TYPE = "bit" Then
+                                    If schemaType.DATA_TYPE = "bit" AndAlso Not IsNothing(ht(schemaType.COLUMN_NAME)) Then
                                         If ht(schemaType.COLUMN_NAME).ToString = True.ToString Then
                                             ht(schemaType.COLUMN_NAME) = 1
                                         ElseIf ht(schemaType.COLUMN_NAME).ToString = False.ToString Then
@@ -705,7 +705,7 @@ Partial Public Class ServerDataLayer
                                 Dim schemas = Schema.GetSchemaServer(ht("TABLO").ToString)
                                 For Each schemaType In schemas
                                     If ht.ContainsKey(schemaType.COLUMN_NAME) Then
-                                        If schemaType.DATA_TYPE = "bit" Then
+                                        If schemaType.DATA_TYPE = "bit" AndAlso Not IsNothing(ht(schemaType.COLUMN_NAME)) Then
                                             If ht(schemaType.COLUMN_NAME).ToString = True.ToString Then
                                                 ht(schemaType.COLUMN_NAME) = 1
                                             ElseIf ht(schemaType.COLUMN_NAME).ToString = False.ToString Then

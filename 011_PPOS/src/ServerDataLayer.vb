@@ -700,7 +700,7 @@ Public Class ServerDataLayer
                                 If hash.ContainsKey(itemm.COLUMN_NAME) Then
                                     ' Boolean text is turned into 1 or 0 before binding. Other
                                     ' values in bit columns are left unchanged.
-                                    If itemm.DATA_TYPE = "bit" Then
+                                    If itemm.DATA_TYPE = "bit" AndAlso Not IsNothing(hash.Item(itemm.COLUMN_NAME)) Then
                                         If hash.Item(itemm.COLUMN_NAME).ToString = "True" Then
                                             hash(itemm.COLUMN_NAME) = 1
                                         ElseIf hash.Item(itemm.COLUMN_NAME).ToString = "False" Then
@@ -880,7 +880,7 @@ Public Class ServerDataLayer
                             Dim schemaList As IList(Of SchemaType) = Schema.GetSchemaServer(hash.Item("TABLO").ToString)
                             For Each itemm As SchemaType In schemaList
                                 If hash.ContainsKey(itemm.COLUMN_NAME) Then
-                                    If itemm.DATA_TYPE = "bit" Then
+                                    If itemm.DATA_TYPE = "bit" AndAlso Not IsNothing(hash.Item(itemm.COLUMN_NAME)) Then
                                         If hash.Item(itemm.COLUMN_NAME).ToString = "True" Then
                                             hash(itemm.COLUMN_NAME) = 1
                                         ElseIf hash.Item(itemm.COLUMN_NAME).ToString = "False" Then
@@ -972,7 +972,7 @@ Public Class ServerDataLayer
                                     Dim schemaList As IList(Of SchemaType) = Schema.GetSchemaServer(hash.Item("TABLO").ToString)
                                     For Each itemm As SchemaType In schemaList
                                         If hash.ContainsKey(itemm.COLUMN_NAME) Then
-                                            If itemm.DATA_TYPE = "bit" Then
+                                            If itemm.DATA_TYPE = "bit" AndAlso Not IsNothing(hash.Item(itemm.COLUMN_NAME)) Then
                                                 If hash.Item(itemm.COLUMN_NAME).ToString = "True" Then
                                                     hash(itemm.COLUMN_NAME) = 1
                                                 ElseIf hash.Item(itemm.COLUMN_NAME).ToString = "False" Then
