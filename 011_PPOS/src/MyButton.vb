@@ -132,11 +132,7 @@ Public Class MyButton : Inherits Button
                 Dim _altSinir As Double = _resimVarsaIsim.Height * 1.5
                 Dim buyukButon As Boolean = Me.Size.Height > _altSinir
                 If buyukButon AndAlso Not IsNothing(Resim) Then
-                    Dim _eskiResim As Image = Me.Image
-                    Using _dosyaResim As Image = Image.FromFile(Resim)
-                        Me.Image = GetThumbnailImage(New Bitmap(_dosyaResim), Me.Size, ustteMi)
-                    End Using
-                    If Not IsNothing(_eskiResim) Then _eskiResim.Dispose()
+                    ResmiDosyadanKoy(ustteMi)
                     If ustteMi Then
                         Me.ImageAlign = ContentAlignment.TopCenter
                     End If
@@ -151,10 +147,7 @@ Public Class MyButton : Inherits Button
                     ' and the button falls back to its color and sized text.
                     Me.Controls.RemoveAt(0)
                     Me.BackColor = BckColor
-                    Dim _eskiResim As Image = Me.Image
-                    Me.Image = Nothing
-                    If Not IsNothing(_eskiResim) Then _eskiResim.Dispose()
-                    If Me.Text.IsEmpty AndAlso Not IsNothing(_resimsizYazi) Then Me.Text = _resimsizYazi
+                    ResmiKaldir()
                     SizeLabelFont()
                     Exit Sub
                 End If
@@ -190,11 +183,7 @@ Public Class MyButton : Inherits Button
                 Dim _altSinir As Double = _resimVarsaIsim.Height * 1.5
                 Dim buyukButon As Boolean = Me.Size.Height > _altSinir
                 If buyukButon AndAlso Not IsNothing(Resim) Then
-                    Dim _eskiResim As Image = Me.Image
-                    Using _dosyaResim As Image = Image.FromFile(Resim)
-                        Me.Image = GetThumbnailImage(New Bitmap(_dosyaResim), Me.Size, ustteMi)
-                    End Using
-                    If Not IsNothing(_eskiResim) Then _eskiResim.Dispose()
+                    ResmiDosyadanKoy(ustteMi)
                     If ustteMi Then
                         Me.ImageAlign = ContentAlignment.TopCenter
                     End If
@@ -205,10 +194,7 @@ Public Class MyButton : Inherits Button
                     _controlSize = Me.Size
                     Me.Controls.RemoveAt(0)
                     Me.BackColor = BckColor
-                    Dim _eskiResim As Image = Me.Image
-                    Me.Image = Nothing
-                    If Not IsNothing(_eskiResim) Then _eskiResim.Dispose()
-                    If Me.Text.IsEmpty AndAlso Not IsNothing(_resimsizYazi) Then Me.Text = _resimsizYazi
+                    ResmiKaldir()
                     SizeLabelFont()
                     Exit Sub
                 End If
@@ -221,6 +207,28 @@ Public Class MyButton : Inherits Button
             _controlSize = Me.Size
             SizeLabelFont()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows the picture file scaled to the button. The file is copied, so it is not kept open,
+    ''' and the picture shown before is released.
+    ''' </summary>
+    Private Sub ResmiDosyadanKoy(ByRef ustteMi As Boolean)
+        Dim _eskiResim As Image = Me.Image
+        Using _dosyaResim As Image = Image.FromFile(Resim)
+            Me.Image = GetThumbnailImage(New Bitmap(_dosyaResim), Me.Size, ustteMi)
+        End Using
+        If Not IsNothing(_eskiResim) Then _eskiResim.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Releases the picture shown and gives back the text that the picture had cleared.
+    ''' </summary>
+    Private Sub ResmiKaldir()
+        Dim _eskiResim As Image = Me.Image
+        Me.Image = Nothing
+        If Not IsNothing(_eskiResim) Then _eskiResim.Dispose()
+        If Me.Text.IsEmpty AndAlso Not IsNothing(_resimsizYazi) Then Me.Text = _resimsizYazi
     End Sub
 
     Private Function GetThumbnailImage(ByRef originalImage As Image, ByVal butonSize As Size, ByRef isTop As Boolean) As Image
