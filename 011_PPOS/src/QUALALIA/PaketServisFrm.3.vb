@@ -1,5 +1,6 @@
 Imports P_POS
 Imports System.Configuration
+Imports System.Collections.Generic
 
 Namespace Global.QUALALIA
 Public Class PaketServisFrm
@@ -17,6 +18,9 @@ Public Class PaketServisFrm
     Dim _procedureEk As String = String.Empty
     Private _gorunumUygulandi As Boolean = False
     Dim _tempPaketci As Long
+    Private ReadOnly _gunNoFont As New Drawing.Font("Segoe UI Semibold", 12.0!, FontStyle.Italic Or FontStyle.Bold)
+    Private ReadOnly _kalin10Font As New Drawing.Font("Segoe UI Semibold", 10, FontStyle.Bold)
+    Private ReadOnly _kalin9Font As New Drawing.Font("Segoe UI Semibold", 9, FontStyle.Bold)
 
     Private Sub Kapat_Click_1(sender As Object, e As EventArgs) Handles KAPAT.Click
         DialogResult = Windows.Forms.DialogResult.Cancel
@@ -25,7 +29,7 @@ Public Class PaketServisFrm
     Private Sub Paket_frm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             ' The form stays invisible while loading. Finally restores opacity even if a step
-            ' throws, and the exception is swallowed so the form still appears.
+            ' throws, and the exception is reported so the form still appears.
             Me.Opacity = 0
             Listele()
             AltToplamlar()
@@ -51,13 +55,14 @@ Public Class PaketServisFrm
 
             ' Same courier check as in Paketci_Click.
             If Sabitler.PersonelTur = 6 Then PAKETCI.Text = Sabitler.KullaniciAd
+            CevapsizAramaYazisi()
+        Catch ex As Exception
+            Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
+        Finally
             If Not Sabitler.Yetki.PaketServisSatis OrElse Sabitler.Yetki.Satis = False Then
                 FK_SATIS.Enabled = False
                 KT_SATIS.Enabled = False
             End If
-            CevapsizAramaYazisi()
-        Catch ex As Exception
-        Finally
             Me.Opacity = 100
         End Try
     End Sub
@@ -128,9 +133,9 @@ Public Class PaketServisFrm
                     ' KartId of the payment record.
                     AddHandler btn.Click, AddressOf FisiTahsilEt
                 Next
-                ' The cash button's Tag is set only when the user has Tahsilat permission.
-                KT_NAKIT.Tag = Sabitler.KullaniciKasasi
             End If
+            ' The cash button's Tag is the user's cash register.
+            KT_NAKIT.Tag = Sabitler.KullaniciKasasi
         End If
     End Sub
 
@@ -277,13 +282,16 @@ Public Class PaketServisFrm
             End If
         End Using
 
+        Dim satirlar As New List(Of DataRow)
         For i As Integer = 0 To PAKET_SERVIS_GW.RowCount - 1
-            Dim row As DataRow = PAKET_SERVIS_GW.GetDataRow(i)
+            satirlar.Add(PAKET_SERVIS_GW.GetDataRow(i))
+        Next
+        For Each row As DataRow In satirlar
             If IsNothing(row) OrElse IsNumeric(row("TUTAR")) = False OrElse Sabitler.CBool_(row("SECIM"), False) = False Then Continue For
             ' Orders with a zero amount or a prepaid card are not collected here; they go to the
-            ' POS screen instead. EkranaAl acts on the focused row, not on the loop's row.
+            ' POS screen instead, for the loop's row.
             If Sabitler.CDec_(row("TUTAR"), 0) = 0 OrElse Sabitler.CBool_(row("ON_ODEMELI_KART"), False) = True Then
-                EkranaAl()
+                EkranaAl(row)
                 Continue For
             End If
             ' True means the delivery platform did not accept the delivered notice. The order is
@@ -337,7 +345,10 @@ Public Class PaketServisFrm
     End Sub
 
     Private Sub EkranaAl()
-        Dim row As DataRow = PAKET_SERVIS_GW.GetDataRow(PAKET_SERVIS_GW.FocusedRowHandle)
+        EkranaAl(PAKET_SERVIS_GW.GetDataRow(PAKET_SERVIS_GW.FocusedRowHandle))
+    End Sub
+
+    Private Sub EkranaAl(row As DataRow)
         If IsNothing(row) Then Return
         If NerdenGeldi = AnaFrm.Name Then
             ' The POS screen is reset with Yeni before the order id and order type are set. Order
@@ -363,14 +374,14 @@ Public Class PaketServisFrm
 
     Private Sub GW_CustomDrawCell(sender As Object, e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs) Handles PAKET_SERVIS_GW.CustomDrawCell
         If (e.Column.FieldName = "GUN_NO" Or e.Column.FieldName = "PAKET_GUN_NO") Then
-            e.Appearance.Font = New Drawing.Font("Segoe UI Semibold", 12.0!, FontStyle.Italic Or FontStyle.Bold)
+            e.Appearance.Font = _gunNoFont
             e.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Center
         ElseIf e.Column.FieldName = "SAAT" Then
-            e.Appearance.Font = New Drawing.Font("Segoe UI Semibold", 10, FontStyle.Bold)
+            e.Appearance.Font = _kalin10Font
         ElseIf e.Column.FieldName = "CIKIS_SAATI" Then
-            e.Appearance.Font = New Drawing.Font("Segoe UI Semibold", 10, FontStyle.Bold)
+            e.Appearance.Font = _kalin10Font
         ElseIf e.Column.FieldName = "TUTAR" Then
-            e.Appearance.Font = New Drawing.Font("Segoe UI Semibold", 9, FontStyle.Bold)
+            e.Appearance.Font = _kalin9Font
         End If
     End Sub
 
@@ -488,6 +499,12 @@ Public Class PaketServisFrm
         PAKET_SERVIS_GRD.DataSource = Nothing
     End Sub
 
+    Private Sub PaketServisFrm_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        _gunNoFont.Dispose()
+        _kalin10Font.Dispose()
+        _kalin9Font.Dispose()
+    End Sub
+
     Private Sub GW_RowCellStyle(sender As Object, e As DevExpress.XtraGrid.Views.Grid.RowCellStyleEventArgs) Handles PAKET_SERVIS_GW.RowCellStyle
         ' Negative handles are group and filter rows, which are not styled.
         If (e.RowHandle < 0) Then Return
@@ -527,10 +544,9 @@ Public Class PaketServisFrm
         Else
             ht.Add("LOKASYON", Sabitler.Lokasyon)
         End If
-        ' _tempPaketci is overwritten on every call. Calls without an argument, such as YENILE or
-        ' the timer, reset it to 0, which sends a "_PAKETCININ" list through the last branch with
-        ' no PAKETCI parameter.
-        _tempPaketci = tempPaketci
+        ' _tempPaketci keeps the last courier passed in. Calls without an argument, such as YENILE
+        ' or the timer, reuse it.
+        If tempPaketci > 0 Then _tempPaketci = tempPaketci
         If Sabitler.PersonelTur = 6 Then
             ht.Add("PAKETCI", Sabitler.Kullanici)
             Me.PAKET_SERVIS_GRD.DataSource = Sabitler.DblLocal.GetDataTable("POS_PAKETLER_KOTROL_PAKETCI", ht)
@@ -570,14 +586,20 @@ Public Class PaketServisFrm
                 sayi = Sabitler.DblLocal.GetLong("POS_PAKETLER_KOTROL_SAYI_PAKETCI", ht)
             ElseIf _tempPaketci > 0 AndAlso _procedureEk = "_PAKETCININ" Then
                 ht.Add("PAKETCI", _tempPaketci)
-                Me.PAKET_SERVIS_GRD.DataSource = Sabitler.DblLocal.GetDataTable("POS_PAKETLER_KOTROL" & _procedureEk, ht)
+                Using dt As DataTable = Sabitler.DblLocal.GetDataTable("POS_PAKETLER_KOTROL" & _procedureEk, ht)
+                    sayi = dt.Rows.Count
+                End Using
+            ElseIf _procedureEk <> String.Empty Then
+                Using dt As DataTable = Sabitler.DblLocal.GetDataTable("POS_PAKETLER_KOTROL" & _procedureEk, ht)
+                    sayi = dt.Rows.Count
+                End Using
             Else
                 sayi = Sabitler.DblLocal.GetLong("POS_PAKETLER_KOTROL_SAYI", ht)
             End If
-            ' A count of 0 never triggers a reload. RowCount counts only rows that pass the
-            ' auto-filter, so while a filter is active the two numbers differ and the list reloads
-            ' on every tick.
-            If sayi > 0 AndAlso sayi <> PAKET_SERVIS_GW.RowCount Then Listele()
+            ' The count is compared with the rows of the bound table, so the auto-filter does not
+            ' affect it, and a count of 0 clears rows that are still shown.
+            Dim gosterilen As DataTable = TryCast(PAKET_SERVIS_GRD.DataSource, DataTable)
+            If gosterilen Is Nothing OrElse sayi <> gosterilen.Rows.Count Then Listele()
         Else
             Dim sayi As Long = Sabitler.DblLocal.GetLong("POS_CEVAPSIZ_ARAMA_SAYISI", ht)
             If sayi > 0 AndAlso sayi <> CEVAPSIZ_GW.RowCount Then ListeleCevapsiz()
@@ -605,9 +627,8 @@ Public Class PaketServisFrm
     Private Sub paketciIcinSec_Click(sender As Object, e As EventArgs) Handles paketciIcinSec.Click
         Dim tempPaketci As Long
         Dim tempPaketciAd As String = String.Empty
-        ' The suffix is set before the picker opens. If the picker is cancelled or has no
-        ' couriers, the suffix stays set, but the list and title are not reloaded.
-        _procedureEk = "_PAKETCININ"
+        ' The suffix is set only after a courier is chosen. If the picker is cancelled or has no
+        ' couriers, the suffix, list and title stay as they were.
         Using paketciler As DataTable = Sabitler.DblLocal.GetDataTable("POS_PAKETLER_ATANMIS_PAKETCILER", New Hashtable From {{"LOKASYON", Sabitler.Lokasyon}})
             If paketciler.Rows.Count > 0 Then
                 Using PaketciFrm As New PersonelSecimiFrm
@@ -624,6 +645,7 @@ Public Class PaketServisFrm
             End If
         End Using
         If tempPaketci > 0 Then
+            _procedureEk = "_PAKETCININ"
             BaslikTextSet(tempPaketciAd)
             Listele(tempPaketci)
         End If
