@@ -99,7 +99,7 @@ Public Class PelnovanManage
             Next
         End If
 
-        If Pos_ekrani.Toplamlar.Ozet.Veresiye > 0 Then
+        If Pos_ekrani.Toplamlar.Ozet.Veresiye > 0 AndAlso Not result.Data.TotalCashPayment() > 0 Then
             Dim vTahsilat = Pos_ekrani.Toplamlar.GetVeresiyeTahsilat()
             If Not IsNothing(vTahsilat) Then
                 tahsilats.Add(vTahsilat)
@@ -184,7 +184,7 @@ Public Class PelnovanManage
                 Dim httpContent As StringContent = New StringContent(jPostBody, Encoding.UTF8, "application/json")
 
                 Try
-                    Dim result As String = Await client.PostAsync("/CompleteSale", httpContent).Result.Content.ReadAsStringAsync()
+                    Dim result As String = Await (Await client.PostAsync("/CompleteSale", httpContent)).Content.ReadAsStringAsync()
                     Return result
                 Catch ex As Exception
                     _showMessage(ex.Message)
@@ -290,7 +290,7 @@ Public Class PelnovanManage
             asale.UnitPriceAmount = satirBirimFiyat
 
 
-            Dim satirSatirGrossPriceAmount As Decimal = satirBirimFiyat * urn.Miktar
+            Dim satirSatirGrossPriceAmount As Decimal = satirBirimFiyat * miktar
             Dim satirTotalSatirPriceAmount As Decimal = Sabitler.Yuvarla(urn.Tutar * serveIndirimSonerlerindenSonraOran)
 
             asale.GrossPriceAmount = satirSatirGrossPriceAmount
@@ -320,7 +320,7 @@ Public Class PelnovanManage
                 Dim adparcala As String() = belgeBilgi.MusteriAd.Split(" "c)
                 Dim ad As Integer = adparcala.Length - 1
                 Dim soyadi As String = adparcala(ad).ToString().Trim()
-                If soyadi.ExEmpty Then
+                If soyadi.ExEmpty AndAlso ad > 0 Then
                     ad -= 1
                     soyadi = adparcala(ad).ToString()
                 End If
