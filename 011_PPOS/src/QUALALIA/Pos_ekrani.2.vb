@@ -356,7 +356,7 @@ Partial Public Class Pos_ekrani
                                                   2000, , , , Mesajci.MesajKonumu.Ustte)
                                     ' urnBulundu is already True here, so a refused increase still
                                     ' adds no new line for this scan.
-                                    Continue For
+                                    Exit For
                                 End If
 
                                 vrc.Artir(teraziverisi.Miktar, teraziverisi.Kap)
@@ -490,9 +490,11 @@ Partial Public Class Pos_ekrani
                     Else
                         param("FIYAT_AD") = GeciciFiyatId
                         teraziverisi.Data = DblLocal.GetDataTable(PosStokArama, param)
-                        If (IsNothing(teraziverisi.Data) OrElse (Not IsNothing(teraziverisi.Data) AndAlso teraziverisi.Data.Rows.Count = 0)) AndAlso GeciciFiyatId <> KullaniciFiyatId And GeciciFiyatId <> VarsayilanFiyatId Then
-                            param("FIYAT_AD") = KullaniciFiyatId
-                            teraziverisi.Data = DblLocal.GetDataTable(PosStokArama, param)
+                        If (IsNothing(teraziverisi.Data) OrElse (Not IsNothing(teraziverisi.Data) AndAlso teraziverisi.Data.Rows.Count = 0)) AndAlso GeciciFiyatId <> VarsayilanFiyatId Then
+                            If GeciciFiyatId <> KullaniciFiyatId Then
+                                param("FIYAT_AD") = KullaniciFiyatId
+                                teraziverisi.Data = DblLocal.GetDataTable(PosStokArama, param)
+                            End If
                             If (IsNothing(teraziverisi.Data) OrElse (Not IsNothing(teraziverisi.Data) AndAlso teraziverisi.Data.Rows.Count = 0)) AndAlso KullaniciFiyatId <> VarsayilanFiyatId Then
                                 param("FIYAT_AD") = VarsayilanFiyatId
                                 teraziverisi.Data = DblLocal.GetDataTable(PosStokArama, param)
@@ -669,6 +671,8 @@ Partial Public Class Pos_ekrani
                                     UrunDisponse(cryn)
                                 End If
                                 AltToplamAlGoster(True, True, 1, True)
+                                BarkodTemizle()
+                                Exit Sub
                             Else
                                 FisLimitiAsmaOnayi = True
                             End If
