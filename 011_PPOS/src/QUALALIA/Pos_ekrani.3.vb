@@ -241,7 +241,7 @@ Partial Public Class Pos_ekrani
         Else
             Sabitler.SesVer()
         End If
-        dt.Dispose()
+        If Not IsNothing(dt) Then dt.Dispose()
         htb.Clear()
         ' Price-check mode is switched off after every lookup, so each price check needs a new
         ' click on SON_SATIR.
@@ -385,6 +385,7 @@ Partial Public Class Pos_ekrani
                                 MyForm.ShowDialog()
                                 If MyForm.DialogResult = Windows.Forms.DialogResult.OK Then
                                     For Each iade As IadeSecim In MyForm.Arr
+                                        ADET.Text = iade.Miktar.ToString
                                         BarkoddanAra(iade.Barkod.Trim, False, iade.Fiyat)
                                         Notlar.NotuGuncelle(Id, Notlar.Tip.BELGE_NOTU, belgeNo)
                                         BelgeNotuGuncelle()
