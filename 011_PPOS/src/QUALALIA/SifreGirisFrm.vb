@@ -10,6 +10,7 @@ Partial Public Class SifreGirisFrm
     Private _yildizaBasildi As Boolean
     Private _yeniSifre As String
     Private _capsLockStatusDegisti As Boolean
+    Private _logoResmi As System.Drawing.Image
 
     Private WithEvents _girilen As New Girilen
 
@@ -32,7 +33,10 @@ Partial Public Class SifreGirisFrm
         End If
 
         If IO.File.Exists(Application.StartupPath + "\logo.jpg") Then
-            ana_panel.BackgroundImage = System.Drawing.Bitmap.FromFile(Application.StartupPath + "\logo.jpg")
+            Using img = System.Drawing.Image.FromFile(Application.StartupPath + "\logo.jpg")
+                _logoResmi = New System.Drawing.Bitmap(img)
+            End Using
+            ana_panel.BackgroundImage = _logoResmi
         End If
 
         Sabitler.DblLocal.SetControlData("SELECT CARI_PERSONEL.SIFRE FROM CARI_PERSONEL INNER JOIN CARI ON CARI_PERSONEL.CARI = CARI.ID WHERE (CARI.AKTIF = 1) GROUP BY CARI_PERSONEL.SIFRE ORDER BY CARI_PERSONEL.SIFRE", Sabitler.Sifreler)
@@ -368,6 +372,7 @@ Partial Public Class SifreGirisFrm
 
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             Catch
+                Return False
             End Try
         End Using
 
@@ -564,6 +569,11 @@ Partial Public Class SifreGirisFrm
             End If
         End If
         AcilisEkraniniKotroEt = False
+        If _logoResmi IsNot Nothing Then
+            ana_panel.BackgroundImage = Nothing
+            _logoResmi.Dispose()
+            _logoResmi = Nothing
+        End If
     End Sub
 End Class
 End Namespace
