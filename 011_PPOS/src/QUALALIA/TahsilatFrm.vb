@@ -104,6 +104,7 @@ Partial Public Class TahsilatFrm
         ' With nothing left to collect, the dialog just closes with OK.
         If CDec_(GELEN_TUTAR.Text) > 0 Then
             Try
+                If CDec_(TUTAR_TXT.Text) < CDec_(GELEN_TUTAR.Text) Then TUTAR_TXT.Text = GELEN_TUTAR.Text
                 If CDec_(TUTAR_TXT.Text) > 0 Then
                     Try
                         ' Cash is always in local money: rate 1 on both sides and no change.
@@ -127,6 +128,8 @@ Partial Public Class TahsilatFrm
                     Catch ex As Exception
                         TahsilatiIptalEt()
                         GetLog(GetType(TahsilatFrm).ToString).WriteError(ex)
+                        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+                        Exit Sub
                     End Try
                 End If
                 BelgeBilgi.FisNumarasi = FIS_NUMARASI_TEXT.Text
