@@ -37,6 +37,7 @@ Public Class TahsilatIcinUrunSec
 
         Dim toplam As Decimal = 0
         Dim urunSira As Integer = 0
+        Dim secilenToplam As Decimal = 0
         ' Sira records input order; SecilenlereEkle sorts by it so rows keep this order after
         ' moves.
         For Each u As Satir In _urunler
@@ -51,6 +52,8 @@ Public Class TahsilatIcinUrunSec
                 ' next move.
                 u.Secilimi = False
                 u.DegistiTahsilatIcinSecim(False)
+                secilenToplam += u.Tutar
+                Continue For
             Else
                 ' A row stays whole when its quantity is exactly 1 or fractional, or when it has
                 ' no add-ons. Int(2.5) = 2 differs from 2.5, so a 2.5 row stays whole. A row with
@@ -81,13 +84,14 @@ Public Class TahsilatIcinUrunSec
                     urunEkler.Clear()
                 End If
             End If
-            ' The original row's Tutar is added in every branch, so an expanded row is counted
-            ' once.
+            ' The original row's Tutar is added in every left-panel branch, so an expanded row is
+            ' counted once.
             toplam += u.Tutar
         Next
 
 
         secilmeyeceklerToplam.Text = Sabitler.Yuvarla(toplam, 2).ToString("N2")
+        secileceklerToplam.Text = Sabitler.Yuvarla(secilenToplam, 2).ToString("N2")
 
         PARCALA.Text = Sabitler.Dil.Cevir(PARCALA.Name, False)
         BOL.Text = Sabitler.Dil.Cevir(BOL.Name, False)
