@@ -210,6 +210,7 @@ Public Class TrendyolOtomatikKayit
             End If
             Return True
         Catch ex As Exception
+            Sabitler.HataYaz.Log(ex, "TrendyolOtomatikKayit-Kaydet")
             Return False
         End Try
     End Function
