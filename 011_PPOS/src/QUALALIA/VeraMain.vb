@@ -218,7 +218,7 @@ Public Class VeraMain
             End Select
 
             If belgeBilgi.Iptal = True Then
-                data.CancelRcpt = ActivePassive.Passive
+                data.CancelRcpt = ActivePassive.Active
             End If
             ' VoidOnPowerFail is always Passive, whatever the document type.
             data.VoidOnPowerFail = ActivePassive.Passive
@@ -270,7 +270,8 @@ Public Class VeraMain
                         Exit Do
                     Else
                         ' Code 5 clears _f, so RefaransNumarasiVer fetches a new reference first.
-                        ' Code 63 logs in again and repeats the query. Any other code leaves the
+                        ' Code 63 logs in again and repeats the query while the login succeeds,
+                        ' and otherwise leaves the loop. Any other code leaves the
                         ' loop and keeps the existing reference.
                         Select Case hataKodu
                             Case 5
@@ -278,7 +279,7 @@ Public Class VeraMain
                                 RefaransNumarasiVer()
                                 Exit Do
                             Case 63
-                                KasiyerGirisi(False)
+                                If KasiyerGirisi(False) = False Then Exit Do
                             Case Else
                                 Exit Do
                         End Select
