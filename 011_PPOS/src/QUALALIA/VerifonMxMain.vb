@@ -176,7 +176,7 @@ Public Class VerifonMxMain
                                 ' prints at its price and nets to zero.
                                 If urunSatir.Fiyat = 0 And urunSatir.IkramOncesiFiyat > 0 Then
                                     btutar = urunSatir.IkramOncesiFiyat
-                                    itemindirim = urunSatir.IkramOncesiFiyat
+                                    itemindirim = YuvarlaSatir(btutar * miktar)
                                 End If
 
                                 If KasadanBarkodYazdir And urunSatir.Barkod.Trim <> "" Then
@@ -266,6 +266,11 @@ Public Class VerifonMxMain
                                     _tranPrms.ReqMem.BatchItemCnt = i.ToString
 
                                     _ei.SendCmd2ECR(_tranPrms.ReqTag, _tranPrms.ReqMem, _tranPrms.RspMem)
+
+                                    If Convert.ToInt32(_tranPrms.RspMem.InternalErrNum) <> CInt_(ECR_ERRORS.ECRR_OK, 0) Then
+                                        Hata("POS_URUNLER", _tranPrms.RspMem)
+                                        Return False
+                                    End If
 
                                     _tranPrms.ReqTag = Tags.MultipleItem_tran
                                     _tranPrms.ReqMem = New Members
@@ -1229,7 +1234,9 @@ Public Class VerifonMxMain
             Select Case CInt_(_tranPrms.RspMem.TranStatus, 0)
 
                 Case 3, 4
+                    Dim pingRsp As Members = _tranPrms.RspMem
                     FisIptal()
+                    _tranPrms.RspMem = pingRsp
 
             End Select
 
@@ -1370,7 +1377,7 @@ Public Class VerifonMxMain
 
     ''' <summary>
     ''' Returns the receipt amount minus the sum of payments already on the device. 0 means fully
-    ''' paid. A failed request also returns 0.
+    ''' paid. A failed request returns -1.
     ''' </summary>
     Private Function Subtotal() As Decimal
 
@@ -1388,7 +1395,7 @@ Public Class VerifonMxMain
 
         _ei.SendCmd2ECR(_tranPrms.ReqTag, _tranPrms.ReqMem, _tranPrms.RspMem)
         If Convert.ToInt32(_tranPrms.RspMem.InternalErrNum) <> CInt_(ECR_ERRORS.ECRR_OK, 0) Then
-            Return kasatutarKurusuz
+            Return -1
         Else
 
             ' Only the first PaymentSummryCnt entries are read. Non-numeric amounts count as 0.
@@ -1491,14 +1498,16 @@ Public Class VerifonMxMain
 
             If IsNothing(_tranPrms.RspMem.TranStatus) Then
 
-                Return Baglanti()
+                Return BaglantiZ()
 
             End If
 
             Select Case CInt_(_tranPrms.RspMem.TranStatus, 0)
 
                 Case 3, 4
+                    Dim pingRsp As Members = _tranPrms.RspMem
                     FisIptal()
+                    _tranPrms.RspMem = pingRsp
 
             End Select
 
@@ -1661,6 +1670,8 @@ Public Class VerifonMxMain
                 _ei.COMM_Close()
                 retval = _ei.COMM_Open(COMMTYPE.COMM_UDP, mx)
             Catch ex As Exception
+                Msg.Mesajiver(Mesajci.MesajTuru.Hata, "KASA_BAGLANTINIZI_KOTROL_EDIN", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
+                Return False
             End Try
             If retval <> CInt_(ECR_ERRORS.ECRR_OK, 0) Then
                 Msg.Mesajiver(Mesajci.MesajTuru.Hata, "KASA_BAGLANTINIZI_KOTROL_EDIN", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
@@ -1780,9 +1791,13 @@ Public Class VerifonMxMain
                     _tranPrms.ReqMem.DepartmentId = (CInt_(sorgu(i).Item("KASA_DEPARTMAN_NO"), 0) - 1).ToString
                     Dim idval As Integer = CInt_(sorgu(i).Item("KDV_PAREKENDE"), 0)
                     ' The retail VAT rate is looked up as two digits, so 8 becomes "08". A rate
-                    ' that is not among the device's groups leaves VatGroup Nothing, and ToString
-                    ' throws out of this method.
+                    ' that is not among the device's groups is reported and its department is
+                    ' skipped.
                     Dim idstr As String = Mid(idval.ToString, 1, 2).PadLeft(2, "0"c)
+                    If Not departmandag.Contains(idstr) Then
+                        Msg.Mesajiver(Mesajci.MesajTuru.Hata, "KDV oranı kasada tanımlı değil: " & idstr & " " & sorgu(i).Item("AD").ToString, "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
+                        Continue For
+                    End If
                     _tranPrms.ReqMem.VatGroup = departmandag(idstr).ToString
                     _tranPrms.ReqMem.ItemName = sorgu(i).Item("AD").ToString
                     _tranPrms.ReqMem.Amount = "000000000000"
