@@ -11,7 +11,7 @@ Public Class YemekSepet
 
     Private Const OK As String = "OK", LIMIT As String = "Order Update Limit Exceeded"
 
-    Private Shared _basarisizCevaplar As New List(Of BasarisizCevap)
+    Private _basarisizCevaplar As New List(Of BasarisizCevap)
 
     Public Shared Function Instance(dukkanIndex As Long) As YemekSepet
         If Sabitler.YemekSepetiDukkans.Count > 0 Then
@@ -225,7 +225,11 @@ Public Class YemekSepet
             BasarisizCevaplardanSil(orderId)
             Return True
         Catch ex As Exception
-
+            _basarisizCevaplar.Add(New RedEdildi With {
+                .OrderId = orderId,
+                .OrderState = OrderStates.Rejected
+            })
+            Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.HATA, "Yemek sepeti RED cevabı yollanamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
             Return False
         End Try
     End Function
