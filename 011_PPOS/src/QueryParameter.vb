@@ -15,9 +15,11 @@ Public Class QueryParameter
         hash.Append(Sql)
         If Not IsNothing(Where) Then
             For Each item As DictionaryEntry In Where
-                hash.Append(item.Key.ToString())
+                Dim k As String = item.Key.ToString()
+                hash.Append(k.Length).Append(":"c).Append(k)
                 ' A Nothing filter value throws here.
-                hash.Append(item.Value.ToString())
+                Dim v As String = item.Value.ToString()
+                hash.Append(v.Length).Append(":"c).Append(v)
             Next
         End If
         Return hash.ToString()
