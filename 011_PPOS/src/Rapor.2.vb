@@ -202,8 +202,9 @@ Public Class Rapor
     Public Sub ZListesi()
         Using ZListesiFrm
             ZListesiFrm.ShowDialog()
-            _zNo = ZListesiFrm.ZNo
-            If _zNo <> 0 Then
+            Dim secilenZNo As Integer = ZListesiFrm.ZNo
+            If secilenZNo <> 0 Then
+                _zNo = secilenZNo
                 ' Only a nonzero number reloads the grid for that closed period.
                 GridBosalt()
                 RAPOR_GRD.DilUygulandi = False
@@ -463,6 +464,7 @@ Public Class Rapor
                 End If
             End If
         Catch ex As Exception
+            Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
         Finally
             AnaFrm.TimmerGonger.Interval = 10000
             AnaFrm.TimmerGonger.Enabled = True
@@ -524,6 +526,7 @@ Public Class Rapor
                 End If
             End If
         Catch ex As Exception
+            Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
         End Try
     End Sub
     Public Sub PersonelSatis()
@@ -560,6 +563,7 @@ Public Class Rapor
                 End If
             End If
         Catch ex As Exception
+            Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
         End Try
     End Sub
 
@@ -597,6 +601,7 @@ Public Class Rapor
                 End Select
             End Using
         Catch ex As Exception
+            Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
         End Try
     End Sub
     Public Sub PaketciDurumRaporu(ByVal isDesing As Boolean)
@@ -626,6 +631,7 @@ Public Class Rapor
                 End If
             End If
         Catch ex As Exception
+            Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
         End Try
     End Sub
     Private Sub HUCRE_DEGERINI_KOPYALA_Click(sender As Object, e As EventArgs) Handles HUCRE_DEGERINI_KOPYALA.Click
