@@ -260,12 +260,13 @@ Partial Public Class Rapor
             End If
         End Sub
         Sub ZListesi()
-            ' _zNo takes whatever the dialog returns; 0 means no selection, and the grid is left
-            ' as it was.
+            ' _zNo takes the closing the dialog returns; 0 means no selection, and _zNo and the
+            ' grid are left as they were.
             Using ZListesiFrm
                 ZListesiFrm.ShowDialog()
-                _zNo = ZListesiFrm.ZNo
-                If _zNo <> 0 Then
+                Dim secilenZNo As Integer = ZListesiFrm.ZNo
+                If secilenZNo <> 0 Then
+                    _zNo = secilenZNo
                     GridBosalt()
                     RAPOR_GRD.DilUygulandi = False
 
@@ -577,7 +578,7 @@ Partial Public Class Rapor
 
 
             Catch ex As Exception
-
+                Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
             Finally
                 AnaFrm.TimmerGonger.Interval = 10000
                 AnaFrm.TimmerGonger.Enabled = True
@@ -622,7 +623,7 @@ Partial Public Class Rapor
         End Sub
         ''' <summary>
         ''' Loads the short or long date-range Z data for this PC and opens it with the matching
-        ''' design id. Exceptions are swallowed, so a failed query or print shows nothing.
+        ''' design id. Exceptions are shown to the user as an error message.
         ''' </summary>
         Private Sub Z_aralikliYaz(raporUzun As Integer, isDesing As Boolean, baslangicTarihi As Date, bitisTarihi As Date)
             Try
@@ -657,7 +658,7 @@ Partial Public Class Rapor
                 End If
 
             Catch ex As Exception
-
+                Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
             End Try
 
 
@@ -758,6 +759,7 @@ Partial Public Class Rapor
                     End Select
                 End Using
             Catch ex As Exception
+                Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
             End Try
         End Sub
 
