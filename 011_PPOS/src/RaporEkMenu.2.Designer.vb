@@ -420,7 +420,7 @@ Private Sub InitializeComponent()
         xPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 33.33333F))
         xPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 33.33333F))
         xPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 33.33333F))
-        xPanel.Controls.Add(PAKETCI_DURUM_RAPORU, 0, 0)
+        xPanel.Controls.Add(PAKETCI_DURUM_RAPORU, 1, 0)
         xPanel.Controls.Add(PERSONEL_SATIS, 0, 0)
         xPanel.Controls.Add(X_URUNLU, 2, 0)
         xPanel.Dock = DockStyle.Fill
