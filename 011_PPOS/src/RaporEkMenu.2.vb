@@ -55,7 +55,7 @@ Public Class RaporEkMenu
         ' Rapor right.
         KUPON_YAZ.ContextMenuStrip = Nothing
         If Yetki.Kupon AndAlso KuponKullanilaBilirmi.Kullanilir Then
-            MenuDisable(KUPON_YAZ)
+            MenuEnable(KUPON_YAZ)
             If Yetki.Rapor Then
                 KUPON_YAZ.ContextMenuStrip = DIZAYN_XX
             End If
