@@ -4,6 +4,7 @@ Imports Extensions
 
 Partial Public Class RezervasyonListeFrm
     Dim kimListelendi As Integer = 0
+    Private rip As DevExpress.XtraEditors.Repository.RepositoryItemMemoEdit
     Private Sub rezervasyon_liste_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         On Error Resume Next
         CallerManeger.GetInstance.Refresh()
@@ -248,13 +249,15 @@ Partial Public Class RezervasyonListeFrm
                 If REZERVASYON_GW.Columns.Item(i).FieldName.Contains(su_anki_saat) Then eventCol = REZERVASYON_GW.Columns.Item(i)
                 REZERVASYON_GW.Columns.Item(i).Width = 150
 
-                Dim rip As New DevExpress.XtraEditors.Repository.RepositoryItemMemoEdit
-                rip.AllowHtmlDraw = DefaultBoolean.True
-                rip.LinesCount = 2
-                rip.WordWrap = True
-                rip.ReadOnly = True
+                If rip Is Nothing Then
+                    rip = New DevExpress.XtraEditors.Repository.RepositoryItemMemoEdit
+                    rip.AllowHtmlDraw = DefaultBoolean.True
+                    rip.LinesCount = 2
+                    rip.WordWrap = True
+                    rip.ReadOnly = True
+                    GRD.RepositoryItems.Add(rip)
+                End If
                 REZERVASYON_GW.Columns.Item(i).ColumnEdit = rip
-                GRD.RepositoryItems.Add(rip)
             End If
 
         Next
