@@ -570,7 +570,7 @@ Module Sabitler
 
     Public Function RenkDatadan(gelen As String, Optional defaultColor As Color = Nothing) As Color
         If String.IsNullOrWhiteSpace(gelen) Then
-            If Not IsNothing(defaultColor) Then
+            If Not defaultColor.IsEmpty Then
                 Return defaultColor
             Else
                 Return Color.Black
@@ -1164,15 +1164,15 @@ Module Sabitler
     End Function
 
     ''' <summary>
-    ''' Each result passes through CInt_, so it must fit in Integer range. Ticks pass that limit
-    ''' after about 214 seconds. CInt rounds halves to even: 90 s in minutes is 1.5, giving 2; 150 s
+    ''' Each result except Ticks passes through CInt_, so it must fit in Integer range. Ticks are
+    ''' returned as a Long. CInt rounds halves to even: 90 s in minutes is 1.5, giving 2; 150 s
     ''' is 2.5, also giving 2.
     ''' </summary>
     Public Function TarihCikar(newDate As DateTimeOffset, oldDate As DateTimeOffset, farkTipi As ZamanAd) As Long
         Dim fark As TimeSpan = newDate - oldDate
         Select Case farkTipi
             Case ZamanAd.Ticks
-                Return CInt_(fark.Ticks, 0)
+                Return fark.Ticks
             Case ZamanAd.MiliSaniye
                 Return CInt_(fark.TotalMilliseconds, 0)
             Case ZamanAd.Saniye
@@ -1190,15 +1190,17 @@ Module Sabitler
 
     Public Function Play_device_found() As Boolean
         Try
-            Dim searcher As New System.Management.ManagementObjectSearcher("SELECT * FROM Win32_SoundDevice")
-            Dim cihazlar As System.Management.ManagementObjectCollection = searcher.Get
-            ' Returns True as soon as any sound device reports at least one property. Any WMI
-            ' error returns False.
-            For Each cihaz As System.Management.ManagementObject In cihazlar
-                For Each ozellik As System.Management.PropertyData In cihaz.Properties
-                    Return True
-                Next
-            Next
+            Using searcher As New System.Management.ManagementObjectSearcher("SELECT * FROM Win32_SoundDevice")
+                Using cihazlar As System.Management.ManagementObjectCollection = searcher.Get
+                    ' Returns True as soon as any sound device reports at least one property. Any WMI
+                    ' error returns False.
+                    For Each cihaz As System.Management.ManagementObject In cihazlar
+                        For Each ozellik As System.Management.PropertyData In cihaz.Properties
+                            Return True
+                        Next
+                    Next
+                End Using
+            End Using
             Return False
         Catch ex As Exception
             Return False
@@ -1739,12 +1741,29 @@ Module Sabitler
     Public Function HashTableToJson(ek As Hashtable) As String
         Dim json As String = "{"
         For Each item As DictionaryEntry In ek
-            ' Every value is written as a JSON string, and no characters are escaped. Key order
+            ' Every value is written as a JSON string with quotes, backslashes and control
+            ' characters escaped; a null value is written as an empty string. Key order
             ' follows Hashtable enumeration, not insertion, and an empty table gives "{}".
-            json = json & """" & item.Key.ToString & """:""" & item.Value.ToString & ""","
+            json = json & """" & JsonKacis(item.Key.ToString) & """:""" & JsonKacis(If(item.Value, String.Empty).ToString) & ""","
         Next
         json = json.TrimEnd(","c) & "}"
         Return json
+    End Function
+
+    Private Function JsonKacis(metin As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In metin
+            If c = """"c Then
+                sb.Append("\""")
+            ElseIf c = "\"c Then
+                sb.Append("\\")
+            ElseIf AscW(c) < 32 Then
+                sb.Append("\u" & AscW(c).ToString("x4"))
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
     End Function
 
     Public Function SendToSec() As Boolean
