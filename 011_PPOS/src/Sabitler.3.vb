@@ -533,10 +533,10 @@ Public Class TaxFree
 #End Region
 
     ''' <summary>
-    ''' A relative path, resolved against the current working directory.
+    ''' Looks in the TaxFree subfolder of the startup path, where the tool is started from.
     ''' </summary>
     Public Shared Function ExistsExe() As Boolean
-        Return System.IO.File.Exists("TaxFree.exe")
+        Return System.IO.File.Exists(System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "TaxFree", "TaxFree.exe"))
     End Function
 
     Private Sub New()
@@ -616,7 +616,13 @@ Public Class UDPer
     ''' </summary>
     Private Sub Receive(ar As IAsyncResult)
         Dim ip As New System.Net.IPEndPoint(System.Net.IPAddress.Any, PORT_NUMBER)
-        Dim bytes As Byte() = _udp.EndReceive(ar, ip)
+        Dim bytes As Byte()
+        Try
+            bytes = _udp.EndReceive(ar, ip)
+        Catch ex As ObjectDisposedException
+            ' The socket was closed by Stopp while a receive was pending.
+            Return
+        End Try
         ' Bytes outside the ASCII range decode as '?'.
         Dim msg As String = System.Text.Encoding.ASCII.GetString(bytes)
 
