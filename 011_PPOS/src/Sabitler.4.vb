@@ -966,10 +966,11 @@ Module Sabitler
 #Region "IMAGE DOWNLOAD"
     Public Sub ResimVer(ByRef img As Image, imageData As Byte())
         If imageData IsNot Nothing Then
-            Using mstream = New IO.MemoryStream(imageData, 0, imageData.Length)
-                mstream.Write(imageData, 0, imageData.Length)
-                img = Image.FromStream(mstream, True)
-            End Using
+            ' The stream stays open for the life of the image, as GDI+ reads from it later.
+            Dim mstream = New IO.MemoryStream(imageData, 0, imageData.Length)
+            mstream.Write(imageData, 0, imageData.Length)
+            mstream.Position = 0
+            img = Image.FromStream(mstream, True)
         Else
             img = Nothing
         End If
@@ -1554,9 +1555,9 @@ Module Sabitler
         Select Case type
 
             Case "tt"
-                Return CInt_(deger.Ticks, 0)
+                Return Clng_(deger.Ticks, 0)
             Case "milisaniye"
-                Return CInt_(deger.TotalMilliseconds, 0)
+                Return Clng_(deger.TotalMilliseconds, 0)
             Case "saniye"
                 Return CInt_(deger.TotalSeconds, 0)
             Case "dakika"
