@@ -1014,10 +1014,10 @@ Module Sabitler
     ''' </summary>
     Public Sub ResimVer(ByRef img As Image, imageData As Byte())
         If Not IsNothing(imageData) Then
-            Using FiBlob As New IO.MemoryStream(imageData, 0, imageData.Length)
-                FiBlob.Write(imageData, 0, imageData.Length)
-                img = Image.FromStream(FiBlob, True)
-            End Using
+            Dim FiBlob As New IO.MemoryStream(imageData, 0, imageData.Length)
+            FiBlob.Write(imageData, 0, imageData.Length)
+            FiBlob.Position = 0
+            img = Image.FromStream(FiBlob, True)
         Else
             img = Nothing
         End If
@@ -1181,7 +1181,7 @@ Module Sabitler
         kod = Replace(kod, "(", " ")
         kod = Replace(kod, "[", " ")
         kod = Replace(kod, ")", " ")
-        kod = Replace(kod, ")", " ")
+        kod = Replace(kod, "]", " ")
         kod = Replace(kod, "=", " ")
         kod = Replace(kod, "}", " ")
         kod = Replace(kod, "?", " ")
@@ -2623,6 +2623,7 @@ Module Sabitler
                 If IsNumeric(parca) Then idler.Add(Clng_(parca).ToString())
             Next
         End If
+        If idler.Count = 0 Then idler.Add("NULL")
         Dim sqlCmd = "SELECT ID ,AD FROM FIS_BASIM_TIPI WHERE ID IN (" & String.Join(",", idler) & ")"
         Try
             Dim dt = DblLocal.GetDataTable(sqlCmd)
