@@ -2,7 +2,7 @@
 ''' With no access modifier the module is Friend, so its members are visible only inside this
 ''' assembly and can be used without the module name.
 ''' </summary>
-Module SabitlerConst
+Partial Module SabitlerConst
     Public Const EXE_VERSIYONU As Double = 70.8
 
     Public Const LOCAL As String = "LOCAL"
