@@ -493,15 +493,14 @@ Public Class SabitleriDatadanOku
         ' YAZARKASA_SABITLARI, not FIRMASABITLERI.
         data = Sabitler.DblLocal.GetDataTable("EXEC YAZARKASA_SABITLARI @ID=" & Sabitler.PcId).Value
         ' A NULL YAZARKASA_MARKASI maps to Markalar.None.
-        If IsNothing(data) = False AndAlso IsDBNull(data.Rows(0)("YAZARKASA_MARKASI")) = False Then
+        If IsNothing(data) = False AndAlso data.Rows.Count > 0 AndAlso IsDBNull(data.Rows(0)("YAZARKASA_MARKASI")) = False Then
             YazarKasaUtil.Marka = Sabitler.CInt_(data.Rows(0)("YAZARKASA_MARKASI"), 0)
         Else
             YazarKasaUtil.Marka = YazarKasaUtil.Markalar.None
         End If
-        ' From this line on, YazarKasaUtil.Marka holds SybenoV2 no matter what the
-        ' YAZARKASA_SABITLARI row said. Every brand check below (IsKasa, NoKasa, Vera, Mx,
+        ' From this line on, YazarKasaUtil.Marka holds the brand read from the
+        ' YAZARKASA_SABITLARI row. Every brand check below (IsKasa, NoKasa, Vera, Mx,
         ' Sybeno, IsGeneric) sees that value.
-        YazarKasaUtil.Marka = YazarKasaUtil.Markalar.SybenoV2
         ' A device whose brand counts as a cash register forces 2 row decimals and 2 total
         ' decimals and turns off banker's rounding. This overrides the database values read
         ' earlier.
@@ -523,47 +522,49 @@ Public Class SabitleriDatadanOku
         Sabitler.PosSabitTutar1 = inttutar1.ToString()
         Dim inttutar2 As Decimal = Sabitler.Yuvarla(Sabitler.CDec_(Sabitler.PosSabitTutar2, 0))
         Sabitler.PosSabitTutar2 = inttutar2.ToString()
-        YazarKasaUtil.Serino = data.Rows(0)("YAZARKASA_SERINO").ToString
-        YazarKasaUtil.CihazModel = data.Rows(0)("CIHAZ_MODEL").ToString
-        YazarKasaUtil.IsyeriNo = Sabitler.CInt_(data.Rows(0)("ISYERI_NO"), 0)
-        YazarKasaUtil.TerminalNo = Sabitler.CInt_(data.Rows(0)("TERMINAL_NO"), 0)
-        YazarKasaUtil.DevamliDepartmanSat = Sabitler.CBool_(data.Rows(0)("DEVAMLI_DEPARTMAN_SAT"), False)
-        YazarKasaUtil.Versiyon = Sabitler.CInt_(data.Rows(0)("VERSIYON"), 0)
-        YazarKasaUtil.Port = Sabitler.CInt_(data.Rows(0)("PORT"), 0)
-        YazarKasaUtil.KasiyerId = Sabitler.CInt_(data.Rows(0)("KASIYER_ID"), 0)
-        YazarKasaUtil.KasiyerAd = data.Rows(0)("KASIYER_AD").ToString
-        YazarKasaUtil.KasiyerSifre = data.Rows(0)("KASIYER_SIFRE").ToString
-        YazarKasaUtil.SuperSifre = data.Rows(0)("KASIYER_SUPER_SIFRE").ToString
-        YazarKasaUtil.TekSatir = Sabitler.CBool_(data.Rows(0)("TEK_SATIR"), False)
-        YazarKasaUtil.Ip = data.Rows(0)("IP").ToString
-        ' Keeps the IP as read from the database, before any MAC-based lookup replaces
-        ' YazarKasaUtil.Ip.
-        YazarKasaUtil.MacKontolOncesiIp = YazarKasaUtil.Ip
-        YazarKasaUtil.Mac = data.Rows(0)("MAC").ToString
-        YazarKasaUtil.YukluYemekCekleri = Sabitler.StringToList(Of Int64)(data.Rows(0)("YUKLU_YEMEK_CEKLERI").ToString)
-        If YazarKasaUtil.Marka = YazarKasaUtil.Markalar.Vera Then
-            ' Runs only for Vera devices. The MAC must be longer than one character and contain
-            ' "-" or ":", and the stored IP must not answer PingSet. Only then is the IP resolved
-            ' from the MAC.
-            If YazarKasaUtil.Mac.Trim.Length > 1 AndAlso (InStr(YazarKasaUtil.Mac, "-") > 0 Or InStr(YazarKasaUtil.Mac, ":") > 0) AndAlso Sabitler.PingSet(YazarKasaUtil.Ip) = False Then
-                Dim gw As New MacToIp
-                ' Colons are turned into dashes before the lookup, so "AA:BB:CC" becomes
-                ' "AA-BB-CC".
-                Dim macIp As String = gw.FindIpFromMacAddress(YazarKasaUtil.Mac.Replace(":", "-"))
-                If String.IsNullOrWhiteSpace(macIp) = False Then
-                    YazarKasaUtil.Ip = macIp
-                    ' A resolved IP is saved back to PC_AD with any apostrophes doubled. The next
-                    ' start reads the new address.
-                    Sabitler.DblLocal.SaveRow("UPDATE PC_AD SET IP ='" & YazarKasaUtil.Ip.Replace("'", "''") & "' WHERE ID=" & Sabitler.PcId, True)
+        If Not IsNothing(data) AndAlso data.Rows.Count > 0 Then
+            YazarKasaUtil.Serino = data.Rows(0)("YAZARKASA_SERINO").ToString
+            YazarKasaUtil.CihazModel = data.Rows(0)("CIHAZ_MODEL").ToString
+            YazarKasaUtil.IsyeriNo = Sabitler.CInt_(data.Rows(0)("ISYERI_NO"), 0)
+            YazarKasaUtil.TerminalNo = Sabitler.CInt_(data.Rows(0)("TERMINAL_NO"), 0)
+            YazarKasaUtil.DevamliDepartmanSat = Sabitler.CBool_(data.Rows(0)("DEVAMLI_DEPARTMAN_SAT"), False)
+            YazarKasaUtil.Versiyon = Sabitler.CInt_(data.Rows(0)("VERSIYON"), 0)
+            YazarKasaUtil.Port = Sabitler.CInt_(data.Rows(0)("PORT"), 0)
+            YazarKasaUtil.KasiyerId = Sabitler.CInt_(data.Rows(0)("KASIYER_ID"), 0)
+            YazarKasaUtil.KasiyerAd = data.Rows(0)("KASIYER_AD").ToString
+            YazarKasaUtil.KasiyerSifre = data.Rows(0)("KASIYER_SIFRE").ToString
+            YazarKasaUtil.SuperSifre = data.Rows(0)("KASIYER_SUPER_SIFRE").ToString
+            YazarKasaUtil.TekSatir = Sabitler.CBool_(data.Rows(0)("TEK_SATIR"), False)
+            YazarKasaUtil.Ip = data.Rows(0)("IP").ToString
+            ' Keeps the IP as read from the database, before any MAC-based lookup replaces
+            ' YazarKasaUtil.Ip.
+            YazarKasaUtil.MacKontolOncesiIp = YazarKasaUtil.Ip
+            YazarKasaUtil.Mac = data.Rows(0)("MAC").ToString
+            YazarKasaUtil.YukluYemekCekleri = Sabitler.StringToList(Of Int64)(data.Rows(0)("YUKLU_YEMEK_CEKLERI").ToString)
+            If YazarKasaUtil.Marka = YazarKasaUtil.Markalar.Vera Then
+                ' Runs only for Vera devices. The MAC must be longer than one character and contain
+                ' "-" or ":", and the stored IP must not answer PingSet. Only then is the IP resolved
+                ' from the MAC.
+                If YazarKasaUtil.Mac.Trim.Length > 1 AndAlso (InStr(YazarKasaUtil.Mac, "-") > 0 Or InStr(YazarKasaUtil.Mac, ":") > 0) AndAlso Sabitler.PingSet(YazarKasaUtil.Ip) = False Then
+                    Dim gw As New MacToIp
+                    ' Colons are turned into dashes before the lookup, so "AA:BB:CC" becomes
+                    ' "AA-BB-CC".
+                    Dim macIp As String = gw.FindIpFromMacAddress(YazarKasaUtil.Mac.Replace(":", "-"))
+                    If String.IsNullOrWhiteSpace(macIp) = False Then
+                        YazarKasaUtil.Ip = macIp
+                        ' A resolved IP is saved back to PC_AD with any apostrophes doubled. The next
+                        ' start reads the new address.
+                        Sabitler.DblLocal.SaveRow("UPDATE PC_AD SET IP ='" & YazarKasaUtil.Ip.Replace("'", "''") & "' WHERE ID=" & Sabitler.PcId, True)
+                    End If
                 End If
             End If
+            YazarKasaUtil.VendorSerial = data.Rows(0)("VENDOR_SERIAL").ToString
+            YazarKasaUtil.VendorName = data.Rows(0)("VENDOR_NAME").ToString
+            YazarKasaUtil.VendorModel = data.Rows(0)("VENDOR_MODEL").ToString
+            YazarKasaUtil.BankaUygulamasiYuklu = Sabitler.CBool_(data.Rows(0)("BANKA_VARMI"), False)
+            YazarKasaUtil.BarkodYazdir = Sabitler.CBool_(data.Rows(0)("KASADAN_BARKOD_YAZDIR"), False)
+            YazarKasaUtil.YemekCekiUygulamasiYuklu = Sabitler.CBool_(data.Rows(0)("YEMEK_CEKI"), False)
         End If
-        YazarKasaUtil.VendorSerial = data.Rows(0)("VENDOR_SERIAL").ToString
-        YazarKasaUtil.VendorName = data.Rows(0)("VENDOR_NAME").ToString
-        YazarKasaUtil.VendorModel = data.Rows(0)("VENDOR_MODEL").ToString
-        YazarKasaUtil.BankaUygulamasiYuklu = Sabitler.CBool_(data.Rows(0)("BANKA_VARMI"), False)
-        YazarKasaUtil.BarkodYazdir = Sabitler.CBool_(data.Rows(0)("KASADAN_BARKOD_YAZDIR"), False)
-        YazarKasaUtil.YemekCekiUygulamasiYuklu = Sabitler.CBool_(data.Rows(0)("YEMEK_CEKI"), False)
 
         Dim sql As String = String.Empty
         ' Each brand reads its bank list from its own procedure: Vera uses POS_BANKA_ID_1, Mx uses
@@ -599,7 +600,7 @@ Public Class SabitleriDatadanOku
         For Each obj As Object In Printing.PrinterSettings.InstalledPrinters
             Sabitler.TanimliYazicilar.Add(obj.ToString)
         Next
-        data.Dispose()
+        If Not IsNothing(data) Then data.Dispose()
 
         ' Tekkart is on only for exactly "EVET", with no trimming and the same case. The password
         ' is read only when the user-name key exists.
@@ -799,7 +800,7 @@ Public Class SabitleriDatadanOku
         Dim arrBayrak() As String = Split(rs("TERAZITARTIMBAYRAGI").ToString.Trim, ",")
         For Each bayrak As String In arrBayrak
             If bayrak.Trim.Length = 2 Then
-                lst.Add(bayrak)
+                lst.Add(bayrak.Trim)
             End If
         Next
         Return lst
