@@ -159,7 +159,7 @@ Public Class SabitleriDatadanOku
             Sabitler.PosSabitTutar2 = tutar.ToString
 
             Sabitler.R = CBool_(dataTableData.Rows(0).Item("R"), False)
-            Sabitler.P = CBool_(dataTableData.Rows(0).Item("RT"), False)
+            Sabitler.P = CBool_(dataTableData.Rows(0).Item("P"), False)
 
             Sabitler.Re = CBool_(dataTableData.Rows(0).Item("RE"), False)
             Sabitler.Rt = CBool_(dataTableData.Rows(0).Item("RT"), False)
@@ -457,12 +457,13 @@ Public Class SabitleriDatadanOku
         End If
 
         ' Builds the rounding step from the decimal count. For example, 2 gives "0.01" and 4 gives
-        ' "0.0001". A count of 0 or 1 both give 0.1 because the loop does not run.
+        ' "0.0001". A count of 1 gives 0.1 because the loop does not run, and a count of 0 gives 1.
         Dim str = "0."
         For m = 1 To Sabitler.Yuvarlamasayisi - 1
             str = str + "0"
         Next
         Sabitler.YuvarlamBoleni = CDec_(str & 1, 0)
+        If Sabitler.Yuvarlamasayisi = 0 Then Sabitler.YuvarlamBoleni = 1
 
 
         str = "0."
@@ -470,6 +471,7 @@ Public Class SabitleriDatadanOku
             str = str + "0"
         Next
         Sabitler.YuvarlamaBoleniAlt = CDec_(str & 1, 0)
+        If Sabitler.YuvarlamasayisiAlt = 0 Then Sabitler.YuvarlamaBoleniAlt = 1
 
 
         ' Display format strings follow the same counts; for example, 2 gives "{0:n2}".
