@@ -578,7 +578,7 @@ Public Class SabitleriDatadanOku
 
             ' A DBNull brand falls back to Markalar.None, which skips the register-specific
             ' rounding and bank list steps.
-            If Not IsNothing(dtFirmaSabitleri) AndAlso Not IsDBNull(dtFirmaSabitleri.Rows(0)("YAZARKASA_MARKASI")) Then
+            If Not IsNothing(dtFirmaSabitleri) AndAlso dtFirmaSabitleri.Rows.Count > 0 AndAlso Not IsDBNull(dtFirmaSabitleri.Rows(0)("YAZARKASA_MARKASI")) Then
                 YazarKasaUtil.Marka = CType(CInt_(dtFirmaSabitleri.Rows(0)("YAZARKASA_MARKASI"), 0), YazarKasaUtil.Markalar)
             Else
                 YazarKasaUtil.Marka = YazarKasaUtil.Markalar.None
@@ -611,53 +611,55 @@ Public Class SabitleriDatadanOku
             Sabitler.PosSabitTutar2 = Sabitler.Yuvarla(CDec_(Sabitler.PosSabitTutar2, 0)).ToString()
 
             '**** KASA ****
-            YazarKasaUtil.Serino = dtFirmaSabitleri.Rows(0)("YAZARKASA_SERINO").ToString()
-            YazarKasaUtil.CihazModel = dtFirmaSabitleri.Rows(0)("CIHAZ_MODEL").ToString()
-            YazarKasaUtil.IsyeriNo = CInt_(dtFirmaSabitleri.Rows(0)("ISYERI_NO"), 0)
-            YazarKasaUtil.TerminalNo = CInt_(dtFirmaSabitleri.Rows(0)("TERMINAL_NO"), 0)
-            YazarKasaUtil.DevamliDepartmanSat = CBool_(dtFirmaSabitleri.Rows(0)("DEVAMLI_DEPARTMAN_SAT"), False)
-            YazarKasaUtil.Versiyon = CInt_(dtFirmaSabitleri.Rows(0)("VERSIYON"), 0)
-            YazarKasaUtil.Port = CInt_(dtFirmaSabitleri.Rows(0)("PORT"), 0)
-            YazarKasaUtil.KasiyerId = CInt_(dtFirmaSabitleri.Rows(0)("KASIYER_ID"), 0)
-            YazarKasaUtil.KasiyerAd = dtFirmaSabitleri.Rows(0)("KASIYER_AD").ToString()
-            YazarKasaUtil.KasiyerSifre = dtFirmaSabitleri.Rows(0)("KASIYER_SIFRE").ToString()
-            YazarKasaUtil.SuperSifre = dtFirmaSabitleri.Rows(0)("KASIYER_SUPER_SIFRE").ToString()
-            YazarKasaUtil.TekSatir = CBool_(dtFirmaSabitleri.Rows(0)("TEK_SATIR"), False)
-            YazarKasaUtil.AltBaslik1 = dtFirmaSabitleri.Rows(0)("AB1").ToString()
-            YazarKasaUtil.AltBaslik2 = dtFirmaSabitleri.Rows(0)("AB2").ToString()
-            YazarKasaUtil.Ip = dtFirmaSabitleri.Rows(0)("IP").ToString()
-            ' Keeps the configured IP before the MAC lookup below may replace YazarKasaUtil.Ip.
-            YazarKasaUtil.MacKontolOncesiIp = YazarKasaUtil.Ip
-            YazarKasaUtil.Mac = dtFirmaSabitleri.Rows(0)("MAC").ToString()
-            YazarKasaUtil.YukluYemekCekleri = Sabitler.StringToList(Of Long)(dtFirmaSabitleri.Rows(0)("YUKLU_YEMEK_CEKLERI").ToString())
+            If Not IsNothing(dtFirmaSabitleri) AndAlso dtFirmaSabitleri.Rows.Count > 0 Then
+                YazarKasaUtil.Serino = dtFirmaSabitleri.Rows(0)("YAZARKASA_SERINO").ToString()
+                YazarKasaUtil.CihazModel = dtFirmaSabitleri.Rows(0)("CIHAZ_MODEL").ToString()
+                YazarKasaUtil.IsyeriNo = CInt_(dtFirmaSabitleri.Rows(0)("ISYERI_NO"), 0)
+                YazarKasaUtil.TerminalNo = CInt_(dtFirmaSabitleri.Rows(0)("TERMINAL_NO"), 0)
+                YazarKasaUtil.DevamliDepartmanSat = CBool_(dtFirmaSabitleri.Rows(0)("DEVAMLI_DEPARTMAN_SAT"), False)
+                YazarKasaUtil.Versiyon = CInt_(dtFirmaSabitleri.Rows(0)("VERSIYON"), 0)
+                YazarKasaUtil.Port = CInt_(dtFirmaSabitleri.Rows(0)("PORT"), 0)
+                YazarKasaUtil.KasiyerId = CInt_(dtFirmaSabitleri.Rows(0)("KASIYER_ID"), 0)
+                YazarKasaUtil.KasiyerAd = dtFirmaSabitleri.Rows(0)("KASIYER_AD").ToString()
+                YazarKasaUtil.KasiyerSifre = dtFirmaSabitleri.Rows(0)("KASIYER_SIFRE").ToString()
+                YazarKasaUtil.SuperSifre = dtFirmaSabitleri.Rows(0)("KASIYER_SUPER_SIFRE").ToString()
+                YazarKasaUtil.TekSatir = CBool_(dtFirmaSabitleri.Rows(0)("TEK_SATIR"), False)
+                YazarKasaUtil.AltBaslik1 = dtFirmaSabitleri.Rows(0)("AB1").ToString()
+                YazarKasaUtil.AltBaslik2 = dtFirmaSabitleri.Rows(0)("AB2").ToString()
+                YazarKasaUtil.Ip = dtFirmaSabitleri.Rows(0)("IP").ToString()
+                ' Keeps the configured IP before the MAC lookup below may replace YazarKasaUtil.Ip.
+                YazarKasaUtil.MacKontolOncesiIp = YazarKasaUtil.Ip
+                YazarKasaUtil.Mac = dtFirmaSabitleri.Rows(0)("MAC").ToString()
+                YazarKasaUtil.YukluYemekCekleri = Sabitler.StringToList(Of Long)(dtFirmaSabitleri.Rows(0)("YUKLU_YEMEK_CEKLERI").ToString())
 
-            ' For the Vera brand only, the IP is searched for by MAC address. This happens only
-            ' when a MAC containing '-' or ':' is stored and the stored IP does not answer a ping.
-            ' Colons are converted to dashes before the lookup.
-            If YazarKasaUtil.Marka = YazarKasaUtil.Markalar.Vera Then
-                If YazarKasaUtil.Mac.Trim().Length > 1 Then
-                    If InStr(YazarKasaUtil.Mac, "-") > 0 Or InStr(YazarKasaUtil.Mac, ":") > 0 Then
-                        If Not Sabitler.PingSet(YazarKasaUtil.Ip) Then
-                            Dim mc As MacToIp = New MacToIp()
-                            Dim ipAdr As String = mc.FindIpFromMacAddress(YazarKasaUtil.Mac.Replace(":", "-"))
+                ' For the Vera brand only, the IP is searched for by MAC address. This happens only
+                ' when a MAC containing '-' or ':' is stored and the stored IP does not answer a ping.
+                ' Colons are converted to dashes before the lookup.
+                If YazarKasaUtil.Marka = YazarKasaUtil.Markalar.Vera Then
+                    If YazarKasaUtil.Mac.Trim().Length > 1 Then
+                        If InStr(YazarKasaUtil.Mac, "-") > 0 Or InStr(YazarKasaUtil.Mac, ":") > 0 Then
+                            If Not Sabitler.PingSet(YazarKasaUtil.Ip) Then
+                                Dim mc As MacToIp = New MacToIp()
+                                Dim ipAdr As String = mc.FindIpFromMacAddress(YazarKasaUtil.Mac.Replace(":", "-"))
 
-                            ' A found IP is used at once and also saved to this PC's PC_AD row,
-                            ' with quotes doubled inside the SQL literal.
-                            If Not String.IsNullOrWhiteSpace(ipAdr) Then
-                                YazarKasaUtil.Ip = ipAdr
-                                Sabitler.DblLocal.SaveRow("UPDATE PC_AD SET IP ='" + Replace(YazarKasaUtil.Ip, "'", "''") + "' WHERE ID=" & Sabitler.PcId, True)
+                                ' A found IP is used at once and also saved to this PC's PC_AD row,
+                                ' with quotes doubled inside the SQL literal.
+                                If Not String.IsNullOrWhiteSpace(ipAdr) Then
+                                    YazarKasaUtil.Ip = ipAdr
+                                    Sabitler.DblLocal.SaveRow("UPDATE PC_AD SET IP ='" + Replace(YazarKasaUtil.Ip, "'", "''") + "' WHERE ID=" & Sabitler.PcId, True)
+                                End If
                             End If
                         End If
                     End If
                 End If
-            End If
 
-            YazarKasaUtil.VendorSerial = dtFirmaSabitleri.Rows(0)("VENDOR_SERIAL").ToString()
-            YazarKasaUtil.VendorName = dtFirmaSabitleri.Rows(0)("VENDOR_NAME").ToString()
-            YazarKasaUtil.VendorModel = dtFirmaSabitleri.Rows(0)("VENDOR_MODEL").ToString()
-            YazarKasaUtil.BankaUygulamasiYuklu = CBool_(dtFirmaSabitleri.Rows(0)("BANKA_VARMI"), False)
-            YazarKasaUtil.BarkodYazdir = CBool_(dtFirmaSabitleri.Rows(0)("KASADAN_BARKOD_YAZDIR"), False)
-            YazarKasaUtil.YemekCekiUygulamasiYuklu = CBool_(dtFirmaSabitleri.Rows(0)("YEMEK_CEKI"), False)
+                YazarKasaUtil.VendorSerial = dtFirmaSabitleri.Rows(0)("VENDOR_SERIAL").ToString()
+                YazarKasaUtil.VendorName = dtFirmaSabitleri.Rows(0)("VENDOR_NAME").ToString()
+                YazarKasaUtil.VendorModel = dtFirmaSabitleri.Rows(0)("VENDOR_MODEL").ToString()
+                YazarKasaUtil.BankaUygulamasiYuklu = CBool_(dtFirmaSabitleri.Rows(0)("BANKA_VARMI"), False)
+                YazarKasaUtil.BarkodYazdir = CBool_(dtFirmaSabitleri.Rows(0)("KASADAN_BARKOD_YAZDIR"), False)
+                YazarKasaUtil.YemekCekiUygulamasiYuklu = CBool_(dtFirmaSabitleri.Rows(0)("YEMEK_CEKI"), False)
+            End If
 
             Dim kasaOzelQ As String = String.Empty
 
@@ -1020,7 +1022,7 @@ Public Class SabitleriDatadanOku
 
         For Each itm As String In bayrakStr
             If itm.Trim().Length = 2 Then
-                listBayraklar.Add(itm)
+                listBayraklar.Add(itm.Trim())
             End If
         Next
 
