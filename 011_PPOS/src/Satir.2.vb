@@ -188,6 +188,8 @@ Partial Public Class Satir
     Private Sub NESNE_Click(ByVal sender As Object, e As EventArgs) Handles _rakam.Click, _text.Click
         Sec(2)
     End Sub
+    Private _sayilanSecili As Boolean
+
     Private Sub Sec(seceyimmi As Int64)
 
         ' 2 toggles, except on collected lines; 1 forces selected and 0 forces white. The Secilimi
@@ -214,7 +216,7 @@ Partial Public Class Satir
             _rakam.BackColor = Color.White
         End If
 
-        If Not IsNothing(Me.Parent) Then
+        If Not IsNothing(Me.Parent) AndAlso _secilimi <> _sayilanSecili Then
 
 
             ' The parent must be a MyUrunlerPanel, since the cast result is used without a check.
@@ -225,6 +227,7 @@ Partial Public Class Satir
                 Dim kont As MyUrunlerPanel = TryCast(Me.Parent, MyUrunlerPanel)
                 kont.SeciliUrunSayisi -= 1
             End If
+            _sayilanSecili = _secilimi
 
 
         End If
@@ -1019,7 +1022,7 @@ Partial Public Class Satir
             KdvDahilmi = True
             If row.KdvDahilmi = False Then
                 ' VAT-exclusive list prices are grossed up. Example: 100 at VAT 18 gives 118.
-                ListeFiyati = CDec_(Sabitler.YuvarlaSatir((CDec_(row.Fiyat, 0) / 100) * (100 + CDec_(row.KdvParekende, 0))), 0)
+                ListeFiyati = CDec_(Sabitler.YuvarlaSatir((CDec_(row.Fiyat, 0) / 100) * (100 + CDec_(KdvParekende, 0))), 0)
             Else
                 ListeFiyati = row.Fiyat
             End If
@@ -1587,7 +1590,7 @@ Partial Public Class Satir
         Set(ByVal value As Decimal)
             ' Restricted products and price lists accept only prices at or above the list price.
             ' Only the price-list case shows a message.
-            If Sabitler.IndirimYapilamazUrunler.Contains(Id) Then
+            If Sabitler.IndirimYapilamazUrunler.Contains(Stok) Then
                 If value >= ListeFiyati Then
                     Fiyat = value
                 End If
@@ -2256,7 +2259,7 @@ Partial Public Class Satir
             End If
         End If
 
-        Kab = row.Kab
+        _kab = row.Kab
 
 
     End Sub
