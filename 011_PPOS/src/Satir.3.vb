@@ -102,6 +102,8 @@ Partial Public Class Satir
     Private _uruneklerBirlikteSatilanlar As New ArrayList
     Private _marss As Integer = 0
     Private _masaFis As Long = 0
+    Private _sayilanSecilimi As Boolean = False
+    Private Shared ReadOnly _kayitLog As ILog = LogManager.GetLogger(GetType(Satir))
 
     Public Sub New()
         InitializeComponent()
@@ -230,12 +232,13 @@ Partial Public Class Satir
         End If
         ' The parent must be a MyUrunlerPanel, since TryCast yields Nothing for any other type and
         ' the counter update would then throw.
-        If Not IsNothing(Parent) Then
+        If Not IsNothing(Parent) AndAlso _secilimi <> _sayilanSecilimi Then
             If _secilimi Then
                 TryCast(Parent, MyUrunlerPanel).SeciliUrunSayisi += 1
             Else
                 TryCast(Parent, MyUrunlerPanel).SeciliUrunSayisi -= 1
             End If
+            _sayilanSecilimi = _secilimi
         End If
         ' Raised only when more than one screen is attached; handlers can read the texts and
         ' colours through the Get methods at the end.
@@ -519,7 +522,7 @@ Partial Public Class Satir
     End Property
 
     Public Sub PromasyonuSil()
-        If _promasyon > Decimal.Zero Then
+        If _promasyon <> Decimal.Zero Then
             _promasyon = 0
             PromasyonTutarLabel = String.Empty
         End If
@@ -581,7 +584,7 @@ Partial Public Class Satir
         DblLocal.SaveRow("DELETE FROM POS_GECICI_DETAY_BIRLIKTE_SATILANLAR WHERE POS_GECICI_DETAY =" & Id, True)
         Dim init As New ArrayList()
         Urunekleri = init
-        UrunekleriBirlikteSatilanlar = init
+        UrunekleriBirlikteSatilanlar = New ArrayList()
 
 
     End Sub
@@ -967,6 +970,7 @@ Partial Public Class Satir
 
             End Using
         Catch ex As Exception
+            _kayitLog.Error("KaydetSatir", ex)
             Return False
         End Try
     End Function
@@ -1251,7 +1255,7 @@ Partial Public Class Satir
                     If Not CBool_(dt.Rows(0)("KDV_DAHILMI"), False) Then
                         ' The price from the chosen list is grossed up when VAT is excluded and
                         ' applied only when above 0; otherwise only the selection is cleared.
-                        Me.Fiyat = CDec_((YuvarlaSatir((CDec_(dt(0)("FIYAT"), 0) / 100) * (100 + KdvParekende))), 0)
+                        Me.Fiyat = CDec_((YuvarlaSatir((CDec_(dt.Rows(0)("FIYAT"), 0) / 100) * (100 + KdvParekende))), 0)
                     Else
                         Me.Fiyat = CDec_(dt.Rows(0)("FIYAT"), 0)
                     End If
@@ -1352,7 +1356,7 @@ Partial Public Class Satir
                     ' and by the price multiplier: 2.00 with no own quantity on a line of 3 adds
                     ' 6.00. Nothing leaves the totals as they were.
                     Ekfiyat += satirUrunEkleri.Fiyat
-                    EkfiyatToplami += satirUrunEkleri.Fiyat * If(satirUrunEkleri.Miktar > 0, satirUrunEkleri.Miktar, Miktar) * FiyatCarpani
+                    EkfiyatToplami += satirUrunEkleri.Fiyat * If(satirUrunEkleri.Miktar > 0, satirUrunEkleri.Miktar, System.Math.Abs(Miktar)) * FiyatCarpani
                 Next
             End If
             If Secilimi Then Secilimi = False
@@ -1679,7 +1683,7 @@ Partial Public Class Satir
         Barkod = row("BARKOD").ToString
         FiyatCarpani = CDec_(row("FIYAT_CARPANI"), 0)
         Ad = row("AD").ToString()
-        Puan = row("PUAN").ToString.ToDecimal(0)
+        Puan = If(CDec_(row("MIKTAR"), 0) = Decimal.Zero, row("PUAN").ToString.ToDecimal(0), row("PUAN").ToString.ToDecimal(0) / CDec_(row("MIKTAR"), 0))
         Yazici = CInt_(row("YAZICI"), 0)
         Yazici2 = CInt_(row("YAZICI_2"), 0)
         Yazici3 = CInt_(row("YAZICI_3"), 0)
@@ -1869,7 +1873,7 @@ Partial Public Class Satir
         Barkod = row("BARKOD").ToString
         FiyatCarpani = CDec_(row("FIYAT_CARPANI"), 0)
         Ad = row("AD").ToString()
-        Puan = row("PUAN").ToString.ToDecimal(0)
+        Puan = If(CDec_(row("MIKTAR"), 0) = Decimal.Zero, row("PUAN").ToString.ToDecimal(0), row("PUAN").ToString.ToDecimal(0) / CDec_(row("MIKTAR"), 0))
         Yazici = CInt_(row("YAZICI"), 0)
         Yazici2 = CInt_(row("YAZICI_2"), 0)
         Yazici3 = CInt_(row("YAZICI_3"), 0)
