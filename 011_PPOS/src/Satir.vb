@@ -321,8 +321,8 @@ Partial Public Class Satir
     ''' Mode 2 toggles selection unless the line is collected. It reads the current back color:
     ''' white and Buyuk's LightSkyBlue count as unselected. Mode 1 paints the selected color and
     ''' mode 0 paints white; in those modes the Secilimi setter has already set _secilimi. The
-    ''' parent's SeciliUrunSayisi then moves up when _secilimi is True and down otherwise, on every
-    ''' call. The parent is assumed to be a MyUrunlerPanel.
+    ''' parent's SeciliUrunSayisi then moves up or down only when _secilimi differs from the state
+    ''' last counted. The parent is assumed to be a MyUrunlerPanel.
     ''' </summary>
     Private Sub Sec(seceyimmi As Long)
 
@@ -347,12 +347,13 @@ Partial Public Class Satir
             _rakam.BackColor = Color.White
         End If
 
-        If Not IsNothing(Me.Parent) Then
+        If Not IsNothing(Me.Parent) AndAlso _sayilanSecili <> _secilimi Then
             If _secilimi Then
                 TryCast(Me.Parent, MyUrunlerPanel).SeciliUrunSayisi += 1
             Else
                 TryCast(Me.Parent, MyUrunlerPanel).SeciliUrunSayisi -= 1
             End If
+            _sayilanSecili = _secilimi
         End If
         'SONRADAN DENK--------------------
 
@@ -653,7 +654,7 @@ Partial Public Class Satir
         Set(value As Decimal)
             _promasyon += value
 
-            If _promasyon <> 0 Then
+            If _promasyon > 0 Then
                 If _promasyon > (Tutar + Promasyon) Then
                     _promasyon = _tutar + Promasyon
                 End If
@@ -1698,14 +1699,14 @@ Partial Public Class Satir
     End Sub
 
     ''' <summary>
-    ''' Applies a manually entered price. For a line whose Id is in IndirimYapilamazUrunler, a price
+    ''' Applies a manually entered price. For a line whose Stok is in IndirimYapilamazUrunler, a price
     ''' below ListeFiyati is silently ignored. For restricted price lists, a lower price shows a
     ''' restriction message for 2000 ms instead. Equal or higher prices always apply. Tutar is not
     ''' recomputed here.
     ''' </summary>
     Public WriteOnly Property Yenifiyat As Decimal
         Set(ByVal value As Decimal)
-            If Sabitler.IndirimYapilamazUrunler.Contains(Id) Then
+            If Sabitler.IndirimYapilamazUrunler.Contains(Stok) Then
                 If Not value < ListeFiyati Then Fiyat = value
             Else
                 If Sabitler.IndirimYapilamazFiyatlar.Contains(FiyatId) Then
@@ -1925,6 +1926,7 @@ Partial Public Class Satir
     End Property
 
     Dim _secilimi As Boolean = False
+    Dim _sayilanSecili As Boolean = False
 
     ''' <summary>
     ''' The flag is stored before Sec runs, so the parent's counter moves in the direction of the
@@ -2391,14 +2393,14 @@ Partial Public Class Satir
             AddPaket()
         End If
 
-        ' For open, running time-based lines, the elapsed value from TarihCikar with the Saniye
-        ' unit is raised to the stock minimum and shown as the duration. The quantity becomes that
+        ' For open, running time-based lines, the elapsed minutes from TarihCikar are raised to
+        ' the stock minimum and shown as the duration. The quantity becomes that
         ' value divided by 60, and a quantity that rounds to zero becomes 1/60. For stopped lines,
         ' the duration is derived back from the quantity instead: 0.5 gives 30, with at least 1.
         If PostaTutarSuredenHesaplanir Then
             If Not SureDurdur Then
                 If Not TahsilEdildi Then
-                    Dim sure_ As Decimal = Sabitler.TarihCikar(Date.Now, Saat, Utility.Enumlar.ZamanAd.Saniye)
+                    Dim sure_ As Decimal = Sabitler.TarihCikar(Date.Now, Saat, Utility.Enumlar.ZamanAd.DAKIKA)
                     sure_ = CheckTutardanSureDakika(sure_)
                     BirimLabel = Sabitler.SabitText.SureliDakika & CStr(sure_)
                     Miktar = Sabitler.YuvarlaSatir(Sabitler.CDec_(sure_ * (1 / 60), 0))
@@ -2414,6 +2416,7 @@ Partial Public Class Satir
         End If
 
         ' Applied last, after the state and package prefixes, so "[n]" ends up outermost.
+        _kab = row.Kab
         Kab = row.Kab
     End Sub
 
