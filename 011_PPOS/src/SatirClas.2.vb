@@ -161,10 +161,10 @@ Public Class SatirClas
                     ' Example: Fiyat 40, amount 10 gives 30 left, which is 25. The iskontoliDeger
                     ' > 0 check also means a zero Fiyat never reaches the division.
                     Dim yeniIskonto = Yuvarla15(100 - ((iskontoliDeger * 100) / Fiyat))
-                    If Utility.Util.IndirimYuzdesi(Iskonto) = 0 Then
+                    If Utility.Util.IndirimYuzdesi(_iskonto) = 0 Then
                         Iskonto = yeniIskonto.ToString()
                     Else
-                        Iskonto = Iskonto.ToString & "+" & yeniIskonto.ToString
+                        Iskonto = _iskonto.ToString & "+" & yeniIskonto.ToString
                     End If
                 End If
             End If
@@ -173,12 +173,14 @@ Public Class SatirClas
         IskontolariAl(carii)
         Kab = kapGelen
         MasaFis = masaGelen
+        If row.Mars Then Mars = 1
         SeriNo = seriNoGelen
         _ad = row.Ad
         TutarHesapla()
         Return KaydetSatir(degisecekYazicilar)
     End Function
     Private Sub IskontolariAl(carii As Cari)
+        If IsNothing(carii) Then Return
         If Not IsNothing(carii.AnlasmaliUrunler) AndAlso carii.AnlasmaliUrunler.Count > 0 Then
 
             ' The first contract entry wins. It must match the barcode, and its address must be 0
@@ -233,7 +235,7 @@ Public Class SatirClas
                 {"STOK", Stok},
                 {"BARKOD", Barkod},
                 {"FIYAT_CARPANI", FiyatCarpani},
-                {"ISKONTO", Iskonto},
+                {"ISKONTO", _iskonto},
                 {"PUAN", Puan}
            }
             ' Printer columns are written only for unsaved lines, so printer remapping through
@@ -818,9 +820,10 @@ Public Class SatirClas
         Paket = row.Paket
         Yazildi = row.Yazildi
         SureDurdur = row.SureDurdur
-        ' Because the Promasyon setter accumulates, the stored promotion is added to whatever this
-        ' instance already holds. RemovePromosyon is the only reset.
-        Promasyon = row.Promasyon
+        ' The stored promotion is added to whatever this instance already holds, through the
+        ' backing field, because add-ons and the refreshed quantity are not loaded yet for the
+        ' setter's cap. RemovePromosyon is the only reset.
+        _promasyon += row.Promasyon
         ' The backing field is set directly because the stored Fiyat already includes the markup,
         ' and the setter would apply it a second time.
         _arttirim = row.Arttirim
