@@ -262,8 +262,8 @@ Public Class SatirClas
             KdvDahilmi = True
             If Not row.KdvDahilmi Then
                 ' Converts to a tax-inclusive price. Example: price 100 with KdvParekende 18
-                ' becomes 100/100 rounded, times 118, which is 118.
-                ListeFiyati = CDec_((YuvarlaSatir(row.Fiyat / 100) * (100 + row.KdvParekende)), 0)
+                ' becomes 100/100 times 118, rounded, which is 118.
+                ListeFiyati = CDec_(YuvarlaSatir(row.Fiyat / 100 * (100 + row.KdvParekende)), 0)
             Else
                 ListeFiyati = row.Fiyat
             End If
@@ -340,7 +340,7 @@ Public Class SatirClas
     ''' </summary>
     Private Sub IskontolariAl(carii As Cari)
         If isEntSiparis() Then Return
-        If Not IsNothing(carii.AnlasmaliUrunler) AndAlso carii.AnlasmaliUrunler.Count > 0 Then
+        If Not IsNothing(carii) AndAlso Not IsNothing(carii.AnlasmaliUrunler) AndAlso carii.AnlasmaliUrunler.Count > 0 Then
             Dim anlUrun = carii.AnlasmaliUrunler.Find(Function(anlasmaliUrun As AnlasmaliUrun) anlasmaliUrun.Barkod = Me.Barkod AndAlso (anlasmaliUrun.CariAdres = 0 OrElse anlasmaliUrun.CariAdres = carii.CariAdresId))
             If anlUrun IsNot Nothing Then
                 If anlUrun.Fiyat > 0 Then Me.Fiyat = anlUrun.Fiyat
@@ -368,7 +368,7 @@ Public Class SatirClas
             Dim iskontoSonuc As String = Sabitler.DblLocal.GetStringProcedure("ISKONTO_GETIR", New Hashtable From {
                                     {"BELGE_YONU", 2},
                                     {"TARIH", DateTime.Now},
-                                    {"CARI", carii.Id},
+                                    {"CARI", If(IsNothing(carii), 0, carii.Id)},
                                     {"STOK", Stok},
                                     {"FIYAT_AD", FiyatId},
                                     {"MIKTAR", Miktar * Carpan}})
