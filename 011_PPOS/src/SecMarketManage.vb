@@ -114,7 +114,7 @@ Public Class SecMarketManage
                     root.receipts.Add(receipt)
                 Next
                 Dim json = JsonConvert.SerializeObject(root, Formatting.None, New JsonSerializerSettings() With {.NullValueHandling = NullValueHandling.Ignore})
-                Await Executex(_config.url, json)
+                Return Await Executex(_config.url, json)
             End If
         Catch ex As Exception
             Return New ResulBoolen With {.Value = False, .ErrorMessage = ex.Message, .IsError = True}
@@ -138,11 +138,11 @@ Public Class SecMarketManage
                     Return New ResulBoolen With {.Value = True}
                 Else
                     Dim hata = Await response.Content.ReadAsStringAsync()
-                    Return New ResulBoolen With {.Value = True, .ErrorMessage = hata, .IsError = True}
+                    Return New ResulBoolen With {.Value = False, .ErrorMessage = hata, .IsError = True}
                 End If
             End Using
         Catch ex As Exception
-            Return New ResulBoolen With {.Value = False, .IsError = True}
+            Return New ResulBoolen With {.Value = False, .ErrorMessage = ex.Message, .IsError = True}
         End Try
 
     End Function
