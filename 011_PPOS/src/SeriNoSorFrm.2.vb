@@ -79,7 +79,7 @@ Public Class SeriNoSorFrm
                 Return False
             Case False
                 If MKD = -1 Then
-                    Dim HP As New Hashtable From {{"STOK", Id}, {"SERINO", SERI_NO.EditValue}, {"CARI", CariId}}
+                    Dim HP As New Hashtable From {{"STOK", Id}, {"SERINO", SERI_NO.Text.Trim}, {"CARI", CariId}}
                     CariHareketleri = DblLocal.GetDataTable("SERINO_NUN_SON_FIS_TURU", HP).Value
                     If Not IsNothing(CariHareketleri) AndAlso CariHareketleri.Rows.Count > 0 Then
                         ' Only the first row's receipt type is used to decide the return.
