@@ -45,13 +45,9 @@ Public Class ServerDataLayerBase
 
             If serverString.Equals(String.Empty) Then
                 _Server = "LOCAL"
-                Return
-            End If
-
-            If serverString.Equals(localString) Then
+            ElseIf serverString.Equals(localString) Then
                 _Server = "LOCAL"
                 Msg.ShowMessage(Mesajci.MesajTuru.HATA, SabitText.EszamanlamavarServerVeLocalStringlerAyni, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "")
-                Return
             End If
         Else
             _Server = "LOCAL"
