@@ -48,15 +48,12 @@ Public Class ServerDataLayerBase
             ' lookup.
             If serverDbString.Equals(String.Empty) Then
                 _Server = "LOCAL"
-                Exit Sub
-            End If
 
             ' Identical strings mean both entries point at the same database, so LOCAL is used and
             ' the user is warned.
-            If serverDbString.Equals(localDbString) Then
+            ElseIf serverDbString.Equals(localDbString) Then
                 _Server = "LOCAL"
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, Sabitler.SabitText.EszamanlamavarServerVeLocalStringlerAyni)
-                Exit Sub
             End If
         Else
             _Server = "LOCAL"
