@@ -20,6 +20,9 @@ Public Class SesAyarlariFrm
 
         ' Started only after _device is set, since each tick reads its meters.
         timer1.Enabled = True
+
+        ' Let the form see Escape even when a child control has focus.
+        Me.KeyPreview = True
     End Sub
 
     Private Sub AudioEndpointVolume_OnVolumeNotification(ByVal data As AudioVolumeNotificationData)
@@ -50,6 +53,10 @@ Public Class SesAyarlariFrm
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles kapattt.Click
         Me.Close()
+    End Sub
+
+    Private Sub SES_AYARLARI_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        RemoveHandler _device.AudioEndpointVolume.OnVolumeNotification, AddressOf AudioEndpointVolume_OnVolumeNotification
     End Sub
 
     Private Sub SES_AYARLARI_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
