@@ -43,12 +43,22 @@ Partial Public Class SesAyarlariFrm
         ' Peaks are scaled like the volume, so a peak of 0.42 fills a bar to 42.
         pkMaster.Value = Sabitler.CInt_(_device.AudioMeterInformation.MasterPeakValue * 100.0F, 0)
         pkLeft.Value = Sabitler.CInt_(_device.AudioMeterInformation.PeakValues(0) * 100.0F, 0)
-        pkRight.Value = Sabitler.CInt_(_device.AudioMeterInformation.PeakValues(1) * 100.0F, 0)
+        If _device.AudioMeterInformation.PeakValues.Count > 1 Then
+            pkRight.Value = Sabitler.CInt_(_device.AudioMeterInformation.PeakValues(1) * 100.0F, 0)
+        Else
+            pkRight.Value = pkLeft.Value
+        End If
 
     End Sub
 
     Private Sub SES_AYARLARI_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Sabitler.Dil.Change(Me)
+    End Sub
+
+    Private Sub SES_AYARLARI_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If _device IsNot Nothing Then
+            RemoveHandler _device.AudioEndpointVolume.OnVolumeNotification, New AudioEndpointVolumeNotificationDelegate(AddressOf AudioEndpointVolume_OnVolumeNotification)
+        End If
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles kapattt.Click
