@@ -39,7 +39,7 @@ Partial Public Class SorMesajciFrm
         If MesajBasligi.ExNotEmpty Then
             ' When a title is given, the message is always passed through String.Format. The title
             ' gets size and color tags, which render because AllowHtmlString is on.
-            MESAJ.Text = "<size=30><color=#ffffff>".ToString + Sabitler.Dil.Cevir(MesajBasligi, True) + "</size></size>".ToString + vbNewLine + String.Format(Sabitler.Dil.Cevir(MesajMetni, True), SFormat)
+            MESAJ.Text = "<size=30><color=#ffffff>".ToString + Sabitler.Dil.Cevir(MesajBasligi, True) + "</color></size>".ToString + vbNewLine + String.Format(Sabitler.Dil.Cevir(MesajMetni, True), SFormat)
         Else
             If SFormat.ExEmpty Then
                 ' Without SFormat, no formatting is applied, so braces in the translated text
