@@ -22,7 +22,7 @@ Module SplashScreenManagerr
     Public Sub SetDescriptionSplashScreen(ByVal yeniKucukMesaj As String)
         If SplashScreenManager.Default IsNot Nothing And yeniKucukMesaj <> "" Then
             SplashScreenManager.Default.SetWaitFormDescription(yeniKucukMesaj)
-        Else
+        ElseIf SplashScreenManager.Default Is Nothing Then
             ' With no wait form open, one is shown first so the text has somewhere to go.
             SplashScreenManager.ShowForm(GetType(bekleyici))
             If SplashScreenManager.Default IsNot Nothing And yeniKucukMesaj <> "" Then
