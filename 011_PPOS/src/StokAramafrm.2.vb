@@ -51,11 +51,12 @@ Public Class StokAramafrm
         ' The prompt also shows while the grid has a wait cursor, and clicking an empty grid loads
         ' the list in Grd_Click.
         If IsNothing(currentView) OrElse currentView.Count = 0 OrElse gv.GridControl.UseWaitCursor Then
-            Dim sf = New StringFormat()
+            Using sf = New StringFormat(), fnt = New Font("Segoe UI Semibold", 18, FontStyle.Regular)
             sf.LineAlignment = StringAlignment.Center
             ' Both alignments are centred.
             sf.Alignment = sf.LineAlignment
-            e.Graphics.DrawString(Dil.Cevir("TUMUNU_LISTELE", False), New Font("Segoe UI Semibold", 18, FontStyle.Regular), SystemBrushes.ControlDark, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height), sf)
+            e.Graphics.DrawString(Dil.Cevir("TUMUNU_LISTELE", False), fnt, SystemBrushes.ControlDark, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height), sf)
+            End Using
         End If
     End Sub
 
@@ -103,7 +104,7 @@ Public Class StokAramafrm
                 dt = _fullDataTable
             Else
                 Dim ocqp As New Collections.Hashtable From {
-                   {"ARANAN ", Aranan.Trim},
+                   {"ARANAN ", If(Aranan, String.Empty).Trim},
                    {"LOKASYON", Lokasyon}
                }
                 If ExNotEmpty(arananlar) Then
