@@ -85,6 +85,7 @@ Public Class StokAramafrm
     End Sub
 
     Private Sub Gw_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles STOK.DoubleClick
+        ProgramKapat("osk")
         Barkod = secilen_barkodlar()
         Me.Close()
     End Sub
