@@ -344,7 +344,7 @@ Partial Public Class StokAramafrm
         Dim kayit_Say = dt.Rows.Count
         Dim kolon_Sonuc = Sabitler.CInt_(kayit_Say / 2, 0)
         Dim kolon As Integer
-        If kolon_Sonuc = kayit_Say Then
+        If kayit_Say Mod 2 = 0 Then
             kolon = Sabitler.CInt_(kayit_Say / 2, 0)
         Else
             kolon = Sabitler.CInt_((kayit_Say + 1) / 2, 0)
