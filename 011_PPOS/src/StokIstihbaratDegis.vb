@@ -7,6 +7,7 @@ Partial Public Class StokIstihbaratDegis
 
     Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dil.Change(Me)
+        Me.KeyPreview = True
     End Sub
 
     Private Sub SEC_Click(sender As Object, e As EventArgs) Handles SEC.Click
