@@ -430,7 +430,7 @@ Public Class Super
     Private Sub CheckStatusArsive(result As InvoiceGetStatusResult, ByRef statusText As String, ByRef statusCode As Integer, value As StatusList)
         If Not IsNothing(result.invoiceStatuses) Then
             For Each item In result.invoiceStatuses
-                statusText = result.invoiceStatuses(0).statusDescription
+                statusText = item.statusDescription
                 statusCode = If(item.statusEnumValue = 40, 1, 0)
 
                 If (statusCode = 0) Then
