@@ -146,7 +146,7 @@ Public Class Super
                     If checkUid.ErrorCode = 0 Then
                         result = checkUid
                     Else
-                        result.Uid = resultIS?.GetErrorMessage()
+                        result.Uid = "Entegratör yanıt vermedi"
                         result.ErrorCode = -1
                     End If
 
@@ -252,7 +252,7 @@ Public Class Super
                     If checkUid.ErrorCode = 0 Then
                         result = checkUid
                     Else
-                        result.Uid = resultArchive?.GetErrorMessage()
+                        result.Uid = "Entegratör yanıt vermedi"
                         result.ErrorCode = -1
                     End If
                 End If
@@ -307,7 +307,7 @@ Public Class Super
                 Dim runTask = Task.Run(Function() HttpSuper.GetInstance.InvoiceIsCustomer(vegiNumarasi, _gonderici))
                 If runTask.IsFaulted AndAlso runTask.Exception IsNot Nothing Then Throw runTask.Exception
                 Dim isCustomerResult As InvoiceIsCustomerResult = runTask.Result
-                If isCustomerResult.IsSucces Then
+                If Not IsNothing(isCustomerResult) AndAlso isCustomerResult.IsSucces Then
                     If isCustomerResult.isEInvoiceUser Then
                         result.Sonuc = ResultEfaturaMukellefimi.Status.EVET
                     Else
