@@ -119,6 +119,7 @@ lbl:
         Else
             _result.Mesaj = HataGoster(retCode, "Eşleşme yapılamadı" & "{FP3_GetTlvData}")
             _result.Onay = False : Eslesti = False
+            Return _result
         End If
 
         If Not acikFisVarsaKapat Then Return _result
@@ -141,6 +142,7 @@ lbl:
             End If
         Else
             _result = FisiKapat()
+            If Not _result.Onay Then Return _result
             _result.Mesaj = "Eşleşti" : _result.Onay = True
         End If
 
