@@ -208,9 +208,9 @@ BitmemisFisKontrol:
                                         sonuc = Kasa.UrunYaz(siraNo, Departman, sat.IkramOncesiFiyat * 100, MiktarKusurat * MiktarCarpani, UrunAdi, Barkod, tartilabilirUrunMu, CInt_((sat.Miktar * sat.IkramOncesiFiyat) * 100, 0), birimTuru)
                                     ElseIf (sat.Fiyat = 0) Then
                                         ' A free item with no earlier price is sent at price 1
-                                        ' with discount 1 in device units, so it also nets to
-                                        ' zero.
-                                        sonuc = Kasa.UrunYaz(siraNo, Departman, 1, MiktarKusurat * MiktarCarpani, UrunAdi, Barkod, tartilabilirUrunMu, 1, birimTuru)
+                                        ' with a discount of 1 per unit of quantity in device
+                                        ' units, so it also nets to zero.
+                                        sonuc = Kasa.UrunYaz(siraNo, Departman, 1, MiktarKusurat * MiktarCarpani, UrunAdi, Barkod, tartilabilirUrunMu, CInt_(MiktarKusurat, 0), birimTuru)
                                     Else
                                         sonuc = Kasa.UrunYaz(siraNo, Departman, NormalFiyat * 100, MiktarKusurat * MiktarCarpani, UrunAdi, Barkod, tartilabilirUrunMu, CInt_((ikramSatirIndirimleri) * 100, 0), birimTuru)
                                     End If
@@ -405,7 +405,7 @@ BitmisFisVar:
 
                                 Dim Sonuclar As String() = sonuc.ToString().Split("|"c)(2).Split(";"c)
 
-                                If Sonuclar.Length > 0 Then
+                                If Sonuclar.Length > 0 AndAlso Sonuclar(0) <> "" Then
                                     Dim cariIndirimleri As Decimal = Pos_ekrani.Toplamlar.GetTahsilatIndirimiTotal
                                     For Each odeme As String In Sonuclar
                                         ' An empty entry, such as the one after a trailing ";",
@@ -477,9 +477,9 @@ BitmisFisVar:
                                     HataGosterCiksinMi("ODEME_BILGILERI_KASADAN_ALINAMADI")
 
                                 End If
-                                ' Earlier collection rows for this sale are deleted first, so
-                                ' retries do not duplicate them.
-                                Pos_ekrani.Toplamlar.DeleteToDataTahsilat(Pos_ekrani.Id)
+                                ' When the device reported payments, earlier collection rows for
+                                ' this sale are deleted first, so retries do not duplicate them.
+                                If Sonuclar(0) <> "" Then Pos_ekrani.Toplamlar.DeleteToDataTahsilat(Pos_ekrani.Id)
                                 For Each tahsilatSatiri As Tahsilat In liste
                                     Pos_ekrani.Toplamlar.SetTahsilat = tahsilatSatiri
                                 Next
@@ -506,11 +506,11 @@ BitmisFisVar:
                         Return False
                     End If
                 Else
-                    HataGosterCiksinMi(sonuc.ToString().Split("|"c)(1))
+                    HataGosterCiksinMi("Fiş başlatılamadı")
                     Return False
                 End If
             Else
-                HataGosterCiksinMi(sonuc.ToString().Split("|"c)(1))
+                HataGosterCiksinMi("Kasa ile eşleşilemedi")
                 Return False
             End If
         Catch ex As Exception
