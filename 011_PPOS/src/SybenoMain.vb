@@ -128,7 +128,7 @@ Public Class SybenoMain
                 If _result.Mesaj.Equals("-1") Then
                     If _result.Odemeler.Count > 0 Then
                         Dim hata = String.Empty
-                        For i As Integer = 0 To _result.Odemeler.Count
+                        For i As Integer = 0 To _result.Odemeler.Count - 1
                             hata = _kasa.OdemeIptal(CUShort(i)).Mesaj
                         Next
                         GetLog(GetType(SybenoMain).ToString()).WriteError(hata)
@@ -217,7 +217,7 @@ Public Class SybenoMain
             ' mobilTahsilatlar, and _banka skips those cards.
             yazarKasaIcınIslenecekIndirimTutari = yazarKasaIcınIslenecekIndirimTutari + mobilTahsilatToplami
 
-            _altIndirimleriKasayaYaz(yazarKasaIcınIslenecekIndirimTutari)
+            If Not _altIndirimleriKasayaYaz(yazarKasaIcınIslenecekIndirimTutari) Then Return False
 
             ' A meal voucher sale sends only the voucher payment. Bank, credit and cash are
             ' skipped.
@@ -351,7 +351,7 @@ Public Class SybenoMain
                         _kasa.Ping_Eco()
                     End If
                 Else
-                    _bankaTahsilat(temp, odemsilainanlar, odemeSira)
+                    Return _bankaTahsilat(temp, odemsilainanlar, odemeSira)
                 End If
             Else
                 If HataGosterCiksinMi(_result.Mesaj) Then
@@ -822,6 +822,7 @@ Public Class SybenoMain
             Next
         Else
             HataGosterCiksinMi("ODEME_BILGILERI_KASADAN_ALINAMADI")
+            Return False
         End If
 
         ' Stored collections for this sale are deleted before the new list is written, so running
