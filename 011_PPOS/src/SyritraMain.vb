@@ -540,7 +540,7 @@ Public Class SyritraMain
 
             If uOUT.HasError Then
                 HataGoster("Kasadan referans numarası alınamadı", "")
-
+                Return False
             Else
                 Pos_ekrani.Refnumber = Sabitler.CUInt64_(uOUT.UniqueId, 0)
                 ' Stored right away so the number survives a failure later in the sale.
