@@ -7,6 +7,7 @@ Public Class TahsilatButonInfoList
     Public Butons As List(Of TahsilatButonInfo)
     Public TahsilatCarileri As List(Of TahsilatButonInfo)
     Public Bankalar As List(Of TahsilatButonInfo)
+    Private EklenenListe As List(Of BankaPosInfo)
 
     Private Shared ReadOnly Lazy As Lazy(Of TahsilatButonInfoList) = New Lazy(Of TahsilatButonInfoList)(Function() New TahsilatButonInfoList)
 
@@ -32,9 +33,12 @@ Public Class TahsilatButonInfoList
         ' order. The increment stops once fn passes 12, so with eight such buttons the first seven
         ' get F6 to F12 and the eighth gets F13, as does every later one.
         Dim fn As Integer = 6
-        ' The base entries are appended to the shared source list itself, after the entries
-        ' already in it, so they are iterated last and appear at the end of Butons.
-        AddBaseButtond()
+        ' The base entries are appended to the shared source list itself, once per list, after
+        ' the entries already in it, so they are iterated last and appear at the end of Butons.
+        If EklenenListe IsNot Sabitler.TahsilatButonlariInfoListData Then
+            AddBaseButtond()
+            EklenenListe = Sabitler.TahsilatButonlariInfoListData
+        End If
         For Each item As BankaPosInfo In Sabitler.TahsilatButonlariInfoListData
             ' The button is added before its properties are set; because the list holds the same
             ' object, the settings below still show up there.
