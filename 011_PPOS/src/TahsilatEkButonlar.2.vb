@@ -112,9 +112,11 @@ Public Class TahsilatEkButonlar
 
 
     Private Sub SizeButtonFont(ByVal button As MyTahsilatButon)
-        ' Results are cached under the form size, button name and text; any change to one of them
+        ' Results are cached under the button cell size, button name and text; any change to one of them
         ' measures again.
-        Dim fontName As String = Size.ToString + "." + button.Name + "." + button.Text
+        Dim cellW As Integer = PanelButon.ClientSize.Width \ Math.Max(1, PanelButon.ColumnCount) - button.Margin.Horizontal
+        Dim cellH As Integer = PanelButon.ClientSize.Height \ Math.Max(1, PanelButon.RowCount) - button.Margin.Vertical
+        Dim fontName As String = New Size(cellW, cellH).ToString + "." + button.Name + "." + button.Text
         If button.Text.Length > 0 Then
             If Not FontModule.HesaplanaFontListesi.ContainsKey(fontName) Then
                 Using grfx As Graphics = CreateGraphics()
@@ -127,7 +129,7 @@ Public Class TahsilatEkButonlar
                             tamekran.Width += grfx.MeasureString("W", NewFont).Width
                             tamekran.Height += 10
 
-                            If tamekran.Width <= Width AndAlso tamekran.Height <= (Height) Then
+                            If tamekran.Width <= cellW AndAlso tamekran.Height <= (cellH) Then
                                 FontModule.HesaplanaFontListesi.Add(fontName, New Font(Font.FontFamily, yaziFont, FontStyle.Bold))
                                 Exit For
                             End If
