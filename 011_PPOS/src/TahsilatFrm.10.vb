@@ -32,7 +32,6 @@ Partial Public Class TahsilatFrm
     ''' even before any collection is added.
     ''' </summary>
     Public Tahsilatlar As New List(Of Tahsilat)
-    Public IndirlenTutar As Decimal = 0
     Public PosEkranindaGeciciIskontoVarmi As Boolean = False
     Public BelgeBilgi As New BelgeTipi
     Public VarsayilanBasimTipi As Integer = 0
