@@ -34,7 +34,7 @@ Partial Public Class TahsilatFrm
 
 
     Private Sub TahsilatIndirimYazisi()
-        If _indirlenTutar <> 0 Then
+        If _indirlenTutar <> 0 AndAlso Sabitler.CDec_(TahsilatDovizKur.Text, 0D) <> 0D Then
             ' The discount is divided by the rate typed in TahsilatDovizKur and shown with
             ' YuvarlamasayisiAlt decimals. For example, 100 at a rate of 2 with two decimals shows
             ' 50.00, using the current culture's separators. A zero discount restores the default
