@@ -150,10 +150,10 @@ Partial Public Class TahsilatFrm
     End Sub
 
     Private Sub TUTAR_TXT_TextChanged(sender As Object, e As EventArgs) Handles TUTAR_TXT.TextChanged
-        ' Limits the amount, converted with KUR, to GELEN_TUTAR less the applied discount, and
+        ' Limits the amount to GELEN_TUTAR less the applied discount, and
         ' overwrites a larger entry with that remainder. No limit applies while GELEN_TUTAR is
         ' zero or not a number.
-        If CDec_(GELEN_TUTAR.Text, 0) > 0 AndAlso (CDec_(TUTAR_TXT.Text, 0) * CDec_(KUR.Text, 0)) > (CDec_(GELEN_TUTAR.Text, 0) - IndirlenTutar) Then
+        If CDec_(GELEN_TUTAR.Text, 0) > 0 AndAlso CDec_(TUTAR_TXT.Text, 0) > (CDec_(GELEN_TUTAR.Text, 0) - IndirlenTutar) Then
             TUTAR_TXT.Text = (CDec_(GELEN_TUTAR.Text, 0) - IndirlenTutar).ToString
         End If
 
@@ -214,10 +214,10 @@ Partial Public Class TahsilatFrm
             TAHSILAT_INDIRIMI.Enabled = True
             'tahsilatlar ekrandan siliniyor
             For Each Tahsilat As MyTahsilatButon In KARTLAR.Controls
-                For Each ctrl As Control In Tahsilat.Controls
+                For i As Integer = Tahsilat.Controls.Count - 1 To 0 Step -1
                     ' Controls.Clear removes the child controls but does not dispose them, so they
                     ' are disposed here first.
-                    ctrl.Dispose()
+                    Tahsilat.Controls(i).Dispose()
                 Next
                 Tahsilat.Controls.Clear()
                 ' Disabled cards are enabled again as follows: points cards always, meal voucher
@@ -251,7 +251,7 @@ Partial Public Class TahsilatFrm
                 TutariSec(True)
             End If
         Catch ex As Exception
-
+            GetLog(GetType(TahsilatFrm).ToString).WriteError(ex)
         End Try
     End Sub
 
