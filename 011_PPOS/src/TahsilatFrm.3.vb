@@ -14,6 +14,8 @@ Imports Extensions
 Partial Public Class TahsilatFrm
     Inherits System.Windows.Forms.Form
 
+    Private _seriNoEtiketi As String
+
     ''' <summary>
     ''' Sizes the seven banknote buttons from one shared value, Sabitler.FontSizeTahsilat, which is
     ''' only measured while it is still zero. The longest caption among bn1 to bn200 is measured
@@ -394,6 +396,11 @@ Partial Public Class TahsilatFrm
         ' further down.
         YemekCekleriKontrol(status:=True)
 
+        If SERI_NO.Text = "ETTN" Then
+            SERI_NO.Text = _seriNoEtiketi
+            txtSeriNoTxt.Text = String.Empty
+        End If
+
         Select Case FisTipi
             Case 0
                 ' A 507-type register shows the tax fields for type 0 and locks the serial to "$".
@@ -647,6 +654,7 @@ Partial Public Class TahsilatFrm
                 YolcuBeraberAlanGoster(goster:=False)
 
 
+                _seriNoEtiketi = SERI_NO.Text
                 SERI_NO.Text = "ETTN"
                 txtSeriNoTxt.Text = Sabitler.DblLocal.GetString("SELECT E_FATURA_GIDIS_KODU_GECICI FROM POS_GECICI WHERE ID =" & Pos_ekrani.Id)
         End Select
