@@ -32,7 +32,7 @@ Partial Public Class TahsilatFrm
 
             ' The grid size, the row and column counts and the cash span all come from this count.
             ' These filters must match the ones in the loops that add the buttons.
-            If tahsilatInfo.Id = PuanKartId AndAlso Not AktifMiPuanButon() Then Continue For
+            If tahsilatInfo.KartTipi = TahsilatButonInfo.Tip.PUAN AndAlso Not AktifMiPuanButon() Then Continue For
             If tahsilatInfo.KartTipi = TahsilatButonInfo.Tip.ACIK_HESAP AndAlso Not AktifMiVeresiyeButon() Then Continue For
             If tahsilatInfo.KartTipi = TahsilatButonInfo.Tip.BAKIYE AndAlso Not AktifMiBakiyeButon() Then Continue For
             If tahsilatInfo.KartTipi = TahsilatButonInfo.Tip.KUPON AndAlso Not AktifMiKuponButon() Then Continue For
@@ -57,7 +57,7 @@ Partial Public Class TahsilatFrm
             If Butonifo.KartTipi = TahsilatButonInfo.Tip.PUAN AndAlso Not AktifMiPuanButon() Then Continue For
             If Butonifo.KartTipi = TahsilatButonInfo.Tip.ACIK_HESAP AndAlso Not AktifMiVeresiyeButon() Then Continue For
             If Butonifo.KartTipi = TahsilatButonInfo.Tip.BAKIYE AndAlso Not AktifMiBakiyeButon() Then Continue For
-            If Butonifo.Id = KupunKartId AndAlso Not AktifMiKuponButon() Then Continue For
+            If Butonifo.KartTipi = TahsilatButonInfo.Tip.KUPON AndAlso Not AktifMiKuponButon() Then Continue For
             If Butonifo.Id = KullaniciKasasi AndAlso Not AktifMiNakitButon() Then Continue For
             If Butonifo.Id = PuanKartId Then Butonifo.Text = Yuvarla(Pos_ekrani.PuanPara).ToString
             Dim buton As New MyTahsilatButon(Butonifo, MarginYatay, False)
@@ -445,19 +445,19 @@ Partial Public Class TahsilatFrm
         ElseIf tBtn.Info.KartTipi = TahsilatButonInfo.Tip.BANKA_SECICI Then
             tBtn = GetKart(Sabitler.TahsilatButonlariInfoListesi.Bankalar, "BANKA_POSLARI")
         End If
-        If IsNothing(tBtn) Then Exit Sub
-        If EntTahsilatiVarmi(tBtn) Then Exit Sub
+        If IsNothing(tBtn) Then KeyPreview = True : Exit Sub
+        If EntTahsilatiVarmi(tBtn) Then KeyPreview = True : Exit Sub
         If tBtn.Info.KartTipi = TahsilatButonInfo.Tip.NAKIT AndAlso Yetki.NakitteOnayAlinsinmi Then
             Using ocFrm As New SorMesajciFrm
                 ocFrm.MesajMetni = "NAKIT_ISLEMI_ONAYLIYORMUSUNUZ"
-                If ocFrm.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
+                If ocFrm.ShowDialog() <> Windows.Forms.DialogResult.OK Then KeyPreview = True : Exit Sub
             End Using
         End If
         ' Mobile POS cards need the ZNoMfFisNo dialog confirmed with OK first.
         If MobilMf AndAlso YazarKasaUtil.IsMobilPos(tBtn.Info.Id) Then
             Using frm As New ZNoMfFisNo
                 frm.ShowDialog()
-                If frm.DialogResult <> Windows.Forms.DialogResult.OK Then Exit Sub
+                If frm.DialogResult <> Windows.Forms.DialogResult.OK Then KeyPreview = True : Exit Sub
             End Using
         End If
         Dim bankaPosundanCekildi As Boolean = True
@@ -465,13 +465,14 @@ Partial Public Class TahsilatFrm
         ' already in txtTahsilatTutari. The charge may replace tBtn with the button of the bank
         ' the terminal reports.
         BankaPosundanCek(tBtn, bankaPosundanCekildi)
-        If bankaPosundanCekildi = False Then Exit Sub
+        If bankaPosundanCekildi = False Then KeyPreview = True : Exit Sub
         ' The daily coupon limit applies only to card ids below -2 on a named account. The amount
         ' is capped at the limit: with 150 due and a limit of 100 it collects 100, and with 60 due
         ' it collects 60.
         If tBtn.GunlukKuponTutari > 0 AndAlso Carii.NotVasayilanCari AndAlso tBtn.Info.Id < -2 Then
             If GunlukTahsilatKullanilmisMi(tBtn) Then
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "GUNLUK_KUPON_LIMITI_DOLDU", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
+                KeyPreview = True
                 Exit Sub
             Else
                 If Sabitler.CDec_(txtTahsilIcinGelenTutar.Text, 0D) >= tBtn.GunlukKuponTutari Then
@@ -486,6 +487,7 @@ Partial Public Class TahsilatFrm
             ' instead.
             If Sabitler.Conv.CInt_(FisTipiTxt.EditValue, 0) = 2 Then
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "GIDERPUSULASINDA_BUNUN_YERINE_ACIK_HESAP_KULLAN", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
+                KeyPreview = True
                 Exit Sub
             End If
             If tBtn.Enabled = True Then
@@ -499,6 +501,7 @@ Partial Public Class TahsilatFrm
                     End If
                 Else
                     tBtn.Enabled = False
+                    KeyPreview = True
                     Exit Sub
                 End If
             End If
