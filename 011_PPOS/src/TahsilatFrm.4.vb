@@ -526,6 +526,7 @@ Partial Public Class TahsilatFrm
     ''' </summary>
     Private Sub KartClick(sender As Object, e As EventArgs)
         KeyPreview = False
+        Try
         If DovizVarTutarYok() Then
             Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "DOVIZ_SECILI_IKEN_ALINAN_PARA_GIRILMIS_OLMALI", "", True, 2000, TahsilatDoviz.Text, "", "", Mesajci.MesajKonumu.ORTADA, "", Nothing, Nothing, Nothing)
             KeyPreview = True
@@ -643,7 +644,9 @@ Partial Public Class TahsilatFrm
             End If
         End If
 
-        KeyPreview = True
+        Finally
+            KeyPreview = True
+        End Try
     End Sub
 
     ''' <summary>
