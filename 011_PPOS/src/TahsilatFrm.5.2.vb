@@ -125,6 +125,8 @@ Partial Public Class TahsilatFrm
                         Catch ex As Exception
                             TahsilatiIptalEt()
                             GetLog(GetType(TahsilatFrm).ToString()).WriteError(ex)
+                            DialogResult = DialogResult.Cancel
+                            Return
                         End Try
                     End If
 
@@ -177,12 +179,12 @@ Partial Public Class TahsilatFrm
                 Dim veresiyeTahsilEdileBilecekTutar As DECIMAL = 0D
                 Dim tst As Decimal = Cdec_(txtTahsilIcinGelenTutar.Text, 0)
                 Dim tt As Decimal = Cdec_(txtTahsilatTutari.Text, 0)
-                ' The amount checked against the limit is the typed amount if there is one, else
-                ' the full amount due. For example, with Risk 1000, 400 already on credit and 1500
+                ' The amount checked against the limit is the credit already taken plus the typed
+                ' amount if there is one, else plus the full amount due. For example, with Risk 1000, 400 already on credit and 1500
                 ' due, the allowed amount is 1000 - 400 = 600. After approval, 600 is written into
                 ' the amount field.
-                If If(tt > 0, tt, tst) > Carii.Risk Then
-                    If Carii.Risk < tst Then
+                If tahsilatToplam + If(tt > 0, tt, tst) > Carii.Risk Then
+                    If Carii.Risk - tahsilatToplam < tst Then
                         veresiyeTahsilEdileBilecekTutar = Carii.Risk - tahsilatToplam
                     End If
                     pos_ekrani.VeresiyeTahsilatLimitiUyarisi()
