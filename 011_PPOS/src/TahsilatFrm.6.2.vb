@@ -69,7 +69,9 @@ Partial Public Class TahsilatFrm
                             ' amount times rate gives back the local total exactly. For example,
                             ' 1000 due at 29.5 gives 33.90, and the rate becomes 1000 / 33.90.
                             txtParaTutari.EditValue = (Yuvarla(txtTahsilIcinGelenTutar.Text.CDec_(0) / TahsilatDovizKur.EditValue)).ToString()
-                            TahsilatDovizKur.EditValue = txtTahsilIcinGelenTutar.Text.CDec_(0) / CDec_(txtParaTutari.EditValue, 0)
+                            If CDec_(txtParaTutari.EditValue, 0) <> 0 Then
+                                TahsilatDovizKur.EditValue = txtTahsilIcinGelenTutar.Text.CDec_(0) / CDec_(txtParaTutari.EditValue, 0)
+                            End If
 
                             yabanciDovizSecildi = True
                         End If
@@ -117,8 +119,8 @@ Partial Public Class TahsilatFrm
             TAHSILAT_INDIRIMI.Enabled = True
 
             For Each btn As MyTahsilatButon In panelKartlar.Controls
-                For Each uc As Control In btn.Controls
-                    uc.Dispose()
+                For i As Integer = btn.Controls.Count - 1 To 0 Step -1
+                    btn.Controls(i).Dispose()
                 Next
                 btn.Controls.Clear()
 
