@@ -153,8 +153,8 @@ Partial Public Class TahsilatFrm
             ' Each card button's child controls are disposed before the collection is cleared,
             ' because Controls.Clear removes controls without disposing them.
             For Each C As MyTahsilatButon In panelKartlar.Controls
-                For Each ctrl As Control In C.Controls
-                    ctrl.Dispose()
+                For i As Integer = C.Controls.Count - 1 To 0 Step -1
+                    C.Controls(i).Dispose()
                 Next
                 C.Controls.Clear()
                 ' Only disabled buttons are revived. Point cards are always re-enabled, and
