@@ -85,7 +85,8 @@ PasaGec:
                         If tahsilatButon.GunlukKuponTutari = 0 Then
 
                             ' With a cash register or e-receipt, a voucher with no daily amount
-                            ' takes the whole remaining sum once the user confirms.
+                            ' takes the whole remaining sum once the user confirms, or at once
+                            ' when the confirmation is switched off.
                             If YazarKasaUtil.Marka.IsKasa OrElse FactoryFatura.GetInstance().Gonderici.EFis Then
                                 If Yetki.YemekCekiOnayMesajiYok = False Then
                                     Using frm As New SorMesajciFrm
@@ -96,6 +97,8 @@ PasaGec:
                                             Exit Sub
                                         End If
                                     End Using
+                                Else
+                                    txtTahsilatTutari.Text = txtTahsilIcinGelenTutar.Text
                                 End If
                             End If
                         End If
