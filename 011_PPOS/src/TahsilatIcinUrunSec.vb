@@ -57,13 +57,14 @@ Partial Public Class TahsilatIcinUrunSec
         For Each urun As Satir In cikarilacakPanel.Controls
             ' When both values are 0, nothing moves.
             If secilecekMiktar <> 0 OrElse tutar <> 0 Then
+                Dim miktar = secilecekMiktar
                 If secilecekMiktar = 0 AndAlso tutar > 0 Then
                     ' The entered amount becomes a quantity at the line's unit price, rounded to 3
                     ' places. For example, Miktar 2, Tutar 30 and an amount of 15 give 1.000.
-                    secilecekMiktar = Yuvarla(urun.Miktar * tutar / urun.Tutar, 3)
+                    If urun.Tutar = 0 Then Continue For
+                    miktar = Yuvarla(urun.Miktar * tutar / urun.Tutar, 3)
                 End If
 
-                Dim miktar = secilecekMiktar
                 If secilecekMiktar = -1 Then
                     miktar = urun.Miktar
                 End If
