@@ -16,10 +16,10 @@ Public Class TaxFree
     End Property
 
     ''' <summary>
-    ''' Looks for TaxFree.exe relative to the current working directory.
+    ''' Looks for TaxFree.exe inside the TaxFree folder under the application's startup path.
     ''' </summary>
     Public Shared Function ExistsExe() As Boolean
-        Return System.IO.File.Exists("TaxFree.exe")
+        Return System.IO.File.Exists(System.IO.Path.Combine(Application.StartupPath, "TaxFree", "TaxFree.exe"))
     End Function
 
     Private Sub New()
