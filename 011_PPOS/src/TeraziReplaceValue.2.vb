@@ -91,8 +91,9 @@ err:
         If InStr(gelen, "B") > 0 Then
             Dim arr1 As String() = Split(gelen, "@")
             ' Uses the second-to-last "@" block rather than the last.
+            If arr1.Length < 2 Then Return "0.000"
             Dim arr2 As String() = Split(arr1(arr1.Length - 2), vbCr)
-            If arr2(1).Length = 7 Then
+            If arr2.Length > 1 AndAlso arr2(1).Length = 7 Then
                 Return arr2(1)
             End If
         End If
@@ -102,7 +103,7 @@ err:
     Function CasEd(ByVal gelen As String) As String
         If gelen.Contains("Weight") Then
             Dim arr As String() = Split(gelen, "Weight :")
-            If arr.Length > 0 Then
+            If arr.Length > 1 Then
                 Return Split(arr(1), "kg")(0)
             End If
         End If
@@ -120,7 +121,7 @@ err:
             ' "kg" is removed before "g" so that no stray "k" is left in the number.
             gelen = gelen.Replace("kg", "").Replace("g", "").Replace(vbCr, "").Replace("NET:", "").Replace(" ", "")
 
-            If kg Then gelen = (Sabitler.Conv.CDec_(gelen, 0D) / 1000).ToString()
+            If Not kg Then gelen = (Sabitler.Conv.CDec_(gelen, 0D) / 1000).ToString()
 
             Return Yuvarla(Sabitler.Conv.CDec_(gelen, 0D), 3).ToString()
         Else
@@ -134,7 +135,8 @@ err:
             Dim arr As String() = Split(gelen, "kg")
             If arr.Length > 0 Then
                 ' The weight is the fourth comma-separated field before "kg".
-                Return TeraziUcHane(TrimSayi(Split(arr(0), ",")(3)))
+                Dim alanlar As String() = Split(arr(0), ",")
+                If alanlar.Length > 3 Then Return TeraziUcHane(TrimSayi(alanlar(3)))
             End If
         End If
         Return "0.000"
@@ -144,7 +146,8 @@ err:
         Dim arr As String() = Split(gelen, vbCrLf)
         If arr.Length > 0 Then
             ' The weight follows the first "000" on the first line.
-            Return TeraziUcHane(TrimSayi(Split(arr(0), "000")(1)))
+            Dim parca As String() = Split(arr(0), "000")
+            If parca.Length > 1 Then Return TeraziUcHane(TrimSayi(parca(1)))
         End If
         Return "0.000"
     End Function
@@ -163,9 +166,13 @@ err:
 
 
         Dim x As Integer = InStr(gelen, "Net Ag.:")
-        If x = 0 Then x = InStr(gelen, ".:")
+        Dim atla As Integer = 8
+        If x = 0 Then
+            x = InStr(gelen, ".:")
+            atla = 2
+        End If
 
-        Dim yeni As String = Mid(gelen, x + 8, 9)
+        Dim yeni As String = Mid(gelen, x + atla, 9)
         If (x > 0 And Len(gelen) >= x + 9 And IsNumeric(yeni)) Then
             Return Split(yeni, "kg")(0)
         End If
@@ -179,7 +186,9 @@ err:
     Function IscaleEko(ByVal gelen As String) As String
         ' Readings containing "Dara" are rejected; the value follows the first colon.
         If Not gelen.Contains("Dara") Then
-            Dim ftext As String = TeraziUcHane(TrimSayi(gelen.Split(":")(1)))
+            Dim parca As String() = gelen.Split(":")
+            If parca.Length < 2 Then Return String.Empty
+            Dim ftext As String = TeraziUcHane(TrimSayi(parca(1)))
             If IsNumeric(ftext) Then
                 Return ftext
             End If
@@ -215,8 +224,8 @@ err:
         Dim arr As String() = Split(gelen, vbCr)
         If arr.Length > 0 Then
             Dim ftext As String = 0.ToString
-            ' Exit For leaves only the inner loop, so an earlier line overwrites a later one; the
-            ' result is the first positive number on the earliest such line, or "0".
+            ' Exit For leaves only the inner loop, so the outer loop stops once a value is found; the
+            ' result is the first positive number on the latest such line, or "0".
             For i As Integer = arr.Length - 1 To 0 Step -1
                 For Each item As String In Split(arr(i).ToString().Trim(), " ")
                     If Not String.IsNullOrWhiteSpace(item) AndAlso IsNumeric(item) AndAlso CDec_(item, 0D) > 0 Then
@@ -224,6 +233,7 @@ err:
                         Exit For
                     End If
                 Next
+                If ftext <> "0" Then Exit For
             Next
             Return ftext
         End If
