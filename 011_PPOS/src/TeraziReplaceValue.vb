@@ -116,7 +116,7 @@ Public Module TeraziReplaceValue
             ' Returns the text between "Weight :" and the next "kg", so "Weight : 1.250 kg" gives
             ' " 1.250 ".
             t = Split(gelen, "Weight :")
-            If t.Length > 0 Then
+            If t.Length > 1 Then
                 gelenNet = Split(t(1), "kg")(0)
                 Return gelenNet
             End If
@@ -202,7 +202,7 @@ Public Module TeraziReplaceValue
         ' Ag.:". For "Net Ag.:   1.250", b is 1 and the window is "   1.250", which is numeric and
         ' is returned.
         b = InStr(gelen, "Net Ag.:")
-        If b = 0 Then b = InStr(gelen, ".:")
+        If b = 0 Then b = InStr(gelen, ".:") - 6
         gelenNet = Mid(gelen, b + 8, 9)
         If b > 0 And Len(gelen) >= b + 9 And IsNumeric(gelenNet) Then
             t = Split(gelenNet, "kg")
