@@ -40,6 +40,7 @@ Public Class TeraziSabitTanimlari
 
 
                 Panel.Visible = False
+                ButonlariTemizle()
                 Panel.Controls.Clear()
                 Panel.ColumnStyles.Clear()
                 Panel.RowStyles.Clear()
@@ -141,6 +142,17 @@ Public Class TeraziSabitTanimlari
     End Sub
 
 
+    Private Sub ButonlariTemizle()
+        For i As Integer = Panel.Controls.Count - 1 To 0 Step -1
+            Dim c As Control = Panel.Controls(i)
+            If TypeOf c Is Button Then
+                Dim f As Font = c.Font
+                c.Dispose()
+                f.Dispose()
+            End If
+        Next
+    End Sub
+
     Private Sub BtnClick(sender As Object, e As EventArgs)
         Dim KILO As Decimal = (CDec_(sender.Tag, 0))
 
@@ -208,8 +220,9 @@ Public Class TeraziSabitTanimlari
                     ' A tare is added only when the name is not blank and the weight is above
                     ' zero. Single quotes are doubled for the SQL literal.
                     If Not String.IsNullOrWhiteSpace(AD) AndAlso KILO > 0 Then
-                        DblLocal.SaveRow($"INSERT INTO POS_SABIT_DARA(ID,AD,KILO)VALUES({DblLocal.GetSequncesNotSqlTransaction("POS_SABIT_DARA")},'{AD.Replace("'", "''")}',{KILO})", True)
+                        DblLocal.SaveRow($"INSERT INTO POS_SABIT_DARA(ID,AD,KILO)VALUES({DblLocal.GetSequncesNotSqlTransaction("POS_SABIT_DARA")},'{AD.Replace("'", "''")}',{KILO.ToString(Globalization.CultureInfo.InvariantCulture)})", True)
                         araKaydet.Text = String.Empty
+                        ButonlariTemizle()
                         Panel.Controls.Clear()
                         Listele()
                     ElseIf Not String.IsNullOrWhiteSpace(AD) AndAlso CStr((parcalar(2))).Trim.ToUpper = "DEL" Then
@@ -217,13 +230,14 @@ Public Class TeraziSabitTanimlari
                         ' the delete reports success.
                         If DblLocal.SaveRow($"DELETE FROM POS_SABIT_DARA WHERE AD='{AD.Replace("'", "''")}'", True) Then
                             araKaydet.Text = String.Empty
+                            ButonlariTemizle()
                             Panel.Controls.Clear()
                             Listele()
                         End If
                     End If
 
                 Catch ex As Exception
-
+                    MsgBox(ex.Message)
                 End Try
             End If
         End If
