@@ -20,7 +20,7 @@ Public Class TeraziSabitTanimlari
     Private Sub Listele()
         Using dt As DataTable = Sabitler.DblLocal.GetDataTable("SELECT AD,KILO FROM POS_SABIT_DARA ORDER BY AD")
             ' With no stored weights no buttons are built, not even the zero button.
-            If Not IsNothing(dt) And dt.Rows.Count > 0 Then
+            If Not IsNothing(dt) AndAlso dt.Rows.Count > 0 Then
 
                 ' The extra blank row with weight 0 becomes the red "0" button for choosing no
                 ' container, and it counts toward the grid size.
@@ -125,6 +125,15 @@ Public Class TeraziSabitTanimlari
         Close()
     End Sub
 
+    Private Sub PanelTemizle()
+        For i As Integer = Panel.Controls.Count - 1 To 0 Step -1
+            Dim ctl As Control = Panel.Controls(i)
+            Dim fnt As Font = ctl.Font
+            ctl.Dispose()
+            fnt.Dispose()
+        Next
+    End Sub
+
     ''' <summary>
     ''' Refocused on every activation so keystrokes always reach the filter box.
     ''' </summary>
@@ -175,14 +184,16 @@ Public Class TeraziSabitTanimlari
                 If Not ad = "" And kilo > 0 Then
                     ' Quotes in the name are doubled for the SQL text and the ID comes from the
                     ' table's sequence; duplicate names are not checked.
-                    Sabitler.DblLocal.SaveRow("INSERT INTO POS_SABIT_DARA(ID,AD,KILO)VALUES(" + Sabitler.DblLocal.GetSequnces("POS_SABIT_DARA").ToString + ",'" + ad.Replace("'", "''") + "'," + CStr(kilo) + ")", True)
+                    Sabitler.DblLocal.SaveRow("INSERT INTO POS_SABIT_DARA(ID,AD,KILO)VALUES(" + Sabitler.DblLocal.GetSequnces("POS_SABIT_DARA").ToString + ",'" + ad.Replace("'", "''") + "'," + kilo.ToString(System.Globalization.CultureInfo.InvariantCulture) + ")", True)
                     araKaydet.Text = ""
+                    PanelTemizle()
                     Panel.Controls.Clear()
                     Listele()
                 ElseIf Not ad = "" And drm(2).Trim.ToUpper = "DEL" Then
                     ' The grid is rebuilt only when the delete reports success.
                     If Sabitler.DblLocal.SaveRow("DELETE FROM POS_SABIT_DARA WHERE AD='" + ad.Replace("'", "''") + "'", True) Then
                         araKaydet.Text = ""
+                        PanelTemizle()
                         Panel.Controls.Clear()
                         Listele()
                     End If
@@ -314,7 +325,9 @@ Public Class MyButton : Inherits Button
                             Dim buttonOran As Double = (_resimVarsaIsim.Height * 1.5)
                             If Me.Size.Height > buttonOran AndAlso Not IsNothing(Me.Resim) Then
                                 Dim isTop As Boolean
+                                Dim eskiResim As Image = Me.Image
                                 Me.Image = GetThumbnailImage(Image.FromFile(Me.Resim), Me.Size, isTop)
+                                If eskiResim IsNot Nothing Then eskiResim.Dispose()
                                 If isTop Then Me.ImageAlign = ContentAlignment.TopCenter
                                 Me.Text = ""
                             Else
@@ -349,7 +362,9 @@ Public Class MyButton : Inherits Button
                 Dim buttonOran As Double = (_resimVarsaIsim.Height * 1.5)
                 If Me.Size.Height > buttonOran AndAlso Not IsNothing(Me.Resim) Then
                     Dim isTop As Boolean
+                    Dim eskiResim As Image = Me.Image
                     Me.Image = GetThumbnailImage(Image.FromFile(Me.Resim), Me.Size, isTop)
+                    If eskiResim IsNot Nothing Then eskiResim.Dispose()
                     If isTop Then Me.ImageAlign = ContentAlignment.TopCenter
                     Me.Text = ""
                 Else
@@ -371,17 +386,17 @@ Public Class MyButton : Inherits Button
 
     End Sub
     ''' <summary>
-    ''' Returns the image unscaled when it fits either width or height; otherwise shrinks it by the
+    ''' Returns the image unscaled when it fits both width and height; otherwise shrinks it by the
     ''' smaller ratio, keeping its aspect.
     ''' </summary>
     Private Function GetThumbnailImage(ByRef originalImage As Image, ButonSize As Size, ByRef isTop As Boolean) As Image
-        If originalImage.Width <= ButonSize.Width Then
+        If originalImage.Width <= ButonSize.Width AndAlso originalImage.Height <= ButonSize.Height Then
             If originalImage.Height >= ButonSize.Height - 40 Then
                 isTop = True
             End If
             Return originalImage
         End If
-        If originalImage.Height <= ButonSize.Height Then
+        If originalImage.Height <= ButonSize.Height AndAlso originalImage.Width <= ButonSize.Width Then
             If originalImage.Height >= ButonSize.Height - 40 Then
                 isTop = True
             End If
@@ -405,6 +420,8 @@ Public Class MyButton : Inherits Button
         gra.CompositingQuality = System.Drawing.Drawing2D.CompositingQuality.HighQuality
         gra.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.High
         gra.DrawImage(originalImage, New Rectangle(0, 0, thumbBit.Width, thumbBit.Height), 0, 0, originalImage.Width, originalImage.Height, GraphicsUnit.Pixel)
+        gra.Dispose()
+        originalImage.Dispose()
         originalImage = Nothing
         ' Set when under 40 pixels remain below the image for the name strip, so the image aligns
         ' to the top.
@@ -448,6 +465,7 @@ devam:
     End Sub
 
     Private Sub MyButton_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If Me.Image IsNot Nothing Then Me.Image.Dispose()
         Me.Image = Nothing
     End Sub
 End Class
