@@ -31,7 +31,7 @@ Partial Public Class TeraziSabitTanimlari
                     Me.Width = Sabitler.ScreenW - 80
                 End If
                 Panel.Visible = False
-                Panel.Controls.Clear() : Panel.ColumnStyles.Clear() : Panel.RowStyles.Clear()
+                TemizlePanel() : Panel.ColumnStyles.Clear() : Panel.RowStyles.Clear()
                 Panel.Dock = DockStyle.Fill : Panel.CellBorderStyle = TableLayoutPanelCellBorderStyle.None
 
                 ' The returned text is split on "-". The first part becomes the column count and
@@ -106,6 +106,16 @@ Partial Public Class TeraziSabitTanimlari
         End Using
     End Sub
 
+    Private Sub TemizlePanel()
+        For i = Panel.Controls.Count - 1 To 0 Step -1
+            Dim Ctl = Panel.Controls(i)
+            Dim F = Ctl.Font
+            Ctl.Dispose()
+            If F IsNot Panel.Font Then F.Dispose()
+        Next
+        Panel.Controls.Clear()
+    End Sub
+
     Private Sub BtnClick(sender As Object, e As EventArgs)
         ' An unreadable Tag counts as 0 and so resets. For example, taps of 0.5 and 1.2 give Dara
         ' 1.7 on OK.
@@ -166,19 +176,19 @@ Partial Public Class TeraziSabitTanimlari
                         ' separator.
                         Sabitler.DblLocal.SaveRow("INSERT INTO POS_SABIT_DARA(ID,AD,KILO)VALUES(" + Sabitler.DblLocal.GetSequncesNotSqlTransaction("POS_SABIT_DARA").ToString + ",'" + Ad.Replace("'", "''") + "'," + Kilo.ToString(System.Globalization.CultureInfo.InvariantCulture) + ")", True)
                         araKaydet.Text = String.Empty
-                        Panel.Controls.Clear()
+                        TemizlePanel()
                         Listele()
                     ElseIf (Not String.IsNullOrWhiteSpace(Ad)) AndAlso Deger(2).Trim.ToUpper = "DEL" Then
                         ' Deletes every row with that name; the grid is rebuilt only when SaveRow
                         ' reports success.
                         If Sabitler.DblLocal.SaveRow("DELETE FROM POS_SABIT_DARA WHERE AD='" + Ad.Replace("'", "''") + "'", True) Then
                             araKaydet.Text = String.Empty
-                            Panel.Controls.Clear()
+                            TemizlePanel()
                             Listele()
                         End If
                     End If
                 Catch ex As Exception
-
+                    MessageBox.Show(ex.Message)
                 End Try
 
             End If
