@@ -342,6 +342,7 @@ Public Class Toplamlar
         ' The list is cleared first so that reloading does not duplicate rows already held.
         _Tahsilatlar.Clear()
         SetTahsilatToData(posGecici)
+        _ozet = Nothing
     End Sub
     ''' <summary>
     ''' The summary is built on first read and cached. After the list changes, _ozet must be set to
