@@ -8,12 +8,12 @@ Public Class TurkKep
     Private ReadOnly _token As String
     Private ReadOnly _gonderici As GondericiInfo
     ''' <summary>
-    ''' Shared across all callers. Only the gonderici from the first GetInstance call is ever used,
+    ''' Shared across all callers. Only the gonderici from the first GetInstance call that logs in is used,
     ''' and later arguments are ignored.
     ''' </summary>
     Private Shared Lazy As Lazy(Of TurkKep) = Nothing
     Public Shared Function GetInstance(gonderici As GondericiInfo) As IEfatura
-        If IsNothing(Lazy) Then
+        If IsNothing(Lazy) OrElse (Lazy.IsValueCreated AndAlso String.IsNullOrEmpty(Lazy.Value._token)) Then
             Lazy = New Lazy(Of TurkKep)(Function() New TurkKep(gonderici))
         End If
         Return Lazy.Value
