@@ -26,12 +26,13 @@ Partial Public Class TurkKep
 
 
     ''' <summary>
-    ''' Stays Nothing until the first GetInstance call. Later calls return the same instance
-    ''' whatever gonderici they pass, so the session keeps the first caller's credentials.
+    ''' Stays Nothing until the first GetInstance call. Once a session token is held, later calls
+    ''' return the same instance whatever gonderici they pass, so the session keeps that caller's
+    ''' credentials. An instance without a token is replaced on the next call.
     ''' </summary>
     Private Shared Lazy As Lazy(Of TurkKep) = Nothing
     Public Shared Function GetInstance(gonderici As GondericiInfo) As IEfatura
-        If IsNothing(Lazy) Then
+        If IsNothing(Lazy) OrElse (Lazy.IsValueCreated AndAlso String.IsNullOrEmpty(Lazy.Value._token)) Then
             Lazy = New Lazy(Of TurkKep)(Function() New TurkKep(gonderici))
         End If
         Return Lazy.Value
