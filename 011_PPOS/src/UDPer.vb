@@ -59,11 +59,18 @@ Public Class UDPer
         ' listening continues.
         Dim message As String = Encoding.ASCII.GetString(bytes)
 
-        If message.ExNotEmpty Then
-            RaiseEvent NumaraGeldi(message)
-        End If
+        Try
+            If message.ExNotEmpty Then
+                RaiseEvent NumaraGeldi(message)
+            End If
+        Catch
+        End Try
 
-        StartListening()
+        Try
+            StartListening()
+        Catch ex As ObjectDisposedException
+            ' Stopp closed the socket while this datagram was handled, so the loop ends here.
+        End Try
     End Sub
 
 
@@ -83,9 +90,12 @@ Public Class UDPer
         Dim send_buffer = Encoding.ASCII.GetBytes(message)
 
         ' Send the message
-        client.Send(send_buffer, send_buffer.Length, send_end_point)
-        ' The client is closed right after sending, so each message uses its own socket.
-        client.Close()
+        Try
+            client.Send(send_buffer, send_buffer.Length, send_end_point)
+        Finally
+            ' The client is closed right after sending, so each message uses its own socket.
+            client.Close()
+        End Try
 
     End Sub
 
