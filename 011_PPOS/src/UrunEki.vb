@@ -50,7 +50,7 @@ Public Class UrunEki
         ' words are dropped, and a "<br>" with indent follows every 8th word. A 20-word name
         ' breaks after words 8 and 16. Ad must not be Nothing here.
         If Ad.Length > 50 Then
-            Ad = Ad.Replace(vbCrLf, " ").Replace(vbCrLf, " ")
+            Ad = Ad.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ")
 
             Dim sb As New System.Text.StringBuilder
             Dim lst = Split(Ad, " ")
