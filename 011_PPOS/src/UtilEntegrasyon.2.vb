@@ -122,7 +122,7 @@ Public Class SaveProduct
 				If Sabitler.DblLocal.Has("SELECT ID_X FROM Pos_Ent_Products WHERE ID=" & kayitId, False, 120, "LOCAL") Then
 					Return True
 				Else
-					Dim sql As String = "INSERT INTO Pos_Ent_Products(ID,ID_X,NAME,PRICE,DESCRIPTION,ENT_NAME,MAGAZA) VALUES(" & kayitId & ",'" & SqlMetin(Me.Id) & "','" & Sabitler.TemizleSql(Me.Ad) & "'," & Me.Price & ",'" & Sabitler.TemizleSql(Me.Aciklama) & "','" & SqlMetin(Me.Firma) & "','" & SqlMetin(Me.Magaza) & "')"
+					Dim sql As String = "INSERT INTO Pos_Ent_Products(ID,ID_X,NAME,PRICE,DESCRIPTION,ENT_NAME,MAGAZA) VALUES(" & kayitId & ",'" & SqlMetin(Me.Id) & "','" & Sabitler.TemizleSql(Me.Ad) & "'," & Me.Price.ToString(System.Globalization.CultureInfo.InvariantCulture) & ",'" & Sabitler.TemizleSql(Me.Aciklama) & "','" & SqlMetin(Me.Firma) & "','" & SqlMetin(Me.Magaza) & "')"
 					Return Sabitler.DblLocal.SaveRow(sql, True)
 				End If
 			End If
