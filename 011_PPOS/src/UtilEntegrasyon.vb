@@ -126,7 +126,7 @@ Public Class SaveProduct
                     ' product under the same key. It is skipped when that ID is already present
                     ' locally.
                     If Not Sabitler.DblLocal.Has($"SELECT ID_X FROM Pos_Ent_Products WHERE ID={kayitId}", False, 120, "LOCAL") Then
-                        Dim sql As String = $"INSERT INTO Pos_Ent_Products(ID,ID_X,NAME,PRICE,DESCRIPTION,ENT_NAME,MAGAZA) VALUES({kayitId},'{Id.Replace("'", "''")}','{Sabitler.TemizleSql(Ad)}',{Price},'{Sabitler.TemizleSql(Aciklama)}','{Firma.Replace("'", "''")}','{Magaza.Replace("'", "''")}')"
+                        Dim sql As String = $"INSERT INTO Pos_Ent_Products(ID,ID_X,NAME,PRICE,DESCRIPTION,ENT_NAME,MAGAZA) VALUES({kayitId},'{Id.Replace("'", "''")}','{Sabitler.TemizleSql(Ad)}',{Price.ToString(System.Globalization.CultureInfo.InvariantCulture)},'{Sabitler.TemizleSql(Aciklama)}','{Firma.Replace("'", "''")}','{Magaza.Replace("'", "''")}')"
                         Return Sabitler.DblLocal.SaveRow(sql, True)
                     End If
                 End If
