@@ -159,7 +159,7 @@ Module UtilityModule
             Case "yyyy/mm/dd"
                 Return DateTime.Now.Year & DateTime.Now.Month.ToString().PadLeft(2, "0"c) & DateTime.Now.Day.ToString().PadLeft(2, "0"c) & VSTR
             Case "hm"
-                Return DateTime.Now.Hour.ToString().PadLeft(2, "0"c) & DateTime.Now.Second.ToString().PadLeft(2, "0"c) & VSTR
+                Return DateTime.Now.Hour.ToString().PadLeft(2, "0"c) & DateTime.Now.Minute.ToString().PadLeft(2, "0"c) & VSTR
             Case Else
                 Return seri
         End Select
