@@ -101,7 +101,7 @@ Module UtilityModule
                 ' The next code keeps the width of the last one: prefix "AB" and last "AB0099"
                 ' give "AB0100". "AB999" gives "AB1000", because a longer number is never cut.
                 ' With no previous code, the series starts at ILK_NO.
-                Dim cari_No As String = carino.Replace(seri, "")
+                Dim cari_No As String = If(carino.StartsWith(seri, StringComparison.Ordinal), carino.Substring(seri.Length), carino)
                 If IsNumeric(cari_No) Then
                     Dim artan As String = Sabitler.Clng_(cari_No, 0) + 1
                     Return seri & If(cari_No.Length > artan.Length, artan.PadLeft(cari_No.Length, "0"c), artan)
@@ -139,7 +139,7 @@ Module UtilityModule
             Case "yyyy/mm/dd"
                 retval = DateTime.Now.Year & DateTime.Now.Month.ToString.PadLeft(2, "0"c) & DateTime.Now.Day.ToString.PadLeft(2, "0"c) & ayrac
             Case "hm"
-                retval = DateTime.Now.Hour.ToString.PadLeft(2, "0"c) + DateTime.Now.Second.ToString.PadLeft(2, "0"c) + ayrac
+                retval = DateTime.Now.Hour.ToString.PadLeft(2, "0"c) + DateTime.Now.Minute.ToString.PadLeft(2, "0"c) + ayrac
             Case Else
                 retval = seri
         End Select
