@@ -151,8 +151,8 @@ Public Class Uyumsoft
     End Function
 
     ''' <summary>
-    ''' Sends a despatch note. If no XML is produced, it returns an empty EbelgeDonus with no error
-    ''' set and shows no message.
+    ''' Sends a despatch note. If no XML is produced, it returns an EbelgeDonus with an error set
+    ''' and shows no message.
     ''' </summary>
     Public Function SendIrsaliye(fis As Long, ByVal firmaAlias As String) As EbelgeDonus Implements IEfatura.SendIrsaliye
         Dim donus = New EbelgeDonus
@@ -182,6 +182,8 @@ Public Class Uyumsoft
                     donus.Uid = response.Message.ToString
                     donus.ErrorCode = -1
                 End If
+            Else
+                donus.Hata("Xml oluşturulamadı")
             End If
         Catch ex As Exception
             Sabitler.HataYaz.Log(ex, "Uyumsoft/SendArsiv/")
@@ -262,9 +264,9 @@ Public Class Uyumsoft
         If (InternetConnection.GetInstance.IsConnededNet(False, 5)) Then
             ' Called with an empty second argument. A True Value marks the number as registered.
             Dim pk = _client.IsEInvoiceUser(vegiNumarasi, "")
-            If pk.Value Then
+            If pk.IsSucceded AndAlso pk.Value Then
                 sonuc.Sonuc = ResultEfaturaMukellefimi.Status.EVET 'mükelleftir
-            Else
+            ElseIf pk.IsSucceded Then
                 sonuc.Sonuc = ResultEfaturaMukellefimi.Status.HAYIR 'mükellef değil
             End If
         End If
@@ -364,6 +366,7 @@ Public Class Uyumsoft
         Catch ex As Exception
             ' Any failure re-checks the connection, so _hasConnection reflects the current state
             ' on the next poll.
+            Sabitler.HataYaz.Log(ex, "Uyumsoft/GetStatus/")
             TestConnection()
         End Try
 
