@@ -27,13 +27,13 @@ Public Class Uyumsoft
     ''' </summary>
     Public Shared Function GetInstance(gonderici As EFaturaUtil.GondericiInfo) As IEfatura
         If IsNothing(Lazy) Then _
-            Lazy = New Lazy(Of Uyumsoft)(Function() New Uyumsoft(gonderici))
+            Lazy = New Lazy(Of Uyumsoft)(Function() New Uyumsoft(gonderici), System.Threading.LazyThreadSafetyMode.PublicationOnly)
         Return Lazy.Value
     End Function
 
     ''' <summary>
-    ''' An exception here is only logged. The instance is still created and cached by Lazy, and any
-    ''' client not yet assigned stays Nothing.
+    ''' An exception here is logged and thrown again. Lazy does not cache the failure, so a later
+    ''' call tries to create the instance again.
     ''' </summary>
     Private Sub New(gonderici As EFaturaUtil.GondericiInfo)
         Try
@@ -64,6 +64,7 @@ Public Class Uyumsoft
             _userInfoAdisyon.Password = _gonderici.FaturaSifre
         Catch ex As Exception
             HataYaz.Log(ex, "Uyumsoft/New/")
+            Throw
         End Try
     End Sub
     ''' <summary>
@@ -280,6 +281,7 @@ Public Class Uyumsoft
         Catch ex As Exception
             ' Refreshes _hasConnection after a failure, so the next call returns early if the
             ' service is unreachable.
+            HataYaz.Log(ex, "Uyumsoft/GetStatus/")
             TestConnection()
         End Try
         Return returng
