@@ -153,6 +153,7 @@ Public Class VeraMain
             Dim saledetailscollection As SaleDetails
             Dim receipt As ResultDetails
             Dim hataKodu As Integer
+            Dim tekrar63 As Boolean = False
             ' A reference of zero, or one too large for the Int32 the device query takes, is never
             ' queried and a new one is drawn.
             If Pos_ekrani.Refnumber = 0 OrElse Pos_ekrani.Refnumber > 2147483647 Then
@@ -210,11 +211,15 @@ Public Class VeraMain
                         _f = Nothing
                         RefaransNumarasiVer()
                         Exit Select
-                    ' 63 is answered by logging the cashier in again and repeating the query.
+                    ' 63 is answered by logging the cashier in again and repeating the query once.
                     ' Codes not listed fall through to DEVAMET and keep the current reference.
                     Case 63
-                        KasiyerGirisi(False)
-                        GoTo 200
+                        If tekrar63 = False AndAlso KasiyerGirisi(False) = True Then
+                            tekrar63 = True
+                            GoTo 200
+                        End If
+                        If tekrar63 = True Then _ht.Goster(hataKodu, "", False)
+                        Return False
                 End Select
             End If
 DEVAMET:
@@ -684,7 +689,8 @@ SONUC:
                 Sabitler.Msg.Mesajiver(MesajTuru.Gul, cri.ToString & " işlem başarısız", "", False, 2000, "", "", "", MesajKonumu.Ustte)
             End If
         Catch ex As Exception
-            MsgBox(ex.Source)
+            GetLog(GetType(VeraMain).ToString).WriteError(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Function Raporlar(ByVal rt As String) As Boolean
