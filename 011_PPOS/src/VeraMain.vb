@@ -218,7 +218,7 @@ Public Class VeraMain
                     ElseIf responseError = 63 Then
                         ' Error 63 logs the cashier in again and repeats the query under the same
                         ' reference.
-                        KasiyerGirisi(False)
+                        If Not KasiyerGirisi(False) Then Return False
                     Else
                         ' Any other error leaves the loop and the sale is sent under the existing
                         ' reference.
@@ -227,6 +227,7 @@ Public Class VeraMain
 
                 Loop
             End If
+            If CDec(Pos_ekrani.Refnumber) = 0 Then Return False
 
             saleInfo.RefNumber = Sabitler.CInt_(Pos_ekrani.Refnumber, 0)
             Dim promosyonToplami As Decimal = 0
