@@ -17,6 +17,10 @@ Public Class VerifonMxMain
     ''' always sends SetMode. After that IsConnect skips SetMode while the requested mode matches.
     ''' </summary>
     Private _ercMode As String
+    ''' <summary>
+    ''' True while Hata runs a recovery command, so a failing recovery is only reported.
+    ''' </summary>
+    Private _kurtarmada As Boolean
 
     '------------------------------------------------------------------
     '---------------------------------------------------Error Explains
@@ -60,16 +64,16 @@ Public Class VerifonMxMain
             Dim errorTxt As String = EcrInterface.GetErrorExplain(Convert.ToInt32(intErrNum)).ToString
             If (intErrNum = -15) Then
                 _showMessage("İlk eşleştirme servis modundan yapılmalı<br>" & errorTxt, "D İ K K A T")
-            ElseIf (intErrNum = 9 Or intErrNum = 219) Then
+            ElseIf (intErrNum = 9 Or intErrNum = 219) AndAlso Not _kurtarmada Then
                 ' After the recovery step the cashier is only asked to try again. The failed
                 ' command is not resent here.
-                _kasiyerGirisi()
+                _kurtar(Function() _kasiyerGirisi())
                 _showMessage(errorTxt, "Yeniden deneyin")
-            ElseIf (intErrNum = 10) Then
-                _setMode()
+            ElseIf (intErrNum = 10) AndAlso Not _kurtarmada Then
+                _kurtar(Function() _setMode())
                 _showMessage(errorTxt, "Yeniden deneyin")
-            ElseIf (intErrNum = 201) Then
-                _echo()
+            ElseIf (intErrNum = 201) AndAlso Not _kurtarmada Then
+                _kurtar(Function() _echo())
                 _showMessage(errorTxt, "Yeniden deneyin")
             ElseIf (intErrNum = 207) Then
                 WaitingMessage.BekleyiciMessageClose()
@@ -79,8 +83,8 @@ Public Class VerifonMxMain
                     F_MALI_RAPORLARFORMU.ShowDialog()
                 End Using
                 WaitingMessage.BekleyiciMessageOpen()
-            ElseIf (intErrNum = 251) Then
-                _connect()
+            ElseIf (intErrNum = 251) AndAlso Not _kurtarmada Then
+                _kurtar(Function() _connect())
                 _showMessage(errorTxt, "Yeniden deneyin")
             ElseIf (intErrNum <> 0) Then
                 _showMessage(errorTxt, "D İ K K A T")
@@ -100,6 +104,15 @@ Public Class VerifonMxMain
                 _showMessage(ek, ek)
             End If
         End If
+    End Sub
+
+    Private Sub _kurtar(ByVal adim As Func(Of Boolean))
+        _kurtarmada = True
+        Try
+            adim()
+        Finally
+            _kurtarmada = False
+        End Try
     End Sub
 
     ''' <summary>
@@ -132,6 +145,7 @@ Public Class VerifonMxMain
     ''' failure. A failed payment has already voided the receipt by the time False comes back.
     ''' </summary>
     Public Function Fis(ByVal belgeBilgi As BelgeTipi) As Boolean
+        Dim fisAcik As Boolean = False
         Try
             Dim iadeModunaAl As Boolean = False
 
@@ -151,6 +165,7 @@ Public Class VerifonMxMain
             If (Not _fisiBaslat(belgeBilgi)) Then
                 Return False
             End If
+            fisAcik = True
 
             ' Read right after RcptBegin, before the next command replaces RspMem. These numbers
             ' are later written to POS_GECICI.
@@ -299,6 +314,7 @@ Public Class VerifonMxMain
                 End If
 
                 _ei.SendCmd2ECR(_tranPrms.ReqTag, _tranPrms.ReqMem, _tranPrms.RspMem)
+                fisAcik = Not IsSucces()
                 ' A failed receipt end is reported, but the drawer, save and finish steps below
                 ' still run.
                 If (Not IsSucces()) Then
@@ -324,8 +340,17 @@ Public Class VerifonMxMain
                 Return False
             End If
         Catch ex As Exception
-            ' Any exception ends the run with False. The Finally still re-enables the screen and
-            ' closes the waiting message.
+            ' Any exception is logged and ends the run with False. A receipt still open on the
+            ' register is voided. The Finally still re-enables the screen and closes the waiting
+            ' message.
+            Sabitler.HataYaz.Log(ex.ToString, ErrorEnum.FIS_BITIR.ToString)
+            If fisAcik Then
+                Try
+                    KasaFisiniIptalEt(ErrorEnum.FIS_BITIR, ex.Message)
+                Catch ex2 As Exception
+                    Sabitler.HataYaz.Log(ex2.ToString, ErrorEnum.FIS_BITIR.ToString)
+                End Try
+            End If
             Return False
         Finally
             Pos_ekrani.Enabled = True
@@ -361,7 +386,7 @@ Public Class VerifonMxMain
                 KasaFisiniIptalEt(ErrorEnum.BANKA_IADE)
                 Return False
             Else
-                _bankaIade(t, iadeModunaAl)
+                Return _bankaIade(t, iadeModunaAl)
             End If
         Else
             ' Set only on success. Fis uses it to switch the register to mode 03 at the end.
@@ -426,7 +451,7 @@ Public Class VerifonMxMain
                 KasaFisiniIptalEt(ErrorEnum.YEMEK_CEKI)
                 Return False
             Else
-                _yemekCeki(belgeBilgi, t)
+                Return _yemekCeki(belgeBilgi, t)
             End If
         End If
         Return True
@@ -457,7 +482,7 @@ Public Class VerifonMxMain
                 KasaFisiniIptalEt(ErrorEnum.GIDER_PUSULASI)
                 Return False
             Else
-                _giderPusulasi(belgeBilgi, t)
+                Return _giderPusulasi(belgeBilgi, t)
             End If
         End If
         Return True
@@ -491,7 +516,7 @@ Public Class VerifonMxMain
                 KasaFisiniIptalEt(ErrorEnum.NAKIT)
                 Return False
             Else
-                _nakit(belgeBilgi, t)
+                Return _nakit(belgeBilgi, t)
             End If
         End If
         Return True
@@ -525,7 +550,7 @@ Public Class VerifonMxMain
                 KasaFisiniIptalEt(ErrorEnum.NAKIT)
                 Return False
             Else
-                _hediyeCeki(belgeBilgi, t)
+                Return _hediyeCeki(belgeBilgi, t)
             End If
         End If
         Return True
@@ -1176,6 +1201,10 @@ Public Class VerifonMxMain
 
             If CInt_(_tranPrms.RspMem.TranStatus, 0).In(3, 4) Then
                 KasaFisiniIptalEt(ErrorEnum.FIS_STATUS)
+                _tranPrms.ReqTag = Tags.ReqStatus
+                _tranPrms.ReqMem = Nothing
+                _tranPrms.RspMem = Nothing
+                _ei.SendCmd2ECR(_tranPrms.ReqTag, _tranPrms.ReqMem, _tranPrms.RspMem)
             End If
 
             If (Not IsSucces()) Then
