@@ -179,6 +179,7 @@ Public Class VerifonMxMain
     ''' re-enables the POS screen and closes the waiting message on every path.
     ''' </summary>
     Public Function Fis(belgeBilgi As BelgeTipi) As Boolean
+        Dim fisAcik As Boolean = False
         Try
             Dim iadeyeAl As Boolean = False
             Dim indirimTamamlandumu As Boolean = False
@@ -192,6 +193,7 @@ Public Class VerifonMxMain
             End If
             ' A rejected begin command has already been reported by _fisiBaslat.
             If _fisiBaslat(belgeBilgi) = False Then Return False
+            fisAcik = True
             ' Read right after the begin command, because the next command overwrites RspMem; both
             ' numbers are saved to the local row at the end.
             Dim fisNumarasi As Integer = CInt_(_tranPrms.RspMem.ReceiptNum, 0)  'fiş numarası
@@ -223,7 +225,7 @@ Public Class VerifonMxMain
                     Return False
                 End If
 
-                If _altindirimleriEkle(altIndirimTutari) = False Then
+                If _altindirimleriEkle(altIndirimTutari + indirimToplami) = False Then
                     Return False
                 End If
             Else
@@ -352,9 +354,11 @@ Public Class VerifonMxMain
                 _ei.SendCmd2ECR(_tranPrms.ReqTag, _tranPrms.ReqMem, _tranPrms.RspMem)
                 If IsSucces() = False Then
                     Hata(ErrorEnum.FIS_BITIR)
+                    Return False
                 End If
+                fisAcik = False
 
-                ' The drawer opens once the closing command has been sent.
+                ' The drawer opens once the closing command has been accepted.
                 ParaCekmecesiniAc()
                 ' Marks the local row as written to the register and stores the reference number,
                 ' Z number, receipt number and the bank JSON cut to 199 characters, with single
@@ -373,7 +377,16 @@ Public Class VerifonMxMain
                 Return False
             End If
         Catch ex As Exception
-            ' The exception is discarded; the caller only sees False.
+            ' The exception is logged and shown, an open receipt is voided, and the caller sees False.
+            HataYaz.Log(ex.ToString, ErrorEnum.FIS_BITIR.ToString)
+            If fisAcik Then
+                Try
+                    KasaFisiniIptalEt(ErrorEnum.FIS_BITIR, "Iptal")
+                Catch ex2 As Exception
+                    HataYaz.Log(ex2.ToString, ErrorEnum.FIS_BITIR.ToString)
+                End Try
+            End If
+            _showMessage(ex.Message)
             Return False
         Finally
             Pos_ekrani.Enabled = True
@@ -1329,6 +1342,10 @@ Public Class VerifonMxMain
                 Dim pingInt = CInt_(_tranPrms.RspMem.TranStatus, 0)
                 If pingInt.In(3, 4) Then 'fiş bitirmeyip çıkmışlar açık fiş iptalini dene
                     KasaFisiniIptalEt(ErrorEnum.FIS_STATUS)
+                    _tranPrms.ReqTag = 11 'Yazarkasa Hazirmi
+                    _tranPrms.ReqMem = Nothing
+                    _tranPrms.RspMem = Nothing
+                    _ei.SendCmd2ECR(_tranPrms.ReqTag, _tranPrms.ReqMem, _tranPrms.RspMem) 'Rx Sync
                 End If
             End If
             If IsSucces() = False Then
@@ -1395,13 +1412,13 @@ Public Class VerifonMxMain
         ' follows.
         If _tranPrms.RspMem.groupDF6F.status <> Nothing AndAlso Not String.IsNullOrWhiteSpace(_tranPrms.RspMem.groupDF6F.status) Then
             StError = New BitArray(PCPOSOKC.Utils.HexStr2ByteArr(_tranPrms.RspMem.groupDF6F.status))
-            pairOK = CBool_(StError.Get(0), False)  'Bit set to 1 if there is no GMP3 pairing 
-            keyOK = CBool_(StError.Get(1), False)  'Bit set to 1 if there is no L1Key	
-            fpOK = CBool_(StError.Get(4), False)
+            pairOK = Not CBool_(StError.Get(0), False)  'Bit set to 1 if there is no GMP3 pairing 
+            keyOK = Not CBool_(StError.Get(1), False)  'Bit set to 1 if there is no L1Key	
+            fpOK = Not CBool_(StError.Get(4), False)
         End If
 
 
-        ' When either of bits 0 and 1 is clear, _connect runs and its result is returned.
+        ' When either of bits 0 and 1 is set, _connect runs and its result is returned.
         If pairOK = False OrElse keyOK = False Then
             Return _connect()
         End If
@@ -1461,11 +1478,10 @@ Public Class VerifonMxMain
         End If
     End Sub
     ''' <summary>
-    ''' Switches the register mode using the fixed cashier credentials; _ercMode is updated before
-    ''' the command is sent.
+    ''' Switches the register mode using the fixed cashier credentials; _ercMode is updated once
+    ''' the register accepts the command.
     ''' </summary>
     Private Function _setMode(Optional ercMode As String = "02") As Boolean
-        _ercMode = ercMode
         _tranPrms.ReqTag = 43
 
         _tranPrms.ReqMem = Nothing
@@ -1479,6 +1495,7 @@ Public Class VerifonMxMain
             Hata(ErrorEnum.MOD, "Kasa satış moduna alınamıyor")
             Return False
         End If
+        _ercMode = ercMode
         Return True
     End Function
     ''' <summary>
