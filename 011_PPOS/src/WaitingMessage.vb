@@ -24,7 +24,7 @@ Module WaitingMessage
         ' When no wait form is up, one is shown before the text is set.
         If Not SplashScreenManager.Default Is Nothing And Not String.IsNullOrWhiteSpace(yeniKucukMesaj) Then
             SplashScreenManager.Default.SetWaitFormDescription(yeniKucukMesaj)
-        Else
+        ElseIf SplashScreenManager.Default Is Nothing Then
             SplashScreenManager.ShowForm(GetType(bekleyici))
             If Not SplashScreenManager.Default Is Nothing And Not String.IsNullOrWhiteSpace(yeniKucukMesaj) Then
                 SplashScreenManager.Default.SetWaitFormDescription(yeniKucukMesaj)
