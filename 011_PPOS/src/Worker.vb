@@ -68,7 +68,7 @@ Public Class QueryParameter
             While enumerator.MoveNext()
                 Dim entry As DictionaryEntry = CType(enumerator.Current, DictionaryEntry)
                 _returnValue.Append(entry.Key.ToString())
-                _returnValue.Append(entry.Value.ToString())
+                _returnValue.Append(entry.Value)
             End While
         End If
 
