@@ -7,9 +7,9 @@ Imports System.Drawing.Printing
 Public Class YaziciSecimi
 #Region "Degiskenler"
     ''' <summary>
-    ''' Defaults to the first installed printer.
+    ''' Defaults to the first installed printer, or an empty string when none is installed.
     ''' </summary>
-    Public SecilenYazici As String = Drawing.Printing.PrinterSettings.InstalledPrinters.Item(0).ToString
+    Public SecilenYazici As String = If(Drawing.Printing.PrinterSettings.InstalledPrinters.Count > 0, Drawing.Printing.PrinterSettings.InstalledPrinters.Item(0).ToString, String.Empty)
 #End Region
 
 #Region "Eventler"
