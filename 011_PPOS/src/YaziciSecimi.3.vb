@@ -1,9 +1,9 @@
 Public Class YaziciSecimi
     ''' <summary>
-    ''' Until a button or the close label changes it, this holds the first installed printer. An
-    ''' empty string means the cashier cancelled.
+    ''' Until a button or the close label changes it, this holds the first installed printer, or an
+    ''' empty string when none is installed. An empty string means the cashier cancelled.
     ''' </summary>
-    Public SecilenYazici As String = Printing.PrinterSettings.InstalledPrinters(0).ToString()
+    Public SecilenYazici As String = If(Printing.PrinterSettings.InstalledPrinters.Count > 0, Printing.PrinterSettings.InstalledPrinters(0).ToString(), String.Empty)
 
     Private Sub YaziciSecimi_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If Pos_ekrani.Visible Then
