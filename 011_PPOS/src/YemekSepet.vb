@@ -12,7 +12,7 @@ Public Class YemekSepet
 
     Public Shared Function Instance(ByVal dukkanIndex As Integer) As YemekSepet
 
-        ' Only an empty list is reported here. An index past the end of a non-empty list still
+        ' Only an empty list or a missing entry is reported here. An index past the end of a non-empty list still
         ' throws.
         If Sabitler.YemekSepetiDukkans.Count > 0 Then
             Dim y As YsDukkan = Sabitler.YemekSepetiDukkans(dukkanIndex)
@@ -26,7 +26,8 @@ Public Class YemekSepet
 
                 Instance = y.Instance
             Else
-                Instance = New YemekSepet(dukkanIndex)
+                Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, "Yemek sepeti TANIM bilgileri bulunamadı ", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
+                Instance = Nothing
             End If
         Else
             Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, "Yemek sepeti TANIM bilgileri bulunamadı ", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
@@ -195,8 +196,8 @@ Public Class YemekSepet
     End Function
 
     Public Function TeslimEdildi(ByVal orderId As Integer) As Boolean
-        ' Unlike the other status calls, a service exception here is caught and returns False
-        ' without showing the error message.
+        ' Unlike the other status calls, a service exception here is caught, its message is shown
+        ' and False is returned.
         Try
 
             Dim cevap As String = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Delivered, "")
@@ -213,6 +214,7 @@ Public Class YemekSepet
             Return True
 
         Catch ex As Exception
+            Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, "Yemek sepeti TESLIM EDILDI cevabı yollanamadı " & ex.Message, "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
             Return False
         End Try
     End Function
