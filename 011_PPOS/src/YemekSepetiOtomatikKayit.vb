@@ -22,6 +22,9 @@ Public Class YemekSepetiOtomatikKayit
     ''' the ticket's lines, notes and header.
     ''' </summary>
     Public Function Kaydet() As Boolean
+        If IsNothing(_cari.Carii) Then
+            Return False
+        End If
         Dim fields As New Hashtable From {
                 {"ID", 0},
                 {"LOKASYON", Lokasyon},
@@ -190,10 +193,15 @@ Public Class YemekSepetiOtomatikKayit
                     PrintFastReport.AdisyonYaz(_id, 0, False, True, False, Kullanici, 0)
                 End Using
                 ' The platform is told only after the ticket and slips exist. An exception in
-                ' these calls still makes Kaydet delete the ticket.
+                ' MesajiKapat still makes Kaydet delete the ticket; once it succeeds, later
+                ' failures keep the ticket.
                 YemekSepet.Instance(_siparis.DunkanIndex).MesajiKapat(_siparis.MessageId)
-                YemekSepet.Instance(_siparis.DunkanIndex).KabulEdildi(_siparis.OrderId)
-                SesVer("ys.wav")
+                Try
+                    YemekSepet.Instance(_siparis.DunkanIndex).KabulEdildi(_siparis.OrderId)
+                    SesVer("ys.wav")
+                Catch ex As Exception
+                    'Başarız
+                End Try
                 Return True
             End Using
         Catch ex As Exception
