@@ -338,9 +338,9 @@ Public Class YenidenHesapla
                 _toplamlar.IndirimYapilaBilirTutar = satir.Tutar
             End If
         Next
-        ' Example: Tutar 200 with a combined rate of 10 gives a customer discount of 20. The rate
-        ' applies to the full Tutar.
-        _cariIndirimTutari = Yuvarla(_toplamlar.Tutar / 100 * Util.IndirimYuzdesi(_carii.Iskonto & "+" & _geciciIskonto))
+        ' Example: a discountable amount of 200 with a combined rate of 10 gives a customer discount
+        ' of 20. The rate applies only to the discountable amount.
+        _cariIndirimTutari = Yuvarla(_toplamlar.IndirimYapilaBilirTutar / 100 * Util.IndirimYuzdesi(_carii.Iskonto & "+" & _geciciIskonto))
         _toplamlar.SetTahsilatToDataRefres(_id)
     End Sub
 
@@ -385,12 +385,10 @@ Public Class YenidenHesapla
             fisIskontoOran = 0
         End If
 
-        ' A zero rate leaves each line's earlier FisIskontoOran untouched.
-        If fisIskontoOran <> 0 Then
-            For Each syr As SatirClas In _urunler
-                syr.FisIskontoOran = fisIskontoOran
-            Next
-        End If
+        ' A zero rate also resets each line's earlier FisIskontoOran.
+        For Each syr As SatirClas In _urunler
+            syr.FisIskontoOran = fisIskontoOran
+        Next
 
         ' The receipt row goes first, then the payment rows, all in one save call.
         Dim update As New ArrayList From {param}
