@@ -24,6 +24,7 @@ Public Class indirimsebebiFRM
         SetLocationTop(Me, 1)
         Me.Height = ScreenH - 1
         Dil.Change(Me)
+        Me.KeyPreview = True
 
         PosIndirimSebepleriniListele()
         nx(nottext)
