@@ -25,6 +25,7 @@ Partial Public Class indirimsebebiFRM
     End Sub
     Private Sub Me_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         SetLocationTop(Me, 1)
+        Me.KeyPreview = True
         Me.Height = ScreenH - 1
         Dil.Change(Me)
         PosIndirimSebepleriniListele()
