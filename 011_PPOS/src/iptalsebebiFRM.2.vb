@@ -23,6 +23,7 @@ Public Class iptalsebebiFRM
 
     Private Sub belgeNotu_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Sabitler.SetLocationTop(Me, 1)
+        Me.KeyPreview = True
         'ekran yüksekliğine göre ayarla
         Me.Height = Sabitler.ScreenH - 1
         'dil ayarla
@@ -58,7 +59,7 @@ Public Class iptalsebebiFRM
             End If
 
         Next
-        If nottext.Text.Trim = "" Then
+        If nottext.Text.Trim = "" AndAlso Not ZAYI.Checked Then
             SEC.Enabled = False
         Else
             SEC.Enabled = True
