@@ -28,7 +28,7 @@ Public Class masaBtn
     Private _masaRengi As Color = Sabitler.MasaBos
     ''' <summary>
     ''' A table whose receipt is printed keeps the receipt color, and this setter never updates
-    ''' _masaRengi, so mouse up still restores the last rendered color.
+    ''' _masaRengi, so mouse up restores the receipt color or else the last rendered color.
     ''' </summary>
     Public WriteOnly Property Renk As Color
         Set(ByVal value As Color)
@@ -202,7 +202,7 @@ Public Class masaBtn
         If Sabitler.Yetki.MasadaKisiGozuksun Then
             If AktifKisiSayisi > 1 Then
                 append.Append(Sabitler.SabitText.KisiSayisi).Add("<b>").Add(AktifKisiSayisi).Add("</b><br>")
-            ElseIf Tutar.ToString.ExEmpty Then
+            ElseIf Tutar = 0 Then
                 append.Append(Sabitler.SabitText.Sandalye).Add("<b>").Add(KisiSayisi).Add("</b><br>")
             End If
         End If
@@ -287,13 +287,15 @@ Public Class masaBtn
     Private Sub Me_MouseDown(sender As Object, e As MouseEventArgs) Handles LABEL.MouseDown
         Me.BackColor = Sabitler.MasaRenkMouseDown
 
-        If e.Button = 2 Then
+        If e.Button = Windows.Forms.MouseButtons.Right Then
             Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.BOSGECILEMEZ, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
         End If
     End Sub
 
     Private Sub Me_MouseUp(sender As Object, e As MouseEventArgs) Handles LABEL.MouseUp
-        If Not IsNothing(_masaRengi) Then
+        If _adisyonYazildi Then
+            Me.BackColor = Sabitler.MasaRenkAdisyonYazildi
+        ElseIf Not IsNothing(_masaRengi) Then
             Me.BackColor = _masaRengi
         End If
     End Sub
