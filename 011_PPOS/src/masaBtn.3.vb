@@ -30,6 +30,8 @@ Partial Public Class masaBtn
 
     Private _masaRengi As Color = MasaBos
 
+    Private _basmadanOncekiRenk As Color = MasaBos
+
     Public Sub New()
         ' This call is required by the designer.
         InitializeComponent()
@@ -153,7 +155,7 @@ Partial Public Class masaBtn
         If Yetki.MasadaKisiGozuksun Then
             If AktifKisiSayisi > 1 Then
                 c.Append(Sabitler.SabitText.KisiSayisi & "<b>" & AktifKisiSayisi & "</b><br>")
-            ElseIf Tutar.ToString().Trim() = String.Empty Then
+            ElseIf Tutar = 0 Then
                 c.Append(Sabitler.SabitText.Sandalye & "<b>" & KisiSayisi & "</b><br>")
             End If
         End If
@@ -257,6 +259,7 @@ Partial Public Class masaBtn
     End Sub
 
     Private Sub Me_MouseDown(sender As Object, e As MouseEventArgs) Handles LABEL.MouseDown
+        _basmadanOncekiRenk = Me.BackColor
         Me.BackColor = Sabitler.MasaRenkMouseDown
 
         If e.Button = CType(2, MouseButtons) Then
@@ -268,7 +271,11 @@ Partial Public Class masaBtn
         If Not IsNothing(_masaRengi) Then
             ' _masaRengi is the colour last computed by EkranCiktisi, and MasaBos before the first
             ' call.
-            Me.BackColor = _masaRengi
+            If _basmadanOncekiRenk = Sabitler.MasaRenkAdisyonYazildi OrElse _basmadanOncekiRenk = Sabitler.MasaRenkRezervasyon Then
+                Me.BackColor = _basmadanOncekiRenk
+            Else
+                Me.BackColor = _masaRengi
+            End If
         End If
     End Sub
 
