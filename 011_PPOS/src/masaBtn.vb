@@ -56,6 +56,10 @@ Public Class masaBtn
     ''' Last colour worked out by EkranCiktisi. Me_MouseUp puts it back after the pressed highlight.
     ''' </summary>
     Private _masaRengi As Color = Sabitler.MasaBos
+    ''' <summary>
+    ''' Background the tile had when Me_MouseDown ran.
+    ''' </summary>
+    Private _basmaOncesiRenk As Color = Sabitler.MasaBos
 
     ''' <summary>
     ''' After the designer sets up the control, every property is reset to its empty default.
@@ -210,7 +214,7 @@ Public Class masaBtn
             If AktifKisiSayisi > 1 Then
                 sb.Append(Sabitler.SabitText.KisiSayisi).Add("<b>").Add(AktifKisiSayisi).Add("</b>" & "<br>")
             Else
-                If Tutar.ToString.ExEmpty Then sb.Append(Sabitler.SabitText.Sandalye).Add("<b>").Add(KisiSayisi).Add("</b>" & "<br>")
+                If Tutar = 0 Then sb.Append(Sabitler.SabitText.Sandalye).Add("<b>").Add(KisiSayisi).Add("</b>" & "<br>")
             End If
         End If
 
@@ -328,6 +332,7 @@ Public Class masaBtn
 
     Private Sub Me_MouseDown(sender As Object, e As MouseEventArgs) Handles LABEL.MouseDown 'mouse down click olayinda secili gosterge ekliyoruz
         ' Shows the pressed colour until Me_MouseUp.
+        _basmaOncesiRenk = Me.BackColor
         Me.BackColor = Sabitler.MasaRenkMouseDown
         If e.Button = CType(2, MouseButtons) Then
             Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.BOSGECILEMEZ, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
@@ -336,8 +341,12 @@ Public Class masaBtn
 
     Private Sub Me_MouseUp(sender As Object, e As MouseEventArgs) Handles LABEL.MouseUp 'Mouse up olayinda secili gosterilen gostergeyi gerikaldiriyoruz
         ' Restores the colour from the last EkranCiktisi call, not the colour the tile had before
-        ' the press.
-        If Not IsNothing(_masaRengi) Then Me.BackColor = _masaRengi
+        ' the press, unless that colour was the bill-printed or reservation colour.
+        If _basmaOncesiRenk = Sabitler.MasaRenkAdisyonYazildi OrElse _basmaOncesiRenk = Sabitler.MasaRenkRezervasyon Then
+            Me.BackColor = _basmaOncesiRenk
+        ElseIf Not IsNothing(_masaRengi) Then
+            Me.BackColor = _masaRengi
+        End If
 
     End Sub
 
