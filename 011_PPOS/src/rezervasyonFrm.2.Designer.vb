@@ -268,7 +268,7 @@ Partial Class rezervasyonFrm
         Me.NOTU.Name = "NOTU"
         Me.NOTU.Size = New System.Drawing.Size(171, 66)
         Me.NOTU.TabIndex = 5
-        Me.NOTU.Text = "DAKIKA"
+        Me.NOTU.Text = "NOTU"
         Me.NOTU.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'TARIH_TXT
