@@ -305,11 +305,12 @@ TEKRAR:
     End Sub
 
     ''' <summary>
-    ''' Wired to TextChanged. The date shows red whenever it is not today; CDate parses the text
+    ''' Wired to TextChanged. The date shows red whenever it is not today; the text is parsed
     ''' with the current culture.
     ''' </summary>
     Private Sub TARIH_TXT_EditValueChanged(sender As Object, e As EventArgs) Handles TARIH_TXT.TextChanged
-        If String.IsNullOrWhiteSpace(TARIH_TXT.Text) OrElse CDate(TARIH_TXT.Text) <> Date.Now.Date Then
+        Dim girilen As Date
+        If String.IsNullOrWhiteSpace(TARIH_TXT.Text) OrElse Not Date.TryParse(TARIH_TXT.Text, girilen) OrElse girilen <> Date.Now.Date Then
             TARIH_TXT.ForeColor = Color.Red
         Else
             TARIH_TXT.ForeColor = Color.Black
@@ -352,7 +353,9 @@ TEKRAR:
             If Sabitler.HasEszamanlama Then
                 Sabitler.SorSoru("LISTEYIYENILE", "Dikkat", "", False, False, False, Sabitler.Dil.Cevir("tamam", False), "HAYIR", 0)
             End If
-            CariyiSec(f)
+            If Sabitler.Clng_(f.Id, 0) <> 0 Then
+                CariyiSec(f)
+            End If
         End Using
     End Sub
 
