@@ -51,7 +51,8 @@ Public Class rezervasyonFrm
 
     Private Sub TARIH_TXT_EditValueChanged(sender As Object, e As EventArgs) Handles TARIH_TXT.TextChanged
         ' An empty or past date is reset to today and shown in red.
-        If TARIH_TXT.Text.Trim = "" OrElse CDate(TARIH_TXT.Text) < Date.Now.Date Then
+        Dim secilenTarih As Date
+        If TARIH_TXT.Text.Trim = "" OrElse (Date.TryParse(TARIH_TXT.Text, secilenTarih) AndAlso secilenTarih < Date.Now.Date) Then
             TARIH_TXT.EditValue = Date.Now.Date
             TARIH_TXT.ForeColor = Color.Red
         Else
