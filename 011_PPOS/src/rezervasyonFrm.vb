@@ -72,7 +72,7 @@ Partial Public Class rezervasyonFrm
 
     ''' <summary>
     ''' Load builds the tree, fills the customer lookup, defaults the times and, when editing, loads
-    ''' the saved reservation. Any exception here is swallowed by the empty Catch.
+    ''' the saved reservation. Any exception here is shown to the user and, when editing, disables saving.
     ''' </summary>
     Private Sub rezervasyon_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -123,7 +123,8 @@ Partial Public Class rezervasyonFrm
 
 
         Catch ex As Exception
-
+            If Me.rezervasyNo <> 0 Then KAYIT.Enabled = False
+            Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
         End Try
 
     End Sub
@@ -315,7 +316,12 @@ LOOPBALON:
                 hsFind.Add("SAAT", SAAT_TXT.Value)
                 hsFind.Add("DAKIKA", DAKIKA_TXT.Value)
 
-                Dim dolu As Long = DB.GetLong("POS_REZERVASYON_DOLUMU", hsFind)
+                Dim doluSonuc = DB.GetDataTable("POS_REZERVASYON_DOLUMU", hsFind)
+                If doluSonuc.IsError Then
+                    Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILA_MADI, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
+                    Exit Sub
+                End If
+                Dim dolu As Long = If(doluSonuc.NotNothing, Sabitler.Clng_(doluSonuc.Value.Rows(0)(0), 0L), 0L)
 
                 If dolu > 0 Then
                     SECILANLER.Items.RemoveAt(i)
@@ -326,8 +332,14 @@ LOOPBALON:
 
             ' The new number is the table-wide maximum plus one, or 1 when the table is empty. All
             ' rows saved below share it.
-            rezervasyNo = Sabitler.CInt_(DB.GetString("SELECT ISNULL(MAX(REZERVASYONNO), 0) AS RN " &
-                                                     " FROM " & " POS_REZERVASYON ").ToString(), 0)
+            Dim hataVar As Boolean
+            Dim sonNo As Integer = Sabitler.CInt_(DB.GetText("SELECT ISNULL(MAX(REZERVASYONNO), 0) AS RN " &
+                                                     " FROM " & " POS_REZERVASYON ", hataVar), 0)
+            If hataVar Then
+                Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILA_MADI, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
+                Exit Sub
+            End If
+            rezervasyNo = sonNo
 
             rezervasyNo += 1
 
@@ -439,6 +451,11 @@ LOOPBALON:
 
         End Using
 
+        If Err.Number <> 0 Then
+            Dim hata As Exception = Err.GetException()
+            On Error GoTo 0
+            Throw hata
+        End If
         Err.Clear()
 
     End Sub
