@@ -562,8 +562,8 @@ Partial Public Class TahsilatFrm
                 EMAIL.Visible = True
                 txtEmailTxt.Visible = True
 
-                txtPASAPORT_NO_TXT.Focus()
                 YolcuBeraberAlanGoster(True)
+                txtPASAPORT_NO_TXT.Focus()
         End Select
     End Sub
 
