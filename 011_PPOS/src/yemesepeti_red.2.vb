@@ -34,6 +34,7 @@ Public Class yemesepeti_red
         KlavyeYerlestir.ProgramKapat("osk")
     End Sub
     Private Sub BelgeNotu_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Me.KeyPreview = True
         Sabitler.Dil.Change(Me, Nothing, Nothing)
         YemekSepetiNotlariniListele()
         KlavyeYerlestir.klavye_yerlestir(nottext)
