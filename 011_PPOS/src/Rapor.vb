@@ -680,7 +680,7 @@ Partial Public Class Rapor
         End Sub
         ''' <summary>
         ''' RaporTuru 0 selects the staff sales summary and any other value the detailed report; the
-        ''' same design, preview or print choice as Z_aralikliYaz follows. Errors are swallowed.
+        ''' same design, preview or print choice as Z_aralikliYaz follows. Errors are shown to the user.
         ''' </summary>
         Private Sub PersonelSatisYaz(raporUzun As Integer, isDesing As Boolean, baslangicTarihi As Date, bitisTarihi As Date)
             Try
@@ -715,6 +715,7 @@ Partial Public Class Rapor
 
 
             Catch ex As Exception
+                Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
             End Try
 
 
@@ -779,8 +780,8 @@ Partial Public Class Rapor
 
 
         ''' <summary>
-        ''' Unlike the other date-range reports, it filters by location instead of PC. Errors are
-        ''' swallowed.
+        ''' Unlike the other date-range reports, it filters by location instead of PC. Errors are shown
+        ''' to the user.
         ''' </summary>
         Private Sub PaketciDurumYaz(isDesing As Boolean, baslangicTarihi As Date, bitisTarihi As Date)
             Try
@@ -806,6 +807,7 @@ Partial Public Class Rapor
 
 
             Catch ex As Exception
+                Msg.ShowMessage(Mesajci.MesajTuru.HATA, ex.Message)
             End Try
 
 
