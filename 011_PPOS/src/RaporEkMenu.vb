@@ -61,14 +61,14 @@ Partial Public Class RaporEkMenu
         PAKETCI_DURUM_RAPORU.Text = Sabitler.Dil.Cevir(PAKETCI_DURUM_RAPORU.Name, False)
         X_URUNLU.Text = Sabitler.Dil.Cevir(X_URUNLU.Name, False)
 
-        ' The coupon tile starts disabled and without the design menu. It regains DIZAYN_XX only
-        ' when Kupon permission, usable coupons and Rapor permission all hold. Its final enabled
-        ' state is set afterwards by YetkiKotrol.
+        ' The coupon tile starts disabled and without the design menu. Kupon permission with usable
+        ' coupons enables it; it regains DIZAYN_XX only when Rapor permission holds too. Its final
+        ' enabled state is set afterwards by YetkiKotrol.
         MenuDisable(KUPON_YAZ)
         KUPON_YAZ.ContextMenuStrip = Nothing
         If Sabitler.Yetki.Kupon Then
             If Sabitler.KuponKullanilaBilirmi.Kullanilir Then
-                MenuDisable(KUPON_YAZ)
+                MenuEnable(KUPON_YAZ)
                 If Sabitler.Yetki.Rapor Then KUPON_YAZ.ContextMenuStrip = DIZAYN_XX
             End If
         End If
