@@ -421,7 +421,7 @@ Partial Class RaporEkMenu
         Me.xPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
         Me.xPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
         Me.xPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
-        Me.xPanel.Controls.Add(Me.PAKETCI_DURUM_RAPORU, 0, 0)
+        Me.xPanel.Controls.Add(Me.PAKETCI_DURUM_RAPORU, 1, 0)
         Me.xPanel.Controls.Add(Me.PERSONEL_SATIS, 0, 0)
         Me.xPanel.Controls.Add(Me.X_URUNLU, 2, 0)
         Me.xPanel.Dock = System.Windows.Forms.DockStyle.Fill
