@@ -513,9 +513,10 @@ LOOPBALON:
 
     Private Sub YeniCariEklee_Click(sender As Object, e As EventArgs) Handles YeniCariEklee.Click
         ' The customer form runs modally and is disposed by Using only after CariyiSec has read
-        ' its Id and text boxes.
+        ' its Id and text boxes. Closed without saving, it leaves Id 0 and the fields stay as they were.
         Using carilistele As New Carifrm
             carilistele.ShowDialog()
+            If carilistele.Id = 0 Then Exit Sub
             If Not Sabitler.HasEszamanlama Then
                 CariyiSec(carilistele)
             Else
