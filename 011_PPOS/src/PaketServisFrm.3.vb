@@ -29,6 +29,12 @@ Partial Public Class PaketServisFrm
 
             BaslikTextSet("")
             If YenimiAcildi Then
+                ' Lacking either right disables both Ekran buttons. This comes first, so a failing
+                ' later step cannot skip it.
+                If Not Sabitler.Yetki.PaketServisSatis Or Not Sabitler.Yetki.Satis Then
+                    FK_SATIS.Enabled = False
+                    KT_SATIS.Enabled = False
+                End If
                 TahsilatButonlariniYerlestir()
             End If
 
@@ -69,11 +75,6 @@ Partial Public Class PaketServisFrm
                 ElseIf Not Sabitler.Yetki.LokasyonSecimi Then
                     YENI_LOKASYONA_GONDER.Enabled = False
                     YENI_LOKASYONA_GONDER.Visible = False
-                End If
-                ' Lacking either right disables both Ekran buttons.
-                If Not Sabitler.Yetki.PaketServisSatis Or Not Sabitler.Yetki.Satis Then
-                    FK_SATIS.Enabled = False
-                    KT_SATIS.Enabled = False
                 End If
                 YenimiAcildi = False
             End If
@@ -345,8 +346,13 @@ Partial Public Class PaketServisFrm
 
         ' Row handles 0 to RowCount - 1 cover only the rows the view shows. Orders hidden by the
         ' auto-filter row are never paid, even when SECIM is set.
+        ' The rows are taken before the loop, so a reload while an order is open on the sale
+        ' screen does not skip the remaining selected orders.
+        Dim satirlar As New List(Of DataRow)
         For r As Integer = 0 To PAKET_SERVIS_GW.RowCount - 1
-            Dim row = PAKET_SERVIS_GW.GetDataRow(r)
+            satirlar.Add(PAKET_SERVIS_GW.GetDataRow(r))
+        Next
+        For Each row In satirlar
             If IsNothing(row) Then Continue For
             If Not IsNumeric(row.Item("TUTAR")) Then Continue For
             If Not CBool_(row.Item("SECIM")) Then Continue For
@@ -959,23 +965,23 @@ Partial Public Class PaketServisFrm
 
     Private Sub GW_CustomDrawCell(sender As System.Object, e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs) Handles PAKET_SERVIS_GW.CustomDrawCell
         If e.Column.FieldName = "GUN_NO" Or e.Column.FieldName = "PAKET_GUN_NO" Then
-            e.Appearance.Font = New Font("Segoe UI Semibold", 12, FontStyle.Bold Or FontStyle.Italic)
+            e.Appearance.Font = GunNoFont
             e.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Center
             Exit Sub
 
         End If
 
         If e.Column.FieldName = "SAAT" Then
-            e.Appearance.Font = New Font("Segoe UI Semibold", 10, FontStyle.Bold)
+            e.Appearance.Font = SaatFont
             Exit Sub
         End If
         If e.Column.FieldName = "CIKIS_SAATI" Then
-            e.Appearance.Font = New Font("Segoe UI Semibold", 10, FontStyle.Bold)
+            e.Appearance.Font = SaatFont
             Exit Sub
         End If
 
         If e.Column.FieldName = "TUTAR" Then
-            e.Appearance.Font = New Font("Segoe UI Semibold", 9, FontStyle.Bold)
+            e.Appearance.Font = TutarFont
             Exit Sub
         End If
     End Sub
@@ -1006,7 +1012,7 @@ Partial Public Class PaketServisFrm
 
             If e.Column.FieldName = "POS_PAKET_DURUMU" Then
                 e.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Center
-                e.Appearance.Font = New Font("Segoe UI Semibold", 12, FontStyle.Bold)
+                e.Appearance.Font = DurumFont
                 ' The status text is compared exactly as the procedure returns it. Any other text
                 ' gets crimson.
                 If PAKET_SERVIS_GW.GetRowCellValue(e.RowHandle, "POS_PAKET_DURUMU").ToString = "Yolda" Then
@@ -1023,7 +1029,7 @@ Partial Public Class PaketServisFrm
             ElseIf e.Column.FieldName = "NERDEN" Then
                 Dim entType = Sabitler.Conv.CInt_(PAKET_SERVIS_GW.GetRowCellValue(e.RowHandle, "ENT_TYPE"), 0)
                 e.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Center
-                e.Appearance.Font = New Font("Segoe UI Semibold", 12, FontStyle.Bold)
+                e.Appearance.Font = DurumFont
                 ' Any ENT_TYPE not listed here, including 0, is shown dark green.
                 If entType.[In](New Integer() {1, 6}) Then
                     e.Appearance.BackColor = Color.DarkOrange
@@ -1078,8 +1084,9 @@ Partial Public Class PaketServisFrm
             End If
         End If
 
-        ' Kept for the timer, which reloads the same courier's list on each tick.
-        _tempPaketci = tempPaketci
+        ' The last courier passed in is kept; calls without one, such as refresh or the timer, list
+        ' the same courier again.
+        If tempPaketci > 0 Then _tempPaketci = tempPaketci
         Dim pdt As DataTable
 
         If Sabitler.PersonelTur = 6 Then
@@ -1228,11 +1235,13 @@ Partial Public Class PaketServisFrm
             Else
                 If _tempPaketci > 0 AndAlso _procedureEk = "_PAKETCININ" Then
                     PAKET_MASA_PARAM.Add("PAKETCI", _tempPaketci)
-                    ' In a single courier's view the grid is reloaded on every tick instead of
-                    ' comparing counts. sayi stays 0 here, so Listele runs only when
-                    ' MerkeziPaketYolda returns True.
-                    PAKET_SERVIS_GRD.DataSource = Sabitler.DblLocal.GetDataTable("POS_PAKETLER_KOTROL" & _procedureEk, PAKET_MASA_PARAM).Value
-
+                End If
+                If _procedureEk <> String.Empty Then
+                    ' A filtered list is counted with its own procedure, so the count matches the
+                    ' rows Listele would bind.
+                    Using dt = Sabitler.DblLocal.GetDataTable("POS_PAKETLER_KOTROL" & _procedureEk, PAKET_MASA_PARAM)
+                        If Not IsNothing(dt.Value) Then sayi = dt.Value.Rows.Count
+                    End Using
                 Else
                     ' The count procedure receives only LOKASYON.
                     If PAKET_MASA_PARAM.Contains("VC") Then
@@ -1243,10 +1252,11 @@ Partial Public Class PaketServisFrm
                 End If
             End If
 
-            ' The list is reloaded when central orders changed or the count differs from the shown
-            ' rows. A count of 0 never triggers a reload, so rows already shown stay until another
-            ' refresh.
-            If MerkeziPaketYolda() OrElse (sayi > 0 AndAlso sayi <> PAKET_SERVIS_GW.RowCount) Then
+            ' The list is reloaded when central orders changed or the count differs from the rows of
+            ' the bound table, which the auto-filter does not change. A count of 0 clears rows still
+            ' shown.
+            Dim gosterilen = TryCast(PAKET_SERVIS_GRD.DataSource, DataTable)
+            If MerkeziPaketYolda() OrElse gosterilen Is Nothing OrElse sayi <> gosterilen.Rows.Count Then
                 Listele()
             End If
         Else
@@ -1328,6 +1338,7 @@ Partial Public Class PaketServisFrm
                                "",
                                Mesajci.MesajKonumu.USTTE,
                                "", Nothing, Nothing)
+            Exit Sub
         End If
 
         _procedureEk = "_PAKETCININ"
