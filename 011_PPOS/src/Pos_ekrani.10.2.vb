@@ -379,6 +379,8 @@ Partial Public Class Pos_ekrani
                                 End If
                                 If Not FisLimitiAsmaOnayi AndAlso fisLimitiAsildi Then
                                     Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "FIS_LIMITI_ASILDI", "", True, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
+                                    ' A refusal ends the merge; older matching lines are not offered.
+                                    Exit For
                                 Else
                                     eskistr.Artir(parametre.Miktar, parametre.Kap)
                                     ' A merge that brings the quantity to zero deletes the line.
@@ -519,9 +521,13 @@ Partial Public Class Pos_ekrani
                 Else
                     stokSorguModel.FiyatId = GeciciFiyatId
                     parametre.StokInfo = DataDapper.GetValue(Of StokArama)(stokSorguModel.ToString(), True, 5, "LOCAL")
-                    If IsNothing(parametre.StokInfo) AndAlso (GeciciFiyatId <> KullaniciFiyatId And GeciciFiyatId <> VarsayilanFiyatId) Then
-                        stokSorguModel.FiyatId = KullaniciFiyatId
-                        parametre.StokInfo = DataDapper.GetValue(Of StokArama)(stokSorguModel.ToString(), True, 5, "LOCAL")
+                    If IsNothing(parametre.StokInfo) AndAlso GeciciFiyatId <> VarsayilanFiyatId Then
+                        ' A temporary list equal to the user's list skips the user's list but still falls back
+                        ' to the default list.
+                        If GeciciFiyatId <> KullaniciFiyatId Then
+                            stokSorguModel.FiyatId = KullaniciFiyatId
+                            parametre.StokInfo = DataDapper.GetValue(Of StokArama)(stokSorguModel.ToString(), True, 5, "LOCAL")
+                        End If
                         If IsNothing(parametre.StokInfo) AndAlso KullaniciFiyatId <> VarsayilanFiyatId Then
                             stokSorguModel.FiyatId = VarsayilanFiyatId
                             parametre.StokInfo = DataDapper.GetValue(Of StokArama)(stokSorguModel.ToString(), True, 5, "LOCAL")
@@ -542,9 +548,13 @@ Partial Public Class Pos_ekrani
                     Else
                         stokSorguModel.FiyatId = GeciciFiyatId
                         parametre.StokInfo = DataDapper.GetValue(Of StokArama)(stokSorguModel.ToString(), True, 5, "LOCAL")
-                        If IsNothing(parametre.StokInfo) AndAlso (GeciciFiyatId <> KullaniciFiyatId And GeciciFiyatId <> VarsayilanFiyatId) Then
-                            stokSorguModel.FiyatId = KullaniciFiyatId
-                            parametre.StokInfo = DataDapper.GetValue(Of StokArama)(stokSorguModel.ToString(), True, 5, "LOCAL")
+                        If IsNothing(parametre.StokInfo) AndAlso GeciciFiyatId <> VarsayilanFiyatId Then
+                            ' A temporary list equal to the user's list skips the user's list but still falls back
+                            ' to the default list.
+                            If GeciciFiyatId <> KullaniciFiyatId Then
+                                stokSorguModel.FiyatId = KullaniciFiyatId
+                                parametre.StokInfo = DataDapper.GetValue(Of StokArama)(stokSorguModel.ToString(), True, 5, "LOCAL")
+                            End If
                             If IsNothing(parametre.StokInfo) AndAlso KullaniciFiyatId <> VarsayilanFiyatId Then
                                 stokSorguModel.FiyatId = VarsayilanFiyatId
                                 parametre.StokInfo = DataDapper.GetValue(Of StokArama)(stokSorguModel.ToString(), True, 5, "LOCAL")
