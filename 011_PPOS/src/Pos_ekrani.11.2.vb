@@ -648,7 +648,14 @@ Partial Public Class Pos_ekrani
                             frm.ShowDialog()
                             If frm.DialogResult = Windows.Forms.DialogResult.OK Then
                                 For Each o As IadeSecim In frm.Arr
-                                    BarkoddanAra(o.Barkod.Trim, False, o.Fiyat)
+                                    ' Each line is added with its own returned quantity, as in IadeIcinEskiFisiBul.
+                                    ADET.SetText = o.Miktar.ToString
+                                    Dim oldMiktar As Decimal = 0
+                                    If TeraziUrunumu(o.Barkod) Then
+                                        ADET.SetText = "1"
+                                        oldMiktar = o.Miktar
+                                    End If
+                                    BarkoddanAra(o.Barkod.Trim, False, o.Fiyat, oldMiktar)
                                     Notlar.NotuGuncelle(Id, Notlar.Tip.BELGE_NOTU, belgeNo)
                                     BelgeNotuGuncelle()
 
