@@ -56,8 +56,9 @@ Public Class QueryParameter
 #Region "Methods"
 
     ''' <summary>
-    ''' The text is Sql followed by each key and value written back to back with no separators. For
-    ''' example, Sql "SELECT * FROM T" with Where {"id": 5} gives "SELECT * FROM Tid5".
+    ''' The text is Sql followed by each key and value, each written as its length, ":" and the text,
+    ''' so different filters never give the same text. For example, Sql "SELECT * FROM T" with Where
+    ''' {"id": 5} gives "SELECT * FROM T2:id1:5".
     ''' </summary>
     Public Overrides Function ToString() As String
         Dim _returnValue As Text.StringBuilder = New Text.StringBuilder()
@@ -67,8 +68,10 @@ Public Class QueryParameter
             Dim enumerator As IDictionaryEnumerator = Where.GetEnumerator()
             While enumerator.MoveNext()
                 Dim entry As DictionaryEntry = CType(enumerator.Current, DictionaryEntry)
-                _returnValue.Append(entry.Key.ToString())
-                _returnValue.Append(entry.Value)
+                Dim anahtar As String = entry.Key.ToString()
+                Dim deger As String = Convert.ToString(entry.Value)
+                _returnValue.Append(anahtar.Length).Append(":"c).Append(anahtar)
+                _returnValue.Append(deger.Length).Append(":"c).Append(deger)
             End While
         End If
 
