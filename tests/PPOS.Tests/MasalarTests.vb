@@ -891,6 +891,21 @@ Public Class MasalarTests
     End Sub
 
     <Fact>
+    Public Sub Reservation_NewCustomerFormClosedWithoutSaving_KeepsTheGuestsNameAndPhone()
+        OturumAc()
+        Dim no = Numara()
+        Using f As New rezervasyonFrm()
+            Goster(f)
+            f.AD_TXT.Text = "KONUK " & no
+            f.TELEFON_TXT.Text = "0532000" & no
+            ' The new-customer form opens and is closed without saving.
+            MesajlariKapat(Sub() Tikla(f.YeniCariEklee, True), f)
+            Assert.Equal("KONUK " & no, f.AD_TXT.Text)
+            Assert.Equal("0532000" & no, f.TELEFON_TXT.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub IncomingCall_OpensComingCallWithTheCustomer_AndTheCallersListShowsTheCalls()
         OturumAc()
         Dim no = Numara()

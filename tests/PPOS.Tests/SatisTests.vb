@@ -757,6 +757,31 @@ Public Class SatisIndirimTests
     End Sub
 
     <Fact>
+    Public Sub TemporaryListEqualToTheCashiersOwn_AProductPricedOnlyInTheDefaultListIsSold()
+        Dim b = YeniBarkod()
+        ' Priced in list 1 alone, the default here; the cashier's own list is a new one without it.
+        Urun(b, "SATIS LIMON", 12D)
+        Dim liste = YeniId()
+        Sql("INSERT INTO STOK_FIYAT_AD (ID, AD) VALUES (@p0, @p1)", liste, "SATIS KASIYER " & liste)
+        OturumAc()
+        Dim kullanici = Sabitler.KullaniciFiyatId, varsayilan = Sabitler.VarsayilanFiyatId
+        Try
+            Sabitler.VarsayilanFiyatId = 1
+            Sabitler.KullaniciFiyatId = liste
+            Satista(Sub(f)
+                        ' The temporary list chosen on the screen is the cashier's own.
+                        f.GeciciFiyatId = liste
+                        Okut(f, b)
+                        Assert.Equal({b}, Satirlar(f).Select(Function(x) x.Barkod).ToArray())
+                        Assert.Equal({12D}, Satirlar(f).Select(Function(x) x.Fiyat).ToArray())
+                    End Sub)
+        Finally
+            Sabitler.KullaniciFiyatId = kullanici
+            Sabitler.VarsayilanFiyatId = varsayilan
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CustomerDiscount_TheDefinedDiscountOfTheReceiptsCustomer()
         Dim b1 = YeniBarkod(), b2 = YeniBarkod()
         Dim stok = CLng(Sql("SELECT STOK FROM STOK_STOK_BIRIM WHERE ID=@p0", Urun(b1, "SATIS DETERJAN", 20D)))
