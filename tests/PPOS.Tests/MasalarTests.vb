@@ -370,6 +370,42 @@ Public Class MasalarTests
         Assert.Equal({40D, 60D}, kapanan.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("ODENEN"))))
     End Sub
 
+    <Fact>
+    Public Sub PackageService_ACouriersListStaysHisOnRefresh()
+        OturumAc()
+        Dim no = Numara()
+        Dim b1 = YeniBarkod(), b2 = YeniBarkod()
+        Urun(b1, "PAKET LAHMACUN", 30D)
+        Urun(b2, "PAKET AYRAN", 5D)
+        Musteri("PAKET SUZME " & no, "Nar Sok. 4|0533 411 " & no)
+        Dim kurye = Personel("KURYE S " & no, "43" & no, 6, 0)
+        Personel("PAKETCI SUZ " & no, "44" & no, 0, 0, "PAKET_SERVIS", "PAKETCI_SECIMINDE_SADECE_PAKETCILER", "MASADA_TUTAR_GOZUKSUN", "TAHSILAT", "SATIS", "URUN_ARAMA", "BEKLEYEN_VARKEN_EKRAN_KAPANIR")
+        Oturumla("44" & no, False,
+            Sub()
+                Dim p1 = TelefonSiparisi("0533411" & no, b1)
+                Dim p2 = TelefonSiparisi("0533411" & no, b2)
+                Using f As New PaketServisFrm()
+                    Goster(f)
+                    Dim gosterilen = Function() DirectCast(f.PAKET_SERVIS_GRD.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CLng(r("ID"))).ToList()
+                    Dim kuryeSec = Function(k As Form)
+                                       If TypeOf k IsNot PersonelSecimiFrm Then Return False
+                                       Tikla(KuryeKutusu(k, kurye), True)
+                                       Return True
+                                   End Function
+                    ' The first order goes to the courier.
+                    DirectCast(f.PAKET_SERVIS_GRD.DataSource, DataTable).Select("ID = " & p1).Single()("SECIM") = True
+                    Yanitlayarak(Sub() Tikla(f.PAKETCI), kuryeSec, f)
+                    ' The courier's list shows his order alone, and still after a refresh.
+                    Yanitlayarak(Sub() Tikla(f.paketciIcinSec), kuryeSec, f)
+                    Assert.Contains(p1, gosterilen())
+                    Assert.DoesNotContain(p2, gosterilen())
+                    MesajlariKapat(Sub() f.YENILE.PerformClick(), f)
+                    Assert.Contains(p1, gosterilen())
+                    Assert.DoesNotContain(p2, gosterilen())
+                End Using
+            End Sub)
+    End Sub
+
     ''' <summary>A platform's service on 127.0.0.1 (an HttpListener): answers each request with what <c>Cevap</c> gives
     ''' for its method and path, and keeps the requests with their bodies.</summary>
     Private NotInheritable Class Platform
