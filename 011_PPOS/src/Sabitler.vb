@@ -1602,17 +1602,16 @@ Module Sabitler
 
     ''' <summary>
     ''' Returns newDate minus oldDate in the chosen unit, negative when newDate is earlier. CInt_
-    ''' rounds half to even, so 1.5 minutes gives 2 and 2.5 minutes also gives 2. The result must
-    ''' fit in an Integer: TICK overflows beyond about 214.7 seconds and MILISANIYE beyond about
-    ''' 24.8 days. Unknown units return 0.
+    ''' rounds half to even, so 1.5 minutes gives 2 and 2.5 minutes also gives 2. TICK and
+    ''' MILISANIYE go through Clng_ and are not limited to the Integer range. Unknown units return 0.
     ''' </summary>
     Public Function TarihCikar(ByVal newDate As DateTimeOffset, ByVal oldDate As DateTimeOffset, ByVal farkTipi As Utility.Enumlar.ZamanAd) As Long
         Dim result As TimeSpan = newDate - oldDate
         Select Case farkTipi
             Case Is = Utility.Enumlar.ZamanAd.TICK
-                Return CInt_(result.Ticks)
+                Return Clng_(result.Ticks)
             Case Is = Utility.Enumlar.ZamanAd.MILISANIYE
-                Return CInt_(result.TotalMilliseconds)
+                Return Clng_(result.TotalMilliseconds)
             Case Is = Utility.Enumlar.ZamanAd.SANIYE
                 Return CInt_(result.TotalSeconds)
             Case Is = Utility.Enumlar.ZamanAd.DAKIKA
@@ -2359,9 +2358,8 @@ Module Sabitler
     End Sub
 
     ''' <summary>
-    ''' Writes every key and value as a quoted string without escaping, so numbers become "1", and
-    ''' the output is valid JSON only when keys and values contain no quotes or backslashes. An
-    ''' empty table gives "{}", and a Nothing value throws. Key order follows Hashtable enumeration,
+    ''' Writes every key and value as a quoted, escaped JSON string, so numbers become "1". An
+    ''' empty table gives "{}", and a Nothing value is written as "". Key order follows Hashtable enumeration,
     ''' which is not insertion order.
     ''' </summary>
     Public Function HashTableToJson(ByVal ek As Hashtable) As String
@@ -2370,7 +2368,7 @@ Module Sabitler
 
         While enu.MoveNext
             Dim item As DictionaryEntry = enu.Current
-            JSONstr += """" + item.Key.ToString + """:""" + item.Value.ToString + ""","
+            JSONstr += Newtonsoft.Json.JsonConvert.ToString(item.Key.ToString) + ":" + Newtonsoft.Json.JsonConvert.ToString(If(item.Value, String.Empty).ToString) + ","
         End While
 
         JSONstr = JSONstr.TrimEnd(","c) + "}"
