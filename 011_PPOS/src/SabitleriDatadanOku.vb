@@ -593,9 +593,9 @@ Public Class SabitleriDatadanOku
                 Sabitler.YuvarlamasayisiAlt = 2
             End If
             ' joined from SabitleriDatadanOku.3.vb (left-out copy): the rounding steps of Aritmetik.Yuvarla and YuvarlaSatir
-            ' (the receipt's totals in FisiKapat), from the final digit counts: 2 gives 0.01, 0 or 1 give 0.1.
-            Sabitler.YuvarlamBoleni = CDec(10 ^ -Math.Max(Sabitler.Yuvarlamasayisi, 1))
-            Sabitler.YuvarlamaBoleniAlt = CDec(10 ^ -Math.Max(Sabitler.YuvarlamasayisiAlt, 1))
+            ' (the receipt's totals in FisiKapat), from the final digit counts: 2 gives 0.01, 1 gives 0.1, 0 gives 1.
+            Sabitler.YuvarlamBoleni = CDec(10 ^ -Math.Max(Sabitler.Yuvarlamasayisi, 0))
+            Sabitler.YuvarlamaBoleniAlt = CDec(10 ^ -Math.Max(Sabitler.YuvarlamasayisiAlt, 0))
 
             ' Built from the final digit counts. For example, Yuvarlamasayisi 2 gives "{0:n2}",
             ' and the editor mask becomes "n2" once the braces and "0:" are stripped.
