@@ -1068,7 +1068,7 @@ Partial Public Class Satir
                 ' becomes 118.00. The line always stores VAT-inclusive prices, since KdvDahilmi is
                 ' forced to True above.
                 If Not row.KdvDahilmi Then
-                    ListeFiyati = Sabitler.CDec_(Sabitler.YuvarlaSatir((Sabitler.CDec_(row.Fiyat, 0) / 100) * (100 + Sabitler.CDec_(row.KdvParekende, 0))), 0)
+                    ListeFiyati = Sabitler.CDec_(Sabitler.YuvarlaSatir((Sabitler.CDec_(row.Fiyat, 0) / 100) * (100 + Sabitler.CDec_(KdvParekende, 0))), 0)
                 Else
                     ListeFiyati = row.Fiyat
                 End If
