@@ -310,10 +310,10 @@ Public Class SatirClas
                     Dim yofiyat = Fiyat - row.IskontoTutar
                     If yofiyat > 0 Then
                         Dim orann = Yuvarla15(100 - (yofiyat * 100 / Fiyat))
-                        If Util.IndirimYuzdesi(Iskonto) = 0 Then
+                        If Util.IndirimYuzdesi(_iskonto) = 0 Then
                             Iskonto = orann.ToString
                         Else
-                            Iskonto = Iskonto & "+" & orann.ToString
+                            Iskonto = _iskonto & "+" & orann.ToString
                         End If
                     End If
                 End If
@@ -323,6 +323,7 @@ Public Class SatirClas
             IskontolariAl(carii)
             Kab = kapGelen
             MasaFis = masaGelen
+            If row.Mars Then Mars = 1
             SeriNo = seriNoGelen
             ' Written to the field directly, so the Ad setter's space handling is not applied to
             ' new lines.
@@ -406,7 +407,7 @@ Public Class SatirClas
             row.Add("STOK", Stok)
             row.Add("BARKOD", Barkod)
             row.Add("FIYAT_CARPANI", FiyatCarpani)
-            row.Add("ISKONTO", Iskonto)
+            row.Add("ISKONTO", _iskonto)
             row.Add("PUAN", Puan)
             ' Printer columns are added only while Id is 0, so printer assignments are stored only
             ' on the first save.
