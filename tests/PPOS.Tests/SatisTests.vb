@@ -642,6 +642,32 @@ Public Class SatisSatirTests
             Assert.Equal(30D, Kayitli(s(0)))
         End Sub)
     End Sub
+
+    <Fact>
+    Public Sub Unselecting_ALineNotSelected_LeavesTheSelectedCount()
+        IkiSatirla(Sub(f, s)
+            Sec(s(0))
+            Assert.Equal(1, f.urunlerPanel.SeciliUrunSayisi)
+            ' The other line, not selected, is set unselected, as the screen's actions set every line they touch.
+            s(1).Secilimi = False
+            Assert.Equal(1, f.urunlerPanel.SeciliUrunSayisi)
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ContainerCount_ReadBack_ShowsItsPrefixOnce()
+        IkiSatirla(Sub(f, s)
+            ' Two containers added to the line of 10, as the scale's weighing form adds them, and the line saved.
+            s(0).Artir(0, 2)
+            s(0).Degisti()
+            Assert.Equal("[2]SATIS LIMON", s(0).Ad)
+            ' The receipt's lines read back as the screen reads them when it takes the receipt up again.
+            Dim satirlar = DataDapper.GetList(Of PosSatir)("EXEC PosSatir @POS_GECICI=" & f.Id)
+            Dim okunan As New Satir
+            okunan.DatadanOkuSatir(satirlar.First(Function(r) r.Id = s(0).Id), Satir.EkleriTopluYukle(f.Id, satirlar))
+            Assert.Equal("[2]SATIS LIMON", okunan.Ad)
+        End Sub)
+    End Sub
 End Class
 
 Public Class SatisBirlikteTests
