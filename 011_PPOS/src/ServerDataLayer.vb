@@ -17,8 +17,7 @@ Public Class ServerDataLayer
     ''' <summary>
     ''' Statements run inside LocalToServer's transaction after all rows are written. Before each
     ''' one runs, FOREGEN_KEY_2 and FOREGEN_KEY in its text are replaced with the first row IDs.
-    ''' Entries come from AddLastRunSql, from the change-log inserts LocalToServer queues itself,
-    ''' and from ServerdanSilineniLocaldanSil.
+    ''' Entries come from AddLastRunSql and from the change-log inserts LocalToServer queues itself.
     ''' </summary>
     Private _ekSorgular As New ArrayList
 
@@ -224,6 +223,7 @@ Public Class ServerDataLayer
                                     Dim sonuc As String = ServerdanAlEkleGuncelle(row)
                                     If sonuc.ExNotEmpty Then Return sonuc
                                 Else
+                                    If _isFindLocalHatali Then Return SabitText.AlinanBilgideHata
                                     SetLocalSonAlinan(row)
                                 End If
                             Case 3 'DELETE
@@ -609,6 +609,7 @@ Public Class ServerDataLayer
                         End If
                     End Using
                 Else
+                    If _isFindLocalHatali Then Return SabitText.AlinanBilgideHata
                     SetLocalSonAlinan(row)
                 End If
             ' The image delete uses ALAN "IDX", so ServerToLocal builds DELETE FROM RESIM WHERE
@@ -675,16 +676,18 @@ Public Class ServerDataLayer
                                 sql = Mid(sqlPart1.Trim, 1, sqlPart1.Trim.Length - 1) + ")" + Mid(sqlPart2.Trim, 1, sqlPart2.Trim.Length - 1) + ")"
                             Else
                                 id = Clng_(hash.Item("ID").ToString)
+                                Dim anahtar As String = If(hash.Item("TABLO").ToString = "RESIM", "IDX", "ID")
                                 sql = "UPDATE " & hash.Item("TABLO").ToString & " SET "
                                 For Each item In hash
                                     Dim newItem As DictionaryEntry = DirectCast(item, DictionaryEntry)
-                                    If newItem.Key.ToString <> "ID" And newItem.Key.ToString <> "IS" And newItem.Key.ToString <> "TABLO" Then
+                                    If newItem.Key.ToString <> "ID" And newItem.Key.ToString <> anahtar And newItem.Key.ToString <> "IS" And newItem.Key.ToString <> "TABLO" Then
                                         sql += newItem.Key.ToString & "=@" & newItem.Key.ToString & ","
                                     End If
                                 Next
-                                ' ID is left out of SET and used only in the WHERE clause, so the
-                                ' key is never changed.
-                                sql = Mid(sql.Trim, 1, sql.Trim.Length - 1) + " WHERE ID=@ID"
+                                ' ID and the key column (IDX for images, ID otherwise) are left out
+                                ' of SET and the key is used only in the WHERE clause, so neither
+                                ' is ever changed.
+                                sql = Mid(sql.Trim, 1, sql.Trim.Length - 1) + " WHERE " & anahtar & "=@" & anahtar
                             End If
                         Else
                             sql = "DELETE FROM " & hash.Item("TABLO").ToString & " WHERE " & hash.Item("ALAN").ToString & "=@ID"
@@ -1057,6 +1060,7 @@ Public Class ServerDataLayer
                     End Try
                 Finally
                     connection.Close()
+                    _ekSorgular.Clear()
                 End Try
             Catch ex As Exception
                 ' Open or BeginTransaction failed. The failure is recorded and the user is also
@@ -1091,11 +1095,14 @@ Public Class ServerDataLayer
         End Try
     End Function
 
+    Private _isFindLocalHatali As Boolean
+
     ''' <summary>
     ''' Returns True when the query gives back at least one row. It uses its own short-lived local
     ''' connection and no transaction.
     ''' </summary>
     Private Function IsFindLocal(sql As String) As Boolean
+        _isFindLocalHatali = False
         Using connection = New SqlConnection(Sabitler.DblLocal.LocalConnectionStringBuilder.ConnectionString)
             Try
                 connection.Open()
@@ -1107,8 +1114,10 @@ Public Class ServerDataLayer
                     End Using
                 End Using
             Catch ex As Exception
-                ' Any error counts as "not found". For an insert that leads to an insert attempt;
-                ' for an update it leads to a skip that only moves the cursor.
+                ' Any error counts as "not found" and is flagged. For an insert that leads to an
+                ' insert attempt; for an update the pull stops without moving the cursor.
+                _isFindLocalHatali = True
+                GetLog(Me.GetType.Name).WriteError("IsFindLocal", ex)
                 Return False
             End Try
         End Using
