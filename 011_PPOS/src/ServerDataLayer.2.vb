@@ -151,6 +151,7 @@ Partial Public Class ServerDataLayer
                         Dim result = ServerdanAlEkleGuncelle(rowLocal)
                         If result.ExNotEmpty Then Return result
                     Else
+                        If _isFindLocalHatali Then Return Sabitler.SabitText.AlinanBilgideHata
                         SetLocalSonAlinan(rowLocal)
                     End If
                 Case 3
@@ -431,6 +432,7 @@ Partial Public Class ServerDataLayer
                         End If
                     End Using
                 Else
+                    If _isFindLocalHatali Then Return Sabitler.SabitText.AlinanBilgideHata
                     SetLocalSonAlinan(row)
                 End If
 
@@ -539,11 +541,7 @@ Partial Public Class ServerDataLayer
                 Catch sqlEx As SqlException
                     sqlTransaction.Rollback()
                     Sabitler.GetLog(Me.GetType().Name).WriteError("1", sqlEx)
-                    If Not Err.Number = 5 Then
-                        Return New ReturnSaveLocal() With {.IsSave = False, .ErrorMessage = Sabitler.SabitText.AlinanBilgideHata & " / " & sqlEx.Message, .ErrorKod = Err.Number}
-                    Else
-                        Return New ReturnSaveLocal() With {.IsSave = True, .ErrorMessage = Sabitler.SabitText.AlinanBilgideHata & " / " & sqlEx.Message, .ErrorKod = Err.Number}
-                    End If
+                    Return New ReturnSaveLocal() With {.IsSave = False, .ErrorMessage = Sabitler.SabitText.AlinanBilgideHata & " / " & sqlEx.Message, .ErrorKod = sqlEx.Number}
                 Catch ex As Exception
                     sqlTransaction.Rollback()
                     Sabitler.GetLog(Me.GetType().Name).WriteError("2", ex)
@@ -766,7 +764,7 @@ Partial Public Class ServerDataLayer
                     Try
                         sqlTransaction.Rollback()
                     Catch ex2 As Exception
-                        Sabitler.GetLog(Me.GetType().Name).WriteError("2", sqlEx)
+                        Sabitler.GetLog(Me.GetType().Name).WriteError("2", ex2)
                     End Try
                 Catch ex As Exception
                     _kayitDurumu.Id = -1
@@ -808,7 +806,10 @@ Partial Public Class ServerDataLayer
     End Function
 
 #Region "IsFind"
+    Private _isFindLocalHatali As Boolean
+
     Private Function IsFindLocal(sql As String) As Boolean
+        _isFindLocalHatali = False
         Using ConnectionLocal = New SqlConnection(Sabitler.DblLocal.LocalConnectionStringBuilder.ConnectionString)
             Try
                 ConnectionLocal.Open()
@@ -819,6 +820,8 @@ Partial Public Class ServerDataLayer
                     End Using
                 End Using
             Catch ex As Exception
+                _isFindLocalHatali = True
+                Sabitler.GetLog(Me.GetType().Name).WriteError("IsFindLocal", ex)
                 Return False
             End Try
         End Using
