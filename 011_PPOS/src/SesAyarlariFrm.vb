@@ -12,6 +12,8 @@ Partial Public Class SesAyarlariFrm
 
     Sub New()
         InitializeComponent()
+        ' Let the form see Escape even when a child control has focus.
+        Me.KeyPreview = True
         Try
             Dim DevEnum As MMDeviceEnumerator = New MMDeviceEnumerator()
             _device = DevEnum.GetDefaultAudioEndpoint(EDataFlow.eRender, ERole.eMultimedia)
