@@ -44,7 +44,11 @@ Public Class SesAyarlariFrm
     Private Sub timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer1.Tick
         pkMaster.Value = Sabitler.CInt_(_device.AudioMeterInformation.MasterPeakValue * 100, 0)
         pkLeft.Value = Sabitler.CInt_(_device.AudioMeterInformation.PeakValues(0) * 100, 0)
-        pkRight.Value = Sabitler.CInt_(_device.AudioMeterInformation.PeakValues(1) * 100, 0)
+        If _device.AudioMeterInformation.PeakValues.Count > 1 Then
+            pkRight.Value = Sabitler.CInt_(_device.AudioMeterInformation.PeakValues(1) * 100, 0)
+        Else
+            pkRight.Value = pkLeft.Value
+        End If
     End Sub
 
     Private Sub SES_AYARLARI_Load(sender As Object, e As EventArgs) Handles MyBase.Load
