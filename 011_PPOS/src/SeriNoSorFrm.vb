@@ -128,7 +128,7 @@ Partial Public Class SeriNoSorFrm
         If SERI_NOSU_KONT_EKLENT_EDLCEK_FORMNU_GSTR = -1 Then
             Dim REC_PRM As New HashTable
             REC_PRM.Add("STOK", Id)
-            REC_PRM.Add("SERINO", SERI_NO.EditValue)
+            REC_PRM.Add("SERINO", SERI_NO.Text.Trim)
             REC_PRM.Add("CARI", CariId)
 
             ' Loaded only for vouchers. It gives the type of the last document that moved this
