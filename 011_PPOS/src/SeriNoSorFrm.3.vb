@@ -75,7 +75,7 @@ Public Class SeriNoSorFrm
         End If
 
         If islemTipi = -1 Then
-            dt = DblLocal.GetDataTable("SERINO_NUN_SON_FIS_TURU", New Hashtable From {{"STOK", Id}, {"SERINO", SERI_NO.EditValue}, {"CARI", CariId}})
+            dt = DblLocal.GetDataTable("SERINO_NUN_SON_FIS_TURU", New Hashtable From {{"STOK", Id}, {"SERINO", SERI_NO.Text.Trim}, {"CARI", CariId}})
             If Not IsNothing(dt) AndAlso dt.Rows.Count > 0 Then
                 DocumentTypeId = CInt_(dt.Rows(0)("FIS_TURU"), 0)
             End If
