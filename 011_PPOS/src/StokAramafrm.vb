@@ -251,10 +251,10 @@ Partial Public Class StokAramafrm
     End Sub
 
     ''' <summary>
-    ''' A double-click confirms the choice just as OK does, but it does not close the on-screen
-    ''' keyboard.
+    ''' A double-click confirms the choice just as OK does, closing the on-screen keyboard too.
     ''' </summary>
     Private Sub Gw_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles STOK.DoubleClick
+        KlavyeYerlestir.ProgramKapat("osk")
         Barkod = Secilen_barkodlar()
         Me.Close()
 
