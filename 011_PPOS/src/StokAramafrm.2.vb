@@ -176,6 +176,7 @@ Public Class StokAramafrm
     End Sub
 
     Private Sub Gw_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles STOK.DoubleClick
+        ProgramKapat("osk")
         Barkod = Secilen_barkodlar()
         Close()
     End Sub
@@ -259,7 +260,7 @@ Public Class StokAramafrm
         Dim j = dt.Rows.Count
         Dim z As Integer
         ' z is the row count for a grid of letter buttons laid out two per row.
-        If CInt_(j / 2, 0) = j Then
+        If j Mod 2 = 0 Then
             z = CInt_(j / 2, 0)
         Else
             z = CInt_((j + 1) / 2, 0)
