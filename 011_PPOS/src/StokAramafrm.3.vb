@@ -27,11 +27,11 @@ Public Class StokAramafrm
         ' Both branches send the same search and location. Only the price id differs: the user's
         ' own price or the default price.
         If PosStokAramaLokasyonFiyat Then
-            table.Add("ARANAN ", ARANAN.Trim)
+            table.Add("ARANAN ", If(ARANAN, String.Empty).Trim)
             table.Add("LOKASYON", Lokasyon)
             table.Add("FIYAT", KullaniciFiyatId)
         Else
-            table.Add("ARANAN ", ARANAN.Trim)
+            table.Add("ARANAN ", If(ARANAN, String.Empty).Trim)
 
             table.Add("LOKASYON", Lokasyon)
             table.Add("FIYAT", VarsayilanFiyatId)
