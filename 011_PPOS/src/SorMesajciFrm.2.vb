@@ -34,7 +34,7 @@ Public Class SorMesajciFrm
         ' format string.
         If MesajBasligi.ExNotEmpty() Then
             MESAJ.Text =
-                    "<size=30><color=#ffffff>".ToString() & Sabitler.Dil.Cevir(MesajBasligi, True) & "</size></size>".ToString() &
+                    "<size=30><color=#ffffff>".ToString() & Sabitler.Dil.Cevir(MesajBasligi, True) & "</color></size>".ToString() &
                     vbNewLine & String.Format(Sabitler.Dil.Cevir(MesajMetni, True), SFormat)
 
         ElseIf SFormat.ExEmpty() Then
