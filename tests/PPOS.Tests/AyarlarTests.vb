@@ -473,6 +473,28 @@ Public Class AyarlarTests
     End Function
 
     <Fact>
+    Public Sub Eszamanlama_WithTheCentralStringTheSameAsTheShops_WorksOnTheShopsDatabase()
+        OturumAc()
+        GonderimDurmusken(
+            Sub()
+                Dim merkez = Configuration.ConfigurationManager.ConnectionStrings("SERVER")
+                Dim onceki = merkez.ConnectionString
+                Try
+                    ' ESZAMANLAMA on, but the central string is the shop's own.
+                    merkez.ConnectionString = Configuration.ConfigurationManager.ConnectionStrings("LOCAL").ConnectionString
+                    Sabitler.HasEszamanlama = True
+                    Dim db As ServerDataLayerBase = Nothing
+                    MesajlariKapat(Sub() db = New ServerDataLayerBase())
+                    Assert.Equal("LOCAL", db.Server)
+                    Assert.True(db.HasConnectServer())
+                Finally
+                    Sabitler.HasEszamanlama = False
+                    merkez.ConnectionString = onceki
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ServerdanAl_NewProductsCustomersAndPriceChangesComeToTheShop_ButNotWhileTheCentralOfficeHoldsThem()
         OturumAc()
         EszamanlamaIle(

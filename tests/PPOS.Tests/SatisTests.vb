@@ -754,6 +754,21 @@ Public Class SatisIadeTests
                     Assert.Equal(27D, f.LabelToplam.NumericValue)
                 End Sub)
     End Sub
+
+    <Fact>
+    Public Sub ReturnOfASerialSoldToTheCustomer_IsAccepted_WhenTheSerialComesWithASpace()
+        OturumAc()
+        ' A serial sold (receipt type 20) to the customer; it comes back scanned with a leading space.
+        Dim stok = CLng(Sql("INSERT INTO STOK (AD, KOD, AKTIF) OUTPUT INSERTED.ID VALUES (N'SATIS SERILI', @p0, 1)", "SN-" & YeniId()))
+        Dim cari = YeniId(), fis = YeniId()
+        Dim seri = "SN" & YeniId()
+        Sql("INSERT INTO FIS (ID, FIS_TURU, CARI, FIS_TARIHI) VALUES (@p0, 20, @p1, GETDATE())", fis, cari)
+        Sql("INSERT INTO SERI_NO (ID, SERI_NO, STOK, FIS) VALUES (@p0, @p1, @p2, @p3)", YeniId(), seri, stok, fis)
+        Using f As New SeriNoSorFrm(True, " " & seri) With {.Id = stok, .CariId = cari}
+            Goster(f)
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+    End Sub
 End Class
 
 ''' <summary>Prices and discounts the sale takes from the definitions: happy hours, the customer's defined discount.</summary>
