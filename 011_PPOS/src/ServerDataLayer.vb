@@ -573,7 +573,7 @@ Public Class ServerDataLayer
                                 End If
                             Next
                             ' Same markers as for other tables. ServerToLocal turns ISLEM 1 into
-                            ' INSERT and 2 into UPDATE ... WHERE ID=@ID.
+                            ' INSERT and 2 into UPDATE ... WHERE IDX=@IDX.
                             value.Add("IS", "S")
                             value.Add("TABLO", row.TABLO)
                             Dim tempArray As New ArrayList
