@@ -479,13 +479,14 @@ Partial Public Class ServerDataLayer
                                 stQuery = Mid(alanlar.Trim, 1, alanlar.Trim.Length - 1) & ")" & Mid(sorular.Trim, 1, sorular.Trim.Length - 1) & ")"
                             Else
                                 id = Sabitler.Clng_(ht("ID").ToString, 0L)
+                                Dim anahtar As String = If(ht("TABLO").ToString = "RESIM", "IDX", "ID")
                                 stQuery = "UPDATE " & ht("TABLO").ToString & " SET "
                                 For Each d As DictionaryEntry In ht
-                                    If (d.Key.ToString() <> "ID") And (d.Key.ToString() <> "IS") And (d.Key.ToString() <> "TABLO") Then
+                                    If (d.Key.ToString() <> "ID") And (d.Key.ToString() <> anahtar) And (d.Key.ToString() <> "IS") And (d.Key.ToString() <> "TABLO") Then
                                         stQuery &= d.Key.ToString() & "=@" & d.Key.ToString() & ","
                                     End If
                                 Next
-                                stQuery = Mid(stQuery.Trim, 1, stQuery.Trim.Length - 1) & " WHERE ID=@ID"
+                                stQuery = Mid(stQuery.Trim, 1, stQuery.Trim.Length - 1) & " WHERE " & anahtar & "=@" & anahtar
                             End If
                         Else
                             stQuery = "DELETE FROM " & ht("TABLO").ToString & " WHERE " & ht("ALAN").ToString & "=@ID"
@@ -780,6 +781,7 @@ Partial Public Class ServerDataLayer
                     End Try
                 Finally
                     connectionServer.Close()
+                    _ekSorgular.Clear()
                 End Try
             Catch ex As Exception
                 _kayitDurumu.Id = -1
