@@ -139,7 +139,7 @@ Public Class Super
                     If rs.ErrorCode = 0 Then
                         result = rs
                     Else
-                        result.Uid = sonuc?.GetErrorMessage()
+                        result.Uid = "Entegratör yanıt vermedi"
                         result.ErrorCode = -1
                     End If
                 End If
@@ -247,7 +247,7 @@ Public Class Super
                     If rs.ErrorCode = 0 Then
                         result = rs
                     Else
-                        result.Uid = sonuc?.GetErrorMessage()
+                        result.Uid = "Entegratör yanıt vermedi"
                         result.ErrorCode = -1
                     End If
                 End If
@@ -312,7 +312,7 @@ Public Class Super
 
         Dim sonuc = response.Result
 
-        If sonuc.IsSucces Then
+        If Not IsNothing(sonuc) AndAlso sonuc.IsSucces Then
             If sonuc.isEInvoiceUser Then
                 result.Sonuc = ResultEfaturaMukellefimi.Status.EVET
             Else
