@@ -48,7 +48,7 @@ Partial Public Class TahsilatEkButonlar
         Call SesVerEnt.GetInstance.SesVerDing()
 
         ' SetView runs after the form has been sized, because SizeButtonFont measures text against
-        ' the final Me.Size and uses it in its cache key.
+        ' the final button cell size and uses it in its cache key.
         Call SetView()
     End Sub
 
@@ -128,22 +128,24 @@ Partial Public Class TahsilatEkButonlar
     End Sub
 
     Private Sub SizeButtonFont(button As MyTahsilatButon)
-        ' The cache key combines the form size, button name and text, so the same text gets a new
-        ' font when the form size changes.
-        Dim key = Me.Size.ToString & "." & button.Name & "." & button.Text
+        ' The cache key combines the button cell size, button name and text, so the same text gets
+        ' a new font when the cell size changes.
+        Dim cellW As Integer = PanelButon.ClientSize.Width \ Math.Max(1, PanelButon.ColumnCount) - button.Margin.Horizontal
+        Dim cellH As Integer = PanelButon.ClientSize.Height \ Math.Max(1, PanelButon.RowCount) - button.Margin.Vertical
+        Dim key = New Size(cellW, cellH).ToString & "." & button.Name & "." & button.Text
         If button.Text.Length > 0 Then
             If Not HesaplanaFontListesi.ContainsKey(key) Then
                 Using Graff As Graphics = Me.CreateGraphics
                     Dim txt As String = button.Text.Trim()
-                    ' This takes the largest bold size whose text fits within the form's width and
-                    ' height. The text is padded by the width of one "W" and by 10 px of height
+                    ' This takes the largest bold size whose text fits within the button cell's width
+                    ' and height. The text is padded by the width of one "W" and by 10 px of height
                     ' before the check.
                     For i = Sabitler.UrunYaziEnbuyukFont To 9 Step -1
                         Using ff = New Font(Me.Font.FontFamily, i, FontStyle.Bold)
                             Dim td = Graff.MeasureString(txt, ff)
                             td.Width += Graff.MeasureString("W", ff).Width
                             td.Height += 10
-                            If td.Width <= Me.Width AndAlso td.Height <= Me.Height Then
+                            If td.Width <= cellW AndAlso td.Height <= cellH Then
                                 HesaplanaFontListesi.Add(key, New Font(Me.Font.FontFamily, i, FontStyle.Bold))
                                 Exit For
                             End If
