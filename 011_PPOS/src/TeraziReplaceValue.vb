@@ -100,7 +100,9 @@ Public Module TeraziReplaceValue
             t = Split(gelen, "@")
             ' Uses the piece between the last two "@" signs, so the message must end in "@". Its
             ' second line must be exactly seven characters.
+            If t.Length < 2 Then Return "0.000"
             t = Split(t(t.Length - 2), vbCr)
+            If t.Length < 2 Then Return "0.000"
             gelenNet = t(1)
             If gelenNet.Length = 7 Then
                 Return gelenNet
@@ -128,11 +130,12 @@ Public Module TeraziReplaceValue
         ' A lowercase "net:" prefix is always rejected; only "NET:" is parsed.
         If gelen.StartsWith("net:", StringComparison.Ordinal) Then Return "0.000"
         If gelen.StartsWith("NET:", StringComparison.Ordinal) Then
-            Dim kg As Boolean = gelen.Contains("kg")
-            ' "kg" is removed before "g" so that both units disappear. The "kg" flag was recorded
-            ' first, so "NET: 1250 kg" becomes 1250, then 1.25, before rounding to three places.
+            Dim gram As Boolean = Not gelen.Contains("kg") AndAlso gelen.Contains("g")
+            ' "kg" is removed before "g" so that both units disappear. The gram flag was recorded
+            ' first, so "NET: 1250 g" becomes 1250, then 1.25, before rounding to three places;
+            ' a kilogram reading is kept as it is.
             gelen = gelen.Replace("kg", "").Replace("g", "").Replace(vbCr, "").Replace("NET:", "").Replace(" ", "")
-            If kg Then gelen = (Conv.CDec_(gelen) / 1000).ToString
+            If gram Then gelen = (Conv.CDec_(gelen) / 1000).ToString
             Return Yuvarla(Conv.CDec_(gelen), 3).ToString
         End If
         Return "0.000"
@@ -146,9 +149,9 @@ Public Module TeraziReplaceValue
             '+Nt     0,024 kg
             If t.Length > 0 Then
                 ' Takes the fourth comma-separated field of the text before the first "kg"; with
-                ' fewer than four fields the index raises IndexOutOfRangeException.
-                Dim sSayi = TrimSayi(Split(t(0), ",")(3))
-                Return TeraziUcHane(sSayi)
+                ' fewer than four fields there is no reading.
+                Dim alanlar() As String = Split(t(0), ",")
+                If alanlar.Length > 3 Then Return TeraziUcHane(TrimSayi(alanlar(3)))
             End If
         End If
         Return "0.000"
@@ -173,9 +176,9 @@ Public Module TeraziReplaceValue
         Dim t() As String = Split(gelen, vbCrLf)
         If t.Length > 0 Then
             ' Uses the piece after the first "000" in the first CRLF-separated line; a line
-            ' without "000" raises IndexOutOfRangeException.
-            Dim sSayi = TrimSayi(Split(t(0), "000")(1))
-            Return TeraziUcHane(sSayi)
+            ' without "000" gives no reading.
+            Dim parca() As String = Split(t(0), "000")
+            If parca.Length > 1 Then Return TeraziUcHane(TrimSayi(parca(1)))
         End If
         Return "0.000"
     End Function
@@ -232,8 +235,10 @@ Public Module TeraziReplaceValue
         If Not gelen.Contains("Dara") Then
             ' Messages containing "Dara" are rejected. The text between the first and second
             ' colons is formatted and returned only if it is numeric; a message without a colon
-            ' raises IndexOutOfRangeException.
-            Dim Snt = TeraziUcHane(TrimSayi(gelen.Split(":"c)(1)))
+            ' gives an empty result.
+            Dim parca() As String = gelen.Split(":"c)
+            If parca.Length < 2 Then Return String.Empty
+            Dim Snt = TeraziUcHane(TrimSayi(parca(1)))
             If IsNumeric(Snt) Then Return Snt
         End If
         Return String.Empty
@@ -275,9 +280,8 @@ Public Module TeraziReplaceValue
             ' 12.27kg
             ' 112.97kg
             Dim gelenNet As String = 0.ToString
-            ' Scans lines from last to first. Exit For leaves only the token loop, so an earlier
-            ' line overwrites a later one: the topmost line with a positive numeric token wins,
-            ' and "0" remains when none has one.
+            ' Scans lines from last to first and stops at the first line with a positive numeric
+            ' token, so the latest reading wins, and "0" remains when none has one.
             For i = t.Length - 1 To 0 Step -1
                 Dim t2() As String = Split(t(i).ToString.Trim, " ")
                 For Each str As String In t2
@@ -286,6 +290,7 @@ Public Module TeraziReplaceValue
                         Exit For
                     End If
                 Next
+                If gelenNet <> "0" Then Exit For
             Next
             Return gelenNet
         Else
