@@ -637,6 +637,37 @@ Public Class TahsilatTests
     End Sub
 
     <Fact>
+    Public Sub TahsilatIcinSec_Tutarla_SecilenSatirinFiyatiylaAktarilir()
+        OturumAc()
+        Dim b1 = YeniBarkod()
+        Urun(b1, "TAH-SEC-5", 5D)
+        Dim b2 = YeniBarkod()
+        Urun(b2, "TAH-SEC-20", 20D)
+        Dim f = SatisEkrani()
+        Dim id = Sat(f, 0, Tuple.Create(b1, 4D), Tuple.Create(b2, 2D))
+        Dim beklenen As Decimal = 0
+        Dim aktarilan As List(Of Decimal) = Nothing
+        ' In the choose-for-payment screen the cashier marks the second line and moves 20 by amount: that line gives as
+        ' many units as 20 buys at its own price (1 at 20, 4 at 5), whatever the line above it costs.
+        Pencerelerle(Sub() GetType(Pos_ekrani).GetMethod("TahsilatIcinSecEvent", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing),
+                     Ile(Of TahsilatIcinUrunSec)(Sub(s)
+                                                    Dim satirlar = s.secilmeyeceklerPanel.Controls.OfType(Of Satir)().ToList()
+                                                    Assert.Equal(2, satirlar.Count)
+                                                    beklenen = If(satirlar(1).Fiyat = 20D, 1D, 4D)
+                                                    satirlar(1).Secilimi = True
+                                                    Tikla(s.TUTAR)
+                                                    aktarilan = s.secileceklerPanel.Controls.OfType(Of Satir)().Select(Function(x) x.Miktar).ToList()
+                                                    s.Close()
+                                                End Sub),
+                     Ile(Of SayiGirisiFrm)(Sub(g)
+                                              g.girilenDeger.Text = "20"
+                                              Tikla(g.TAMAM)
+                                          End Sub))
+        Assert.Equal({beklenen}, aktarilan)
+        Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
+    End Sub
+
+    <Fact>
     Public Sub FisToplamlari_CarpaniSifirSatirla_VirgulluKulturde_Yazilir()
         OturumAc()
         Dim f = Ekran("TAH-TOPLAM", 12.5D, 2D)
