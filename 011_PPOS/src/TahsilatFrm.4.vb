@@ -42,7 +42,7 @@ Partial Public Class TahsilatFrm
     Private Function GetTahsilatCutonsCount() As Integer
         Dim sayac = 0
         For Each geciciInfo As TahsilatButonInfo In Sabitler.TahsilatButonlariInfoListesi.Butons
-            If geciciInfo.Id = PuanKartId AndAlso AktifMiPuanButon() = False Then
+            If geciciInfo.KartTipi = TahsilatButonInfo.Tip.PUAN AndAlso AktifMiPuanButon() = False Then
                 Continue For
             End If
             If geciciInfo.KartTipi = TahsilatButonInfo.Tip.ACIK_HESAP AndAlso AktifMiVeresiyeButon() = False Then
@@ -91,7 +91,7 @@ Partial Public Class TahsilatFrm
             If info.KartTipi = TahsilatButonInfo.Tip.BAKIYE AndAlso AktifMiBakiyeButon() = False Then 'Bakiyesi ile  tahsilat iptalse kartı koyma
                 Continue For
             End If
-            If info.Id = Sabitler.KupunKartId AndAlso AktifMiKuponButon() = False Then 'Kupon ile  tahsilat iptalse kartı koyma
+            If info.KartTipi = TahsilatButonInfo.Tip.KUPON AndAlso AktifMiKuponButon() = False Then 'Kupon ile  tahsilat iptalse kartı koyma
                 Continue For
             End If
             If info.Id = KullaniciKasasi AndAlso AktifMiNakitButon() = False Then 'Yetkiden dolayı Nakit Tahsilat iptalse kartı koyma
