@@ -165,6 +165,8 @@ Partial Public Class TahsilatFrm
                         Catch ex As Exception
                             TahsilatiIptalEt()
                             GetLog(GetType(TahsilatFrm).ToString).WriteError(ex)
+                            DialogResult = Windows.Forms.DialogResult.Cancel
+                            Exit Sub
                         End Try
                     End If
 
@@ -226,14 +228,15 @@ Partial Public Class TahsilatFrm
                 ' The amount checked is the typed paid amount when it is positive, and otherwise
                 ' the whole due amount.
                 Dim kontrolEdilecekTahsilatTutari As Decimal = If(sabitParaTutari > 0, sabitParaTutari, toplamTahsilatGelen)
-                ' Example: risk 1000, existing credit 300, nothing typed, due 1200. The checked
-                ' amount 1200 exceeds 1000 and the due exceeds the risk, so the allowed credit is
-                ' 1000 - 300 = 700. After approval, the paid field becomes 700 rounded. A checked
-                ' amount within the risk skips the prompt entirely.
-                If kontrolEdilecekTahsilatTutari > Carii.Risk Then
-                    ' When the due amount does not exceed the risk, the allowed amount stays 0 and
-                    ' approval leaves the paid field unchanged.
-                    If Carii.Risk < toplamTahsilatGelen Then
+                ' Example: risk 1000, existing credit 300, nothing typed, due 1200. The existing
+                ' credit plus the checked amount 1200 exceeds 1000 and the due exceeds the 700 left
+                ' of the risk, so the allowed credit is 1000 - 300 = 700. After approval, the paid
+                ' field becomes 700 rounded. A checked amount within what is left of the risk skips
+                ' the prompt entirely.
+                If toplam + kontrolEdilecekTahsilatTutari > Carii.Risk Then
+                    ' When the due amount does not exceed what is left of the risk, the allowed
+                    ' amount stays 0 and approval leaves the paid field unchanged.
+                    If Carii.Risk - toplam < toplamTahsilatGelen Then
                         veresiyeTahsilEdileBilecekTutar = Carii.Risk - toplam
                     End If
                     Pos_ekrani.VeresiyeTahsilatLimitiUyarisi()
