@@ -95,7 +95,9 @@ Partial Public Class TahsilatFrm
                             ' total exactly. Example: 1000 at 32.5 rounded to 30.77 gives a rate
                             ' of 1000 / 30.77.
                             txtParaTutari.EditValue = Sabitler.Yuvarla(Sabitler.CDec_(txtTahsilIcinGelenTutar.Text) / TahsilatDovizKur.EditValue).ToString
-                            TahsilatDovizKur.EditValue = Sabitler.CDec_(txtTahsilIcinGelenTutar.Text) / Sabitler.CDec_(txtParaTutari.EditValue)
+                            If Sabitler.CDec_(txtParaTutari.EditValue) <> 0 Then
+                                TahsilatDovizKur.EditValue = Sabitler.CDec_(txtTahsilIcinGelenTutar.Text) / Sabitler.CDec_(txtParaTutari.EditValue)
+                            End If
                             ilkAcilanBankKarti = True
                         End If
                     End If
