@@ -75,8 +75,9 @@ Partial Public Class TahsilatFrm
                                 ' Applies only to buttons with Id below -2 that meet all of these:
                                 ' BkmId not in HariciOdemeIdleri, no daily coupon amount, a
                                 ' register or e-receipt sender, and not the private card type.
-                                ' Unless the permission suppresses it, the user must confirm, and
-                                ' on OK the whole remaining amount becomes the payment amount.
+                                ' Unless the permission suppresses it, the user must confirm; on OK,
+                                ' or at once when suppressed, the whole remaining amount becomes the
+                                ' payment amount.
                                 If Sabitler.HariciOdemeIdleri.Contains(tahsilatButon.Info.BkmId) = False AndAlso tahsilatButon.GunlukKuponTutari = 0 AndAlso
                                     (YazarKasaUtil.Marka.IsKasa OrElse FactoryFatura.GetInstance().Gonderici.EFis) AndAlso
                                     tahsilatButon.Text <> Sabitler.PrivateCardType Then
@@ -90,6 +91,8 @@ Partial Public Class TahsilatFrm
                                                 Exit Sub
                                             End If
                                         End Using
+                                    Else
+                                        txtTahsilatTutari.Text = txtTahsilIcinGelenTutar.Text
                                     End If
                                 End If
                             End If
