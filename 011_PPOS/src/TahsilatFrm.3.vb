@@ -619,8 +619,8 @@ Partial Public Class TahsilatFrm
                 txtAdresTxt.Visible = True
                 EMAIL.Visible = True
                 txtEmailTxt.Visible = True
-                txtPASAPORT_NO_TXT.Focus()
                 YolcuBeraberAlanGoster(goster:=True)
+                txtPASAPORT_NO_TXT.Focus()
 
             ' Types 9, 10 and 11 show every field. The serial label becomes ETTN, and the field is
             ' filled from E_FATURA_GIDIS_KODU_GECICI of the current sale, replacing anything
