@@ -789,4 +789,67 @@ Public Class TahsilatTests
             Assert.Equal(25D, f.Tutar)
         End Using
     End Sub
+    <Fact>
+    Public Sub AcikHesap_RiskteBloklanan_IkinciVeresiyeRiskteKalanlaSinirlanir()
+        OturumAc()
+        ' A customer whose credit stops at its limit of 1000 (RISK_DAVRANISI 2) buys for 1500.
+        Dim cari = CLng(Sorgu("LOCAL", "INSERT INTO CARI (AD, AKTIF, RISK, RISK_DAVRANISI) OUTPUT INSERTED.ID VALUES ('TAH-RISK', 1, 1000, 2)").Rows(0)(0))
+        Dim f = Ekran("TAH-RISK", 1500D, 1D, cari)
+        Dim id = f.Id
+        Ode(f, Sub(tf)
+                   ' 400 on credit, then 700 more asked: only the 600 left of the limit goes on credit, the rest in cash.
+                   tf.txtTahsilatTutari.Text = "400"
+                   Tikla(Kart(tf, TahsilatButonInfo.Tip.ACIK_HESAP))
+                   tf.txtTahsilatTutari.Text = "700"
+                   Tikla(Kart(tf, TahsilatButonInfo.Tip.ACIK_HESAP))
+                   Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
+               End Sub, Evet())
+        Assert.Equal(0L, f.Id)
+        Dim odeme = Sorgu("LOCAL", "SELECT KART_ID, ALACAK FROM POS_TAHSILATLAR WHERE POS_GECICI = @p0 ORDER BY ID", id).Rows.Cast(Of DataRow)
+        Assert.Equal(1000D, odeme.Where(Function(r) CLng(r("KART_ID")) = -1).Sum(Function(r) CDec(r("ALACAK"))))
+        Assert.Equal(500D, odeme.Where(Function(r) CLng(r("KART_ID")) = Sabitler.KullaniciKasasi).Sum(Function(r) CDec(r("ALACAK"))))
+    End Sub
+
+    <Fact>
+    Public Sub Nakit_OnayiVerilmezse_TuslarCalismayaDevamEder()
+        OturumAc()
+        Dim id As Long
+        ' The cashier who is asked to confirm cash payments.
+        Sorgu("LOCAL", "UPDATE CARI_PERSONEL SET NAKITTE_EVET_HAYIR_SORUSU = 1 WHERE SIFRE = '123456'")
+        YenidenGiris()
+        Try
+            Dim f = Ekran("TAH-NAKIT-ONAY", 10D, 1D)
+            id = f.Id
+            Ode(f, Sub(tf)
+                       ' The question is closed unanswered: nothing is paid, and the screen's function keys still reach it.
+                       Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT))
+                       Assert.Equal(0, tf.Tahsilatlar.Count)
+                       Assert.True(tf.KeyPreview)
+                       tf.Close()
+                   End Sub)
+        Finally
+            Sorgu("LOCAL", "UPDATE CARI_PERSONEL SET NAKITTE_EVET_HAYIR_SORUSU = 0 WHERE SIFRE = '123456'")
+            YenidenGiris()
+            ' The receipt left open is closed afterwards, as in EksikOdeme_FisKapanmaz.
+            Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Fatura_EIrsaliyedenDonunce_EttnSeriOlarakKalmaz()
+        OturumAc()
+        Dim f = Ekran("TAH-ETTN", 100D, 1D)
+        Dim id = f.Id
+        Sorgu("LOCAL", "UPDATE POS_GECICI SET E_FATURA_GIDIS_KODU_GECICI = 'TAH-ETTN-0001' WHERE ID = @p0", id)
+        Ode(f, Sub(tf)
+                   ' The e-dispatch type shows the sale's ETTN in the serial field; the cashier then picks an invoice.
+                   tf.FisTipiTxt.EditValue = CInt(BelgeTipi.Tip.E_IRSALIYE)
+                   Assert.Equal("TAH-ETTN-0001", tf.txtSeriNoTxt.Text)
+                   tf.FisTipiTxt.EditValue = CInt(BelgeTipi.Tip.FATURA)
+                   Assert.NotEqual("ETTN", tf.SERI_NO.Text)
+                   Assert.Equal("", tf.txtSeriNoTxt.Text)
+                   tf.Close()
+               End Sub)
+        Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
+    End Sub
 End Class
