@@ -14,7 +14,8 @@ Public Class Toplamlar
     Private _kabSayisi As Integer
     ''' <summary>
     ''' Cached payment summary, built lazily by OzetAl on first read of Ozet. ToplamBoslat,
-    ''' DeleteToDataTahsilat and ClearKayitsizlar set it to Nothing so the next read rebuilds it,
+    ''' DeleteToDataTahsilat, ClearKayitsizlar and SetTahsilatToDataRefres set it to Nothing so the
+    ''' next read rebuilds it,
     ''' but adding a payment through SetTahsilat does not.
     ''' </summary>
     Private _ozet As TahsilatOzet
@@ -622,9 +623,10 @@ Public Class Toplamlar
 
     Public Sub SetTahsilatToDataRefres(ByVal posGecici As Long)
         ' Clearing first keeps the reload from duplicating entries that SetTahsilatToData would
-        ' otherwise append. The summary cache is not reset.
+        ' otherwise append. The summary cache is reset so Ozet is rebuilt from the reloaded list.
         Me.Tahsilatlar.Clear()
         Me.SetTahsilatToData(posGecici)
+        _ozet = Nothing
     End Sub
 
     Public Property Ozet() As TahsilatOzet
