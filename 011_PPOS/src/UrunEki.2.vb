@@ -47,7 +47,7 @@ Public Class UrunEki
 		End If
 		' Names over 50 characters get a line break after every 8th word. This also overwrites Ad.
 		If Ad.Length > 50 Then
-			Ad = Ad.Replace(vbCrLf, " ").Replace(vbCrLf, " ")
+			Ad = Ad.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ")
 			Dim s As New System.Text.StringBuilder()
 			Dim lst() As String = Split(Ad, " ")
 			' Counts only non-empty words, so repeated spaces do not shift the breaks.
