@@ -49,14 +49,14 @@ Public Class Uyumsoft
     ''' </summary>
     Shared Function GetInstance(gonderici As GondericiInfo) As IEfatura
         If (IsNothing(Lazy)) Then
-            Lazy = New Lazy(Of Uyumsoft)(Function() New Uyumsoft(gonderici))
+            Lazy = New Lazy(Of Uyumsoft)(Function() New Uyumsoft(gonderici), System.Threading.LazyThreadSafetyMode.PublicationOnly)
         End If
         Return Lazy.Value
     End Function
 
     ''' <summary>
-    ''' Any exception is logged and swallowed, so a client field can stay Nothing. Later calls on it
-    ''' then throw inside their own Try blocks and come back as errors.
+    ''' Any exception is logged and thrown again. Lazy does not cache the failure, so a later call
+    ''' tries to create the instance again.
     ''' </summary>
     Private Sub New(gonderici As GondericiInfo)
         Try
@@ -87,6 +87,7 @@ Public Class Uyumsoft
 
         Catch ex As Exception
             Sabitler.HataYaz.Log(ex, "Uyumsoft/New/")
+            Throw
         End Try
 
     End Sub
