@@ -120,8 +120,7 @@ Module UtilityModule
                     Return seri & kod.ILK_NO
                 End If
 
-                ' Replace removes every occurrence of the series text, not only the leading one.
-                Dim lastNo = value1.Replace(seri, "")
+                Dim lastNo = If(value1.StartsWith(seri, StringComparison.Ordinal), value1.Substring(seri.Length), value1)
                 If IsNumeric(lastNo) Then
                     Dim ArtanNo = Sabitler.Clng_(lastNo, 0) + 1
                     Dim str = ArtanNo.ToString()
