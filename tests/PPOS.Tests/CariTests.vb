@@ -536,4 +536,19 @@ Public Class CariTests
         Assert.Equal("+0", cari.Iskonto)
         Assert.Equal(String.Empty, cari.OzelGun)
     End Sub
+
+    <Fact>
+    Public Sub CustomerCode_NumericSeries_FollowsTheLastCode()
+        OturumAc()
+        ' New customers of this PC are numbered in series "7" (document type 26); the last customer code is 7997.
+        Dim ad = "KOD SERI " & Ek
+        Assert.True(Sabitler.DblServer.SaveRow("INSERT INTO KOD_BELGE (FIS_TURU, PC_ID, SERI, ILK_NO) VALUES (26, " & Sabitler.PcId & ", '7', '001')"))
+        Try
+            Assert.True(Sabitler.DblServer.SaveRow("INSERT INTO CARI (KOD, AD, AKTIF) VALUES ('7997', '" & ad & "', 1)"))
+            Assert.Equal("7998", GetCariKodu())
+        Finally
+            Sabitler.DblServer.SaveRow("DELETE FROM KOD_BELGE WHERE FIS_TURU = 26 AND SERI = '7' AND PC_ID = " & Sabitler.PcId)
+            Sabitler.DblServer.SaveRow("DELETE FROM CARI WHERE AD = '" & ad & "'")
+        End Try
+    End Sub
 End Class

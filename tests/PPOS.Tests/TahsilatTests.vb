@@ -852,4 +852,24 @@ Public Class TahsilatTests
                End Sub)
         Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
     End Sub
+
+    <Fact>
+    Public Sub Payments_ReadAgain_SummaryCountsTheNewList()
+        OturumAc()
+        ' A receipt's cash payment stored, read into the totals and summarised, as the register screens read them.
+        Dim fis = YeniId("POS_GECICI")
+        Dim ekle = "INSERT INTO POS_TAHSILATLAR (ID, POS_GECICI, KART_ID, AD, ALACAK, KUR_ALACAK) VALUES (@p0, @p1, @p2, 'Nakit', @p3, 1)"
+        Try
+            Sorgu("LOCAL", ekle, YeniId("POS_TAHSILATLAR"), fis, Sabitler.KullaniciKasasi, 10D)
+            Dim t As New Toplamlar()
+            t.SetTahsilatToDataRefres(fis)
+            Assert.Equal(10D, t.Ozet.Nakit)
+            ' A second cash payment stored and the list read again: the summary counts both.
+            Sorgu("LOCAL", ekle, YeniId("POS_TAHSILATLAR"), fis, Sabitler.KullaniciKasasi, 5D)
+            t.SetTahsilatToDataRefres(fis)
+            Assert.Equal(15D, t.Ozet.Nakit)
+        Finally
+            Sorgu("LOCAL", "DELETE FROM POS_TAHSILATLAR WHERE POS_GECICI = @p0", fis)
+        End Try
+    End Sub
 End Class
