@@ -236,14 +236,14 @@ Public Class MyButton : Inherits Button
         Dim _thumbnail As Bitmap
         Dim _graphics As Graphics
 
-        ' An image no wider than the button, or no taller than it, is returned unscaled.
-        If originalImage.Width <= butonSize.Width Then
+        ' An image no wider and no taller than the button is returned unscaled.
+        If originalImage.Width <= butonSize.Width AndAlso originalImage.Height <= butonSize.Height Then
             ' Top alignment is set when the image comes within 40 px of the button height,
             ' e.g. an 85 px image in a 120 px button.
             If originalImage.Height >= butonSize.Height - 40 Then isTop = True
             Return originalImage
         End If
-        If originalImage.Height <= butonSize.Height Then
+        If originalImage.Height <= butonSize.Height AndAlso originalImage.Width <= butonSize.Width Then
             If originalImage.Height >= butonSize.Height - 40 Then isTop = True
             Return originalImage
         Else
