@@ -789,7 +789,8 @@ SonucKontrol:
                 res.ToString() & " işlem başarısız", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
             End If
         Catch ex As Exception
-            MsgBox(ex.Source)
+            Sabitler.GetLog(GetType(VeraMain).ToString).WriteError(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
