@@ -223,6 +223,7 @@ Public Class VeraMain
                 End Select
             End If
 DEVAMET:
+            If Pos_ekrani.Refnumber = 0 Then Return False
             data.RefNumber = CInt_(Pos_ekrani.Refnumber, 0)
             Dim dblIndirimTutari As Decimal = 0
             Dim dblPuan As Decimal = Pos_ekrani.Toplamlar.GetPuanTotal
