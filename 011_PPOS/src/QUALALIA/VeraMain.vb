@@ -286,8 +286,8 @@ Public Class VeraMain
                     End If
                 Loop
             End If
-            ' The reference is converted with CInt_ using fallback 0. After a failed
-            ' RefaransNumarasiVer it is 0.
+            ' After a failed RefaransNumarasiVer the reference is 0 and the sale is not sent.
+            If Pos_ekrani.Refnumber = 0 Then Return False
             data.RefNumber = CInt_(Pos_ekrani.Refnumber, 0)
             ' Sums the absolute values of negative item lines. These are sent as part of the
             ' subtotal discount, not as items.
@@ -918,8 +918,8 @@ Sonuclandir:
                 Msg.ShowMessage(Mesajci.MesajTuru.HATA, settingResults.ToString & " işlem başarısız", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
             End If
         Catch ex As Exception
-            ' Only the exception's Source is shown.
-            MsgBox(ex.Source)
+            Sabitler.GetLog(GetType(VeraMain).ToString).WriteError(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
