@@ -13,8 +13,9 @@ Public Class VerifonMxMain
     ''' </summary>
     Private _tranPrms As TranParams = Nothing
     ''' <summary>
-    ''' Holds the last mode requested through _setMode. It starts as Nothing, so the first IsConnect
-    ''' always sends SetMode. After that IsConnect skips SetMode while the requested mode matches.
+    ''' Holds the last mode the register accepted through _setMode. It starts as Nothing, so the
+    ''' first IsConnect always sends SetMode. After that IsConnect skips SetMode while the requested
+    ''' mode matches.
     ''' </summary>
     Private _ercMode As String
     ''' <summary>
@@ -201,7 +202,7 @@ Public Class VerifonMxMain
                 If (Not _urunSatirlariniEkle(satirEksiSatislar, tekSeferdeKacIskontuEkle)) Then
                     Return False
                 End If
-                If (_altindirimleriEkle(indirimToplami)) = False Then
+                If (_altindirimleriEkle(indirimToplami + satirEksiSatislar)) = False Then
                     Return False
                 End If
             Else
@@ -315,10 +316,11 @@ Public Class VerifonMxMain
 
                 _ei.SendCmd2ECR(_tranPrms.ReqTag, _tranPrms.ReqMem, _tranPrms.RspMem)
                 fisAcik = Not IsSucces()
-                ' A failed receipt end is reported, but the drawer, save and finish steps below
-                ' still run.
+                ' A failed receipt end is reported and ends the run before the drawer, save and
+                ' finish steps.
                 If (Not IsSucces()) Then
                     Hata(ErrorEnum.FIS_BITIR)
+                    Return False
                 End If
 
                 ParaCekmecesiniAc()
@@ -1325,7 +1327,6 @@ Public Class VerifonMxMain
     ''' The default 02 is the mode Fis sells in; reports and the setup use 03.
     ''' </summary>
     Private Function _setMode(Optional ercMode As String = "02") As Boolean  'ECR_MD_INTGRTD_MX 
-        _ercMode = ercMode
         _tranPrms.ReqTag = PCPOSOKC.Tags.SetMode
         _tranPrms.ReqMem = Nothing
         _tranPrms.RspMem = Nothing
@@ -1339,6 +1340,7 @@ Public Class VerifonMxMain
             Hata(ErrorEnum.MOD, "Kasa satış moduna alınamıyor")
             Return False
         End If
+        _ercMode = ercMode
         Return True
     End Function
     Private Function _kasiyerGirisi() As Boolean
@@ -1436,9 +1438,13 @@ Public Class VerifonMxMain
                         _tranPrms.ReqMem.DepartmentId = (CInt_(rdt.Value(i).Item("KASA_DEPARTMAN_NO"), 0) - 1).ToString
                         Dim vatValue As Integer = CInt_(rdt.Value(i).Item("KDV_PAREKENDE"), 0)
                         ' The retail rate becomes a 2-character key, so 8 gives "08" and 18 gives
-                        ' "18". A rate missing from the register's list makes hash(vatKey)
-                        ' Nothing, and ToString then throws.
+                        ' "18". A rate missing from the register's list is reported and its
+                        ' department is skipped.
                         Dim vatKey As String = Mid(vatValue.ToString, 1, 2).PadLeft(2, "0")
+                        If Not hash.Contains(vatKey) Then
+                            Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "KDV oranı kasada tanımlı değil: " & vatKey & " " & rdt.Value(i).Item("AD").ToString, "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
+                            Continue For
+                        End If
                         _tranPrms.ReqMem.VatGroup = hash(vatKey).ToString
                         _tranPrms.ReqMem.ItemName = rdt.Value(i).Item("AD").ToString
                         _tranPrms.ReqMem.Amount = "000000000000"
