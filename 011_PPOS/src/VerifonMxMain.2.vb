@@ -1273,13 +1273,13 @@ Public Class VerifonMxMain
         Dim kcvAssigned As Boolean = True
         Dim initialized As Boolean = True
         ' The status is hex-decoded and read as bits, where BitArray bit 0 is the lowest bit of
-        ' the first byte. Bit 0 means paired, bit 1 KCV assigned and bit 4 initialized. An empty
-        ' status leaves all three True.
+        ' the first byte. A set bit 0 means not paired, bit 1 no KCV and bit 4 not initialized. An
+        ' empty status leaves all three True.
         If (_tranPrms.RspMem.groupDF6F.status <> Nothing AndAlso Not String.IsNullOrWhiteSpace(_tranPrms.RspMem.groupDF6F.status)) Then
             Dim bits As New BitArray(PCPOSOKC.Utils.HexStr2ByteArr(_tranPrms.RspMem.groupDF6F.status))
-            paired = CBool_(bits.[Get](0), False)
-            kcvAssigned = CBool_(bits.[Get](1), False)
-            initialized = CBool_(bits.[Get](4), False)
+            paired = Not CBool_(bits.[Get](0), False)
+            kcvAssigned = Not CBool_(bits.[Get](1), False)
+            initialized = Not CBool_(bits.[Get](4), False)
         End If
         ' Missing pairing or KCV triggers a reconnect. Missing initialization only warns and still
         ' returns True.

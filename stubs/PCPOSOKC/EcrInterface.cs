@@ -70,7 +70,7 @@ namespace PCPOSOKC
                 case Tags.Echo:
                     GMP3Pair.isPaired = true;
                     GMP3Pair.getKCV = new byte[] { 0x00, 0x00, 0x00, 0x00 };
-                    r.groupDF6F.status = "13"; // paired, KCV assigned, initialized
+                    r.groupDF6F.status = "00"; // no fault bit set: paired, KCV assigned, initialized
                     break;
                 case Tags.CshrLogin: cashier = req.CashierId; r.CashierId = cashier; break;
                 case Tags.SetMode: mode = req.EcrMode; r.EcrMode = mode; break;
