@@ -1186,12 +1186,12 @@ Public Class VerifonMxMain
             ' With no status in the reply, the defaults count as paired but locked, so an empty
             ' status always leads to a reconnect.
             If _tranPrms.RspMem.groupDF6F.status <> Nothing AndAlso _tranPrms.RspMem.groupDF6F.status <> "" Then
-                ' BitArray numbers bits from the least significant bit of the first byte. Bit 0 is
-                ' paired, bit 1 is locked and bit 4 is KCV loaded.
+                ' BitArray numbers bits from the least significant bit of the first byte. A set bit
+                ' 0 means not paired, bit 1 locked and bit 4 parameters not loaded.
                 Dim cihazStatus As New BitArray(Utils.HexStr2ByteArr(_tranPrms.RspMem.groupDF6F.status))
-                ecrPaired = CBool_(cihazStatus.Get(0), False)
+                ecrPaired = Not CBool_(cihazStatus.Get(0), False)
                 ecrIsLocked = CBool_(cihazStatus.Get(1), False)
-                kvcLoaded = CBool_(cihazStatus.Get(4), False)
+                kvcLoaded = Not CBool_(cihazStatus.Get(4), False)
             End If
 
             If Not ecrPaired Or ecrIsLocked Then
