@@ -247,12 +247,10 @@ Public Class YenidenHesapla
         Else
             _fisIskontoOran = ((_cariIndirimTutari + _toplamlar.GetTahsilatIndirimiVeHediyecekiTotal) * 100) / tutarrr
         End If
-        ' When the ratio is 0, rows keep their previous FisIskontoOran.
-        If _fisIskontoOran <> 0 Then
-            For Each satirCls In _urunler
-                satirCls.FisIskontoOran = _fisIskontoOran
-            Next
-        End If
+        ' A ratio of 0 also resets each row's earlier FisIskontoOran.
+        For Each satirCls In _urunler
+            satirCls.FisIskontoOran = _fisIskontoOran
+        Next
         Dim array As New ArrayList From {
             q
         }
