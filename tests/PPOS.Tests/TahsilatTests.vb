@@ -278,6 +278,33 @@ Public Class TahsilatTests
     End Function
 
     <Fact>
+    Public Sub Yazarkasa_Mx_EksiSatirliFisKapanir()
+        OturumAc()
+        Dim id As Long
+        Dim sonuc = False
+        KasaIle(YazarKasaUtil.Markalar.Mx, "127.0.0.1", BosPort(),
+                Sub()
+                    ' 30 and a line of minus 10: the receipt is 20, paid in cash.
+                    Dim f = Ekran("TAH-MX", 30D, 1D)
+                    Dim b = YeniBarkod()
+                    Urun(b, "TAH-MX-EKSI", -10D)
+                    Sat(f, 0, Tuple.Create(b, 1D))
+                    id = f.Id
+                    Assert.Equal(20D, f.LabelKalan.NumericValue)
+                    Ode(f, Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT)))
+                    Dim tahsilat = Varsayilan(Of TahsilatFrm)()
+                    For Each t In tahsilat.Tahsilatlar
+                        f.Toplamlar.SetTahsilat = t
+                    Next
+                    ' Behind the register licence, as the sale screen sends the receipt to this brand.
+                    Pencerelerle(Sub() sonuc = VerifonMxMain.GetInstance.Fis(tahsilat.BelgeBilgi))
+                End Sub)
+        ' The register's total matches the payment, so its receipt is closed and the row marked as written.
+        Assert.True(sonuc)
+        Assert.True(CBool(Sorgu("LOCAL", "SELECT KASA_LOG FROM POS_GECICI WHERE ID = @p0", id).Rows(0)(0)))
+    End Sub
+
+    <Fact>
     Public Sub Yazarkasa_Sdk_FisVeZNumarasiSaklanir()
         OturumAc()
         Dim ilk, ikinci As Long
