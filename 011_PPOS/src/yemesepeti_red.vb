@@ -39,6 +39,7 @@ Partial Public Class yemesepeti_red
         KlavyeYerlestir.ProgramKapat("osk")
     End Sub
     Private Sub BelgeNotu_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.KeyPreview = True
         Sabitler.Dil.Change(Me)
         Me.Height = 600
         RedSebepleriniListele()
