@@ -38,6 +38,7 @@ Partial Public Class iptalsebebiFRM
     End Sub
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles Me.Load
         SetLocationTop(Me, 1)
+        Me.KeyPreview = True
         Me.Height = ScreenH - 1
         ' ZAYI keeps the font it had before DIL.Change(Me) runs.
         Dim ff = ZAYI.Font
