@@ -334,7 +334,7 @@ Public Class masaBtn
         ' Shows the pressed colour until Me_MouseUp.
         _basmaOncesiRenk = Me.BackColor
         Me.BackColor = Sabitler.MasaRenkMouseDown
-        If e.Button = CType(2, MouseButtons) Then
+        If e.Button = MouseButtons.Right Then
             Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.BOSGECILEMEZ, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
         End If
     End Sub
