@@ -262,7 +262,7 @@ Partial Public Class masaBtn
         _basmadanOncekiRenk = Me.BackColor
         Me.BackColor = Sabitler.MasaRenkMouseDown
 
-        If e.Button = CType(2, MouseButtons) Then
+        If e.Button = MouseButtons.Right Then
             Msg.Mesajiver(Mesajci.MesajTuru.Bosgecilemez, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
         End If
 
