@@ -1058,4 +1058,41 @@ Public Class MasalarTests
                 End Using
             End Sub)
     End Sub
+
+    ''' <summary>A press on a table whose bill was printed: the tile goes back to the bill-printed colour, and keeps it on
+    ''' the next redraw.</summary>
+    <Fact>
+    Public Sub MasaButonu_BasilipBirakilinca_AdisyonRenginiKorur()
+        Using b As New masaBtn()
+            b.SetId(Long.MaxValue)
+            b.Saat = "10:00"
+            b.SonUrunGidis = 45
+            b.AdisyonYazildi = True
+            b.EkranCiktisi()
+            Dim bas As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
+            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b.LABEL, {bas})
+            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b.LABEL, {bas})
+            Assert.Equal(Sabitler.MasaRenkAdisyonYazildi, b.BackColor)
+            b.EkranCiktisi()
+            Assert.Equal(Sabitler.MasaRenkAdisyonYazildi, b.BackColor)
+        End Using
+    End Sub
+
+    ''' <summary>With the guest count shown, an empty table shows its seat count.</summary>
+    <Fact>
+    Public Sub BosMasaButonu_SandalyeSayisiniGosterir()
+        Dim onceki = Sabitler.Yetki.MasadaKisiGozuksun
+        Sabitler.Yetki.MasadaKisiGozuksun = True
+        Try
+            Using b As New masaBtn()
+                b.SetId(Long.MaxValue)
+                b.Ad = "T9"
+                b.KisiSayisi = 6
+                b.EkranCiktisi()
+                Assert.Contains(Sabitler.SabitText.Sandalye & "<b>6</b>", b.LABEL.Text)
+            End Using
+        Finally
+            Sabitler.Yetki.MasadaKisiGozuksun = onceki
+        End Try
+    End Sub
 End Class
