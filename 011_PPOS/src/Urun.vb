@@ -612,13 +612,13 @@ Public Class MyUrunButon
 
 
     ''' <summary>
-    ''' Returns the original unchanged if either its width or its height already fits. It scales
-    ''' only when both are larger, using the smaller percentage so both fit. Example: button
+    ''' Returns the original unchanged if both its width and its height already fit. It scales
+    ''' when either is larger, using the smaller percentage so both fit. Example: button
     ''' 200×150, image 800×400 gives widthRate 25 and heightRate 37.5, so rate 25 and 200×100; 100
     ''' &lt; 110, so isTop stays False.
     ''' </summary>
     Private Function GetThumbnailImage(originalImage As Image, butonSize As Size, ByRef isTop As Boolean) As Image
-        If originalImage.Width <= butonSize.Width Then
+        If originalImage.Width <= butonSize.Width AndAlso originalImage.Height <= butonSize.Height Then
             ' Top alignment when less than 40 pixels, the two-line label height, would remain
             ' below the picture. isTop is only ever set to True here; the caller starts it as
             ' False.
@@ -627,7 +627,7 @@ Public Class MyUrunButon
             End If
             Return originalImage
         End If
-        If originalImage.Height <= butonSize.Height Then
+        If originalImage.Height <= butonSize.Height AndAlso originalImage.Width <= butonSize.Width Then
             If originalImage.Height >= butonSize.Height - 40 Then
                 isTop = True
             End If
