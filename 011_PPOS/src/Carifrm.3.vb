@@ -451,9 +451,8 @@ Public Class Carifrm
                         If yeniKod = "" Then
                             Return seri & dtSeri.Rows(0).Item("ILK_NO").ToString.Trim
                         End If
-                        ' The numeric part is whatever remains after removing seri from the last
-                        ' code.
-                        Dim sonKodStr As String = yeniKod.Replace(seri, "")
+                        ' The numeric part is what follows seri at the start of the last code.
+                        Dim sonKodStr As String = If(yeniKod.StartsWith(seri, StringComparison.Ordinal), yeniKod.Substring(seri.Length), yeniKod)
                         If IsNumeric(sonKodStr) Then
                             ' The number part keeps its width. For seri "C", "C0099" becomes
                             ' "C0100". "C999" becomes "C1000" because the new number is already
