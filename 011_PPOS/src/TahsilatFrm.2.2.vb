@@ -40,7 +40,7 @@ Partial Public Class TahsilatFrm
     ''' its default caption instead.
     ''' </summary>
     Private Sub TahsilatIndirimYazisi()
-        If _indirlenTutar <> 0 Then
+        If _indirlenTutar <> 0 AndAlso Sabitler.CDec_(TahsilatDovizKur.Text, 0D) <> 0D Then
             TAHSILAT_INDIRIMI.Text = Sabitler.Yuvarla(_indirlenTutar / Sabitler.CDec_(TahsilatDovizKur.Text, 0D)).ToString
         Else
             TAHSILAT_INDIRIMI.Text = SabitTexList.GetInstance().TahsilatIndirimi
