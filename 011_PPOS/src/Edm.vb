@@ -119,9 +119,7 @@ Public Class Edm
                     ' On failure, Uid carries the error text instead of an identifier, and callers
                     ' must check ErrorCode to tell the two apart.
                     HataYaz.Log(ex, Me.GetType.Name & "/SendFatura/")
-                    donus.Hata(ex.Message)
-                    donus.Uid = ex.Message
-                    donus.ErrorCode = -100
+                    donus.Hata(-100, ex.Message)
                 End Try
             Else
                 Msg.ShowMessage(Mesajci.MesajTuru.HATA, "Xml oluşturulamadı")
@@ -181,9 +179,7 @@ Public Class Edm
                     donus.ErrorCode = 0
                 Catch ex As Exception
                     HataYaz.Log(ex, Me.GetType.Name & "/SendArsiv/")
-                    donus.Hata(ex.Message)
-                    donus.Uid = ex.Message
-                    donus.ErrorCode = -100
+                    donus.Hata(-100, ex.Message)
                 End Try
             Else
                 Msg.ShowMessage(Mesajci.MesajTuru.HATA, "Xml oluşturulamadı")
