@@ -94,9 +94,7 @@ Public Class Edm
                     donus.ErrorCode = 0
                 Catch ex As Exception
                     Sabitler.HataYaz.Log(ex, Me.GetType.Name & "/SendFatura/")
-                    donus.Hata(ex.Message)
-                    donus.Uid = ex.Message
-                    donus.ErrorCode = -100
+                    donus.Hata(-100, ex.Message)
                 End Try
             Else
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "Xml oluşturulamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
@@ -149,9 +147,7 @@ Public Class Edm
                     donus.ErrorCode = 0
                 Catch ex As Exception
                     Sabitler.HataYaz.Log(ex, Me.GetType.Name & "/SendArsiv/")
-                    donus.Hata(ex.Message)
-                    donus.Uid = ex.Message
-                    donus.ErrorCode = -100
+                    donus.Hata(-100, ex.Message)
                 End Try
             Else
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "Xml oluşturulamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
