@@ -847,7 +847,6 @@ Public Class CihazTanimi
     Private Function KullanilacakYemekCekleriniVer() As String
         ' The panel starts disabled and is enabled only by clicking its heading; the ticked boxes
         ' are read either way, and an empty panel writes an empty YUKLU_YEMEK_CEKLERI.
-        If YemekCekiPanel.Controls.Count = 0 Then Return ""
         Dim yeliste As New List(Of String)
         For Each C As DevExpress.XtraEditors.CheckEdit In YemekCekiPanel.Controls
             If C.Checked Then
