@@ -170,7 +170,6 @@ Partial Public Class Browser
                 Dim dataStream As Stream = responseRequest.GetResponseStream()
                 Using reader = New StreamReader(dataStream)
                     responseFromServer = reader.ReadToEnd()
-                    requestStream.Close()
                 End Using
             End Using
         Catch ex As WebException
