@@ -124,7 +124,7 @@ Public Class GetOrSaveCari
         End If
 
         Using dt As ResultDataTable = DblLocal.GetDataTable("EXEC POS_CARI_GRUP_SECILDI @GRUP=" & grupId.ToString)
-            If dt.NotNothing AndAlso dt.Value.Rows.Count > 0 Then
+            If dt.NotNothing Then
                 Dim fiyatId = Clng_(dt.Value.Rows(0)("STOK_FIYAT_AD"), 0)
                 ' A group without its own price list falls back to KullaniciFiyatId, and this
                 ' fallback is what gets cached.
