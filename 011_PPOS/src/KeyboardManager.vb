@@ -7,7 +7,6 @@ Imports Extensions
 Public Class KeyboardManager
     Private _osk As String = Nothing
     Public Declare Function Wow64DisableWow64FsRedirection Lib "kernel32" (ByRef oldvalue As Int64) As Boolean
-    Public Declare Function Wow64EnableWow64FsRedirection Lib "kernel32" (ByRef oldvalue As Int64) As Boolean
     Private Declare Function Wow64RevertWow64FsRedirection Lib "kernel32" (ByVal oldvalue As IntPtr) As Boolean
 
     Public Sub LaunchOnScreenKeyboard(Optional arguments As String = "false 7 erp12")
