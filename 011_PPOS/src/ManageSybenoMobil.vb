@@ -618,8 +618,6 @@ Public Class ManageSybenoMobil
         FisNo = fis.Id
         ' Uses the same offset rule as the field: ID 8000000000000000123 gives bill 123.
         MobilFisNo = Conv.CInt_(fis.Id - MobilFisNoSabiti, 0)
-        Dim gonderilenFisNo As Int64 = FisNo
-        Dim gonderilenMobilFisNo As Int32 = MobilFisNo
         Dim bill As New BillSummary With {
                         .Detail = New BillDetail,
                         .BillNr = MobilFisNo,
@@ -682,7 +680,7 @@ Public Class ManageSybenoMobil
         If a1 Then
             ' Marks the receipt as sent; GetList and the TahsilatKotrol methods only pick up
             ' receipts whose column is above 0.
-            DblLocal.SaveRow($"UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = {gonderilenMobilFisNo} WHERE ID = {gonderilenFisNo}", True)
+            DblLocal.SaveRow($"UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = {bill.BillNr} WHERE ID = {fis.Id}", True)
         Else
             Msg.ShowMessage(Mesajci.MesajTuru.DIGER, "Adisyon kasaya gönderilemedi")
         End If
