@@ -242,10 +242,6 @@ Public Class MyButton : Inherits Button
             ' e.g. an 85 px image in a 120 px button.
             If originalImage.Height >= butonSize.Height - 40 Then isTop = True
             Return originalImage
-        End If
-        If originalImage.Height <= butonSize.Height AndAlso originalImage.Width <= butonSize.Width Then
-            If originalImage.Height >= butonSize.Height - 40 Then isTop = True
-            Return originalImage
         Else
             'Eğer originalImage den size büyükse altakiler işleyecek
 
