@@ -103,7 +103,6 @@ Partial Public Class Satir
     Private _marss As Integer = 0
     Private _masaFis As Long = 0
     Private _sayilanSecilimi As Boolean = False
-    Private Shared ReadOnly _kayitLog As ILog = LogManager.GetLogger(GetType(Satir))
 
     Public Sub New()
         InitializeComponent()
@@ -970,7 +969,7 @@ Partial Public Class Satir
 
             End Using
         Catch ex As Exception
-            _kayitLog.Error("KaydetSatir", ex)
+            GetLog(Me.GetType.Name).WriteError(ex)
             Return False
         End Try
     End Function
