@@ -131,23 +131,18 @@ Public Class Browser
         stream1.Write(data, 0, data.Length)
         stream1.Close()
 
-        Dim response As WebResponse = Nothing
         Dim responseFromServer As String = Nothing
         Try
-            response = request.GetResponse()
-            Dim dataStream As Stream = response.GetResponseStream()
-            Dim reader As New StreamReader(dataStream)
-            Try
-                responseFromServer = reader.ReadToEnd()
-            Finally
-                reader.Close()
-            End Try
+            Using response As WebResponse = request.GetResponse()
+                Dim dataStream As Stream = response.GetResponseStream()
+                Using reader As New StreamReader(dataStream)
+                    responseFromServer = reader.ReadToEnd()
+                    stream1.Close()
+                End Using
+            End Using
         Catch ex As WebException
             If ex.Response IsNot Nothing Then ex.Response.Close()
             Throw
-        Finally
-            stream1.Close()
-            If response IsNot Nothing Then response.Close()
         End Try
         Return responseFromServer
     End Function
