@@ -396,12 +396,6 @@ Public Class MyButton : Inherits Button
             End If
             Return originalImage
         End If
-        If originalImage.Height <= ButonSize.Height AndAlso originalImage.Width <= ButonSize.Width Then
-            If originalImage.Height >= ButonSize.Height - 40 Then
-                isTop = True
-            End If
-            Return originalImage
-        End If
 
         ' Example: button 200x150 and image 800x400 give 25% and 37.5%; 25% is used, so the
         ' thumbnail is 200x100.
