@@ -627,12 +627,6 @@ Public Class MyUrunButon
             End If
             Return originalImage
         End If
-        If originalImage.Height <= butonSize.Height AndAlso originalImage.Width <= butonSize.Width Then
-            If originalImage.Height >= butonSize.Height - 40 Then
-                isTop = True
-            End If
-            Return originalImage
-        End If
 
         Dim rate As Double
         Dim widthRate As Double = butonSize.Width * 100 / originalImage.Width
