@@ -342,7 +342,6 @@ Partial Public Class StokAramafrm
         ' rounded up for an odd count. For example, 7 letters give (7+1)/2 = 4 rows, with the last
         ' cell empty.
         Dim kayit_Say = dt.Rows.Count
-        Dim kolon_Sonuc = Sabitler.CInt_(kayit_Say / 2, 0)
         Dim kolon As Integer
         If kayit_Say Mod 2 = 0 Then
             kolon = Sabitler.CInt_(kayit_Say / 2, 0)
