@@ -333,8 +333,8 @@ LOOPBALON:
             ' The new number is the table-wide maximum plus one, or 1 when the table is empty. All
             ' rows saved below share it.
             Dim hataVar As Boolean
-            Dim sonNo As Integer = Sabitler.CInt_(DB.GetText("SELECT ISNULL(MAX(REZERVASYONNO), 0) AS RN " &
-                                                     " FROM " & " POS_REZERVASYON ", hataVar), 0)
+            Dim sonNo As Long = DB.GetLong("SELECT ISNULL(MAX(REZERVASYONNO), 0) AS RN " &
+                                                     " FROM " & " POS_REZERVASYON ", hataVar)
             If hataVar Then
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILA_MADI, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
                 Exit Sub
