@@ -262,15 +262,21 @@ Public Class TahsilatTests
         End Try
     End Sub
 
-    ''' <summary>Pays the receipt in cash on the payment screen, then, behind the register licence that the sale screen checks
-    ''' first (its stand-in refuses), sends it to the register as the sale screen does (GenericCashRegister.Print).</summary>
-    Private Shared Function KasayaYaz(f As Pos_ekrani) As Boolean
+    ''' <summary>Pays the receipt in cash on the payment screen and hands its payments to the sale screen's totals, as the
+    ''' sale screen does before it sends the receipt to the register; returns the payment screen's document.</summary>
+    Private Shared Function NakitOde(f As Pos_ekrani) As BelgeTipi
         Ode(f, Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT)))
         Dim tahsilat = Varsayilan(Of TahsilatFrm)()
         For Each t In tahsilat.Tahsilatlar
             f.Toplamlar.SetTahsilat = t
         Next
-        Dim belge = tahsilat.BelgeBilgi
+        Return tahsilat.BelgeBilgi
+    End Function
+
+    ''' <summary>Pays the receipt in cash on the payment screen, then, behind the register licence that the sale screen checks
+    ''' first (its stand-in refuses), sends it to the register as the sale screen does (GenericCashRegister.Print).</summary>
+    Private Shared Function KasayaYaz(f As Pos_ekrani) As Boolean
+        Dim belge = NakitOde(f)
         belge.Rpi = f.Id.ToString()
         Dim sonuc = False
         Pencerelerle(Sub() sonuc = GenericCashRegister.GetInstance.Print(belge))
@@ -291,13 +297,9 @@ Public Class TahsilatTests
                     Sat(f, 0, Tuple.Create(b, 1D))
                     id = f.Id
                     Assert.Equal(20D, f.LabelKalan.NumericValue)
-                    Ode(f, Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT)))
-                    Dim tahsilat = Varsayilan(Of TahsilatFrm)()
-                    For Each t In tahsilat.Tahsilatlar
-                        f.Toplamlar.SetTahsilat = t
-                    Next
+                    Dim belge = NakitOde(f)
                     ' Behind the register licence, as the sale screen sends the receipt to this brand.
-                    Pencerelerle(Sub() sonuc = VerifonMxMain.GetInstance.Fis(tahsilat.BelgeBilgi))
+                    Pencerelerle(Sub() sonuc = VerifonMxMain.GetInstance.Fis(belge))
                 End Sub)
         ' The register's total matches the payment, so its receipt is closed and the row marked as written.
         Assert.True(sonuc)
@@ -468,13 +470,9 @@ Public Class TahsilatTests
                         Kapatarak(Sub() Tikla(f.IKRAM, True), AddressOf EvetDe)
                         Assert.Equal(10D, f.LabelToplam.NumericValue)
                         ' Paid 10 in cash: the register's receipt comes to 10 as well and closes.
-                        Ode(f, Sub(tf) Tikla(Kart(tf, TahsilatButonInfo.Tip.NAKIT)))
-                        Dim tahsilat = Varsayilan(Of TahsilatFrm)()
-                        For Each t In tahsilat.Tahsilatlar
-                            f.Toplamlar.SetTahsilat = t
-                        Next
+                        Dim belge = NakitOde(f)
                         Dim sonuc = False
-                        Pencerelerle(Sub() sonuc = HuginMain.GetInstance.Fis(tahsilat.BelgeBilgi))
+                        Pencerelerle(Sub() sonuc = HuginMain.GetInstance.Fis(belge))
                         Assert.True(sonuc)
                         Assert.Equal(0L, f.Id)
                     End Sub)
