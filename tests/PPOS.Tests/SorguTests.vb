@@ -26,9 +26,16 @@ Public Class SorguTests
         ' AnaFrm's Load makes the folder before it downloads the images.
         IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "URUN_RESIM"))
 
-        Call New LocalDataLayer().ResimStokEkran()
+        Dim dosya = IO.Path.Combine(Application.StartupPath, "URUN_RESIM", id & ".jpg")
+        Try
+            Call New LocalDataLayer().ResimStokEkran()
 
-        Assert.Equal(New Byte() {1, 2}, IO.File.ReadAllBytes(IO.Path.Combine(Application.StartupPath, "URUN_RESIM", id & ".jpg")))
-        Assert.Equal("1", Sabitler.DblLocal.GetString("SELECT COUNT(*) FROM RESIM_POS_SONALIS WHERE IDX = " & id & " AND PC_ID = " & Sabitler.PcId & " AND SON_ALMA_POS IS NOT NULL"))
+            Assert.Equal(New Byte() {1, 2}, IO.File.ReadAllBytes(dosya))
+            Assert.Equal("1", Sabitler.DblLocal.GetString("SELECT COUNT(*) FROM RESIM_POS_SONALIS WHERE IDX = " & id & " AND PC_ID = " & Sabitler.PcId & " AND SON_ALMA_POS IS NOT NULL"))
+        Finally
+            ' The two bytes are no picture: a customer of the same id would show this file on the sale screen (its
+            ' picture is URUN_RESIM\<id>.jpg too), and GDI+ fails on it.
+            IO.File.Delete(dosya)
+        End Try
     End Sub
 End Class
