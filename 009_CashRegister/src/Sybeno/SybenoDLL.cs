@@ -401,17 +401,17 @@ namespace CashRegister.Sybeno
 		{
 
 			// Passes a 24-byte id filled with 0xFF, unlike FisBaslat which sends zeros.
-			var pip = new byte[24];
+			var uuid = new byte[24];
 
 
 
-			for (var i = 0; i < pip.Length; i++) pip[i] = 0xff;
+			for (var i = 0; i < uuid.Length; i++) uuid[i] = 0xff;
 
 
 
 			// ReferansNumarasi is passed by reference, so the order number the device reports is
 			// written straight into the shared field.
-			var retVal = GMPSmartDLL.FP3_Start(_currentInterface, ref ReferansNumarasi, 0, pip, pip.Length, null, 0, null, 0,
+			var retVal = GMPSmartDLL.FP3_Start(_currentInterface, ref ReferansNumarasi, 0, uuid, uuid.Length, null, 0, null, 0,
 				10000);
 
 
@@ -762,14 +762,14 @@ namespace CashRegister.Sybeno
 				// Seconds are dropped so the transfer time is whole minutes.
 				var tarih = new DateTime(vakit.Year, vakit.Month, vakit.Day, vakit.Hour, vakit.Minute, 0);
 
-				var anCreate = new DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc);
+				var epoch = new DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc);
 
 
 
 				// Subtracting two DateTime values ignores their Kind, so local wall-clock time is
 				// counted as if it were UTC; for example one day and one minute after the epoch
 				// gives 86460 seconds.
-				eirsaliyeinfo.TransferDate = (uint)(tarih - anCreate).TotalSeconds;
+				eirsaliyeinfo.TransferDate = (uint)(tarih - epoch).TotalSeconds;
 
 				_result.Clear();
 
@@ -3039,7 +3039,7 @@ namespace CashRegister.Sybeno
 
 			// Records the last completion step that succeeded: 1 totals, 2 pre-footer, 3 footer; 0
 			// means none ran.
-			int mbnum = 0;
+			int sonuc = 0;
 
 			try
 			{
@@ -3059,40 +3059,40 @@ namespace CashRegister.Sybeno
 
 							// These are direct calls, not the batch used by EndReceipt, and each
 							// one runs even if the one before it failed.
-							var dret =
+							var retVal =
 
 								GMPSmartDLL.FP3_PrintTotalsAndPayments(_currentInterface, kapatilmamisFisNumarasi, 10000);
 
 							// An open-document answer counts as success for each step.
-							if (dret == 0 || dret == (uint)eGMPerrRet.GMP_BORDEROPEN)
+							if (retVal == 0 || retVal == (uint)eGMPerrRet.GMP_BORDEROPEN)
 
 							{
 
-								mbnum = 1;
+								sonuc = 1;
 
 							}
 
 
-							dret = GMPSmartDLL.FP3_PrintBeforeMF(_currentInterface, kapatilmamisFisNumarasi, 10000);
+							retVal = GMPSmartDLL.FP3_PrintBeforeMF(_currentInterface, kapatilmamisFisNumarasi, 10000);
 
-							if (dret == 0 || dret == (uint)eGMPerrRet.GMP_BORDEROPEN)
+							if (retVal == 0 || retVal == (uint)eGMPerrRet.GMP_BORDEROPEN)
 
 							{
 
-								mbnum = 2;
+								sonuc = 2;
 
 							}
 
 
-							dret = GMPSmartDLL.FP3_PrintMF(_currentInterface, kapatilmamisFisNumarasi, 100000);
+							retVal = GMPSmartDLL.FP3_PrintMF(_currentInterface, kapatilmamisFisNumarasi, 100000);
 
-							if (dret == 0 || dret == (uint)eGMPerrRet.GMP_BORDEROPEN)
+							if (retVal == 0 || retVal == (uint)eGMPerrRet.GMP_BORDEROPEN)
 
 							{
 
 								// Because steps do not stop on failure, 3 only says the footer
 								// step succeeded, not the earlier ones.
-								mbnum = 3;
+								sonuc = 3;
 
 							}
 
@@ -3102,7 +3102,7 @@ namespace CashRegister.Sybeno
 
 				}
 
-				return mbnum;
+				return sonuc;
 			}
 			catch (Exception e)
 
@@ -3110,7 +3110,7 @@ namespace CashRegister.Sybeno
 
 				holdUp?.Invoke(e.Message, false);
 
-				return mbnum;
+				return sonuc;
 			}
 
 		}
