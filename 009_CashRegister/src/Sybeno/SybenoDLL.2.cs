@@ -403,12 +403,12 @@ namespace CashRegister.Sybeno
             stInvInfo.vk_no = new byte[12];
             ConvertAscToBcdArray(VKN, ref stInvInfo.vk_no);
 
-            DateTime guim = System.DateTime.Now;
+            DateTime local = System.DateTime.Now;
 
             stInvInfo.date = new byte[3];
             // Day, month and two-digit year are parsed as hex pairs and then reversed. 7 March
             // 2024 gives "070324", then bytes 07 03 24, stored as 24 03 07.
-            ConvertstringToHexArray(guim.Day.ToString().PadLeft(2, '0') + guim.Month.ToString().PadLeft(2, '0') + guim.Year.ToString().Substring(2, 2).PadLeft(2, '0'), 
+            ConvertstringToHexArray(local.Day.ToString().PadLeft(2, '0') + local.Month.ToString().PadLeft(2, '0') + local.Year.ToString().Substring(2, 2).PadLeft(2, '0'), 
                 ref stInvInfo.date);
             Array.Reverse(stInvInfo.date);
 
@@ -954,13 +954,13 @@ namespace CashRegister.Sybeno
         {
             _result.Clear();
 
-            byte appCntr = 0;
-            byte appCntrr = 0;
+            byte numberOfApplications = 0;
+            byte numberOfReturnedApplications = 0;
             ST_PAYMENT_APPLICATION_INFO[] stAppPaymentInfo = new ST_PAYMENT_APPLICATION_INFO[24];
 
             uint retVal = GMPSmartDLLNet.Json_GMPSmartDLL.FP3_GetPaymentApplicationInfo(_currentInterface,
-                                                        ref appCntr,
-                                                        ref appCntrr,
+                                                        ref numberOfApplications,
+                                                        ref numberOfReturnedApplications,
                                                         ref stAppPaymentInfo,
                                                         24);
 
@@ -973,7 +973,7 @@ namespace CashRegister.Sybeno
             }
             else
             {
-                if (appCntrr == 0)
+                if (numberOfReturnedApplications == 0)
                 {
                     _result.Message = "Banka Ödeme uygulaması bulunamadı";
                     _result.IsSuccess = false;
@@ -1068,8 +1068,8 @@ namespace CashRegister.Sybeno
         {
             _result.Clear();
 
-            byte appCntr = 24;
-            byte appCntr1 = 0;
+            byte numberOfApplications = 24;
+            byte numberOfReturnedApplications = 0;
             ST_PAYMENT_APPLICATION_INFO[] stAppPaymentInfo = new ST_PAYMENT_APPLICATION_INFO[24];
 
             for (int i = 0; i < stAppPaymentInfo.Length; i++)
@@ -1078,8 +1078,8 @@ namespace CashRegister.Sybeno
             }
 
             uint retVal = GMPSmartDLLNet.Json_GMPSmartDLL.FP3_GetVasApplicationInfo(_currentInterface,
-                                                                     ref appCntr,
-                                                                     ref appCntr1,
+                                                                     ref numberOfApplications,
+                                                                     ref numberOfReturnedApplications,
                                                                      ref stAppPaymentInfo,
                                                                      8);
             if (retVal != 0)
@@ -1090,7 +1090,7 @@ namespace CashRegister.Sybeno
                 return _result;
             }
 
-            if (appCntr1 == 0)
+            if (numberOfReturnedApplications == 0)
             {
                 _result.Message = "ÖKC Üzerinde Ödeme Uygulanaması Bulunamadı";
                 _result.IsSuccess = false;
