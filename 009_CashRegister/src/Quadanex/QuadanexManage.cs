@@ -56,8 +56,7 @@ namespace CashRegister.Quadanex
             if (isInit) return Result<string>.Success();
             // Pairing is attempted only after the port connects and answers the echo in
             // _ConnectToPort.
-            var result = _ConnectToPort().Execute(_Pair);
-            return result;
+            return _ConnectToPort().Execute(_Pair);
         }
 
         #region Fis basimi
@@ -531,8 +530,7 @@ namespace CashRegister.Quadanex
             _tranPrms.reqTag = Tags.msgREQ_GetReceiptTot;
             _tranPrms.reqMem = new Members();
             _tranPrms.rspMem = new Members();
-            var result = Execute(nameof(_GetOpenDocument));
-            return result;
+            return Execute(nameof(_GetOpenDocument));
         }
         
 
