@@ -482,8 +482,7 @@ namespace CashRegister.Pelnovan507
             try
             {
                 string _str = dateStr.Substring(0, 10) + " " + dateStr.Substring(11, 8);
-                var date = DateTime.Parse(_str);
-                return date;
+                return DateTime.Parse(_str);
             }
             catch (Exception)
             {
