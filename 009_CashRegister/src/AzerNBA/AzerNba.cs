@@ -762,8 +762,7 @@ namespace CashRegister.AzerNBA
                 {
                     throw new Exception("API yanıt döndürmedi (boş yanıt)");
                 }
-                var result = JsonConvert.DeserializeObject<FiscalResponse<T>>(jsonResponse);
-                return result;
+                return JsonConvert.DeserializeObject<FiscalResponse<T>>(jsonResponse);
             }
         }
 
