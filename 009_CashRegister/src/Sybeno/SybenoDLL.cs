@@ -2889,10 +2889,10 @@ namespace CashRegister.Sybeno
 					ZNumber = _mStTicket.ZNo;
 					ReceiptNumber = _mStTicket.FNo;
 					var odemeler = new List<Pay>();
-					// p is what was paid and amount is the receipt total, both as the device
-					// reports them.
-					var p = _mStTicket.TotalReceiptPayment;
-					var amount = _mStTicket.TotalReceiptAmount;
+					// odenenTutar is what was paid and fisTutari is the receipt total, both as the
+					// device reports them.
+					var odenenTutar = _mStTicket.TotalReceiptPayment;
+					var fisTutari = _mStTicket.TotalReceiptAmount;
 					var tahsilataGonderildimi = false;
 
 					if (_mStTicket?.stPayment != null)
@@ -2945,7 +2945,7 @@ namespace CashRegister.Sybeno
 					// Total and payment must both equal the expected amount, e.g. 1000 expected,
 					// 1000 total and 1000 paid; the receipt is then completed and "0" returned
 					// with the payments.
-					if (amount == pFisTutari && pFisTutari == p)
+					if (fisTutari == pFisTutari && pFisTutari == odenenTutar)
 					{
 						// Success is reported only when the finishing step got through MF.
 						if (BitmemisFisVarsaTamamlamaya_calis(kapatilmamisFisNumarasi, _mStTicket) != 3)
@@ -2966,7 +2966,7 @@ namespace CashRegister.Sybeno
 
 					// Nothing paid: the document is voided and closed, and the result reports
 					// failure with "FişVarTahsilatYok".
-					if (p == 0)
+					if (odenenTutar == 0)
 					{
 						_result = FisIptal(kapatilmamisFisNumarasi);
 						CloseDocument(kapatilmamisFisNumarasi);
