@@ -647,7 +647,7 @@ namespace CashRegister.Quadanex
             {
                 return Result<string>.Fail("Kasa bağlantısı yok ve/veya IP/PORT yanlış" +nret.ToString());
             }
-            // Utils.StopXX is called before closing and Utils.StartXX only after a successful
+            // Utils.EndXX is called before closing and Utils.StartXX only after a successful
             // open, so the two run around each new connection.
             Utils.StartXX();
             return _Echo();
