@@ -396,10 +396,10 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
                     payment.PaymentType = PaymentType.Cash;
                 }
             }
-            var p = receipt.Payments.FirstOrDefault(x => x.PaymentType == payment.PaymentType && x.Amount == payment.Amount);
-            if (p != null) {
-                payment.ReferansId = p.ReferansId;
-                payment.ReferansName = p.ReferansName;
+            var receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == payment.PaymentType && x.Amount == payment.Amount);
+            if (receiptPayment != null) {
+                payment.ReferansId = receiptPayment.ReferansId;
+                payment.ReferansName = receiptPayment.ReferansName;
             }
             payments.Add(payment);
         }
