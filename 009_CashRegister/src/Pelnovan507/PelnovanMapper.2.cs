@@ -241,17 +241,17 @@ namespace CashRegister.Pelnovan507
 
                 if (pm.CashPayment != null)
                 {
-                    var _pm = new PaymentItem
+                    var payment = new PaymentItem
                     {
                         PaymentType = PaymentType.Cash,
                         Amount = amount,
                     };
-                    payments.Add(_pm);
-                    var __pm = receipt.Payments.FirstOrDefault(x => x.PaymentType == _pm.PaymentType && x.Amount == _pm.Amount);
-                    if (__pm != null)
+                    payments.Add(payment);
+                    var receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == payment.PaymentType && x.Amount == payment.Amount);
+                    if (receiptPayment != null)
                     {
-                        _pm.ReferansId = __pm.ReferansId;
-                        _pm.ReferansName = __pm.ReferansName;
+                        payment.ReferansId = receiptPayment.ReferansId;
+                        payment.ReferansName = receiptPayment.ReferansName;
                     }
 
                     continue;
@@ -267,18 +267,18 @@ namespace CashRegister.Pelnovan507
                     // BankId.
                     if (pm.OnlinePayment.AcquirerId.ToInteger() > 0)
                     {
-                        var _pm = new PaymentItem
+                        var payment = new PaymentItem
                         {
                             PaymentType = PaymentType.CreditCard,
                             Amount = amount,
                             BankId = pm.OnlinePayment.AcquirerId.ToInteger(),
                         };
-                        payments.Add(_pm);
-                        var __pm = receipt.Payments.FirstOrDefault(x => x.PaymentType == _pm.PaymentType && x.Amount == _pm.Amount);
-                        if (__pm != null)
+                        payments.Add(payment);
+                        var receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == payment.PaymentType && x.Amount == payment.Amount);
+                        if (receiptPayment != null)
                         {
-                            _pm.ReferansId = __pm.ReferansId;
-                            _pm.ReferansName = __pm.ReferansName;
+                            payment.ReferansId = receiptPayment.ReferansId;
+                            payment.ReferansName = receiptPayment.ReferansName;
                         }
                         continue;
                     }
@@ -288,18 +288,18 @@ namespace CashRegister.Pelnovan507
                         // as a card. BankId is taken from the outer payment's mediator id.
                         if (receipt.ReceiptType == ReceiptType.Expense && pm.OnlinePayment.PaymentMediatorId.ToInteger() == 2)
                         {
-                            var _pm = new PaymentItem
+                            var payment = new PaymentItem
                             {
                                 PaymentType = PaymentType.CreditCard,
                                 Amount = amount,
                                 BankId = pm.PaymentMediatorId,
                             };
-                            payments.Add(_pm);
-                            var __pm = receipt.Payments.FirstOrDefault(x => x.PaymentType == _pm.PaymentType && x.Amount == _pm.Amount);
-                            if (__pm == null)
+                            payments.Add(payment);
+                            var receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == payment.PaymentType && x.Amount == payment.Amount);
+                            if (receiptPayment == null)
                                 continue;
-                            _pm.ReferansId = __pm.ReferansId;
-                            _pm.ReferansName = __pm.ReferansName;
+                            payment.ReferansId = receiptPayment.ReferansId;
+                            payment.ReferansName = receiptPayment.ReferansName;
 
                             continue;
                         }
@@ -308,18 +308,18 @@ namespace CashRegister.Pelnovan507
                         // card.
                         if (pm.OnlinePayment.PaymentMediatorId.ToInteger() > 0)
                         {
-                            var _pm = new PaymentItem
+                            var payment = new PaymentItem
                             {
                                 PaymentType = PaymentType.FoodCard,
                                 Amount = amount,
                                 BankId = pm.PaymentMediatorId,
                             };
-                            payments.Add(_pm);
-                            var __pm = receipt.Payments.FirstOrDefault(x => x.PaymentType == _pm.PaymentType && x.Amount == _pm.Amount);
-                            if (__pm == null)
+                            payments.Add(payment);
+                            var receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == payment.PaymentType && x.Amount == payment.Amount);
+                            if (receiptPayment == null)
                                 continue;
-                            _pm.ReferansId = __pm.ReferansId;
-                            _pm.ReferansName = __pm.ReferansName;
+                            payment.ReferansId = receiptPayment.ReferansId;
+                            payment.ReferansName = receiptPayment.ReferansName;
                             continue;
                         }
                     }
@@ -329,57 +329,57 @@ namespace CashRegister.Pelnovan507
                 // checks. Mediators other than 9, 10 and 29 are dropped.
                 if (pm.PaymentMediatorId == 9) // banka app dışı pos
                 {
-                    var _pm = new PaymentItem
+                    var payment = new PaymentItem
                     {
                         PaymentType = PaymentType.ExternalCreditCard,
                         Amount = amount,  
                     };
-                    payments.Add(_pm);
-                    var __pm = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.ExternalCreditCard && x.Amount == _pm.Amount);
-                    if (__pm == null)
+                    payments.Add(payment);
+                    var receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.ExternalCreditCard && x.Amount == payment.Amount);
+                    if (receiptPayment == null)
                     {
                         // Map sends both internal and external cards as 9 when there is no bank
                         // app, so a CreditCard receipt payment is accepted as the match.
-                        __pm = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.CreditCard && x.Amount == _pm.Amount);
+                        receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.CreditCard && x.Amount == payment.Amount);
                     }
-                    if (__pm != null)
+                    if (receiptPayment != null)
                     {
-                        _pm.ReferansId = __pm.ReferansId;
-                        _pm.ReferansName = __pm.ReferansName;
+                        payment.ReferansId = receiptPayment.ReferansId;
+                        payment.ReferansName = receiptPayment.ReferansName;
                     }
                 }
                 else if (pm.PaymentMediatorId == 10) // banka app dışı fiş
                 {
-                    var _pm = new PaymentItem
+                    var payment = new PaymentItem
                     {
                         PaymentType = PaymentType.ExternalFoodCard,
                         Amount = amount,
                     };
-                    payments.Add(_pm);
-                    var __pm = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.ExternalFoodCard && x.Amount == _pm.Amount);
-                    if (__pm == null)
+                    payments.Add(payment);
+                    var receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.ExternalFoodCard && x.Amount == payment.Amount);
+                    if (receiptPayment == null)
                     {
                         // Likewise, FoodCard receipt payments are sent as 10 without the food-card
                         // app.
-                        __pm = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.FoodCard && x.Amount == _pm.Amount);
+                        receiptPayment = receipt.Payments.FirstOrDefault(x => x.PaymentType == PaymentType.FoodCard && x.Amount == payment.Amount);
                     }
 
-                    if (__pm != null)
+                    if (receiptPayment != null)
                     {
-                        _pm.ReferansId = __pm.ReferansId;
-                        _pm.ReferansName = __pm.ReferansName;
+                        payment.ReferansId = receiptPayment.ReferansId;
+                        payment.ReferansName = receiptPayment.ReferansName;
                     }
                 }
                 else if (pm.PaymentMediatorId == 29) // pos dışı
                 {
                     // Credit sales carry no reference id or name.
-                    var _pm = new PaymentItem()
+                    var payment = new PaymentItem()
                     {
                         PaymentType = PaymentType.Other,
                         PaymentTypeErp = PaymentTypeErp.Veresiye,
                         Amount = amount,
                     };
-                    payments.Add(_pm);
+                    payments.Add(payment);
                 }
 
             }
