@@ -695,11 +695,11 @@ namespace CashRegister.InposM350
 				}
 			}
 			int size = 1024 * 12;
-			var z1Str = startDate.ToString("yyyMMdd");
-			var z2Str = endDate.ToString("yyyMMdd");
+			var startDateStr = startDate.ToString("yyyMMdd");
+			var endDateStr = endDate.ToString("yyyMMdd");
 			return Execute(() =>
 			{
-				return InposExt.FMDataDate(10 * timeout, UInt32.Parse(z1Str), UInt32.Parse(z2Str), out _, ref size);
+				return InposExt.FMDataDate(10 * timeout, UInt32.Parse(startDateStr), UInt32.Parse(endDateStr), out _, ref size);
 			});
 		}
 

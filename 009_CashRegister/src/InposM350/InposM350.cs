@@ -961,9 +961,9 @@ namespace CashRegister.InposM350
             // so only success or failure comes back. The timeout is 50000 ms.
             int size = 12288;
             // Dates are formatted as digits and parsed to uint, so 2024-03-05 becomes 20240305.
-            String z1Str = startDate.ToString("yyyMMdd");
-            String z2Str = endDate.ToString("yyyMMdd");
-            return Execute(() => InposExt.FMDataDate(10 * timeout, uint.Parse(z1Str), uint.Parse(z2Str), out String _, ref size));
+            String startDateStr = startDate.ToString("yyyMMdd");
+            String endDateStr = endDate.ToString("yyyMMdd");
+            return Execute(() => InposExt.FMDataDate(10 * timeout, uint.Parse(startDateStr), uint.Parse(endDateStr), out String _, ref size));
         }
 
         public Result<string> ZReportNumberBetween(int startZNumber, int endZNumber)
