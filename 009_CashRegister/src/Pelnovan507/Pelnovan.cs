@@ -58,8 +58,8 @@ namespace CashRegister.Pelnovan507
                 }
                 if (!LastDocumnetIsSuccesFull || receipt.PosId < _previousId)
                 {
-                    var __rs = _GetOpenDocument(receipt);
-                    if (__rs.Successful && !__rs.IsFail)
+                    var openDocumentResult = _GetOpenDocument(receipt);
+                    if (openDocumentResult.Successful && !openDocumentResult.IsFail)
                     {
                         LastDocumnetIsSuccesFull = true;
                         return Result<string>.Success();
