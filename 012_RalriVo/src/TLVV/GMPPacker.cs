@@ -481,9 +481,9 @@ namespace RalriVo.TLVV
             help.Copy((byte) count);
             for (int i = 0; i < count; i++)
             {
-                int num5 = Math.Min(0x18, groupList[i].GroupDesc.Length);
-                help.Copy((byte) num5);
-                help.Copy(HexUtil.GetBytes(groupList[i].GroupDesc, 0, num5), num5);
+                int nameLength = Math.Min(0x18, groupList[i].GroupDesc.Length);
+                help.Copy((byte) nameLength);
+                help.Copy(HexUtil.GetBytes(groupList[i].GroupDesc, 0, nameLength), nameLength);
                 help.Copy(HexUtil.IntToBcd(groupList[i].SortIx, 1), 1);
                 help.Copy(HexUtil.GetBytes(groupList[i].GrCode, 0, 4), 4);
                 help.Copy(HexUtil.IntToBcd(groupList[i].KISIMNo, 1), 1);
