@@ -102,13 +102,13 @@ namespace ErpTaxFreePrc
             catch (SqlException ex)
             {
                 HataMesaj = ex;
-                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message); }
             }
             catch (Exception exp)
             {
                 HataMesaj = exp;
                 TB = null;
-                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message); }
             }
         }
 
@@ -151,12 +151,12 @@ namespace ErpTaxFreePrc
             catch (SqlException ex)
             {
                 HataMesaj = ex;
-                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message); }
             }
             catch (Exception exp)
             {
                 HataMesaj = exp;
-                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message); }
             }
             return Kolonlar;
         }
@@ -194,12 +194,12 @@ namespace ErpTaxFreePrc
             catch (SqlException ex)
             {
                 HataMesaj = ex;
-                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message); }
             }
             catch (Exception exp)
             {
                 HataMesaj = exp;
-                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message); }
             }
             return -1;
         }
@@ -237,12 +237,12 @@ namespace ErpTaxFreePrc
             catch (SqlException ex)
             {
                 HataMesaj = ex;
-                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message); }
             }
             catch (Exception exp)
             {
                 HataMesaj = exp;
-                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message); }
             }
             return Varsayilan;
         }
@@ -271,12 +271,12 @@ namespace ErpTaxFreePrc
             catch (SqlException ex)
             {
                 HataMesaj = ex;
-                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message); }
             }
             catch (Exception exp)
             {
                 HataMesaj = exp;
-                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message); }
             }
             return Varsayilan;
         }
@@ -301,12 +301,12 @@ namespace ErpTaxFreePrc
             catch (SqlException ex)
             {
                 HataMesaj = ex;
-                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message); }
             }
             catch (Exception exp)
             {
                 HataMesaj = exp;
-                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message); }
             }
             return false;
         }
@@ -337,12 +337,12 @@ namespace ErpTaxFreePrc
             catch (SqlException ex)
             {
                 HataMesaj = ex;
-                if (logYaz) { Log.Add("Hata SQL", Komutlar.ToString(), ex.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata SQL", Komutlar.ToString(), ex.Message); }
             }
             catch (Exception exp)
             {
                 HataMesaj = exp;
-                if (logYaz) { Log.Add("Hata EXP", Komutlar.ToString(), exp.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata EXP", Komutlar.ToString(), exp.Message); }
             }
             return false;
         }
@@ -369,12 +369,12 @@ namespace ErpTaxFreePrc
             catch (SqlException ex)
             {
                 HataMesaj = ex;
-                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata SQL", Komut, ex.Message); }
             }
             catch (Exception exp)
             {
                 HataMesaj = exp;
-                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata EXP", Komut, exp.Message); }
             }
             return Varsayilan;
         }
@@ -479,13 +479,13 @@ namespace ErpTaxFreePrc
             {
                 HataMesaj = ex;
 
-                if (logYaz) { Log.Add("Hata SQL", "Bağlantı Test", ex.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata SQL", "Bağlantı Test", ex.Message); }
             }
             catch (Exception exp)
             {
                 HataMesaj = exp;
 
-                if (logYaz) { Log.Add("Hata EXP", "Bağlantı Test", exp.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata EXP", "Bağlantı Test", exp.Message); }
             }
             return false;
         }
@@ -692,13 +692,13 @@ namespace ErpTaxFreePrc
             catch (SqlException ex)
             {
                 HataMesaj = ex;
-                if (logYaz) { Log.Add("Hata SQL", tbl.TableName, ex.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata SQL", tbl.TableName, ex.Message); }
                 return false;
             }
             catch (Exception exp)
             {
                 HataMesaj = exp;
-                if (logYaz) { Log.Add("Hata EXP", tbl.TableName, exp.Message.ToString()); }
+                if (logYaz) { Log.Add("Hata EXP", tbl.TableName, exp.Message); }
                 return false;
             }
         }
@@ -873,12 +873,12 @@ namespace ErpTaxFreePrc
                 catch (SqlException ex)
                 {
                     HataMesaj = ex;
-                    if (logYaz) { Log.Add("Hata SQL", CommandText, ex.Message.ToString()); }
+                    if (logYaz) { Log.Add("Hata SQL", CommandText, ex.Message); }
                 }
                 catch (Exception exp)
                 {
                     HataMesaj = exp;
-                    if (logYaz) { Log.Add("Hata EXP", CommandText, exp.Message.ToString()); }
+                    if (logYaz) { Log.Add("Hata EXP", CommandText, exp.Message); }
                 }
             }
             return null;
