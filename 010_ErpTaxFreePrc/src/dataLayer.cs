@@ -889,7 +889,7 @@ namespace ErpTaxFreePrc
     }
     class Log
     {
-        internal static void Add(string v1, string komut, string v2)
+        internal static void Add(string baslik, string komut, string mesaj)
         {
 
         }
