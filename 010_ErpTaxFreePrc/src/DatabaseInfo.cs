@@ -194,7 +194,7 @@ namespace ErpTaxFreePrc
                 {
                     foreach (string item in instanceNames)
                     {
-                        Ldatas.Add(System.Environment.MachineName.ToString() + "\\" + item);
+                        Ldatas.Add(System.Environment.MachineName + "\\" + item);
                     }
                 }
                 else
