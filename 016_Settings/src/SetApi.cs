@@ -486,11 +486,7 @@ namespace Settings
         /// </summary>
         public List<Product> LoadProductsFromXls(string path, out XlsDbError errorCode)
         {
-            XlsDbError err = XlsDbError.XLS_ERR_NONE;
-            errorCode = XlsDbError.XLS_ERR_NONE;
-            List<Product> products = ExcelOperations.LoadProducts(path, out err);
-            errorCode = err;
-            return products;
+            return ExcelOperations.LoadProducts(path, out errorCode);
         }
 
         public XlsDbError SaveProductsToXls(string strPath, List<Product> products)
