@@ -68,7 +68,7 @@ namespace Settings
             {
                 // groupIndex equals Count here, so this caps the table at 8 groups. Replacing an
                 // existing group is allowed even when the table is full.
-                if (groupIndex < 8)
+                if (groupIndex < SetApi.MAX_VATGRP_COUNT)
                     vatTable.VatGroups.Add(vatGrp);
                 else
                     ret = -1;
@@ -100,7 +100,7 @@ namespace Settings
             }
             else
             {
-                if (sectionIndex < 8)
+                if (sectionIndex < SetApi.MAX_SECTION_COUNT)
                     sectTable.Sections.Add(section);
                 else
                     ret = -1;
@@ -133,7 +133,7 @@ namespace Settings
             }
             else
             {
-                if (productIndex < 100000)
+                if (productIndex < SetApi.MAX_PLU_COUNT)
                     prdTable.Products.Add(prd);
                 else
                     ret = -1;
@@ -153,7 +153,7 @@ namespace Settings
         {
             int ret = 0;
 
-            if (lineNo > 9)
+            if (lineNo > SetApi.MAX_HEADLINE_COUNT)
                 ret = -1;
 
             if (ret == 0)
