@@ -29,20 +29,20 @@ namespace Settings
         public void SaveVatGroupVersion(int version)
         {
             vatTable.Version = string.Format("{0}", version);
-            Utils.SerializeToXml("VatGroups.xml", typeof(VatTable), vatTable);
+            Utils.SerializeToXml(SetApi.PATH_VAT, typeof(VatTable), vatTable);
 
         }
 
         public void SaveSectionVersion(int version)
         {
             sectTable.Version = string.Format("{0}", version);
-            Utils.SerializeToXml("Sections.xml", typeof(SectionTable), sectTable);
+            Utils.SerializeToXml(SetApi.PATH_SEC, typeof(SectionTable), sectTable);
         }
 
         public void SaveProductVersion(int version)
         {
             prdTable.Version = string.Format("{0}", version);
-            Utils.SerializeToXml("Products.xml", typeof(ProductTable), prdTable);
+            Utils.SerializeToXml(SetApi.PATH_PRD, typeof(ProductTable), prdTable);
         }
 
         /// <summary>
@@ -75,7 +75,7 @@ namespace Settings
             }
 
             if (ret == 0)
-                ret = Utils.SerializeToXml("VatGroups.xml", typeof(VatTable), vatTable);
+                ret = Utils.SerializeToXml(SetApi.PATH_VAT, typeof(VatTable), vatTable);
 
             return ret;
         }
@@ -107,7 +107,7 @@ namespace Settings
             }
 
             if (ret == 0)
-                ret = Utils.SerializeToXml("Sections.xml", typeof(SectionTable), sectTable);
+                ret = Utils.SerializeToXml(SetApi.PATH_SEC, typeof(SectionTable), sectTable);
 
             return ret;
         }
@@ -140,7 +140,7 @@ namespace Settings
             }
 
             if (ret == 0)
-                 ret = Utils.SerializeToXml("Products.xml", typeof(ProductTable), prdTable);
+                 ret = Utils.SerializeToXml(SetApi.PATH_PRD, typeof(ProductTable), prdTable);
 
             return ret;
         }
@@ -159,7 +159,7 @@ namespace Settings
             if (ret == 0)
             {
                 otherSettings.HeadLines.Add(new LineInfo(lineNo, lineText));
-                ret = Utils.SerializeToXml("OtherSettings.xml", typeof(OtherSettings), otherSettings);
+                ret = Utils.SerializeToXml(SetApi.PATH_OTH, typeof(OtherSettings), otherSettings);
             }
 
             return ret;
