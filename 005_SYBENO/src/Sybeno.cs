@@ -1121,9 +1121,9 @@ namespace SYBENO
         /// can compare Mesaj with them. Other messages use markup: text before "{" is the red
         /// headline, and text between "{" and "}" is shown small underneath.
         /// </summary>
-        private string HataGoster(uint h, string mesaj)
+        private string HataGoster(uint hataKodu, string mesaj)
         {
-            switch (h)
+            switch (hataKodu)
             {
                 case 32:
                     return "32";
@@ -1131,11 +1131,11 @@ namespace SYBENO
                     return "61447";
             }
             byte[] buffer = new byte[0x100];
-            GMPSmartDLL.GetErrorMessage(h, buffer);
+            GMPSmartDLL.GetErrorMessage(hataKodu, buffer);
 
             var cihazSeri = "<size=8>Cihaz seri no :" + _cihazSeriNo + " <br> Cihaz ip: " + _cihazIp + "</size>";
             // The code is shown in hex, padded to at least 4 digits, so 0x2B becomes "0x002B".
-            string hataOzeti = "<size=8>Hata kodu     : 0x" + h.ToString("X2").PadLeft(4, '0') + "<br>Hata açıklama : " + GMP_Tools.SetEncoding(buffer).Trim().ToLower() + "</size>";
+            string hataOzeti = "<size=8>Hata kodu     : 0x" + hataKodu.ToString("X2").PadLeft(4, '0') + "<br>Hata açıklama : " + GMP_Tools.SetEncoding(buffer).Trim().ToLower() + "</size>";
             var msj = ("<size=12><b><color=#ff0000>" + mesaj.Replace("{", "<br><size=8><color=#ffffff>").Replace("}",
                            "</color></size><br>") +
                        "</color></b></size>");
