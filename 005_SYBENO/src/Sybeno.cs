@@ -1498,9 +1498,9 @@ namespace SYBENO
 
                         stDepartment[kasaDepNo].u8TaxIndex = ToByte(kdvDizinIndex);
                         stDepartment[kasaDepNo].szDeptName = departmanAdi;
-                        stDepartment[kasaDepNo].iUnitType = (EItemUnitTypes)Enum.Parse(typeof(EItemUnitTypes), EItemUnitTypes.ITEM_NUMBER.ToString().ToUpper(), true);
+                        stDepartment[kasaDepNo].iUnitType = EItemUnitTypes.ITEM_NUMBER;
                         stDepartment[kasaDepNo].u64Price = ToUInt64(100);
-                        stDepartment[kasaDepNo].iCurrencyType = (ECurrency)Enum.Parse(typeof(ECurrency), ECurrency.CURRENCY_TL.ToString().ToUpper(), true);
+                        stDepartment[kasaDepNo].iCurrencyType = ECurrency.CURRENCY_TL;
                         stDepartment[kasaDepNo].u64Limit = ulong.MaxValue;
                     }
                     // An empty password skips the upload. The preset status then ends in the
