@@ -681,7 +681,7 @@ namespace SYBENO
             paymentRequest[0].typeOfPayment = (uint)tip;
             paymentRequest[0].subtypeOfPayment = 0;
             paymentRequest[0].payAmount = tutar;
-            paymentRequest[0].payAmountCurrencyCode = 949;
+            paymentRequest[0].payAmountCurrencyCode = (ushort)ECurrency.CURRENCY_TL;
             if (tip == EPaymentTypes.PAYMENT_ACIK_HESAP)
                 paymentRequest[0].paymentName = "SYBENO";
 
@@ -750,7 +750,7 @@ namespace SYBENO
             paymentRequest[0].typeOfPayment = (uint)EPaymentTypes.PAYMENT_BANKA_KREDI_VE_DIGER_KARTLAR;
             paymentRequest[0].payAmount = tutar;
             paymentRequest[0].payAmountBonus = (uint)payAmountBonus;
-            paymentRequest[0].payAmountCurrencyCode = 949;
+            paymentRequest[0].payAmountCurrencyCode = (ushort)ECurrency.CURRENCY_TL;
             paymentRequest[0].bankBkmId = bankaId;
             paymentRequest[0].numberOfinstallments = (ushort)numberOfInstallment;
             paymentRequest[0].transactionFlag = 0;
@@ -835,7 +835,7 @@ namespace SYBENO
             paymentRequest[0].typeOfPayment = (uint)EPaymentTypes.PAYMENT_YEMEK_KARTI;
             paymentRequest[0].subtypeOfPayment = 0;
             paymentRequest[0].payAmount = tutar;
-            paymentRequest[0].payAmountCurrencyCode = 949;
+            paymentRequest[0].payAmountCurrencyCode = (ushort)ECurrency.CURRENCY_TL;
             paymentRequest[0].bankBkmId = yemekCekiId;
             paymentRequest[0].numberOfinstallments = 0;
 
