@@ -800,7 +800,7 @@ namespace IntegrationCore
                 {
                     CrProduct prd;
                     long brcd;
-                    prd = (CrProduct)products[pInd];
+                    prd = products[pInd];
                     brcd = 0;
                     if (prd.Barcode.Length > 0)
                     {
@@ -873,7 +873,7 @@ namespace IntegrationCore
                 try
                 {
                     CrSection prd;
-                    prd = (CrSection)sections[pInd];
+                    prd = sections[pInd];
                     // Section id and VAT group share one BCD byte as id*10 + group. Example:
                     // section 3 in group 2 is sent as 32. A group above 9 does not fit this
                     // layout.
@@ -918,7 +918,7 @@ namespace IntegrationCore
                 try
                 {
                     CrVatGroup prd;
-                    prd = (CrVatGroup)vatGroups[pInd];
+                    prd = vatGroups[pInd];
                     buff.AddRange(UtilGMP.ConvertIntToBCD(prd.No, 1));
                     // Rates are sent as whole hundredths in 2 BCD bytes. Example: 18 goes out as
                     // 1800.
@@ -944,7 +944,7 @@ namespace IntegrationCore
                 try
                 {
                     CrReceiptHeader prd;
-                    prd = (CrReceiptHeader)headers[pInd];
+                    prd = headers[pInd];
                     buff.AddRange(UtilGMP.ConvertIntToBCD(prd.LineNo, 1));
                     string prdStr = prd.LineText;
                     prdStr = UtilGMP.AdjustText(prdStr, 24);
@@ -970,7 +970,7 @@ namespace IntegrationCore
                 try
                 {
                     CrReceiptFooter prd;
-                    prd = (CrReceiptFooter)headers[pInd];
+                    prd = headers[pInd];
                     buff.AddRange(UtilGMP.ConvertIntToBCD(prd.LineNo, 1));
                     string prdStr = prd.LineText;
                     prdStr = UtilGMP.AdjustText(prdStr, 24);
@@ -1001,7 +1001,7 @@ namespace IntegrationCore
                         break;
                     }
                     CrCashier crCashier;
-                    crCashier = (CrCashier)cashiers[pInd];
+                    crCashier = cashiers[pInd];
                     // Old firmware: 1-byte id, 11-character name and a numeric password packed as
                     // 2 BCD bytes. A password that is not a number makes that cashier be skipped.
                     // New firmware: 2-byte id, 16-character name and a 10-character text password.
@@ -1052,7 +1052,7 @@ namespace IntegrationCore
                 try
                 {
                     CrExchange exchange;
-                    exchange = (CrExchange)exchanges[pInd];
+                    exchange = exchanges[pInd];
                     buff.AddRange(UtilGMP.ConvertIntToBCD(exchange.Id, 1));
                     string exchangeName = UtilGMP.AdjustText(exchange.Name, 6);
                     buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(exchangeName));
@@ -1079,7 +1079,7 @@ namespace IntegrationCore
                 try
                 {
                     CrOtherPayType  otherPay;
-                    otherPay = (CrOtherPayType)otherPayments[pInd];
+                    otherPay = otherPayments[pInd];
                     buff.AddRange(UtilGMP.ConvertIntToBCD(otherPay.Id, 1));
                     string payName = UtilGMP.AdjustText(otherPay.Name, 15);
                     buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(payName));
