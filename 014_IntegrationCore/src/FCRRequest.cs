@@ -872,13 +872,13 @@ namespace IntegrationCore
             {
                 try
                 {
-                    CrSection prd;
-                    prd = sections[pInd];
+                    CrSection crSection;
+                    crSection = sections[pInd];
                     // Section id and VAT group share one BCD byte as id*10 + group. Example:
                     // section 3 in group 2 is sent as 32. A group above 9 does not fit this
                     // layout.
-                    buff.AddRange(UtilGMP.ConvertIntToBCD(prd.SectionId * 10 + prd.VatGroup, 1));
-                    string sectionName = prd.Name;
+                    buff.AddRange(UtilGMP.ConvertIntToBCD(crSection.SectionId * 10 + crSection.VatGroup, 1));
+                    string sectionName = crSection.Name;
                     if (sectionName11)//if receipt protocol is not forward compatible, the name length will not change.
                     {
                         sectionName = UtilGMP.AdjustText(sectionName, 11);
@@ -894,9 +894,9 @@ namespace IntegrationCore
                     // size depends on sectionName11.
                     if (sectionName11)//if receipt protocol is not forward compatible, limit will not send.
                     {
-                        buff.AddRange(UtilGMP.ConvertDecimalToBCD(prd.Limit, 2, 6));
+                        buff.AddRange(UtilGMP.ConvertDecimalToBCD(crSection.Limit, 2, 6));
                     }
-                    buff.AddRange(UtilGMP.ConvertDecimalToBCD(prd.Price, 2, 6));
+                    buff.AddRange(UtilGMP.ConvertDecimalToBCD(crSection.Price, 2, 6));
                     sectInd++;
                 }
                 catch
@@ -917,12 +917,12 @@ namespace IntegrationCore
             {
                 try
                 {
-                    CrVatGroup prd;
-                    prd = vatGroups[pInd];
-                    buff.AddRange(UtilGMP.ConvertIntToBCD(prd.No, 1));
+                    CrVatGroup crVatGroup;
+                    crVatGroup = vatGroups[pInd];
+                    buff.AddRange(UtilGMP.ConvertIntToBCD(crVatGroup.No, 1));
                     // Rates are sent as whole hundredths in 2 BCD bytes. Example: 18 goes out as
                     // 1800.
-                    buff.AddRange(UtilGMP.ConvertIntToBCD(prd.VatRate*100, 2));
+                    buff.AddRange(UtilGMP.ConvertIntToBCD(crVatGroup.VatRate*100, 2));
                     vatGrInd++;
                 }
                 catch
