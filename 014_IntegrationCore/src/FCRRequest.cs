@@ -938,51 +938,51 @@ namespace IntegrationCore
         {
             List<byte> buff;
             buff = new List<byte>();
-            int vatGrInd = 0;
+            int lineCount = 0;
             for (int pInd = 0; pInd < headers.Count; pInd++)
             {
                 try
                 {
-                    CrReceiptHeader prd;
-                    prd = headers[pInd];
-                    buff.AddRange(UtilGMP.ConvertIntToBCD(prd.LineNo, 1));
-                    string prdStr = prd.LineText;
-                    prdStr = UtilGMP.AdjustText(prdStr, 24);
-                    buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(prdStr));
-                    vatGrInd++;
+                    CrReceiptHeader header;
+                    header = headers[pInd];
+                    buff.AddRange(UtilGMP.ConvertIntToBCD(header.LineNo, 1));
+                    string lineText = header.LineText;
+                    lineText = UtilGMP.AdjustText(lineText, 24);
+                    buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(lineText));
+                    lineCount++;
                 }
                 catch
                 {
 
                 }
             }
-            buff.InsertRange(0, UtilGMP.ConvertIntToBCD(vatGrInd, 1));
+            buff.InsertRange(0, UtilGMP.ConvertIntToBCD(lineCount, 1));
             return buff;
         }
 
-        private List<byte> GetRcptFooterBlock(List<CrReceiptFooter> headers)
+        private List<byte> GetRcptFooterBlock(List<CrReceiptFooter> footers)
         {
             List<byte> buff;
             buff = new List<byte>();
-            int vatGrInd = 0;
-            for (int pInd = 0; pInd < headers.Count; pInd++)
+            int lineCount = 0;
+            for (int pInd = 0; pInd < footers.Count; pInd++)
             {
                 try
                 {
-                    CrReceiptFooter prd;
-                    prd = headers[pInd];
-                    buff.AddRange(UtilGMP.ConvertIntToBCD(prd.LineNo, 1));
-                    string prdStr = prd.LineText;
-                    prdStr = UtilGMP.AdjustText(prdStr, 24);
-                    buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(prdStr));
-                    vatGrInd++;
+                    CrReceiptFooter footer;
+                    footer = footers[pInd];
+                    buff.AddRange(UtilGMP.ConvertIntToBCD(footer.LineNo, 1));
+                    string lineText = footer.LineText;
+                    lineText = UtilGMP.AdjustText(lineText, 24);
+                    buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(lineText));
+                    lineCount++;
                 }
                 catch
                 {
 
                 }
             }
-            buff.InsertRange(0, UtilGMP.ConvertIntToBCD(vatGrInd, 1));
+            buff.InsertRange(0, UtilGMP.ConvertIntToBCD(lineCount, 1));
             return buff;
         }
 
