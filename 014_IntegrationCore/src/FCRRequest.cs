@@ -1009,17 +1009,17 @@ namespace IntegrationCore
                     {
                         int password = System.Int32.Parse(crCashier.Password);
                         buff.AddRange(UtilGMP.ConvertIntToBCD(crCashier.Id, 1));
-                        string prdStr = UtilGMP.AdjustText(crCashier.Name, 11);
-                        buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(prdStr));
+                        string cashierName = UtilGMP.AdjustText(crCashier.Name, 11);
+                        buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(cashierName));
                         buff.AddRange(UtilGMP.ConvertIntToBCD(password, 2));
                     }
                     else
                     {
                         buff.AddRange(UtilGMP.ConvertIntToBCD(crCashier.Id, 2));
-                        string prdStr2 = UtilGMP.AdjustText(crCashier.Name, 16);
-                        buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(prdStr2));
-                        string prdStr3 = UtilGMP.AdjustText(crCashier.Password, 10);
-                        buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(prdStr3));
+                        string cashierName = UtilGMP.AdjustText(crCashier.Name, 16);
+                        buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(cashierName));
+                        string cashierPassword = UtilGMP.AdjustText(crCashier.Password, 10);
+                        buff.AddRange(UtilGMP.DefaultEncoding.GetBytes(cashierPassword));
 
                     }
                     cashier++;
