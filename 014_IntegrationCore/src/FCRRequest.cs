@@ -683,12 +683,12 @@ namespace IntegrationCore
             if (oldCrSaleMode)
             {
                 buff.AddRange(UtilGMP.GetNumberInTLV(0xDFE019, 1, settingData.BlockCount));
-                buff.AddRange(UtilGMP.GetNumberInTLV(0xDFE01A, 1, (int)settingData.BlockNumber));
+                buff.AddRange(UtilGMP.GetNumberInTLV(0xDFE01A, 1, settingData.BlockNumber));
             }
             else
             {
                 buff.AddRange(UtilGMP.GetNumberInTLV(0xDFE019, 2, settingData.BlockCount));
-                buff.AddRange(UtilGMP.GetNumberInTLV(0xDFE01A, 2, (int)settingData.BlockNumber));
+                buff.AddRange(UtilGMP.GetNumberInTLV(0xDFE01A, 2, settingData.BlockNumber));
             }
 
             List<byte> buffInner;
