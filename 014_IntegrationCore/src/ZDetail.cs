@@ -413,8 +413,8 @@ namespace IntegrationCore
             }
             for (int i = 0; i < 8; i++)
             {
-                decimal vAt = ParseAndMove.ConvertBcdToDecimal(detail, index, 6, 2, out index);
-                vats.Add(vAt);
+                decimal vat = ParseAndMove.ConvertBcdToDecimal(detail, index, 6, 2, out index);
+                vats.Add(vat);
             }
 
             // Five closing 6-byte amounts: daily total, daily VAT, gross total, gross VAT and
