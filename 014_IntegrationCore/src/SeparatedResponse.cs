@@ -31,53 +31,53 @@ namespace IntegrationCore
 		{
 			// Offset into the reply buffer; each field below advances it by its own fixed width,
 			// so the fields must be read in this exact order.
-			int d = 0;
+			int offset = 0;
 
 			// Any read past the end of a short buffer throws and is swallowed here, so fields not
 			// yet reached keep their earlier values and callers get no sign of the failure.
 			try
 			{
-				status = (DocumentStatus)detail[d];
-				d++;
+				status = (DocumentStatus)detail[offset];
+				offset++;
 
 				// Two bytes of packed BCD, two digits per byte, so a cashier id can run from 0 to
 				// 9999.
-				cashierId = UtilGMP.ConvertBcdToInt(detail, d, 2);
-				d += 2;
+				cashierId = UtilGMP.ConvertBcdToInt(detail, offset, 2);
+				offset += 2;
 
-				zNumber = UtilGMP.ConvertBcdToInt(detail, d, 2);
-				d += 2;
+				zNumber = UtilGMP.ConvertBcdToInt(detail, offset, 2);
+				offset += 2;
 
 				// Three BCD bytes hold up to six digits, so document numbers top out at 999999.
-				documentNumber = UtilGMP.ConvertBcdToInt(detail, d, 3);
-				d += 3;
+				documentNumber = UtilGMP.ConvertBcdToInt(detail, offset, 3);
+				offset += 3;
 
 				// Each amount is six BCD bytes, twelve digits with two of them after the point, so
 				// the largest value is 9999999999.99.
-				saleTotal = UtilGMP.ConvertBcdToDecimal(detail, d, 6, 2);
-				d += 6;
+				saleTotal = UtilGMP.ConvertBcdToDecimal(detail, offset, 6, 2);
+				offset += 6;
 
-				vatTotal = UtilGMP.ConvertBcdToDecimal(detail, d, 6, 2);
-				d += 6;
+				vatTotal = UtilGMP.ConvertBcdToDecimal(detail, offset, 6, 2);
+				offset += 6;
 
-				tpTotal = UtilGMP.ConvertBcdToDecimal(detail, d, 6, 2);
-				d += 6;
+				tpTotal = UtilGMP.ConvertBcdToDecimal(detail, offset, 6, 2);
+				offset += 6;
 
-				cashPayTotal = UtilGMP.ConvertBcdToDecimal(detail, d, 6, 2);
-				d += 6;
+				cashPayTotal = UtilGMP.ConvertBcdToDecimal(detail, offset, 6, 2);
+				offset += 6;
 
-				cardPayTotal = UtilGMP.ConvertBcdToDecimal(detail, d, 6, 2);
-				d += 6;
+				cardPayTotal = UtilGMP.ConvertBcdToDecimal(detail, offset, 6, 2);
+				offset += 6;
 
-				exchPayTotal = UtilGMP.ConvertBcdToDecimal(detail, d, 6, 2);
-				d += 6;
+				exchPayTotal = UtilGMP.ConvertBcdToDecimal(detail, offset, 6, 2);
+				offset += 6;
 
-				otherPayTotal = UtilGMP.ConvertBcdToDecimal(detail, d, 6, 2);
-				d += 6;
+				otherPayTotal = UtilGMP.ConvertBcdToDecimal(detail, offset, 6, 2);
+				offset += 6;
 
 				// With every field present the summary takes 1 + 2 + 2 + 3 + 7*6 + 2 = 52 bytes.
-				eruNumber = UtilGMP.ConvertBcdToInt(detail, d, 2);
-				d += 2;
+				eruNumber = UtilGMP.ConvertBcdToInt(detail, offset, 2);
+				offset += 2;
 			}
 			catch
 			{
@@ -92,23 +92,23 @@ namespace IntegrationCore
 		{
 			// Layout is two 2-byte BCD codes followed by two fixed 24-byte text lines, 52 bytes in
 			// all.
-			int d = 0;
+			int offset = 0;
 
 			try
 			{
-				errorCode1 = UtilGMP.ConvertBcdToInt(detail, d, 2);
-				d += 2;
+				errorCode1 = UtilGMP.ConvertBcdToInt(detail, offset, 2);
+				offset += 2;
 
-				errorCode2 = UtilGMP.ConvertBcdToInt(detail, d, 2);
-				d += 2;
+				errorCode2 = UtilGMP.ConvertBcdToInt(detail, offset, 2);
+				offset += 2;
 
 				// Text is read as a fixed 24-byte field, so a shorter message comes padded with
 				// NUL bytes.
-				errorLine1 = UtilGMP.DefaultEncoding.GetString(detail, d, 24);
-				d += 24;
+				errorLine1 = UtilGMP.DefaultEncoding.GetString(detail, offset, 24);
+				offset += 24;
 
-				errorLine2 = UtilGMP.DefaultEncoding.GetString(detail, d, 24);
-				d += 24;
+				errorLine2 = UtilGMP.DefaultEncoding.GetString(detail, offset, 24);
+				offset += 24;
 				// Trimming runs only after both lines are read, so if a short buffer throws before
 				// this point, any line already read keeps its NUL padding.
 				errorLine1 = errorLine1.Trim('\0');
@@ -128,7 +128,7 @@ namespace IntegrationCore
 		{
 			// Prompt layout: a type byte, then a length-prefixed label, then a count byte and that
 			// many length-prefixed options.
-			int d = 0;
+			int offset = 0;
 			// Never changed below, so the caller always gets zero whether or not parsing works.
 			int res = 0;
 			try
@@ -136,29 +136,29 @@ namespace IntegrationCore
 				// A fresh prompt replaces any earlier one before parsing begins, so a parse that
 				// fails partway still leaves a new, partly filled prompt.
 				requestedPromt = new RequestPrompt();
-				requestedPromt.SetRequestType((RequestPromtType)promtData[d]);
-				d++;
+				requestedPromt.SetRequestType((RequestPromtType)promtData[offset]);
+				offset++;
 
 				// Lengths are single BCD bytes, so a label or option can be at most 99 bytes long.
-				int labelLen = UtilGMP.ConvertBcdToInt(promtData, d, 1);
-				d++;
+				int labelLen = UtilGMP.ConvertBcdToInt(promtData, offset, 1);
+				offset++;
 
 				// Prompt text is decoded as UTF-8, while the error lines use the library's default
 				// encoding.
-				requestedPromt.Label = System.Text.Encoding.UTF8.GetString(promtData, d, labelLen);
-				d += labelLen;
+				requestedPromt.Label = System.Text.Encoding.UTF8.GetString(promtData, offset, labelLen);
+				offset += labelLen;
 
-				int optionsCount = UtilGMP.ConvertBcdToInt(promtData, d, 1);
-				d++;
+				int optionsCount = UtilGMP.ConvertBcdToInt(promtData, offset, 1);
+				offset++;
 
 				// Options are added one at a time, so a truncated buffer keeps the options read so
 				// far and drops the rest without error.
 				for (int j = 0; j < optionsCount; j++)
 				{
-					int len = UtilGMP.ConvertBcdToInt(promtData, d, 1);
-					d++;
-					string item = System.Text.Encoding.UTF8.GetString(promtData, d, len);
-					d += len;
+					int len = UtilGMP.ConvertBcdToInt(promtData, offset, 1);
+					offset++;
+					string item = System.Text.Encoding.UTF8.GetString(promtData, offset, len);
+					offset += len;
 					requestedPromt.ItemList.Add(item);
 				}
 			}
