@@ -410,7 +410,6 @@ namespace IntegrationCore
         /// </summary>
         private int SetTerminalInfoOverLinux(string vendorSerial, string vendorName, string vendorModel)
         {
-            int retr = -1;
             byte[] recvData = new byte[64];
             List<byte> sendData = new List<byte>();
             sendData.Add((byte)TestTcpCmd.TCP_CMD_SET_TERMINAL);
@@ -423,8 +422,7 @@ namespace IntegrationCore
             int len = sendData.Count;
             sendData.Insert(0, (byte)(len / 256));
             sendData.Insert(1, (byte)(len % 256));
-            retr = SendRecvOverLinuxBridge(sendData.ToArray(), recvData, 1000);
-            return retr;
+            return SendRecvOverLinuxBridge(sendData.ToArray(), recvData, 1000);
         }
 
         private int TransmitOverLinux(byte[] sendData, byte[] recvData, bool encrypted , int timeout)
