@@ -427,7 +427,6 @@ namespace IntegrationCore
 
         private int TransmitOverLinux(byte[] sendData, byte[] recvData, bool encrypted , int timeout)
         {
-            int errorCode = -1;
             List<byte> sendBulk = new List<byte>();
             COMPARAM cmpParam = GetCommParam();
             if (encrypted)
@@ -450,8 +449,7 @@ namespace IntegrationCore
             int len = sendBulk.Count;
             sendBulk.Insert(0, (byte)(len / 256));
             sendBulk.Insert(1, (byte)(len % 256));
-            errorCode = SendRecvOverLinuxBridge(sendBulk.ToArray(), recvData, timeMs);
-            return errorCode;
+            return SendRecvOverLinuxBridge(sendBulk.ToArray(), recvData, timeMs);
         }
         /// <summary>
         /// Opens the bridge connection on first use, with host on line 1 and port on line 2 of
