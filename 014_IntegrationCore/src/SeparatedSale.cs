@@ -50,8 +50,7 @@ namespace IntegrationCore
             datas.Add((byte)0x00);
             datas.Add((byte)0x00);
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -101,8 +100,7 @@ namespace IntegrationCore
             datas.AddRange(UtilGMP.DefaultEncoding.GetBytes(sequence));
             datas.AddRange(UtilGMP.DefaultEncoding.GetBytes(ssnNumber));
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -126,8 +124,7 @@ namespace IntegrationCore
             }
             datas.AddRange(UtilGMP.DefaultEncoding.GetBytes(ssnNumber));
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -151,8 +148,7 @@ namespace IntegrationCore
             }
             datas.AddRange(UtilGMP.DefaultEncoding.GetBytes(ssnNumber));
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -175,8 +171,7 @@ namespace IntegrationCore
             }
             datas.AddRange(UtilGMP.DefaultEncoding.GetBytes(ssnNumber));
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -233,8 +228,7 @@ namespace IntegrationCore
             // 2 decimals in 6 bytes; for example 1234.50 is sent as the digits 000000123450.
             datas.AddRange(UtilGMP.ConvertDecimalToBCD(amount, 2, 6));
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -259,8 +253,7 @@ namespace IntegrationCore
             datas.Add((byte)firmName.Length);
             datas.AddRange(UtilGMP.DefaultEncoding.GetBytes(firmName));
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -276,8 +269,7 @@ namespace IntegrationCore
             datas.Add((byte)(rezervationCode.Length));
             datas.AddRange(UtilGMP.DefaultEncoding.GetBytes(rezervationCode));
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -289,8 +281,7 @@ namespace IntegrationCore
             datas.Add((byte)0x00);
             datas.Add((byte)0x08);
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -360,8 +351,7 @@ namespace IntegrationCore
 
             }
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         public SeparatedResponse SaleSections(List<TransactionItem> items)
@@ -383,8 +373,7 @@ namespace IntegrationCore
                 datas.AddRange(UtilGMP.ConvertDecimalToBCD(item.UnitPrice, 2, 6));
             }
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -430,8 +419,7 @@ namespace IntegrationCore
                     datas.AddRange(UtilGMP.ConvertDecimalToBCD(amounts[i], 2, 6));
                 }
             }
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
         public SeparatedResponse PayByCash(decimal amount)
         {
@@ -456,8 +444,7 @@ namespace IntegrationCore
             // 10.00.
             datas.AddRange(UtilGMP.ConvertDecimalToBCD(userValue, 2, 6));
 
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
 
         }
         /// <summary>
@@ -498,8 +485,7 @@ namespace IntegrationCore
             datas.Add((byte)(promtOnRetailApp ? 0x01 : 0x00));
             // Card payments go through SendSeparatedRequest with true rather than
             // SeparatedRequest, unlike every other command here.
-            SeparatedResponse sepResp = coreApiInstance.SendSeparatedRequest(datas.ToArray(), true);
-            return sepResp;
+            return coreApiInstance.SendSeparatedRequest(datas.ToArray(), true);
         }
         /// <summary>
         /// tek kredikart işlemi icin odeme fonksiyonu
@@ -537,8 +523,7 @@ namespace IntegrationCore
                     datas.AddRange(UtilGMP.ConvertDecimalToBCD(payments[i].Amount, 2, 6));
                 }
             }
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
         /// <summary>
         /// tek dolar eur örnegi
@@ -571,8 +556,7 @@ namespace IntegrationCore
                     datas.AddRange(UtilGMP.ConvertDecimalToBCD(payments[i].Amount, 2, 6));
                 }
             }
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
         /// <summary>
         /// Tek ödeme örnegi
@@ -606,8 +590,7 @@ namespace IntegrationCore
                 datas.AddRange(UtilGMP.ConvertIntToBCD(messages[i].Length, 1));
                 datas.AddRange(UtilGMP.DefaultEncoding.GetBytes(messages[i]));
             }
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -619,8 +602,7 @@ namespace IntegrationCore
             // Code 0x07 with no payload; as a command byte it is separate from receipt type 0x07,
             // which is sent after 0x00.
             datas.Add((byte)0x07);
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
