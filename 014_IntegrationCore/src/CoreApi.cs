@@ -760,8 +760,7 @@ namespace IntegrationCore
 
         public PairData GetLastPairInfo()
         {
-            PairData pairData = DllOperations.Instance().GetLastPair();
-            return pairData;
+            return DllOperations.Instance().GetLastPair();
         }
 
         /// <summary>
