@@ -439,8 +439,7 @@ namespace IntegrationCore
             // Substring throws if len is longer than the decoded text, and Convert throws on
             // non-digit characters.
             string hStr = Encoding.ASCII.GetString(arr).Substring(0, len);
-            UInt64 ulNum = Convert.ToUInt64(hStr);
-            return ulNum;
+            return Convert.ToUInt64(hStr);
         }
 
 
