@@ -41,13 +41,11 @@ namespace RalriVo.TLVV
 
         internal TLV AddChild(int nTAG, byte[] bData, int nLength)
         {
-            TLV ntlv = CreateChild(nTAG, bData, nLength);
-            return ntlv;
+            return CreateChild(nTAG, bData, nLength);
         }
         internal TLV CreateChild(int nTAG, byte[] bData, int nLength)
         {
-            TLV nHold = new TLV(nTAG, bData, nLength, this);
-            return nHold;
+            return new TLV(nTAG, bData, nLength, this);
         }
         internal void SetData(byte[] bData, int nLength)
         {
