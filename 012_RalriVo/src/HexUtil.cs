@@ -517,8 +517,7 @@ namespace RalriVo
         {
             string fmt = string.Format("D{0}", iBcdLen * 2);
             string value = string.Format("{0:" + fmt + "}", iSrcValue);
-            byte[] bcdValue = value.AscToBcd(iBcdLen * 2);
-            return bcdValue;
+            return value.AscToBcd(iBcdLen * 2);
         }
 
         public static byte[] AmountToBcd(this decimal dSrcValue, int iBcdLen)
@@ -533,8 +532,7 @@ namespace RalriVo
         {
             string fmt = string.Format("D{0}", iBcdLen * 2);
             string value = string.Format("{0:" + fmt + "}", iSrcValue);
-            byte[] bcdValue = value.AscToBcd(iBcdLen * 2);
-            return bcdValue;
+            return value.AscToBcd(iBcdLen * 2);
         }
 
         #endregion
