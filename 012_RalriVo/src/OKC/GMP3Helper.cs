@@ -80,8 +80,7 @@ namespace RalriVo.OKC
         {
             string fileOS = Process.GetCurrentProcess().MainModule.FileName;
             string driverLocation = Assembly.GetAssembly(typeof(TLVV.TLV)).Location;
-            string ver = "GMP3:" + GetAppVersion(driverLocation) + ";PC:" + GetAppVersion(fileOS);
-            return ver;
+            return "GMP3:" + GetAppVersion(driverLocation) + ";PC:" + GetAppVersion(fileOS);
         }
 
         internal static byte[] CreateCryptogram(byte[] g , byte[] exponent,byte[] prime)
