@@ -730,8 +730,7 @@ namespace RalriVo.OKC
             if (_PortUtil == null)
             {
                 string comport = "";
-                LocalErrors res = FindOKC(ref serialNo, ref comport);
-                return res;
+                return FindOKC(ref serialNo, ref comport);
             }
 
             LocalErrors res2 = SendWait(organMsg, organMsg.Length, ref response, ref nReceviedLen, 1500);
