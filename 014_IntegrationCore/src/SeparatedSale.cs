@@ -642,9 +642,7 @@ namespace IntegrationCore
                 datas.AddRange(UtilGMP.DefaultEncoding.GetBytes(itemName));
             }
             datas.AddRange(UtilGMP.ConvertDecimalToBCD(itemCancel.Quantity, 3, 3));
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -657,9 +655,7 @@ namespace IntegrationCore
             List<byte> datas = new List<byte>();
             // Single byte with no payload; per the summary, the sale remains open afterwards.
             datas.Add((byte)0x06);
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
         /// <summary>
@@ -671,9 +667,7 @@ namespace IntegrationCore
             datas.Add((byte)0x05);
             // Void command with target 0x07, meaning the whole document, with no id or quantity.
             datas.Add((byte)0x07);
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
 
@@ -685,9 +679,7 @@ namespace IntegrationCore
             List<byte> datas = new List<byte>();
             // Code 0x22 with no payload; the token comes back in the response.
             datas.Add((byte)0x22);
-            SeparatedResponse sepResp = coreApiInstance.SeparatedRequest(datas.ToArray());
-
-            return sepResp;
+            return coreApiInstance.SeparatedRequest(datas.ToArray());
         }
 
     }
