@@ -55,7 +55,6 @@ namespace RalriVo.OKC
 
         internal static byte[] GeneratePairUniqueValue(byte [] vendorserial, byte [] key, byte [] iv)
         {
-            byte[] yvoid = new byte[32];
             byte[] data = new byte[32];
             data[0] = 0x11;
 
