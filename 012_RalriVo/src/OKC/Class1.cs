@@ -57,9 +57,9 @@ namespace RalriVo.OKC
                         // A "0" is prefixed before parsing so that an empty field still becomes a
                         // parseable string. When only zeros remain, the value is set to 0 directly
                         // instead of going through Convert.ToInt32.
-                        string ebr = "0" + Encoding.ASCII.GetString(tag.Data, 0, tag.DataLen);
-                        if (ebr.TrimStart(new Char[]{'0'} ).Length>0)
-                            _ErrCode =  Convert.ToInt32(ebr);
+                        string errCodeText = "0" + Encoding.ASCII.GetString(tag.Data, 0, tag.DataLen);
+                        if (errCodeText.TrimStart(new Char[]{'0'} ).Length>0)
+                            _ErrCode =  Convert.ToInt32(errCodeText);
                         else
                             _ErrCode =  0;
                     }
