@@ -476,13 +476,13 @@ namespace RalriVo.OKC
                             // name, 1 BCD sort index, a 4-byte code and 1 BCD KISIM number. Each
                             // group therefore takes name length + 7 bytes.
                             int count = TLVBuffer.Get();
-                            int onecnt = 0; //grup adı uzunluğu
+                            int nameLength = 0; //grup adı uzunluğu
 
                             for (int i = 0; i < count; i++)
                             {
                                 OKCProductGroupDef ProductGroup = new OKCProductGroupDef();
-                                onecnt = TLVBuffer.Get();
-                                ProductGroup.GroupDesc = HexUtil.GetString(TLVBuffer.Get(onecnt), 0, onecnt);
+                                nameLength = TLVBuffer.Get();
+                                ProductGroup.GroupDesc = HexUtil.GetString(TLVBuffer.Get(nameLength), 0, nameLength);
                                 ProductGroup.SortIx = HexUtil.BcdToInt(TLVBuffer.Get(1), 0, 1);
                                 ProductGroup.GrCode = HexUtil.GetString(TLVBuffer.Get(4), 0, 4);
                                 ProductGroup.KISIMNo = HexUtil.BcdToInt(TLVBuffer.Get(1), 0, 1);
