@@ -253,14 +253,12 @@ namespace RalriVo
         /// <returns></returns>
         public static byte[] Int2byte(int value)
         {
-            int tmp_v = 0;
             int mask_v = 255;
-            tmp_v = value;
             byte[] tmp_b = new byte[4];
-            tmp_b[3] = (byte)(tmp_v & mask_v);
-            tmp_b[2] = (byte)((tmp_v & mask_v << 8) >> 8);
-            tmp_b[1] = (byte)((tmp_v & mask_v << 16) >> 16);
-            tmp_b[0] = (byte)((tmp_v & mask_v << 24) >> 24);
+            tmp_b[3] = (byte)(value & mask_v);
+            tmp_b[2] = (byte)((value & mask_v << 8) >> 8);
+            tmp_b[1] = (byte)((value & mask_v << 16) >> 16);
+            tmp_b[0] = (byte)((value & mask_v << 24) >> 24);
             return tmp_b;
         }
 
@@ -271,12 +269,10 @@ namespace RalriVo
         /// <returns></returns>
         public static byte[] Short2byte(short shortvar)
         {
-            int tmp_v = 0;
             int mask_v = 255;
-            tmp_v = shortvar;
             byte[] tmp_b = new byte[2];
-            tmp_b[1] = (byte)(tmp_v & mask_v);
-            tmp_b[0] = (byte)((tmp_v >> 8) & mask_v);
+            tmp_b[1] = (byte)(shortvar & mask_v);
+            tmp_b[0] = (byte)((shortvar >> 8) & mask_v);
             return tmp_b;
         }
 
@@ -291,12 +287,12 @@ namespace RalriVo
         /// </summary>
         public static short Byte2short(byte[] buf, int startIx)
         {
-            short ss = 0;
-            short su = 0;
-            ss = buf[startIx];
-            ss <<= 8;
-            su = buf[startIx + 1];
-            return (short)(ss + su);
+            short high = 0;
+            short low = 0;
+            high = buf[startIx];
+            high <<= 8;
+            low = buf[startIx + 1];
+            return (short)(high + low);
         }
         #endregion
 
