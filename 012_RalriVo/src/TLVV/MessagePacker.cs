@@ -269,7 +269,7 @@ namespace RalriVo.TLVV
         internal static int ParseTLV(byte[] bData, ref int index, TLV tlv, int iMaxLen)
         {
             int i;
-            int m = 0;
+            int tlvTag = 0;
             int end = index + iMaxLen;
             if (end > bData.Length)
                 end = bData.Length;
@@ -286,24 +286,24 @@ namespace RalriVo.TLVV
                 return 0;
             }
             int totalLen = 1;
-            m = bData[i];
+            tlvTag = bData[i];
             i++;
 
             // A tag byte with the MASK_NEXTBYTE bit set is followed by another tag byte, up to
             // three bytes in all.
-            if ((m & GMPConst.MASK_NEXTBYTE) == GMPConst.MASK_NEXTBYTE)
+            if ((tlvTag & GMPConst.MASK_NEXTBYTE) == GMPConst.MASK_NEXTBYTE)
             {
                 if (i >= end)
                     return -1;
-                m = (m << 8) + bData[i];
+                tlvTag = (tlvTag << 8) + bData[i];
                 i++;
                 totalLen++;
             }
-            if ((m & GMPConst.MASK_NEXTBYTE) == GMPConst.MASK_NEXTBYTE)
+            if ((tlvTag & GMPConst.MASK_NEXTBYTE) == GMPConst.MASK_NEXTBYTE)
             {
                 if (i >= end)
                     return -1;
-                m = (m << 8) + bData[i];
+                tlvTag = (tlvTag << 8) + bData[i];
                 i++;
                 totalLen++;
             }
@@ -312,46 +312,46 @@ namespace RalriVo.TLVV
                 return -1;
             }
             totalLen++;
-            int v, lenBytes;
+            int valueLen, lenBytes;
             if ((bData[i] & GMPConst.MASK_NEXTBYTE) == GMPConst.MASK_NEXTBYTE)
             {
                 lenBytes = bData[i] & GMPConst.MASK_LENBYTES;
                 // More than four length bytes would overflow an int, so they are rejected.
                 if (lenBytes > 4 || lenBytes >= end - i)
                     return -1;
-                v = HexUtil.Byte2Int(bData, i + 1, lenBytes);
+                valueLen = HexUtil.Byte2Int(bData, i + 1, lenBytes);
                 totalLen += lenBytes;
             }
             else
             {
                 lenBytes = 0;
-                v = bData[i] & (int)GMPConst.MASK_LENBYTES;
+                valueLen = bData[i] & (int)GMPConst.MASK_LENBYTES;
             }
             i += lenBytes + 1;
-            if (v < 0 || v > end - i)
+            if (valueLen < 0 || valueLen > end - i)
             {
                 return -2;
             }
-            index = i + v;
+            index = i + valueLen;
 
-            tlv.TAG = m;
+            tlv.TAG = tlvTag;
             // Tags matching FF88xx are containers with no data of their own; DF80xx tags are
             // leaves holding raw data; any other tag is also parsed for children.
-            if ((m & 0xFF8800) == 0xFF8800)
+            if ((tlvTag & 0xFF8800) == 0xFF8800)
             {
-                tlv.SetData(null, v);
+                tlv.SetData(null, valueLen);
             }
-            else if ((m & 0xDF8000) == 0xDF8000)
+            else if ((tlvTag & 0xDF8000) == 0xDF8000)
             {
-                tlv.SetData(bData, i, v);
-                return totalLen + v;
+                tlv.SetData(bData, i, valueLen);
+                return totalLen + valueLen;
             }
 
             int j = i;
-            while (j < (i + v))
+            while (j < (i + valueLen))
             {
                 TLV m_Item = new TLV(tlv);
-                int nLen = ParseTLV(bData, ref j, m_Item, v);
+                int nLen = ParseTLV(bData, ref j, m_Item, valueLen);
                 if (nLen < 0)
                     return nLen;
                 totalLen += nLen;
