@@ -1567,11 +1567,11 @@ namespace IntegrationCore
             if (bankOptions.UniqueId.Length >0)//for private card
             {
                 string fisNo = UtilGMP.AdjustText(bankOptions.UniqueId, 16);
-                buff.AddRange(UtilGMP.GetTextInTLV(System.Convert.ToInt32(0xDFE033),16, fisNo));
+                buff.AddRange(UtilGMP.GetTextInTLV(0xDFE033,16, fisNo));
             }
             if (bankOptions.RefundType != 0)
             {
-                buff.AddRange(UtilGMP.GetNumberInTLV(System.Convert.ToInt32(0xDFE034), 1, bankOptions.RefundType));
+                buff.AddRange(UtilGMP.GetNumberInTLV(0xDFE034, 1, bankOptions.RefundType));
             }
 
             List<byte> fiscalReq;
