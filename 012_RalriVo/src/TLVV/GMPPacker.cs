@@ -238,7 +238,7 @@ namespace RalriVo.TLVV
             // Convert.ToInt32 rounds half to even, so 1.005 gives 100 and 1.015 gives 102, unlike
             // the truncating int casts in GetSales. Amounts above about 21.4 million overflow and
             // throw.
-            int num = Convert.ToInt32((decimal) (amount * 100M));
+            int num = Convert.ToInt32(amount * 100M);
             GMP_Message GMP = new GMP_Message();
             GMP.TransNo = TransNo.GetNewTransNo();
             GMP.HasTPDU = false;
@@ -267,7 +267,7 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetPrintInfReceipt(InfReceiptType infType, decimal dAmount, string printData, HeaderPrnFmt headerFormat, int nHeaderLogoNumber)
         {
-            int num = Convert.ToInt32((decimal) (dAmount * 100M));
+            int num = Convert.ToInt32(dAmount * 100M);
             GMP_Message GMP = new GMP_Message();
             GMP.TransNo = TransNo.GetNewTransNo();
             GMP.HasTPDU = false;
@@ -286,7 +286,7 @@ namespace RalriVo.TLVV
 
         public static GMP_Message GetPrintInfReceipt(InfReceiptType infType, decimal dAmount)
         {
-            int num = Convert.ToInt32((decimal) (dAmount * 100M));
+            int num = Convert.ToInt32(dAmount * 100M);
             GMP_Message GMP = new GMP_Message();
             GMP.TransNo = TransNo.GetNewTransNo();
             GMP.HasTPDU = false;
