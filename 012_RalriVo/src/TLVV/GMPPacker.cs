@@ -174,13 +174,13 @@ namespace RalriVo.TLVV
                 // 5 March 2021 gives "210305". The six digits are then packed into 3 BCD bytes.
                 string str = $"{salesInfo.InvoiceInfo.InvoiceDate:yyMMdd}";
                 GMP.TAGAdd(TLV_MSGFIELDS.MF_OKCInvoiceDate, HexUtil.AscToBcd(str, 6), 3);
-                byte num = (byte) (salesInfo.InvoiceInfo.IsIrsaliye ? 2 : 0);
+                byte invoiceFlags = (byte) (salesInfo.InvoiceInfo.IsIrsaliye ? 2 : 0);
                 ArrHelp help2 = new ArrHelp(7);
                 // An 11-digit TCNo is sent as a personal identity number; any other length,
                 // including a null TCNo, falls back to the 10-digit VKNo.
                 if ((salesInfo.InvoiceInfo.TCNo ?? "").Length == 11)
                 {
-                    help2.Copy(num);
+                    help2.Copy(invoiceFlags);
                     // Eleven digits are packed into 6 BCD bytes, so the last nibble is padding;
                     // the VKNo below fits exactly in 5 bytes.
                     help2.Copy(HexUtil.AscToBcd(salesInfo.InvoiceInfo.TCNo, 11), 6);
@@ -189,7 +189,7 @@ namespace RalriVo.TLVV
                 {
                     // The low bit of the flag byte marks the VKNo form; bit 1 (value 2) marks an
                     // irsaliye. An irsaliye with a VKNo therefore sends 3.
-                    help2.Copy((byte) (num | 1));
+                    help2.Copy((byte) (invoiceFlags | 1));
                     help2.Copy(HexUtil.AscToBcd(salesInfo.InvoiceInfo.VKNo, 10), 5);
                 }
                 GMP.TAGAdd(TLV_MSGFIELDS.MF_OKCInvInoiceInfOther, help2.Data, help2.Offset);
@@ -238,12 +238,12 @@ namespace RalriVo.TLVV
             // Convert.ToInt32 rounds half to even, so 1.005 gives 100 and 1.015 gives 102, unlike
             // the truncating int casts in GetSales. Amounts above about 21.4 million overflow and
             // throw.
-            int num = Convert.ToInt32(amount * 100M);
+            int amountInCents = Convert.ToInt32(amount * 100M);
             GMP_Message GMP = new GMP_Message();
             GMP.TransNo = TransNo.GetNewTransNo();
             GMP.HasTPDU = false;
             GMP.MesageType = MessageTypes.MT_INTPrntCustDisplay;
-            GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCCustLCDData, HexUtil.IntToBcd(num, 4), 4);
+            GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCCustLCDData, HexUtil.IntToBcd(amountInCents, 4), 4);
             return GMP;
         }
 
@@ -267,13 +267,13 @@ namespace RalriVo.TLVV
 
         internal static GMP_Message GetPrintInfReceipt(InfReceiptType infType, decimal dAmount, string printData, HeaderPrnFmt headerFormat, int nHeaderLogoNumber)
         {
-            int num = Convert.ToInt32(dAmount * 100M);
+            int amountInCents = Convert.ToInt32(dAmount * 100M);
             GMP_Message GMP = new GMP_Message();
             GMP.TransNo = TransNo.GetNewTransNo();
             GMP.HasTPDU = false;
             GMP.MesageType = MessageTypes.MT_INTPrntInfReceipt;
             byte[] printBytes = HexUtil.TREncoding.GetBytes(printData);
-            GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCINFRecpData, printBytes, printBytes.Length).TAGAdd(TLV_MSGFIELDS.MF_OKCInfRecpType, new byte[] { (byte) ((int) infType & 0xff) }, 1).TAGAdd(TLV_MSGFIELDS.MF_OKCAmount, HexUtil.IntToBcd(num, 6), 6);
+            GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCINFRecpData, printBytes, printBytes.Length).TAGAdd(TLV_MSGFIELDS.MF_OKCInfRecpType, new byte[] { (byte) ((int) infType & 0xff) }, 1).TAGAdd(TLV_MSGFIELDS.MF_OKCAmount, HexUtil.IntToBcd(amountInCents, 6), 6);
             if (headerFormat != HeaderPrnFmt.Normal)
             {
                 // This is the same two-byte header layout as in GetSales, but the format goes out
@@ -286,13 +286,13 @@ namespace RalriVo.TLVV
 
         public static GMP_Message GetPrintInfReceipt(InfReceiptType infType, decimal dAmount)
         {
-            int num = Convert.ToInt32(dAmount * 100M);
+            int amountInCents = Convert.ToInt32(dAmount * 100M);
             GMP_Message GMP = new GMP_Message();
             GMP.TransNo = TransNo.GetNewTransNo();
             GMP.HasTPDU = false;
             GMP.MesageType = MessageTypes.MT_INTPrntInfReceipt;
             // A single 0x23 byte stands in as the print data when no text is given.
-            GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCINFRecpData, new byte[] { 0x23 }, 1).TAGAdd(TLV_MSGFIELDS.MF_OKCInfRecpType, new byte[] { (byte) ((int) infType & 0xff) }, 1).TAGAdd(TLV_MSGFIELDS.MF_OKCAmount, HexUtil.IntToBcd(num, 6), 6);
+            GMP.AddStandartFields().TAGAdd(TLV_MSGFIELDS.MF_OKCINFRecpData, new byte[] { 0x23 }, 1).TAGAdd(TLV_MSGFIELDS.MF_OKCInfRecpType, new byte[] { (byte) ((int) infType & 0xff) }, 1).TAGAdd(TLV_MSGFIELDS.MF_OKCAmount, HexUtil.IntToBcd(amountInCents, 6), 6);
             return GMP;
         }
 
