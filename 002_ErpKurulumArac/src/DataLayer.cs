@@ -91,14 +91,14 @@ namespace ErpKurulumArac
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata SQL", Komut, Ex.Message.ToString());
+                    Log.Add("Hata SQL", Komut, Ex.Message);
             }
             catch (Exception Ex)
             {
                 HataMesaj = Ex;
                 TB = null;
                 if (logYaz)
-                    Log.Add("Hata EXP", Komut, Ex.Message.ToString());
+                    Log.Add("Hata EXP", Komut, Ex.Message);
             }
         }
 
@@ -140,13 +140,13 @@ namespace ErpKurulumArac
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata SQL", Komut, Ex.Message.ToString());
+                    Log.Add("Hata SQL", Komut, Ex.Message);
             }
             catch (Exception Ex)
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata EXP", Komut, Ex.Message.ToString());
+                    Log.Add("Hata EXP", Komut, Ex.Message);
             }
             return Kolon;
         }
@@ -188,13 +188,13 @@ namespace ErpKurulumArac
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata SQL", cKomut, Ex.Message.ToString());
+                    Log.Add("Hata SQL", cKomut, Ex.Message);
             }
             catch (Exception Ex)
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata EXP", cKomut, Ex.Message.ToString());
+                    Log.Add("Hata EXP", cKomut, Ex.Message);
             }
             return -1;
         }
@@ -228,13 +228,13 @@ namespace ErpKurulumArac
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata SQL", Komut, Ex.Message.ToString());
+                    Log.Add("Hata SQL", Komut, Ex.Message);
             }
             catch (Exception Ex)
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata EXP", Komut, Ex.Message.ToString());
+                    Log.Add("Hata EXP", Komut, Ex.Message);
             }
             return Varsayilan;
         }
@@ -264,13 +264,13 @@ namespace ErpKurulumArac
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata SQL", Komut, Ex.Message.ToString());
+                    Log.Add("Hata SQL", Komut, Ex.Message);
             }
             catch (Exception Ex)
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata EXP", Komut, Ex.Message.ToString());
+                    Log.Add("Hata EXP", Komut, Ex.Message);
             }
             return Varsayilan;
         }
@@ -292,13 +292,13 @@ namespace ErpKurulumArac
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata SQL", Komut, Ex.Message.ToString());
+                    Log.Add("Hata SQL", Komut, Ex.Message);
             }
             catch (Exception Ex)
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata EXP", Komut, Ex.Message.ToString());
+                    Log.Add("Hata EXP", Komut, Ex.Message);
             }
             return false;
         }
@@ -325,13 +325,13 @@ namespace ErpKurulumArac
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata SQL", Komutlar.ToString(), Ex.Message.ToString());
+                    Log.Add("Hata SQL", Komutlar.ToString(), Ex.Message);
             }
             catch (Exception Ex)
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata EXP", Komutlar.ToString(), Ex.Message.ToString());
+                    Log.Add("Hata EXP", Komutlar.ToString(), Ex.Message);
             }
             return false;
         }
@@ -360,13 +360,13 @@ namespace ErpKurulumArac
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata SQL", Komut, Ex.Message.ToString());
+                    Log.Add("Hata SQL", Komut, Ex.Message);
             }
             catch (Exception Ex)
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata EXP", Komut, Ex.Message.ToString());
+                    Log.Add("Hata EXP", Komut, Ex.Message);
             }
             return Varsayilan;
         }          
@@ -416,13 +416,13 @@ namespace ErpKurulumArac
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata SQL", "Bağlantı Test", Ex.Message.ToString());
+                    Log.Add("Hata SQL", "Bağlantı Test", Ex.Message);
             }
             catch (Exception Ex)
             {
                 HataMesaj = Ex;
                 if (logYaz)
-                    Log.Add("Hata EXP", "Bağlantı Test", Ex.Message.ToString());
+                    Log.Add("Hata EXP", "Bağlantı Test", Ex.Message);
             }
             return false;
         }
@@ -733,7 +733,7 @@ namespace ErpKurulumArac
                 }
                 catch (SqlException ex)
                 {
-                    MessageBox.Show(ex.Message.ToString());
+                    MessageBox.Show(ex.Message);
                     // Even on failure the entered password is returned, so a returned value does
                     // not prove the change succeeded.
                     return pPassword;
@@ -773,13 +773,13 @@ namespace ErpKurulumArac
                 {
                     HataMesaj = Ex;
                     if (logYaz)
-                        Log.Add("Hata SQL", CommandText, Ex.Message.ToString());
+                        Log.Add("Hata SQL", CommandText, Ex.Message);
                 }
                 catch (Exception Ex)
                 {
                     HataMesaj = Ex;
                     if (logYaz)
-                        Log.Add("Hata EXP", CommandText, Ex.Message.ToString());
+                        Log.Add("Hata EXP", CommandText, Ex.Message);
                 }
             }
             return null;
