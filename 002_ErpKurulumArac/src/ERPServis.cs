@@ -144,7 +144,7 @@ namespace ErpKurulumArac
                 catch (Exception ex)
                 {
                     Hata = ex;
-                    MessageBox.Show(ex.Message.ToString());
+                    MessageBox.Show(ex.Message);
                 }
                 ServisKontrolEt();
                 
@@ -206,7 +206,7 @@ namespace ErpKurulumArac
                 catch (Exception ex)
                 {
                     Hata = ex;
-                    MessageBox.Show(ex.Message.ToString());
+                    MessageBox.Show(ex.Message);
                 }
                 ServisKontrolEt();
             }
@@ -232,7 +232,7 @@ namespace ErpKurulumArac
                 }
                 catch (Exception ex)
                 {
-                    MessageBox.Show(ex.Message.ToString());
+                    MessageBox.Show(ex.Message);
                     
                 }
                 finally
@@ -258,7 +258,7 @@ namespace ErpKurulumArac
                 }
                 catch (Exception ex)
                 {
-                    MessageBox.Show(ex.Message.ToString());
+                    MessageBox.Show(ex.Message);
                 }
 
             }
