@@ -34,7 +34,7 @@ namespace ErpKurulumArac
             {
                 DataLayer.HataMesaj = Ex;
                 if (DataLayer.logYaz)
-                    Log.Add("Hata EXP", Komut, Ex.Message.ToString());
+                    Log.Add("Hata EXP", Komut, Ex.Message);
                 MessageBox.Show("Rapor Export Edilemedi ... ! \r\n" + Ex.Message);
                 return false;
             }
