@@ -56,7 +56,7 @@ namespace ErpKurulumArac
             {
                 DataLayer.HataMesaj = Ex;
                 if (DataLayer.logYaz)
-                    Log.Add("Hata EXP", "Üretim Fişi Maliyetlendir", Ex.Message.ToString());
+                    Log.Add("Hata EXP", "Üretim Fişi Maliyetlendir", Ex.Message);
                 MessageBox.Show("Maliyetlendirme Yapılamadı ... ! \r\n" + Ex.Message);
                 return false;
             }
