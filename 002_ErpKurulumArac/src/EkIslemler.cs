@@ -1237,7 +1237,7 @@ namespace ErpKurulumArac
                 }
                 else
                 {
-                    txSonuc.Text = DataLayer.HataMesaj.Message.ToString();
+                    txSonuc.Text = DataLayer.HataMesaj.Message;
                     tabControl1.SelectedIndex = 1;
                 }
             }
@@ -1250,7 +1250,7 @@ namespace ErpKurulumArac
                 }
                 else
                 {
-                    txSonuc.Text = DataLayer.HataMesaj.Message.ToString();
+                    txSonuc.Text = DataLayer.HataMesaj.Message;
                     tabControl1.SelectedIndex = 1;
                 }
             }
