@@ -462,7 +462,7 @@ namespace ErpKurulumArac
                             if (DataLayer.SQLCalistir(qrsunbarekle, EzServer))
                                 stokStokBirimSunucu = ss;
                             else
-                                MessageBox.Show(DataLayer.HataMesaj.Message.ToString());
+                                MessageBox.Show(DataLayer.HataMesaj.Message);
                         }
 
                         if (stokSunucu > 0 && stokStokBirimSunucu > 0)
