@@ -14,7 +14,7 @@ namespace ErpKurulumArac
             string sub="";
             foreach (string str in keyvalue)
             {
-                sub += str.ToString() + "\r\n";
+                sub += str + "\r\n";
             }
             // Shows every top-level subkey name of HKEY_LOCAL_MACHINE, one per line; the result is
             // always false.
