@@ -34,16 +34,16 @@ namespace ERPServis
                 string[] lines = File.ReadAllLines(serviceSettingName);
                 foreach (var line in lines)
                 {
-                    var tet = line.Split('|');
+                    var alanlar = line.Split('|');
                     dbItem dbi = new dbItem();
-                    dbi.Name = tet[0];
-                    if (tet.Length > 1)
+                    dbi.Name = alanlar[0];
+                    if (alanlar.Length > 1)
                     {
-                        dbi.ConnectionString = tet[1];
+                        dbi.ConnectionString = alanlar[1];
                     }
-                    if (tet.Length > 2)
+                    if (alanlar.Length > 2)
                     {
-                        dbi.taskString =tet[2];
+                        dbi.taskString =alanlar[2];
                     }
                     else
                     {
@@ -78,8 +78,8 @@ namespace ERPServis
                 {
                     if (item.Attributes == null || item.Attributes["name"] == null || item.Attributes["connectionString"] == null) continue;
                     dbItem dat = new dbItem();
-                    dat.Name = item.Attributes["name"].Value.ToString();
-                    dat.ConnectionString = item.Attributes["connectionString"].Value.ToString();
+                    dat.Name = item.Attributes["name"].Value;
+                    dat.ConnectionString = item.Attributes["connectionString"].Value;
                     dat.taskString = "0";
                     Basic.dbList.Add(dat);
                 }
@@ -87,7 +87,7 @@ namespace ERPServis
             }
             catch (Exception ex)
             {
-                Log.Add("Config Okunamadı", erpConfigFileName, ex.Message.ToString());
+                Log.Add("Config Okunamadı", erpConfigFileName, ex.Message);
             }
         }
 
@@ -106,7 +106,7 @@ namespace ERPServis
             }
             catch(Exception ex)
             {
-                Log.Add("IP Adres Alınamadı",ex.Message.ToString());
+                Log.Add("IP Adres Alınamadı",ex.Message);
                 return "";
             }
 
