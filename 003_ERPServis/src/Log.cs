@@ -7,15 +7,13 @@ namespace ERPServis
      static class Log
     {
         static Object logFileObje = new Object();
-        public static string logFileName = System.AppDomain.CurrentDomain.BaseDirectory.ToString() + @"\Erp12Servis" + System.DateTime.Now.Date.ToString("yyyy-MM-dd") + ".txt";
+        public static string logFileName = System.AppDomain.CurrentDomain.BaseDirectory + @"\Erp12Servis" + System.DateTime.Now.Date.ToString("yyyy-MM-dd") + ".txt";
 
         public static void Add(string Baslik, string messageString="", string errorMessage="")
         {
             lock(logFileObje)
             {
-                string mesaj = System.AppDomain.CurrentDomain.BaseDirectory.ToString();
-                string log = @"\Erp12Servis";
-                logFileName = mesaj + log + System.DateTime.Now.Date.ToString("yyyy-MM-dd") + ".txt";
+                logFileName = System.AppDomain.CurrentDomain.BaseDirectory + @"\Erp12Servis" + System.DateTime.Now.Date.ToString("yyyy-MM-dd") + ".txt";
 
                 string s = System.Environment.NewLine + System.DateTime.Now.ToString() + " | " + Baslik + " | ";
                 if (messageString != "")
