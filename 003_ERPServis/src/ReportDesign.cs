@@ -119,7 +119,7 @@ namespace ERPServis
                     {
 
                         rp.Dispose();
-                        response.Description = ex.Message.ToString();
+                        response.Description = ex.Message;
                         response.Status = false;
                         return response;
                     }
@@ -170,7 +170,7 @@ namespace ERPServis
                     }
                     catch (Exception ex)
                     {
-                        response.Description = ex.Message.ToString();
+                        response.Description = ex.Message;
                         response.Status = false;
                         rp.Dispose();
                         return response;
