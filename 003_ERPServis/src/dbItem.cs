@@ -40,7 +40,7 @@ namespace ERPServis
         {
             if (getValue != null && getValue.Count > 0 & getValue.ContainsKey(valueName))
             {
-                return getValue[valueName].ToString();
+                return getValue[valueName];
             }
             else return "";
         }
@@ -48,21 +48,21 @@ namespace ERPServis
         public string GetConnectionStringNoPassword()
         {
             string[] hepsi = this.ConnectionString.Split(';');
-            string retun = string.Empty;
+            string sonuc = string.Empty;
 
             foreach (var item in hepsi)
             {
-                if (item.ToString().ToUpper().StartsWith("PASSWORD="))
+                if (item.ToUpper().StartsWith("PASSWORD="))
                 {
-                    retun += "Password=********;";
+                    sonuc += "Password=********;";
                 }
                 else
                 {
-                    retun += item + ";";
+                    sonuc += item + ";";
                 }
             }
 
-            return retun;
+            return sonuc;
 
         }
     }
