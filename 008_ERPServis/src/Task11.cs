@@ -64,8 +64,8 @@ namespace ERPServis
                         request.RequestFormat = DataFormat.Json;
                         request.AddHeader("Content-Type", "application/json");
 
-                        var siparisPacket = new Ippacket { key = keystr, value = ip };
-                        string res = JsonConvert.SerializeObject(siparisPacket).ToString();
+                        var ipPacket = new Ippacket { key = keystr, value = ip };
+                        string res = JsonConvert.SerializeObject(ipPacket);
                         request.AddJsonBody(res);
 
                         var response = client.Execute(request);
