@@ -248,16 +248,16 @@ END";
                 try
                 {
                     //Ürün gönderimi
-                    string sqlSiparisId = "SELECT TOP 1 ID FROM  STOK_STOK_BIRIM_DEGISIM ORDER BY ID DESC";
+                    string sqlSonBirimDegisimId = "SELECT TOP 1 ID FROM  STOK_STOK_BIRIM_DEGISIM ORDER BY ID DESC";
                     // The highest change id is read after the procedure has recorded this pass's
                     // changes, so the change rows of the products it returned can be marked as sent.
-                    string sqlSiparisIdsort = "SELECT TOP 1 ID FROM TABLO_DEGISIKLIK ORDER BY ID DESC";
-                    long toplam = DataLayer.GetInstance.GetLong(ref sqlSiparisId).Value;
+                    string sqlSonDegisiklikId = "SELECT TOP 1 ID FROM TABLO_DEGISIKLIK ORDER BY ID DESC";
+                    long sonBirimDegisimId = DataLayer.GetInstance.GetLong(ref sqlSonBirimDegisimId).Value;
                     int changeproduct = 0;
                     // Running the procedure also records new changes, so this call both finds and
                     // returns the unsent product rows.
                     List<BurdanbiUrun> lst = DataLayer.GetInstance.GetList<BurdanbiUrun>("EXEC ZenlenixStokServis");
-                    long toplamSort = DataLayer.GetInstance.GetLong(ref sqlSiparisIdsort).Value;
+                    long sonDegisiklikId = DataLayer.GetInstance.GetLong(ref sqlSonDegisiklikId).Value;
                     // Packets shrink from 50 to 10 to 1 over at most three passes. When packetSize
                     // is 1 the list is not fetched again, so the loop ends after that pass.
                     int packetSize = 50;
@@ -278,7 +278,7 @@ END";
                             {
                                 // Each packet overwrites BurdanBiStok.Json in the application
                                 // folder, so the file shows only the last packet tried.
-                                System.IO.File.WriteAllText(AppDomain.CurrentDomain.BaseDirectory.ToString().TrimEnd('\\') + "\\BurdanBiStok.Json", JsonConvert.SerializeObject(newList));
+                                System.IO.File.WriteAllText(AppDomain.CurrentDomain.BaseDirectory.TrimEnd('\\') + "\\BurdanBiStok.Json", JsonConvert.SerializeObject(newList));
                                 ResultBurdanbi result = BurdanbiSend.SendProduct(newList).GetAwaiter().GetResult();
                                 if (result.Status)
                                 {
@@ -290,7 +290,7 @@ END";
                                     // becomes an empty string before it goes into the IN list.
                                     // Every change row for a unit that owns one of the sent
                                     // barcodes is set to DEGER=1.
-                                    string sql = @"UPDATE TABLO_DEGISIKLIK SET DEGER=1 WHERE ID<=" + toplamSort.ToString() + @" AND TABLO_ID IN (SELECT STOK_STOK_BIRIM FROM STOK_BARKOD WHERE BARKOD IN ('" + string.Join("','", prlist.Select(x => (x ?? "").Replace("'", "''")).ToArray()) + "'))";
+                                    string sql = @"UPDATE TABLO_DEGISIKLIK SET DEGER=1 WHERE ID<=" + sonDegisiklikId.ToString() + @" AND TABLO_ID IN (SELECT STOK_STOK_BIRIM FROM STOK_BARKOD WHERE BARKOD IN ('" + string.Join("','", prlist.Select(x => (x ?? "").Replace("'", "''")).ToArray()) + "'))";
                                     Basic.DL.Exec(selectdb, sql);
 
                                 }
