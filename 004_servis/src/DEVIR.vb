@@ -425,11 +425,11 @@ Public Class DEVIR
             End If
         Next
         If Not EskiKo Then
-            ESKI.Text = "ESKI isimli con.str yok".ToString
+            ESKI.Text = "ESKI isimli con.str yok"
             BASLA.Enabled = False
         End If
         If Not YeniKo Then
-            YENI.Text = "YENI isimli con.str yok".ToString
+            YENI.Text = "YENI isimli con.str yok"
             BASLA.Enabled = False
         Else
             _dbl.Doldur("Select ID , AD FROM PROJE", PROJE, "YENI")
