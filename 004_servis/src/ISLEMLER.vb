@@ -47,14 +47,12 @@ Public Class ISLEMLER
         RaiseEvent Mesaj(drm)
     End Sub
     Public Sub Indexle(Optional p As ProgressBarControl = Nothing)
-        Dim sonuc As Boolean = True
-        Dim dosya As String = "INDEX".ToString & EXE_VERSIYONU.ToString & ".txt"
+        Dim dosya As String = "INDEX" & EXE_VERSIYONU.ToString & ".txt"
         If DosyayiNettenIndir(dosya) Then
 
             If Not IsNothing(p) Then
                 p.Reset()
-                Dim cnt = 0
-                p.Position = cnt
+                p.Position = 0
             End If
             RaiseEvent Mesaj("İndexler alınıyor")
             Dim dbl As New DataLayer
@@ -65,8 +63,7 @@ Public Class ISLEMLER
                 If p2.Name = Data Then
                     Dim ConnectionString As String = p2.ToString
                     Dim builder As System.Data.SqlClient.SqlConnectionStringBuilder = New System.Data.SqlClient.SqlConnectionStringBuilder(ConnectionString)
-                    Dim InitialCatalog As String = builder.InitialCatalog.ToString()
-                    dbname = InitialCatalog
+                    dbname = builder.InitialCatalog
                 End If
             Next
             If dbname <> "" Then
@@ -109,8 +106,7 @@ Public Class ISLEMLER
             If Not IsNothing(p) Then
                 p.Reset()
                 p.Properties.Maximum = lines.Count
-                Dim cnt = 0
-                p.Position = cnt
+                p.Position = 0
             End If
             Dim sayi As Integer = 0
             For Each line As String In lines
@@ -171,8 +167,7 @@ Public Class ISLEMLER
                         If Not IsNothing(p) Then
                             p.Reset()
                             p.Properties.Maximum = parts.Count
-                            Dim cnt = 0
-                            p.Position = cnt
+                            p.Position = 0
                         End If
                         Dim sayi As Integer
                         For Each part As String In parts
@@ -227,8 +222,7 @@ Public Class ISLEMLER
                         If Not IsNothing(p) Then
                             p.Reset()
                             p.Properties.Maximum = parts.Count + bosaltilacakTablolar.Count
-                            Dim cnt = 0
-                            p.Position = cnt
+                            p.Position = 0
                         End If
                         Dim sayi As Integer
                         For Each part As String In parts
