@@ -19,19 +19,19 @@ Public Class DataLayer
             Using con As New SqlConnection(ConfigurationManager.ConnectionStrings(firma).ConnectionString())
                 con.Open()
 
-                Using transaction As SqlBulkCopy = New SqlBulkCopy(con)
+                Using bulkCopy As SqlBulkCopy = New SqlBulkCopy(con)
                     ' 0 means no timeout. Rows are sent in batches of 5000.
-                    transaction.BulkCopyTimeout = 0
-                    transaction.BatchSize = 5000
-                    transaction.DestinationTableName = tableName
+                    bulkCopy.BulkCopyTimeout = 0
+                    bulkCopy.BatchSize = 5000
+                    bulkCopy.DestinationTableName = tableName
 
                     ' Columns are mapped by name, so the destination table must have columns with
                     ' the same names as the DataTable.
                     For Each column As Object In dataTable.Columns
-                        transaction.ColumnMappings.Add(column.ToString(), column.ToString())
+                        bulkCopy.ColumnMappings.Add(column.ToString(), column.ToString())
                     Next
 
-                    transaction.WriteToServer(dataTable)
+                    bulkCopy.WriteToServer(dataTable)
 
                     Return True
                 End Using
@@ -331,7 +331,7 @@ Public Class DataLayer
                                     ' stored as "ABCDE". A size of 0 or -1 (no limit) is skipped
                                     ' by the > 0 check.
                                     If val.Length > kolonbyt And kolonbyt > 0 Then
-                                        val = Mid(val.ToString, 1, kolonbyt).Trim
+                                        val = Mid(val, 1, kolonbyt).Trim
                                     End If
                                 End If
                                 If tip = "date" Or tip = "datetime" Then
@@ -455,11 +455,11 @@ Public Class DataLayer
         ' The connection string must contain "Catalog=". This parsing runs before the Try, so its
         ' errors reach the caller. Inside the Try, only SqlException is caught.
         Dim tmp() As String = Split(cnt, "Catalog=")(1).Split(";"c)
-        cnt = cnt.Replace("Catalog=" & tmp(0).ToString, "Catalog=tempdb")
+        cnt = cnt.Replace("Catalog=" & tmp(0), "Catalog=tempdb")
         Using baglanti As New SqlConnection(cnt)
             Try
                 baglanti.Open()
-                Dim cmt As String = komut.ToString.Replace("XX-XX-XX", tmp(0).ToString)
+                Dim cmt As String = komut.Replace("XX-XX-XX", tmp(0))
                 Using cmd As New SqlCommand(cmt, baglanti)
                     cmd.CommandTimeout = 0
                     cmd.ExecuteNonQuery()
