@@ -48,8 +48,8 @@ Public Class Gunceleme
     End Sub
 
     Private Sub DATA_EditValueChanged(sender As Object, e As EventArgs) Handles DATA.EditValueChanged
-        If DATA.Text.ToString.Trim <> "" Then
-            If HST.Item(DATA.Text.ToString) = SystemInformation.ComputerName.ToString Then
+        If DATA.Text.Trim <> "" Then
+            If HST.Item(DATA.Text) = SystemInformation.ComputerName Then
                 ANA_MAKINAMI = True
             Else
                 ANA_MAKINAMI = False
@@ -90,7 +90,7 @@ Public Class Gunceleme
                                         line = "DELETE FROM [dbo].[RAPOR_BELGE] WHERE RAPOR=1"
                                     End If
                                     If tumu.Checked = False Then
-                                        guncelle(line, DATA.Text.ToString)
+                                        guncelle(line, DATA.Text)
                                     Else
                                         For sayac = 0 To DATA.Properties.Items.Count - 1
                                             guncelle(line, DATA.Properties.Items.Item(sayac).ToString)
@@ -174,7 +174,7 @@ Public Class Gunceleme
                                         line = "DELETE FROM [dbo].[RAPOR_BELGE] WHERE RAPOR=1"
                                     End If
                                     If tumu.Checked = False Then
-                                        guncelle(line, DATA.Text.ToString)
+                                        guncelle(line, DATA.Text)
                                     Else
                                         For sayac = 0 To DATA.Properties.Items.Count - 1
                                             guncelle(line, DATA.Properties.Items.Item(sayac).ToString)
@@ -227,7 +227,7 @@ Public Class Gunceleme
                 Dim sb As New SqlClient.SqlConnectionStringBuilder(ConfigurationManager.ConnectionStrings(FIRMA).ConnectionString)
                 Dim mkn = Split(sb.DataSource & "\", "\")
                 Dim sunucu = mkn(0)
-                If sunucu.ToString.Trim = SystemInformation.ComputerName.ToString.Trim Or AZURE.Checked = True Then
+                If sunucu.Trim = SystemInformation.ComputerName.Trim Or AZURE.Checked = True Then
                     baglanti.Open()
                     Using kmt As New SqlClient.SqlCommand(sql, baglanti)
                         kmt.CommandTimeout = 0
@@ -328,14 +328,14 @@ Public Class Gunceleme
 
         ' Mono on Unix: "/" separates folders, and the arguments are split as a shell splits them (a backslash escapes).
         If Path.DirectorySeparatorChar = "/"c Then WorkingDirectory = WorkingDirectory.Replace("\", "/") : filepath = Path.GetFullPath(filepath.Replace("\", "/"))
-        Dim s = Convert.ToString((Convert.ToString(" X  ") & filepath & "  ") & WorkingDirectory)
+        Dim s = " X  " & filepath & "  " & WorkingDirectory
         Dim oInfo As New ProcessStartInfo()
         oInfo.UseShellExecute = False
         oInfo.FileName = exe
         oInfo.Arguments = s
         oInfo.CreateNoWindow = True
         oInfo.WindowStyle = ProcessWindowStyle.Hidden
-        oInfo.WorkingDirectory = WorkingDirectory + Convert.ToString("\")
+        oInfo.WorkingDirectory = WorkingDirectory + "\"
         If Path.DirectorySeparatorChar = "/"c Then oInfo.WorkingDirectory = WorkingDirectory
 
         Dim proc As New Process()
