@@ -6,7 +6,7 @@ Imports System.Configuration
 Public Class Gunceleme
     Dim ANA_MAKINAMI As Boolean = False
     Dim HST As New Hashtable
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Gunceleme_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ResetConfiguration()
             BindConfiguration("Erp12.exe.config")
@@ -78,12 +78,12 @@ Public Class Gunceleme
                 End If
                 If IO.File.Exists(Application.StartupPath & "/script.txt") = True Then
                     Try
-                        Dim rgx() As String = System.Text.RegularExpressions.Regex.Split(File.ReadAllText(Application.StartupPath & "/script.txt"),
+                        Dim komutlar() As String = System.Text.RegularExpressions.Regex.Split(File.ReadAllText(Application.StartupPath & "/script.txt"),
                                   "^\s*GO\s*$",
                                   System.Text.RegularExpressions.RegexOptions.IgnoreCase Or
                                   System.Text.RegularExpressions.RegexOptions.Multiline)
-                        PB.Maximum = rgx.Count
-                        For Each line As String In rgx
+                        PB.Maximum = komutlar.Count
+                        For Each line As String In komutlar
                             If line.Trim <> "" Then
                                 Try
                                     If InStr(line, "ROP TABLE [dbo].[RAPOR_BELGE") > 0 Then
@@ -162,12 +162,12 @@ Public Class Gunceleme
                 End If
                 If IO.File.Exists(Application.StartupPath & "/script.txt") = True Then
                     Try
-                        Dim rgx() As String = System.Text.RegularExpressions.Regex.Split(File.ReadAllText(Application.StartupPath & "/script.txt"),
+                        Dim komutlar() As String = System.Text.RegularExpressions.Regex.Split(File.ReadAllText(Application.StartupPath & "/script.txt"),
                                   "^\s*GO\s*$",
                                   System.Text.RegularExpressions.RegexOptions.IgnoreCase Or
                                   System.Text.RegularExpressions.RegexOptions.Multiline)
-                        PB.Maximum = rgx.Count
-                        For Each line As String In rgx
+                        PB.Maximum = komutlar.Count
+                        For Each line As String In komutlar
                             If line.Trim <> "" Then
                                 Try
                                     If InStr(line, "ROP TABLE [dbo].[RAPOR_BELGE") > 0 Then
@@ -238,11 +238,11 @@ Public Class Gunceleme
             End Try
         End Using
     End Sub
-    Sub program_kapat(ByVal sTitle As String)
+    Sub program_kapat(ByVal programAdi As String)
         ' get process that matches
         On Error Resume Next
-        For Each pList As Process In Process.GetProcessesByName(sTitle)
-            pList.Kill()
+        For Each surec As Process In Process.GetProcessesByName(programAdi)
+            surec.Kill()
         Next
         Err.Clear()
     End Sub
@@ -313,7 +313,7 @@ Public Class Gunceleme
         End Try
     End Sub
 
-    Private Sub SimpleButton1_Click(sender As Object, e As EventArgs) Handles GNCOLD.Click
+    Private Sub GNCOLD_Click(sender As Object, e As EventArgs) Handles GNCOLD.Click
         DATA_GUNCELLE_OLD()
     End Sub
 
