@@ -131,7 +131,7 @@ namespace ErpKurulumArac
                                 // Digits are written without group separators and with "." in
                                 // place of ",", so the literal stays valid SQL under a Turkish
                                 // culture.
-                                values += ((Int64)sl).ToString("#0").Replace(",", ".");
+                                values += sl.ToString("#0").Replace(",", ".");
                             }
 
                             if ((cr).Contains(SKOL.DataType.Name))
@@ -161,7 +161,7 @@ namespace ErpKurulumArac
                                 if (!values.EndsWith("(")) { values += ","; }
                                 // The pattern keeps up to seven fractional digits; e.g. 12,5 under
                                 // a comma culture is written as 12.5000000.
-                                values += ((decimal)fl4).ToString("#0.#000000").Replace(",", ".");
+                                values += fl4.ToString("#0.#000000").Replace(",", ".");
                             }
 
                             if (SKOL.DataType.Name == "Boolean")
@@ -590,13 +590,13 @@ namespace ErpKurulumArac
             {
                 foreach (DataColumn dc in tb.Columns)
                 {
-                    qr += dc.ColumnName.ToString() + ",";
+                    qr += dc.ColumnName + ",";
                     if (dc.ColumnName.Equals("ID"))
                         qr2 += Id.ToString() + ",";
                     else if (dc.ColumnName.Equals("AD"))
-                        qr2 += "'" + Ad.ToString().Replace("'", "''") + "',";
+                        qr2 += "'" + Ad.Replace("'", "''") + "',";
                     else
-                        qr2 += dc.ColumnName.ToString() + ",";
+                        qr2 += dc.ColumnName + ",";
                 }
                 qr = qr.TrimEnd(',') + ") SELECT " + qr2.TrimEnd(',') + " FROM POS_MASA WHERE ID=" + tb.Rows[0]["ID"].ToString();
                 if (DataLayer.SQLCalistir(qr, EzServer))
@@ -622,15 +622,15 @@ namespace ErpKurulumArac
             {
                 foreach (DataColumn dc in tb.Columns)
                 {
-                    qr += dc.ColumnName.ToString() + ",";
+                    qr += dc.ColumnName + ",";
                     if (dc.ColumnName.Equals("ID"))
                         qr2 += cariId.ToString() + ",";
                     else if (dc.ColumnName.Equals("AD"))
-                        qr2 += "'" + cariAd.ToString().Replace("'", "''") + "',";
+                        qr2 += "'" + cariAd.Replace("'", "''") + "',";
                     else if (dc.ColumnName.Equals("KOD"))
                         qr2 += "'XCari-" + cariId.ToString() + "',";
                     else
-                        qr2 += dc.ColumnName.ToString() + ",";
+                        qr2 += dc.ColumnName + ",";
                 }
                 qr = qr.TrimEnd(',') + ") SELECT " + qr2.TrimEnd(',') + " FROM CARI WHERE ID=" + tb.Rows[0]["ID"].ToString();
                 if (DataLayer.SQLCalistir(qr, EzServer))
@@ -657,15 +657,15 @@ namespace ErpKurulumArac
             {
                 foreach (DataColumn dc in tb.Columns)
                 {
-                    qr += dc.ColumnName.ToString() + ",";
+                    qr += dc.ColumnName + ",";
                     if (dc.ColumnName.Equals("ID"))
                         qr2 += Id.ToString() + ",";
                     else if (dc.ColumnName.Equals("AD"))
-                        qr2 += "'" + ad.ToString().Replace("'", "''") + "',";
+                        qr2 += "'" + ad.Replace("'", "''") + "',";
                     else if (dc.ColumnName.Equals("KOD"))
                         qr2 += "'STKX-" + Id.ToString() + "',";
                     else
-                        qr2 += dc.ColumnName.ToString() + ",";
+                        qr2 += dc.ColumnName + ",";
                 }
                 qr = qr.TrimEnd(',') + ") SELECT " + qr2.TrimEnd(',') + " FROM STOK WHERE ID=" + tb.Rows[0]["ID"].ToString();
                 if (DataLayer.SQLCalistir(qr, skDBI))
