@@ -107,7 +107,7 @@ namespace ErpKurulumArac
 
              
                 var cultureInfo = new CultureInfo("en");
-                if (servis.DisplayName.ToString().ToUpper(cultureInfo).Replace(" ","")== "ERP12SERVIS")
+                if (servis.DisplayName.ToUpper(cultureInfo).Replace(" ","")== "ERP12SERVIS")
                 {
                     servisVar = true;
             
@@ -165,7 +165,7 @@ namespace ErpKurulumArac
             }
             else
             {
-                return Application.StartupPath + @"\Servis\" + Erp12Services.ServiceName.ToString()+ ".Exe";
+                return Application.StartupPath + @"\Servis\" + Erp12Services.ServiceName+ ".Exe";
             }
         }
 
@@ -175,17 +175,17 @@ namespace ErpKurulumArac
             if (keyz != null)
             {
                 FileInfo fi = new FileInfo(keyz.GetValue("ImagePath").ToString().Replace('"'.ToString(), ""));
-                return fi.FullName.ToString();
+                return fi.FullName;
             }
             else
             {
-                return Application.StartupPath + @"\Servis\" + Erp12Services.ServiceName.ToString() + ".Exe";
+                return Application.StartupPath + @"\Servis\" + Erp12Services.ServiceName + ".Exe";
             }
 
         }
         public void Install()
         {
-            string path = Application.StartupPath.ToString() + @"\Servis\ERPServis.exe";
+            string path = Application.StartupPath + @"\Servis\ERPServis.exe";
             if (servisIndir())
             {
                 zipAc();
