@@ -183,7 +183,7 @@ namespace ErpKurulumArac
                 if (InstalledInstances != null && InstalledInstances.Length > 0)
                     
                     foreach (string InstName in InstalledInstances)
-                        tmpArray.Add(Environment.MachineName.ToString() + @"\" + InstName);
+                        tmpArray.Add(Environment.MachineName + @"\" + InstName);
                 else
                   tmpArray.Add(Environment.MachineName);
             }
