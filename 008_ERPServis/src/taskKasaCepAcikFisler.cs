@@ -165,7 +165,7 @@ END
             request.AddHeader("Content-Type", "application/json");
             // The package is serialized to a JSON string first, and that string is handed over as
             // the request body.
-            string jsonTh = JsonConvert.SerializeObject(Pk).ToString();
+            string jsonTh = JsonConvert.SerializeObject(Pk);
             request.AddJsonBody(jsonTh);
             IRestResponse response = client.Execute(request);
             // Only the OK status counts as success. Any other status is logged with the database
