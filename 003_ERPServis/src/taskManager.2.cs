@@ -182,9 +182,9 @@ namespace ERPServis
                 {
                     Log.Add("     * * * " + db.GetConnectionStringNoPassword(), db.taskString, "");
 
-                    taskErpBasicTask T1 = new taskErpBasicTask();
-                    T1.selectdb = db;
-                    Basic.taskList.Add(T1);
+                    taskErpBasicTask basicTask = new taskErpBasicTask();
+                    basicTask.selectdb = db;
+                    Basic.taskList.Add(basicTask);
 
                     foreach (ITask task in tasks)
                     {
@@ -192,30 +192,30 @@ namespace ERPServis
                         {
                             if (task.setKey.ToString() == "0")
                             {
-                                taskMaliyetlendir T2 = new taskMaliyetlendir();
-                                T2.selectdb = db;
-                                Basic.taskList.Add(T2);
+                                taskMaliyetlendir maliyetlendirTask = new taskMaliyetlendir();
+                                maliyetlendirTask.selectdb = db;
+                                Basic.taskList.Add(maliyetlendirTask);
                                 Log.Add("            --> " + task.Name, " OK ", "");
                             }
                             else if (task.setKey.ToString() == "1")
                             {
-                                taskKasaCepteCiroGonder T3 = new taskKasaCepteCiroGonder();
-                                T3.selectdb = db;
-                                Basic.taskList.Add(T3);
+                                taskKasaCepteCiroGonder ciroGonderTask = new taskKasaCepteCiroGonder();
+                                ciroGonderTask.selectdb = db;
+                                Basic.taskList.Add(ciroGonderTask);
                                 Log.Add("            --> " + task.Name, " OK ", "");
                             }
                             else if (task.setKey.ToString() == "2")
                             {
-                                taskStatikIpGonder T4 = new taskStatikIpGonder();
-                                T4.selectdb = db;
-                                Basic.taskList.Add(T4);
+                                taskStatikIpGonder statikIpTask = new taskStatikIpGonder();
+                                statikIpTask.selectdb = db;
+                                Basic.taskList.Add(statikIpTask);
                                 Log.Add("            --> " + task.Name, " OK ", "");
                             }
                             else
                             {
-                                ITask T5 = (ITask)Activator.CreateInstance(task.GetType());
-                                T5.selectdb = db;
-                                Basic.taskList.Add(T5);
+                                ITask yeniTask = (ITask)Activator.CreateInstance(task.GetType());
+                                yeniTask.selectdb = db;
+                                Basic.taskList.Add(yeniTask);
                                 Log.Add("            --> " + task.Name, " OK ", "");
                             }
 
