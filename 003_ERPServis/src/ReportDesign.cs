@@ -64,7 +64,7 @@ namespace ERPServis
                     }
 
 
-                    string email1 = email;
+                    string aliciEmail = email;
                     string cc = "";
 
 
@@ -72,7 +72,7 @@ namespace ERPServis
                     if (email == "[CARI]" && cariId > 0)
                     {
                         email = Basic.DL.GetString(rdbi, "SELECT TOP 1 EMAIL FROM CARI WHERE ID="+cariId.ToString(), "");
-                        email1 = email;
+                        aliciEmail = email;
                         if (email == "")
                         {
                             response.Description = "Gönderilecek cari kartın mail adresi yok Cari " + cariId.ToString();
@@ -83,11 +83,11 @@ namespace ERPServis
 
                     if (email.Contains(";"))
                     {
-                        email1 = email.Split(';')[0];
-                        cc = email.Replace(email1+";", "");
+                        aliciEmail = email.Split(';')[0];
+                        cc = email.Replace(aliciEmail+";", "");
                     }
 
-                    if (!Basic.emailIsValid(email1))
+                    if (!Basic.emailIsValid(aliciEmail))
                     {
                         response.Description = "Gönderilecek mail adresi geçersiz " + email;
                         response.Status = false;
@@ -137,7 +137,7 @@ namespace ERPServis
                     };
 
 
-                    var ms = new FastReport.Export.Email.EmailSettings()
+                    var mailHesabi = new FastReport.Export.Email.EmailSettings()
                     {
                         Address = Basic.erpEmailHesap.MailAdres,
                         Host = Basic.erpEmailHesap.MailHost,
@@ -151,8 +151,8 @@ namespace ERPServis
 
                     var MailExport = new FastReport.Export.Email.EmailExport()
                     {
-                        Address = email1,
-                        Account = ms,
+                        Address = aliciEmail,
+                        Account = mailHesabi,
                         MessageBody = "ERP12 Servis " + form + " Id : " + islemId.ToString(),
                         Subject = form + " (" + DateTime.Now.ToShortTimeString() + ")",
                         Export = pdf
