@@ -268,7 +268,7 @@ Partial Public Class CastConvert
             Return String.Empty
         End If
         Dim x As Date = CDate(inputDate)
-        Return CInt(x.Hour).ToString("00") & ":" & CInt(x.Minute).ToString("00")
+        Return x.Hour.ToString("00") & ":" & x.Minute.ToString("00")
     End Function
 
     Public Function CTString_duzelt(ByVal s As String) As String
