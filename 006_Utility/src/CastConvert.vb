@@ -192,15 +192,11 @@ Partial Public Class CastConvert
     End Function
 
     Public Function NowToString(ByVal rval As String) As String
-        Dim ret As String = Now.Day & TheSeparator & Now.Month & TheSeparator & Now.Year
-
-        Return ret
+        Return Now.Day & TheSeparator & Now.Month & TheSeparator & Now.Year
     End Function
 
     Public Function NowToStringSQL(ByVal rval As String) As String
-        Dim ret As String = Now.Year & TheSeparator & Now.Month & TheSeparator & Now.Day
-
-        Return ret
+        Return Now.Year & TheSeparator & Now.Month & TheSeparator & Now.Day
     End Function
 
     Public Function CDateToString(ByVal rDate As Date, ByVal rval As String) As String
@@ -458,8 +454,7 @@ Partial Public Class CastConvert
             Stringim.Append("0")
         End If
 
-        Dim ret As Double = CDec(Stringim.ToString)
-        Return ret
+        Return CDec(Stringim.ToString)
 
     End Function
 End Class
