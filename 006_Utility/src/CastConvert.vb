@@ -8,7 +8,7 @@ Partial Public Class CastConvert
     Private Sub New()
     End Sub
     ReadOnly DecimalSeparator As String = CultureInfo.GetCultureInfo("tr-TR").NumberFormat.NumberDecimalSeparator
-    ReadOnly TheSeparator As String = CultureInfo.GetCultureInfo("tr-TR").DateTimeFormat.DateSeparator
+    ReadOnly DateSeparator As String = CultureInfo.GetCultureInfo("tr-TR").DateTimeFormat.DateSeparator
 
     Public Shared ReadOnly Property GetInstance As CastConvert
         Get
@@ -192,15 +192,15 @@ Partial Public Class CastConvert
     End Function
 
     Public Function NowToString(ByVal rval As String) As String
-        Return Now.Day & TheSeparator & Now.Month & TheSeparator & Now.Year
+        Return Now.Day & DateSeparator & Now.Month & DateSeparator & Now.Year
     End Function
 
     Public Function NowToStringSQL(ByVal rval As String) As String
-        Return Now.Year & TheSeparator & Now.Month & TheSeparator & Now.Day
+        Return Now.Year & DateSeparator & Now.Month & DateSeparator & Now.Day
     End Function
 
     Public Function CDateToString(ByVal rDate As Date, ByVal rval As String) As String
-        Dim ret As String = rDate.Day & TheSeparator & rDate.Month & TheSeparator & rDate.Year
+        Dim ret As String = rDate.Day & DateSeparator & rDate.Month & DateSeparator & rDate.Year
 
         If rDate = Date.MinValue Then
 #If DEBUG Then
@@ -301,19 +301,19 @@ Partial Public Class CastConvert
             End If
         Next
 
-        Dim result, _Result_ As String
+        Dim result, character As String
 
         result = ""
         Dim seg As Integer
         For a As Integer = 1 To s2.Length
-            _Result_ = Microsoft.VisualBasic.Mid(s2, a, 1)
+            character = Microsoft.VisualBasic.Mid(s2, a, 1)
             seg = 0
-            If (_Result_ = Chr(9)) Then
+            If (character = Chr(9)) Then
                 result = result & " "
                 seg = 1
             End If
             If seg = 0 Then
-                If (_Result_ <> "'") Then result = result & _Result_
+                If (character <> "'") Then result = result & character
             End If
         Next
 
@@ -431,21 +431,21 @@ Partial Public Class CastConvert
             Return data
         End If
 
-        Dim test = CType(data, String)
+        Dim dataText = CType(data, String)
         Dim Stringim As StringBuilder = New StringBuilder()
-        Dim vstoke As Integer = 0
+        Dim separatorCount As Integer = 0
 
-        For count As Integer = 0 To test.Length - 1
-            If (test(count) = decimalStringSeparator) Then
+        For count As Integer = 0 To dataText.Length - 1
+            If (dataText(count) = decimalStringSeparator) Then
                 Stringim.Append(",")
-                vstoke = vstoke + 1
+                separatorCount = separatorCount + 1
             Else
-                If ((AscW(test(count)) >= 48) AndAlso (AscW(test(count)) <= 57)) Then
-                    Stringim.Append(test(count))
+                If ((AscW(dataText(count)) >= 48) AndAlso (AscW(dataText(count)) <= 57)) Then
+                    Stringim.Append(dataText(count))
                 End If
             End If
 
-            If (vstoke > 1) Then
+            If (separatorCount > 1) Then
                 Exit For
             End If
         Next count
