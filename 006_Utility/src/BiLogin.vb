@@ -31,7 +31,7 @@ Public Class BiLogin
     End Property
 
     Public Async Function Init() As Task
-        Dim xx As String = Nothing
+        Dim responseBody As String = Nothing
         Try
             ' Cleared on every call, so IsError only reflects this attempt.
             IsError = String.Empty
@@ -57,17 +57,17 @@ Public Class BiLogin
                 client.DefaultRequestHeaders.Add("User-Agent", "pcpos")
                 ' The store code c goes in the query string and also in the serialized LooginInfo
                 ' body.
-                Dim value = Await client.PostAsync(host & "/api/pos/login?c=" + info.c, StrContent)
-                xx = Await value.Content.ReadAsStringAsync()
-                If value.StatusCode = HttpStatusCode.OK Then
+                Dim response = Await client.PostAsync(host & "/api/pos/login?c=" + info.c, StrContent)
+                responseBody = Await response.Content.ReadAsStringAsync()
+                If response.StatusCode = HttpStatusCode.OK Then
                     ' Login is replaced even when api is missing. In that case token stays unset
                     ' and IsError explains why.
-                    Login = JsonConvert.DeserializeObject(Of LoginResult)(xx)
+                    Login = JsonConvert.DeserializeObject(Of LoginResult)(responseBody)
                     If Not IsNothing(Login.api) Then
                         ' Keeps only name=value from the first Set-Cookie and re-appends ';'.
                         ' "sid=abc; Path=/" becomes "sid=abc;". A response without Set-Cookie
                         ' throws here, and the catch leaves Login as Nothing.
-                        Login.token = value.Headers.GetValues("set-cookie")(0).Split(";"c)(0) & ";"
+                        Login.token = response.Headers.GetValues("set-cookie")(0).Split(";"c)(0) & ";"
                     Else
                         IsError = "App.config ten burdanbi bilgilerini kotrol ediniz"
                         LogFile.GetInstance.Log(IsError, "BiLogin")
@@ -75,13 +75,13 @@ Public Class BiLogin
                 Else
                     ' A non-OK reply keeps the previous Login and leaves IsError empty, so callers
                     ' fall through to their null-login and null-token checks.
-                    LogFile.GetInstance.Log("Bi Login : " & If(Not IsNothing(xx), xx, ""), "BiLogin")
+                    LogFile.GetInstance.Log("Bi Login : " & If(Not IsNothing(responseBody), responseBody, ""), "BiLogin")
                 End If
             End Using
         Catch e As Exception
             IsError = e.Message
             Login = Nothing
-            LogFile.GetInstance.Log(e, "Bi Login : " & If(Not IsNothing(xx), xx, ""))
+            LogFile.GetInstance.Log(e, "Bi Login : " & If(Not IsNothing(responseBody), responseBody, ""))
         End Try
 
     End Function
