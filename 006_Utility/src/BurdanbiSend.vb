@@ -11,24 +11,20 @@ Public Class BurdanbiSend
         Dim Url As String = If(InStr(BiLogin.GetInstance.Login.api, "://") > 0, BiLogin.GetInstance.Login.api.TrimEnd("/"c), "https://" & BiLogin.GetInstance.Login.api) & "/api/satis/urunkart"
         ' A Nothing or empty list fails at once, without logging in or calling the API.
         If IsNothing(body) OrElse body.Count = 0 Then
-            Dim Log As New ResultBurdanbi("Liste bos Send product")
-            Return Log
+            Return New ResultBurdanbi("Liste bos Send product")
         End If
         ' Null values are left out of the JSON, so a field left Nothing is not sent at all rather
         ' than sent as null.
         Dim JsonText As String = JsonConvert.SerializeObject(body, Formatting.None, New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore})
-        Dim result = Await Executex(Url, JsonText)
-        Return result
+        Return Await Executex(Url, JsonText)
     End Function
     Public Shared Async Function SendStock(body As List(Of BurdanbiStokMiktar)) As Task(Of ResultBurdanbi)
         Dim Url As String = If(InStr(BiLogin.GetInstance.Login.api, "://") > 0, BiLogin.GetInstance.Login.api.TrimEnd("/"c), "https://" & BiLogin.GetInstance.Login.api) & "/api/satis/rafmiktar"
         If IsNothing(body) OrElse body.Count = 0 Then
-            Dim Log As New ResultBurdanbi("Liste Bos SendStock")
-            Return Log
+            Return New ResultBurdanbi("Liste Bos SendStock")
         End If
         Dim JsonText As String = JsonConvert.SerializeObject(body, Formatting.None, New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore})
-        Dim result = Await Executex(Url, JsonText)
-        Return result
+        Return Await Executex(Url, JsonText)
     End Function
     ''' <summary>
     ''' Login is initialised before every post. A failed login, a missing login or an empty token
@@ -57,35 +53,29 @@ Public Class BurdanbiSend
                             ' Only an exact 200 counts as success; any other status, including
                             ' other 2xx codes, is a failure.
                             If (response.StatusCode = Net.HttpStatusCode.OK) Then
-                                Dim result As New ResultBurdanbi
-                                Return result
+                                Return New ResultBurdanbi
                             Else
                                 _Result = Await response.Content.ReadAsStringAsync()
                                 ' The URL, the sent JSON and the response body are joined with no
                                 ' separators, so large lists give very long messages.
-                                Dim Log As New ResultBurdanbi("BurdanbiSend : " & url & jsonText & If(Not IsNothing(_Result), _Result, ""))
-                                Return Log
+                                Return New ResultBurdanbi("BurdanbiSend : " & url & jsonText & If(Not IsNothing(_Result), _Result, ""))
                             End If
                         End Using
                     Else
-                        Dim Log As New ResultBurdanbi("IS Null BiLogin.GetInstance.Login.token")
-                        Return Log
+                        Return New ResultBurdanbi("IS Null BiLogin.GetInstance.Login.token")
                     End If
 
                 Else
-                    Dim Log As New ResultBurdanbi("IS Null BiLogin.GetInstance.Login")
-                    Return Log
+                    Return New ResultBurdanbi("IS Null BiLogin.GetInstance.Login")
                 End If
             Else
-                Dim Log As New ResultBurdanbi(BiLogin.GetInstance.IsError)
-                Return Log
+                Return New ResultBurdanbi(BiLogin.GetInstance.IsError)
             End If
 
         Catch ex As Exception
             ' The message holds any response body read before the exception, but not the JSON that
             ' was sent.
-            Dim Log As New ResultBurdanbi("BurdanbiSend : " & url & If(Not IsNothing(_Result), _Result, "") & vbCrLf & " Execption Message : " & ex.Message)
-            Return Log
+            Return New ResultBurdanbi("BurdanbiSend : " & url & If(Not IsNothing(_Result), _Result, "") & vbCrLf & " Execption Message : " & ex.Message)
         End Try
 
     End Function
