@@ -16,7 +16,7 @@ Public Class BurdanbiSend
         ' Null values are left out of the JSON, so a field left Nothing is not sent at all rather
         ' than sent as null.
         Dim JsonText As String = JsonConvert.SerializeObject(body, Formatting.None, New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore})
-        Return Await Executex(Url, JsonText)
+        Return Await Execute(Url, JsonText)
     End Function
     Public Shared Async Function SendStock(body As List(Of BurdanbiStokMiktar)) As Task(Of ResultBurdanbi)
         Dim Url As String = If(InStr(BiLogin.GetInstance.Login.api, "://") > 0, BiLogin.GetInstance.Login.api.TrimEnd("/"c), "https://" & BiLogin.GetInstance.Login.api) & "/api/satis/rafmiktar"
@@ -24,15 +24,15 @@ Public Class BurdanbiSend
             Return New ResultBurdanbi("Liste Bos SendStock")
         End If
         Dim JsonText As String = JsonConvert.SerializeObject(body, Formatting.None, New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore})
-        Return Await Executex(Url, JsonText)
+        Return Await Execute(Url, JsonText)
     End Function
     ''' <summary>
     ''' Login is initialised before every post. A failed login, a missing login or an empty token
     ''' each return their own failure message, and exceptions become failures too.
     ''' </summary>
-    Private Shared Async Function Executex(url As String, jsonText As String) As Task(Of ResultBurdanbi)
-        Dim _Result As String
-        _Result = String.Empty
+    Private Shared Async Function Execute(url As String, jsonText As String) As Task(Of ResultBurdanbi)
+        Dim responseBody As String
+        responseBody = String.Empty
         Try
             Await BiLogin.GetInstance.Init()
             If (BiLogin.GetInstance.IsError.IsEmpty()) Then
@@ -55,10 +55,10 @@ Public Class BurdanbiSend
                             If (response.StatusCode = Net.HttpStatusCode.OK) Then
                                 Return New ResultBurdanbi
                             Else
-                                _Result = Await response.Content.ReadAsStringAsync()
+                                responseBody = Await response.Content.ReadAsStringAsync()
                                 ' The URL, the sent JSON and the response body are joined with no
                                 ' separators, so large lists give very long messages.
-                                Return New ResultBurdanbi("BurdanbiSend : " & url & jsonText & If(Not IsNothing(_Result), _Result, ""))
+                                Return New ResultBurdanbi("BurdanbiSend : " & url & jsonText & If(Not IsNothing(responseBody), responseBody, ""))
                             End If
                         End Using
                     Else
@@ -75,7 +75,7 @@ Public Class BurdanbiSend
         Catch ex As Exception
             ' The message holds any response body read before the exception, but not the JSON that
             ' was sent.
-            Return New ResultBurdanbi("BurdanbiSend : " & url & If(Not IsNothing(_Result), _Result, "") & vbCrLf & " Execption Message : " & ex.Message)
+            Return New ResultBurdanbi("BurdanbiSend : " & url & If(Not IsNothing(responseBody), responseBody, "") & vbCrLf & " Execption Message : " & ex.Message)
         End Try
 
     End Function
