@@ -12,8 +12,8 @@ Public Class OrdersBurdanbi
     ''' True. Failures are written to LogFile, not returned.
     ''' </summary>
     Public Async Function GetOrders() As Task(Of Boolean)
-        Dim _Result As String
-        _Result = String.Empty
+        Dim responseBody As String
+        responseBody = String.Empty
         Try
             Await BiLogin.GetInstance.Init()
             If (BiLogin.GetInstance.IsError.IsEmpty()) Then
@@ -30,10 +30,10 @@ Public Class OrdersBurdanbi
                             Dim URL As String = "https://" & BiLogin.GetInstance.Login.api & "/api/pos/bekleyen?filters={}"
 
                             Dim response = Await client.GetAsync(URL)
-                            ' The body is kept in _Result before parsing, so the catch can log the
+                            ' The body is kept in responseBody before parsing, so the catch can log the
                             ' text that failed to parse.
-                            _Result = Await response.Content.ReadAsStringAsync()
-                            Siparisler = JsonConvert.DeserializeObject(Of List(Of BurdanbiOrderInfo))(_Result)
+                            responseBody = Await response.Content.ReadAsStringAsync()
+                            Siparisler = JsonConvert.DeserializeObject(Of List(Of BurdanbiOrderInfo))(responseBody)
 
                         End Using
                         Return True
@@ -51,7 +51,7 @@ Public Class OrdersBurdanbi
                 Return False
             End If
         Catch ex As Exception
-            LogFile.GetInstance.Log("OrdersBurdanbi : " & If(Not IsNothing(_Result), _Result, ""), ex.Message)
+            LogFile.GetInstance.Log("OrdersBurdanbi : " & If(Not IsNothing(responseBody), responseBody, ""), ex.Message)
             Return False
         End Try
     End Function
