@@ -24,7 +24,7 @@ Public Class Aritmetik
         Return maliyet + (maliyet * yuzde / 100)
     End Function
     Public Function yuzdeFiyat_MaliyetVer(ByRef yuzde As Decimal, ByRef fiyat As Decimal) As Decimal
-        Return CDec((fiyat * 100) / (yuzde + 100))
+        Return (fiyat * 100) / (yuzde + 100)
     End Function
     Public Function maliyetFiyat_YuzdeVer(ByRef maliyet As Decimal, ByRef fiyat As Decimal) As Decimal
         ' Cost must be nonzero, or Decimal division throws.
