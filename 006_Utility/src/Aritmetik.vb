@@ -72,9 +72,9 @@ Public Class Aritmetik
 
     Public Function XRound(ByVal sayi As Decimal, Optional ByVal kacaYuvarlanacak As Integer = 2) As Decimal
         If sayi <> 0 Then
-            Dim r As Integer = sayi.ToString.LastIndexOf(".", StringComparison.Ordinal)
-            If r > -1 Then
-                Dim fark As Integer = sayi.ToString.Length - (r + 1)
+            Dim noktaYeri As Integer = sayi.ToString.LastIndexOf(".", StringComparison.Ordinal)
+            If noktaYeri > -1 Then
+                Dim fark As Integer = sayi.ToString.Length - (noktaYeri + 1)
                 If fark > kacaYuvarlanacak Then
                     ' Rounds one digit at a time from the last, so 1.2345 at 2 becomes 1.235, then
                     ' 1.24.
