@@ -26,10 +26,10 @@ Public Class LogFile
         msgText.Append("Message: " & ex.Message)
         If Not IsNothing(ex.InnerException) Then
             msgText.Append(vbNewLine)
-            msgText.Append("InnerException: " & ex.InnerException.Message.ToString)
+            msgText.Append("InnerException: " & ex.InnerException.Message)
             If Not IsNothing(ex.InnerException.InnerException) Then
                 msgText.Append(vbNewLine)
-                msgText.Append("InnerException.InnerException: " & ex.InnerException.InnerException.Message.ToString)
+                msgText.Append("InnerException.InnerException: " & ex.InnerException.InnerException.Message)
             End If
         End If
 
