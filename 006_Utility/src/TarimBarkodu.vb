@@ -176,7 +176,7 @@ Public Class TarimBarkodu
                 calc = "0"
             End If
 
-            If checksumEan.ToString().Trim() = calc.ToString().Trim() Then
+            If checksumEan.Trim() = calc.Trim() Then
                 Return True
             Else
                 Return False
