@@ -53,25 +53,25 @@ Public Class TarimBarkodu
         ' Text starting with "010" already contains "01" and "10". In effect it must start
         ' with "010" and contain "21".
         If okunan.StartsWith("010") AndAlso okunan.Contains("01") AndAlso okunan.Contains("10") AndAlso okunan.Contains("21") Then
-            Dim _tmp As String = Util.TrimRakam(okunan)
+            Dim _kalan As String = Util.TrimRakam(okunan)
             ' Characters 4 to 16 are the product code after the "010" prefix.
-            Dim _barkod As String = Mid(_tmp, 4, 13)
+            Dim _barkod As String = Mid(_kalan, 4, 13)
             If IsChecksumEan13(_barkod) Then
                 Me.IsTarim = True
                 Barkod = _barkod
-                _tmp = _tmp.Replace("010" & _barkod, "")
+                _kalan = _kalan.Replace("010" & _barkod, "")
 
                 ' With pcPoc set, only the product code is filled.
                 If pcPoc = False Then
                     For i As Integer = 1 To 4
-                        If _tmp.IsEmpty Then Exit For
-                        _barkod = Mid(_tmp, 1, 2)
+                        If _kalan.IsEmpty Then Exit For
+                        _barkod = Mid(_kalan, 1, 2)
 
                         Select Case _barkod
                             Case "10"
-                                Dim lotIndex As Integer = InStr(_tmp, "11")
-                                Dim sonkulIndex As Integer = InStr(_tmp, "17")
-                                Dim seriIndex As Integer = InStr(_tmp, "21")
+                                Dim lotIndex As Integer = InStr(_kalan, "11")
+                                Dim sonkulIndex As Integer = InStr(_kalan, "17")
+                                Dim seriIndex As Integer = InStr(_kalan, "21")
                                 ' An absent tag counts as position 1500, so the value runs to
                                 ' the nearest tag found or to the end of the text.
                                 If lotIndex = 0 OrElse lotIndex = 1 Then lotIndex = 1500
@@ -81,8 +81,8 @@ Public Class TarimBarkodu
                                 Dim IndexList As New List(Of Int32) From {lotIndex, sonkulIndex, seriIndex}
                                 IndexList.Sort()
 
-                                Lot = Mid(_tmp, 1, IndexList.Item(0) - 1)
-                                _tmp = Mid(_tmp, Lot.Length + 1)
+                                Lot = Mid(_kalan, 1, IndexList.Item(0) - 1)
+                                _kalan = Mid(_kalan, Lot.Length + 1)
 
 
                                 ' Drops the leading "10" tag and keeps at most 22 characters.
@@ -91,25 +91,25 @@ Public Class TarimBarkodu
                                 ' Dates are read as day, month and a two-digit year in
                                 ' 2000-2099, so "11150324" gives 15 March 2024. An impossible
                                 ' date leaves the field at its default.
-                                Dim gun As Integer = _tmp.Substring(2, 2).ToInteger(0)
-                                Dim ay As Integer = _tmp.Substring(4, 2).ToInteger(0)
-                                Dim yil As Integer = ("20" & _tmp.Substring(6, 2)).ToInteger(0)
+                                Dim gun As Integer = _kalan.Substring(2, 2).ToInteger(0)
+                                Dim ay As Integer = _kalan.Substring(4, 2).ToInteger(0)
+                                Dim yil As Integer = ("20" & _kalan.Substring(6, 2)).ToInteger(0)
 
                                 UretimTarihi = New Date(yil, ay, gun)
-                                _tmp = Mid(_tmp, 9, 1000)
+                                _kalan = Mid(_kalan, 9, 1000)
                             Case "17"
-                                Dim gun As Integer = _tmp.Substring(2, 2).ToInteger(0)
-                                Dim ay As Integer = _tmp.Substring(4, 2).ToInteger(0)
-                                Dim yil As Integer = ("20" & _tmp.Substring(6, 2)).ToInteger(0)
+                                Dim gun As Integer = _kalan.Substring(2, 2).ToInteger(0)
+                                Dim ay As Integer = _kalan.Substring(4, 2).ToInteger(0)
+                                Dim yil As Integer = ("20" & _kalan.Substring(6, 2)).ToInteger(0)
                                 SonKullanimTarihi = New Date(yil, ay, gun)
                                 ' After the expiry field, the rest of the text is
                                 ' kept.
-                                _tmp = Mid(_tmp, 9)
+                                _kalan = Mid(_kalan, 9)
                             Case "21"
 
-                                Dim lotIndex As Integer = InStr(_tmp, "10")
-                                Dim sonkulIndex As Integer = InStr(_tmp, "11")
-                                Dim seriIndex As Integer = InStr(_tmp, "17")
+                                Dim lotIndex As Integer = InStr(_kalan, "10")
+                                Dim sonkulIndex As Integer = InStr(_kalan, "11")
+                                Dim seriIndex As Integer = InStr(_kalan, "17")
                                 If lotIndex = 0 OrElse lotIndex = 1 Then lotIndex = 1500
                                 If sonkulIndex = 0 OrElse sonkulIndex = 1 Then sonkulIndex = 1500
                                 If seriIndex = 0 OrElse seriIndex = 1 Then seriIndex = 1500
@@ -119,8 +119,8 @@ Public Class TarimBarkodu
 
                                 ' The serial is cut the same way as the lot, ending at the
                                 ' first 10, 11 or 17 tag.
-                                Seri = Mid(_tmp, 1, IndexList.Item(0) - 1)
-                                _tmp = Mid(_tmp, Seri.Length + 1)
+                                Seri = Mid(_kalan, 1, IndexList.Item(0) - 1)
+                                _kalan = Mid(_kalan, Seri.Length + 1)
 
                                 Seri = Mid(Seri, 3, 22)
                         End Select
@@ -150,20 +150,20 @@ Public Class TarimBarkodu
             Dim odd As Long = 1L
             Dim even As Long = 3L
             Dim oddState As Boolean = False
-            Dim temp As Long
+            Dim weightedSum As Long
 
             Dim dummy As Long = 0L
             If Long.TryParse(eanBarcode, dummy) Then
                 For Each c As Char In eanBarcode.Reverse()
                     Dim i As String = c
                     If oddState Then
-                        temp += Long.Parse(i) * odd
+                        weightedSum += Long.Parse(i) * odd
                     Else
-                        temp += Long.Parse(i) * even
+                        weightedSum += Long.Parse(i) * even
                     End If
                     oddState = Not oddState
                 Next
-                eanSum = temp Mod 10
+                eanSum = weightedSum Mod 10
             Else
                 Return False
             End If
