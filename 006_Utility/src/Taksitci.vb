@@ -49,15 +49,13 @@ Public Class Taksitci
             ' itself.
             Case "AY", "TUTAR"
                 For i As Integer = 0 To taksitSayisi - 1
-                    Dim TaksitValue As New TaksitValue() With {.Tarih = baslangigTarihi.AddMonths(i), .Tutar = _art.YuvarlaSatir(tutar / taksitSayisi)}
-                    taksitler.Add(TaksitValue)
+                    taksitler.Add(New TaksitValue() With {.Tarih = baslangigTarihi.AddMonths(i), .Tutar = _art.YuvarlaSatir(tutar / taksitSayisi)})
                 Next
             Case "GUN"
                 For i As Integer = 0 To taksitSayisi - 1
                     ' Day periods count from the start: gun = 10 gives +10, +20 and +30 days.
                     Dim aralik As Integer = gun * (i + 1)
-                    Dim TaksitValue As New TaksitValue() With {.Tarih = baslangigTarihi.AddDays(aralik), .Tutar = _art.YuvarlaSatir(tutar / taksitSayisi)}
-                    taksitler.Add(TaksitValue)
+                    taksitler.Add(New TaksitValue() With {.Tarih = baslangigTarihi.AddDays(aralik), .Tutar = _art.YuvarlaSatir(tutar / taksitSayisi)})
                 Next
         End Select
         TaksitArtaniniEke(tutar, taksitler)
@@ -105,16 +103,14 @@ Public Class Taksitci
                 For i As Integer = 1 To parametre.Sayi
                     Dim dt As Date = baslangicTarih.AddMonths(i)
 
-                    Dim TaksitValue As New TaksitValue() With {.Tarih = TaksitTarihiCheck(dt, parametre.Gunu), .Tutar = _art.YuvarlaSatir(parametre.Tutar / parametre.Sayi)}
-                    taksitler.Add(TaksitValue)
+                    taksitler.Add(New TaksitValue() With {.Tarih = TaksitTarihiCheck(dt, parametre.Gunu), .Tutar = _art.YuvarlaSatir(parametre.Tutar / parametre.Sayi)})
                 Next
 
             Case "GUN"
                 For i As Integer = 0 To parametre.Sayi - 1
                     ' ArtirimSayisi defaults to 1, so GUN steps one day per instalment unless
                     ' it is set.
-                    Dim TaksitValue As New TaksitValue() With {.Tarih = parametre.BaslangigTarihi.AddDays(parametre.ArtirimSayisi * (i + 1)), .Tutar = _art.YuvarlaSatir(parametre.Tutar / parametre.Sayi)}
-                    taksitler.Add(TaksitValue)
+                    taksitler.Add(New TaksitValue() With {.Tarih = parametre.BaslangigTarihi.AddDays(parametre.ArtirimSayisi * (i + 1)), .Tutar = _art.YuvarlaSatir(parametre.Tutar / parametre.Sayi)})
                 Next
         End Select
         TaksitArtaniniEke(parametre.Tutar, taksitler)
@@ -166,8 +162,7 @@ Public Class Taksitci
             End If
 
             ' The n-th qualifying GUNAY is taken from the last row of the TOP n result.
-            Dim TaksitValue As New TaksitValue() With {.Tarih = Sabitler.Conv.StringToDate(_dbl.GetStringLastRow(sqlTop).Value), .Tutar = _art.YuvarlaSatir(tutar / taksitSayisi)}
-            taksitler.Add(TaksitValue)
+            taksitler.Add(New TaksitValue() With {.Tarih = Sabitler.Conv.StringToDate(_dbl.GetStringLastRow(sqlTop).Value), .Tutar = _art.YuvarlaSatir(tutar / taksitSayisi)})
         Next
 
         tutar = taksitler.Aggregate(tutar, Function(current, value) current - value.Tutar)
@@ -240,8 +235,7 @@ Public Class Taksitci
                 taksitTarihi = taksitTarihi.AddMonths(erteleme)
             End If
 
-            Dim TaksitValue As New TaksitValue() With {.Tarih = taksitTarihi, .Tutar = _art.YuvarlaSatir(tutar / taksitSayisi)}
-            taksitler.Add(TaksitValue)
+            taksitler.Add(New TaksitValue() With {.Tarih = taksitTarihi, .Tutar = _art.YuvarlaSatir(tutar / taksitSayisi)})
 
         Next
 
