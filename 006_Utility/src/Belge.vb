@@ -593,8 +593,8 @@ Public Class Belge
     ''' True only when the rounded values differ by more than 0.01, so a difference of one kuruş is
     ''' tolerated. Example: 100.00 against 100.01 passes, and 100.00 against 100.02 fails.
     ''' </summary>
-    Private Function Fark_1_KurustanFazka(deger1 As Decimal, dege2 As Decimal) As Boolean
-        If Math.Abs(Aritmetik.GetInstance.Yuvarla(deger1) - Aritmetik.GetInstance.Yuvarla(dege2)) > 0.01 Then
+    Private Function Fark_1_KurustanFazka(deger1 As Decimal, deger2 As Decimal) As Boolean
+        If Math.Abs(Aritmetik.GetInstance.Yuvarla(deger1) - Aritmetik.GetInstance.Yuvarla(deger2)) > 0.01 Then
             Return True
         End If
 
@@ -609,20 +609,20 @@ Public Class Belge
     Private Sub BelgeDogrula()
 
         '-------Satır Toplamları
-        Dim stirit, iskStirIt, otv, kdv, tevkif As Decimal
+        Dim satirTutarlari, satirIskontolari, otv, kdv, tevkif As Decimal
 
         For Each s In Satirlar
-            stirit += s.Tutar
-            iskStirIt += s.ToplamSatirIskontosu
+            satirTutarlari += s.Tutar
+            satirIskontolari += s.ToplamSatirIskontosu
             otv += s.ToplamOtv
             kdv += s.ToplamKdv
             tevkif += s.ToplamTevkif
         Next
 
-        If Fark_1_KurustanFazka(stirit, SatirToplam) Then
+        If Fark_1_KurustanFazka(satirTutarlari, SatirToplam) Then
             Throw New UtilityException("Satır toplamlarında hata var fişi kotrol ediniz", "Belge.BelgeDogrula")
         End If
-        If Fark_1_KurustanFazka(iskStirIt, SatirIskontoToplam) Then
+        If Fark_1_KurustanFazka(satirIskontolari, SatirIskontoToplam) Then
             Throw New UtilityException("Satır iskonto topmallarında hata var fişi kotrol ediniz", "Belge.BelgeDogrula")
 
         End If
