@@ -79,7 +79,7 @@ Public Class LuceneEngine
         End Using
     End Sub
 
-    Private Sub AddToIndex(producs As IEnumerable)
+    Private Sub AddToIndex(products As IEnumerable)
         ' The new index is built beside the live one so searches keep reading the old files until
         ' the swap below.
         Dim ldir As Directory = FSDirectory.Open("C:\LuceneIndexTemp")
@@ -87,7 +87,7 @@ Public Class LuceneEngine
         ' released first.
         _indexWriter = New IndexWriter(ldir, _analyzer, True, IndexWriter.MaxFieldLength.UNLIMITED)
         Using _indexWriter
-            For Each product As Product In producs
+            For Each product As Product In products
                 _document = New Lucene.Net.Documents.Document()
                 ' Syllables are appended before the property loop so the stored Name field carries
                 ' them, e.g. "kale" becomes "kale ka le".
@@ -184,8 +184,7 @@ Public Class LuceneEngine
             For i = j To value.Length
                 ' Positions are 1-based; IndexOf + 1 > 0 means the character is in the set.
                 If OzelKarakterler.IndexOf(value.Substring(i - 1, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
-                    Dim a = value.Substring(j - 1, 1)
-                    locResult.Append(a)
+                    locResult.Append(value.Substring(j - 1, 1))
                     j += 1
                     Continue While
                 ElseIf SessizHarfler.IndexOf(value.Substring(i - 1, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
@@ -194,21 +193,18 @@ Public Class LuceneEngine
                             ' Consonant-vowel-consonant-vowel: the first two letters form a
                             ' syllable, e.g. "kale" emits "ka-" and moves on to "le".
                             If SesliHarfler.IndexOf(value.Substring(i + 2, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
-                                Dim a = value.Substring(j - 1, 2)
-                                locResult.Append(a)
+                                locResult.Append(value.Substring(j - 1, 2))
                                 locResult.Append("-")
                                 j += 2
                                 Continue While
                             ElseIf SessizHarfler.IndexOf(value.Substring(i + 2, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
                                 If SesliHarfler.IndexOf(value.Substring(i + 3, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
-                                    Dim a = value.Substring(j - 1, 3)
-                                    locResult.Append(a)
+                                    locResult.Append(value.Substring(j - 1, 3))
                                     locResult.Append("-")
                                     j += 3
                                     Continue While
                                 ElseIf SessizHarfler.IndexOf(value.Substring(i + 3, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
-                                    Dim a = value.Substring(j - 1, 4)
-                                    locResult.Append(a)
+                                    locResult.Append(value.Substring(j - 1, 4))
                                     locResult.Append("-")
                                     j += 4
                                     Continue While
@@ -216,16 +212,14 @@ Public Class LuceneEngine
                             End If
                         End If
                         If SesliHarfler.IndexOf(value.Substring(i + 1, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
-                            Dim a = value.Substring(j - 1, 2)
-                            locResult.Append(a)
+                            locResult.Append(value.Substring(j - 1, 2))
                             locResult.Append("-")
                             j += 2
                             Continue While
                         End If
                     End If
                     If SessizHarfler.IndexOf(value.Substring(i, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
-                        Dim a = value.Substring(j - 1, Math.Min(4, value.Length - j + 1))
-                        locResult.Append(a)
+                        locResult.Append(value.Substring(j - 1, Math.Min(4, value.Length - j + 1)))
                         locResult.Append("-")
                         j += 4
                         Continue While
@@ -235,22 +229,19 @@ Public Class LuceneEngine
                    SessizHarfler.IndexOf(value.Substring(i, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
                     If SessizHarfler.IndexOf(value.Substring(i + 1, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
                         If SesliHarfler.IndexOf(value.Substring(i + 2, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
-                            Dim a = value.Substring(j - 1, 2)
-                            locResult.Append(a)
+                            locResult.Append(value.Substring(j - 1, 2))
                             locResult.Append("-")
                             j += 2
                             Continue While
                         ElseIf SessizHarfler.IndexOf(value.Substring(i + 2, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
-                            Dim a = value.Substring(j - 1, 3)
-                            locResult.Append(a)
+                            locResult.Append(value.Substring(j - 1, 3))
                             locResult.Append("-")
                             j += 3
                             Continue While
                         End If
                     End If
                     If SesliHarfler.IndexOf(value.Substring(i + 1, 1), 0, StringComparison.Ordinal) + 1 > 0 Then
-                        Dim a = value.Substring(j - 1, 1)
-                        locResult.Append(a)
+                        locResult.Append(value.Substring(j - 1, 1))
                         locResult.Append("-")
                         j += 1
                         Continue While
