@@ -160,7 +160,7 @@ Public Class AliciBilgileri
     Private Function VergiNoDogrumu(value As String) As Boolean
         value = value.Trim
         ' This exact value is accepted without the Vkn or Tcn check.
-        If value = "11111111111" Then
+        If value = GENEL_VERGI_NO Then
             Return True
         End If
         If value.Vkn = True OrElse value.Tcn = True Then
