@@ -73,7 +73,7 @@ Class MusteriBilgileri
 
     Private Function VergiNoDogrumu(ByVal vergiNumarasiText As String) As Boolean
         ' This exact value is accepted without the Vkn or Tcn check.
-        If vergiNumarasiText.Trim = "11111111111" Then
+        If vergiNumarasiText.Trim = GENEL_VERGI_NO Then
             Return True
         Else
             If Vkn(vergiNumarasiText.ToString.Trim) OrElse Tcn(vergiNumarasiText.ToString.Trim) Then
