@@ -76,7 +76,7 @@ Class MusteriBilgileri
         If vergiNumarasiText.Trim = GENEL_VERGI_NO Then
             Return True
         Else
-            If Vkn(vergiNumarasiText.ToString.Trim) OrElse Tcn(vergiNumarasiText.ToString.Trim) Then
+            If Vkn(vergiNumarasiText.Trim) OrElse Tcn(vergiNumarasiText.Trim) Then
                 Return True
             Else
                 Return False
