@@ -38,12 +38,12 @@ Module Sabitler
         If Not IsNumeric(tc) = True Or Not tc.Length = 11 Then
             Return False
         End If
-        Dim TumuTsaBol As Long
+        Dim TcSayisi As Long
         Dim Son11, IlkDokuz As Long
         Dim B1, B2, B3, B4, B5, B6, B7, B8, B9 As Long
         Dim Hane10, Hane11 As Long
 
-        TumuTsaBol = Long.Parse(tc)
+        TcSayisi = Long.Parse(tc)
         IlkDokuz = Long.Parse(Left(tc, 9))
         B1 = Long.Parse(Mid(tc, 1, 1))
         B2 = Long.Parse(Mid(tc, 2, 1))
@@ -63,7 +63,7 @@ Module Sabitler
 
         Son11 = ((IlkDokuz * 100) + (Hane10 * 10) + Hane11)
 
-        If Son11 = TumuTsaBol Then
+        If Son11 = TcSayisi Then
             Return True
         Else
             Return False
