@@ -77,8 +77,8 @@ Partial Public Class AnaFrm
         Using bilgiForm = New BilgilendirFrm
             bilgiForm.baslikLabel.Text = Sabitler.Dil.Cevir(baslik, False)
             bilgiForm.EkAcikalama = aciklama
-            bilgiForm.metinLabel.Text = "<size=13>" & "d:".ToString & Sabitler.DataVersiyonu & " " & "ds:".ToString & Sabitler.DataVersiyonuServer &
-                " " & "e:".ToString & 70.8 & "</size></br>"
+            bilgiForm.metinLabel.Text = "<size=13>" & "d:" & Sabitler.DataVersiyonu & " " & "ds:" & Sabitler.DataVersiyonuServer &
+                " " & "e:" & 70.8 & "</size></br>"
             bilgiForm.ShowDialog()
         End Using
     End Sub
