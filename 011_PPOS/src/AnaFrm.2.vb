@@ -298,7 +298,7 @@ Partial Public Class AnaFrm
                             Sabitler.EszamalamadaFinansDetayAliniyormu = localDbl.Has("SELECT TOP 1 1 FROM POS_ALINACAK_TABLOLAR WHERE AD='FINANS_DETAY'").Value
 
 
-                            SERVER_BAGALNTI_VARMI.Text = "Server".ToString()
+                            SERVER_BAGALNTI_VARMI.Text = "Server"
 
 
                             WaitingMessage.BekleyiciMessageSetDescription(Dil.Cevir("MERKEZDEN_GUNCEL_BILGILIER_ALINIYOR"))
@@ -314,7 +314,7 @@ Partial Public Class AnaFrm
                             Sabitler.DblServer.ConnetDataStatus = False
                             WaitingMessage.BekleyiciMessageSetDescription(Dil.Cevir("PC_ID_ALINIYOR"))
                             CheckAppId()
-                            SERVER_BAGALNTI_VARMI.Text = "Server".ToString()
+                            SERVER_BAGALNTI_VARMI.Text = "Server"
                             SERVER_BAGALNTI_VARMI.BackColor = Color.Red
                         End If
                         WaitingMessage.BekleyiciMessageSetDescription(Dil.Cevir("ON_DEGERLER_ALINIYOR"))
