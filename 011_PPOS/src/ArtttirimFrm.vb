@@ -48,12 +48,12 @@ Partial Public Class ArtttirimFrm
         Sabitler.Dil.Change(Me)
 
         AddHandler tutar.EditValueChanging, AddressOf Sabitler.UzunOlamazAltYuvarlamadan
-        bn.Text = ".".ToString
+        bn.Text = "."
         tutar.Enabled = PosTanimdisiIndirim
-        A1.Text = "% ".ToString + Sabitler.PosArt1.ToString
-        A2.Text = "% ".ToString + Sabitler.PosArt2.ToString
-        A3.Text = "% ".ToString + Sabitler.PosArt3.ToString
-        A4.Text = "% ".ToString + Sabitler.PosArt4.ToString
+        A1.Text = "% " + Sabitler.PosArt1.ToString
+        A2.Text = "% " + Sabitler.PosArt2.ToString
+        A3.Text = "% " + Sabitler.PosArt3.ToString
+        A4.Text = "% " + Sabitler.PosArt4.ToString
     End Sub
     Private Sub A_Click(sender As Object, e As EventArgs) Handles A1.Click, A2.Click, A3.Click, A4.Click
         Yuzde = Nothing
