@@ -159,7 +159,7 @@ Partial Public Class AyarlarFrm
         iniDosya.WriteString("ANA", "ADISYON_KOPYA_SAYISI", ADISYON_KOPYA_SAYISI_TXT.EditValue.ToString)
         iniDosya.WriteString("ANA", "PAKET_KOPYA_SAYISI", PAKET_KOPYA_SAYISI_TXT.EditValue.ToString)
         iniDosya.WriteString("ANA", "EPSON", EPSON_TXT.EditValue.ToString)
-        iniDosya.WriteString("ANA", "POS_GOSTERGE_KAC_KAREKTER", POS_GOSTERGE_KAC_KAREKTER_TXT.Text.ToString)
+        iniDosya.WriteString("ANA", "POS_GOSTERGE_KAC_KAREKTER", POS_GOSTERGE_KAC_KAREKTER_TXT.Text)
         iniDosya.WriteString("ANA", "POS_GOCTERGE_PORTU", GOSTERGE_PORTU.EditValue.ToString)
         iniDosya.WriteString("ANA", "TELEFON_SIPARISI_ALIR", CInt_(TELEFON_SIPARISI_ALIR.Checked, 0).ToString)
         iniDosya.WriteString("ANA", "TSANTRAL", CInt_(TSANTRAL.Checked, 0).ToString)
