@@ -292,7 +292,7 @@ Public Class BekoMain
                                     ' 1, extras 2 and Miktar 4 give 10.5. einaSatir holds the
                                     ' rounded value and einaSingleUnit the unrounded one.
                                     Dim einaSatir As Double = Convert.ToDouble(Sabitler.YuvarlaSatir(((r.Fiyat * r.FiyatCarpani) + ((r.UruneklerininTutari + r.BirliketeSatilanlatTutari) / r.Miktar))))
-                                    Dim einaSingleUnit As Decimal = CType(((r.Fiyat * r.FiyatCarpani) + ((r.UruneklerininTutari + r.BirliketeSatilanlatTutari) / r.Miktar)), Decimal)
+                                    Dim einaSingleUnit As Decimal = (r.Fiyat * r.FiyatCarpani) + ((r.UruneklerininTutari + r.BirliketeSatilanlatTutari) / r.Miktar)
                                     ' The name is cut to 21 characters, but the quantity form
                                     ' below builds its text from the full AdLabel.
                                     Dim txt = Mid(r.AdLabel, 1, 21)
@@ -787,8 +787,8 @@ nakitbitti:
             error_msg = ""
         End If
         Using frm = New BilgilendirFrm()
-            frm.baslikLabel.Text = "B E K O ".ToString
-            frm.metinLabel.Text = hata & "<br>".ToString & error_msg
+            frm.baslikLabel.Text = "B E K O "
+            frm.metinLabel.Text = hata & "<br>" & error_msg
             frm.ShowDialog()
         End Using
 
