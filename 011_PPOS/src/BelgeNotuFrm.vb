@@ -157,7 +157,7 @@ Partial Public Class BelgeNotuFrm
 
         ' A space is always placed before the phrase, so "" plus "Acil" gives " Acil". MaxLength
         ' does not limit text set from code.
-        nottext.Text = nottext.Text + " ".ToString + bt.Text
+        nottext.Text = nottext.Text + " " + bt.Text
         nottext.SelectionStart = nottext.Text.Length
         bt.Enabled = False
     End Sub
