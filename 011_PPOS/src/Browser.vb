@@ -203,7 +203,7 @@ Partial Public Class Browser
     ''' </summary>
     Private Function GetSmsSifre() As String
         Using sayiForm As New SayiGirisiFrm
-            sayiForm.girilenDeger.ToolTipTitle = "MASK_INT".ToString
+            sayiForm.girilenDeger.ToolTipTitle = "MASK_INT"
             sayiForm.Ortala = True
             sayiForm.NoktaGirileBilirmi = False
             sayiForm.BASLIK_LBL.Name = "SMS_SIFRE"
