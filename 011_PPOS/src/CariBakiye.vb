@@ -52,7 +52,7 @@ Public Class CariBakiye
             If tb.Rows.Count > 0 Then
                 ' Uses only the first row: the translated label, "/", AD, the date as dd-MM-yyyy,
                 ' the rounded TUTAR, and the translated DOVIZ_AD.
-                gelen = Dil.Cevir("SON_TAHSILAT", False) & "/".ToString() & tb.Rows(0)("AD").ToString() & " ".ToString() & Format(CDate(tb.Rows(0)("TARIH")), "dd-MM-yyyy").ToString() & " ".ToString() & Yuvarla(CDec_(tb.Rows(0)("TUTAR"), 0D)).ToString() & " ".ToString() & Dil.Cevir(tb.Rows(0)("DOVIZ_AD").ToString(), False)
+                gelen = Dil.Cevir("SON_TAHSILAT", False) & "/" & tb.Rows(0)("AD").ToString() & " " & Format(CDate(tb.Rows(0)("TARIH")), "dd-MM-yyyy") & " " & Yuvarla(CDec_(tb.Rows(0)("TUTAR"), 0D)).ToString() & " " & Dil.Cevir(tb.Rows(0)("DOVIZ_AD").ToString(), False)
             End If
         End If
         Return gelen
@@ -97,9 +97,9 @@ Public Class CariBakiye
     ''' </summary>
     Public Function Renklendir(ByVal doviz As String, ByVal gelen As Decimal) As String
         If gelen < 0 Then
-            Return "<b><color=".ToString() & System.Drawing.Color.Red.Name & ">".ToString() & doviz & "  " & Sabitler.StringFormat(Sabitler.Yuvarla(Math.Abs(gelen))) & " " & Dil.Cevir("BAKIYE_ALACAKLI", False) & "</color></b>"
+            Return "<b><color=" & System.Drawing.Color.Red.Name & ">" & doviz & "  " & Sabitler.StringFormat(Sabitler.Yuvarla(Math.Abs(gelen))) & " " & Dil.Cevir("BAKIYE_ALACAKLI", False) & "</color></b>"
         ElseIf gelen > 0 Then
-            Return "<b><color=".ToString() & System.Drawing.Color.Green.Name & ">".ToString() & doviz & "  " & Sabitler.StringFormat(Sabitler.Yuvarla(gelen)) & " " & Dil.Cevir("BAKIYE_BORCLU", False) & "</color></b>"
+            Return "<b><color=" & System.Drawing.Color.Green.Name & ">" & doviz & "  " & Sabitler.StringFormat(Sabitler.Yuvarla(gelen)) & " " & Dil.Cevir("BAKIYE_BORCLU", False) & "</color></b>"
         Else
             Return Sabitler.StringFormat(0D)
         End If
