@@ -302,7 +302,7 @@ Partial Public Class CariSecFrm
     ''' LIKE 'M%').
     ''' </summary>
     Private Sub Harf_click(sender As Object, e As EventArgs)
-        CARI_GW.ActiveFilterString = "([AD] LIKE '" & (TryCast(sender, Button)).Text.ToString() & "%')"
+        CARI_GW.ActiveFilterString = "([AD] LIKE '" & (TryCast(sender, Button)).Text & "%')"
         HarflerRenk(TryCast(sender, Button))
     End Sub
 
@@ -389,9 +389,9 @@ Partial Public Class CariSecFrm
                         ' The FormatCurrency arguments are decimal places from YuvarlamasayisiAlt,
                         ' no parentheses for negatives, and defaults for the leading digit and
                         ' grouping. A negative risk value therefore shows a minus sign.
-                        BAKIYE.Text = CariAdi & "  ".ToString() & kullanilabilirbakiyestring & FormatCurrency(r, Sabitler.YuvarlamasayisiAlt, TriState.UseDefault, TriState.False, TriState.UseDefault) & " ".ToString() & carihareketibakiyesi & FormatCurrency(Math.Abs(b), Sabitler.YuvarlamasayisiAlt, TriState.UseDefault, TriState.False, TriState.UseDefault)
+                        BAKIYE.Text = CariAdi & "  " & kullanilabilirbakiyestring & FormatCurrency(r, Sabitler.YuvarlamasayisiAlt, TriState.UseDefault, TriState.False, TriState.UseDefault) & " " & carihareketibakiyesi & FormatCurrency(Math.Abs(b), Sabitler.YuvarlamasayisiAlt, TriState.UseDefault, TriState.False, TriState.UseDefault)
                     Else
-                        BAKIYE.Text = CariAdi & "  ".ToString() & kullanilabilirbakiyestring & FormatCurrency(r, Sabitler.YuvarlamasayisiAlt, TriState.UseDefault, TriState.False, TriState.UseDefault) & carihareketibakiyesi
+                        BAKIYE.Text = CariAdi & "  " & kullanilabilirbakiyestring & FormatCurrency(r, Sabitler.YuvarlamasayisiAlt, TriState.UseDefault, TriState.False, TriState.UseDefault) & carihareketibakiyesi
                     End If
                     ' Reads only the first row of POS_SON_TAHSILAT for this customer. It shows
                     ' name, date as dd-MM-yyyy, rounded amount and the translated currency name.
@@ -399,7 +399,7 @@ Partial Public Class CariSecFrm
                     Dim dts As DataTable = Sabitler.DblLocal.GetDataTable("POS_SON_TAHSILAT", New Hashtable From {{"KART", cariId}}).Value
                     If Not IsNothing(dts) Then
                         If dts.Rows.Count > 0 Then
-                            SON_TAHSILAT_X.Text = Sabitler.Dil.Cevir("SON_TAHSILAT", False) & "   ".ToString() & dts.Rows(0).Item("AD").ToString() & "    ".ToString() & Format(CDate(dts.Rows(0).Item("TARIH")), "dd-MM-yyyy").ToString() & "   ".ToString() & Sabitler.YuvarlaSatir(Sabitler.CDec_(dts.Rows(0).Item("TUTAR"), 0)).ToString() & " ".ToString() & Sabitler.Dil.Cevir(dts.Rows(0).Item("DOVIZ_AD").ToString(), False)
+                            SON_TAHSILAT_X.Text = Sabitler.Dil.Cevir("SON_TAHSILAT", False) & "   " & dts.Rows(0).Item("AD").ToString() & "    " & Format(CDate(dts.Rows(0).Item("TARIH")), "dd-MM-yyyy") & "   " & Sabitler.YuvarlaSatir(Sabitler.CDec_(dts.Rows(0).Item("TUTAR"), 0)).ToString() & " " & Sabitler.Dil.Cevir(dts.Rows(0).Item("DOVIZ_AD").ToString(), False)
                         End If
                     End If
                 End If
