@@ -84,17 +84,17 @@ Public Class CihazTanimi
         ' Only the captions change here; the fields still save to the same B1 to B9 and AB1
         ' columns, so the stored meaning of each column depends on the brand.
         If YazarkasaMarkasi = YazarKasaUtil.Markalar.SybenoV2 Then
-            YAZARKASA_SERINO.Text = "Yazarkasa sicil No".ToString
-            B1.Text = "Firma ismi 1".ToString
-            B2.Text = "Firma ismi 2".ToString
-            B3.Text = "Adres 1".ToString
-            B4.Text = "Adres 2".ToString
-            B5.Text = "Adres 3".ToString
-            B6.Text = "Vergi Dairesi".ToString
-            B7.Text = "Vergi numarası".ToString
-            B8.Text = "Mersis no".ToString
-            B9.Text = "Ticari sicil numarası".ToString
-            AB1.Text = "Web adresi".ToString
+            YAZARKASA_SERINO.Text = "Yazarkasa sicil No"
+            B1.Text = "Firma ismi 1"
+            B2.Text = "Firma ismi 2"
+            B3.Text = "Adres 1"
+            B4.Text = "Adres 2"
+            B5.Text = "Adres 3"
+            B6.Text = "Vergi Dairesi"
+            B7.Text = "Vergi numarası"
+            B8.Text = "Mersis no"
+            B9.Text = "Ticari sicil numarası"
+            AB1.Text = "Web adresi"
             ' The super-password field is shown for this brand under a different caption and still
             ' saves to KASIYER_SUPER_SIFRE.
             _LKASIYER_SUPER_SIFRE.Text = "Rapor şifresi"
@@ -103,7 +103,7 @@ Public Class CihazTanimi
         ElseIf YazarkasaMarkasi = YazarKasaUtil.Markalar.Mx Then
             ' Overwrites whatever port was loaded and locks the field. Because Kayit reads
             ' PORT_txt, the next save writes 41200 even if the row held another value.
-            PORT_txt.Text = "41200".ToString
+            PORT_txt.Text = "41200"
             PORT_txt.Enabled = False
             B9_txt.Enabled = False
             YEMEK_CEKI.Visible = True
@@ -551,7 +551,7 @@ Public Class CihazTanimi
                 Case YazarKasaUtil.Markalar.Vera
                     ' Set after Kayit has written the row, so the 1 appears on screen while the
                     ' saved VERSIYON stays as it was until the next save.
-                    VERSIYON_txt.Text = "1".ToString
+                    VERSIYON_txt.Text = "1"
                     Dim B As New ArrayList
                     B.Add(B1_txt.Text) 'BilgiSatiri1
                     B.Add(B2_txt.Text) 'BilgiSatiri2
