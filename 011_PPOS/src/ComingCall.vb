@@ -215,8 +215,8 @@ Partial Public Class ComingCall
     ''' strips the leading name part again before saving.
     ''' </summary>
     Private Shared Function GetAdres(dataTable As DataTable, rowId As Integer) As String
-        Return dataTable.Rows(rowId)("ADRES_AD").ToString & "/".ToString() &
-               dataTable.Rows(rowId)("ADRES").ToString & "/".ToString() &
+        Return dataTable.Rows(rowId)("ADRES_AD").ToString & "/" &
+               dataTable.Rows(rowId)("ADRES").ToString & "/" &
                dataTable.Rows(rowId)("ILILCE").ToString
     End Function
 
@@ -232,8 +232,8 @@ Partial Public Class ComingCall
         Using dataTable = Sabitler.DblLocal.GetDataTable(query)
             If dataTable.NotNothing Then
                 _paketNo = Clng_(dataTable.Value.Rows(0)("ID"), 0)
-                If Not IsDBNull(dataTable.Value.Rows(0)("DAKIKA")) Then PaketBilgisi.Text = "<size=9><color=blue>".ToString & Sabitler.Dil.Cevir(dataTable.Value.Rows(0)("POS_PAKET_DURUMU").ToString, False) & "</color></size><br> ".ToString &
-                                                                                            dataTable.Value.Rows(0)("DAKIKA").ToString & " " & Sabitler.Dil.Cevir("DAKIKA", False) & " / ".ToString &
+                If Not IsDBNull(dataTable.Value.Rows(0)("DAKIKA")) Then PaketBilgisi.Text = "<size=9><color=blue>" & Sabitler.Dil.Cevir(dataTable.Value.Rows(0)("POS_PAKET_DURUMU").ToString, False) & "</color></size><br> " &
+                                                                                            dataTable.Value.Rows(0)("DAKIKA").ToString & " " & Sabitler.Dil.Cevir("DAKIKA", False) & " / " &
                                                                                             dataTable.Value.Rows(0)("AD").ToString
                 ' On the phone path, EskiSiparisler runs right after this and may select the
                 ' address of the latest past order instead.
@@ -363,7 +363,7 @@ Partial Public Class ComingCall
             adres2.Text = adres
         End If
         ' Shows the order total in place of any delivery status.
-        PaketBilgisi.Text = (EntOrder.Order.Toplam & " ₺".ToString)
+        PaketBilgisi.Text = (EntOrder.Order.Toplam & " ₺")
     End Sub
 
     ''' <summary>
@@ -373,10 +373,10 @@ Partial Public Class ComingCall
     ''' </summary>
     Private Sub UrunlerEnt()
         Liste.Items.Add("Sipariş içeriği")
-        Liste.Items.Add("Fiş tutarı : " & Yuvarla(EntOrder.Order.Toplam).ToString("N".ToString & YuvarlamasayisiAlt))
+        Liste.Items.Add("Fiş tutarı : " & Yuvarla(EntOrder.Order.Toplam).ToString("N" & YuvarlamasayisiAlt))
 
         For Each ent As EntUrun In EntOrder.Order.Products
-            Liste.Items.Add(YuvarlaSatir(CDec_(ent.Miktar, 0)).ToString.PadLeft(10) & " ".ToString() & ent.Ad)
+            Liste.Items.Add(YuvarlaSatir(CDec_(ent.Miktar, 0)).ToString.PadLeft(10) & " " & ent.Ad)
         Next
         ONCEKI_SIPARIS.Enabled = False
         SONRAKI_SIPARIS.Enabled = False
