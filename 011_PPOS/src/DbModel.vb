@@ -191,7 +191,7 @@ Public Class PosCariOncekiSiparis
     ''' "Ayran".
     ''' </summary>
     Public Overrides Function ToString() As String
-        Return Sabitler.YuvarlaSatir(MIKTAR).ToString.PadLeft(10) & " ".ToString & Mid(AD, 1, 40).Trim
+        Return Sabitler.YuvarlaSatir(MIKTAR).ToString.PadLeft(10) & " " & Mid(AD, 1, 40).Trim
     End Function
 
 End Class
