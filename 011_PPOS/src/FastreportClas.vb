@@ -1970,12 +1970,10 @@ Public Class FastreportClas
     ''' </summary>
     Private Shared Sub _addPcIdParameter(fastReport As Report, tur As String)
         Dim pcIdParam As New FastReport.Data.Parameter With {.Name = "PCID", .Expression = CStr(PcId)}
-        Dim pcId1 As FastReport.Data.Parameter = pcIdParam
-        fastReport.Dictionary.Parameters.Add(pcId1)
+        fastReport.Dictionary.Parameters.Add(pcIdParam)
 
-        Dim _tur As New FastReport.Data.Parameter With {.Name = "TUR", .Expression = """" & tur & """"}
-        Dim _tur1 As FastReport.Data.Parameter = _tur
-        fastReport.Dictionary.Parameters.Add(_tur1)
+        Dim turParam As New FastReport.Data.Parameter With {.Name = "TUR", .Expression = """" & tur & """"}
+        fastReport.Dictionary.Parameters.Add(turParam)
     End Sub
 
     ''' <summary>
