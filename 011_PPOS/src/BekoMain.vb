@@ -382,9 +382,9 @@ Public Class BekoMain
                                     departmandekiUrunler.Add(rt.Departman, rt.Tutar)
                                 Else
                                     ' var olan departman veya ilk defa mı
-                                    Dim aa = Sabitler.CDec_(departmandekiUrunler(rt.Departman))
-                                    aa = aa + rt.Tutar
-                                    departmandekiUrunler(rt.Departman) = aa
+                                    Dim departmanToplami = Sabitler.CDec_(departmandekiUrunler(rt.Departman))
+                                    departmanToplami = departmanToplami + rt.Tutar
+                                    departmandekiUrunler(rt.Departman) = departmanToplami
                                 End If
                             Next
                             sirano += 1
