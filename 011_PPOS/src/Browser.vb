@@ -183,19 +183,16 @@ Partial Public Class Browser
 
     Private Function GetSektorId() As Integer
         ' This returns the key after "~" in the selected discount item, so "  %10 …~5" gives 5.
-        Dim sektorId As Integer = CInt_(Split(txtIndirimOranlari.Text, "~")(1), 0)
-        Return sektorId
+        Return CInt_(Split(txtIndirimOranlari.Text, "~")(1), 0)
     End Function
 
     Private Function GetTutar() As Double
         ' The amount is parsed from the label text that Load set.
-        Dim tt As Double = CDbl_(txtTutar.Text, 0)
-        Return tt
+        Return CDbl_(txtTutar.Text, 0)
     End Function
 
     Private Function GetPuan() As Double
-        Dim tt As Double = CDbl_(_txtKullanilacakPuan.Text, 0)
-        Return tt
+        Return CDbl_(_txtKullanilacakPuan.Text, 0)
     End Function
     ''' <summary>
     ''' This shows the numeric entry form modally and returns the trimmed code. Callers reject any
