@@ -94,23 +94,19 @@ Public Class EntTrendYolExecute
     ''' </summary>
     Public Async Function Kabul(id As String, Optional time As Integer = 30) As Task(Of Boolean)
         Dim obj As Trendyol.PackageStatusKabul = New Trendyol.PackageStatusKabul With {.packageId = id, .preparationTime = time}
-        Dim result = Await ExecuteAsync(KabulPath, obj)
-        Return result
+        Return Await ExecuteAsync(KabulPath, obj)
     End Function
     Public Async Function Hazirlandi(id As String) As Task(Of Boolean)
         Dim obj As Trendyol.PackageStatusHazirlandi = New Trendyol.PackageStatusHazirlandi With {.packageId = id}
-        Dim result = Await ExecuteAsync(HazirlandiPath, obj)
-        Return result
+        Return Await ExecuteAsync(HazirlandiPath, obj)
     End Function
     Public Async Function Yolda(id As String) As Task(Of Boolean)
         ' The type argument is given explicitly because Nothing offers no type to infer; with a
         ' Nothing object ExecuteAsync sends an empty body.
-        Dim result = Await ExecuteAsync(Of Trendyol.PackageStatusHazirlandi)(YoldaPath.Replace("packageId", id), Nothing)
-        Return result
+        Return Await ExecuteAsync(Of Trendyol.PackageStatusHazirlandi)(YoldaPath.Replace("packageId", id), Nothing)
     End Function
     Public Async Function TeslimEdildi(id As String) As Task(Of Boolean)
-        Dim result = Await ExecuteAsync(Of Trendyol.PackageStatusHazirlandi)(TeslimEdildiPath.Replace("packageId", id), Nothing)
-        Return result
+        Return Await ExecuteAsync(Of Trendyol.PackageStatusHazirlandi)(TeslimEdildiPath.Replace("packageId", id), Nothing)
     End Function
     ''' <summary>
     ''' Cancels the whole package: every packageItemId from every line is listed, with the reason id
@@ -134,21 +130,17 @@ Public Class EntTrendYolExecute
             .reasonId = iptalSebebi.Id,
             .itemIdList = itemIdList
         }
-        Dim result = Await ExecuteAsync(IptalPath, obj)
-        Return result
+        Return Await ExecuteAsync(IptalPath, obj)
     End Function
     Public Async Function GetPackages() As Task(Of Trendyol.Package)
         ' The path filters to packages in Created status for this store only.
-        Dim result As Trendyol.Package = Await GetValueAsync(Of Trendyol.Package)(GetPackagesPath)
-        Return result
+        Return Await GetValueAsync(Of Trendyol.Package)(GetPackagesPath)
     End Function
     Public Async Function GetPackage(id As String) As Task(Of Trendyol.Content)
-        Dim result As Trendyol.Content = Await GetValueAsync(Of Trendyol.Content)(GetPackagePath.Replace("packageId", id))
-        Return result
+        Return Await GetValueAsync(Of Trendyol.Content)(GetPackagePath.Replace("packageId", id))
     End Function
     Public Async Function GetProducts() As Task(Of Trendyol.TrendYolProduct)
-        Dim result = Await GetValueAsync(Of Trendyol.TrendYolProduct)(GetProductsPath)
-        Return result
+        Return Await GetValueAsync(Of Trendyol.TrendYolProduct)(GetProductsPath)
     End Function
 
 #Region "PrivateMethods"
