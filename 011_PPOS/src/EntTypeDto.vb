@@ -80,8 +80,7 @@ Public Class EntTypeDto
     End Function
 
     Public Async Function SaveProductsAsync() As Task(Of Boolean)
-        Dim result = Await ManageEntegrasyon.GetInstance.SaveProducts(Id)
-        Return result
+        Return Await ManageEntegrasyon.GetInstance.SaveProducts(Id)
     End Function
 
 End Class
