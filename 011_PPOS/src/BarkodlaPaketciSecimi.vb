@@ -32,10 +32,9 @@ Partial Public Class BarkodlaPaketciSecimi
         lbl.Width = Me.Width - 30
         lbl.BackColor = Color.WhiteSmoke
         lbl.Height = 30
-        Dim l = lbl
-        secilenlerPanel.Controls.Add(l)
+        secilenlerPanel.Controls.Add(lbl)
 
-        AddHandler l.DoubleClick, AddressOf L_DoubleClick
+        AddHandler lbl.DoubleClick, AddressOf L_DoubleClick
         secilenlerPanel.ResumeLayout(True)
         ' Scrolls to the bottom so the newest scan stays visible.
         secilenlerPanel.AutoScrollPosition = New Point(Math.Abs(secilenlerPanel.AutoScrollPosition.X), Math.Abs(secilenlerPanel.VerticalScroll.Maximum))
