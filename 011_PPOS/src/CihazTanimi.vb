@@ -813,9 +813,8 @@ Public Class CihazTanimi
                 chk.Font = New Font("Segoe UI Semibold", 8, FontStyle.Regular)
                 chk.Margin = New Padding(0)
                 chk.Padding = New Padding(0)
-                Dim k = chk
-                k.Properties.AutoWidth = True
-                YemekCekiPanel.Controls.Add(k)
+                chk.Properties.AutoWidth = True
+                YemekCekiPanel.Controls.Add(chk)
             Next
         End Using
         ' The heading label, which toggles the panel when clicked, appears only when at least one
