@@ -552,31 +552,31 @@ Public Class CihazTanimi
                     ' Set after Kayit has written the row, so the 1 appears on screen while the
                     ' saved VERSIYON stays as it was until the next save.
                     VERSIYON_txt.Text = "1"
-                    Dim B As New ArrayList
-                    B.Add(B1_txt.Text) 'BilgiSatiri1
-                    B.Add(B2_txt.Text) 'BilgiSatiri2
-                    B.Add(B3_txt.Text) 'BilgiSatiri3
-                    B.Add(B4_txt.Text) 'BilgiSatiri4
-                    B.Add(B5_txt.Text) 'BilgiSatiri5
-                    B.Add(B6_txt.Text) 'BilgiSatiri6
-                    B.Add(B7_txt.Text) 'BilgiSatiri7
-                    B.Add(B8_txt.Text) 'BilgiSatiri8
-                    B.Add(B9_txt.Text) 'BilgiSatiri9
+                    Dim basliklar As New ArrayList
+                    basliklar.Add(B1_txt.Text) 'BilgiSatiri1
+                    basliklar.Add(B2_txt.Text) 'BilgiSatiri2
+                    basliklar.Add(B3_txt.Text) 'BilgiSatiri3
+                    basliklar.Add(B4_txt.Text) 'BilgiSatiri4
+                    basliklar.Add(B5_txt.Text) 'BilgiSatiri5
+                    basliklar.Add(B6_txt.Text) 'BilgiSatiri6
+                    basliklar.Add(B7_txt.Text) 'BilgiSatiri7
+                    basliklar.Add(B8_txt.Text) 'BilgiSatiri8
+                    basliklar.Add(B9_txt.Text) 'BilgiSatiri9
                     ' Vera receives nine header lines, B1 to B9, along with the workplace and
                     ' terminal numbers parsed with 0 as the fallback.
-                    VeraMain.GetInstance.AyarlariYukle(CInt_(ISYERI_NO_txt.Text, 0), CInt_(TERMINAL_NO_txt.Text, 0), B)
+                    VeraMain.GetInstance.AyarlariYukle(CInt_(ISYERI_NO_txt.Text, 0), CInt_(TERMINAL_NO_txt.Text, 0), basliklar)
                 Case YazarKasaUtil.Markalar.Mx
                     ' The Mx list stops at B8; B9_txt is disabled for this brand in Load.
-                    Dim fsb As New ArrayList()
-                    fsb.Add(B1_txt.Text)
-                    fsb.Add(B2_txt.Text)
-                    fsb.Add(B3_txt.Text)
-                    fsb.Add(B4_txt.Text)
-                    fsb.Add(B5_txt.Text)
-                    fsb.Add(B6_txt.Text)
-                    fsb.Add(B7_txt.Text)
-                    fsb.Add(B8_txt.Text)
-                    VerifonMxMain.GetInstance.KasaAyarlariYukle(fsb)
+                    Dim basliklar As New ArrayList()
+                    basliklar.Add(B1_txt.Text)
+                    basliklar.Add(B2_txt.Text)
+                    basliklar.Add(B3_txt.Text)
+                    basliklar.Add(B4_txt.Text)
+                    basliklar.Add(B5_txt.Text)
+                    basliklar.Add(B6_txt.Text)
+                    basliklar.Add(B7_txt.Text)
+                    basliklar.Add(B8_txt.Text)
+                    VerifonMxMain.GetInstance.KasaAyarlariYukle(basliklar)
                 ' Hugin takes no arguments here; the form passes it no field values.
                 Case YazarKasaUtil.Markalar.Hugin
                     HuginMain.GetInstance.AyarlariYukle()
