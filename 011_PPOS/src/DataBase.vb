@@ -998,14 +998,14 @@ Public Class DataBase
                     htbl.Clear()
                     Using dr = SqlCmd.ExecuteReader()
                         While dr.Read
-                            Dim okj As New PosBilgi With {
+                            Dim kayit As New PosBilgi With {
                                 .Id = Sabitler.CInt_(dr("ID"), 0),
                                 .Mx = Sabitler.CInt_(dr("MX"), 0),
                                 .Aq = Sabitler.CInt_(dr("AQ"), 0),
                                 .Sybeno = Sabitler.CInt_(dr("SYBENO"), 0),
                                 .TaksitSayisi = Sabitler.CInt_(dr("TAKSIT_SAYISI"), 0)
 }
-                            htbl.Add(dr("ID"), okj)
+                            htbl.Add(dr("ID"), kayit)
                         End While
                     End Using
                 End Using
@@ -1029,11 +1029,11 @@ Public Class DataBase
                     htbl.Clear()
                     Using dr = SqlCmd.ExecuteReader()
                         While dr.Read
-                            Dim Okj As New AdId With {
+                            Dim kayit As New AdId With {
                                 .Ad = dr("AD").ToString,
                                 .Id = Sabitler.Clng_(dr("ID"), 0L)
                             }
-                            htbl.Add(dr("AQ"), Okj)
+                            htbl.Add(dr("AQ"), kayit)
                         End While
                     End Using
                 End Using
