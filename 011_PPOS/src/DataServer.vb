@@ -172,9 +172,9 @@ Partial Public Class DataServer
 
             hsXYNEW.Add("IS", "S")
             hsXYNEW.Add("TABLO", tablo)
-            Dim ssa As ReturnSaveLocal = ServerToLocal(New ArrayList From {hsXYNEW}, CInt_(row("ISLEM").ToString, 0), CLng_(row("DEGISIKLIK_ID").ToString, 0))
-            If ssa.IsSave = False Then
-                Return ssa.ErrorMessage
+            Dim kayitSonucu As ReturnSaveLocal = ServerToLocal(New ArrayList From {hsXYNEW}, CInt_(row("ISLEM").ToString, 0), CLng_(row("DEGISIKLIK_ID").ToString, 0))
+            If kayitSonucu.IsSave = False Then
+                Return kayitSonucu.ErrorMessage
             End If
         Else
             If IsNothing(dt) Then
@@ -225,10 +225,10 @@ Partial Public Class DataServer
             hs.Add("TABLO", tablo)
         End If
 
-        Dim ssa As ReturnSaveLocal = ServerToLocal(New ArrayList From {hs}, CInt_(row("ISLEM").ToString, 0), CLng_(row("DEGISIKLIK_ID").ToString, 0))
+        Dim kayitSonucu As ReturnSaveLocal = ServerToLocal(New ArrayList From {hs}, CInt_(row("ISLEM").ToString, 0), CLng_(row("DEGISIKLIK_ID").ToString, 0))
         _ekSorgularIlkCalisacak.Clear()
-        If ssa.IsSave = False AndAlso ssa.ErrorKod <> 547 Then
-            Return ssa.ErrorMessage
+        If kayitSonucu.IsSave = False AndAlso kayitSonucu.ErrorKod <> 547 Then
+            Return kayitSonucu.ErrorMessage
         End If
         Return String.Empty
     End Function
@@ -248,9 +248,9 @@ Partial Public Class DataServer
                         Next
                         hsXYNEW.Add("IS", "S")
                         hsXYNEW.Add("TABLO", tablo)
-                        Dim ssa As ReturnSaveLocal = ServerToLocal(New ArrayList From {hsXYNEW}, CInt_(row("ISLEM").ToString, 0), CLng_(row("DEGISIKLIK_ID").ToString, 0))
-                        If ssa.IsSave = False Then
-                            Return ssa.ErrorMessage
+                        Dim kayitSonucu As ReturnSaveLocal = ServerToLocal(New ArrayList From {hsXYNEW}, CInt_(row("ISLEM").ToString, 0), CLng_(row("DEGISIKLIK_ID").ToString, 0))
+                        If kayitSonucu.IsSave = False Then
+                            Return kayitSonucu.ErrorMessage
                         End If
                     Else
                         If IsNothing(dtResim) Then
@@ -272,9 +272,9 @@ Partial Public Class DataServer
                         Next
                         hsXYNEW.Add("IS", "S")
                         hsXYNEW.Add("TABLO", tablo)
-                        Dim ssa As ReturnSaveLocal = ServerToLocal(New ArrayList From {hsXYNEW}, CInt_(row("ISLEM").ToString, 0), CLng_(row("DEGISIKLIK_ID").ToString, 0))
-                        If ssa.IsSave = False Then
-                            Return ssa.ErrorMessage
+                        Dim kayitSonucu As ReturnSaveLocal = ServerToLocal(New ArrayList From {hsXYNEW}, CInt_(row("ISLEM").ToString, 0), CLng_(row("DEGISIKLIK_ID").ToString, 0))
+                        If kayitSonucu.IsSave = False Then
+                            Return kayitSonucu.ErrorMessage
                         End If
                     Else
                         If IsNothing(dtResim) Then
@@ -285,9 +285,9 @@ Partial Public Class DataServer
                     SetLocalPosSonAlinan(row)
                 End If
             Case 3 'delete
-                Dim ssa As ReturnSaveLocal = ServerToLocal(New ArrayList From {New Hashtable From {{"ALAN", "IDX"}, {"ID", id}, {"IS", "D"}, {"TABLO", tablo}}}, CInt_(row("ISLEM").ToString, 0), CLng_(row("DEGISIKLIK_ID").ToString, 0))
-                If ssa.IsSave = False Then
-                    Return ssa.ErrorMessage
+                Dim kayitSonucu As ReturnSaveLocal = ServerToLocal(New ArrayList From {New Hashtable From {{"ALAN", "IDX"}, {"ID", id}, {"IS", "D"}, {"TABLO", tablo}}}, CInt_(row("ISLEM").ToString, 0), CLng_(row("DEGISIKLIK_ID").ToString, 0))
+                If kayitSonucu.IsSave = False Then
+                    Return kayitSonucu.ErrorMessage
                 End If
         End Select
         Return String.Empty
