@@ -19,7 +19,7 @@ Public Class BirlikteSatilanlar
             End If
 
             If Fiyat > Decimal.Zero Then
-                Text = "  " + Mid(Ad, 1, 40).Trim + " <size=7><color=Crimson>(" + fiy.ToString + ")</color></size>"
+                Text = "  " + Mid(Ad, 1, 40).Trim + " <size=7><color=Crimson>(" + fiy + ")</color></size>"
             Else
                 Text = "  " + Mid(Ad, 1, 40).Trim
             End If
