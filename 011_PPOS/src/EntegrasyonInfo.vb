@@ -31,25 +31,25 @@ Public Class EntegrasyonInfo
     ''' Getir, then Trendyol. Zero or empty ids count as unset. Returns Nothing when none is set.
     ''' </summary>
     Public Shared Function Id(yemekSepetiOrderId As Integer, yemekSepetiDukkanIndex As Long, NorsatiaPaketOrederId As Integer, BurdanbiOrderId As Long, GetirOrderId As String, TrendyolOrderId As String) As EntegrasyonInfo
-        Dim an As EntegrasyonInfo
+        Dim sonuc As EntegrasyonInfo
 
         If yemekSepetiOrderId > 0 Then
-            an = YemekSepeti(New YemekSepetiInfo(yemekSepetiDukkanIndex) With {.Order = New YemekSepetiDto.Order With {.Id = yemekSepetiOrderId.ToString()}})
+            sonuc = YemekSepeti(New YemekSepetiInfo(yemekSepetiDukkanIndex) With {.Order = New YemekSepetiDto.Order With {.Id = yemekSepetiOrderId.ToString()}})
         ElseIf NorsatiaPaketOrederId > 0 Then
-            an = NorsatiaPaket(New NorsatiaPaketInfo With {.id = NorsatiaPaketOrederId})
+            sonuc = NorsatiaPaket(New NorsatiaPaketInfo With {.id = NorsatiaPaketOrederId})
 
         ElseIf BurdanbiOrderId > 0 Then
-            an = Burdanbi(New Utility.BurdanbiOrderInfo() With {.orderId = BurdanbiOrderId})
+            sonuc = Burdanbi(New Utility.BurdanbiOrderInfo() With {.orderId = BurdanbiOrderId})
         ElseIf GetirOrderId.ExNotEmpty Then
-            an = Getir(New Utility.GetirOrderInfo() With {.id = GetirOrderId})
+            sonuc = Getir(New Utility.GetirOrderInfo() With {.id = GetirOrderId})
         ElseIf TrendyolOrderId.ExNotEmpty Then
-            an = Trendyol(New Utility.Trendyol.Content() With {.id = TrendyolOrderId})
+            sonuc = Trendyol(New Utility.Trendyol.Content() With {.id = TrendyolOrderId})
         Else
 
-            an = Nothing
+            sonuc = Nothing
         End If
 
-        Return an
+        Return sonuc
     End Function
     ''' <summary>
     ''' Drops every integration reference so the instance holds none.
