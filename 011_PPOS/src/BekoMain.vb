@@ -874,14 +874,14 @@ nakitbitti:
         Dim CompanyInfoTable = New SectionsTable
 
         _status = _beko.getSectionsTable(CompanyInfoTable)
-        Dim sa As Integer = 1
+        Dim satirNo As Integer = 1
         ' basliklar must be supplied. Lines are numbered from 1, the first is bold, and each
         ' is cut to 32 characters and trimmed.
         For Each Baslik As String In basliklar
-            If sa = 1 Then
-                _status = _beko.setHeaderLine(sa, Mid(Baslik, 1, 32).Trim(), External.HeaderStyle.LeftedBolded)
+            If satirNo = 1 Then
+                _status = _beko.setHeaderLine(satirNo, Mid(Baslik, 1, 32).Trim(), External.HeaderStyle.LeftedBolded)
             Else
-                _status = _beko.setHeaderLine(sa, Mid(Baslik, 1, 32).Trim, External.HeaderStyle.LeftedNormal)
+                _status = _beko.setHeaderLine(satirNo, Mid(Baslik, 1, 32).Trim, External.HeaderStyle.LeftedNormal)
             End If
 
             If _status <> 0 Then
@@ -893,7 +893,7 @@ nakitbitti:
 
                 Return False
             End If
-            sa += 1
+            satirNo += 1
         Next
         _status = _beko.setReceiptLimit(Sabitler.CDbl_(Sabitler.FisLimiti))
         If _status <> 0 Then
