@@ -263,9 +263,8 @@ Class EUtil
         Dim sql As String = "UPDATE FIS SET E_FATURA_GIDIS_ZAMANI=GETDATE(),E_FATURA_GIDIS_KODU='" & Replace(donus.Uid, "'", "''") & "',BELGENO='" & Replace(donus.BelgeNo, "'", "''") & "' WHERE ID=" & fis
         dtl.SaveRow(sql)
 
-        Dim ddtl As DataLayer = DataLayer.GetInstance
         sql = "UPDATE FINANS SET BELGENO='" & Replace(donus.BelgeNo, "'", "''") & "' WHERE FIS=" & fis
-        ddtl.SaveRow(sql)
+        dtl.SaveRow(sql)
     End Sub
 End Class
 
