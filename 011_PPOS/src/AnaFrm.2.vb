@@ -234,14 +234,14 @@ Partial Public Class AnaFrm
                 My.Computer.FileSystem.CreateDirectory(Application.StartupPath & "\URUN_RESIM")
             End If
 
-            Dim onex As New Threading.Mutex(False, "SINGLE_INSTANCE_APP_MUTEX")
-            If Not onex.WaitOne(0, False) Then
-                onex.Close()
+            Dim tekOrnekMutex As New Threading.Mutex(False, "SINGLE_INSTANCE_APP_MUTEX")
+            If Not tekOrnekMutex.WaitOne(0, False) Then
+                tekOrnekMutex.Close()
                 WaitingMessage.BekleyiciMessageClose()
                 Application.Exit()
                 Exit Sub
             End If
-            _tekOrnekMutex = onex
+            _tekOrnekMutex = tekOrnekMutex
 
             SetDateTimeValue()
 
