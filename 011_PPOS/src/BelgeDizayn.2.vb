@@ -168,7 +168,7 @@ Public Class BelgeDizayn
         For Each _str As String In satirlar
             labelObj.SendStringToPrinter(tmpYazici, _str)
             sayi -= 1
-            If _str.Contains(Chr(12)) Then
+            If _str.Contains(ControlChars.FormFeed) Then
                 labelObj.ClosePrint()
                 If sayi > 0 Then
                     sayfaGirenAdam += 1
@@ -234,7 +234,7 @@ Public Class BelgeDizayn
             End If
             ' The filter becomes a quoted string literal with CRLF turned into ";". For example,
             ' "A=1" CRLF "B=2" becomes "A=1;B=2". filtreMetin must not contain a double quote.
-            _report.Dictionary.Parameters.Add(New FastReport.Data.Parameter With {.Name = "RaporFiltre", .Expression = Chr(34) + Replace(filtreMetin, vbCrLf, ";") + Chr(34)})
+            _report.Dictionary.Parameters.Add(New FastReport.Data.Parameter With {.Name = "RaporFiltre", .Expression = ControlChars.Quote + Replace(filtreMetin, vbCrLf, ";") + ControlChars.Quote})
             Select Case act
                 Case Aksiyon.ONIZLEME
                     _report.Show()
@@ -319,7 +319,7 @@ Public Class BelgeDizayn
                     End If
                 Next
             End If
-            _report.Dictionary.Parameters.Add(New FastReport.Data.Parameter With {.Name = "RaporFiltre", .Expression = Chr(34) + Replace(filtreMetin, vbCrLf, ";") + Chr(34)})
+            _report.Dictionary.Parameters.Add(New FastReport.Data.Parameter With {.Name = "RaporFiltre", .Expression = ControlChars.Quote + Replace(filtreMetin, vbCrLf, ";") + ControlChars.Quote})
 
             Select Case act
                 Case Aksiyon.ONIZLEME
