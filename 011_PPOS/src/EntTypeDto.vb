@@ -45,7 +45,7 @@ Public Class EntTypeDto
                 If Not mayKapat Then Return False
                 _response = Await ManageEntegrasyon.GetInstance.Kapat(Id)
                 If _response Then
-                    Me.Status = 0
+                    Me.Status = EntegrasyonStatus.Closed
                     DblLocal.SaveRow($"UPDATE Pos_Ent_Firma SET Status = 0 WHERE Id = {Me.Id}", True)
                     Dim EntAlan As IEntegrasyon = ManageEntegrasyon.GetInstance.GetEntagrasyon(Me.Id)
                     GetLog("ManageEntegrasyon").WriteError($"{KullaniciAd}{EntAlan.EntInfo.Name} : Entagrasyonu kapattı")
@@ -53,13 +53,13 @@ Public Class EntTypeDto
             Case EntegrasyonStatus.Open
                 _response = Await ManageEntegrasyon.GetInstance.Ac(Id)
                 If _response Then
-                    Me.Status = 1
+                    Me.Status = EntegrasyonStatus.Open
                     DblLocal.SaveRow($"UPDATE Pos_Ent_Firma SET Status = 1 WHERE Id = {Me.Id}", True)
                 End If
             Case EntegrasyonStatus.Busy
                 _response = Await ManageEntegrasyon.GetInstance.Yogun(Id)
                 If _response Then
-                    Me.Status = 2
+                    Me.Status = EntegrasyonStatus.Busy
                     DblLocal.SaveRow($"UPDATE Pos_Ent_Firma SET Status = 2 WHERE Id = {Me.Id}", True)
                 End If
 
