@@ -479,7 +479,7 @@ Partial Public Class ComingCall
             ' uses order type 3, and its package-service selector is disabled.
             Pos_ekrani.Yeni(Nothing, 0, 0, -1, "", "", False)
             Pos_ekrani.Id = posGecici
-            Pos_ekrani.PosSiparisTipi = 3
+            Pos_ekrani.PosSiparisTipi = POS_ekrani.PosSiparisTur.PaketServisi
             Pos_ekrani.PAKET_SERVIS_SEC.Enabled = False
             Close()
             If Not IsOpenedForm("Pos_ekrani") Then
