@@ -434,7 +434,7 @@ Public Class FastreportClas
 
                 ' Printer 101 wins whenever HasYazici finds it; masaId is consulted only
                 ' otherwise.
-                If HasYazici(101.ToString) Then
+                If HasYazici("101") Then
                     yazici = 101
                 Else
                     ' The table's printer comes from POS_MASA_ADISYON_YAZICALARI, the same lookup
@@ -525,7 +525,7 @@ Public Class FastreportClas
                                         ' SetPrinter on the next pass.
                                         If MutfakIptalleriAdisyonYazicisindanDaCikar Then
                                             If HasYazici(1) Then
-                                                fastReport.PrintSettings.Printer = 1.ToString
+                                                fastReport.PrintSettings.Printer = "1"
                                                 fastReport.Print()
                                             End If
                                         End If
@@ -656,7 +656,7 @@ Public Class FastreportClas
                                     ' in MutfagaYazIptalMasa.
                                     If MutfakIptalleriAdisyonYazicisindanDaCikar Then
                                         If HasYazici(1) Then
-                                            fastReport.PrintSettings.Printer = 1.ToString
+                                            fastReport.PrintSettings.Printer = "1"
                                             fastReport.Print()
                                         End If
                                     End If
@@ -721,19 +721,19 @@ Public Class FastreportClas
                         yazicilar.Add(sorulanYazici)
                     Else
                         If paketmi Then
-                            If HasYazici(200.ToString) Then
+                            If HasYazici("200") Then
                                 yazicilar.Add(200)
                             End If
-                            If HasYazici(100.ToString) Then
+                            If HasYazici("100") Then
                                 yazicilar.Add(100)
                             Else
                                 yazicilar.Add(1)
                             End If
                         Else
-                            If HasYazici(201.ToString) Then
+                            If HasYazici("201") Then
                                 yazicilar.Add(201)
                             End If
-                            If HasYazici(101.ToString) Then
+                            If HasYazici("101") Then
                                 yazicilar.Add(101)
                             Else
                                 ' Without 101, the table printer from POS_MASA_ADISYON_YAZICALARI
@@ -938,7 +938,7 @@ Public Class FastreportClas
                 ' The raw target defaults to the printer named "1", replacing any printer the
                 ' caller set. With more than one installed printer, the YaziciSecimi dialog
                 ' decides through SecilenYazici.
-                Dim yazici As String = 1.ToString
+                Dim yazici As String = "1"
                 If PrinterSettings.InstalledPrinters.Count > 1 Then
                     YaziciSecimi.ShowDialog()
                     yazici = YaziciSecimi.SecilenYazici.ToString
@@ -1567,7 +1567,7 @@ Public Class FastreportClas
                 Dim yazici As Integer
                 ' The printer choice only gates the preview through HasYazici; nothing is sent to
                 ' it, since the report is only shown.
-                If HasYazici(100.ToString) Then
+                If HasYazici("100") Then
                     yazici = 100
                 Else
                     yazici = 1
@@ -1665,7 +1665,7 @@ Public Class FastreportClas
                 If HasYazici(yazici) Then
                     yaziciVar = True
                 Else
-                    yazici = 1.ToString
+                    yazici = "1"
                 End If
                 ' yaziciVar avoids asking HasYazici about "etiket" twice; only the fallback
                 ' printer "1" is checked here.
@@ -1853,7 +1853,7 @@ Public Class FastreportClas
             Try
                 Dim yazici As Integer = 1
                 ' Printer 101 replaces the default 1 whenever HasYazici reports it.
-                If HasYazici(101.ToString) Then yazici = 101
+                If HasYazici("101") Then yazici = 101
                 If HasYazici(yazici.ToString) Then
                     Dim par As New Hashtable
                     par.Add("ID", id)
