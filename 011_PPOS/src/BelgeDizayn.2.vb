@@ -135,7 +135,7 @@ Public Class BelgeDizayn
     ''' </summary>
     Private Sub DotmatriXYaz(fastReport As Report)
         ' With zero or one installed printer, the printer name "1" is used without asking.
-        Dim tmpYazici = 1.ToString()
+        Dim tmpYazici = "1"
         If PrinterSettings.InstalledPrinters.Count > 1 Then
             YaziciSecimi.ShowDialog()
             tmpYazici = YaziciSecimi.SecilenYazici.ToString()
