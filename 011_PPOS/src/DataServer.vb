@@ -446,17 +446,17 @@ Partial Public Class DataServer
                     Return New ReturnSaveLocal With {.IsSave = True}
                 Catch ex As SqlClient.SqlException
                     myTransaction.Rollback()
-                    Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(1.ToString, ex)
+                    Sabitler.GetLog(GetType(DataServer).ToString()).WriteError("1", ex)
                     Return New ReturnSaveLocal With {.IsSave = False, .ErrorMessage = Sabitler.SabitText.AlinanBilgideHata & " / " & ex.Message, .ErrorKod = ex.Number}
                 Catch ex As Exception
                     myTransaction.Rollback()
-                    Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(2.ToString, ex)
+                    Sabitler.GetLog(GetType(DataServer).ToString()).WriteError("2", ex)
                     Return New ReturnSaveLocal With {.IsSave = False, .ErrorMessage = Sabitler.SabitText.AlinanBilgideHata & " / " & ex.Message}
                 Finally
                     conLocal.Close()
                 End Try
             Catch ex As Exception
-                Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(3.ToString, ex)
+                Sabitler.GetLog(GetType(DataServer).ToString()).WriteError("3", ex)
                 Return New ReturnSaveLocal With {.IsSave = False, .ErrorMessage = Sabitler.SabitText.AlinanBilgideHata & " / " & ex.Message}
             End Try
         End Using
@@ -748,22 +748,22 @@ Partial Public Class DataServer
                     _hataDurumu.Hatavarmi = True
                     _hataDurumu.SqlException = ex
                     _hataDurumu.Nerden = "LocalToServer"
-                    Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(1.ToString, ex)
+                    Sabitler.GetLog(GetType(DataServer).ToString()).WriteError("1", ex)
                     Try
                         myTransaction.Rollback()
                     Catch ex1 As Exception
-                        Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(2.ToString, ex1)
+                        Sabitler.GetLog(GetType(DataServer).ToString()).WriteError("2", ex1)
                     End Try
                 Catch ex As Exception
                     _hataDurumu.Id = -1
                     _hataDurumu.Hatavarmi = True
                     _hataDurumu.Exception = ex
                     _hataDurumu.Nerden = "LocalToServer"
-                    Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(3.ToString, ex)
+                    Sabitler.GetLog(GetType(DataServer).ToString()).WriteError("3", ex)
                     Try
                         myTransaction.Rollback()
                     Catch ex1 As Exception
-                        Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(4.ToString, ex1)
+                        Sabitler.GetLog(GetType(DataServer).ToString()).WriteError("4", ex1)
                     End Try
                 Finally
                     conServer.Close()
@@ -773,7 +773,7 @@ Partial Public Class DataServer
                 _hataDurumu.Hatavarmi = True
                 _hataDurumu.Exception = ex
                 _hataDurumu.Nerden = "LocalToServer"
-                Sabitler.GetLog(GetType(DataServer).ToString()).WriteError(5.ToString, ex)
+                Sabitler.GetLog(GetType(DataServer).ToString()).WriteError("5", ex)
                 Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.SqlBalantisorunu, "MERKEZ_DATAYA_BAGLANTI_YOK", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte, "")
             End Try
 
