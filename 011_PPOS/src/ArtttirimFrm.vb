@@ -27,12 +27,12 @@ Partial Public Class ArtttirimFrm
             End If
             ' Selected text is replaced by the key instead of appended.
             If tutar.SelectionLength > 0 Then
-                tutar.Text = butntext.ToString
+                tutar.Text = butntext
             Else
                 If butntext = "." Then
-                    If InStr(tutar.Text, ".") = 0 Then tutar.Text += butntext.ToString
+                    If InStr(tutar.Text, ".") = 0 Then tutar.Text += butntext
                 Else
-                    tutar.Text += butntext.ToString
+                    tutar.Text += butntext
                 End If
             End If
 
