@@ -249,7 +249,7 @@ Partial Public Class AnaFrm
 
             ' True only for the exact text EVET after trimming. A missing key or any other value
             ' gives False; later, when MerkeziPaketSistemi is off, it is forced to False anyway.
-            If (Not IsNothing(lokasyonSecmi)) AndAlso lokasyonSecmi.ToString.Trim = "EVET" Then
+            If (Not IsNothing(lokasyonSecmi)) AndAlso lokasyonSecmi.Trim = "EVET" Then
                 LokasyonSecimi = True
             Else
                 LokasyonSecimi = False
