@@ -295,8 +295,7 @@ Public Class BekoMain
                                     Dim einaSingleUnit As Decimal = (r.Fiyat * r.FiyatCarpani) + ((r.UruneklerininTutari + r.BirliketeSatilanlatTutari) / r.Miktar)
                                     ' The name is cut to 21 characters, but the quantity form
                                     ' below builds its text from the full AdLabel.
-                                    Dim txt = Mid(r.AdLabel, 1, 21)
-                                    Dim itmxdscr = txt
+                                    Dim itmxdscr = Mid(r.AdLabel, 1, 21)
                                     Dim iskProms As Double = Convert.ToDouble((r.IskontoTutar + r.Promasyon))
                                     ' eğer yazıcaz bilgilendirme tarzında fişi bir adet halinde yazdıralım
                                     Dim itmPrc As Double = Convert.ToDouble(r.Miktar)
