@@ -595,8 +595,7 @@ Partial Public Class Carifrm
                         ezkntHash.Add("CARI", "FOREGEN_KEY")
                         ezkntHash.Add("TABLO", "SERVERE_GONCERILECEK_CARI")
                         ezkntHash.Add("IS", "S")
-                        Dim ezkntHashTable = ezkntHash
-                        mainPacket.Add(ezkntHashTable)
+                        mainPacket.Add(ezkntHash)
                     End If
 
                     LocalDB.SaveCari(mainPacket)
