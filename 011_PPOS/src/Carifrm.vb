@@ -438,25 +438,24 @@ Partial Public Class Carifrm
                     adresHash.Add("CARI", "FOREGEN_KEY")
                     adresHash.Add("AD", adres0.Text.Trim)
                     adresHash.Add("ADRES", adresText0.Text.Trim)
-                    Dim adresHashTable0 = adresHash
                     Dim tempId As Long = Sabitler.Clng_(ilIlce0.EditValue, 0L)
                     ' A district ID found in the IlilceUstidkontrol table is replaced by the value
                     ' mapped to it before saving.
                     If Sabitler.IlilceUstidkontrol.Contains(tempId) Then
                         tempId = Sabitler.Clng_(Sabitler.IlilceUstidkontrol(tempId), 0L)
                     End If
-                    adresHashTable0.Add("ILILCE", tempId)
+                    adresHash.Add("ILILCE", tempId)
 
-                    adresHashTable0.Add("TELEFON", telefonIsTxt.Text.Trim)
-                    adresHashTable0.Add("TELEFON_CEP", telefonCepTxt.Text.Trim)
-                    adresHashTable0.Add("TELEFON_SMS", telefonSmsTxt.Text.Trim)
-                    adresHashTable0.Add("VARSAYILAN", If(seciliAdres = 0, 1, 0))
-                    adresHashTable0.Add("GUN", 1)
-                    adresHashTable0.Add("AKTIF", 1)
-                    If _adres0ID = 0 Then adresHashTable0.Add("CLIENT_ID", Sabitler.GetGuid)
-                    adresHashTable0.Add("TABLO", "CARI_ADRES")
-                    adresHashTable0.Add("IS", "S")
-                    mainPacket.Add(adresHashTable0)
+                    adresHash.Add("TELEFON", telefonIsTxt.Text.Trim)
+                    adresHash.Add("TELEFON_CEP", telefonCepTxt.Text.Trim)
+                    adresHash.Add("TELEFON_SMS", telefonSmsTxt.Text.Trim)
+                    adresHash.Add("VARSAYILAN", If(seciliAdres = 0, 1, 0))
+                    adresHash.Add("GUN", 1)
+                    adresHash.Add("AKTIF", 1)
+                    If _adres0ID = 0 Then adresHash.Add("CLIENT_ID", Sabitler.GetGuid)
+                    adresHash.Add("TABLO", "CARI_ADRES")
+                    adresHash.Add("IS", "S")
+                    mainPacket.Add(adresHash)
                     ''adre1
                     Dim _adres1ID As Long = Sabitler.Clng_(adres1.Tag, 0L)
                     Dim adres1Hash = New Hashtable()
@@ -464,26 +463,25 @@ Partial Public Class Carifrm
                     adres1Hash.Add("CARI", "FOREGEN_KEY")
                     adres1Hash.Add("AD", adres1.Text.Trim)
                     adres1Hash.Add("ADRES", adresText1.Text.Trim)
-                    Dim adresHashTable1 = adres1Hash
                     ' The previous address's resolved district is passed as the default, so an
                     ' address with no district selected takes the one from the address above it.
                     tempId = Sabitler.Clng_(ilIlce1.EditValue, tempId)
                     If Sabitler.IlilceUstidkontrol.Contains(tempId) Then
                         tempId = Sabitler.Clng_(Sabitler.IlilceUstidkontrol(tempId), tempId)
                     End If
-                    adresHashTable1.Add("ILILCE", tempId)
+                    adres1Hash.Add("ILILCE", tempId)
                     ' The second and third addresses repeat the work and mobile phones of the
                     ' first; the SMS phone is sent only with the first.
-                    adresHashTable1.Add("TELEFON", telefonIsTxt.Text.Trim)
-                    adresHashTable1.Add("TELEFON_CEP", telefonCepTxt.Text.Trim)
+                    adres1Hash.Add("TELEFON", telefonIsTxt.Text.Trim)
+                    adres1Hash.Add("TELEFON_CEP", telefonCepTxt.Text.Trim)
 
-                    adresHashTable1.Add("VARSAYILAN", If(seciliAdres = 1, 1, 0))
-                    adresHashTable1.Add("GUN", 1)
-                    adresHashTable1.Add("AKTIF", 1)
-                    If _adres1ID = 0 Then adresHashTable1.Add("CLIENT_ID", Sabitler.GetGuid)
-                    adresHashTable1.Add("TABLO", "CARI_ADRES")
-                    adresHashTable1.Add("IS", "S")
-                    mainPacket.Add(adresHashTable1)
+                    adres1Hash.Add("VARSAYILAN", If(seciliAdres = 1, 1, 0))
+                    adres1Hash.Add("GUN", 1)
+                    adres1Hash.Add("AKTIF", 1)
+                    If _adres1ID = 0 Then adres1Hash.Add("CLIENT_ID", Sabitler.GetGuid)
+                    adres1Hash.Add("TABLO", "CARI_ADRES")
+                    adres1Hash.Add("IS", "S")
+                    mainPacket.Add(adres1Hash)
 
                     ''adre2
                     Dim _adres2ID As Long = Sabitler.Clng_(adres2.Tag, 0L)
@@ -492,21 +490,20 @@ Partial Public Class Carifrm
                     adres2Hash.Add("CARI", "FOREGEN_KEY")
                     adres2Hash.Add("AD", adres2.Text.Trim)
                     adres2Hash.Add("ADRES", adresText2.Text.Trim)
-                    Dim adresHashTable2 = adres2Hash
                     tempId = Sabitler.Clng_(ilIlce2.EditValue, tempId)
                     If Sabitler.IlilceUstidkontrol.Contains(tempId) Then
                         tempId = Sabitler.Clng_(Sabitler.IlilceUstidkontrol(tempId), tempId)
                     End If
-                    adresHashTable2.Add("ILILCE", tempId)
-                    adresHashTable2.Add("TELEFON", telefonIsTxt.Text.Trim)
-                    adresHashTable2.Add("TELEFON_CEP", telefonCepTxt.Text.Trim)
-                    adresHashTable2.Add("VARSAYILAN", If(seciliAdres = 2, 1, 0))
-                    adresHashTable2.Add("GUN", 1)
-                    adresHashTable2.Add("AKTIF", 1)
-                    If _adres2ID = 0 Then adresHashTable2.Add("CLIENT_ID", Sabitler.GetGuid)
-                    adresHashTable2.Add("TABLO", "CARI_ADRES")
-                    adresHashTable2.Add("IS", "S")
-                    mainPacket.Add(adresHashTable2)
+                    adres2Hash.Add("ILILCE", tempId)
+                    adres2Hash.Add("TELEFON", telefonIsTxt.Text.Trim)
+                    adres2Hash.Add("TELEFON_CEP", telefonCepTxt.Text.Trim)
+                    adres2Hash.Add("VARSAYILAN", If(seciliAdres = 2, 1, 0))
+                    adres2Hash.Add("GUN", 1)
+                    adres2Hash.Add("AKTIF", 1)
+                    If _adres2ID = 0 Then adres2Hash.Add("CLIENT_ID", Sabitler.GetGuid)
+                    adres2Hash.Add("TABLO", "CARI_ADRES")
+                    adres2Hash.Add("IS", "S")
+                    mainPacket.Add(adres2Hash)
                     ' Only card boxes with text are sent; blank boxes add no row.
                     If kartNoTxt1.Text.ExNotEmpty Then
                         Dim _kartNoTxt1ID As Long = Sabitler.Clng_(kartNoTxt1.Tag, 0L)
@@ -522,9 +519,8 @@ Partial Public Class Carifrm
 
                         kartNoTxt1Hash.Add("TABLO", "CARI_PERAKENDE")
                         kartNoTxt1Hash.Add("IS", "S")
-                        Dim kartNoHashTable2 = kartNoTxt1Hash
-                        If _kartNoTxt1ID = 0 Then kartNoHashTable2.Add("CLIENT_ID", Sabitler.GetGuid)
-                        mainPacket.Add(kartNoHashTable2)
+                        If _kartNoTxt1ID = 0 Then kartNoTxt1Hash.Add("CLIENT_ID", Sabitler.GetGuid)
+                        mainPacket.Add(kartNoTxt1Hash)
                     End If
 
                     If kartNoTxt2.Text.ExNotEmpty Then
@@ -537,9 +533,8 @@ Partial Public Class Carifrm
 
                         kartNoTxt2Hash.Add("TABLO", "CARI_PERAKENDE")
                         kartNoTxt2Hash.Add("IS", "S")
-                        Dim kartNoHashTable2 = kartNoTxt2Hash
-                        If _kartNoTxt2ID = 0 Then kartNoHashTable2.Add("CLIENT_ID", Sabitler.GetGuid)
-                        mainPacket.Add(kartNoHashTable2)
+                        If _kartNoTxt2ID = 0 Then kartNoTxt2Hash.Add("CLIENT_ID", Sabitler.GetGuid)
+                        mainPacket.Add(kartNoTxt2Hash)
                     End If
                     If kartNoTxt3.Text.ExNotEmpty Then
                         Dim _kartNoTxt3ID As Long = Sabitler.Clng_(kartNoTxt3.Tag, 0L)
@@ -551,9 +546,8 @@ Partial Public Class Carifrm
 
                         kartNoTxt3Hash.Add("TABLO", "CARI_PERAKENDE")
                         kartNoTxt3Hash.Add("IS", "S")
-                        Dim kartNoHashTable2 = kartNoTxt3Hash
-                        If _kartNoTxt3ID = 0 Then kartNoHashTable2.Add("CLIENT_ID", Sabitler.GetGuid)
-                        mainPacket.Add(kartNoHashTable2)
+                        If _kartNoTxt3ID = 0 Then kartNoTxt3Hash.Add("CLIENT_ID", Sabitler.GetGuid)
+                        mainPacket.Add(kartNoTxt3Hash)
                     End If
 
                     If kartNoTxt4.Text.ExNotEmpty Then
@@ -566,9 +560,8 @@ Partial Public Class Carifrm
 
                         kartNoTxt4Hash.Add("TABLO", "CARI_PERAKENDE")
                         kartNoTxt4Hash.Add("IS", "S")
-                        Dim kartNoHashTable2 = kartNoTxt4Hash
-                        If _kartNoTxt4ID = 0 Then kartNoHashTable2.Add("CLIENT_ID", Sabitler.GetGuid)
-                        mainPacket.Add(kartNoHashTable2)
+                        If _kartNoTxt4ID = 0 Then kartNoTxt4Hash.Add("CLIENT_ID", Sabitler.GetGuid)
+                        mainPacket.Add(kartNoTxt4Hash)
                     End If
 
                     If kartNoTxt5.Text.ExNotEmpty Then
@@ -581,9 +574,8 @@ Partial Public Class Carifrm
 
                         kartNoTxt5Hash.Add("TABLO", "CARI_PERAKENDE")
                         kartNoTxt5Hash.Add("IS", "S")
-                        Dim kartNoHashTable2 = kartNoTxt5Hash
-                        If _kartNoTxt5ID = 0 Then kartNoHashTable2.Add("CLIENT_ID", Sabitler.GetGuid)
-                        mainPacket.Add(kartNoHashTable2)
+                        If _kartNoTxt5ID = 0 Then kartNoTxt5Hash.Add("CLIENT_ID", Sabitler.GetGuid)
+                        mainPacket.Add(kartNoTxt5Hash)
                     End If
 
 
