@@ -287,7 +287,7 @@ Public Class CariLocalToServer
 
                         Dim schemaListesi = Schema.GetSchemaLocal(tablo)
                         For c = 0 To dt.Value.Columns.Count - 1
-                            Dim column = dt.Value.Columns(c).ColumnName.ToString
+                            Dim column = dt.Value.Columns(c).ColumnName
                             Dim cellValue = dt.Value.Rows(i)(c)
 
                             ' Only columns in the local schema that are not IsVioColumn are sent.
