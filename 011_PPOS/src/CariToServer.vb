@@ -383,7 +383,7 @@ Public Class CariToServer
                         Dim tabloSchema As IList(Of SchemaType) = Schema.GetSchemaLocal(tablo)
                         For Col As Integer = 0 To result.Value.Columns.Count - 1
                             'tablodaki alan serverda varsa - sadece aldigim tabloun alanlarlarinidaldan POSte istenmeyen bir alan geldiyse onu almasin
-                            Dim colName As String = result.Value.Columns.Item(Col).ColumnName.ToString()
+                            Dim colName As String = result.Value.Columns.Item(Col).ColumnName
 
                             Dim degerLocal = result.Value.Rows(Row)(Col)
 
