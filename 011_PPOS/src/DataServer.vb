@@ -131,7 +131,7 @@ Partial Public Class DataServer
 
             If tablo = "STOK_BARKOD" Then
                 For i As Integer = 0 To dt.Columns.Count - 1
-                    Dim _columnName As String = dt.Columns(i).ColumnName.ToString
+                    Dim _columnName As String = dt.Columns(i).ColumnName
                     Dim obje As Object = dt.Rows(0).Item(i)
                     If arrS.Contains(_columnName) AndAlso Not Vio(_columnName) AndAlso _columnName <> "unboundSIRA" Then
                         hsXYNEW.Add(_columnName, obje)
@@ -139,7 +139,7 @@ Partial Public Class DataServer
                 Next
             ElseIf tablo = "FIRMASABITLERI" Then
                 For i As Integer = 0 To dt.Columns.Count - 1
-                    Dim _columnName As String = dt.Columns(i).ColumnName.ToString
+                    Dim _columnName As String = dt.Columns(i).ColumnName
                     Dim obje As Object = dt.Rows(0).Item(i)
                     If arrS.Contains(_columnName) AndAlso Not Vio(_columnName) AndAlso _columnName <> "YS_KULLANCI_ADI" AndAlso _columnName <> "YS_SIFRE" Then
                         hsXYNEW.Add(_columnName, obje)
@@ -147,7 +147,7 @@ Partial Public Class DataServer
                 Next
             ElseIf tablo = "ISKONTOLAR" Then
                 For i As Integer = 0 To dt.Columns.Count - 1
-                    Dim _columnName As String = dt.Columns(i).ColumnName.ToString
+                    Dim _columnName As String = dt.Columns(i).ColumnName
                     Dim obje As Object = dt.Rows(0).Item(i)
                     If arrS.Contains(_columnName) AndAlso Not Vio(_columnName) Then
                         If InStr(_columnName, "TARIH") > 0 Then
@@ -161,7 +161,7 @@ Partial Public Class DataServer
                 Next
             Else
                 For i As Integer = 0 To dt.Columns.Count - 1
-                    Dim _columnName As String = dt.Columns(i).ColumnName.ToString
+                    Dim _columnName As String = dt.Columns(i).ColumnName
                     Dim obje As Object = dt.Rows(0).Item(i)
                     If arrS.Contains(_columnName) AndAlso Not Vio(_columnName) Then
                         hsXYNEW.Add(_columnName, obje)
@@ -242,7 +242,7 @@ Partial Public Class DataServer
                     If IsNothing(dtResim) = False AndAlso dtResim.Rows.Count > 0 Then
                         Dim hsXYNEW As New Hashtable
                         For i As Integer = 0 To dtResim.Columns.Count - 1
-                            If Not Vio(dtResim.Columns(i).ColumnName.ToString) Then
+                            If Not Vio(dtResim.Columns(i).ColumnName) Then
                                 hsXYNEW.Add(dtResim.Columns(i).ColumnName, dtResim.Rows(0).Item(i))
                             End If
                         Next
@@ -266,7 +266,7 @@ Partial Public Class DataServer
                     If IsNothing(dtResim) = False AndAlso dtResim.Rows.Count > 0 Then
                         Dim hsXYNEW As New Hashtable
                         For i As Integer = 0 To dtResim.Columns.Count - 1
-                            If Not Vio(dtResim.Columns(i).ColumnName.ToString) Then
+                            If Not Vio(dtResim.Columns(i).ColumnName) Then
                                 hsXYNEW.Add(dtResim.Columns(i).ColumnName, dtResim.Rows(0).Item(i))
                             End If
                         Next
