@@ -8,7 +8,7 @@ Partial Public Class FK_olivettiFormu
         Dim txt As String = Z_Raporu.Text
         Try
             With Z_Raporu
-                .Text += "... Yazdırılıyor".ToString
+                .Text += "... Yazdırılıyor"
             End With
             Z_Raporu.Enabled = False
             ' Lets the changed caption and disabled state repaint before the device calls block
@@ -45,7 +45,7 @@ Partial Public Class FK_olivettiFormu
         Dim txt As String = RAPOR_AL.Text
         Try
             With RAPOR_AL
-                .Text += "... Yazdırılıyor".ToString
+                .Text += "... Yazdırılıyor"
             End With
             RAPOR_AL.Enabled = False
             Application.DoEvents()
@@ -69,7 +69,7 @@ Partial Public Class FK_olivettiFormu
         Dim txt As String = X_Raporu.Text
         Try
             With X_Raporu
-                .Text += "... Yazdırılıyor".ToString
+                .Text += "... Yazdırılıyor"
             End With
             X_Raporu.Enabled = False
             Application.DoEvents()
@@ -155,7 +155,7 @@ Partial Public Class FK_olivettiFormu
         Dim txt As String = YAZ.Text
         Try
             With YAZ
-                .Text += "... Yazdırılıyor".ToString
+                .Text += "... Yazdırılıyor"
             End With
             YAZ.Enabled = False
             Application.DoEvents()
@@ -328,7 +328,7 @@ Partial Public Class FK_olivettiFormu
         Dim txt As String = FK_RAPOR_AL.Text
         Try
             With FK_RAPOR_AL
-                .Text += "...Yazdırılıyor".ToString
+                .Text += "...Yazdırılıyor"
             End With
             FK_RAPOR_AL.Enabled = False
             Application.DoEvents()
