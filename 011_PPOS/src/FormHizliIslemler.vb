@@ -53,7 +53,7 @@ Partial Public Class FormHizliIslemler
     Private Sub MeLoad(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Sabitler.Dil.Change(Me)
         Listele()
-        MasaAdi.Text = Masa.UstAd & "/".ToString & Masa.Ad
+        MasaAdi.Text = Masa.UstAd & "/" & Masa.Ad
 
         ADISYON.Enabled = Sabitler.Yetki.Adisyon
         MUTFAK.Enabled = Sabitler.Yetki.Mutfak
@@ -145,7 +145,7 @@ Partial Public Class FormHizliIslemler
     ''' </summary>
     Private Sub Not_click(ByVal sender As Object, ByVal e As EventArgs) 
         Dim bt As Button = TryCast(sender, Button)
-        nottext.Text &= " ".ToString & bt.Text
+        nottext.Text &= " " & bt.Text
         nottext.SelectionStart = nottext.Text.Length
         bt.Enabled = False
     End Sub
