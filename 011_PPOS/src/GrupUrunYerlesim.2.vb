@@ -376,9 +376,9 @@ Public Class GrupUrunYerlesim
                     ' The DIGI and BIZERBA groups are recognised by button text and show receipts
                     ' waiting on the scales instead of products.
                     Select Case AktifGrup.Text
-                        Case "DIGI".ToString
+                        Case "DIGI"
                             DigiBekleyenleriYerlestir()
-                        Case "BIZERBA".ToString
+                        Case "BIZERBA"
                             BizerbaBeklenleriYerlestir()
                         Case Else
                             UrunYerlestir(AktifGrup)
@@ -582,7 +582,7 @@ Public Class GrupUrunYerlesim
             Dim urn As Urun
             Dim btn1 As MyUrunButon
             urn = New Urun
-            urn.Ad = ht("FIS_NO").ToString & vbNewLine & Sabitler.SabitText.Tutar & " :".ToString & Sabitler.Yuvarla(Sabitler.CDec_(ht("TUTAR"), 0)).ToString
+            urn.Ad = ht("FIS_NO").ToString & vbNewLine & Sabitler.SabitText.Tutar & " :" & Sabitler.Yuvarla(Sabitler.CDec_(ht("TUTAR"), 0)).ToString
             ' The button barcode is the BARKOD value followed by the file path, and UrunClick
             ' passes it to BarkoddanAra.
             urn.Barkod = ht("BARKOD").ToString & ht("DOSYA").ToString
