@@ -28,7 +28,7 @@ Partial Public Class HizliIslemler
     Private Sub MeLoad(sender As Object, e As EventArgs) Handles Me.Load
         Dil.Change(Me)
         Listele()
-        MasaAdi.Text = Masa.UstAd + "/".ToString + Masa.Ad
+        MasaAdi.Text = Masa.UstAd + "/" + Masa.Ad
         ADISYON.Enabled = Yetki.Adisyon
         MUTFAK.Enabled = Yetki.Mutfak
         If Not Yetki.Rapor Then
@@ -119,7 +119,7 @@ Partial Public Class HizliIslemler
         Dim x As Button = TryCast(sender, Button)
         ' Setting Text raises TextChanged, which re-enables only notes absent from the text, so
         ' this button stays disabled and a note cannot be added twice.
-        nottext.Text += " ".ToString + x.Text
+        nottext.Text += " " + x.Text
         nottext.SelectionStart = nottext.Text.Length
         x.Enabled = False
     End Sub
