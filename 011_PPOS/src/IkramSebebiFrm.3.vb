@@ -46,7 +46,7 @@ Partial Public Class IkramSebebiFrm
     End Sub
     Private Sub not_click(sender As Object, e As EventArgs)
         Dim btn As Button = TryCast(sender, Button)
-        nottext.Text &= " ".ToString() & btn.Text
+        nottext.Text &= " " & btn.Text
         ' Disabling stops the same reason being appended twice.
         btn.Enabled = False
     End Sub
