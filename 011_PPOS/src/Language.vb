@@ -289,7 +289,7 @@ Public Class Language
             ' value.
             txt.Properties.AllowMouseWheel = False
 
-            If txt.ToolTipTitle = "Z".ToString Then
+            If txt.ToolTipTitle = "Z" Then
 
                 txt.Properties.NullValuePrompt = Cevir("ZORUNLU")
                 txt.Properties.NullValuePromptShowForEmptyValue = True
@@ -318,7 +318,7 @@ Public Class Language
     ''' without grouping. Unmatched titles leave the mask untouched.
     ''' </summary>
     Public Sub SetMask(textEdit As DevExpress.XtraEditors.TextEdit)
-        If textEdit.ToolTipTitle = "MASK_ALT".ToString Then
+        If textEdit.ToolTipTitle = "MASK_ALT" Then
             textEdit.Properties.Mask.MaskType = MaskType.Numeric
             textEdit.Properties.Mask.EditMask = Sabitler.SayiFormatiToplam.Replace("{0:", "").Replace("}", "")
 
@@ -328,7 +328,7 @@ Public Class Language
             AddHandler textEdit.TextChanged, AddressOf TutarGrupla_TextChanged
             TutarGrupla_TextChanged(textEdit, EventArgs.Empty)
 
-        ElseIf textEdit.ToolTipTitle = "MASK_SATIR".ToString Then
+        ElseIf textEdit.ToolTipTitle = "MASK_SATIR" Then
             textEdit.Properties.Mask.MaskType = MaskType.Numeric
             textEdit.Properties.Mask.EditMask = Sabitler.SayiFormatiSatir.Replace("{0:", "").Replace("}", "")
 
@@ -336,14 +336,14 @@ Public Class Language
             AddHandler textEdit.TextChanged, AddressOf TutarGrupla_TextChanged
             TutarGrupla_TextChanged(textEdit, EventArgs.Empty)
 
-        ElseIf textEdit.ToolTipTitle = "MASK_INT".ToString Then
+        ElseIf textEdit.ToolTipTitle = "MASK_INT" Then
             textEdit.Properties.Mask.MaskType = MaskType.Numeric
-            textEdit.Properties.Mask.EditMask = "f0".ToString
+            textEdit.Properties.Mask.EditMask = "f0"
             textEdit.Properties.Mask.UseMaskAsDisplayFormat = True
 
-        ElseIf textEdit.ToolTipTitle = "MASK_TERAZI".ToString Then
+        ElseIf textEdit.ToolTipTitle = "MASK_TERAZI" Then
             textEdit.Properties.Mask.MaskType = MaskType.Numeric
-            textEdit.Properties.Mask.EditMask = "f3".ToString
+            textEdit.Properties.Mask.EditMask = "f3"
         End If
     End Sub
 
