@@ -9,7 +9,7 @@ Partial Public Class MagicFaceFrm
 
     Private Sub MACIG_FACE_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If (AX.OpenNetwork(7005) = 1) Then
-            DURUMMM.Text = "Cihaza bağlantı sağlandı".ToString()
+            DURUMMM.Text = "Cihaza bağlantı sağlandı"
         End If
         Sabitler.Dil.Change(Me)
     End Sub
@@ -36,7 +36,7 @@ Partial Public Class MagicFaceFrm
                 KartNo = field
                 OK.PerformClick()
             Else
-                YUZ_PARMAK_KART.Text = "Tanımsız cari".ToString()
+                YUZ_PARMAK_KART.Text = "Tanımsız cari"
                 YUZ_PARMAK_KART.BackColor = Color.Crimson
             End If
             CariId = cari.Id
