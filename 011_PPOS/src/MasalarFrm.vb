@@ -842,7 +842,7 @@ Partial Public Class MasalarFrm
             If Not String.IsNullOrWhiteSpace(name) Then
                 Dim m1 As New masaBtn()
                 m1.SetId(0)
-                m1.Ad = name.ToString
+                m1.Ad = name
                 m1.KisiSayisi = 4
                 m1.Height = 100
                 m1.Width = 100
@@ -866,7 +866,7 @@ Partial Public Class MasalarFrm
 
                 Dim S = New TextBox With {
                     .Name = "S-" + m1.Ad,
-                    .Text = m1.Width.ToString() + ",".ToString() + m1.Height.ToString(),
+                    .Text = m1.Width.ToString() + "," + m1.Height.ToString(),
                     .Dock = DockStyle.Top,
                     .Parent = m1
                 }
@@ -948,7 +948,7 @@ Partial Public Class MasalarFrm
 
                     Dim S = New TextBox With {
                         .Name = "S-" + i.ToString,
-                        .Text = m1.Width.ToString() + ",".ToString() + m1.Height.ToString(),
+                        .Text = m1.Width.ToString() + "," + m1.Height.ToString(),
                         .Dock = DockStyle.Top,
                         .Parent = m1
                     }
@@ -988,7 +988,7 @@ Partial Public Class MasalarFrm
             Dim tb As TextBox = TryCast(sender, TextBox)
             Dim masaa As masaBtn = TryCast(tb.Parent, masaBtn)
             If IsNumeric(tb.Text) Then
-                masaa.KisiSayisi = CInt_(tb.Text.ToString, 0)
+                masaa.KisiSayisi = CInt_(tb.Text, 0)
             Else
                 masaa.KisiSayisi = 1
             End If
@@ -1062,7 +1062,7 @@ Partial Public Class MasalarFrm
                     If TypeOf (ct) Is TextBox Then
                         Dim t As TextBox = ct
                         If t.Name.StartsWith("S-") Then
-                            t.Text = btn.Width & ",".ToString() & btn.Height
+                            t.Text = btn.Width & "," & btn.Height
                         End If
                     End If
                 Next
@@ -1240,7 +1240,7 @@ Partial Public Class MasalarFrm
 
                         Dim S = New TextBox With {
                 .Name = "S-" & m1.GetId,
-                .Text = m1.Width.ToString() + ",".ToString() + m1.Height.ToString(),
+                .Text = m1.Width.ToString() + "," + m1.Height.ToString(),
                 .Dock = DockStyle.Top,
                 .Parent = m1
             }
