@@ -464,18 +464,18 @@ Public Class OlivettiPbtMain
             End If
 
             Using brm As New BilgilendirFrm
-                brm.baslikLabel.Text = "PBT 990".ToString
+                brm.baslikLabel.Text = "PBT 990"
                 brm.EkAcikalama = "Hata Kodu :" & status.ErrorCode.ToString
 
                 ' Code 61 gets its own text about the department. When it comes from
                 ' Registeringsale, deger holds the item name.
                 Select Case status.ErrorCode
                     Case 61
-                        brm.metinLabel.Text = "Hata : Ürün <size=24><color=#ff0000>Departmanı</color></size> kasada tanımlı değil".ToString &
-                            "<br>Hata yeri :".ToString & islem & "<br>Hata sebebi : ".ToString & deger
+                        brm.metinLabel.Text = "Hata : Ürün <size=24><color=#ff0000>Departmanı</color></size> kasada tanımlı değil" &
+                            "<br>Hata yeri :" & islem & "<br>Hata sebebi : " & deger
                     Case Else
-                        brm.metinLabel.Text = "Hata :".ToString & status.ErrorMessage.ToString &
-                                                "<br>Hata yeri :".ToString & islem & "<br>Hata sebebi : ".ToString & deger
+                        brm.metinLabel.Text = "Hata :" & status.ErrorMessage.ToString &
+                                                "<br>Hata yeri :" & islem & "<br>Hata sebebi : " & deger
                 End Select
 
                 brm.ShowDialog()
