@@ -487,7 +487,7 @@ Partial Public Class PaketServisFrm
         Dim CevapsizAramaSayi As Integer = Sabitler.DblLocal.GetInt("EXEC POS_CEVAPSIZ_ARAMA_SAYISI")
 
         If CevapsizAramaSayi > 0 Then
-            CEVAPLANMAMIS_ARAMALAR.Text += " (".ToString & CevapsizAramaSayi & ")".ToString
+            CEVAPLANMAMIS_ARAMALAR.Text += " (" & CevapsizAramaSayi & ")"
 
         End If
     End Sub
@@ -516,7 +516,7 @@ Partial Public Class PaketServisFrm
         Dim cevapsizAramaSayi As Integer = CEVAPSIZ_GW.RowCount
 
         If cevapsizAramaSayi > 0 Then
-            CEVAPLANMAMIS_ARAMALAR.Text += " (".ToString + cevapsizAramaSayi.ToString + ")".ToString
+            CEVAPLANMAMIS_ARAMALAR.Text += " (" + cevapsizAramaSayi.ToString + ")"
         End If
 
         If YenimiAcildi Then
