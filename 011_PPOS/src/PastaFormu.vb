@@ -141,7 +141,7 @@ Partial Public Class PastaFormu
 
         ' Sends WM_NCLBUTTONDOWN with HTCAPTION so that pressing the heading label drags the form,
         ' which has no control box.
-        Dim msg As Message = Message.Create(Handle, &HA1, New IntPtr(CInt(2)), IntPtr.Zero)
+        Dim msg As Message = Message.Create(Handle, &HA1, New IntPtr(2), IntPtr.Zero)
         DefWndProc(msg)
     End Sub
 
@@ -201,7 +201,7 @@ Partial Public Class PastaFormu
         Dim file = New OpenFileDialog With {
         .Title = Dil.Cevir("RESIM_SEC", False),
         .InitialDirectory = "C:\",
-       .Filter = "Image Files (*.bmp, *.jpg,*.png)|*.bmp;*.jpg;*.png".ToString,
+       .Filter = "Image Files (*.bmp, *.jpg,*.png)|*.bmp;*.jpg;*.png",
         .FilterIndex = 2,
         .RestoreDirectory = True}
 
