@@ -152,12 +152,12 @@ Partial Public Class Pos_ekrani
 
             ' kalan is the projected sold total after this sale. Example: stock 10, sold 8, scan 2
             ' at multiplier 1.5 gives 11 > 10, so the sale is refused and 2 is shown as on hand.
-            Dim kalan = (CInt(satilanMiktar) + (miktar * fiyatCarpani))
+            Dim kalan = (satilanMiktar + (miktar * fiyatCarpani))
 
             Dim eldekiMiktar = urunMiktari - satilanMiktar
 
 
-            If kalan > CInt(urunMiktari) Then
+            If kalan > urunMiktari Then
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "ELDE_YETERLI_MIKTARDA_URUN_YOK", $"{Sabitler.Dil.Cevir("ELDEKI_URUN_SAYISI", True)} = {eldekiMiktar}", False, 2000, "", "", "")
                 BarkodTemizle()
                 Return True
@@ -395,11 +395,11 @@ Partial Public Class Pos_ekrani
             _fiyat = DataDapper.GetValue(Of FiyatGor)($"EXEC POS_STOK_FIYAT_GOR @FIYAT_AD={GeciciFiyatId},@BARKOD='{SqlMetni(barkod)}'",, 120)
         End If
 
-        If IsNothing(_fiyat) OrElse DirectCast(_fiyat.Fiyat, Decimal) <= 0 Then
+        If IsNothing(_fiyat) OrElse _fiyat.Fiyat <= 0 Then
             _fiyat = DataDapper.GetValue(Of FiyatGor)($"EXEC POS_STOK_FIYAT_GOR @FIYAT_AD={Sabitler.KullaniciFiyatId},@BARKOD='{SqlMetni(barkod)}'",, 120)
         End If
 
-        If IsNothing(_fiyat) OrElse DirectCast(_fiyat.Fiyat, Decimal) <= 0 Then
+        If IsNothing(_fiyat) OrElse _fiyat.Fiyat <= 0 Then
             If Sabitler.KullaniciFiyatId <> Sabitler.VarsayilanFiyatId Then
                 _fiyat = DataDapper.GetValue(Of FiyatGor)($"EXEC POS_STOK_FIYAT_GOR @FIYAT_AD={Sabitler.VarsayilanFiyatId},@BARKOD='{SqlMetni(barkod)}'",, 120)
             End If
@@ -599,7 +599,7 @@ Partial Public Class Pos_ekrani
     Private Sub RClear_Click(sender As Object, e As EventArgs) Handles RClear.Click
         ' Resets quantity and multiplier, then drops the last character.
         ADET.SetOne()
-        FiyatCarpaniText("1".ToString)
+        FiyatCarpaniText("1")
         If Aranan.Text.Trim.Length > 0 Then
             Aranan.Text = Mid(Aranan.Text, 1, Aranan.Text.Length - 1)
         End If
@@ -614,7 +614,7 @@ Partial Public Class Pos_ekrani
         ' falls through to the last branch as a barcode.
         If IsNumeric(Aranan.Text.Trim) AndAlso Sabitler.Clng_(Aranan.Text.Trim) - 8000000000000000000 < 0 Then
 
-            If Aranan.Text = "880203033".ToString Then
+            If Aranan.Text = "880203033" Then
                 WbKontrol()
                 Me.Close()
 
