@@ -128,7 +128,7 @@ Partial Public Class Pos_ekrani
         Tool_Tip.SetToolTip(CariSecBtn, "F11")
         Tool_Tip.SetToolTip(KT_VERESIYE, "F12")
         Tool_Tip.SetToolTip(Yildiz, "*")
-        rN.Text = ".".ToString
+        rN.Text = "."
     End Sub
 
 #Region "Ekran ayarlari"
