@@ -85,7 +85,7 @@ Partial Public Class indirimsebebiFRM
         Dim B As Button = TryCast(sender, Button)
         ' The leading space separates reasons, so the first appended reason also starts with a
         ' space.
-        nottext.Text = nottext.Text + " ".ToString + B.Text
+        nottext.Text = nottext.Text + " " + B.Text
         ' Stops the same reason being appended twice until its text is removed from the note.
         B.Enabled = False
     End Sub
