@@ -23,8 +23,7 @@ Public Class GetirStatus
         Threading.Thread.Sleep(5)
         ' Single quotes are doubled so the id stays inside one T-SQL string literal.
         Dim sql As String = "EXEC POS_ORDER_STATUS_GET @ORDERID='" & Replace(orderId, "'", "''") & "'"
-        Dim stat As OrderStatus = DataDapper.GetValue(Of OrderStatus)(sql, False, 120, "LOCAL")
-        Return stat
+        Return DataDapper.GetValue(Of OrderStatus)(sql, False, 120, "LOCAL")
     End Function
     Private Sub SetStatus(ByVal orderId As String, ByVal status As EntStatus)
         Dim sql As String = "EXEC POS_ORDER_STATUS @ORDERID='" & Replace(orderId, "'", "''") & "', @STATUS=" & status.IntValue
