@@ -485,8 +485,7 @@ Public Class HuginMain
     Private Function KasayaTahsilatYazildi(payment As PaymentInfo) As Boolean
         Try
             Dim answer As String = HPrinter.PrintPayment(payment.Type, payment.Index, payment.PaidTotal)
-            Dim status3 As Boolean = Not HuginError.GetInstance.Status(answer, "", False, False, True).HasError
-            Return status3
+            Return Not HuginError.GetInstance.Status(answer, "", False, False, True).HasError
         Catch ex As Exception
             Return False
         End Try
@@ -523,8 +522,7 @@ Public Class HuginMain
     Private Function KasayaIndirimYazildi(adj As Adjustment) As Boolean
         Try
             Dim answer As String = HPrinter.PrintAdjustment(CInt(adj.Type), adj.Amount, adj.percentage)
-            Dim status3 As Boolean = Not HuginError.GetInstance().Status(answer, "", False, False, True).HasError
-            Return status3
+            Return Not HuginError.GetInstance().Status(answer, "", False, False, True).HasError
         Catch ex As Exception
             Return False
         End Try
