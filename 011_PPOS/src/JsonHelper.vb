@@ -39,8 +39,7 @@ Public Class JsonHelper
         Dim js As New DataContractJsonSerializer(GetType(T))
         Dim ms As New MemoryStream(UTF8Encoding.UTF8.GetBytes(jsonString))
 
-        Dim obj As T = DirectCast(js.ReadObject(ms), T)
-        Return obj
+        Return DirectCast(js.ReadObject(ms), T)
     End Function
 
     ''' <summary>
