@@ -186,8 +186,7 @@ Public Class ManageAzer
             ' Only the service call is guarded, so an exception while reading the screen rows
             ' above reaches the caller.
             Try
-                Dim saa = _taxOperation.Rollback(a)
-                Return saa
+                Return _taxOperation.Rollback(a)
             Catch ex As Exception
                 Dim b As New TaxManager.Response.MBAResponse
                 b.IsSucces = False
