@@ -507,8 +507,7 @@ Public Class ManageBeko
                     Log.GetInstance.Log("Auth Fail: " & response.StatusCode & " - " & resultString)
                     Return Nothing
                 End If
-                Dim result = JsonConvert.DeserializeObject(Of CashRegister.Beko.Cloud.LoginResponse)(resultString)
-                Return result
+                Return JsonConvert.DeserializeObject(Of CashRegister.Beko.Cloud.LoginResponse)(resultString)
             End Using
         Catch ex As Exception
             Log.GetInstance.Log(ex.Message, $"Auth_PostApiLogin: {resultString}")
