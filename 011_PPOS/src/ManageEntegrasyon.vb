@@ -297,8 +297,7 @@ Public Class ManageEntegrasyon
         Try
             For Each ent In Entagrasyonlar
                 If ent.EntInfo.Id = entId Then
-                    Dim result = Await ent.Hazirlaniyor(siparisId)
-                    Return result
+                    Return Await ent.Hazirlaniyor(siparisId)
                 End If
 
             Next
@@ -318,8 +317,7 @@ Public Class ManageEntegrasyon
         Try
             For Each ent In Entagrasyonlar
                 If ent.EntInfo.Id = entId Then
-                    Dim result = Await ent.Hazirlandi(siparisId)
-                    Return result
+                    Return Await ent.Hazirlandi(siparisId)
                 End If
 
             Next
@@ -435,8 +433,7 @@ Public Class ManageEntegrasyon
     Public Async Function IptalSebebi(entId As Long, siparisId As String) As Task(Of List(Of CancelDto))
         For Each ent In Entagrasyonlar
             If ent.EntInfo.Id = entId Then
-                Dim result = Await ent.IptalSebepleri(siparisId)
-                Return result
+                Return Await ent.IptalSebepleri(siparisId)
             End If
         Next
 
@@ -598,8 +595,7 @@ Public Class ManageEntegrasyon
         Try
             For Each ent In Entagrasyonlar
                 If ent.EntInfo.Id = entId Then
-                    Dim result = Await ent.SaveProducts()
-                    Return result
+                    Return Await ent.SaveProducts()
                 End If
             Next
 
