@@ -583,8 +583,7 @@ Public Class ManageSybenoMobil
                 Else
 
 
-                    Dim veri = JsonConvert.DeserializeObject(Of T)(resultJson)
-                    Return veri
+                    Return JsonConvert.DeserializeObject(Of T)(resultJson)
                 End If
 
             End Using
