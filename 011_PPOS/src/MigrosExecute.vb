@@ -53,8 +53,7 @@ Public Class MigrosExecute
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
-        Dim output = JsonConvert.SerializeObject(obj)
-        Return output
+        Return JsonConvert.SerializeObject(obj)
     End Function
     Private Function GetStatusRestoranJson(Optional storeOffDateOption As String = Nothing) As String
 
@@ -73,8 +72,7 @@ Public Class MigrosExecute
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
-        Dim output = JsonConvert.SerializeObject(obj)
-        Return output
+        Return JsonConvert.SerializeObject(obj)
     End Function
     Private Function GetStatusJson(orderStatus As StatusEnum, orderId As Long,
                                    Optional cancelReason As String = Nothing) As String
@@ -95,8 +93,7 @@ Public Class MigrosExecute
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
-        Dim output = JsonConvert.SerializeObject(obj)
-        Return output
+        Return JsonConvert.SerializeObject(obj)
     End Function
 
     Private Function GetStatusCancelJson(userId As Long, orderId As Long,
@@ -118,8 +115,7 @@ Public Class MigrosExecute
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
-        Dim output = JsonConvert.SerializeObject(obj)
-        Return output
+        Return JsonConvert.SerializeObject(obj)
     End Function
 
     Private Function GetStoreMenusByStoreIdsJson() As String
@@ -137,8 +133,7 @@ Public Class MigrosExecute
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
-        Dim output = JsonConvert.SerializeObject(obj)
-        Return output
+        Return JsonConvert.SerializeObject(obj)
     End Function
     Private Function GetMenusProductJson(menuid As Long) As String
 
@@ -154,8 +149,7 @@ Public Class MigrosExecute
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
-        Dim output = JsonConvert.SerializeObject(obj)
-        Return output
+        Return JsonConvert.SerializeObject(obj)
     End Function
 
     Public Async Function ExecuteStatusSyncAsync(status As StatusEnum, orderId As Long, Optional cancelReason As String = Nothing) As Task(Of Response)
@@ -194,8 +188,7 @@ Public Class MigrosExecute
                                                                   GetOrdersJson())
 
 
-        Dim packages = migrosDal
-        Return packages
+        Return migrosDal
     End Function
 
 
@@ -256,8 +249,7 @@ Public Class MigrosExecute
         Return Nothing
     End Function
     Public Async Function GetCancelReasonsAsync() As Task(Of ResponseCancelDatum)
-        Dim cancelReason = Await GetAsync(Of ResponseCancelDatum)("/Mapping/GetCancelReasons")
-        Return cancelReason
+        Return Await GetAsync(Of ResponseCancelDatum)("/Mapping/GetCancelReasons")
 
     End Function
 
