@@ -48,8 +48,8 @@ Public Class MigrosExecute
 
     Private Function GetOrdersJson() As String
 
-        Dim [Dim] = JsonConvert.SerializeObject(New GetDto(_info.StoreId))
-        Dim encryptedJson = AESEncrypt([Dim])
+        Dim plainJson = JsonConvert.SerializeObject(New GetDto(_info.StoreId))
+        Dim encryptedJson = AESEncrypt(plainJson)
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
@@ -63,12 +63,12 @@ Public Class MigrosExecute
          .storeGroupId = _info.StoreGroupId.ToLong(0L),
         .storeOffDateOption = storeOffDateOption
         }
-        Dim [Dim] = JsonConvert.SerializeObject(storeStatus,
+        Dim plainJson = JsonConvert.SerializeObject(storeStatus,
                                                  Newtonsoft.Json.Formatting.Indented,
                                                   New JsonSerializerSettings() With {
               .NullValueHandling = NullValueHandling.Ignore
                                                             })
-        Dim encryptedJson = AESEncrypt([Dim])
+        Dim encryptedJson = AESEncrypt(plainJson)
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
@@ -84,12 +84,12 @@ Public Class MigrosExecute
             .cancelReason = cancelReason
         }
 
-        Dim [Dim] = JsonConvert.SerializeObject(dto,
+        Dim plainJson = JsonConvert.SerializeObject(dto,
                                                  Newtonsoft.Json.Formatting.Indented,
                                                   New JsonSerializerSettings() With {
               .NullValueHandling = NullValueHandling.Ignore
                                                             })
-        Dim encryptedJson = AESEncrypt([Dim])
+        Dim encryptedJson = AESEncrypt(plainJson)
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
@@ -106,12 +106,12 @@ Public Class MigrosExecute
             .cancelReason = cancelReason
         }
 
-        Dim [Dim] = JsonConvert.SerializeObject(dto,
+        Dim plainJson = JsonConvert.SerializeObject(dto,
                                                  Newtonsoft.Json.Formatting.Indented,
                                                   New JsonSerializerSettings() With {
               .NullValueHandling = NullValueHandling.Ignore
                                                             })
-        Dim encryptedJson = AESEncrypt([Dim])
+        Dim encryptedJson = AESEncrypt(plainJson)
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
@@ -122,14 +122,14 @@ Public Class MigrosExecute
 
         Dim dto = New ListClass(_info.StoreId.ToLong(0L))
 
-        Dim [Dim] = JsonConvert.SerializeObject(dto,
+        Dim plainJson = JsonConvert.SerializeObject(dto,
                                                  Newtonsoft.Json.Formatting.Indented,
                                                   New JsonSerializerSettings() With {
               .NullValueHandling = NullValueHandling.Ignore
                                                             })
 
 
-        Dim encryptedJson = AESEncrypt([Dim])
+        Dim encryptedJson = AESEncrypt(plainJson)
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
@@ -138,14 +138,14 @@ Public Class MigrosExecute
     Private Function GetMenusProductJson(menuid As Long) As String
 
         Dim dto = New ResponseMenu(menuid)
-        Dim [Dim] = JsonConvert.SerializeObject(dto,
+        Dim plainJson = JsonConvert.SerializeObject(dto,
                                                  Newtonsoft.Json.Formatting.Indented,
                                                   New JsonSerializerSettings() With {
               .NullValueHandling = NullValueHandling.Ignore
                                                             })
 
 
-        Dim encryptedJson = AESEncrypt([Dim])
+        Dim encryptedJson = AESEncrypt(plainJson)
         Dim obj As New GetResultCrypt With {
             .value = encryptedJson
         }
