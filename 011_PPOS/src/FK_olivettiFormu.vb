@@ -336,13 +336,13 @@ Partial Public Class FK_olivettiFormu
             drm = PBTFrontOfficeProject.FPUFuctions.Instance.SetModeLogin("0000")
             MesajYaz(drm, "SetModeLogin")
             ' .Date drops the time part, so only the calendar day is sent.
-            Dim T_1 As Date = CDate(T1.EditValue).Date
-            Dim T_2 As Date = CDate(T2.EditValue).Date
+            Dim ilkTarih As Date = CDate(T1.EditValue).Date
+            Dim sonTarih As Date = CDate(T2.EditValue).Date
             ' Builds ddMMyy from a four-digit year: day 9, month 11 and a year ending in 31 give
             ' "091131".
-            Dim String1 As String = T_1.Day.ToString("D2") & T_1.Month.ToString("D2") & T_1.Year.ToString.Substring(2, 2)
-            Dim String2 As String = T_2.Day.ToString("D2") & T_2.Month.ToString("D2") & T_2.Year.ToString.Substring(2, 2)
-            drm = PBTFrontOfficeProject.FPUFuctions.Instance.ReadFMDatailByDate(String1, String2)
+            Dim bas As String = ilkTarih.Day.ToString("D2") & ilkTarih.Month.ToString("D2") & ilkTarih.Year.ToString.Substring(2, 2)
+            Dim bit As String = sonTarih.Day.ToString("D2") & sonTarih.Month.ToString("D2") & sonTarih.Year.ToString.Substring(2, 2)
+            drm = PBTFrontOfficeProject.FPUFuctions.Instance.ReadFMDatailByDate(bas, bit)
             MesajYaz(drm, "Z raporu iki tarih arası", False)
             drm = PBTFrontOfficeProject.FPUFuctions.Instance.ChangeECRMode(1)
             Call MesajYaz(drm, "ChangeECRMode", False)
