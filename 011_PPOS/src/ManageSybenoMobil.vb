@@ -675,8 +675,8 @@ Public Class ManageSybenoMobil
                 Exit Function
             End If
         End If
-        Dim a1 As Boolean = Await _postApi($"/adisyon", bill)
-        If a1 Then
+        Dim gonderildi As Boolean = Await _postApi($"/adisyon", bill)
+        If gonderildi Then
             ' Marks the receipt as sent; GetList and the TahsilatKotrol methods only pick up
             ' receipts whose column is above 0.
             DblLocal.SaveRow($"UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = {bill.BillNr} WHERE ID = {fis.Id}", True)
@@ -760,8 +760,8 @@ Public Class ManageSybenoMobil
                 Exit Function
             End If
         End If
-        Dim a1 As Boolean = Await _postApi($"/adisyon", bill)
-        If a1 Then
+        Dim gonderildi As Boolean = Await _postApi($"/adisyon", bill)
+        If gonderildi Then
             DblLocal.SaveRow("UPDATE POS_GECICI SET ING_MOBIL_FIS_NO = " & bill.BillNr & " WHERE ID = " & fisId, True)
         Else
             Msg.ShowMessage(Mesajci.MesajTuru.DIGER, "Adisyon kasaya gönderilemedi")
