@@ -270,20 +270,20 @@ Public Class GrupUrunYerlesim
         Dim arr As New ArrayList()
         Try
             If Directory.Exists(Sabitler.DigiDosyaYolu) Then
-                Dim temp(5000) As String
-                temp = Directory.GetFiles(Sabitler.DigiDosyaYolu)
+                Dim dosyalar(5000) As String
+                dosyalar = Directory.GetFiles(Sabitler.DigiDosyaYolu)
 
-                For i As Integer = 0 To temp.Count - 1
+                For i As Integer = 0 To dosyalar.Count - 1
                     Dim ht As New Hashtable
                     ' The receipt number is the part of the full path after its first "-", with
                     ' ".csv" removed. "...\A-0042.csv" gives "0042", then 42. A path with no "-"
                     ' throws; the error is logged and only the files read so far are returned.
-                    Dim fisNo As String = Trim(Replace(Split(temp(i), "-")(1), ".csv", ""))
+                    Dim fisNo As String = Trim(Replace(Split(dosyalar(i), "-")(1), ".csv", ""))
                     If IsNumeric(fisNo) Then
                         fisNo = Sabitler.CInt_(fisNo, 0).ToString
                     End If
                     Dim Toplam As Decimal = 0
-                    Using sr As New StreamReader(temp(i))
+                    Using sr As New StreamReader(dosyalar(i))
                         Dim line As String
                         line = sr.ReadLine()
                         Do While Not line Is Nothing
@@ -301,7 +301,7 @@ Public Class GrupUrunYerlesim
                     ht.Add("FIS_NO", fisNo)
                     ht.Add("TUTAR", Toplam)
                     ht.Add("BARKOD", "RM60")
-                    ht.Add("DOSYA", temp(i))
+                    ht.Add("DOSYA", dosyalar(i))
                     arr.Add(ht)
                 Next
             End If
