@@ -609,15 +609,15 @@ Class InposMain
         End If
     End Sub
 
-    Public Sub ZReportDate(ByVal z1 As Date, ByVal z2 As Date)
+    Public Sub ZReportDate(ByVal startDate As Date, ByVal endDate As Date)
         InitInpos()
 
         Dim responseMessage As String = String.Empty
         Dim responseMessageLength As Integer = 12288
         ' With a four-digit year, "yyy" prints all four digits. The result is an eight-digit
         ' year-month-day number that is parsed as UInteger.
-        Dim d1 As String = z1.ToString("yyyMMdd")
-        Dim d2 As String = z2.ToString("yyyMMdd")
+        Dim d1 As String = startDate.ToString("yyyMMdd")
+        Dim d2 As String = endDate.ToString("yyyMMdd")
 
         Dim ret As Inpos.InposExtError = Inpos.InposExt.FMDataDate(CType(10 * Me.timeout, UInteger), CType(UInteger.Parse(d1), UInteger), CType(UInteger.Parse(d2), UInteger), responseMessage, responseMessageLength)
         If ret <> Inpos.InposExtError.InposExtErrorNone Then
