@@ -619,7 +619,7 @@ Class InposMain
         Dim d1 As String = startDate.ToString("yyyMMdd")
         Dim d2 As String = endDate.ToString("yyyMMdd")
 
-        Dim ret As Inpos.InposExtError = Inpos.InposExt.FMDataDate(CType(10 * Me.timeout, UInteger), CType(UInteger.Parse(d1), UInteger), CType(UInteger.Parse(d2), UInteger), responseMessage, responseMessageLength)
+        Dim ret As Inpos.InposExtError = Inpos.InposExt.FMDataDate(CType(10 * Me.timeout, UInteger), UInteger.Parse(d1), UInteger.Parse(d2), responseMessage, responseMessageLength)
         If ret <> Inpos.InposExtError.InposExtErrorNone Then
             ShowError(ret)
         End If
