@@ -1007,11 +1007,11 @@ Partial Public Class MasalarFrm
             Dim tb As TextBox = TryCast(sender, TextBox)
             Dim masaa As masaBtn = TryCast(tb.Parent, masaBtn)
             Dim tmp As String() = Microsoft.VisualBasic.Strings.Split(tb.Text + ",", ",")
-            Dim genel, yatay As Integer
-            genel = CInt_(tmp(0).ToString, 0)
-            yatay = CInt_(tmp(1).ToString, 0)
-            If Not genel < 100 Then masaa.Width = genel
-            If Not yatay < 100 Then masaa.Height = yatay
+            Dim genislik, yukseklik As Integer
+            genislik = CInt_(tmp(0).ToString, 0)
+            yukseklik = CInt_(tmp(1).ToString, 0)
+            If Not genislik < 100 Then masaa.Width = genislik
+            If Not yukseklik < 100 Then masaa.Height = yukseklik
         Catch ex As Exception
         End Try
     End Sub
