@@ -1008,8 +1008,8 @@ Partial Public Class MasalarFrm
             Dim masaa As masaBtn = TryCast(tb.Parent, masaBtn)
             Dim tmp As String() = Microsoft.VisualBasic.Strings.Split(tb.Text + ",", ",")
             Dim genislik, yukseklik As Integer
-            genislik = CInt_(tmp(0).ToString, 0)
-            yukseklik = CInt_(tmp(1).ToString, 0)
+            genislik = CInt_(tmp(0), 0)
+            yukseklik = CInt_(tmp(1), 0)
             If Not genislik < 100 Then masaa.Width = genislik
             If Not yukseklik < 100 Then masaa.Height = yukseklik
         Catch ex As Exception
@@ -1162,8 +1162,8 @@ Partial Public Class MasalarFrm
         If bolumTabPage.Name = ACIKMASALAR.Name Then Return
         Dim tmp As String() = Microsoft.VisualBasic.Strings.Split(EnBuyukOrtakBolen(GetPanel(bolumTabPage).Controls.Count), "-")
         Dim yukaridan, soldan As Integer
-        yukaridan = CInt_(tmp(0).ToString, 0)
-        soldan = CInt_(tmp(1).ToString, 0)
+        yukaridan = CInt_(tmp(0), 0)
+        soldan = CInt_(tmp(1), 0)
         Dim sutun, satir As Integer
         sutun = 0
         satir = -1
@@ -1288,7 +1288,7 @@ Partial Public Class MasalarFrm
             For Each Gelensuankitabpage As XtraTabPage In masalarTabControl.TabPages
                 If Gelensuankitabpage.Name = ACIKMASALAR.Name Then Continue For
                 For Each Gelensuankimaltabpage As masaBtn In GetPanel(Gelensuankitabpage).Controls
-                    Dim m1 As masaBtn = CType(Gelensuankimaltabpage, masaBtn)
+                    Dim m1 As masaBtn = Gelensuankimaltabpage
                     Dim mt As New MasaLoaction With {
                         .X = m1.Left,
                         .Y = m1.Top,
