@@ -1161,9 +1161,9 @@ Partial Public Class MasalarFrm
         Dim diz As Boolean = True
         If bolumTabPage.Name = ACIKMASALAR.Name Then Return
         Dim tmp As String() = Microsoft.VisualBasic.Strings.Split(EnBuyukOrtakBolen(GetPanel(bolumTabPage).Controls.Count), "-")
-        Dim yukaridan, soldan As Integer
-        yukaridan = CInt_(tmp(0), 0)
-        soldan = CInt_(tmp(1), 0)
+        Dim kolonAdedi, satirAdedi As Integer
+        kolonAdedi = CInt_(tmp(0), 0)
+        satirAdedi = CInt_(tmp(1), 0)
         Dim sutun, satir As Integer
         sutun = 0
         satir = -1
@@ -1171,10 +1171,10 @@ Partial Public Class MasalarFrm
         ' visible area.
         bolumTabPage.Width = masalarTabControl.Width
         bolumTabPage.Height = masalarTabControl.Height
-        Dim butongenisligi As Integer = bolumTabPage.Width \ yukaridan
+        Dim butongenisligi As Integer = bolumTabPage.Width \ kolonAdedi
         Dim butonyuksekligi As Integer
         If diz Then
-            butonyuksekligi = bolumTabPage.Height \ soldan
+            butonyuksekligi = bolumTabPage.Height \ satirAdedi
         Else
             butonyuksekligi = 85
         End If
@@ -1184,7 +1184,7 @@ Partial Public Class MasalarFrm
             Gelensuankimaltabpage.Height = butonyuksekligi
             ' A new row starts at every multiple of the column count. satir starts at -1 so that
             ' the first table lands in row 0.
-            If i Mod yukaridan = 0 Then
+            If i Mod kolonAdedi = 0 Then
                 sutun = 0
                 satir += 1
             Else
@@ -1192,9 +1192,9 @@ Partial Public Class MasalarFrm
             End If
             If sutun = 0 Then
                 Gelensuankimaltabpage.Left = 0
-            ElseIf sutun = yukaridan - 1 Then
+            ElseIf sutun = kolonAdedi - 1 Then
                 Gelensuankimaltabpage.Left = sutun * butongenisligi
-                Gelensuankimaltabpage.Width = bolumTabPage.Width - (yukaridan * butongenisligi) + butongenisligi - 1
+                Gelensuankimaltabpage.Width = bolumTabPage.Width - (kolonAdedi * butongenisligi) + butongenisligi - 1
             Else
                 Gelensuankimaltabpage.Left = sutun * butongenisligi
             End If
