@@ -168,7 +168,7 @@ Private Sub AddOption(result As EntSiparis, myOrderProduct As EntUrun, z As [Opt
                 .Barkod = "",
                 .Miktar = CDec(z.quantity),
                 .Ad = z.headerName,
-                .Fiyat = CDec(Conv.CDec_(z.primaryPrice, 0))
+                .Fiyat = Conv.CDec_(z.primaryPrice, 0)
                 }
             If z.excluded Or z.optionType = "INGREDIENT" Then
                 myOrderProduct.BirlikteSatilanlarCikarilacaklar.Add(orderProduct)
@@ -421,7 +421,7 @@ Public Async Function SaveProducts() As Task(Of Boolean) Implements IEntegrasyon
     If Not IsNothing(response) AndAlso response.data.ExNotEmptyList Then
         For Each item In response.data
             Dim name = item.productName
-            Dim save = New SaveProduct(item.productId.ToString, item.productName, CDec(Conv.CDec_(item.defaultPrimaryPrice, 0)) / New Decimal(100), name, EntFirma.MigrosYemek, EntInfo.Name)
+            Dim save = New SaveProduct(item.productId.ToString, item.productName, Conv.CDec_(item.defaultPrimaryPrice, 0) / New Decimal(100), name, EntFirma.MigrosYemek, EntInfo.Name)
             save.Save()
         Next
         Return True
