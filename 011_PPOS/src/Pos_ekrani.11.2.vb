@@ -405,12 +405,12 @@ Partial Public Class Pos_ekrani
             End If
         End If
 
-        If Not IsNothing(_fiyat) AndAlso CDec(_fiyat.Fiyat) > 0D Then
+        If Not IsNothing(_fiyat) AndAlso _fiyat.Fiyat > 0D Then
             Dim fiyat As Decimal
 
             If Not _fiyat.KdvDahilmi Then
                 ' Adds VAT to a net price. Example: 100 at rate 18 gives 118.
-                fiyat = _fiyat.Fiyat / 100 * (100 + CDec(_fiyat.KdvParekende))
+                fiyat = _fiyat.Fiyat / 100 * (100 + _fiyat.KdvParekende)
             Else
                 fiyat = _fiyat.Fiyat
             End If
