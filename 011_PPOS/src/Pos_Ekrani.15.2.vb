@@ -116,7 +116,7 @@ Partial Public Class Pos_ekrani
                     ' is read again. Example: 4 guests at a rate of 15 gives 60.
                     kisiSayisi = Sabitler.CInt_(KISI_SAYISI.Text, 0)
                     If kisiSayisi = 0 Then
-                        KISI_SAYISI.Text = "1".ToString
+                        KISI_SAYISI.Text = "1"
                     End If
                     garsonFiyat = Sabitler.CInt_(KISI_SAYISI.Text, 1) * YuzdeOrani
                 Else
@@ -166,7 +166,7 @@ Partial Public Class Pos_ekrani
                 End If
                 ' The label is updated only when the threshold was met and rows remain, even if no
                 ' row was added.
-                GARSONIYE_UYGULA.Text = Mid(Sabitler.SabitText.Garsoniye, 1, 1) & ":".ToString & YuzdeOrani
+                GARSONIYE_UYGULA.Text = Mid(Sabitler.SabitText.Garsoniye, 1, 1) & ":" & YuzdeOrani
 
             End If
         End If
@@ -343,10 +343,10 @@ Partial Public Class Pos_ekrani
             ' The discount row is shown only when some discount is positive; otherwise its height
             ' is collapsed to 0.
             TOPLAMLAR_PANEL.RowStyles(1).Height = 20
-            LabelYapilanIskonto.Text = (Sabitler.SabitText.IskontoToplami) & " : ".ToString & CDec(Sabitler.Yuvarla(Toplamlar.CariIndirimTutari + Toplamlar.GetTahsilatIndirimiVeHediyecekiTotal + Toplamlar.IskontoSatir))
+            LabelYapilanIskonto.Text = (Sabitler.SabitText.IskontoToplami) & " : " & CDec(Sabitler.Yuvarla(Toplamlar.CariIndirimTutari + Toplamlar.GetTahsilatIndirimiVeHediyecekiTotal + Toplamlar.IskontoSatir))
 
             ' Line discounts are added back onto Tutar to show the amount before discount.
-            LabelIskontoOncesiToplam.Text = (Sabitler.SabitText.IskontoOncesiToplam) & " : ".ToString & CDec(Sabitler.Yuvarla(Toplamlar.Tutar + Toplamlar.IskontoSatir))
+            LabelIskontoOncesiToplam.Text = (Sabitler.SabitText.IskontoOncesiToplam) & " : " & CDec(Sabitler.Yuvarla(Toplamlar.Tutar + Toplamlar.IskontoSatir))
 
         Else
 
@@ -370,9 +370,9 @@ Partial Public Class Pos_ekrani
 
         ' When any row carries containers, the container count replaces the product count.
         If Toplamlar.KabSayisi > 0 Then
-            LabelBilgi.Text = " ".ToString & Sabitler.SabitText.SatirSayisi & Toplamlar.SatirSayisi & "  /  ".ToString & Sabitler.SabitText.KabSayisi & Toplamlar.KabSayisi & "  /  ".ToString & Sabitler.SabitText.CarpanToplami & Toplamlar.AdetSayisi
+            LabelBilgi.Text = " " & Sabitler.SabitText.SatirSayisi & Toplamlar.SatirSayisi & "  /  " & Sabitler.SabitText.KabSayisi & Toplamlar.KabSayisi & "  /  " & Sabitler.SabitText.CarpanToplami & Toplamlar.AdetSayisi
         Else
-            LabelBilgi.Text = " ".ToString & Sabitler.SabitText.SatirSayisi & Toplamlar.SatirSayisi & "  /  ".ToString & Sabitler.SabitText.UrunSayisi & Toplamlar.UrunSayisi & "  /  ".ToString & Sabitler.SabitText.CarpanToplami & Toplamlar.AdetSayisi
+            LabelBilgi.Text = " " & Sabitler.SabitText.SatirSayisi & Toplamlar.SatirSayisi & "  /  " & Sabitler.SabitText.UrunSayisi & Toplamlar.UrunSayisi & "  /  " & Sabitler.SabitText.CarpanToplami & Toplamlar.AdetSayisi
         End If
 
         ' The customer display receives the remaining amount as formatted in the label.
