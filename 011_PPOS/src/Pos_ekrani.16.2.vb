@@ -331,7 +331,7 @@ Partial Public Class Pos_ekrani
         If Not (String.IsNullOrWhiteSpace(sb.ToString)) Then
             Using f As New BilgilendirFrm
                 If gunNo > 0 Then
-                    f.baslikLabel.Text = Sabitler.SabitText.GunNo & " :  ".ToString & gunNo.ToString
+                    f.baslikLabel.Text = Sabitler.SabitText.GunNo & " :  " & gunNo.ToString
                 End If
                 f.metinLabel.Appearance.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Near
                 f.metinLabel.Appearance.TextOptions.VAlignment = DevExpress.Utils.VertAlignment.Top
