@@ -219,7 +219,7 @@ Partial Public Class Pos_ekrani
         ' empty blue button.
         _cevapsizSayisi = CInt(e.Result)
         If _cevapsizSayisi > 0 Then
-            PAKET_SERVIS_SEC.Text = "(".ToString + _cevapsizSayisi.ToString + ")".ToString
+            PAKET_SERVIS_SEC.Text = "(" + _cevapsizSayisi.ToString + ")"
             PAKET_SERVIS_SEC.BackColor = Color.MediumSeaGreen
         Else
             PAKET_SERVIS_SEC.Text = String.Empty
@@ -375,7 +375,7 @@ Partial Public Class Pos_ekrani
                     Using mm As New BilgilendirFrm
                         mm.baslikLabel.Text = nerden
                         mm.EkAcikalama = "FIS_KAYDET"
-                        mm.metinLabel.Text = "save_error".ToString
+                        mm.metinLabel.Text = "save_error"
                         mm.ShowDialog()
                     End Using
                     Return False
@@ -410,7 +410,7 @@ Partial Public Class Pos_ekrani
                 Using msg As New BilgilendirFrm
                     msg.baslikLabel.Text = nerden
                     msg.EkAcikalama = "save_error"
-                    msg.metinLabel.Text = "SORGU_CALISTIRILAMADI".ToString
+                    msg.metinLabel.Text = "SORGU_CALISTIRILAMADI"
                     msg.ShowDialog()
                 End Using
                 Return False
