@@ -138,7 +138,7 @@ Partial Public Class Pos_ekrani
         IkinciEkranFrm.ISKONTO_ONCESI_TOPLAM.Text = String.Empty
         IkinciEkranFrm.YAPILAN_ISKONTO.Text = String.Empty
         ' The total shows 0.00 instead of blank, while the other fields are emptied.
-        IkinciEkranFrm.TOPLAM.Text = "0.00".ToString
+        IkinciEkranFrm.TOPLAM.Text = "0.00"
         IkinciEkranFrm.KALAN.Text = String.Empty
         IkinciEkranFrm.bilgi.Text = String.Empty
         IkinciEkranFrm.SON_SATIR.Text = String.Empty
