@@ -168,7 +168,7 @@ Partial Public Class Pos_ekrani
                           masaEskiText) = 0 Then
                         ''not burada olacak
 
-                        Call New Notlar().NewSave(Id, " (".ToString() & masaEskiText & ")".ToString(),
+                        Call New Notlar().NewSave(Id, " (" & masaEskiText & ")",
                                                 Notlar.Tip.MASA_TASIMA)
                         BelgeNotuGuncelle()
                     End If
@@ -180,7 +180,7 @@ Partial Public Class Pos_ekrani
                     If String.IsNullOrWhiteSpace(masaEskiText) = False AndAlso
                     InStr(LabelBelgeNotu.Text,
                           masaEskiText) = 0 Then
-                        Call New Notlar().NewSave(Id, " (".ToString() & masaEskiText & ")".ToString(),
+                        Call New Notlar().NewSave(Id, " (" & masaEskiText & ")",
                                                 Notlar.Tip.MASA_TASIMA)
                         BelgeNotuGuncelle()
                     End If
@@ -272,7 +272,7 @@ Partial Public Class Pos_ekrani
             InStr(LabelBelgeNotu.Text,
                   masaEskiText) = 0 Then
             ''not burada olacak
-            Call New Notlar().NewSave(Id, " (".ToString() & masaEskiText & ")".ToString(),
+            Call New Notlar().NewSave(Id, " (" & masaEskiText & ")",
                                     Notlar.Tip.MASA_TASIMA)
             BelgeNotuGuncelle()
         End If
