@@ -25,67 +25,67 @@ Partial Public Class Pos_ekrani
                 End If
             ElseIf Aranan.Text.Trim = "9002032077-VERA" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.Vera
-                CihazTanimi.YAZARKASA_MARKASI.Text = "VERA".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "VERA"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-HUGIN" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.Hugin
-                CihazTanimi.YAZARKASA_MARKASI.Text = "HUGIN".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "HUGIN"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-BEKO" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.Beko
-                CihazTanimi.YAZARKASA_MARKASI.Text = "BEKO".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "BEKO"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-MX" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.Mx
-                CihazTanimi.YAZARKASA_MARKASI.Text = "MX 915".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "MX 915"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-ING" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.SYBENO
-                CihazTanimi.YAZARKASA_MARKASI.Text = "SYBENO".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "SYBENO"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-OMNI" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.Omni
-                CihazTanimi.YAZARKASA_MARKASI.Text = "OMNI".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "OMNI"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-AZER" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.Azer
-                CihazTanimi.YAZARKASA_MARKASI.Text = "AZER".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "AZER"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-PELNOVAN" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.Pelnovan
-                CihazTanimi.YAZARKASA_MARKASI.Text = "PELNOVAN".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "PELNOVAN"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-PROFILO" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.Profilo
-                CihazTanimi.YAZARKASA_MARKASI.Text = "PROFILO".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "PROFILO"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-INPOS" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.Inpos
-                CihazTanimi.YAZARKASA_MARKASI.Text = "INPOS".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "INPOS"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-V2ING" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.SybenoV2
-                CihazTanimi.YAZARKASA_MARKASI.Text = "SYBENOV2".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "SYBENOV2"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-QUADANEX" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.Quadanex
-                CihazTanimi.YAZARKASA_MARKASI.Text = "QUADANEX".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "QUADANEX"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-NBA" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.AzerNba
-                CihazTanimi.YAZARKASA_MARKASI.Text = "NBA".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "NBA"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-S1HUGIN" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.HuginS1
-                CihazTanimi.YAZARKASA_MARKASI.Text = "HUGIN S1".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "HUGIN S1"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-LANDEDOR" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.Landedor
-                CihazTanimi.YAZARKASA_MARKASI.Text = "LANDEDOR".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "LANDEDOR"
                 CihazTanimi.Show()
             ElseIf Aranan.Text.Trim = "9002032077-ODEAL" Then
                 CihazTanimi.YazarkasaMarkasi = YazarKasaUtil.Markalar.OdeAl
-                CihazTanimi.YAZARKASA_MARKASI.Text = "ODEAL".ToString
+                CihazTanimi.YAZARKASA_MARKASI.Text = "ODEAL"
                 CihazTanimi.Show()
             End If
 
