@@ -223,8 +223,8 @@ Partial Public Class Pos_ekrani
             ' only guards receipts opened from the table screen.
             MasalardanGeldi = Not IsNothing(masalardanSecilenMasa)
             YeniMasa(masalardanSecilenMasa)
-            KISI_SAYISI.Text = "1".ToString
-            SANDALYE_X.Text = "1".ToString
+            KISI_SAYISI.Text = "1"
+            SANDALYE_X.Text = "1"
             Refnumber = 0
             RefnumberText = ""
 
@@ -561,9 +561,9 @@ Partial Public Class Pos_ekrani
 
             If Not IsNothing(GrupUrunYerlesim.GetInstance.AktifGrup) Then
                 Dim grup As String = GrupUrunYerlesim.GetInstance.AktifGrup.Text()
-                If grup = "DIGI".ToString Then
+                If grup = "DIGI" Then
                     GrupUrunYerlesim.GetInstance.DigiBekleyenleriYerlestir()
-                ElseIf grup = "BIZERBA".ToString Then
+                ElseIf grup = "BIZERBA" Then
                     GrupUrunYerlesim.GetInstance.BizerbaBeklenleriYerlestir()
                 End If
             End If
