@@ -392,7 +392,7 @@ Public Class SabitleriDatadanOku
                 ' Reached when the settings table returns nothing. The dialog is modal, and the
                 ' End statement that follows stops the process without running any later code.
                 Using frm As BilgilendirFrm = New BilgilendirFrm()
-                    frm.metinLabel.Text = "Error 1000(FIRMASABITLERI) Güncelleme yapınız".ToString()
+                    frm.metinLabel.Text = "Error 1000(FIRMASABITLERI) Güncelleme yapınız"
                     frm.ShowDialog()
                 End Using
 
