@@ -1956,7 +1956,7 @@ Partial Public Class Satir
     Private Sub TutarHesapla()
         If (IslemDurumu = 7) Then
             _tutar = 0
-            TutarLabel = "0.00".ToString()
+            TutarLabel = "0.00"
         Else
             Iskonto = _iskonto ' bu iskontonun tekrardan set edilmesi tutari iskontosuz yeniden hesaplatiyor. boylece asilacak tutar sifirlaniyor sonradan ekleniyor
             If Not IsNothing(_fiyat) AndAlso Not IsNothing(_miktar) Then
@@ -1985,7 +1985,7 @@ Partial Public Class Satir
                 TutarLabel = ((Sabitler.YuvarlaSatir(_tutar)).ToString())
             Else
                 _tutar = 0
-                TutarLabel = "0.00".ToString()
+                TutarLabel = "0.00"
             End If
         End If
     End Sub
@@ -2037,12 +2037,12 @@ Partial Public Class Satir
                 Case 1
                     AdLabel = _ad
                 Case Sabitler.CDec_(0.5, 0), Sabitler.CDec_(1.5, 0)
-                    AdLabel = "{".ToString + CStr(CDbl(FiyatCarpani)) + "}".ToString + _ad
+                    AdLabel = "{" + CStr(CDbl(FiyatCarpani)) + "}" + _ad
                 Case Else
                     If FiyatCarpani Mod 1 = 0 Then
-                        AdLabel = "{".ToString + CStr(CDbl(FiyatCarpani)) + "}".ToString + _ad
+                        AdLabel = "{" + CStr(CDbl(FiyatCarpani)) + "}" + _ad
                     Else
-                        AdLabel = "{".ToString + CStr(FiyatCarpani) + "}".ToString + _ad
+                        AdLabel = "{" + CStr(FiyatCarpani) + "}" + _ad
                     End If
 
             End Select
@@ -2050,11 +2050,11 @@ Partial Public Class Satir
             If IsMars() AndAlso Pos_Ekrani_Method.ExGarsoniyeUrunuDegil(Barkod) Then
                 Select Case Mars
                     Case 0
-                        AdLabel = "|| ".ToString + AdLabel
+                        AdLabel = "|| " + AdLabel
                     Case 1
-                        AdLabel = "> ".ToString + AdLabel
+                        AdLabel = "> " + AdLabel
                     Case 2
-                        AdLabel = "<> ".ToString + AdLabel
+                        AdLabel = "<> " + AdLabel
                 End Select
             End If
 
@@ -2102,7 +2102,7 @@ Partial Public Class Satir
 
                 Dim io As Decimal = Utility.Util.IndirimYuzdesi(yeniIskonto_)
                 If Not io = 0 Then
-                    IskontoLabel = Sabitler.SabitText.Iskonto & "%".ToString & Mid(yeniIskonto_, 1, 6) & ":"
+                    IskontoLabel = Sabitler.SabitText.Iskonto & "%" & Mid(yeniIskonto_, 1, 6) & ":"
                     Dim ysg As Integer = 1
                     If Miktar < 0 Then ysg = -1
                     If KdvDahilmi Then
