@@ -11,7 +11,7 @@ Partial Public Class SayiGirisi
 
     Public Sub Mask(Optional mask As String = "MASK_INT")
         If mask <> "MASK_INT" Then
-            Me.bn.Text = ".".ToString
+            Me.bn.Text = "."
         Else
             bn.Visible = False
             ' When bn is hidden, b0 spans rows 1 and 2 of column 3 so it fills the cell bn leaves
@@ -27,7 +27,7 @@ Partial Public Class SayiGirisi
 
     Private Sub bn_Click(sender As Object, e As EventArgs) Handles bn.Click
         If InStr(Deger.Text, ".") = 0 Then
-            Deger.Text &= ".".ToString
+            Deger.Text &= "."
             Deger.Focus
             Deger.SelectionStart = Deger.Text.Length
         End If
