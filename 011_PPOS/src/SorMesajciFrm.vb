@@ -39,7 +39,7 @@ Partial Public Class SorMesajciFrm
         If MesajBasligi.ExNotEmpty Then
             ' When a title is given, the message is always passed through String.Format. The title
             ' gets size and color tags, which render because AllowHtmlString is on.
-            MESAJ.Text = "<size=30><color=#ffffff>".ToString + Sabitler.Dil.Cevir(MesajBasligi, True) + "</color></size>".ToString + vbNewLine + String.Format(Sabitler.Dil.Cevir(MesajMetni, True), SFormat)
+            MESAJ.Text = "<size=30><color=#ffffff>" + Sabitler.Dil.Cevir(MesajBasligi, True) + "</color></size>" + vbNewLine + String.Format(Sabitler.Dil.Cevir(MesajMetni, True), SFormat)
         Else
             If SFormat.ExEmpty Then
                 ' Without SFormat, no formatting is applied, so braces in the translated text
@@ -77,7 +77,7 @@ Partial Public Class SorMesajciFrm
             RemoveHandler EVET.DoubleClick, AddressOf EVET_DoubleClick
             RemoveHandler EVET.Click, AddressOf EVET_Click
             AddHandler EVET.DoubleClick, AddressOf EVET_DoubleClick
-            EVET.Text += "<br><size=10>{" + Sabitler.Dil.Cevir("DUBLECLICK", True) + "}</size>".ToString
+            EVET.Text += "<br><size=10>{" + Sabitler.Dil.Cevir("DUBLECLICK", True) + "}</size>"
         End If
         If Sabitler.GetLog.LogWrite Then
             ' The logged text has the HTML tags removed.
