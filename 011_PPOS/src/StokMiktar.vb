@@ -21,7 +21,7 @@ Partial Public Class StokMiktarFrm
             End If
         End If
         ' With Ad "Tisort" and Barkod "123" the caption reads "Tisort / 123".
-        GW.ViewCaption = Ad + " / ".ToString + Barkod
+        GW.ViewCaption = Ad + " / " + Barkod
         Sabitler.Dil.Change(Me)
     End Sub
 
