@@ -53,22 +53,22 @@ Public Class SybenoMain
         Select Case hata.ToString().Trim()
             Case "61447"
                 Using frm = New BilgilendirFrm()
-                    frm.baslikLabel.Text = "I N G E N I C O".ToString
-                    frm.metinLabel.Text = "<size=12>Kasadan bilgi alınamıyor <br><b>lütfen <color=#ff0000>kasa bağlantısını</color> sağladıktan <br><color=#ff0000><size=24>SONRA</size></color></b><br> bu ekranı kapatınız</size>".ToString
+                    frm.baslikLabel.Text = "I N G E N I C O"
+                    frm.metinLabel.Text = "<size=12>Kasadan bilgi alınamıyor <br><b>lütfen <color=#ff0000>kasa bağlantısını</color> sağladıktan <br><color=#ff0000><size=24>SONRA</size></color></b><br> bu ekranı kapatınız</size>"
                     frm.ShowDialog()
                 End Using
                 Return False
             Case "32"
 
                 Using frm = New BilgilendirFrm()
-                    frm.baslikLabel.Text = "I N G E N I C O".ToString
-                    frm.metinLabel.Text = "<size=12>Kasada kağıt bitti <br><b>lütfen <color=#ff0000>KAĞIT</color> taktıktan <br><color=#ff0000><size=24>SONRA</size></color></b><br> bu ekranı kapatınız</size>".ToString
+                    frm.baslikLabel.Text = "I N G E N I C O"
+                    frm.metinLabel.Text = "<size=12>Kasada kağıt bitti <br><b>lütfen <color=#ff0000>KAĞIT</color> taktıktan <br><color=#ff0000><size=24>SONRA</size></color></b><br> bu ekranı kapatınız</size>"
                     frm.ShowDialog()
                 End Using
                 Return True
             Case Else
                 Using frm = New BilgilendirFrm()
-                    frm.baslikLabel.Text = "I N G E N I C O".ToString
+                    frm.baslikLabel.Text = "I N G E N I C O"
                     frm.metinLabel.Text = "<size=13>" & hata & "</size>"
                     frm.ShowDialog()
                 End Using
