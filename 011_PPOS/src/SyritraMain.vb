@@ -366,7 +366,7 @@ Public Class SyritraMain
             salesInfo.TotalAmount = Sabitler.CDec_(Pos_ekrani.LabelToplam.Text, 0)
             Dim res As SalesResult = _OKCAPI.Sales(salesInfo)
             ' The reference number is written to the note whatever the register answered.
-            Notlar.NotuGuncelle(Pos_ekrani.Id, Notlar.Tip.BELGE_NOTU, "rn:".ToString + Pos_ekrani.Refnumber.ToString)
+            Notlar.NotuGuncelle(Pos_ekrani.Id, Notlar.Tip.BELGE_NOTU, "rn:" + Pos_ekrani.Refnumber.ToString)
             Pos_ekrani.BelgeNotuGuncelle()
 
             If Not res.HasError Then
@@ -476,8 +476,8 @@ Public Class SyritraMain
         If Not IsNothing(hataMetni) AndAlso hataMetni.Trim <> "" Then
 
             Using inf As New BilgilendirFrm
-                inf.baslikLabel.Text = "İ N F O T E K S".ToString
-                inf.metinLabel.Text = "<size=12>".ToString + hataMetni + "</size><br><size=9>".ToString + hataKodu + "</size>".ToString
+                inf.baslikLabel.Text = "İ N F O T E K S"
+                inf.metinLabel.Text = "<size=12>" + hataMetni + "</size><br><size=9>" + hataKodu + "</size>"
                 inf.ShowDialog()
             End Using
 
