@@ -211,7 +211,7 @@ Partial Public Class TahsilatFrm
 
 
         ' This key enters the decimal point.
-        bn.Text = ".".ToString
+        bn.Text = "."
         bn1.Text = Sabitler.PosPara1
         bn5.Text = Sabitler.PosPara5
         bn10.Text = Sabitler.PosPara10
