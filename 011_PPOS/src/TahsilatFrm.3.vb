@@ -163,7 +163,7 @@ Partial Public Class TahsilatFrm
                 ' An e-invoice taxpayer gets type 3, unless the configured default is 2. The
                 ' serial field is locked to "$", and other types clear that marker again when they
                 ' are chosen.
-                txtSeriNoTxt.Text = "$".ToString()
+                txtSeriNoTxt.Text = "$"
                 txtSeriNoTxt.Enabled = False
                 FisTipiTxt.EditValue = 3
             ElseIf YazarkasaMarkalariEctensions.IsKasa(YazarKasaUtil.Marka) AndAlso _posEkranindanGelenTutar > YazarKasaUtil.FisLimiti Then
@@ -415,7 +415,7 @@ Partial Public Class TahsilatFrm
                     VERGI_NUMARASI.Visible = True
                     txtENAZ_7_KAREKTER.Visible = False
                     txtONVEYA_11_KAREKTER.Visible = True
-                    txtSeriNoTxt.Text = "$".ToString()
+                    txtSeriNoTxt.Text = "$"
                     txtSeriNoTxt.Enabled = False
                     txtVergiDairesiTxt.Visible = True
                     VERGI_DAIRESI_A.Visible = True
@@ -468,7 +468,7 @@ Partial Public Class TahsilatFrm
                     txtEmailTxt.Visible = False
                     YolcuBeraberAlanGoster(goster:=False)
 
-                    If txtSeriNoTxt.Text = "$".ToString() Then
+                    If txtSeriNoTxt.Text = "$" Then
                         txtSeriNoTxt.Text = String.Empty
                     End If
 
@@ -493,7 +493,7 @@ Partial Public Class TahsilatFrm
                 DIGER_PANEL.RowStyles(5).Height = 30
                 DIGER_PANEL.RowStyles(6).Height = 30
                 DIGER_PANEL.RowStyles(7).Height = 30
-                If txtSeriNoTxt.Text = "$".ToString() Then
+                If txtSeriNoTxt.Text = "$" Then
                     txtSeriNoTxt.Text = String.Empty
                 End If
 
@@ -546,7 +546,7 @@ Partial Public Class TahsilatFrm
                 DIGER_PANEL.RowStyles(6).Height = 0
                 DIGER_PANEL.RowStyles(7).Height = 0
 
-                If txtSeriNoTxt.Text = "$".ToString() Then
+                If txtSeriNoTxt.Text = "$" Then
                     txtSeriNoTxt.Text = String.Empty
                 End If
 
@@ -578,7 +578,7 @@ Partial Public Class TahsilatFrm
                 DIGER_PANEL.RowStyles(6).Height = 30
                 DIGER_PANEL.RowStyles(7).Height = 30
 
-                txtSeriNoTxt.Text = "$".ToString()
+                txtSeriNoTxt.Text = "$"
                 txtSeriNoTxt.Enabled = False
 
                 txtVergiDairesiTxt.Visible = True
@@ -613,7 +613,7 @@ Partial Public Class TahsilatFrm
                 DIGER_PANEL.RowStyles(6).Height = 30
                 DIGER_PANEL.RowStyles(7).Height = 30
 
-                txtSeriNoTxt.Text = "$".ToString()
+                txtSeriNoTxt.Text = "$"
                 txtSeriNoTxt.Enabled = False
                 ADRES.Visible = True
                 txtAdresTxt.Visible = True
@@ -641,7 +641,7 @@ Partial Public Class TahsilatFrm
                 DIGER_PANEL.RowStyles(5).Height = 30
                 DIGER_PANEL.RowStyles(6).Height = 30
                 DIGER_PANEL.RowStyles(7).Height = 30
-                If txtSeriNoTxt.Text = "$".ToString() Then
+                If txtSeriNoTxt.Text = "$" Then
                     txtSeriNoTxt.Text = String.Empty
                 End If
                 txtSeriNoTxt.Enabled = True
