@@ -290,7 +290,7 @@ Partial Public Class TahsilatFrm
             Dim enBuyukTaksitSayisi As Integer = CInt_(ConfigurationManager.AppSettings("BankaMaxTaksitSayisi"))
             Using frm As New SayiGirisiFrm
                 With frm
-                    .girilenDeger.ToolTipTitle = "MASK_INT".ToString
+                    .girilenDeger.ToolTipTitle = "MASK_INT"
                     ' Input is limited to one digit, so at most 9 can be typed. The configured
                     ' BankaMaxTaksitSayisi is handed to the dialog as its upper bound.
                     .girilenDeger.Properties.MaxLength = 1
@@ -567,7 +567,7 @@ Partial Public Class TahsilatFrm
         ' Loads the rate of the chosen currency and relabels the cash field. A foreign currency
         ' locks the paid amount field.
         TahsilatDovizKur.EditValue = Sabitler.DblLocal.GetKur(CLng_(TahsilatDoviz.EditValue), 0)
-        PARA.Text = TahsilatDoviz.Text & " ".ToString & Sabitler.Dil.Cevir("PARA", False)
+        PARA.Text = TahsilatDoviz.Text & " " & Sabitler.Dil.Cevir("PARA", False)
         If Not CLng_(TahsilatDoviz.EditValue) = Sabitler.DovizAdId Then
             txtTahsilatTutari.Enabled = False
         Else
@@ -586,7 +586,7 @@ Partial Public Class TahsilatFrm
         Else
             ParaUstuDovizKur.EditValue = Sabitler.DblLocal.GetKur(CLng_(ParaUstuDoviz.EditValue), 0)
         End If
-        PARAUSTU.Text = ParaUstuDoviz.Text & " ".ToString & Sabitler.Dil.Cevir("PARAUSTU", False)
+        PARAUSTU.Text = ParaUstuDoviz.Text & " " & Sabitler.Dil.Cevir("PARAUSTU", False)
         ParaUstuHesapla()
     End Sub
 
