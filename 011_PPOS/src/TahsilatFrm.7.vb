@@ -685,7 +685,7 @@ Partial Public Class TahsilatFrm
     ''' A lone space typed into the address is cleared, so the field reads as empty.
     ''' </summary>
     Private Sub ADRES_TXT_TextChanged(sender As Object, e As EventArgs) Handles txtAdresTxt.TextChanged
-        If txtAdresTxt.Text = " ".ToString Then
+        If txtAdresTxt.Text = " " Then
             txtAdresTxt.Text = String.Empty
         End If
 
