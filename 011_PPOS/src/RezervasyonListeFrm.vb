@@ -40,8 +40,8 @@ Partial Public Class RezervasyonListeFrm
                 Dim saat As Integer = Sabitler.Conv.CInt_(vals(0), 0)
                 Dim dakika As Integer = Sabitler.Conv.CInt_(vals(1), 0)
 
-                Dim BOLUM As String = CStr(Row("BOLUM").ToString)
-                Dim MASA As String = CStr(Row("MASA").ToString)
+                Dim BOLUM As String = Row("BOLUM").ToString
+                Dim MASA As String = Row("MASA").ToString
                 Dim MASAID As Long = Sabitler.Conv.Clng_(Row("MASAID"), 0L)
                 Dim BOLUMID As Long = Sabitler.Conv.Clng_(Row("BOLUMID"), 0L)
 
