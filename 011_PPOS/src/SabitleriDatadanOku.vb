@@ -768,7 +768,7 @@ Public Class SabitleriDatadanOku
             TakipliUrunler.GetInstance()
 
             If Not IsNothing(System.Configuration.ConfigurationManager.AppSettings("MASALAR")) Then
-                Sabitler.TempMaslar = System.Configuration.ConfigurationManager.AppSettings("MASALAR").ToString().ToString()
+                Sabitler.TempMaslar = System.Configuration.ConfigurationManager.AppSettings("MASALAR")
             End If
 
             If Not IsNothing(System.Configuration.ConfigurationManager.AppSettings("ACIK_MASALAR")) Then
