@@ -396,9 +396,9 @@ Partial Public Class Satir
         If Sabitler.IsRestorant AndAlso _sandalye > 0 Then
             If Not String.IsNullOrWhiteSpace(SandalyeAd) Then
                 If Not Me.TahsilEdildi Then
-                    sayfa_.Add("<color=White><backcolor=").Add(If(Sabitler.SandalyeRenkleri.ContainsKey(_sandalye), Sabitler.SandalyeRenkleri(_sandalye).Name, "DarkKhaki")).Add("><b>").Add("<size=").Add(_on).Add("> ").Add(CStr(_sandalye & " " & SandalyeAd).Trim()).Add("</size></b></backcolor></color>")
+                    sayfa_.Add("<color=White><backcolor=").Add(If(Sabitler.SandalyeRenkleri.ContainsKey(_sandalye), Sabitler.SandalyeRenkleri(_sandalye).Name, "DarkKhaki")).Add("><b>").Add("<size=").Add(_on).Add("> ").Add((_sandalye & " " & SandalyeAd).Trim()).Add("</size></b></backcolor></color>")
                 Else
-                    sayfa_.Add("<color=White><backcolor=").Add(Color.Gray.Name).Add("><b>").Add("<size=").Add(_on).Add("> ").Add(CStr(_sandalye & " " & SandalyeAd).Trim()).Add("</size></b></backcolor></color>")
+                    sayfa_.Add("<color=White><backcolor=").Add(Color.Gray.Name).Add("><b>").Add("<size=").Add(_on).Add("> ").Add((_sandalye & " " & SandalyeAd).Trim()).Add("</size></b></backcolor></color>")
                 End If
             Else
 
@@ -2074,7 +2074,7 @@ Partial Public Class Satir
         Get
             If Not IsNothing(Me.HapyHours) Then
                 If Me.HapyHours.IsVarmi AndAlso Me.HapyHours.FiyatId = Me.FiyatId AndAlso Me.HapyHours.Oran > 0 Then
-                    Return (Utility.Util.IskontoDuzenle(CStr(_iskonto & "+" & Me.HapyHours.Oran.ToString)))
+                    Return (Utility.Util.IskontoDuzenle(_iskonto & "+" & Me.HapyHours.Oran.ToString))
                 Else
                     Return (_iskonto)
                 End If
@@ -2095,7 +2095,7 @@ Partial Public Class Satir
             If Not String.IsNullOrWhiteSpace(value) OrElse (Not IsNothing(Me.HapyHours) AndAlso Me.HapyHours.IsVarmi AndAlso Me.HapyHours.Oran > 0) Then
                 Dim yeniIskonto_ As String
                 If Not IsNothing(Me.HapyHours) AndAlso Me.HapyHours.IsVarmi AndAlso Me.HapyHours.FiyatId = Me.FiyatId AndAlso Me.HapyHours.Oran > 0 Then
-                    yeniIskonto_ = Utility.Util.IskontoDuzenle(CStr(_iskonto & "+" & Me.HapyHours.Oran.ToString))
+                    yeniIskonto_ = Utility.Util.IskontoDuzenle(_iskonto & "+" & Me.HapyHours.Oran.ToString)
                 Else
                     yeniIskonto_ = _iskonto
                 End If
