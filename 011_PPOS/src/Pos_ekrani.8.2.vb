@@ -136,18 +136,18 @@ Partial Public Class Pos_ekrani
                             End If
                             ' For example "(T5) < (T2)" asks whether to bring T2's receipt onto
                             ' T5.
-                            Dim sorSorSor As String = "(" & masa.ToString & ")"
+                            Dim masaBasligi As String = "(" & masa.ToString & ")"
                             If String.IsNullOrWhiteSpace(masaEskiText) = False Then
-                                sorSorSor += " < (" & masaEskiText & ")"
+                                masaBasligi += " < (" & masaEskiText & ")"
                             End If
                             If Sabitler.SorSoru("DOLUMASA",
-                                                sorSorSor, "", False, True, True, "EVET", "HAYIR", 0) Then
+                                                masaBasligi, "", False, True, True, "EVET", "HAYIR", 0) Then
 
                                 ' If taking over the open receipt fails, the table is not switched
                                 ' and the occupancy message is shown again.
                                 If FisIceriginiAl(geciciId) Then
                                     MasayiSec(masa)
-                                    Sabitler.KaydetPosYetkiIslemleri(Id, GetMasaId(), False, "MASA_BIRLESTIRME", Sabitler.Kullanici, sorSorSor, "")
+                                    Sabitler.KaydetPosYetkiIslemleri(Id, GetMasaId(), False, "MASA_BIRLESTIRME", Sabitler.Kullanici, masaBasligi, "")
                                 Else
                                     If Sabitler.MasaTasimadaAcikMasaKontrolu Then
                                         Sabitler.KontrolMasaAcikVeDolu(masa.GetId, masa.ToString, "")
@@ -249,12 +249,12 @@ Partial Public Class Pos_ekrani
             ' Unlike the dialog path, there is no fallback to the customer name and no merge log
             ' here.
             If gecicifisId Then
-                Dim sorSorSor As String = "(" & masa.ToString & ")"
+                Dim masaBasligi As String = "(" & masa.ToString & ")"
                 If String.IsNullOrWhiteSpace(masaEskiText) = False Then
-                    sorSorSor += " < (" & masaEskiText & ")"
+                    masaBasligi += " < (" & masaEskiText & ")"
                 End If
                 If Sabitler.SorSoru("DOLUMASA",
-                                    sorSorSor, "", False, True, True, "EVET", "HAYIR", 0) Then
+                                    masaBasligi, "", False, True, True, "EVET", "HAYIR", 0) Then
 
                     If FisIceriginiAl(gecicifisId) Then
                         MasayiSec(masa)
