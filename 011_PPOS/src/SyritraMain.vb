@@ -297,11 +297,11 @@ Public Class SyritraMain
             End If
 
             Dim dovizListesi As New ArrayList
-            Dim pariibu As Decimal = 0
-            Dim pkiindirim As Decimal = 0
-            Dim hediye_ceki_topalm As Decimal = 0
+            Dim nakitToplami As Decimal = 0
+            Dim tahsilatIndirimi As Decimal = 0
+            Dim kasaToplami As Decimal = 0
             Dim bankapayment As Decimal = 0
-            Dim pariibuFis As Decimal = 0
+            Dim ozelKartFisTutari As Decimal = 0
             Dim poskoduFiskasa As Long = 0
             Dim poskoduFiskasaDescription As String = ""
 
@@ -315,18 +315,18 @@ Public Class SyritraMain
                     If tahsilat.Alacak > 0 Then
                         If tahsilat.KartId = Sabitler.KullaniciKasasi Then
                             'kasa
-                            hediye_ceki_topalm += tahsilat.Alacak
+                            kasaToplami += tahsilat.Alacak
                         ElseIf tahsilat.KartId = -1 Then
                             'nakit
-                            pariibu += tahsilat.Alacak
+                            nakitToplami += tahsilat.Alacak
                         ElseIf tahsilat.KartId < -1 Then
                             'hediye cek puan 
                             'sadece nakit geçerli oluyor hediye çeki ile al verişte bu alanlar dolduruluyor
                             poskoduFiskasaDescription = tahsilat.Ad
                             poskoduFiskasa = tahsilat.KartId
-                            pariibuFis = Pos_ekrani.Toplamlar.GetFisTotal
-                            hediye_ceki_topalm = 0
-                            pariibu = 0
+                            ozelKartFisTutari = Pos_ekrani.Toplamlar.GetFisTotal
+                            kasaToplami = 0
+                            nakitToplami = 0
                             bankapayment = 0
                             Exit For
                         Else
@@ -341,8 +341,8 @@ Public Class SyritraMain
                 Next
                 ' Under the KartId below -1 path, the whole receipt total goes as one bank
                 ' payment. Every bank payment uses application id 7.
-                If pariibuFis > 0 Then
-                    salesInfo.BankPayments.Add(New OKCBankPayments With {.Amount = pariibuFis, .AppId = 7})
+                If ozelKartFisTutari > 0 Then
+                    salesInfo.BankPayments.Add(New OKCBankPayments With {.Amount = ozelKartFisTutari, .AppId = 7})
                     salesInfo.PayWithCCard = True
                 Else
                     If bankapayment > 0 Then
@@ -352,14 +352,14 @@ Public Class SyritraMain
                     ' The tendered amount is sent only when it exceeds both the till amount and
                     ' the receipt total. Otherwise the till amount is sent. 949 is the ISO 4217
                     ' numeric code for TRY.
-                    If belgeBilgi.Para > hediye_ceki_topalm And belgeBilgi.Para > Pos_ekrani.Toplamlar.Tutar Then
+                    If belgeBilgi.Para > kasaToplami And belgeBilgi.Para > Pos_ekrani.Toplamlar.Tutar Then
                         salesInfo.ForeignPayments.Add(New OKCForeignPayments With {.CurCode = "TRY", .LocalAmt = belgeBilgi.Para, .CurNo = 949})
                     Else
-                        salesInfo.ForeignPayments.Add(New OKCForeignPayments With {.CurCode = "TRY", .LocalAmt = hediye_ceki_topalm, .CurNo = 949})
+                        salesInfo.ForeignPayments.Add(New OKCForeignPayments With {.CurCode = "TRY", .LocalAmt = kasaToplami, .CurNo = 949})
                     End If
                 End If
                 ' Stays 0 for cancellations, so no payment rows then carry a discount.
-                pkiindirim = Pos_ekrani.Toplamlar.GetTahsilatIndirimiTotal
+                tahsilatIndirimi = Pos_ekrani.Toplamlar.GetTahsilatIndirimiTotal
             End If
 
             ' The total comes from the displayed label text, not from the rows sent above.
@@ -384,28 +384,28 @@ Public Class SyritraMain
                         islandi = False
 
                         Dim bankAppId As Integer = res.CCardPayments(tso).BankAppId
-                        Dim rensatirAdid As New AdId
+                        Dim bankaAdId As New AdId
                         ' Bank application ids missing from BankaAqDanId, or mapped to an Id of 0
                         ' or less, are booked as cash to the user's till.
                         If Sabitler.BankaAqDanId.Contains(bankAppId) Then
-                            rensatirAdid = TryCast(Sabitler.BankaAqDanId.Item(bankAppId), AdId)
+                            bankaAdId = TryCast(Sabitler.BankaAqDanId.Item(bankAppId), AdId)
                         End If
                         Dim tsoId As Long
                         Dim tsoAd As String
-                        If rensatirAdid.Id > 0 Then
-                            tsoId = rensatirAdid.Id
-                            tsoAd = rensatirAdid.Ad
+                        If bankaAdId.Id > 0 Then
+                            tsoId = bankaAdId.Id
+                            tsoAd = bankaAdId.Ad
                         Else
                             tsoId = Sabitler.KullaniciKasasi
                             tsoAd = Sabitler.SabitText.Nakit
                         End If
                         Dim pusulaTahsilat As New Tahsilat With {.Id = 0, .KartId = tsoId, .Ad = tsoAd, .DovizAdAlacak = Sabitler.DovizAdId,
                                                                                           .KurAlacak = 1, .Alacak = res.CCardPayments(tso).Amount, .DovizAdBorc = Sabitler.DovizAdId,
-                                                                                          .YerelBorc = 0, .Borc = 0, .Indirim = pkiindirim}
+                                                                                          .YerelBorc = 0, .Borc = 0, .Indirim = tahsilatIndirimi}
                         ' The payment discount goes on the first reported card payment only, so it
                         ' is not counted twice. The cash row gets it only when no card payment was
                         ' reported.
-                        pkiindirim = 0
+                        tahsilatIndirimi = 0
                         pusulaTahsilatlar.Add(pusulaTahsilat)
 
                     Next
@@ -419,7 +419,7 @@ Public Class SyritraMain
                         Dim tsoId As Long
                         ' Cash is booked to the special card when the KartId below -1 path was
                         ' taken.
-                        If pariibuFis = 0 Then
+                        If ozelKartFisTutari = 0 Then
                             tsoId = Sabitler.KullaniciKasasi
                             tsoAd = Sabitler.SabitText.Nakit
                         Else
@@ -428,7 +428,7 @@ Public Class SyritraMain
                         End If
                         Dim pusulaTahsilat As New Tahsilat With {.Id = 0, .KartId = tsoId, .Ad = tsoAd, .DovizAdAlacak = Sabitler.DovizAdId,
                                                                                           .KurAlacak = 1, .Alacak = nakitTutar, .DovizAdBorc = Sabitler.DovizAdId,
-                                                                                          .YerelBorc = 0, .Borc = 0, .Indirim = pkiindirim}
+                                                                                          .YerelBorc = 0, .Borc = 0, .Indirim = tahsilatIndirimi}
                         pusulaTahsilatlar.Add(pusulaTahsilat)
                     End If
 
@@ -439,9 +439,9 @@ Public Class SyritraMain
                     ' The register-reported payments must be set before the document is finished,
                     ' because finishing uses them.
                     For tso = 0 To pusulaTahsilatlar.Count - 1
-                        Dim tkno As Tahsilat = pusulaTahsilatlar.Item(tso)
+                        Dim tahsilat As Tahsilat = pusulaTahsilatlar.Item(tso)
 
-                        Pos_ekrani.Toplamlar.SetTahsilat = tkno
+                        Pos_ekrani.Toplamlar.SetTahsilat = tahsilat
                     Next
 
                     Pos_ekrani.YazarKasaBelgesiniBitir(belgeBilgi, yazarKasaAdimiHata)
