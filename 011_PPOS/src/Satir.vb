@@ -1739,7 +1739,7 @@ Partial Public Class Satir
                     Else
                         Fiyat = fiyatBilgi.Fiyat
                     End If
-                    Dim Arttirimcc As Decimal = _arttirim
+                    Dim eskiArttirim As Decimal = _arttirim
                     _arttirim = 0
                     DovizAd = fiyatBilgi.DovizId
 
@@ -1784,7 +1784,7 @@ Partial Public Class Satir
                     ListeFiyati = Fiyat
                     ' Re-applied through the setter after ListeFiyati is stored, so the list price
                     ' excludes the markup while Fiyat includes it.
-                    Arttirim = Arttirimcc
+                    Arttirim = eskiArttirim
                     KdvDahilmi = True
                     FiyatId = value
                 End If
@@ -2100,18 +2100,18 @@ Partial Public Class Satir
                     yeniIskonto_ = _iskonto
                 End If
 
-                Dim io As Decimal = Utility.Util.IndirimYuzdesi(yeniIskonto_)
-                If Not io = 0 Then
+                Dim iskontoYuzdesi As Decimal = Utility.Util.IndirimYuzdesi(yeniIskonto_)
+                If Not iskontoYuzdesi = 0 Then
                     IskontoLabel = Sabitler.SabitText.Iskonto & "%" & Mid(yeniIskonto_, 1, 6) & ":"
-                    Dim ysg As Integer = 1
-                    If Miktar < 0 Then ysg = -1
+                    Dim isaret As Integer = 1
+                    If Miktar < 0 Then isaret = -1
                     If KdvDahilmi Then
-                        IskontoTutar = Sabitler.CDec_(Sabitler.YuvarlaSatir(((Math.Abs(_miktar) * _fiyat * FiyatCarpani + UruneklerininTutari + BirliketeSatilanlatTutari) / 100) * io), 0)
+                        IskontoTutar = Sabitler.CDec_(Sabitler.YuvarlaSatir(((Math.Abs(_miktar) * _fiyat * FiyatCarpani + UruneklerininTutari + BirliketeSatilanlatTutari) / 100) * iskontoYuzdesi), 0)
                     Else
-                        IskontoTutar = Sabitler.CDec_(Sabitler.YuvarlaSatir(((((Math.Abs(_miktar) * _fiyat * FiyatCarpani + UruneklerininTutari + BirliketeSatilanlatTutari) / 100) * (100 + KdvParekende)) / 100) * io), 0)
+                        IskontoTutar = Sabitler.CDec_(Sabitler.YuvarlaSatir(((((Math.Abs(_miktar) * _fiyat * FiyatCarpani + UruneklerininTutari + BirliketeSatilanlatTutari) / 100) * (100 + KdvParekende)) / 100) * iskontoYuzdesi), 0)
                     End If
                     IskontoTutarLabel = IskontoTutar.ToString
-                    IskontoTutar = IskontoTutar * ysg
+                    IskontoTutar = IskontoTutar * isaret
                 Else
                     IskontoTutarLabel = String.Empty
                     IskontoLabel = String.Empty
