@@ -25,9 +25,9 @@ Partial Public Class TahsilatFrm
 
             ' This is negative when the tendered money falls short, and it is not clamped, so a
             ' shortfall shows as negative change.
-            Dim parauthusu As Decimal = tutar - Sabitler.CDec_(txtTahsilatTutari.Text)
+            Dim paraUstuTutari As Decimal = tutar - Sabitler.CDec_(txtTahsilatTutari.Text)
 
-            Dim ust = parauthusu / ParaUstuDovizKur.EditValue
+            Dim ust = paraUstuTutari / ParaUstuDovizKur.EditValue
 
             ' Change in a foreign currency goes through YuvarlaDovizVirgulsuz, and change in the
             ' local currency through Yuvarla.
