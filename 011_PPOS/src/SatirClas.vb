@@ -303,17 +303,17 @@ Public Class SatirClas
             If Not Sabitler.IskontoTanimlariKullanilirmi OrElse isEntSiparis() Then
                 Iskonto = row.Iskonto
                 ' A fixed discount amount is turned into a percentage and chained onto the
-                ' existing discount. Example: Fiyat 50, IskontoTutar 10 gives yofiyat 40 and orann
+                ' existing discount. Example: Fiyat 50, IskontoTutar 10 gives indirimliFiyat 40 and iskontoOrani
                 ' 100 − 80 = 20, producing "20" or, with an existing discount, "x+20". A discount
                 ' equal to or above the price is ignored.
                 If row.IskontoTutar > 0 AndAlso Not Sabitler.FiyatSorulacakBirim.Contains(row.StokBirimId) Then
-                    Dim yofiyat = Fiyat - row.IskontoTutar
-                    If yofiyat > 0 Then
-                        Dim orann = Yuvarla15(100 - (yofiyat * 100 / Fiyat))
+                    Dim indirimliFiyat = Fiyat - row.IskontoTutar
+                    If indirimliFiyat > 0 Then
+                        Dim iskontoOrani = Yuvarla15(100 - (indirimliFiyat * 100 / Fiyat))
                         If Util.IndirimYuzdesi(_iskonto) = 0 Then
-                            Iskonto = orann.ToString
+                            Iskonto = iskontoOrani.ToString
                         Else
-                            Iskonto = _iskonto & "+" & orann.ToString
+                            Iskonto = _iskonto & "+" & iskontoOrani.ToString
                         End If
                     End If
                 End If
@@ -811,22 +811,22 @@ Public Class SatirClas
                 End If
                 ' The normalised discount is used as a percentage of the base: quantity × price ×
                 ' multiplier plus the add-on and sold-together totals.
-                Dim iskj As Decimal = Util.IndirimYuzdesi(toplamIskonto)
-                If iskj <> 0 Then
-                    Dim onb As Integer = 1
+                Dim iskontoYuzdesi As Decimal = Util.IndirimYuzdesi(toplamIskonto)
+                If iskontoYuzdesi <> 0 Then
+                    Dim isaret As Integer = 1
                     ' The percentage is applied to the absolute quantity, and the sign is applied
                     ' afterwards. The discount amount therefore carries the quantity's sign, which
                     ' the negative branch of TutarHesapla expects.
-                    If Miktar < 0 Then onb = -1
+                    If Miktar < 0 Then isaret = -1
 
                     If KdvDahilmi Then
-                        IskontoTutar = CDec_(YuvarlaSatir(((((Math.Abs(Miktar) * _fiyat * FiyatCarpani) + UruneklerininTutari + BirliketeSatilanlatTutari)) / 100) * iskj), 0)
+                        IskontoTutar = CDec_(YuvarlaSatir(((((Math.Abs(Miktar) * _fiyat * FiyatCarpani) + UruneklerininTutari + BirliketeSatilanlatTutari)) / 100) * iskontoYuzdesi), 0)
                     Else
                         ' For tax-exclusive prices the base is grossed up by KdvParekende before
                         ' the percentage is taken. Example: base 20, tax 18, 10% gives 2.36.
-                        IskontoTutar = CDec_(YuvarlaSatir((((((Math.Abs(Miktar) * _fiyat * FiyatCarpani) + UruneklerininTutari + BirliketeSatilanlatTutari) / 100) * (100 + KdvParekende)) / 100) * iskj), 0)
+                        IskontoTutar = CDec_(YuvarlaSatir((((((Math.Abs(Miktar) * _fiyat * FiyatCarpani) + UruneklerininTutari + BirliketeSatilanlatTutari) / 100) * (100 + KdvParekende)) / 100) * iskontoYuzdesi), 0)
                     End If
-                    IskontoTutar *= onb
+                    IskontoTutar *= isaret
                 Else
                     IskontoTutar = 0
                 End If
