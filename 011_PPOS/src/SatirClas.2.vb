@@ -713,18 +713,18 @@ Public Class SatirClas
         If _promasyon > 0 Then _promasyon = 0
     End Sub
     Private _promasyon As Decimal = 0
-    Private _marss As Integer = 0
+    Private _mars As Integer = 0
     Public Property Mars As Integer
         Set(value As Integer)
             ' Mars keeps its value only when MarsVar is on and a table is set; otherwise it is 0.
             If MarsVar AndAlso _masa > 0 Then
-                _marss = value
+                _mars = value
             Else
-                _marss = 0
+                _mars = 0
             End If
         End Set
         Get
-            Return _marss
+            Return _mars
         End Get
     End Property
 

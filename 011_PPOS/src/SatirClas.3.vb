@@ -7,7 +7,7 @@ Public Class SatirClas
 	Private _urunekleri As New ArrayList
 	Private _uruneklerBirlikteSatilanlar As New ArrayList
 	Private _sandalye As Long = 1
-	Private _marss As Integer = 0
+	Private _mars As Integer = 0
 	Private _promasyon As Decimal = Nothing
 	Private _arttirim As Decimal = Nothing
 	Private _masa As Long = 0
@@ -133,15 +133,15 @@ Public Class SatirClas
 
 	Property Mars As Integer
 		Get
-			Return _marss
+			Return _mars
 		End Get
 		Set(value As Integer)
 			' Without the MarsVar setting, any value is forced to zero.
 			If Not Sabitler.MarsVar Then
-				_marss = 0
+				_mars = 0
 				Return
 			End If
-			_marss = value
+			_mars = value
 		End Set
 	End Property
 ''' <summary>

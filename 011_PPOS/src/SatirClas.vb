@@ -29,7 +29,7 @@ Public Class SatirClas
     ''' Defaults to 1, and the Sandalye setter leaves it there unless Sabitler.IsRestorant is set.
     ''' </summary>
     Private _sandalye As Long = 1
-    Private _marss As Integer = 0
+    Private _mars As Integer = 0
     ''' <summary>
     ''' Promotion amount subtracted from the total at the end of TutarHesapla; see the Promasyon
     ''' setter for how assignments combine.
@@ -155,15 +155,15 @@ Public Class SatirClas
 
     Public Property Mars As Integer
         Get
-            Return _marss
+            Return _mars
         End Get
         Set(ByVal value As Integer)
             ' Mars keeps a value only when the feature is enabled in Sabitler and a table is
             ' already set. Otherwise it is forced to 0, so MasaFis must be assigned first.
             If Sabitler.MarsVar AndAlso _masa > 0 Then
-                _marss = value
+                _mars = value
             Else
-                _marss = 0
+                _mars = 0
             End If
         End Set
     End Property
