@@ -90,13 +90,13 @@ Partial Public Class Pos_ekrani
                     miktar = If(miktar = 0, 1, miktar)
 
                     'Satır Miktar Bitti
-                    Dim urununtbms As ResultMS = MaximumSatisAdetKotrolu.Max(urun.Barkod, Carii.Id, Me.UniqId)
+                    Dim maksimumSatis As ResultMS = MaximumSatisAdetKotrolu.Max(urun.Barkod, Carii.Id, Me.UniqId)
                     ' The count already on the receipt for this barcode plus the added quantity
                     ' may not exceed the maximum. Example: 4 on the receipt, adding 2, with a
                     ' maximum of 5 gives 6, so the line is rejected.
-                    If urununtbms.Has Then
-                        If urunlerPanel.FistekiKacAdetVar(urun.Barkod) + miktar > urununtbms.Miktar Then
-                            FistekiMaximumSatisAdetiniAstiMsg(urun.Ad, urununtbms.Miktar)
+                    If maksimumSatis.Has Then
+                        If urunlerPanel.FistekiKacAdetVar(urun.Barkod) + miktar > maksimumSatis.Miktar Then
+                            FistekiMaximumSatisAdetiniAstiMsg(urun.Ad, maksimumSatis.Miktar)
                             urun.Secilimi = False
                             Continue For
                         End If
@@ -279,14 +279,14 @@ Partial Public Class Pos_ekrani
                         End If
 
                         'Satır Miktar Bitti
-                        Dim urununtbms As ResultMS = MaximumSatisAdetKotrolu.Max(urun.Barkod, Carii.Id, Me.UniqId)
-                        If urununtbms.Has Then
+                        Dim maksimumSatis As ResultMS = MaximumSatisAdetKotrolu.Max(urun.Barkod, Carii.Id, Me.UniqId)
+                        If maksimumSatis.Has Then
                             ' This line's own quantity is removed first, because the target
                             ' replaces it. Example: 4 on the receipt with 2 on this line leaves 2,
                             ' and a target of 5 makes 7 against the maximum.
                             Dim fiziki = urunlerPanel.FistekiKacAdetVar(urun.Barkod) - urun.Miktar
-                            If fiziki + miktarc > urununtbms.Miktar Then
-                                FistekiMaximumSatisAdetiniAstiMsg(urun.Ad, urununtbms.Miktar)
+                            If fiziki + miktarc > maksimumSatis.Miktar Then
+                                FistekiMaximumSatisAdetiniAstiMsg(urun.Ad, maksimumSatis.Miktar)
                                 urun.Secilimi = False
                                 Continue For
                             End If
