@@ -551,7 +551,7 @@ Partial Public Class Pos_ekrani
                 Yeni(Nothing, 0, 0, -1, "", "")
                 Dim i As Integer = 0
                 For Each c As Satir In Sabitler.Bolunenler
-                    Dim ab = New Satir
+                    Dim yeniSatir = New Satir
                     ' The new receipt is saved once, before the first row is copied; if that save
                     ' fails nothing is copied and the note, chair move and totals below are
                     ' skipped.
@@ -561,11 +561,11 @@ Partial Public Class Pos_ekrani
                     i += 1
                     ' The copied row keeps the source row's id, so the row moves to the new
                     ' receipt rather than being duplicated.
-                    ab.Id = c.Id
-                    Pos_Ekrani_Method.UrunKopyala(Me.Id, c, ab, Nothing, 0D, Nothing)
-                    urunlerPanel.Controls.Add(ab)
-                    XIkinciEkraniYenile(ab)
-                    ab.Degisti(False)
+                    yeniSatir.Id = c.Id
+                    Pos_Ekrani_Method.UrunKopyala(Me.Id, c, yeniSatir, Nothing, 0D, Nothing)
+                    urunlerPanel.Controls.Add(yeniSatir)
+                    XIkinciEkraniYenile(yeniSatir)
+                    yeniSatir.Degisti(False)
                 Next
 
                 Dim n As New Notlar
