@@ -16,8 +16,8 @@ Public Class Printt
     Private _prn As New RawPrinterHelper()
     Private _printerName As String = "1"
 
-    Public Sub SatirAl(ByVal size As Integer, ByVal type As String, ByVal tzte As String)
-        Dim y As YaziciSatiri = New YaziciSatiri() With {.TextWeight = type, .Boy = size, .Text = tzte}
+    Public Sub SatirAl(ByVal size As Integer, ByVal type As String, ByVal metin As String)
+        Dim y As YaziciSatiri = New YaziciSatiri() With {.TextWeight = type, .Boy = size, .Text = metin}
         _satirlar.Add(y)
     End Sub
 
