@@ -1027,7 +1027,7 @@ Public Class DataLayer
             SplashScreenManagerr.OpenSplashScreen()
             SplashScreenManagerr.SetDescriptionSplashScreen(Dil.Cevir("DATA_ONARILIYOR", False))
             sqlCon.Open()
-            Dim esk As Integer = 0
+            Dim komutSayisi As Integer = 0
             For Each text As String In k
                 sonuc = text.ToString.Replace("XX-XX-XX", dizi2(0).ToString)
                 Using sqlcomm As New SqlCommand(sonuc, sqlCon)
@@ -1037,10 +1037,10 @@ Public Class DataLayer
                 ' After the third command, the check in repair mode, the splash switches to the
                 ' power warning for the remaining steps. A SqlException stops the remaining
                 ' commands and is logged; the caller checks the database state again afterwards.
-                If esk >= 2 Then
+                If komutSayisi >= 2 Then
                     SplashScreenManagerr.SetDescriptionSplashScreen(Dil.Cevir("CIHAZINIZIN_ELEKTIRIGINI_KESMEYIN", False))
                 End If
-                esk = esk + 1
+                komutSayisi = komutSayisi + 1
             Next
         Catch exs As SqlException
             GetLog(GetType(DataLayer).ToString).WriteError(exs)
