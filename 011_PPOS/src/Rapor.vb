@@ -78,17 +78,17 @@ Partial Public Class Rapor
                     {"PC_ID", Sabitler.PcId},
                     {"Z_NO", _zNo}}
                 Dim params = parametler
-                Dim mmm As String
+                Dim prosedurEki As String
                 ' A non-empty pivot list selects POS_Z_RAPORU with EK_SORGU; an empty one selects
                 ' POS_Z_RAPORU_BOS with only LOKASYON, PC_ID and Z_NO.
                 If ekSorgu.ExNotEmpty Then
                     params.Add("EK_SORGU", ekSorgu)
-                    mmm = ""
+                    prosedurEki = ""
                 Else
-                    mmm = "_BOS"
+                    prosedurEki = "_BOS"
                 End If
 
-                Using dt = Sabitler.DblLocal.GetDataTable("POS_Z_RAPORU" & mmm, params)
+                Using dt = Sabitler.DblLocal.GetDataTable("POS_Z_RAPORU" & prosedurEki, params)
                     If dt.NotNothing Then
                         ' Computed column filled only for rows in the DovizAdId currency.
                         dt.Value.Columns.Add("NAKIT_PARAUSTU", GetType(Decimal))
@@ -136,13 +136,13 @@ Partial Public Class Rapor
                         '-Grup Toplamlarini Silme
                         RAPOR_GW.GroupSummary.Clear()
                         For di = 0 To arrColumnSayisi.Count - 1
-                            Dim dey = Sabitler.CInt_(arrColumnSayisi(di))
+                            Dim kolonIndex = Sabitler.CInt_(arrColumnSayisi(di))
                             ' Group sums are added in every case, but footer sums only when every
                             ' row is in the DovizAdId currency.
-                            If Not dovizAd Then RAPOR_GW.Columns(dey).SummaryItem.SummaryType = SummaryItemType.Sum
-                            RAPOR_GW.GroupSummary.Add(SummaryItemType.Sum, RAPOR_GW.Columns(dey).FieldName, RAPOR_GW.Columns(dey), Sabitler.SayiFormatiToplam)
+                            If Not dovizAd Then RAPOR_GW.Columns(kolonIndex).SummaryItem.SummaryType = SummaryItemType.Sum
+                            RAPOR_GW.GroupSummary.Add(SummaryItemType.Sum, RAPOR_GW.Columns(kolonIndex).FieldName, RAPOR_GW.Columns(kolonIndex), Sabitler.SayiFormatiToplam)
 
-                            If Not dovizAd Then RAPOR_GW.Columns(dey).SummaryItem.DisplayFormat = Sabitler.SayiFormatiToplam
+                            If Not dovizAd Then RAPOR_GW.Columns(kolonIndex).SummaryItem.DisplayFormat = Sabitler.SayiFormatiToplam
                         Next
 
                         If Not dovizAd Then RAPOR_GW.OptionsView.ShowFooter = True
