@@ -2256,16 +2256,16 @@ Partial Public Class Satir
 
         'epey tartisldi. save edilmis satirlar icin ekler added gibi bir degiken eklenecekmis butun kayitlar oenmelliymis bu yuzden save edilen satir icin mutlaka add tetiklemeliyiz
         If (satirlar.Any(Function(s) s.UrunEkleriVarMi)) Then
-            Dim sue As List(Of PosSatirUrunEkleri) = DataDapper.GetList(Of PosSatirUrunEkleri)("EXEC PosSatirUrunEkleriToplu @POS_GECICI=" & posGecici)
-            If (Not sue Is Nothing) Then
-                ekler.UrunEkleri = sue.GroupBy(Function(x) x.PosGeciciDetay).ToDictionary(Function(g) g.Key, Function(g) g.ToList())
+            Dim satirUrunEkleri As List(Of PosSatirUrunEkleri) = DataDapper.GetList(Of PosSatirUrunEkleri)("EXEC PosSatirUrunEkleriToplu @POS_GECICI=" & posGecici)
+            If (Not satirUrunEkleri Is Nothing) Then
+                ekler.UrunEkleri = satirUrunEkleri.GroupBy(Function(x) x.PosGeciciDetay).ToDictionary(Function(g) g.Key, Function(g) g.ToList())
             End If
         End If
 
         If (satirlar.Any(Function(s) s.BirlikteSatilanlarMi)) Then
-            Dim sue As List(Of PosSatirBirlikteSatilanlar) = DataDapper.GetList(Of PosSatirBirlikteSatilanlar)("EXEC PosSatirBirlikteSatilanlarToplu @POS_GECICI=" & posGecici)
-            If (Not sue Is Nothing) Then
-                ekler.BirlikteSatilanlar = sue.GroupBy(Function(x) x.PosGeciciDetay).ToDictionary(Function(g) g.Key, Function(g) g.ToList())
+            Dim satirBirlikteSatilanlar As List(Of PosSatirBirlikteSatilanlar) = DataDapper.GetList(Of PosSatirBirlikteSatilanlar)("EXEC PosSatirBirlikteSatilanlarToplu @POS_GECICI=" & posGecici)
+            If (Not satirBirlikteSatilanlar Is Nothing) Then
+                ekler.BirlikteSatilanlar = satirBirlikteSatilanlar.GroupBy(Function(x) x.PosGeciciDetay).ToDictionary(Function(g) g.Key, Function(g) g.ToList())
             End If
         End If
 
