@@ -872,8 +872,8 @@ Public Class SatirClas
             ' Cleared and refilled in place, so the same ArrayList instance is handed back to the
             ' setter.
             _urunekleri.Clear()
-            Dim ures As List(Of PosSatirUrunEkleri) = DataDapper.GetList(Of PosSatirUrunEkleri)("EXEC PosSatirUrunEkleri @POS_GECICI_DETAY=" & row.Id)
-            SetUrunEkleri(ures)
+            Dim satirUrunEkleri As List(Of PosSatirUrunEkleri) = DataDapper.GetList(Of PosSatirUrunEkleri)("EXEC PosSatirUrunEkleri @POS_GECICI_DETAY=" & row.Id)
+            SetUrunEkleri(satirUrunEkleri)
             If _urunekleri.Count > 0 Then Urunekleri = _urunekleri
         End If
         If row.BirlikteSatilanlarMi Then
