@@ -587,9 +587,9 @@ Public Class Super
         If fis > 0 Then
             ' Single quotes in the text are doubled for the SQL literal. STATUS and
             ' E_FATURA_KABUL_DURUMU both receive the same mapped code.
-            Dim che As String = "UPDATE POS_GECICI_EGONDER SET  MESSAGE='" & If(statusText, "").Replace("'", "''") & "',STATUS =" & statusCode & ", E_FATURA_KABUL_DURUMU=" & statusCode &
+            Dim guncelleSql As String = "UPDATE POS_GECICI_EGONDER SET  MESSAGE='" & If(statusText, "").Replace("'", "''") & "',STATUS =" & statusCode & ", E_FATURA_KABUL_DURUMU=" & statusCode &
                 " WHERE POS_GECICI=" & posGecici
-            If Sabitler.DblLocal.SaveRow(che, True) Then
+            If Sabitler.DblLocal.SaveRow(guncelleSql, True) Then
                 ' CheckUid also runs EUtil.UpdateFinans when it finds a document number.
                 ' BELGE_NUMARASI is written only when the check succeeds with a non-empty number.
                 Dim check As EbelgeDonus = CheckUid(item.invoiceUUID, fis)
