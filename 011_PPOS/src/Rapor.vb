@@ -499,8 +499,7 @@ Partial Public Class Rapor
             pz.Add("OTOMATIK_Z_GUNU", Date.Now)
             pz.Add("LOKASYON", Sabitler.Lokasyon)
             pz.Add("KULLANICI", Sabitler.KullaniciAd)
-            Dim _z = Sabitler.DblLocal.GetInt("POS_Z_RAPORU_AL", pz)
-            Return _z
+            Return Sabitler.DblLocal.GetInt("POS_Z_RAPORU_AL", pz)
 
         End Function
         Private Sub Rapor_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
