@@ -278,7 +278,7 @@ Partial Public Class Pos_ekrani
 
             ' A special-day text takes the second line instead of the balance.
             If Carii.OzelGun.ExNotEmpty AndAlso Carii.Id <> Sabitler.VarsayilanCari Then
-                SON_SATIR.Text = SonsatirBilgiKisalt(Carii.Ad) + Chr(13) + Chr(10) + Carii.OzelGun
+                SON_SATIR.Text = SonsatirBilgiKisalt(Carii.Ad) + vbCrLf + Carii.OzelGun
             ElseIf Carii.Id <> Sabitler.VarsayilanCari Then
                 If Sabitler.Yetki.CariBakiye Then
                     If Sabitler.Yetki.PersonelBakiyesiniGormez AndAlso Sabitler.DblLocal.Has("EXEC PERSONEL_MI @ID=" & Carii.Id, True, 120, "LOCAL") Then
@@ -295,7 +295,7 @@ Partial Public Class Pos_ekrani
                             bakiye = String.Empty
                         End If
 
-                        SON_SATIR.Text = SonsatirBilgiKisalt(Carii.Ad) + Chr(13) + Chr(10) + bakiye
+                        SON_SATIR.Text = SonsatirBilgiKisalt(Carii.Ad) + vbCrLf + bakiye
                     End If
                 Else
                     SON_SATIR.Text = Carii.Ad
