@@ -86,7 +86,7 @@ Public Class SendEbelge
 
     Private Sub EntegratoreYazilamadi(Optional hata As String = "")
         Using bFrm As New BilgilendirFrm
-            bFrm.metinLabel.Text = Dil.Cevir(hata, False) & Chr(13) & Chr(10) & Dil.Cevir("ENTAGRATORE_YAZILAMDI_CIKTI_VERILEMEZ", False)
+            bFrm.metinLabel.Text = Dil.Cevir(hata, False) & vbCrLf & Dil.Cevir("ENTAGRATORE_YAZILAMDI_CIKTI_VERILEMEZ", False)
             bFrm.ShowDialog()
         End Using
     End Sub
