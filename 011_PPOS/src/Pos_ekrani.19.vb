@@ -710,7 +710,7 @@ Partial Public Class Pos_ekrani
         If DepoSevfineGonder() Then
             Using p As New System.Diagnostics.Process
                 p.StartInfo.FileName = "DepoSevk.exe"
-                p.StartInfo.Arguments = Sabitler.Kullanici.ToString() & " " & tamID.ToString
+                p.StartInfo.Arguments = Sabitler.Kullanici.ToString() & " " & tamID
                 p.StartInfo.WindowStyle = ProcessWindowStyle.Maximized
                 p.Start()
                 p.WaitForExit()
