@@ -252,7 +252,7 @@ Public Class DataLayer
                                         End If
                                     ElseIf colonType <> "date" And colonType <> "datetime" And IsNumeric(colonSize) Then
                                         If deger.Length > CInt_(colonSize, 0) And CInt_(colonSize, 0) > 0 Then
-                                            deger = Mid(deger.ToString, 1, CInt_(colonSize, 0)).Trim
+                                            deger = Mid(deger, 1, CInt_(colonSize, 0)).Trim
                                         End If
                                     End If
                                     Select Case colonType
@@ -403,7 +403,7 @@ Public Class DataLayer
                                             End If
                                         ElseIf colonType <> "date" And colonType <> "datetime" And IsNumeric(colonSize) Then
                                             If deger.Length > CInt_(colonSize, 0) And CInt_(colonSize, 0) > 0 Then
-                                                deger = Mid(deger.ToString, 1, CInt_(colonSize, 0)).Trim
+                                                deger = Mid(deger, 1, CInt_(colonSize, 0)).Trim
                                             End If
                                         End If
                                         Select Case colonType
@@ -856,7 +856,7 @@ Public Class DataLayer
         sqlstr = ConfigurationManager.ConnectionStrings("LOCAL").ConnectionString
         Dim dizi() As String = Split(sqlstr, "Catalog=")
         Dim disizi As String() = dizi(1).Split(";"c)
-        sqlstr = sqlstr.Replace("Catalog=" & disizi(0).ToString, "Catalog=tempdb")
+        sqlstr = sqlstr.Replace("Catalog=" & disizi(0), "Catalog=tempdb")
         Return sqlstr
     End Function
 
