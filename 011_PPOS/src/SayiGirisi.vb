@@ -48,15 +48,15 @@ Partial Public Class SayiGirisi
                 End If
                 ' Any selection is replaced by the pressed key rather than appended to.
                 If deger.SelectionLength > 0 Then
-                    deger.Text = button.ToString
+                    deger.Text = button
                     Exit Select
                 End If
                 If button="."  then
                     If INSTR(Deger.Text, ".")=0  then
-                        Deger.Text &= button.ToString
+                        Deger.Text &= button
                     End If
                 Else
-                    Deger.Text &= button.ToString
+                    Deger.Text &= button
                 End If
 
         End Select
