@@ -735,7 +735,7 @@ Public Class ServerDataLayer
                                         If itemm.DATA_TYPE <> "date" And itemm.DATA_TYPE <> "datetime" Then
                                             If IsNumeric(itemm.COLUM_SIZE) Then
                                                 If value.Length > CInt_(itemm.COLUM_SIZE) And CInt_(itemm.COLUM_SIZE) > 0 Then
-                                                    value = Mid(value.ToString, 1, CInt_(itemm.COLUM_SIZE)).Trim
+                                                    value = Mid(value, 1, CInt_(itemm.COLUM_SIZE)).Trim
                                                 End If
                                             End If
                                         End If
@@ -907,7 +907,7 @@ Public Class ServerDataLayer
                                         If itemm.DATA_TYPE <> "date" And itemm.DATA_TYPE <> "datetime" Then
                                             If IsNumeric(itemm.COLUM_SIZE) Then
                                                 If value.Length > CInt_(itemm.COLUM_SIZE) And CInt_(itemm.COLUM_SIZE) > 0 Then
-                                                    value = Mid(value.ToString, 1, CInt_(itemm.COLUM_SIZE)).Trim
+                                                    value = Mid(value, 1, CInt_(itemm.COLUM_SIZE)).Trim
                                                 End If
                                             End If
                                         End If
@@ -1004,7 +1004,7 @@ Public Class ServerDataLayer
                                                 If itemm.DATA_TYPE <> "date" And itemm.DATA_TYPE <> "datetime" Then
                                                     If IsNumeric(itemm.COLUM_SIZE) Then
                                                         If value.Length > CInt_(itemm.COLUM_SIZE) And CInt_(itemm.COLUM_SIZE) > 0 Then
-                                                            value = Mid(value.ToString, 1, CInt_(itemm.COLUM_SIZE)).Trim
+                                                            value = Mid(value, 1, CInt_(itemm.COLUM_SIZE)).Trim
                                                         End If
                                                     End If
                                                 End If
