@@ -12,7 +12,7 @@ Public Class SybenoKasaDonus
             If Not String.IsNullOrWhiteSpace(value) Then
                 ' Expects at least three '|'-separated fields (flag|message|payments); fewer makes
                 ' the indexing below throw.
-                Dim itemler() As String = value.ToString.Split("|")
+                Dim itemler() As String = value.Split("|")
                 Hata = Sabitler.CBool_(itemler(0))
                 Mesaj = itemler(1).ToString
                 If Not IsNothing(itemler(2)) AndAlso Not String.IsNullOrWhiteSpace(itemler(2)) Then
