@@ -498,13 +498,13 @@ Partial Public Class TahsilatFrm
                     txtTahsilatTutari.Focus()
                 ElseIf txtTahsilatTutari.Enabled Then
                     If txtTahsilatTutari.SelectionLength > 0 Then
-                        txtTahsilatTutari.Text = tus.ToString
+                        txtTahsilatTutari.Text = tus
                     ElseIf tus = "." Then
                         If InStr(txtTahsilatTutari.Text, ".") = 0 Then
-                            txtTahsilatTutari.Text &= tus.ToString
+                            txtTahsilatTutari.Text &= tus
                         End If
                     Else
-                        txtTahsilatTutari.Text &= tus.ToString
+                        txtTahsilatTutari.Text &= tus
                     End If
                 End If
             Case "P"
@@ -514,13 +514,13 @@ Partial Public Class TahsilatFrm
                     PARA.Focus()
                 ElseIf txtParaTutari.Enabled Then
                     If txtParaTutari.SelectionLength > 0 Then
-                        txtParaTutari.Text = tus.ToString
+                        txtParaTutari.Text = tus
                     ElseIf tus = "." Then
                         If InStr(txtParaTutari.Text, ".") = 0 Then
-                            txtParaTutari.Text &= tus.ToString
+                            txtParaTutari.Text &= tus
                         End If
                     Else
-                        txtParaTutari.Text &= tus.ToString
+                        txtParaTutari.Text &= tus
                     End If
                 End If
             Case "PU"
@@ -531,13 +531,13 @@ Partial Public Class TahsilatFrm
                         txtParaUstuTutar.Focus()
                     ElseIf txtParaUstuTutar.Enabled Then
                         If txtParaUstuTutar.SelectionLength > 0 Then
-                            txtParaUstuTutar.Text = tus.ToString
+                            txtParaUstuTutar.Text = tus
                         ElseIf tus = "." Then
                             If InStr(txtParaUstuTutar.Text, ".") = 0 Then
-                                txtParaUstuTutar.Text &= tus.ToString
+                                txtParaUstuTutar.Text &= tus
                             End If
                         Else
-                            txtParaUstuTutar.Text &= tus.ToString
+                            txtParaUstuTutar.Text &= tus
                         End If
                     End If
                 End If
