@@ -267,29 +267,29 @@ Public Class VeraMain
                         ' same expression.
                         Dim satirPlu As Decimal = Sabitler.YuvarlaSatir(su.Fiyat * su.FiyatCarpani + (su.UruneklerininTutari + su.BirliketeSatilanlatTutari) / su.Miktar)
                         Dim fiyat As Decimal = su.Fiyat * su.FiyatCarpani + (su.UruneklerininTutari + su.BirliketeSatilanlatTutari) / su.Miktar
-                        Dim department As Integer = Sabitler.CInt_(CType(su, Satir).Departman, 0)
-                        Dim urunAd As String = CStr(su.AdLabel)
-                        Dim iskonto As Decimal = CDec(su.IskontoTutar) + CDec(su.Promasyon)
+                        Dim department As Integer = Sabitler.CInt_(su.Departman, 0)
+                        Dim urunAd As String = su.AdLabel
+                        Dim iskonto As Decimal = su.IskontoTutar + su.Promasyon
                         Dim barkod As String = String.Empty
-                        Dim miktar As Decimal = CDec(su.Miktar)
+                        Dim miktar As Decimal = su.Miktar
                         'iskonto varsa birim fiyat değişecek
                         If satirPlu <> fiyat Then
-                            satirPlu = CDec(su.Tutar) + iskonto
+                            satirPlu = su.Tutar + iskonto
                             miktar = 1
-                            If CDec(su.Miktar) <> 1 Then
+                            If su.Miktar <> 1 Then
                                 urunAd = "{0}{1}{2}"
                                 urunAd = String.Format(urunAd, su.MiktarLabel, "X", su.AdLabel)
                             End If
                         End If
                         urunAd = Mid(Sabitler.TemizleKasa(urunAd, False), 1, 18)
                         If YazarKasaUtil.BarkodYazdir Then
-                            barkod = CStr(su.Barkod)
+                            barkod = su.Barkod
                         End If
                         Dim teraziTartimBayrak As Boolean = False
                         ' A line is weighable when its barcode prefix is in TeraziTartimBayragi or
                         ' its quantity is not whole. Its name gets ".." after the 18-character
                         ' cut, so it can reach 20 characters.
-                        If Sabitler.TeraziTartimBayragi.Contains(Mid(su.Barkod, 1, 2).ToString) Or Sabitler.CInt_(miktar, 0) <> miktar Then
+                        If Sabitler.TeraziTartimBayragi.Contains(Mid(su.Barkod, 1, 2)) Or Sabitler.CInt_(miktar, 0) <> miktar Then
                             'ters etiket okutulduğu zaman tartım bayrağı yapıştır
                             'öte yandan tartım bayrağı yapıştığında satırıda tartım satırı olarak almalı tartımlıon için birim fiyat satır miktarda aynı kalır
                             teraziTartimBayrak = True
@@ -343,7 +343,7 @@ Public Class VeraMain
                     Else
                         ' Rows with a negative amount are not sent as items. Their absolute value
                         ' goes into the subtotal discount instead.
-                        promosyonToplami += Math.Abs(CDec(su.Tutar))
+                        promosyonToplami += Math.Abs(su.Tutar)
                     End If
                 Next
             Else
@@ -358,9 +358,9 @@ Public Class VeraMain
                 Dim departmans As New Collections.Hashtable
                 For Each su As Satir In Pos_ekrani.urunlerPanel.Controls
                     If Not departmans.Contains(su.Departman) Then
-                        departmans.Add(su.Departman, CDec(su.Tutar))
+                        departmans.Add(su.Departman, su.Tutar)
                     Else
-                        Dim toplamsu As Decimal = Sabitler.CDec_(departmans(su.Departman), 0) + CDec(su.Tutar)
+                        Dim toplamsu As Decimal = Sabitler.CDec_(departmans(su.Departman), 0) + su.Tutar
                         departmans(su.Departman) = toplamsu
                     End If
                 Next
@@ -379,7 +379,7 @@ Public Class VeraMain
             ' The subtotal discount is the customer discount, the register discount, the
             ' negative-row total and the points total together. It is sent only when it is
             ' positive.
-            Dim netIndirimTutari As Decimal = (CDec(Pos_ekrani.Toplamlar.CariIndirimTutari) + CDec(Pos_ekrani.Toplamlar.YazarkasaIcinIndirimToplami) + CDec(promosyonToplami) + CDec(puanToplami))
+            Dim netIndirimTutari As Decimal = (Pos_ekrani.Toplamlar.CariIndirimTutari + Pos_ekrani.Toplamlar.YazarkasaIcinIndirimToplami + promosyonToplami + puanToplami)
             If netIndirimTutari > 0 Then
                 saledetaylari.SubtotalDiscount = Sabitler.YuvarlaSatir(netIndirimTutari)
             End If
@@ -737,7 +737,7 @@ SonucKontrol:
                         ' Each section is also loaded as a product. PluNo is the row index from 0,
                         ' the barcode is the department number, the price is 1 and the stock is
                         ' 5,000,000.
-                        Dim pr As New IntegrationCore.CrProduct() With {.PluNo = n, .Section = CInt(Sabitler.CInt_((sectionTable.Value.Rows(n)("KASA_DEPARTMAN_NO")), 0)), .ProductName = sectionTable.Value.Rows(n)("AD").ToString()}
+                        Dim pr As New IntegrationCore.CrProduct() With {.PluNo = n, .Section = Sabitler.CInt_((sectionTable.Value.Rows(n)("KASA_DEPARTMAN_NO")), 0), .ProductName = sectionTable.Value.Rows(n)("AD").ToString()}
                         pr.ProductName = pr.ProductName.ToUpper
                         pr.Barcode = sectionTable.Value.Rows(n)("KASA_DEPARTMAN_NO").ToString()
                         pr.Price = 1
