@@ -65,13 +65,13 @@ Public Class UrunEkleri
         Get
             Dim f As String
             ' The price is rounded for display even when it is not shown.
-            Dim f2 As String = Sabitler.YuvarlaSatir(Fiyat).ToString
+            Dim fiyatYazi As String = Sabitler.YuvarlaSatir(Fiyat).ToString
             ' Only a positive price gets the small crimson price tag, so zero or negative prices
             ' show the name alone.
             If Fiyat > 0 Then
                 ' The name is cut to its first 40 characters before trimming, and a quantity is
                 ' prefixed only when above zero.
-                f = If(Miktar > 0, "<color=Crimson>(" & Miktar & ")</color>", "") & Mid(Ad, 1, 40).Trim & " <size=7><color=Crimson>(" & f2.ToString & ")</color></size>"
+                f = If(Miktar > 0, "<color=Crimson>(" & Miktar & ")</color>", "") & Mid(Ad, 1, 40).Trim & " <size=7><color=Crimson>(" & fiyatYazi & ")</color></size>"
             Else
 
                 f = If(Miktar > 0, "<color=Crimson>(" & Miktar & ")</color>", "") & Mid(Ad, 1, 40).Trim
