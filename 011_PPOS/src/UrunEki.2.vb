@@ -17,13 +17,13 @@ Public Class UrunEki
 
 	Public ReadOnly Property Text As String
 		Get
-			Dim str = Sabitler.YuvarlaSatir(Fiyat).ToString
+			Dim fiyatText = Sabitler.YuvarlaSatir(Fiyat).ToString
 
 			' Quantity is prefixed only when above 1, so single items show just the name.
 			Dim urunEkiMiktarText = If(Miktar > 1, "<color=Crimson>(" & EkranRakam(Miktar) & ")</color>", "")
 
 			' Price suffix is dropped when the price is zero or negative.
-			Dim urunEkiFiyatText = If(Fiyat > 0, " <size=7><color=Crimson>(" & str.ToString & ")</color></size>", "")
+			Dim urunEkiFiyatText = If(Fiyat > 0, " <size=7><color=Crimson>(" & fiyatText & ")</color></size>", "")
 			Return urunEkiMiktarText & GetAd().Trim & urunEkiFiyatText
 		End Get
 	End Property
@@ -34,7 +34,7 @@ Public Class UrunEki
 		Dim kalan = gelen Mod 1
 		If kalan = 0 Then
 			Return Sabitler.CInt_(gelen, 0).ToString()
-		ElseIf CDbl(kalan) <= 0.99 Then
+		ElseIf kalan <= 0.99 Then
 			Return Sabitler.CDbl_(gelen, 0D).ToString()
 		Else
 			Return gelen.ToString()
