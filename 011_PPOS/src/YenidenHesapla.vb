@@ -238,14 +238,14 @@ Public Class YenidenHesapla
         q.Add("MARKET_KASA_TERAZI_MARKALARI", 300)
         Dim _fisIskontoOran As Decimal
         ' Adds the two ticket-level discounts back, plus the row discounts. Example: Tutar 200,
-        ' customer discount 20, no payment or row discount gives tutar 180, tutarrr 200, and a
+        ' customer discount 20, no payment or row discount gives tutar 180, iskontoOncesiTutar 200, and a
         ' ratio of 20 * 100 / 200 = 10.
-        Dim tutarrr = tutar + (_cariIndirimTutari + _toplamlar.GetTahsilatIndirimiVeHediyecekiTotal) + satirIskontoTutari
+        Dim iskontoOncesiTutar = tutar + (_cariIndirimTutari + _toplamlar.GetTahsilatIndirimiVeHediyecekiTotal) + satirIskontoTutari
         ' A zero base would divide by zero, so the ratio is set to 0.
-        If tutarrr = 0 Then
+        If iskontoOncesiTutar = 0 Then
             _fisIskontoOran = 0
         Else
-            _fisIskontoOran = ((_cariIndirimTutari + _toplamlar.GetTahsilatIndirimiVeHediyecekiTotal) * 100) / tutarrr
+            _fisIskontoOran = ((_cariIndirimTutari + _toplamlar.GetTahsilatIndirimiVeHediyecekiTotal) * 100) / iskontoOncesiTutar
         End If
         ' A ratio of 0 also resets each row's earlier FisIskontoOran.
         For Each satirCls In _urunler
@@ -317,7 +317,7 @@ Public Class YenidenHesapla
         If Sabitler.GarsoniyeKisiSayisindan Then
             miktarFiyat = Sabitler.CInt_(_kisiSayisi, 0) * garsoniyeyeDahilTutar
         Else
-            miktarFiyat = Sabitler.YuvarlaSatir(CDec(tutar / 100) * garsoniyeyeDahilTutar)
+            miktarFiyat = Sabitler.YuvarlaSatir(tutar / 100 * garsoniyeyeDahilTutar)
         End If
         Dim ara As New StokAramaParametter(Sabitler.PosStokArama, Sabitler.GarsoniyeBarkodu) With {
             .Sureden = False,
