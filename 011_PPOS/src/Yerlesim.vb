@@ -45,8 +45,7 @@ Public Class Yerlesim
             If _locations.ContainsKey(name) Then Return _locations.Item(name)
         End If
 
-        Dim ML As New MasaLoaction
-        Return ML
+        Return New MasaLoaction
     End Function
 
     ''' <summary>
