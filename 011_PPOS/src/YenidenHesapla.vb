@@ -109,7 +109,7 @@ Public Class YenidenHesapla
     End Sub
 
     Private Sub Hesapla()
-        Dim carii As Long
+        Dim cariAdresId As Long
         ' The procedure returns the ticket header. Only its first row is read, and the ID in that
         ' row replaces the one passed in.
         Using dt As ResultDataTable = _dbl.GetDataTable("EXECUTE YENIDEN_HESAPLA @VC=" & Sabitler.VarsayilanCari & ",@ID=" & _id)
@@ -123,9 +123,9 @@ Public Class YenidenHesapla
                 _carii.Id = Clng_(dt.Value.Rows(0)("CARI"), 0)
                 _refnumberText = dt.Value.Rows(0)("REFNUMBER_TEXT").ToString
                 _pelnovanId = dt.Value.Rows(0)("PELNOVAN_ID").ToString
-                carii = Clng_(dt.Value.Rows(0)("CARI_ADRES"), 0)
+                cariAdresId = Clng_(dt.Value.Rows(0)("CARI_ADRES"), 0)
                 ' A zero address id leaves the new Cari's CariAdresId as it is.
-                If carii > 0 Then _carii.CariAdresId = carii
+                If cariAdresId > 0 Then _carii.CariAdresId = cariAdresId
                 _geciciGarsoniye = CDec_(dt.Value.Rows(0)("GECICI_GARSONIYE"), 0)
                 _geciciIskonto = CDec_(dt.Value.Rows(0)("GECICI_ISKONTO"), 0)
                 _kisiSayisi = CInt_(dt.Value.Rows(0)("KISI"), 0)
@@ -403,14 +403,14 @@ Public Class YenidenHesapla
             End If
         End If
         If _hasPromasyonToplam AndAlso _carii.ToplamaUrunPromosyonundanYararlanir Then
-            Dim tutur As List(Of ToplamPromasyonu) = UtilPromosyon.GetToplamPromosyonlari(_id)
-            If IsNothing(tutur) = False Then
-                For Each promosyonu In tutur
+            Dim toplamPromosyonlari As List(Of ToplamPromasyonu) = UtilPromosyon.GetToplamPromosyonlari(_id)
+            If IsNothing(toplamPromosyonlari) = False Then
+                For Each promosyonu In toplamPromosyonlari
                     If promosyonu.Adet = 0 Then Continue For
-                    For Each satirr In _urunler
+                    For Each satir In _urunler
                         ' Only rows with no promotion yet are considered, so a row already
                         ' discounted by a product promotion is left alone.
-                        If satirr.Promasyon = 0 AndAlso satirr.Barkod = promosyonu.HediyeUrunBarkodu Then ToplamUrunPromasyonunuUygula(promosyonu, satirr)
+                        If satir.Promasyon = 0 AndAlso satir.Barkod = promosyonu.HediyeUrunBarkodu Then ToplamUrunPromasyonunuUygula(promosyonu, satir)
                     Next
                 Next
             End If
