@@ -61,8 +61,8 @@ Public Class VeraMain
             ' A MAC address is used only if it contains '-' or ':'. Colons are turned into dashes
             ' before the lookup.
             If YazarKasaUtil.Mac.Trim.Length > 1 AndAlso (InStr(YazarKasaUtil.Mac, "-") > 0 Or InStr(YazarKasaUtil.Mac, ":") > 0) Then
-                Dim ne As New MacToIp
-                Dim yeni = ne.FindIpFromMacAddress(YazarKasaUtil.Mac.Replace(":", "-"))
+                Dim ipBulucu As New MacToIp
+                Dim yeni = ipBulucu.FindIpFromMacAddress(YazarKasaUtil.Mac.Replace(":", "-"))
                 ' A found IP is adopted only if it is non-empty, different from the current IP,
                 ' and answers a ping.
                 If Not String.IsNullOrWhiteSpace(yeni) AndAlso yeni <> YazarKasaUtil.Ip AndAlso Sabitler.PingSet(yeni) Then
@@ -123,8 +123,8 @@ Public Class VeraMain
             ' caller must call Fis again.
             If Not Sabitler.PingSet(YazarKasaUtil.Ip) AndAlso Not Sabitler.PingSet(YazarKasaUtil.Ip) Then
                 If YazarKasaUtil.Mac.Trim.Length > 1 AndAlso (InStr(YazarKasaUtil.Mac, "-") > 0 Or InStr(YazarKasaUtil.Mac, ":") > 0) Then
-                    Dim ne As New MacToIp
-                    Dim yeni = ne.FindIpFromMacAddress(YazarKasaUtil.Mac.Replace(":", "-"))
+                    Dim ipBulucu As New MacToIp
+                    Dim yeni = ipBulucu.FindIpFromMacAddress(YazarKasaUtil.Mac.Replace(":", "-"))
                     If Not String.IsNullOrWhiteSpace(yeni) AndAlso YazarKasaUtil.Ip <> yeni Then
                         If Sabitler.PingSet(yeni) Then
                             _hata.Goster(1017, "Eski : " & YazarKasaUtil.Ip & " Yeni : " & yeni, False)
@@ -387,8 +387,8 @@ Public Class VeraMain
             saleInfo.SaleBlock = saledetaylari
             'bankapyment olmaması halinde array nesnesi yarat hatayı önler
             For n As Integer = 0 To (4 - saledetaylari.BankPayments.Count)
-                Dim tekliOdemeEmeul As New IntegrationCore.BankPayment
-                saledetaylari.BankPayments.Add(tekliOdemeEmeul)
+                Dim bosBankaOdemesi As New IntegrationCore.BankPayment
+                saledetaylari.BankPayments.Add(bosBankaOdemesi)
             Next
             saledetaylari.CashPayment = 0
             If Not belgeBilgi.Iptal Then
@@ -510,9 +510,9 @@ SonucKontrol:
                     End If
 
 
-                    Dim emel As New Tahsilat With {.Id = 0, .KartId = kartId, .Ad = kartAd, .DovizAdAlacak = Sabitler.DovizAdId, .KurAlacak = 1, .Alacak = res.BankPayments(n).Amount + res.BankPayments(n).PointsToUse, .DovizAdBorc = Sabitler.DovizAdId, .YerelBorc = 0, .Borc = 0, .Indirim = indirimPosBulutundaYazildi}
+                    Dim tahsilat As New Tahsilat With {.Id = 0, .KartId = kartId, .Ad = kartAd, .DovizAdAlacak = Sabitler.DovizAdId, .KurAlacak = 1, .Alacak = res.BankPayments(n).Amount + res.BankPayments(n).PointsToUse, .DovizAdBorc = Sabitler.DovizAdId, .YerelBorc = 0, .Borc = 0, .Indirim = indirimPosBulutundaYazildi}
                     indirimPosBulutundaYazildi = 0
-                    tahsilatlar.Add(emel)
+                    tahsilatlar.Add(tahsilat)
                 Next
                 If res.CashPayment > 0 Then
                     If res.CashPayment > 0 Then
@@ -679,7 +679,7 @@ SonucKontrol:
     End Sub
 
     Public Sub Eslestir(yeni As Boolean, ip As String, port As Integer, yazarkasaSerino As String)
-        Dim instane = IntegrationCore.CoreApi.GetInstance()
+        Dim coreApi = IntegrationCore.CoreApi.GetInstance()
         If yeni Then
             ' A new pairing deletes the last serial file, this serial's pair file and the
             ' certificate before pairing.
@@ -692,7 +692,7 @@ SonucKontrol:
             If My.Computer.FileSystem.FileExists(Application.StartupPath & "\" & "extra" & "\" & "fcr_certificate.cer") = True Then
                 My.Computer.FileSystem.DeleteFile(Application.StartupPath & "\" & "extra" & "\" & "fcr_certificate.cer")
             End If
-            If instane.PairWithCr(ip, port, yazarkasaSerino).ErrorCode = 0 Then
+            If coreApi.PairWithCr(ip, port, yazarkasaSerino).ErrorCode = 0 Then
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.DIGER,
                   "Eşleşme başarılı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
             Else
@@ -700,7 +700,7 @@ SonucKontrol:
                   "Eşleşme başarısız", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
             End If
         Else
-            If instane.PairWithCr(ip, port, False).ErrorCode = 0 Then
+            If coreApi.PairWithCr(ip, port, False).ErrorCode = 0 Then
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.DIGER,
                     "Eşleşme başarılı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
             Else
