@@ -35,24 +35,24 @@ Partial Public Class YaziciSecimi
         Yazicilar.CellBorderStyle = TableLayoutPanelCellBorderStyle.None
         ' The returned string is split on "-" so that the first part sets the column count and the
         ' second the row count, each given equal percent sizes.
-        Dim Sp As String() = Split(EnBuyukOrtakBolen(YaziciSay, False), "-")
-        Dim xSt, ySt As Integer
-        xSt = CInt_(Sp(0), 0)
-        ySt = CInt_(Sp(1), 0)
-        Yazicilar.ColumnCount = xSt
-        For col As Integer = 1 To xSt
+        Dim parcalar As String() = Split(EnBuyukOrtakBolen(YaziciSay, False), "-")
+        Dim kolon, satir As Integer
+        kolon = CInt_(parcalar(0), 0)
+        satir = CInt_(parcalar(1), 0)
+        Yazicilar.ColumnCount = kolon
+        For col As Integer = 1 To kolon
             Yazicilar.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
         Next
-        Yazicilar.RowCount = ySt
-        For row As Integer = 1 To ySt
+        Yazicilar.RowCount = satir
+        For row As Integer = 1 To satir
             Yazicilar.RowStyles.Add(New RowStyle(SizeType.Percent, 100))
         Next
         Dim Sayac As Int32 = -1
         ' Buttons are added without a cell, so the panel places each one in its next free cell, in
         ' installed-printer order.
         For Each yaz In System.Drawing.Printing.PrinterSettings.InstalledPrinters
-            Dim birc As New Button
-            With birc
+            Dim btn As New Button
+            With btn
                 .Dock = DockStyle.Fill
                 .Visible = True
                 .BackColor = Color.DodgerBlue
@@ -73,11 +73,11 @@ Partial Public Class YaziciSecimi
                 .Tag = yaz.ToString
                 .Margin = New System.Windows.Forms.Padding(0, 0, 1, 1)
             End With
-            Yazicilar.Controls.Add(birc)
+            Yazicilar.Controls.Add(btn)
             ' Removing the handler before adding it leaves exactly one Click handler on each
             ' button.
-            RemoveHandler birc.Click, AddressOf BtnClick
-            AddHandler birc.Click, AddressOf BtnClick
+            RemoveHandler btn.Click, AddressOf BtnClick
+            AddHandler btn.Click, AddressOf BtnClick
         Next
         Yazicilar.Visible = True
     End Sub
