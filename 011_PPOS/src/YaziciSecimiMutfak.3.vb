@@ -22,7 +22,7 @@ Partial Public Class YaziciSecimiMutfak
         If IsNothing(dt) Then
             ' Buttons follow ACIKLAMA order, filled left to right and then row by row.
             dt = Sabitler.DblLocal.GetDataTable("SELECT * FROM POS_YAZICI_ADLAR ORDER BY ACIKLAMA")
-            Dim YaziciNo As Integer = dt.Rows.Count
+            Dim YaziciSayisi As Integer = dt.Rows.Count
             Yazicilar.Visible = False
             Yazicilar.Controls.Clear()
             Yazicilar.ColumnStyles.Clear()
@@ -32,7 +32,7 @@ Partial Public Class YaziciSecimiMutfak
 
             ' The result is read as "columns-rows"; an unreadable part becomes 0. With no rows the
             ' loop below never runs, so Mod by a zero column count is not reached.
-            Dim array() As String = Split(Sabitler.EnBuyukOrtakBolen(YaziciNo, False), "-")
+            Dim array() As String = Split(Sabitler.EnBuyukOrtakBolen(YaziciSayisi, False), "-")
             Dim kolon As Integer = Sabitler.CInt_(array(0), 0)
             Dim satir As Integer = Sabitler.CInt_(array(1), 0)
             Yazicilar.ColumnCount = kolon
