@@ -385,8 +385,8 @@ Public Class Uyumsoft
 
         Try
             ' Filters by this single id with PageSize 1, so at most one item is expected back.
-            Dim imlq As New UyumsoftService.OutboxInvoiceListQueryModel With {.InvoiceIds = New String() {uuid}, .PageSize = 1}
-            Dim irs = _client.GetOutboxInvoiceList(imlq)
+            Dim sorgu As New UyumsoftService.OutboxInvoiceListQueryModel With {.InvoiceIds = New String() {uuid}, .PageSize = 1}
+            Dim irs = _client.GetOutboxInvoiceList(sorgu)
             If irs.IsSucceded Then
                 If Not IsNothing(irs.Value.Items) AndAlso (irs.Value.Items.Count > 0) Then
                     ' If several items came back, each would update the finance rows, and the last
