@@ -259,10 +259,10 @@ Public Class VerifonMxMain
                             ' maps to a different local card, KartId and Ad are replaced so the
                             ' saved payment names the card actually used. With several card
                             ' payments only the last one's details stay in bankaBilgileri.
-                            Dim auhtCode As Integer = CInt_(_tranPrms.RspMem.AcquirerId, 0)
+                            Dim acquirerId As Integer = CInt_(_tranPrms.RspMem.AcquirerId, 0)
                             bankaBilgileri = GetBankaBilsisi(fisNo, zNo)
-                            If auhtCode > 0 Then
-                                Dim adid As AdId = YazarKasaUtil.GetAQToId(auhtCode)
+                            If acquirerId > 0 Then
+                                Dim adid As AdId = YazarKasaUtil.GetAQToId(acquirerId)
                                 If adid.Id > 0 AndAlso Not adid.Id = t.KartId Then
                                     t.KartId = adid.Id
                                     t.Ad = adid.Ad
@@ -821,27 +821,27 @@ Public Class VerifonMxMain
             Dim s As Satir = DirectCast(MyDynamicControlName, Satir)
 
             'KDV 18 VE %1 OLMASI DURUMUNDA SORUN CIKMAMASI ICIN DEPARTMAN TUTARLARINI TOPLAYORUM
-            Dim KasaFisId = Strings.Mid((s.Departman - 1).ToString, 1, 2).PadLeft(2, "0")
-            If (Not hash.Contains(KasaFisId)) Then
-                hash.Add(KasaFisId, s.Tutar)
+            Dim KasaDepartmanId = Strings.Mid((s.Departman - 1).ToString, 1, 2).PadLeft(2, "0")
+            If (Not hash.Contains(KasaDepartmanId)) Then
+                hash.Add(KasaDepartmanId, s.Tutar)
             Else
-                Dim value As Decimal = CDec_(hash(KasaFisId), 0) + s.Tutar
-                hash(KasaFisId) = value
+                Dim value As Decimal = CDec_(hash(KasaDepartmanId), 0) + s.Tutar
+                hash(KasaDepartmanId) = value
             End If
 
         Next
         ' Hashtable enumeration order is unspecified, so department lines may reach the register
         ' in any order. All departments go in one batch without a flush.
         For Each element In hash
-            Dim ss As DictionaryEntry = CType(element, DictionaryEntry)
+            Dim departman As DictionaryEntry = CType(element, DictionaryEntry)
 
-            If CDec_(ss.Value, 0) <= 0 Then
+            If CDec_(departman.Value, 0) <= 0 Then
                 Continue For
             End If
 
-            Dim fisId As String = Strings.Mid(ss.Key.ToString, 1, 2).PadLeft(2, "0")
+            Dim departId As String = Strings.Mid(departman.Key.ToString, 1, 2).PadLeft(2, "0")
             _tranPrms.ReqMem.BatchTranItems(btnIndex).ProcessType = "A1"
-            _tranPrms.ReqMem.BatchTranItems(btnIndex).DepartId = fisId
+            _tranPrms.ReqMem.BatchTranItems(btnIndex).DepartId = departId
             _tranPrms.ReqMem.BatchTranItems(btnIndex).CollId = "00"
             _tranPrms.ReqMem.BatchTranItems(btnIndex).Quantity = String.Empty
             _tranPrms.ReqMem.BatchTranItems(btnIndex).Barcode = String.Empty
@@ -850,7 +850,7 @@ Public Class VerifonMxMain
             _tranPrms.ReqMem.BatchTranItems(btnIndex).ItemName = String.Empty
             ' Convert.ToInt32 rounds half to even, so 1234.5 becomes 1234.
             _tranPrms.ReqMem.BatchTranItems(btnIndex).Amount =
-                Mid(Convert.ToInt32(CDec_(ss.Value, 0) * 100).ToString, 1, 12).PadLeft(12, "0")
+                Mid(Convert.ToInt32(CDec_(departman.Value, 0) * 100).ToString, 1, 12).PadLeft(12, "0")
             _tranPrms.ReqMem.BatchTranItems(btnIndex).TranId = String.Empty
             _tranPrms.ReqMem.BatchTranItems(btnIndex).FreeText = String.Empty
             _tranPrms.ReqMem.BatchTranItems(btnIndex).UnitPrice = String.Empty
