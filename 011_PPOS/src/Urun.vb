@@ -520,10 +520,10 @@ Public Class MyUrunButon
                     If Height > 60 AndAlso System.IO.File.Exists(_urun.GetResim) Then
                         _controlSize = Size
                         If Not IsNothing(_urun.GetResim) Then
-                            Dim ister As Boolean
-                            ' ister reports whether the scaled picture nearly fills the height. If
+                            Dim isTop As Boolean
+                            ' isTop reports whether the scaled picture nearly fills the height. If
                             ' so, it is aligned to the top so the bottom label covers less of it.
-                            Dim yeniResim As Image = KucukResimYukle(_urun.GetResim, Me.Size, ister)
+                            Dim yeniResim As Image = KucukResimYukle(_urun.GetResim, Me.Size, isTop)
                             If yeniResim IsNot Nothing Then
                                 ' The old picture is disposed only after the new one is assigned,
                                 ' and only when loading succeeded. A failed load keeps the old
@@ -534,7 +534,7 @@ Public Class MyUrunButon
                                     eski.Dispose()
                                 End If
                             End If
-                            If ister Then ImageAlign = ContentAlignment.TopCenter
+                            If isTop Then ImageAlign = ContentAlignment.TopCenter
                             ' The name is shown by the child label, not by the button text.
                             Text = ""
                         Else
