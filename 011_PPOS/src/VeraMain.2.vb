@@ -4,7 +4,7 @@ Imports System.Threading
 Imports P_POS.Mesajci
 
 Public Class VeraMain
-    Private _f As FiscalReference
+    Private _fiscalReference As FiscalReference
     Private _headItems As HeadBlock = Nothing
     Private _ht As New VeraHata()
     Private _kasiyerGirisiYapildimi As Boolean = False
@@ -32,7 +32,7 @@ Public Class VeraMain
                 EslesmeDosyasiYaz()
             End If
             KasiyerGirisi(anaAkrandan)
-            _f = CoreApi.GetInstance().GetFiscalReference()
+            _fiscalReference = CoreApi.GetInstance().GetFiscalReference()
             Return True
         ElseIf YazarkasaMac.Trim.Length > 1 AndAlso ((InStr(YazarkasaMac, "-") > 0) Or (InStr(YazarkasaMac, ":") > 0)) Then
             Dim fa As New MacToIp
@@ -47,7 +47,7 @@ Public Class VeraMain
                     YazarkasaIp = yeniip
                     EslesmeDosyasiYaz()
                     KasiyerGirisi(anaAkrandan)
-                    _f = CoreApi.GetInstance().GetFiscalReference()
+                    _fiscalReference = CoreApi.GetInstance().GetFiscalReference()
                     Return True
                 End If
 
@@ -205,10 +205,10 @@ Public Class VeraMain
                         End If
                         RefaransNumarasiVer()
                         GoTo DEVAMET
-                    ' Clearing _f makes RefaransNumarasiVer read the fiscal reference from the
+                    ' Clearing _fiscalReference makes RefaransNumarasiVer read the fiscal reference from the
                     ' device again. Exit Select then continues at DEVAMET.
                     Case 5
-                        _f = Nothing
+                        _fiscalReference = Nothing
                         RefaransNumarasiVer()
                         Exit Select
                     ' 63 is answered by logging the cashier in again and repeating the query once.
@@ -547,17 +547,17 @@ SONUC:
     ''' Reloads the fiscal reference when it is missing or has an empty FiscalId.
     ''' </summary>
     Private Sub RefaransNumarasiVer()
-        If IsNothing(_f) = True Then
-            _f = CoreApi.GetInstance().GetFiscalReference()
-        ElseIf _f.FiscalId.Trim = "" Then
-            _f = CoreApi.GetInstance().GetFiscalReference()
+        If IsNothing(_fiscalReference) = True Then
+            _fiscalReference = CoreApi.GetInstance().GetFiscalReference()
+        ElseIf _fiscalReference.FiscalId.Trim = "" Then
+            _fiscalReference = CoreApi.GetInstance().GetFiscalReference()
         End If
-        If IsNothing(_f) = False Then
-            If _f.FiscalId.Trim <> "" Then
+        If IsNothing(_fiscalReference) = False Then
+            If _fiscalReference.FiscalId.Trim <> "" Then
                 ' The new number is saved to POS_GECICI before the sale, so a retry queries the
                 ' same reference.
-                _f.SaleReferenceNr += 1
-                Pos_ekrani.Refnumber = CUInt64_(_f.SaleReferenceNr, 0)
+                _fiscalReference.SaleReferenceNr += 1
+                Pos_ekrani.Refnumber = CUInt64_(_fiscalReference.SaleReferenceNr, 0)
                 DblLocal.SaveRow("UPDATE POS_GECICI SET REFNUMBER=" & Pos_ekrani.Refnumber & " WHERE ID=" & Pos_ekrani.Id, True)
             Else
                 ' Without a fiscal reference Refnumber becomes 0 and error 1016 is shown.

@@ -1,7 +1,7 @@
 Imports System.IO
 
 Public Class VeraMain
-    Private _f As IntegrationCore.FiscalReference
+    Private _fiscalReference As IntegrationCore.FiscalReference
     Private ReadOnly _headItems As IntegrationCore.HeadBlock = Nothing
     Private ReadOnly _hata As New VeraHata()
     Private _kasiyerGirisiYapildimi As Boolean = False
@@ -55,7 +55,7 @@ Public Class VeraMain
             ' check.
             If YazarKasaUtil.Ip <> YazarKasaUtil.MacKontolOncesiIp Then EslesmeDosyasiYaz()
             KasiyerGirisi(anaAkrandan)
-            _f = IntegrationCore.CoreApi.GetInstance().GetFiscalReference()
+            _fiscalReference = IntegrationCore.CoreApi.GetInstance().GetFiscalReference()
             Return True
         Else
             ' A MAC address is used only if it contains '-' or ':'. Colons are turned into dashes
@@ -69,7 +69,7 @@ Public Class VeraMain
                     YazarKasaUtil.Ip = yeni
                     EslesmeDosyasiYaz()
                     KasiyerGirisi(anaAkrandan)
-                    _f = IntegrationCore.CoreApi.GetInstance().GetFiscalReference()
+                    _fiscalReference = IntegrationCore.CoreApi.GetInstance().GetFiscalReference()
                     Return True
                 Else
                     Return False
@@ -212,7 +212,7 @@ Public Class VeraMain
                     ElseIf responseError = 5 Then ' yanlış fiş iptali
                         ' Error 5 clears the cached fiscal reference, so RefaransNumarasiVer loads
                         ' a fresh one from the device before numbering.
-                        _f = Nothing
+                        _fiscalReference = Nothing
                         RefaransNumarasiVer()
                         Exit Do 'return false yazmıyor
                     ElseIf responseError = 63 Then
@@ -603,22 +603,22 @@ SonucKontrol:
 
         ' The fiscal reference is reloaded when it is missing or has no FiscalId. If it still has
         ' none, the reference becomes 0 and error 1016 is shown.
-        If IsNothing(_f) Then
-            _f = IntegrationCore.CoreApi.GetInstance().GetFiscalReference()
-        ElseIf String.IsNullOrWhiteSpace(_f.FiscalId) Then
-            _f = IntegrationCore.CoreApi.GetInstance().GetFiscalReference()
+        If IsNothing(_fiscalReference) Then
+            _fiscalReference = IntegrationCore.CoreApi.GetInstance().GetFiscalReference()
+        ElseIf String.IsNullOrWhiteSpace(_fiscalReference.FiscalId) Then
+            _fiscalReference = IntegrationCore.CoreApi.GetInstance().GetFiscalReference()
         End If
 
-        If Not IsNothing(_f) Then
-            If Not String.IsNullOrWhiteSpace(_f.FiscalId) Then
-                _f.SaleReferenceNr += 1
+        If Not IsNothing(_fiscalReference) Then
+            If Not String.IsNullOrWhiteSpace(_fiscalReference.FiscalId) Then
+                _fiscalReference.SaleReferenceNr += 1
                 'YAZARKASA EKÔCE KONTROLAFISYAZDIBUB LAKIP SONRA TAHSILAT KASADAKI REFARANS NUMARASINIÔYAZAMIYOR CUNKU N_CUZUN ULUYOR YENI BIR NUMARA VERMELIYIZ BUB YUZDEN POSTAN AL
-                If _f.SaleReferenceNr > 999999 Then
+                If _fiscalReference.SaleReferenceNr > 999999 Then
                     ' References above 999999 are rebuilt from the last Z number and the day
                     ' number. For example, Z 42 and GUN_NO 17 give 42017.
-                    _f.SaleReferenceNr = _f.LastZNo * 1000 + Sabitler.DblLocal.GetInt("SELECT GUN_NO FROM POS_GECICI WHERE ID=" & Pos_ekrani.Id)
+                    _fiscalReference.SaleReferenceNr = _fiscalReference.LastZNo * 1000 + Sabitler.DblLocal.GetInt("SELECT GUN_NO FROM POS_GECICI WHERE ID=" & Pos_ekrani.Id)
                 End If
-                Pos_ekrani.Refnumber = Sabitler.CUInt64_(_f.SaleReferenceNr, 0UL)
+                Pos_ekrani.Refnumber = Sabitler.CUInt64_(_fiscalReference.SaleReferenceNr, 0UL)
                 ' The new reference is saved to POS_GECICI right away, so a later retry of this
                 ' document looks up the same number.
                 Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET REFNUMBER=" & Pos_ekrani.Refnumber & " WHERE ID=" & Pos_ekrani.Id, True)

@@ -6,7 +6,7 @@ Namespace Global.QUALALIA
 ''' Singleton link to the fiscal register: creating it pairs with the device, and Fis turns the open
 ''' POS screen (Pos_ekrani) into one sale on the device, then records what the device reports back
 ''' as Tahsilat rows. The login flag and key-lock flag below are shared by Kontrol, Fis and
-''' AyarlariYukle, so a sale logs in and opens the keys only when needed. _f carries the running
+''' AyarlariYukle, so a sale logs in and opens the keys only when needed. _fiscalReference carries the running
 ''' sale reference number between sales.
 ''' </summary>
 Public Class VeraMain
@@ -15,7 +15,7 @@ Public Class VeraMain
     ''' SaleReferenceNr. It is cleared when the result query returns code 5, so that it is fetched
     ''' again.
     ''' </summary>
-    Private _f As FiscalReference
+    Private _fiscalReference As FiscalReference
     ''' <summary>
     ''' Filled only in the constructor, and only when CoreApi had no instance yet. Otherwise it
     ''' stays Nothing and is passed as Nothing to TrySaleResult and to the X and Z reports.
@@ -82,7 +82,7 @@ Public Class VeraMain
                 EslesmeDosyasiYaz()
             End If
             KasiyerGirisi(anaAkrandan) 'Otomatik PING öncesi kasiyer girisi yap true ise SORMA
-            _f = CoreApi.GetInstance().GetFiscalReference()
+            _fiscalReference = CoreApi.GetInstance().GetFiscalReference()
             Return True
         ElseIf YazarKasaUtil.Mac.Trim.Length > 1 AndAlso (InStr(YazarKasaUtil.Mac, "-") > 0 Or InStr(YazarKasaUtil.Mac, ":") > 0) Then
             Dim updateStatus As New MacToIp
@@ -96,7 +96,7 @@ Public Class VeraMain
                         YazarKasaUtil.Ip = bulunan
                         EslesmeDosyasiYaz()
                         KasiyerGirisi(anaAkrandan)
-                        _f = CoreApi.GetInstance().GetFiscalReference()
+                        _fiscalReference = CoreApi.GetInstance().GetFiscalReference()
                         Return True
                     End If
                 End If
@@ -269,13 +269,13 @@ Public Class VeraMain
                         End If
                         Exit Do
                     Else
-                        ' Code 5 clears _f, so RefaransNumarasiVer fetches a new reference first.
+                        ' Code 5 clears _fiscalReference, so RefaransNumarasiVer fetches a new reference first.
                         ' Code 63 logs in again and repeats the query while the login succeeds,
                         ' and otherwise leaves the loop. Any other code leaves the
                         ' loop and keeps the existing reference.
                         Select Case hataKodu
                             Case 5
-                                _f = Nothing
+                                _fiscalReference = Nothing
                                 RefaransNumarasiVer()
                                 Exit Do
                             Case 63
@@ -722,26 +722,26 @@ Sonuclandir:
     End Sub
 
     ''' <summary>
-    ''' Gives the screen the next sale reference. _f is fetched again when it is missing or has no
+    ''' Gives the screen the next sale reference. _fiscalReference is fetched again when it is missing or has no
     ''' FiscalId, then SaleReferenceNr is incremented. Past 999999 it becomes LastZNo × 1000 plus
     ''' the day number of the POS row; example: Z 12, GUN_NO 7 gives 12007. The value is stored on
     ''' Pos_ekrani and in POS_GECICI. With no usable reference, Refnumber becomes 0 and error 1016
     ''' is shown.
     ''' </summary>
     Private Sub RefaransNumarasiVer()
-        If IsNothing(_f) Then
-            _f = CoreApi.GetInstance().GetFiscalReference()
-        ElseIf String.IsNullOrWhiteSpace(_f.FiscalId) Then
-            _f = CoreApi.GetInstance().GetFiscalReference()
+        If IsNothing(_fiscalReference) Then
+            _fiscalReference = CoreApi.GetInstance().GetFiscalReference()
+        ElseIf String.IsNullOrWhiteSpace(_fiscalReference.FiscalId) Then
+            _fiscalReference = CoreApi.GetInstance().GetFiscalReference()
         End If
-        If Not IsNothing(_f) Then
-            If Not String.IsNullOrWhiteSpace(_f.FiscalId) Then
-                _f.SaleReferenceNr += 1
-                If _f.SaleReferenceNr > 999999 Then
-                    _f.SaleReferenceNr = _f.LastZNo * 1000 + Sabitler.DblLocal.GetInt("SELECT GUN_NO FROM POS_GECICI WHERE ID=" & Pos_ekrani.Id)
+        If Not IsNothing(_fiscalReference) Then
+            If Not String.IsNullOrWhiteSpace(_fiscalReference.FiscalId) Then
+                _fiscalReference.SaleReferenceNr += 1
+                If _fiscalReference.SaleReferenceNr > 999999 Then
+                    _fiscalReference.SaleReferenceNr = _fiscalReference.LastZNo * 1000 + Sabitler.DblLocal.GetInt("SELECT GUN_NO FROM POS_GECICI WHERE ID=" & Pos_ekrani.Id)
                 End If
 
-                Pos_ekrani.Refnumber = CUInt64_(_f.SaleReferenceNr, 0UL)
+                Pos_ekrani.Refnumber = CUInt64_(_fiscalReference.SaleReferenceNr, 0UL)
                 Sabitler.DblLocal.SaveRow("UPDATE POS_GECICI SET REFNUMBER=" & Pos_ekrani.Refnumber & " WHERE ID=" & Pos_ekrani.Id, True)
             Else
                 Pos_ekrani.Refnumber = 0UL
