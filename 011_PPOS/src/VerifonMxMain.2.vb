@@ -693,7 +693,7 @@ Public Class VerifonMxMain
                                                                s.BirliketeSatilanlatTutari) / s.Miktar
             ' Register departments are numbered from 0, so Departman 1 becomes "00" and 12 becomes
             ' "11".
-            Dim fisId As String = Strings.Mid((s.Departman - 1).ToString, 1, 2).PadLeft(2, "0")
+            Dim departId As String = Strings.Mid((s.Departman - 1).ToString, 1, 2).PadLeft(2, "0")
             Dim urunadi As String = Mid(s.AdLabel, 1, 18)
             Dim iskonto As Decimal = s.IskontoTutar + s.Promasyon
             Dim miktar As Decimal = s.Miktar
@@ -725,7 +725,7 @@ Public Class VerifonMxMain
                     _newBatchTran()
                 End If
                 _tranPrms.ReqMem.BatchTranItems(j).ProcessType = "A1"
-                _tranPrms.ReqMem.BatchTranItems(j).DepartId = fisId
+                _tranPrms.ReqMem.BatchTranItems(j).DepartId = departId
                 _tranPrms.ReqMem.BatchTranItems(j).CollId = "00"
                 ' Quantity is sent in thousandths as 8 digits, so 1.5 becomes "00001500".
                 _tranPrms.ReqMem.BatchTranItems(j).Quantity =
@@ -735,7 +735,7 @@ Public Class VerifonMxMain
                 _tranPrms.ReqMem.BatchTranItems(j).Rate = String.Empty
                 _tranPrms.ReqMem.BatchTranItems(j).UnitCode = String.Empty
 
-                _tranPrms.ReqMem.BatchTranItems(j).ItemName = TemizleKasa(Mid(urunadi, 1, 18).ToString, False)
+                _tranPrms.ReqMem.BatchTranItems(j).ItemName = TemizleKasa(Mid(urunadi, 1, 18), False)
 
                 _tranPrms.ReqMem.BatchTranItems(j).Amount =
                     Mid(CInt_(YuvarlaSatir(u * miktar) * 100, 0).ToString, 1, 12).PadLeft(12, "0")
@@ -749,7 +749,7 @@ Public Class VerifonMxMain
                 If (iskonto > 0) Then
                     j += 1
                     _tranPrms.ReqMem.BatchTranItems(j).ProcessType = "A3"
-                    _tranPrms.ReqMem.BatchTranItems(j).DepartId = fisId
+                    _tranPrms.ReqMem.BatchTranItems(j).DepartId = departId
                     _tranPrms.ReqMem.BatchTranItems(j).CollId = "00"
                     _tranPrms.ReqMem.BatchTranItems(j).Quantity = String.Empty
                     _tranPrms.ReqMem.BatchTranItems(j).Barcode = String.Empty
