@@ -106,7 +106,7 @@ Module UtilityModule
                     Dim artan As String = Sabitler.Clng_(cari_No, 0) + 1
                     Return seri & If(cari_No.Length > artan.Length, artan.PadLeft(cari_No.Length, "0"c), artan)
                 Else
-                    Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "KOD_YAPISI_BOZUK", carino.ToString, False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
+                    Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "KOD_YAPISI_BOZUK", carino, False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
                 End If
             End If
         Catch ex As Exception
