@@ -7,7 +7,7 @@ Imports P_POS.YS
 ''' </summary>
 Public Class YemekSepet
 
-    Private ReadOnly _clint As IntegrationSoapClient
+    Private ReadOnly _client As IntegrationSoapClient
     Private ReadOnly _authHeader As AuthHeader
 
     Public Shared Function Instance(ByVal dukkanIndex As Integer) As YemekSepet
@@ -37,12 +37,12 @@ Public Class YemekSepet
     End Function
 
     Private Sub New(ByVal dukkan As YsDukkan)
-        _clint = New IntegrationSoapClient
+        _client = New IntegrationSoapClient
         _authHeader = New AuthHeader() With {.UserName = dukkan.Name, .Password = dukkan.Password}
     End Sub
 
     Private Sub New(ByVal dukkan As Integer)
-        _clint = New IntegrationSoapClient
+        _client = New IntegrationSoapClient
         _authHeader = New AuthHeader() With {.UserName = Sabitler.YemekSepetiDukkans(dukkan).Name, .Password = Sabitler.YemekSepetiDukkans(dukkan).Password}
     End Sub
 
@@ -50,7 +50,7 @@ Public Class YemekSepet
     Public Function FisIcerigi(ByVal messageId As Long) As YsSiparis
         Dim ys As New YsSiparis
 
-        Dim xmlCevap As String = _clint.GetMessageV2(_authHeader)
+        Dim xmlCevap As String = _client.GetMessageV2(_authHeader)
         If IsNothing(xmlCevap) Then Return ys
 
         ' The reply is saved to ys.xml in the working directory and overwritten on every call, so
@@ -132,13 +132,13 @@ Public Class YemekSepet
     ''' Tells the service the message was handled.
     ''' </summary>
     Public Sub MesajiKapat(ByVal messageId As Integer)
-        _clint.MessageSuccessful(_authHeader, messageId)
+        _client.MessageSuccessful(_authHeader, messageId)
     End Sub
 
     Public Function GetFisIcerigi(ByVal messageId As Long) As List(Of YsUrun)
         Dim fisIcegi As New List(Of YsUrun)
 
-        Dim xmlCevap As String = _clint.GetMessageV2(_authHeader)
+        Dim xmlCevap As String = _client.GetMessageV2(_authHeader)
         If IsNothing(xmlCevap) Then Return fisIcegi
 
         Dim fileName As String = "ys.xml"
@@ -200,11 +200,11 @@ Public Class YemekSepet
         ' and False is returned.
         Try
 
-            Dim cevap As String = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Delivered, "")
+            Dim cevap As String = _client.UpdateOrder(_authHeader, orderId, OrderStates.Delivered, "")
             ' Any reply other than exactly "OK", including Nothing, counts as a failure. One retry
             ' follows, then the error is shown and False is returned.
             If Not cevap = "OK" Then
-                cevap = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Delivered, "")
+                cevap = _client.UpdateOrder(_authHeader, orderId, OrderStates.Delivered, "")
                 If Not cevap = "OK" Then
                     Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, "Yemek sepeti TESLIM EDILDI cevabı yollanamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
                     Return False
@@ -220,12 +220,12 @@ Public Class YemekSepet
     End Function
 
     Public Function YolaCikti(ByVal orderId As Integer) As Boolean
-        Dim cevap As String = _clint.UpdateOrder(_authHeader, orderId, OrderStates.OnDelivery, "")
+        Dim cevap As String = _client.UpdateOrder(_authHeader, orderId, OrderStates.OnDelivery, "")
         ' Same single retry as TeslimEdildi, but exceptions from the service call are not caught
         ' here.
         If Not cevap = "OK" Then
 
-            cevap = _clint.UpdateOrder(_authHeader, orderId, OrderStates.OnDelivery, "")
+            cevap = _client.UpdateOrder(_authHeader, orderId, OrderStates.OnDelivery, "")
             If Not cevap = "OK" Then
                 Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, "Yemek sepeti YOLA CIKTI cevabı yollanamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
                 Return False
@@ -236,9 +236,9 @@ Public Class YemekSepet
 
     Public Function KabulEdildi(ByVal orderId As Integer) As Boolean
 
-        Dim cevap As String = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Accepted, "")
+        Dim cevap As String = _client.UpdateOrder(_authHeader, orderId, OrderStates.Accepted, "")
         If Not cevap = "OK" Then
-            cevap = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Accepted, "")
+            cevap = _client.UpdateOrder(_authHeader, orderId, OrderStates.Accepted, "")
             If Not cevap = "OK" Then
                 Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, "Yemek sepeti KABUL cevabı yollanamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
                 Return False
@@ -250,11 +250,11 @@ Public Class YemekSepet
     Public Function RedEdildi(ByVal orderId As Integer, ByVal mesajId As Integer, ByVal sebep As String) As Boolean
         ' The message is confirmed before the rejection is sent, so it stays closed even when both
         ' UpdateOrder attempts fail.
-        _clint.MessageSuccessful(_authHeader, mesajId)
+        _client.MessageSuccessful(_authHeader, mesajId)
 
-        Dim cevap As String = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Rejected, sebep)
+        Dim cevap As String = _client.UpdateOrder(_authHeader, orderId, OrderStates.Rejected, sebep)
         If Not cevap = "OK" Then
-            cevap = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Rejected, sebep)
+            cevap = _client.UpdateOrder(_authHeader, orderId, OrderStates.Rejected, sebep)
             If Not cevap = "OK" Then
                 Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, "Yemek sepeti RED cevabı yollanamadı", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
                 Return False

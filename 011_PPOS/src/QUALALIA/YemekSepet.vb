@@ -6,7 +6,7 @@ Imports QUALALIA.YS
 Namespace Global.QUALALIA
 Public Class YemekSepet
 
-    Private ReadOnly _clint As New IntegrationSoapClient
+    Private ReadOnly _client As New IntegrationSoapClient
     Private ReadOnly _authHeader As AuthHeader
 
     Private Const OK As String = "OK", LIMIT As String = "Order Update Limit Exceeded"
@@ -36,7 +36,7 @@ Public Class YemekSepet
         For Each c In _basarisizCevaplar
             If Not basarililar.Contains(c) Then
                 If c.DenemeSayisi >= 0 Then
-                    Dim response = _clint.UpdateOrder(_authHeader, c.OrderId, c.OrderState, "")
+                    Dim response = _client.UpdateOrder(_authHeader, c.OrderId, c.OrderState, "")
                     If response = OK OrElse response = LIMIT Then
                         RemoveCevap(c, basarililar)
                     End If
@@ -90,12 +90,12 @@ Public Class YemekSepet
 
 
     Public Sub MesajiKapat(messageId As String)
-        _clint.MessageSuccessfulV2(_authHeader, messageId)
+        _client.MessageSuccessfulV2(_authHeader, messageId)
     End Sub
 
     Public Function GetFisIcerigi(messageId As String) As List(Of YsUrun)
         Dim urunler As New List(Of YsUrun)
-        Dim fc = _clint.GetMessageV2(_authHeader)
+        Dim fc = _client.GetMessageV2(_authHeader)
         If Not IsNothing(fc) Then
             If Not File.Exists("ys.xml") Then
                 File.WriteAllText("ys.xml", fc)
@@ -140,9 +140,9 @@ Public Class YemekSepet
 
     Public Function KabulEdildi(orderId As Integer) As Boolean
         Try
-            Dim result As String = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Accepted, "")
+            Dim result As String = _client.UpdateOrder(_authHeader, orderId, OrderStates.Accepted, "")
             If Not result.In(OK, LIMIT) Then
-                result = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Accepted, "")
+                result = _client.UpdateOrder(_authHeader, orderId, OrderStates.Accepted, "")
             End If
             If Not result.In(OK, LIMIT) Then
                 _basarisizCevaplar.Add(New KabulEdildi With {
@@ -161,9 +161,9 @@ Public Class YemekSepet
 
     Public Function YolaCikti(orderId As Integer) As Boolean
         Try
-            Dim result As String = _clint.UpdateOrder(_authHeader, orderId, OrderStates.OnDelivery, "")
+            Dim result As String = _client.UpdateOrder(_authHeader, orderId, OrderStates.OnDelivery, "")
             If Not result.In(OK, LIMIT) Then
-                result = _clint.UpdateOrder(_authHeader, orderId, OrderStates.OnDelivery, "")
+                result = _client.UpdateOrder(_authHeader, orderId, OrderStates.OnDelivery, "")
             End If
             If Not result.In(OK, LIMIT) Then
                 _basarisizCevaplar.Add(New YolaCikti With {
@@ -182,10 +182,10 @@ Public Class YemekSepet
 
     Public Function TeslimEdildi(orderId As Integer) As Boolean
         Try
-            Dim result As String = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Delivered, "")
+            Dim result As String = _client.UpdateOrder(_authHeader, orderId, OrderStates.Delivered, "")
 
             If Not result.In(OK, LIMIT) Then
-                result = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Delivered, "")
+                result = _client.UpdateOrder(_authHeader, orderId, OrderStates.Delivered, "")
             End If
 
             If Not result.In(OK, LIMIT) Then
@@ -206,11 +206,11 @@ Public Class YemekSepet
 
     Public Function RedEdildi(orderId As Integer, mesajId As String, sebep As String) As Boolean
         Try
-            _clint.MessageSuccessfulV2(_authHeader, mesajId)
-            Dim result As String = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Rejected, sebep)
+            _client.MessageSuccessfulV2(_authHeader, mesajId)
+            Dim result As String = _client.UpdateOrder(_authHeader, orderId, OrderStates.Rejected, sebep)
 
             If Not result.In(OK, LIMIT) Then
-                result = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Rejected, sebep)
+                result = _client.UpdateOrder(_authHeader, orderId, OrderStates.Rejected, sebep)
             End If
 
             If Not result.In(OK, LIMIT) Then
@@ -236,10 +236,10 @@ Public Class YemekSepet
 
     Public Function Iptal(orderId As Integer, sebep As String) As Boolean
         Try
-            Dim result As String = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Cancelled, sebep)
+            Dim result As String = _client.UpdateOrder(_authHeader, orderId, OrderStates.Cancelled, sebep)
 
             If Not result.In(OK, LIMIT) Then
-                result = _clint.UpdateOrder(_authHeader, orderId, OrderStates.Cancelled, sebep)
+                result = _client.UpdateOrder(_authHeader, orderId, OrderStates.Cancelled, sebep)
             End If
 
             If Not result.In(OK, LIMIT) Then
