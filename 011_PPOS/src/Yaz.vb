@@ -64,7 +64,7 @@ Public Class Yaz
             Pos_ekrani.Enabled = False
             Start()
             If FactoryFatura.GetInstance.Gonderici.EFis = True Then
-                If FactoryFatura.GetInstance.Gonderici.Entegrator = CType(7, Enumlar.Entegratorler) Then
+                If FactoryFatura.GetInstance.Gonderici.Entegrator = Enumlar.Entegratorler.SUPER Then
                     Dim result As ResultSave = FaturayiServereYazEntagratoreYolla(id, cariId, 2, False)
                 End If
 
@@ -136,17 +136,17 @@ Public Class Yaz
         Try
 
             Start()
-            Dim reSend = TekFisiServaraGonder.GetInstance.Send(id, cariId, 12, , True)
-            If reSend > 0 Then
+            Dim fisId = TekFisiServaraGonder.GetInstance.Send(id, cariId, 12, , True)
+            If fisId > 0 Then
                 If dizanMi Then
-                    BelgeDizayn.GetInstance.DizaynAc("938029", BelgeDizayn.Aksiyon.DIZAYN, reSend, 1, BelgeDizayn.Yazici.DIGER)
+                    BelgeDizayn.GetInstance.DizaynAc("938029", BelgeDizayn.Aksiyon.DIZAYN, fisId, 1, BelgeDizayn.Yazici.DIGER)
                 Else
                     If Sabitler.PosFaturaMakbuzOnizle = True Then
-                        BelgeDizayn.GetInstance.DizaynAc("938029", BelgeDizayn.Aksiyon.ONIZLEME, reSend, 1, BelgeDizayn.Yazici.DIGER)
+                        BelgeDizayn.GetInstance.DizaynAc("938029", BelgeDizayn.Aksiyon.ONIZLEME, fisId, 1, BelgeDizayn.Yazici.DIGER)
                     ElseIf Sabitler.Dotmatrix = False Then
-                        BelgeDizayn.GetInstance.DizaynAc("938029", BelgeDizayn.Aksiyon.YAZDIR, reSend, Sabitler.GiderPusulasiKopyaSayisi, BelgeDizayn.Yazici.DIGER)
+                        BelgeDizayn.GetInstance.DizaynAc("938029", BelgeDizayn.Aksiyon.YAZDIR, fisId, Sabitler.GiderPusulasiKopyaSayisi, BelgeDizayn.Yazici.DIGER)
                     Else
-                        BelgeDizayn.GetInstance.DizaynAc("938029", BelgeDizayn.Aksiyon.DOTMATRIX, reSend, Sabitler.GiderPusulasiKopyaSayisi, BelgeDizayn.Yazici.DIGER)
+                        BelgeDizayn.GetInstance.DizaynAc("938029", BelgeDizayn.Aksiyon.DOTMATRIX, fisId, Sabitler.GiderPusulasiKopyaSayisi, BelgeDizayn.Yazici.DIGER)
                     End If
                 End If
             Else
