@@ -1367,16 +1367,16 @@ Public Class VerifonMxMain
             Exit Sub
         End If
 
-        Dim y As ULong = 0
+        Dim ecrConfig As ULong = 0
         _tranPrms.ReqTag = Tags.EcrSetups
         _tranPrms.ReqMem = Nothing
         _tranPrms.RspMem = Nothing
 
         ' The two configuration flags are OR'ed and sent as 16 uppercase hex digits.
-        y = y Or ECR_CFG_PRMS.ECR_CFG_DEP_QUIRK
-        y = y Or ECR_CFG_PRMS.ECR_CFG_NEW_RECEIPT_IF_UNPAID_BAL
+        ecrConfig = ecrConfig Or ECR_CFG_PRMS.ECR_CFG_DEP_QUIRK
+        ecrConfig = ecrConfig Or ECR_CFG_PRMS.ECR_CFG_NEW_RECEIPT_IF_UNPAID_BAL
 
-        _tranPrms.ReqMem.EcrConfig = String.Format("{0:X16}", y)
+        _tranPrms.ReqMem.EcrConfig = String.Format("{0:X16}", ecrConfig)
         _ei.SendCmd2ECR(_tranPrms.ReqTag, _tranPrms.ReqMem, _tranPrms.RspMem)
         If (Not IsSucces()) Then
             Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "ERC_CONFIG_AYARLANAMADI", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
