@@ -15,16 +15,16 @@ Public Class YemekSepet
         ' Only an empty list or a missing entry is reported here. An index past the end of a non-empty list still
         ' throws.
         If Sabitler.YemekSepetiDukkans.Count > 0 Then
-            Dim y As YsDukkan = Sabitler.YemekSepetiDukkans(dukkanIndex)
+            Dim dukkan As YsDukkan = Sabitler.YemekSepetiDukkans(dukkanIndex)
 
-            If Not IsNothing(y) Then
+            If Not IsNothing(dukkan) Then
                 ' The client is cached on the YsDukkan, so later calls for the same index reuse
                 ' one SOAP client and auth header.
-                If IsNothing(y.Instance) Then
-                    y.Instance = New YemekSepet(y)
+                If IsNothing(dukkan.Instance) Then
+                    dukkan.Instance = New YemekSepet(dukkan)
                 End If
 
-                Instance = y.Instance
+                Instance = dukkan.Instance
             Else
                 Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, "Yemek sepeti TANIM bilgileri bulunamadı ", "", False, 2000, "", "", "", Mesajci.MesajKonumu.Ustte)
                 Instance = Nothing
