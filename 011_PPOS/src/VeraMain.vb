@@ -158,10 +158,10 @@ Public Class VeraMain
             End Select
 
             If belgeBilgi.Iptal Then
-                saleInfo.CancelRcpt = CType(0, IntegrationCore.ActivePassive)
+                saleInfo.CancelRcpt = IntegrationCore.ActivePassive.Active
             End If
 
-            saleInfo.VoidOnPowerFail = CType(0, IntegrationCore.ActivePassive)
+            saleInfo.VoidOnPowerFail = IntegrationCore.ActivePassive.Active
 
             saleInfo.HeadItems = _headItems
             Dim res As IntegrationCore.ResultDetails
@@ -799,18 +799,18 @@ SonucKontrol:
         ' The device is pinged and the cashier logged in before printing. Any other report code
         ' leaves res at 0 and returns True without printing.
         If KasaPing(False) Then
-            Dim res As IntegrationCore.FcrError = CType(0, IntegrationCore.FcrError)
+            Dim res As IntegrationCore.FcrError = IntegrationCore.FcrError.None
             Select Case rt
                 Case "X"
                     res = IntegrationCore.CoreApi.GetInstance().PrintXReport(_headItems)
                 Case "Z"
                     res = IntegrationCore.CoreApi.GetInstance().PrintZReport(_headItems)
                     ' A Z report triggers the posting report only when the device returns 0.
-                    If res = 0 Then
+                    If res = IntegrationCore.FcrError.None Then
                         Sabitler.KasadanZRaporuAlindiPostanRaporAl()
                     End If
             End Select
-            If Not res = 0 Then
+            If Not res = IntegrationCore.FcrError.None Then
                 Return False
             Else
                 Return True
