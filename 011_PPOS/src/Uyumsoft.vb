@@ -108,11 +108,11 @@ Public Class Uyumsoft
     Public Function SendFatura(fis As Long, ByVal firmaAlias As String) As EbelgeDonus Implements IEfatura.SendFatura
         Dim donus = New EbelgeDonus
         Try
-            Dim xmlString As XmlDonus = CreateXml.GetInstance.Fatura(fis, _gonderici)
-            If (Not IsNothing(xmlString)) AndAlso (Not IsNothing(xmlString.Xml)) Then
+            Dim xmlDonus As XmlDonus = CreateXml.GetInstance.Fatura(fis, _gonderici)
+            If (Not IsNothing(xmlDonus)) AndAlso (Not IsNothing(xmlDonus.Xml)) Then
                 ' TryCast yields Nothing when the root type differs, and that Nothing is still
                 ' sent as the invoice.
-                Dim obj = _invoiceSerializer.Value.Deserialize(GetStream(xmlString.Xml))
+                Dim obj = _invoiceSerializer.Value.Deserialize(GetStream(xmlDonus.Xml))
                 Dim dctInvoice As UyumsoftService.InvoiceType = TryCast(obj, UyumsoftService.InvoiceType)
                 Dim invoices = {New UyumsoftService.InvoiceInfo() With {.Invoice = dctInvoice}}
                 ' ExNotEmpty gates the alias, so a blank alias never creates an empty
@@ -158,9 +158,9 @@ Public Class Uyumsoft
     Public Function SendIrsaliye(fis As Long, ByVal firmaAlias As String) As EbelgeDonus Implements IEfatura.SendIrsaliye
         Dim donus = New EbelgeDonus
         Try
-            Dim xmlString As XmlDonus = CreateXml.GetInstance.Irsaliye(fis, _gonderici)
-            If (Not IsNothing(xmlString)) AndAlso (Not IsNothing(xmlString.Xml)) Then
-                Dim obj = _despatchSerializer.Value.Deserialize(GetStream(xmlString.Xml))
+            Dim xmlDonus As XmlDonus = CreateXml.GetInstance.Irsaliye(fis, _gonderici)
+            If (Not IsNothing(xmlDonus)) AndAlso (Not IsNothing(xmlDonus.Xml)) Then
+                Dim obj = _despatchSerializer.Value.Deserialize(GetStream(xmlDonus.Xml))
                 Dim dctDespatch As UyumIrsaliye.DespatchAdviceType = TryCast(obj, UyumIrsaliye.DespatchAdviceType)
                 Dim despatches = {New UyumIrsaliye.DespatchInfo() With {.DespatchAdvice = dctDespatch}}
                 Dim response = _clientIrsaliye.SendDespatch(despatches)
@@ -195,26 +195,26 @@ Public Class Uyumsoft
 
     ''' <summary>
     ''' Sends an e-archive invoice. Only print types 4, 5 and 6 build XML. For any other type,
-    ''' xmlString stays Nothing, so the user sees two messages (print type, then XML failure) and
+    ''' xmlDonus stays Nothing, so the user sees two messages (print type, then XML failure) and
     ''' gets an error result.
     ''' </summary>
     Public Function SendArsiv(fis As Long, ByVal belgeBasimTipi As Integer) As EbelgeDonus Implements IEfatura.SendArsiv
         Dim donus = New EbelgeDonus
         Try
-            Dim xmlString As XmlDonus = Nothing
+            Dim xmlDonus As XmlDonus = Nothing
             If belgeBasimTipi.In({4, 5, 6}) Then
-                xmlString = CreateXml.GetInstance.Arsiv(fis, _gonderici)
+                xmlDonus = CreateXml.GetInstance.Arsiv(fis, _gonderici)
             Else
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.BOSGECILEMEZ, "FIS_BASIM_TIPI_BOS", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
             End If
 
-            If (Not IsNothing(xmlString)) AndAlso (Not IsNothing(xmlString.Xml)) Then
-                Dim obj = _invoiceSerializer.Value.Deserialize(GetStream(xmlString.Xml))
+            If (Not IsNothing(xmlDonus)) AndAlso (Not IsNothing(xmlDonus.Xml)) Then
+                Dim obj = _invoiceSerializer.Value.Deserialize(GetStream(xmlDonus.Xml))
                 Dim dctInvoice As UyumsoftService.InvoiceType = TryCast(obj, UyumsoftService.InvoiceType)
                 Dim invoices = {New UyumsoftService.InvoiceInfo() With {.Invoice = dctInvoice}}
                 ' A DocumentType of "KAGIT" selects CdFirst delivery. Anything else, for example
                 ' "ELEKTRONIK", selects InternetEnv.
-                invoices(0).EArchiveInvoiceInfo = New UyumsoftService.EArchiveInvoiceInformation() With {.DeliveryType = If(xmlString.DocumentType = "KAGIT", UyumsoftService.InvoiceDeliveryType.CdFirst, UyumsoftService.InvoiceDeliveryType.InternetEnv)}
+                invoices(0).EArchiveInvoiceInfo = New UyumsoftService.EArchiveInvoiceInformation() With {.DeliveryType = If(xmlDonus.DocumentType = "KAGIT", UyumsoftService.InvoiceDeliveryType.CdFirst, UyumsoftService.InvoiceDeliveryType.InternetEnv)}
                 Dim response = _client.SendInvoice(invoices)
                 If (response.IsSucceded) Then
                     If (Not IsNothing(response.Value(0).Id)) Then
@@ -478,16 +478,16 @@ Public Class Uyumsoft
         Dim donus = New EbelgeDonus
         Try
 
-            Dim xmlString As XmlDonus = Nothing
+            Dim xmlDonus As XmlDonus = Nothing
             If belgeBasimTipi.In({0, 3, 4, 5, 6}) Then
-                xmlString = CreateXml.GetInstance.Adisyon(fis, _gonderici)
+                xmlDonus = CreateXml.GetInstance.Adisyon(fis, _gonderici)
             Else
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.BOSGECILEMEZ, "FIS_BASIM_TIPI_BOS", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
             End If
 
 
-            If (Not IsNothing(xmlString)) AndAlso (Not IsNothing(xmlString.Xml)) Then
-                Dim obj = _creditNoteSerializer.Value.Deserialize(GetStream(xmlString.Xml))
+            If (Not IsNothing(xmlDonus)) AndAlso (Not IsNothing(xmlDonus.Xml)) Then
+                Dim obj = _creditNoteSerializer.Value.Deserialize(GetStream(xmlDonus.Xml))
                 Dim dctAdisyon As UyumsoftAdisyon.CreditNoteType = TryCast(obj, UyumsoftAdisyon.CreditNoteType)
 
                 ' A guest check travels as a UBL CreditNote wrapped in GuestCheckInfo.
