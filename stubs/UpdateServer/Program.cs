@@ -1,4 +1,4 @@
-// Stand-in for the maker's update server, where 004_servis (appSettings IndirmeAdresi) and 013_guncelleme (My.Settings
+// Stand-in for the maker's update server, where servis (appSettings IndirmeAdresi) and guncelleme (My.Settings
 // GuncellemeAdresi) download from, both http://127.0.0.1/Erp12/: a small HTTP server on 127.0.0.1 that answers
 // GET /Erp12/<path> with the file <path> of its folder (demo_bosalt.txt, INDEX481.txt, script.txt, guncel.rar), and 404
 // when there is none.

@@ -1,4 +1,4 @@
-' Stand-in for My.Computer.Network of the program's generated My namespace (linked into 004_servis and 013_guncelleme):
+' Stand-in for My.Computer.Network of the program's generated My namespace (linked into servis and guncelleme):
 ' My.Computer.Network is the VBNetwork stand-in, whose DownloadFile downloads under Mono; its other members are the
 ' real Network's.
 Namespace My

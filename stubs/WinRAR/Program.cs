@@ -1,4 +1,4 @@
-// Stand-in for WinRAR.exe as 013_guncelleme runs it (found through the registry key
+// Stand-in for WinRAR.exe as guncelleme runs it (found through the registry key
 // HKEY_CLASSES_ROOT\WinRAR\Shell\Open\Command): "WinRAR X archive folder" extracts every entry of the archive, with its
 // folders, into the folder, overwriting files that are there. It reads what SharpCompress reads (RAR, ZIP, 7z, tar).
 // Backslashes in the paths are folder separators, as on Windows. Exit code 0, or 1 with the error on stderr.

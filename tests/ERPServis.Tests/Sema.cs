@@ -9,7 +9,7 @@ namespace ErpTestSema
 {
     /// <summary>
     /// A fresh catalog of the SQL Server stand-in (127.0.0.1,1433) with the product's schema: the *.sql files of
-    /// 011_PPOS/src/Database run in name order, split on their GO lines, as the stand-in's --init loads them.
+    /// P_POS/Database run in name order, split on their GO lines, as the stand-in's --init loads them.
     /// Each catalog is made once per test run.
     /// </summary>
     static class Sema
@@ -26,9 +26,9 @@ namespace ErpTestSema
         static string Olustur(string ad)
         {
             string klasor = AppDomain.CurrentDomain.BaseDirectory;
-            while (klasor != null && !Directory.Exists(Path.Combine(klasor, "011_PPOS", "src", "Database")))
+            while (klasor != null && !Directory.Exists(Path.Combine(klasor, "P_POS", "Database")))
                 klasor = Path.GetDirectoryName(klasor.TrimEnd(Path.DirectorySeparatorChar));
-            if (klasor == null) throw new DirectoryNotFoundException("011_PPOS/src/Database");
+            if (klasor == null) throw new DirectoryNotFoundException("P_POS/Database");
             using (var c = new SqlConnection(Sunucu + "master"))
             {
                 c.Open();
@@ -38,7 +38,7 @@ namespace ErpTestSema
             using (var c = new SqlConnection(Sunucu + ad))
             {
                 c.Open();
-                foreach (var dosya in Directory.GetFiles(Path.Combine(klasor, "011_PPOS", "src", "Database"), "*.sql").OrderBy(f => Path.GetFileName(f), StringComparer.Ordinal))
+                foreach (var dosya in Directory.GetFiles(Path.Combine(klasor, "P_POS", "Database"), "*.sql").OrderBy(f => Path.GetFileName(f), StringComparer.Ordinal))
                     foreach (var parca in Regex.Split(File.ReadAllText(dosya), @"^\s*GO\s*$", RegexOptions.Multiline | RegexOptions.IgnoreCase))
                         if (parca.Trim().Length > 0)
                             using (var cmd = new SqlCommand(parca, c))
