@@ -935,8 +935,8 @@ lbl:
     ''' Codes 32 and 61447 return the bare number without markup, so callers can compare Mesaj with
     ''' them directly.
     ''' </summary>
-    Private Function HataGoster(h As UInteger, mesaj As String) As String
-        Select Case h
+    Private Function HataGoster(hataKodu As UInteger, mesaj As String) As String
+        Select Case hataKodu
             Case 32
                 Return "32"
             Case 61447
@@ -944,11 +944,11 @@ lbl:
         End Select
 
         Dim retErrMess(256 - 1) As Byte
-        GMPSmartDLLNet.GMPSmartDLLNet.GetErrorMessage(h, retErrMess)
+        GMPSmartDLLNet.GMPSmartDLLNet.GetErrorMessage(hataKodu, retErrMess)
 
         Dim cihazbilgi = "<size=8>Cihaz seri no :" & _cihazSeriNo & " <br> Cihaz ip: " & _cihazIp & "</size>"
         ' The code is shown in hex padded to 4 digits. For example, 2080 becomes "0x0820".
-        Dim hataAciklama = "<size=8>Hata kodu     : 0x" & h.ToString("X2").PadLeft(4, "0"c) & "<br>" & "Hata açıklama : " & GMPSmartDLLNet.GMP_Tools.SetEncoding(retErrMess).Trim().ToLower().ToString & "</size>"
+        Dim hataAciklama = "<size=8>Hata kodu     : 0x" & hataKodu.ToString("X2").PadLeft(4, "0"c) & "<br>" & "Hata açıklama : " & GMPSmartDLLNet.GMP_Tools.SetEncoding(retErrMess).Trim().ToLower().ToString & "</size>"
 
         ' In mesaj, "{" and "}" mark a small white line below the main text. This is how the
         ' "{FP3_...}" suffixes show the failing function.
