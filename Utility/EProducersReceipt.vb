@@ -52,7 +52,7 @@ Public Class EProducersReceipt
 
     Property documentCurrencyCode As String
     Property documentCurrencyCodeEnumValue As Integer
-    Property documentCurrencyRate As Integer
+    Property documentCurrencyRate As Decimal
 
     ''' <summary>
     ''' Amounts use Double, so sums can carry binary rounding error; round before comparing or

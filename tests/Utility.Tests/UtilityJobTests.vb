@@ -103,6 +103,12 @@ Public Class UtilityJobTests
     End Sub
 
     <Fact>
+    Public Sub EProducersReceipt_ReadsAFractionalCurrencyRate()
+        Dim fis = Newtonsoft.Json.JsonConvert.DeserializeObject(Of EProducersReceipt)("{""documentCurrencyCode"":""USD"",""documentCurrencyRate"":32.5}")
+        Assert.Equal(32.5D, fis.documentCurrencyRate)
+    End Sub
+
+    <Fact>
     Public Sub Aritmetik_YuvarlaMiktarKeepsThreePlaces()
         Assert.Equal(1.235D, Aritmetik.GetInstance.YuvarlaMiktar(1.2345D))
         Assert.Equal(2D, Aritmetik.GetInstance.YuvarlaMiktar(2D))
