@@ -436,9 +436,11 @@ Partial Public Class CastConvert
         Dim separatorCount As Integer = 0
 
         For count As Integer = 0 To dataText.Length - 1
-            If (dataText(count) = decimalStringSeparator) Then
-                Stringim.Append(",")
+            If (dataText(count) = decimalStringSeparator OrElse (dataText(count) = "." AndAlso Not dataText.Contains(decimalStringSeparator) AndAlso dataText.IndexOf(".") = dataText.LastIndexOf("."))) Then
+                Stringim.Append(".")
                 separatorCount = separatorCount + 1
+            ElseIf dataText(count) = "-" AndAlso Stringim.Length = 0 Then
+                Stringim.Append("-")
             Else
                 If ((AscW(dataText(count)) >= 48) AndAlso (AscW(dataText(count)) <= 57)) Then
                     Stringim.Append(dataText(count))
@@ -454,7 +456,7 @@ Partial Public Class CastConvert
             Stringim.Append("0")
         End If
 
-        Return CDec(Stringim.ToString)
+        Return Val(Stringim.ToString)
 
     End Function
 End Class

@@ -103,6 +103,13 @@ Public Class UtilityJobTests
     End Sub
 
     <Fact>
+    Public Sub CastConvert_KeepsTheDecimalPointAndTheMinus()
+        Assert.Equal("12.50", CastConvert.GetInstance.NumberFormatPoint("12.50"))
+        Assert.Equal("-5.00", CastConvert.GetInstance.NumberFormatPoint("-5"))
+        Assert.Equal(1250.5, CastConvert.GetInstance.CDecimal_("1.250,50", 0))
+    End Sub
+
+    <Fact>
     Public Sub EProducersReceipt_ReadsAFractionalCurrencyRate()
         Dim fis = Newtonsoft.Json.JsonConvert.DeserializeObject(Of EProducersReceipt)("{""documentCurrencyCode"":""USD"",""documentCurrencyRate"":32.5}")
         Assert.Equal(32.5D, fis.documentCurrencyRate)
