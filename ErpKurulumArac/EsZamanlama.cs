@@ -16,7 +16,7 @@ namespace ErpKurulumArac
 
         public EsZamanlama(string csLocal, string csServer)
         {
-            Ls = null;
+            Ls = new ListBox();
 
             EzLocal.ConnectionString = csLocal;
 
@@ -26,7 +26,7 @@ namespace ErpKurulumArac
         public EsZamanlama(string csLocal, string csServer, ListBox lb)
         {
             Ls = lb;
-            if (lb == null) { lb = new ListBox(); }
+            if (lb == null) { Ls = new ListBox(); }
 
             EzLocal.ConnectionString = csLocal;
 

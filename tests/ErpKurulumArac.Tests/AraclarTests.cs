@@ -252,6 +252,14 @@ namespace ErpKurulumArac.Tests
         }
 
         [Fact]
+        public void TableUpdate_WithoutTheFormsListBox_ReportsIntoItsOwn()
+        {
+            var bar = new ToolStripProgressBar();
+            foreach (var ez in new[] { new EsZamanlama(Sema.Sunucu + Local, Sema.Sunucu + Server), new EsZamanlama(Sema.Sunucu + Local, Sema.Sunucu + Server, null) })
+                Assert.Null(Record.Exception(() => ez.TabloGuncelle("YOK_TABLO", ref bar)));
+        }
+
+        [Fact]
         public void ProblemReceipts_AreListed_AndTheirCardsCreatedOnTheServer()
         {
             Calistir(Server,
