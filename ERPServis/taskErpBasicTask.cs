@@ -55,8 +55,9 @@ namespace ERPServis
                 {
                     
                     // When the shared Basic.threadTaskControl has stopped, the task name and the
-                    // password-free connection string are logged before Abort and Start are called
-                    // on that thread; a failed restart is logged and the loop goes on.
+                    // password-free connection string are logged before it is aborted and a new
+                    // thread for the same work is started (a finished thread cannot start again);
+                    // a failed restart is logged and the loop goes on.
                     if (Basic.threadTaskControl != null)
                         if (Basic.threadTaskControl.ThreadState == ThreadState.Stopped)
                         {
@@ -64,6 +65,7 @@ namespace ERPServis
                             try
                             {
                                 Basic.threadTaskControl.Abort();
+                                Basic.threadTaskControl = new Thread(new taskManager().taskControlRun);
                                 Basic.threadTaskControl.Start();
                             }
                             catch (Exception ex)

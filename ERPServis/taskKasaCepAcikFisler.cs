@@ -86,14 +86,16 @@ END
             {
                 while (!taskStop)
                 {
-                    // A stopped Basic.threadTaskControl has Abort and then Start called on it, as
-                    // in the general task; a failed restart is logged and the loop goes on.
+                    // A stopped Basic.threadTaskControl is aborted and a new thread for the same
+                    // work is started, as in the general task; a failed restart is logged and the
+                    // loop goes on.
                     if (Basic.threadTaskControl != null)
                         if (Basic.threadTaskControl.ThreadState == ThreadState.Stopped)
                         {
                             try
                             {
                                 Basic.threadTaskControl.Abort();
+                                Basic.threadTaskControl = new Thread(new taskManager().taskControlRun);
                                 Basic.threadTaskControl.Start();
                             }
                             catch (Exception ex)

@@ -59,7 +59,7 @@ namespace ERPServis
         /// <summary>
         /// Every 120 seconds it checks each job and restarts those that stopped or were aborted.
         /// </summary>
-        private void taskControlRun()
+        internal void taskControlRun()
         {
             while (true)
             {

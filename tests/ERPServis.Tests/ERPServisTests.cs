@@ -110,6 +110,21 @@ namespace ERPServis.Tests
         }
 
         [Fact]
+        public void BasicTask_StartsTheControlAgainOnANewThreadWhenItsThreadEnded()
+        {
+            var ended = new Thread(() => { });
+            ended.Start();
+            Assert.True(ended.Join(10000));
+            Basic.threadTaskControl = ended;
+            var task = new taskErpBasicTask { selectdb = Db("") };
+            task.StartAsync();
+            Assert.True(SpinWait.SpinUntil(() => Basic.threadTaskControl != ended && Basic.threadTaskControl.IsAlive, 10000));
+            Basic.threadTaskControl.IsBackground = true;
+            task.Stop();
+            task.taskThread.IsBackground = true;
+        }
+
+        [Fact]
         public void BurdanbiStock_TheTaskThreadLivesAsLongAsItsLoop()
         {
             var conn = ErpTestSema.Sema.Katalog("ERPSERVIS_BBLOOP");
