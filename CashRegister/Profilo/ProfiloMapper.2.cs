@@ -170,8 +170,8 @@ namespace CashRegister.Profilo
             List<DepartmentEntry> __Departmen = new List<DepartmentEntry>();
             foreach (var item in departmen)
             {
-                // iVatId is found by exact rate equality, so each department's rate must be in
-                // cashRegisterVats, including any rate cut off past the eighth VAT entry. iVatRate
+                // iVatId is found by exact rate equality; a department whose rate is not in
+                // cashRegisterVats, e.g. one cut off past the eighth VAT entry, gets 0. iVatRate
                 // truncates, so 18.5 becomes 18.
                 __Departmen.Add(new DepartmentEntry()
                 {
@@ -181,7 +181,7 @@ namespace CashRegister.Profilo
                     decPriceLimitation =(double) item.PriceLimitation,
                     bIsUsed = item.IsUsed,
                     iVatRate = (int)item.Vat.VatRate,
-                    iVatId = cashRegisterVats.Where(x=>x.decVatRate == (double)item.Vat.VatRate).FirstOrDefault().iVatId,
+                    iVatId = cashRegisterVats.Where(x=>x.decVatRate == (double)item.Vat.VatRate).FirstOrDefault()?.iVatId ?? 0,
                 });
             }
             // As with VAT, only the first 8 departments are kept.

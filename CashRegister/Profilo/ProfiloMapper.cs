@@ -171,7 +171,7 @@ namespace CashRegister.Profilo
                 // iVatRate truncates the rate toward zero, so 8.5 becomes 8. iVatId comes from the
                 // first entry in cashRegisterVats whose decVatRate equals the department's rate as
                 // a double, compared exactly, so a department at 18 matches a register entry of
-                // 18.0.
+                // 18.0; a rate with no such entry gets iVatId 0.
                 list.Add(new DepartmentEntry
                 {
                     iDepartmentId = item.Id,
@@ -180,7 +180,7 @@ namespace CashRegister.Profilo
                     decPriceLimitation = (double)item.PriceLimitation,
                     bIsUsed = item.IsUsed,
                     iVatRate = (int)item.Vat.VatRate,
-                    iVatId = cashRegisterVats.Where(x => x.decVatRate == (double)item.Vat.VatRate).FirstOrDefault().iVatId
+                    iVatId = cashRegisterVats.Where(x => x.decVatRate == (double)item.Vat.VatRate).FirstOrDefault()?.iVatId ?? 0
                 });
             }
 

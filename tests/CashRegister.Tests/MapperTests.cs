@@ -88,6 +88,17 @@ namespace CashRegister.Tests
         }
 
         [Fact]
+        public void Profilo_department_whose_vat_rate_the_register_lacks_still_maps()
+        {
+            var vat8 = new Abstract.Vat { Id = 9, VatRate = 8 };
+            var registerVats = new List<Edata.Floppy.DataModel.VatEntry> { new Edata.Floppy.DataModel.VatEntry { iVatId = 1, decVatRate = 10 } };
+            var department = Assert.Single(Profilo.ProfiloMapper.Departman(new List<Abstract.Departman> { new Abstract.Departman { Id = 3, Name = "Kek", Vat = vat8 } }, registerVats));
+
+            Assert.Equal(8, department.iVatRate);
+            Assert.Equal(0, department.iVatId);
+        }
+
+        [Fact]
         public void Inpos_item_is_in_cents_and_thousandths_with_its_department()
         {
             var item = InposM350.InposMapper.GetItem(Samples.Receipt().Items[1], true);
