@@ -232,13 +232,6 @@ Partial Public Class Pos_ekrani
                         If urun.Saat >= uPromasyon.BaslangicTarihi AndAlso urun.Saat <= uPromasyon.BitisTarihi Then
                             If uPromasyon.HediyeUrunBarkodu.ExNotEmpty Then
                                 If urun.Barkod = uPromasyon.HediyeUrunBarkodu Then
-                                    If Not uPromasyon.IndirimMi Then
-                                        ' A fixed-price promotion is capped at the line's unit
-                                        ' price, so the discount cannot go negative. For example,
-                                        ' a promotion price of 12 on a line priced 10 becomes 10
-                                        ' and gives a discount of 0.
-                                        If uPromasyon.Fiyat > urun.Fiyat Then uPromasyon.Fiyat = urun.Fiyat
-                                    End If
                                     UruneUrunPromosyonuUygula(uPromasyon, urun)
                                     If uPromasyon.Adet <= 0 Then
                                         urunler.Add(urun.Id)
@@ -247,9 +240,6 @@ Partial Public Class Pos_ekrani
                                 End If
                             Else
                                 If urun.Stok = uPromasyon.Stok Then
-                                    If Not uPromasyon.IndirimMi Then
-                                        If uPromasyon.Fiyat > urun.Fiyat Then uPromasyon.Fiyat = urun.Fiyat
-                                    End If
                                     UruneUrunPromosyonuUygula(uPromasyon, urun)
                                     If uPromasyon.Adet <= 0 Then
                                         urunler.Add(urun.Id)
@@ -287,8 +277,10 @@ Partial Public Class Pos_ekrani
     ''' ElseIf covers every other case, so adet is always assigned.
     ''' </summary>
     Private Shared Sub ToplamUrunPromasyonunuUygula(promasyon As ToplamPromasyonu, ByRef urun As Satir)
-        If promasyon.Fiyat > urun.Fiyat Then
-            promasyon.Fiyat = urun.Fiyat
+        ' Capped at this line's price only: the next lines still get the promotion's own price.
+        Dim fiyat = promasyon.Fiyat
+        If fiyat > urun.Fiyat Then
+            fiyat = urun.Fiyat
         End If
         Dim adet As Decimal
         If promasyon.Adet <= urun.Miktar Then
@@ -298,7 +290,7 @@ Partial Public Class Pos_ekrani
             adet = urun.Miktar
             promasyon.Adet -= urun.Miktar
         End If
-        urun.Promasyon = Sabitler.YuvarlaSatir(adet * urun.Fiyat - adet * promasyon.Fiyat)
+        urun.Promasyon = Sabitler.YuvarlaSatir(adet * urun.Fiyat - adet * fiyat)
         urun.Degisti(False)
     End Sub
 
@@ -308,7 +300,10 @@ Partial Public Class Pos_ekrani
     ''' price, and quantity is used up as in ToplamUrunPromasyonunuUygula.
     ''' </summary>
     Private Shared Sub UruneUrunPromosyonuUygula(promasyon As UrunPromosyonu, ByRef urun As Satir)
-        Dim fiyat = promasyon.Fiyat
+        ' A fixed-price promotion is capped at this line's unit price only, so the discount cannot
+        ' go negative and the next lines still get the promotion's own price. For example, a
+        ' promotion price of 12 on a line priced 10 becomes 10 and gives a discount of 0.
+        Dim fiyat = If(promasyon.Fiyat > urun.Fiyat, urun.Fiyat, promasyon.Fiyat)
         If promasyon.IndirimMi Then
             fiyat = Sabitler.YuvarlaSatir(urun.Fiyat - (urun.Fiyat / 100 * promasyon.Fiyat))
         End If

@@ -181,10 +181,6 @@ Partial Public Class Pos_ekrani
                     If promasyon.HediyeUrunBarkodu.ExNotEmpty Then
                         If urun2.Barkod <> promasyon.HediyeUrunBarkodu Then Continue For
 
-                        ' A fixed promotional price is capped at the line price, so the discount
-                        ' is never negative. This changes the promotion object itself, and the cap
-                        ' stays for the following lines.
-                        If Not promasyon.IndirimMi AndAlso promasyon.Fiyat > urun2.Fiyat Then promasyon.Fiyat = urun2.Fiyat
                         UruneUrunPromosyonuUygula(promasyon, urun2)
 
                         If promasyon.Adet <= 0 Then
@@ -193,7 +189,6 @@ Partial Public Class Pos_ekrani
                         End If
                     ElseIf urun2.Stok = promasyon.Stok Then
 
-                        If Not promasyon.IndirimMi AndAlso promasyon.Fiyat > urun2.Fiyat Then promasyon.Fiyat = urun2.Fiyat
                         UruneUrunPromosyonuUygula(promasyon, urun2)
 
                         If promasyon.Adet <= 0 Then
@@ -229,7 +224,9 @@ Partial Public Class Pos_ekrani
     ''' </summary>
     Private Shared Sub ToplamUrunPromasyonunuUygula(ByVal promasyon As ToplamPromasyonu, ByRef urun As Satir)
 
-        If promasyon.Fiyat > urun.Fiyat Then promasyon.Fiyat = urun.Fiyat
+        ' The promotion price is capped at this line's price only, so the discount is never
+        ' negative and the next lines still get the promotion's own price.
+        Dim promasyonFiyat As Decimal = If(promasyon.Fiyat > urun.Fiyat, urun.Fiyat, promasyon.Fiyat)
 
 
         Dim uygulanan As Decimal
@@ -244,12 +241,14 @@ Partial Public Class Pos_ekrani
         End If
 
 
-        urun.Promasyon = Sabitler.YuvarlaSatir((uygulanan * urun.Fiyat) - (uygulanan * promasyon.Fiyat))
+        urun.Promasyon = Sabitler.YuvarlaSatir((uygulanan * urun.Fiyat) - (uygulanan * promasyonFiyat))
         urun.Degisti(False)
     End Sub
 
     Private Shared Sub UruneUrunPromosyonuUygula(ByVal promasyon As UrunPromosyonu, ByRef urun As Satir)
-        Dim promasyonFiyat As Decimal = promasyon.Fiyat
+        ' A fixed promotional price is capped at this line's price only, so the discount is never
+        ' negative and the next lines still get the promotion's own price.
+        Dim promasyonFiyat As Decimal = If(promasyon.Fiyat > urun.Fiyat, urun.Fiyat, promasyon.Fiyat)
         ' With IndirimMi, Fiyat is a percentage. Example: a line price of 50 and Fiyat 20 give 50
         ' - 10 = 40.
         If promasyon.IndirimMi Then promasyonFiyat = Sabitler.YuvarlaSatir(urun.Fiyat - ((urun.Fiyat / 100) * promasyon.Fiyat))

@@ -128,12 +128,6 @@ Public Class YenidenHesapla
                             ' Lines rung up outside the promotion's start and end times are
                             ' ignored.
                             If Not satir.Saat >= promasyon.BaslangicTarihi OrElse Not satir.Saat <= promasyon.BitisTarihi Then Continue For
-                            ' A fixed promotion price above the line price is lowered to it, so
-                            ' the discount never goes negative. The lowered price then applies to
-                            ' later lines too.
-                            If Not promasyon.IndirimMi AndAlso promasyon.Fiyat > satir.Fiyat Then
-                                promasyon.Fiyat = satir.Fiyat
-                            End If
 
                             ' With a gift barcode set, matching is by barcode. Otherwise it is by
                             ' stock id.
@@ -183,8 +177,10 @@ Public Class YenidenHesapla
     ''' is reduced by the units taken.
     ''' </summary>
     Private Shared Sub ToplamUrunPromasyonunuUygula(promasyon As ToplamPromasyonu, ByRef urun As SatirClas)
-        If promasyon.Fiyat > urun.Fiyat Then
-            promasyon.Fiyat = urun.Fiyat
+        ' Capped at this line's price only: later lines still get the promotion's own price.
+        Dim promasyonFiyati = promasyon.Fiyat
+        If promasyonFiyati > urun.Fiyat Then
+            promasyonFiyati = urun.Fiyat
         End If
         ' The two branches cover every case, so adet is always the smaller of the remaining
         ' promotion quantity and the line quantity.
@@ -198,7 +194,7 @@ Public Class YenidenHesapla
         End If
         ' Example: Miktar 3, Adet 5, Fiyat 50, promotion price 30 gives adet 3, Promasyon 60, and
         ' 2 units left for later lines.
-        urun.Promasyon = YuvarlaSatir(adet * urun.Fiyat - adet * promasyon.Fiyat)
+        urun.Promasyon = YuvarlaSatir(adet * urun.Fiyat - adet * promasyonFiyati)
         urun.KaydetSatir(Nothing)
     End Sub
 
@@ -207,7 +203,9 @@ Public Class YenidenHesapla
     ''' the line price rather than a price.
     ''' </summary>
     Private Shared Sub UruneUrunPromosyonuUygula(promasyon As UrunPromosyonu, ByRef urun As SatirClas)
-        Dim promasyonFiyati = promasyon.Fiyat
+        ' A fixed promotion price above the line price is lowered to it for this line only, so the
+        ' discount never goes negative and later lines still get the promotion's own price.
+        Dim promasyonFiyati = If(promasyon.Fiyat > urun.Fiyat, urun.Fiyat, promasyon.Fiyat)
         If promasyon.IndirimMi Then
             ' Example: line price 50 with Fiyat 20 gives a promotion price of 40.
             promasyonFiyati = YuvarlaSatir(urun.Fiyat - (urun.Fiyat / 100) * promasyon.Fiyat)

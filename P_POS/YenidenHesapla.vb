@@ -375,9 +375,6 @@ Public Class YenidenHesapla
                         ' A row that used up an earlier promotion is not offered to later ones.
                         If sils.Contains(satir.Id) Then Continue For
                         If satir.Saat >= promosyon.BaslangicTarihi AndAlso satir.Saat <= promosyon.BitisTarihi Then
-                            ' For fixed-price promotions the price is capped at the row price. The
-                            ' cap stays on the promotion object for later rows.
-                            If promosyon.IndirimMi = False AndAlso promosyon.Fiyat > satir.Fiyat Then promosyon.Fiyat = satir.Fiyat
                             ' With a gift barcode the match is by barcode; otherwise it is by
                             ' stock.
                             If promosyon.HediyeUrunBarkodu.ExNotEmpty Then
@@ -423,7 +420,8 @@ Public Class YenidenHesapla
     ''' 15 - 2 * 0 = 30.
     ''' </summary>
     Private Shared Sub ToplamUrunPromasyonunuUygula(promasyon As ToplamPromasyonu, ByRef urun As SatirClas)
-        If promasyon.Fiyat > urun.Fiyat Then promasyon.Fiyat = urun.Fiyat
+        ' Capped at this row's price only: later rows still get the promotion's own price.
+        Dim fiyat = If(promasyon.Fiyat > urun.Fiyat, urun.Fiyat, promasyon.Fiyat)
         Dim tutar As Decimal
         If promasyon.Adet <= urun.Miktar Then
             tutar = promasyon.Adet
@@ -432,7 +430,7 @@ Public Class YenidenHesapla
             tutar = urun.Miktar
             promasyon.Adet -= urun.Miktar
         End If
-        urun.Promasyon = Sabitler.YuvarlaSatir(tutar * urun.Fiyat - tutar * promasyon.Fiyat)
+        urun.Promasyon = Sabitler.YuvarlaSatir(tutar * urun.Fiyat - tutar * fiyat)
         urun.KaydetSatir(Nothing)
     End Sub
 
@@ -442,7 +440,9 @@ Public Class YenidenHesapla
     ''' Promasyon = 50 - 40 = 10.
     ''' </summary>
     Private Shared Sub UruneUrunPromosyonuUygula(promasyon As UrunPromosyonu, ByRef urun As SatirClas)
-        Dim fiyat = promasyon.Fiyat
+        ' For fixed-price promotions the price is capped at this row's price only; later rows
+        ' still get the promotion's own price.
+        Dim fiyat = If(promasyon.Fiyat > urun.Fiyat, urun.Fiyat, promasyon.Fiyat)
         If promasyon.IndirimMi Then
             fiyat = Sabitler.YuvarlaSatir(urun.Fiyat - ((urun.Fiyat / 100) * promasyon.Fiyat))
         End If

@@ -232,6 +232,32 @@ Public Class SatisTests
             End Using
         End Sub)
     End Sub
+
+    <Fact>
+    Public Sub FixedPricePromotion_CheaperLineFirst_LeavesTheDearerLineAtThePromotionPrice()
+        ' One product under two barcodes at 10 and 20, and a promotion: two of it bought, two sell at 15 each.
+        Dim b1 = YeniBarkod(), b2 = YeniBarkod(), promosyon = YeniId()
+        Dim stok = CLng(Sql("SELECT STOK FROM STOK_STOK_BIRIM WHERE ID=@p0", Urun(b1, "SATIS KALEM", 10D)))
+        Dim birim = YeniId()
+        Sql("INSERT INTO STOK_STOK_BIRIM (ID, STOK, STOK_BIRIM, CARPAN) VALUES (@p0, @p1, 0, 1)", birim, stok)
+        Barkod_(birim, stok, b2)
+        FiyatEkle(birim, 1, 20D)
+        Sql("INSERT INTO POS_PROMASYON (ID, STOK, ALIS_MIKTARI, ADET, FIYAT, INDIRIM_MI, BASLANGIC_TARIHI, BITIS_TARIHI, AKTIF) VALUES (@p0, @p1, 2, 2, 15, 0, @p2, @p3, 1)",
+            promosyon, stok, Date.Now.AddHours(-1), Date.Now.AddHours(1))
+        ' The program keeps its "is a promotion on" answer under the query's time to the second: a check made this second,
+        ' before the promotion was written, would still answer no.
+        Threading.Thread.Sleep(1100)
+        Try
+            Satista(Sub(f)
+                Okut(f, b1)
+                Okut(f, b2)
+                ' The line at 10 gets nothing off (15 is above its price), the line at 20 gets 5 off.
+                Assert.Equal({0D, 5D}, Satirlar(f).Select(Function(x) x.Promasyon).ToArray())
+            End Sub)
+        Finally
+            Sql("UPDATE POS_PROMASYON SET AKTIF=0 WHERE ID=@p0", promosyon)
+        End Try
+    End Sub
 End Class
 
 ''' <summary>Keys, settings and logins the sale-screen jobs need, each through the program's own code.</summary>
