@@ -751,7 +751,7 @@ Partial Public Class Rapor
                             KuponYaz([rem].SelectedRow)
                         Case [rem].TaxFreeYaz.Name
                             TaxFreeYaz([rem].SelectedRow)
-                        Case [rem].TaxFreeYaz.Name
+                        Case [rem].TaxFreeBul.Name
                             TaxFreeBul()
                         Case [rem].PAKETCI_DURUM_RAPORU.Name
                             PaketciDurumRaporu(False)

@@ -328,6 +328,25 @@ Public Class CariTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Raporlar_TaxFreeSearchOfTheExtraMenu_LooksForTheTaxFreeProgram()
+        OturumAc()
+        ' No TaxFree program sits beside P_POS here: the search says that it is missing.
+        Dim eksik = Sabitler.Dil.Cevir("FileNotFound", True), mesajlar As New List(Of String)
+        Using r As New Rapor
+            Goster(r)
+            Diyaloglar(Sub()
+                           Tikla(r.Menux)
+                           Bekle(Function() mesajlar.Any(Function(m) m.Contains(eksik)), "the tax-free search showed no message")
+                       End Sub,
+                       Isle(Of RaporEkMenu)(Sub(m) Tikla(m.TaxFreeBul, True)),
+                       Isle(Of DevExpress.XtraBars.Alerter.AlertForm)(Sub(a)
+                                                                          mesajlar.Add(a.Info.Text)
+                                                                          a.Close()
+                                                                      End Sub))
+        End Using
+    End Sub
+
     ''' <summary>Writes a design file where the program looks for them (rapor\ beside it, rapor\KIND\ for a choice).</summary>
     Private Shared Sub DizaynDosyasi(yol As String, icerik As String)
         Dim dosya = Path.Combine({Application.StartupPath, "rapor"}.Concat(yol.Split("\"c)).ToArray())
