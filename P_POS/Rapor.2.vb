@@ -594,7 +594,7 @@ Public Class Rapor
                         Me.KuponYaz(frm.SelectedRow, False)
                     Case frm.TaxFreeYaz.Name
                         Me.TaxFreeYaz(frm.SelectedRow)
-                    Case frm.TaxFreeYaz.Name
+                    Case frm.TaxFreeBul.Name
                         Me.TaxFreeBul()
                     Case frm.PAKETCI_DURUM_RAPORU.Name
                         Me.PaketciDurumRaporu(False)
