@@ -283,7 +283,7 @@ Public Class SatirClas
 	End Function
 
 	Private Sub IskontolariAl(ByVal carii As Cari)
-		If Not IsNothing(carii.AnlasmaliUrunler) AndAlso carii.AnlasmaliUrunler.Count > 0 Then
+		If Not IsNothing(carii) AndAlso Not IsNothing(carii.AnlasmaliUrunler) AndAlso carii.AnlasmaliUrunler.Count > 0 Then
 			Dim anlasma = Pos_ekrani.Carii.AnlasmaliUrunler.Find(Function(bk) bk.Barkod = Barkod)
 			If anlasma IsNot Nothing Then
 				' An agreed price replaces Fiyat only when it is above zero. The agreement
@@ -304,7 +304,7 @@ Public Class SatirClas
 		If HapyHours.IsTanimliIndirimleriAlirmi AndAlso IskontoTanimlariKullanilirmi Then
 			Dim ind = Sabitler.DblLocal.GetStringProcedure("ISKONTO_GETIR", New Hashtable From {{"BELGE_YONU", 2},
 																						 {"TARIH", DateTime.Now},
-																						 {"CARI", carii.Id},
+																						 {"CARI", If(IsNothing(carii), 0, carii.Id)},
 																						 {"STOK", Stok},
 																						 {"FIYAT_AD", FiyatId},
 																						 {"MIKTAR", Miktar * Carpan}})
