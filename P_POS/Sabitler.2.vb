@@ -719,6 +719,7 @@ Module Sabitler
         If Not IsNothing(imageData) Then
             Using ms As New IO.MemoryStream(imageData, 0, imageData.Length)
                 ms.Write(imageData, 0, imageData.Length)
+                ms.Position = 0
                 img = Image.FromStream(ms, True)
             End Using
         Else
