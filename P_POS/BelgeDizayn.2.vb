@@ -342,7 +342,7 @@ Public Class BelgeDizayn
                         Exit Sub
                     End If
                     Dim prepareYapildiMi As Boolean
-                    ' Any exception raised while e-mailing jumps to the Catch, so no copy is
+                    ' A failed e-mail is reported inside EmailGonder, and the copies are still
                     ' printed.
                     EmailGonder(_report, zno, prepareYapildiMi)
                     For i As Int32 = 1 To Sabitler.RaporKopyaSayisi
@@ -426,7 +426,14 @@ Public Class BelgeDizayn
                                 ' attempted.
                                 fasReport.Prepare()
                                 prepareYapildiMi = True
-                                eMail.SendEmail(fasReport)
+                                ' A mail that cannot be sent is reported, and the report is still
+                                ' printed.
+                                Try
+                                    eMail.SendEmail(fasReport)
+                                Catch ex As Exception
+                                    Sabitler.GetLog(GetType(BelgeDizayn).ToString).WriteError(ex)
+                                    MsgBox(ex.Message)
+                                End Try
                             Else
                                 ' Invalid addresses only show a message and do not throw, so
                                 ' printing still goes ahead.

@@ -396,7 +396,14 @@ Public Class BelgeDizayn
                             exp.Export = pdfexp
                             fasReport.Prepare()
                             prepareYapildiMi = True
-                            exp.SendEmail(fasReport)
+                            ' A mail that cannot be sent is reported, and the report is still
+                            ' printed.
+                            Try
+                                exp.SendEmail(fasReport)
+                            Catch ex As Exception
+                                Sabitler.GetLog(GetType(BelgeDizayn).ToString).WriteError(ex)
+                                MsgBox(ex.Message)
+                            End Try
                         Else
                             Sabitler.Msg.Mesajiver(Mesajci.MesajTuru.Hata, "GONDEREN_MAIL_ADRESI_YANLIS", bas.Rows(0).Item("EMAIL_ADRES").ToString.Trim, True, 4000, , , , Mesajci.MesajKonumu.Ustte)
                         End If

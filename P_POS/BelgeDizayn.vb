@@ -505,8 +505,8 @@ Public Class BelgeDizayn
 
                         If Not YaziciSor(fastReport) Then Exit Sub
                         Dim prepareYapildiMi As Boolean
-                        ' The email goes out before printing, so an exception while sending jumps
-                        ' to the catch and no copies print.
+                        ' The email goes out before printing; a failed send is reported in
+                        ' EmailGonder and the copies still print.
                         EmailGonder(fastReport, zno, prepareYapildiMi)
 
                         For i = 1 To Sabitler.RaporKopyaSayisi
@@ -601,7 +601,14 @@ Public Class BelgeDizayn
                                 ' Print calls use the same report object.
                                 fasReport.Prepare()
                                 prepareYapildiMi = True
-                                emailexp.SendEmail(fasReport)
+                                ' A mail that cannot be sent is reported, and the report is still
+                                ' printed.
+                                Try
+                                    emailexp.SendEmail(fasReport)
+                                Catch ex As Exception
+                                    Sabitler.GetLog.Item(GetType(BelgeDizayn).ToString).WriteError(ex)
+                                    MsgBox(ex.Message)
+                                End Try
                             Else
                                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.HATA, "GONDEREN_MAIL_ADRESI_YANLIS", result.Value.Rows(0)("EMAIL_ADRES").ToString.Trim, True, 4000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
                             End If

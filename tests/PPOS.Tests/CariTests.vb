@@ -347,6 +347,22 @@ Public Class CariTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ZRaporu_WhenItsMailCannotBeSent_IsStillPrinted()
+        OturumAc()
+        ' The location mails its Z reports through a mail server that refuses the connection (a closed port here).
+        Dim id = YeniId("RAPOR_BELGE").ToString(), baslik = "Z RAPORU " & Ek
+        RaporBelgesi(False, id, Dizayn(baslik))
+        Dim eski = Yerel("SELECT EMAIL_ADRES, EMAIL_HOST, EMAIL_PORTNO, ZMAIL FROM LOKASYON WHERE ID=" & Sabitler.Lokasyon).Rows(0)
+        Sql("UPDATE LOKASYON SET EMAIL_ADRES='kasa@example.com', EMAIL_HOST='127.0.0.1', EMAIL_PORTNO='1', ZMAIL='muhasebe@example.com' WHERE ID=@p0", Sabitler.Lokasyon)
+        Try
+            Dim yazi = Yazilan("", Sub() MesajlariKapat(Sub() BelgeDizayn.GetInstance.DizaynAcXveZRaporu(BelgeDizayn.Aksiyon.YAZDIR, id, New DataSet(), "Z", "Z No : 1")))
+            Assert.Contains(baslik, yazi)
+        Finally
+            Sql("UPDATE LOKASYON SET EMAIL_ADRES=@p1, EMAIL_HOST=@p2, EMAIL_PORTNO=@p3, ZMAIL=@p4 WHERE ID=@p0", Sabitler.Lokasyon, eski(0), eski(1), eski(2), eski(3))
+        End Try
+    End Sub
+
     ''' <summary>Writes a design file where the program looks for them (rapor\ beside it, rapor\KIND\ for a choice).</summary>
     Private Shared Sub DizaynDosyasi(yol As String, icerik As String)
         Dim dosya = Path.Combine({Application.StartupPath, "rapor"}.Concat(yol.Split("\"c)).ToArray())
