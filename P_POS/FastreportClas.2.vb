@@ -694,22 +694,25 @@ Public Class FastreportClas
                         Application.DoEvents()
 
                         Dim fisId As Long = 0
-                        ' Blocks and keeps pumping messages until the server has a FIS row for
-                        ' this till (PcId) and this receipt number. It waits as long as it takes,
-                        ' with no count or time limit.
-                        While fisId = 0
+                        Dim sw As Stopwatch = Stopwatch.StartNew()
+                        ' Keeps pumping messages until the server has a FIS row for this till
+                        ' (PcId) and this receipt number, for at most 10000 ms. A receipt not
+                        ' found by then is printed with both balances at 0.
+                        While fisId = 0 AndAlso sw.ElapsedMilliseconds < 10000
                             Application.DoEvents()
                             fisId = DblServer.GetLong("SELECT ID FROM FIS WHERE YAZAR_KASA_NO=" & PcId & " AND YAZAR_KASA_FIS_NO =" & id)
                         End While
-                        Dim hshCommand As New Hashtable
-                        hshCommand.Add("CARI", cari)
-                        hshCommand.Add("FIS", fisId)
-                        ' The same procedure is called twice with the same customer. FIS set to
-                        ' the found receipt id gives the old balance, and FIS set to -1 gives the
-                        ' new one.
-                        Hashtable.Item("ESKI_BAKIYE") = DblServer.GetDecimalProcedure("POS_CARI_BAKIYE", hshCommand)
-                        hshCommand.Item("FIS") = -1
-                        Hashtable.Item("YENI_BAKIYE") = DblServer.GetDecimalProcedure("POS_CARI_BAKIYE", hshCommand)
+                        If fisId > 0 Then
+                            Dim hshCommand As New Hashtable
+                            hshCommand.Add("CARI", cari)
+                            hshCommand.Add("FIS", fisId)
+                            ' The same procedure is called twice with the same customer. FIS set to
+                            ' the found receipt id gives the old balance, and FIS set to -1 gives the
+                            ' new one.
+                            Hashtable.Item("ESKI_BAKIYE") = DblServer.GetDecimalProcedure("POS_CARI_BAKIYE", hshCommand)
+                            hshCommand.Item("FIS") = -1
+                            Hashtable.Item("YENI_BAKIYE") = DblServer.GetDecimalProcedure("POS_CARI_BAKIYE", hshCommand)
+                        End If
                     End If
 
                     Dim Ds As DataSet = DblLocal.GetDataset("POS_FIS", Hashtable, "")
