@@ -195,6 +195,8 @@ Public Class ManageYemekSepeti
     Public Async Function GetStatus() As Task(Of ResultEntegrasyonStatus) Implements IEntegrasyon.GetStatus
         Dim url As String = EntInfo.Path & "availability/" & EntInfo.RestoranId
         Dim status = Await _getApi(Of DeliveryHero.GetStatus)(url)
+        ' A failed request returns Fail and leaves EntInfo.Status as it was.
+        If IsNothing(status) Then Return ResultEntegrasyonStatus.Fail
         ' Any status other than "OPEN" is recorded as Kapali.
         If status.Status = "OPEN" Then
             EntInfo.Status = EntegrasyonStatus.Acik
