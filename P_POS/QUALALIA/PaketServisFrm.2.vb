@@ -119,8 +119,11 @@ Partial Public Class PaketServisFrm
             ElseIf _tempPaketci > 0 AndAlso _procedureEk = "_PAKETCININ" Then
                 paras.Add("PAKETCI", _tempPaketci)
                 ' In the courier view the grid is loaded directly, and sayi stays 0. So in this
-                ' branch Listele runs only when MerkeziPaketYolda returns True.
-                PAKET_SERVIS_GRD.DataSource = Sabitler.DblLocal.GetDataTable("POS_PAKETLER_KOTROL" & _procedureEk, paras).Value
+                ' branch Listele runs only when MerkeziPaketYolda returns True. As in Listele,
+                ' TUTAR is dropped before binding when the user may not see amounts.
+                Dim paketler = Sabitler.DblLocal.GetDataTable("POS_PAKETLER_KOTROL" & _procedureEk, paras).Value
+                If Sabitler.Yetki.MasadaTutarGozuksun = False Then paketler.Columns.Remove(paketler.Columns("TUTAR"))
+                PAKET_SERVIS_GRD.DataSource = paketler
             Else
                 If paras.Contains("VC") Then
                     paras.Remove("VC")
