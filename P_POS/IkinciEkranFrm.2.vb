@@ -237,10 +237,10 @@ Public Class IkinciEkranFrm
             Zamanyayici.Interval = 1
         End If
         _a -= 1
-        ' Names run REKLAM0.jpg once, then REKLAM-1.jpg down to REKLAM-12.jpg, then back to
-        ' REKLAM-1.jpg.
+        ' Names run REKLAM0.jpg, then REKLAM-1.jpg down to REKLAM-12.jpg, then back to
+        ' REKLAM0.jpg.
         If _a = -13 Then
-            _a = -1
+            _a = 0
         End If
     End Sub
 

@@ -166,12 +166,12 @@ Public Class IkinciEkranFrm
             Zamanyayici.Interval = 1
         End If
 
-        ' Names run REKLAM0, REKLAM-1 … REKLAM-12. After -12 the index wraps to -1, so REKLAM0 is
-        ' shown only on the first pass.
+        ' Names run REKLAM0, REKLAM-1 … REKLAM-12. After -12 the index wraps to 0, so REKLAM0 is
+        ' shown on every pass.
         _a -= 1
 
         If _a = -13 Then
-            _a = -1
+            _a = 0
         End If
     End Sub
 

@@ -13,7 +13,7 @@ Imports DevExpress.XtraEditors
 Partial Public Class IkinciEkranFrm
     ''' <summary>
     ''' Advert index used in the file name REKLAM&lt;_a&gt;.jpg. It starts at 0, counts down, and
-    ''' after REKLAM-12 it wraps to -1, so REKLAM0 is tried only once.
+    ''' after REKLAM-12 it wraps to 0, so every pass tries REKLAM0 again.
     ''' </summary>
     Dim _a As Integer = 0
     ''' <summary>
@@ -562,8 +562,8 @@ Partial Public Class IkinciEkranFrm
         End If
         _a -= 1
 
-        ' Trace: 0, -1, ..., -12, then -13 wraps to -1.
-        If _a = -(UzunCalismaLimit) Then _a = -1
+        ' Trace: 0, -1, ..., -12, then -13 wraps to 0.
+        If _a = -(UzunCalismaLimit) Then _a = 0
     End Sub
 
 

@@ -47,6 +47,36 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub IkinciEkran_TheOnlyAdvert_ComesBackAfterAProductPicture()
+        ' The shop's one advert is REKLAM0.jpg; a product with a picture replaces it for a while.
+        Dim reklam = IO.Path.Combine(Application.StartupPath, "REKLAM_RESIM", "REKLAM0.jpg")
+        Dim urun = IO.Path.Combine(Application.StartupPath, "URUN_RESIM", "999000045.jpg")
+        For Each dosya In {reklam, urun}
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(dosya))
+            Using b As New Drawing.Bitmap(4, 4)
+                b.Save(dosya, Drawing.Imaging.ImageFormat.Jpeg)
+            End Using
+        Next
+        Try
+            Using f As New IkinciEkranFrm()
+                Dim tik = Sub() GetType(Timer).GetMethod("OnTick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.Zamanyayici, {EventArgs.Empty})
+                ' A pass of the advert timer (REKLAM0, REKLAM-1 ... REKLAM-12) shows it.
+                For i = 1 To 13 : tik() : Next
+                Assert.NotNull(f.resim.BackgroundImage)
+                ' The product's picture, then a product without one: the picture area is cleared and the adverts start again.
+                f.ActivSatirResmi(999000045)
+                f.ActivSatirResmi(999000046)
+                Assert.Null(f.resim.BackgroundImage)
+                For i = 1 To 13 : tik() : Next
+                Assert.NotNull(f.resim.BackgroundImage)
+            End Using
+        Finally
+            IO.File.Delete(reklam)
+            IO.File.Delete(urun)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CancelledNumberDialogs_ReadAsNoEntry()
         ' The callers read an empty box after ShowDialog as "nothing entered".
         Using f As New SayiGirisiFrm()
