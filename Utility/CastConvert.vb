@@ -434,9 +434,11 @@ Partial Public Class CastConvert
         Dim dataText = CType(data, String)
         Dim Stringim As StringBuilder = New StringBuilder()
         Dim separatorCount As Integer = 0
+        ' With no comma, a single dot is the decimal point; otherwise dots group thousands and are dropped.
+        Dim noktaOndalik = Not dataText.Contains(decimalStringSeparator) AndAlso dataText.IndexOf(".") = dataText.LastIndexOf(".")
 
         For count As Integer = 0 To dataText.Length - 1
-            If (dataText(count) = decimalStringSeparator OrElse (dataText(count) = "." AndAlso Not dataText.Contains(decimalStringSeparator) AndAlso dataText.IndexOf(".") = dataText.LastIndexOf("."))) Then
+            If (dataText(count) = decimalStringSeparator OrElse (noktaOndalik AndAlso dataText(count) = ".")) Then
                 Stringim.Append(".")
                 separatorCount = separatorCount + 1
             ElseIf dataText(count) = "-" AndAlso Stringim.Length = 0 Then
