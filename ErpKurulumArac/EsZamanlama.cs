@@ -281,15 +281,17 @@ namespace ErpKurulumArac
                 {
                     r++;
                     // Takes the server's ID for this code; if the code is not on the server this
-                    // is -1.
+                    // is -1 and the terminal is left as it is.
                     GrPCId = DataLayer.SQLInt32("SELECT TOP 1 ID FROM PC_AD WHERE KOD='" + GR["PC_KOD"].ToString().Replace("'", "''") + "'", -1, EzServer);
                     // The server ID is inserted locally first, then receipts are repointed to it,
                     // and only then is the old local row deleted, so receipts never reference a
-                    // missing terminal in between.
-                    DataLayer.SQLCalistir("INSERT INTO PC_AD (ID,AD,KOD) VALUES (" + GrPCId.ToString() + ",'" + GR["PC_AD"].ToString().Replace("'", "''") + "','" + GR["PC_KOD"].ToString().Replace("'", "''") + "')", EzLocal);
-                    DataLayer.SQLCalistir("UPDATE POS_GECICI SET PC_ID=" + GrPCId.ToString() + " WHERE PC_ID=" + GR["PC_ID"].ToString(), EzLocal);
-                    DataLayer.SQLCalistir("DELETE FROM PC_AD WHERE ID=" + GR["PC_ID"].ToString(), EzLocal);
-                    TX.Text += "PC ID Düzeltildi [" + GR["PC_AD"].ToString() + "]...!\r\n";
+                    // missing terminal in between; a failed insert leaves all as it was.
+                    if (GrPCId != -1 && DataLayer.SQLCalistir("INSERT INTO PC_AD (ID,AD,KOD) VALUES (" + GrPCId.ToString() + ",'" + GR["PC_AD"].ToString().Replace("'", "''") + "','" + GR["PC_KOD"].ToString().Replace("'", "''") + "')", EzLocal))
+                    {
+                        DataLayer.SQLCalistir("UPDATE POS_GECICI SET PC_ID=" + GrPCId.ToString() + " WHERE PC_ID=" + GR["PC_ID"].ToString(), EzLocal);
+                        DataLayer.SQLCalistir("DELETE FROM PC_AD WHERE ID=" + GR["PC_ID"].ToString(), EzLocal);
+                        TX.Text += "PC ID Düzeltildi [" + GR["PC_AD"].ToString() + "]...!\r\n";
+                    }
                 }
             }
             if (r == 0)

@@ -297,5 +297,23 @@ namespace ErpKurulumArac.Tests
             Assert.Equal(birim, Convert.ToInt64(Deger(Local, "SELECT STOK_BIRIM FROM POS_GECICI_DETAY WHERE ID = 1491")));
             Assert.Equal("Simit,STKX-1451," + birim, Satirlar(Server, "SELECT S.AD, S.KOD, SSB.STOK_BIRIM FROM STOK S JOIN STOK_STOK_BIRIM SSB ON SSB.STOK = S.ID JOIN STOK_BARKOD B ON B.STOK_STOK_BIRIM = SSB.ID WHERE B.BARKOD = N'BRK-SIMIT'").Single());
         }
+
+        [Fact]
+        public void ProblemReceipts_ATerminalWhoseCodeTheServerLacksStaysAsItIs()
+        {
+            const string local = "ERPKURULUM_PCLOCAL", server = "ERPKURULUM_PCSERVER";
+            var ez = new EsZamanlama(Sema.Katalog(local), Sema.Katalog(server));
+            Calistir(local,
+                "INSERT INTO PC_AD (ID, KOD, AD) VALUES (1403, N'KASA-YOK', N'Kasa Yok')",
+                "INSERT INTO POS_GECICI (ID, PC_ID, LOKASYON, CARI, PERSONEL, MASA, KAPANDI, ANA_DATAYA_ISLENDI, BELGE_NUMARASI) VALUES (1483, 1403, 1, 0, 0, 0, 1, 0, N'B-1483')");
+            var grid = new DataGridView();
+            ez.problemliEvrakListe(ref grid);
+            var evraklar = (DataTable)grid.DataSource;
+            var sonuc = new TextBox();
+            Kapat(() => ez.problemliEvrakDuzelt(ref evraklar, ref sonuc));
+
+            Assert.Contains("TÜM KONTROLLER TAMAMLANDI", sonuc.Text);
+            Assert.Equal(new[] { "1403,KASA-YOK" }, Satirlar(local, "SELECT P.ID, P.KOD FROM POS_GECICI G JOIN PC_AD P ON P.ID = G.PC_ID WHERE G.ID = 1483"));
+        }
     }
 }
