@@ -319,7 +319,7 @@ END";
                     //Stok Gönderimi
                     int updateStock = 0;
                     // The loop runs until a fresh comparison with the saved file finds no quantity
-                    // that differs.
+                    // that differs, or until a send is rejected; the next pass sends those again.
                     List<BurdanbiStokMiktar> stockList = GetStockList();
                     while (stockList != null && stockList.Count > 0)
                     {
@@ -338,6 +338,7 @@ END";
                                 else
                                 {
                                     Log.Add("Hata", this.Name, result.ErrorMessage);
+                                    break;
                                 }
 
                             }
@@ -358,8 +359,8 @@ END";
                                         if (result.Status)
                                         {
                                             updateStock += 1000;
-                                            // Only items from accepted groups are collected, and
-                                            // only they are written to the baseline file.
+                                            // Items from accepted groups are collected; the
+                                            // baseline is written only when all were accepted.
                                             okunan.AddRange(stocksd.ToArray());
                                             Log.Add(this.Name, "StockItem=" + v, selectdb.Name);
                                         }
@@ -386,7 +387,10 @@ END";
                                     }
                                     stocksd.Clear();
                                 }
-                                System.IO.File.WriteAllText(laststockListFileName, JsonConvert.SerializeObject(okunan, Formatting.Indented));
+                                if (okunan.Count < stockList.Count)
+                                    break;
+                                // As above, the whole current list becomes the new baseline.
+                                System.IO.File.WriteAllText(laststockListFileName, JsonConvert.SerializeObject(lstStock, Formatting.Indented));
                                 stocksd = null;
                                 okunan = null;
                             }

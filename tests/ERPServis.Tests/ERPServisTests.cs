@@ -151,6 +151,44 @@ namespace ERPServis.Tests
         }
 
         [Fact]
+        public void BurdanbiStock_AfterMoreThan1000ChangesTheUnchangedItemStaysInTheBaseline()
+        {
+            var conn = ErpTestSema.Sema.Katalog("ERPSERVIS_BBCOK");
+            var komutlar = new List<string>();
+            for (int ilk = 2001; ilk <= 3002; ilk += 500)
+            {
+                var idler = Enumerable.Range(ilk, Math.Min(500, 3003 - ilk)).ToArray();
+                komutlar.Add("INSERT INTO STOK (ID, AD, WEBDEYAYINLANIRMI) VALUES " + string.Join(", ", idler.Select(id => $"({id}, N'Ürün {id}', 1)")));
+                komutlar.Add("INSERT INTO STOK_STOK_BIRIM (ID, STOK, CARPAN) VALUES " + string.Join(", ", idler.Select(id => $"({id + 2000}, {id}, 1)")));
+                komutlar.Add("INSERT INTO STOK_BARKOD (ID, STOK_STOK_BIRIM, BARKOD) VALUES " + string.Join(", ", idler.Select(id => $"({id + 4000}, {id + 2000}, N'BB{id}')")));
+                // 5 in of every item but the last, which stays at 0
+                komutlar.Add("INSERT INTO FIS_DETAY (ID, FIS, STOK, MIKTAR_GIRIS, MIKTAR_CIKIS, FATRALANDIRILMIS_IRSALIYEMI) VALUES " + string.Join(", ", idler.Where(id => id < 3002).Select(id => $"({id + 6000}, 1, {id}, 5, 0, 0)")));
+            }
+            DatabaseTests.Calistir("ERPSERVIS_BBCOK", komutlar.ToArray());
+            // the last accepted send had every item at 0
+            string temel = Basic.ServicePath + "BBLastStockQuantity.Json";
+            File.WriteAllText(temel, new JArray(Enumerable.Range(2001, 1002).Select(id => new JObject { ["Barkod"] = "BB" + id, ["EticaretSite"] = 0, ["Miktar"] = 0.0, ["DisSistemRef"] = id.ToString() })).ToString());
+            var task = new taskBurdanbiStok { selectdb = new dbItem { Name = "BBCOK-" + Guid.NewGuid().ToString("N"), ConnectionString = conn, taskString = "8" } };
+            try
+            {
+                task.StartAsync();
+                // the log is read as the service writes it, with the sharing its appends need
+                Assert.True(SpinWait.SpinUntil(() => { using (var r = new StreamReader(new FileStream(Log.logFileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))) return r.ReadToEnd().Contains("Miktar  = 1001 | " + task.selectdb.Name); }, 60000));
+
+                // a later change of the item that had not changed is found
+                DatabaseTests.Calistir("ERPSERVIS_BBCOK", "INSERT INTO FIS_DETAY (ID, FIS, STOK, MIKTAR_GIRIS, MIKTAR_CIKIS, FATRALANDIRILMIS_IRSALIYEMI) VALUES (9002, 1, 3002, 7, 0, 0)");
+                var degisen = (System.Collections.IList)Call(task, "GetStockList");
+                Assert.Equal(new[] { "BB3002|7" }, degisen.Cast<Utility.BurdanbiStokMiktar>().Select(m => m.Barkod + "|" + m.Miktar).ToArray());
+            }
+            finally
+            {
+                task.Stop();
+                if (task.taskThread != null) task.taskThread.IsBackground = true;
+                File.Delete(temel);
+            }
+        }
+
+        [Fact]
         public void DatabaseList_ReadFromServisSet()
         {
             File.WriteAllLines(Basic.ServicePath + "Servis.Set", new[] { "A|Data Source=127.0.0.1;Initial Catalog=ERPA|015", "B|Data Source=127.0.0.1;Initial Catalog=ERPB" });
