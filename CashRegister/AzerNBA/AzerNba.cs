@@ -59,6 +59,11 @@ namespace CashRegister.AzerNBA
         /// before sending anything; it becomes true again after any failed or thrown receipt.
         /// </summary>
         private bool hasPreviousDocumentFailed = true;
+        /// <summary>
+        /// How many 503 or 404 retries PrintReceipt is inside for the receipt in hand; at most two
+        /// are made, so a service that keeps answering so ends the receipt with that failure.
+        /// </summary>
+        private int receiptRetries;
 
         public AzerNba(CashRegisterModel cashRegister) : base(cashRegister)
         {
@@ -141,16 +146,19 @@ namespace CashRegister.AzerNBA
                 result = result.Execute(_SendItem, receipt);
                 // Code 503 forces a fresh shift check and retries the whole receipt through a
                 // recursive call; 404 instead drops the token so the retry logs in again. Each
-                // retry repeats the last-document check and the card step in _SendItem.
+                // retry repeats the last-document check and the card step in _SendItem; after two
+                // retries the code is returned as the receipt's failure.
                 if (result.ErrorNumber == 503)
                 {
                     hasOpeningShift = false;
-                    return PrintReceipt(receipt);
+                    if (receiptRetries < 2)
+                        try { receiptRetries++; return PrintReceipt(receipt); } finally { receiptRetries--; }
                 }
                 if (result.ErrorNumber == 404)
                 {
                     _fiscalAccessToken = null;
-                    return PrintReceipt(receipt);
+                    if (receiptRetries < 2)
+                        try { receiptRetries++; return PrintReceipt(receipt); } finally { receiptRetries--; }
                 }
                 // The flag mirrors this attempt, so only a receipt that follows a failure runs the
                 // last-document recovery.

@@ -43,6 +43,36 @@ namespace CashRegister.Tests
         }
 
         [Fact]
+        public void AzerNba_gives_up_after_two_retries_when_createDocument_keeps_answering_503_or_404()
+        {
+            foreach (var code in new[] { 503, 404 })
+            {
+                int failures = 0;
+                using (var server = new LocalServer((method, path, body) =>
+                {
+                    if (path.StartsWith("/transaction")) return "{\"status\":\"approved\",\"rrn\":\"RRN1\"}";
+                    switch ((string)JObject.Parse(body)["operationId"])
+                    {
+                        case "toLogin": return "{\"code\":0,\"data\":{\"access_token\":\"tok\"}}";
+                        case "getShiftStatus": return "{\"code\":0,\"data\":{\"shift_open\":true,\"shift_open_time\":\"" + DateTime.Now.ToString("s") + "\"}}";
+                        // The service answers the code ten times in a row before it takes the document.
+                        case "createDocument": return ++failures <= 10 ? "{\"code\":" + code + "}" : "{\"code\":0,\"data\":{\"document_id\":\"DOC-1\"}}";
+                        default: return "{\"code\":0}";
+                    }
+                }))
+                {
+                    var model = Samples.Model(CashRegisterType.AzerNba, "http://127.0.0.1:" + server.Port + "/", server.Port);
+                    var result = new AzerNBA.AzerNba(model).PrintReceipt(Samples.Receipt(PaymentType.CreditCard));
+
+                    Assert.False(result.Successful);
+                    Assert.Equal(code, result.ErrorNumber);
+                    Assert.Equal(3, server.Requests.Count(r => r.Contains("createDocument")));
+                    Assert.Equal(6, server.Requests.Count(r => r.Contains("/transaction/start"))); // each pass charges and voids the card
+                }
+            }
+        }
+
+        [Fact]
         public void Pelnovan_completes_the_sale_over_https_and_reads_back_document_and_payments()
         {
             using (var server = new LocalServer((method, path, body) =>
