@@ -329,11 +329,15 @@ namespace CashRegister.AzerNBA
             else
             {
                 var message = fiscalResponse.Code + " : " + fiscalResponse.Message;
-                // The HoldUp callback, when set, shows the service code and message with a prompt
-                // for the card; the void then goes out with isExpense true and the sale's rrn, and
-                // its result does not change the returned failure.
-                receipt.HoldUp?.Invoke("Qəbz tamamlanmadı. Bankın ləğv əməliyyatı üçün kartı daxil edərək bu ekranı bağlayın. <br>" + message, false);
-                _PayBank(hasBank, receipt, receipt.GetInstallmentIndex(), true, rrn);
+                // When the card was charged, the HoldUp callback, when set, shows the service code
+                // and message with a prompt for the card; the void then goes out with isExpense
+                // true and the sale's rrn, and its result does not change the returned failure. A
+                // cash-only receipt has no card operation to void.
+                if (hasBank > 0)
+                {
+                    receipt.HoldUp?.Invoke("Qəbz tamamlanmadı. Bankın ləğv əməliyyatı üçün kartı daxil edərək bu ekranı bağlayın. <br>" + message, false);
+                    _PayBank(hasBank, receipt, receipt.GetInstallmentIndex(), true, rrn);
+                }
                 return Result<string>.Fail("_SendItem_" + (fiscalResponse.Message ?? "Bilinmeyen hata"), errorNumber: fiscalResponse.Code);
             }
         }

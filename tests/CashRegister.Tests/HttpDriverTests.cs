@@ -73,6 +73,35 @@ namespace CashRegister.Tests
         }
 
         [Fact]
+        public void AzerNba_cash_receipt_whose_document_fails_sends_no_bank_void()
+        {
+            using (var server = new LocalServer((method, path, body) =>
+            {
+                if (path.StartsWith("/transaction")) return "{\"status\":\"approved\",\"rrn\":\"RRN1\"}";
+                switch ((string)JObject.Parse(body)["operationId"])
+                {
+                    case "toLogin": return "{\"code\":0,\"data\":{\"access_token\":\"tok\"}}";
+                    case "getShiftStatus": return "{\"code\":0,\"data\":{\"shift_open\":true,\"shift_open_time\":\"" + DateTime.Now.ToString("s") + "\"}}";
+                    case "createDocument": return "{\"code\":7,\"message\":\"rejected\"}";
+                    default: return "{\"code\":0}";
+                }
+            }))
+            {
+                var model = Samples.Model(CashRegisterType.AzerNba, "http://127.0.0.1:" + server.Port + "/", server.Port);
+                var receipt = Samples.Receipt();
+                bool prompted = false;
+                receipt.HoldUp = (text, ask) => prompted = true;
+                receipt.DblString = sql => "OLD-RRN";
+                var result = new AzerNBA.AzerNba(model).PrintReceipt(receipt);
+
+                Assert.False(result.Successful);
+                Assert.Equal(7, result.ErrorNumber);
+                Assert.False(prompted);
+                Assert.DoesNotContain(server.Requests, r => r.Contains("/transaction"));
+            }
+        }
+
+        [Fact]
         public void Pelnovan_completes_the_sale_over_https_and_reads_back_document_and_payments()
         {
             using (var server = new LocalServer((method, path, body) =>
