@@ -178,8 +178,9 @@ namespace RalriVo.OKC
             GMP3Helper.TLS12_PRF_SHA256(K, HexUtil.GetBytes("GMP-3 anahtarlar"), seed, ref _KHMAC);
             GMP3Helper.TLS12_PRF_SHA256(_KHMAC, HexUtil.GetBytes("GMP-3 anahtarlar"), seed, ref _IVFirst);
             GMP3Helper.TLS12_PRF_SHA256(_IVFirst, HexUtil.GetBytes("GMP-3 anahtarlar"), seed, ref _KENC);
-            // The IV is the byte-wise XOR of the two randoms. For example, 0x5A ^ 0x0F gives 0x55.
-            for (int i = 0; i < _IV.Length; i++) _IV[i] = (byte)(_LastRandomByte[i] ^ _OKCRandomBtye[i]);
+            // The session IV is the derived IV that the close message's KCV and pair unique value
+            // prove to the register, so later KCVs and encrypted messages match its keys.
+            Array.Copy(_IVFirst, 0, _IV, 0, 16);
 
             return true;
         }

@@ -32,6 +32,25 @@ public class DiffieHellmanTests
     }
 
     [Fact]
+    public void SavedSessionIV_GivesTheKcvThatPairingSentToTheRegister()
+    {
+        var pair = new OKCPairOpr();
+        System.Func<string, System.Reflection.FieldInfo> field = name => typeof(OKCPairOpr).GetField(name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
+        byte[] p = Hex(PrimeHex), g = { 2 };
+        field("_DHp").SetValue(pair, p);
+        field("_PrivateKey").SetValue(pair, GMP3Helper.GenerateExp(p));
+        field("_CryptogramA").SetValue(pair, GMP3Helper.CreateCryptogram(g, GMP3Helper.GenerateExp(p), p));
+        field("_LastRandomByte").SetValue(pair, GMP3Helper.CreateRandomByteArray(16));
+        field("_OKCRandomBtye").SetValue(pair, GMP3Helper.CreateRandomByteArray(16));
+
+        typeof(OKCPairOpr).GetMethod("CreateAllKeys", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(pair, null);
+
+        // CloseMessage sends the KCV of KENC and the derived IV; Echo later sends the KCV of KENC and the saved IV.
+        var kenc = (byte[])field("_KENC").GetValue(pair);
+        Assert.Equal(GMP3Helper.GetKCVKey(kenc, (byte[])field("_IVFirst").GetValue(pair)), GMP3Helper.GetKCVKey(kenc, (byte[])field("_IV").GetValue(pair)));
+    }
+
+    [Fact]
     public void Cryptogram_ReadsAndWritesUnsignedBigEndian()
     {
         // 0x8001 ^ 0x0102 mod 0xFFFFFFFB = 0x462515D4
