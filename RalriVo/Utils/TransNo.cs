@@ -79,11 +79,8 @@ namespace RalriVo.Utils
                     _TransNo = 1;
 
                 SaveTransNo();
+                return _TransNo;
             }
-
-            // This read happens outside the lock, so a concurrent caller may change the value
-            // before it is returned.
-            return _TransNo;
         }
 
         internal static int ResetTransNo()
@@ -95,8 +92,8 @@ namespace RalriVo.Utils
                 _TransNo = 0;
 
                 SaveTransNo();
+                return _TransNo;
             }
-            return _TransNo;
         }
        
     }

@@ -72,6 +72,15 @@ public class GmpTests
     }
 
     [Fact]
+    public void TransNo_CallersOnFourThreads_GetDistinctNumbers()
+    {
+        var got = new int[4][];
+        System.Threading.Tasks.Parallel.For(0, 4, t => got[t] = Enumerable.Range(0, 500).Select(i => RalriVo.Utils.TransNo.GetNewTransNo()).ToArray());
+        var all = got.SelectMany(a => a).ToList();
+        Assert.Equal(all.Count, all.Distinct().Count());
+    }
+
+    [Fact]
     public void ZReport_IsPrinted_OnlyWithoutLocalError()
     {
         Assert.True(new ZXResult().IsPrinted);
