@@ -7,8 +7,9 @@ Imports DevExpress.XtraEditors.Controls
 ''' MASA_EKLE_Click reads those fields to add a list entry, and kaydet_Click later parses the
 ''' entries back into table ids. There are three constructors: a blank form, a form prefilled with
 ''' one table and a time slot, and a form that reloads an existing reservation number through Bull
-''' during Load. Saving deletes the old rows for the edited number, drops tables already booked at
-''' the start time, and writes one row per table under a fresh reservation number.
+''' during Load. Saving drops tables that other reservations hold at the start time and writes one
+''' row per table under a fresh reservation number; the old rows of the edited number are deleted in
+''' the same transaction, so they stay when nothing is written.
 ''' </summary>
 Partial Public Class rezervasyonFrm
     ''' <summary>
@@ -23,7 +24,7 @@ Partial Public Class rezervasyonFrm
 
     ''' <summary>
     ''' Zero means a new reservation. Any other value makes Load call Bull and makes kaydet_Click
-    ''' delete that number's rows before saving.
+    ''' delete that number's rows in the transaction that saves the new ones.
     ''' </summary>
     Dim rezervasyNo As Long
     ''' <summary>
@@ -293,18 +294,19 @@ Partial Public Class rezervasyonFrm
         Using DB As New LocalDataLayer
 
 
-            ' Editing replaces the reservation: all rows for the old number are deleted, and the
-            ' current list is saved later under a newly computed number.
+            ' Editing replaces the reservation: all rows for the old number are deleted in the
+            ' transaction of DB.Save below, which saves the current list under a newly computed
+            ' number, so a failed save or an emptied list keeps the old rows.
             If rezervasyNo <> Nothing Then
                 Dim silSql = "DELETE FROM POS_REZERVASYON WHERE REZERVASYONNO=" & rezervasyNo
-                DB.SaveRow(silSql, True)
+                DB.AddFirstRunSql(silSql)
             End If
 
 LOOPBALON:
 
-            ' Checks each table against only the start date, hour and minute. A booked table is
-            ' removed from the list, and GoTo restarts the loop from index 0 because the removal
-            ' shifts indices and shrinks Count.
+            ' Checks each table against only the start date, hour and minute; the rows of the
+            ' edited reservation are not counted. A booked table is removed from the list, and GoTo
+            ' restarts the loop from index 0 because the removal shifts indices and shrinks Count.
             For i As Integer = 0 To SECILANLER.Items.Count - 1
                 SECILANLER.SelectedIndex = i
                 tempArr = SECILANLER.SelectedItem.ToString.Split("~"c)
@@ -315,6 +317,7 @@ LOOPBALON:
                 hsFind.Add("TARIH", TARIH_TXT.EditValue)
                 hsFind.Add("SAAT", SAAT_TXT.Value)
                 hsFind.Add("DAKIKA", DAKIKA_TXT.Value)
+                hsFind.Add("REZERVASYONNO", rezervasyNo)
 
                 Dim doluSonuc = DB.GetDataTable("POS_REZERVASYON_DOLUMU", hsFind)
                 If doluSonuc.IsError Then
@@ -329,6 +332,8 @@ LOOPBALON:
                     GoTo LOOPBALON
                 End If
             Next
+            ' With every table booked there is nothing to save, and an edited reservation stays.
+            If SECILANLER.Items.Count = 0 Then Exit Sub
 
             ' The new number is the table-wide maximum plus one, or 1 when the table is empty. All
             ' rows saved below share it.
@@ -339,6 +344,7 @@ LOOPBALON:
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILA_MADI, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
                 Exit Sub
             End If
+            Dim eskiNo As Long = rezervasyNo
             rezervasyNo = sonNo
 
             rezervasyNo += 1
@@ -376,6 +382,8 @@ LOOPBALON:
             DB.Save(kayitdizi, "rezervasyon_kaydet.click", Nothing)
 
 
+            ' A failed save keeps the old rows, so the form keeps their number for the next try.
+            If DB.KayitDurumu.Hatavarmi Then rezervasyNo = eskiNo
             If Not DB.KayitDurumu.Hatavarmi Then Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILDI, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing) Else Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILA_MADI, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
 
         End Using

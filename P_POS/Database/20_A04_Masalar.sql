@@ -173,13 +173,15 @@ BEGIN
 END
 GO
 
--- How many bookings of the table cover that day and time (rezervasyonFrm refuses the table when there is one).
-CREATE PROCEDURE POS_REZERVASYON_DOLUMU @MASA BIGINT, @TARIH DATETIME, @SAAT INT, @DAKIKA INT
+-- How many bookings of the table cover that day and time (rezervasyonFrm refuses the table when there is one); the
+-- rows of @REZERVASYONNO, the reservation being edited, are not counted (0 counts all).
+CREATE PROCEDURE POS_REZERVASYON_DOLUMU @MASA BIGINT, @TARIH DATETIME, @SAAT INT, @DAKIKA INT, @REZERVASYONNO INT = 0
 AS
 BEGIN
     DECLARE @AN DATETIME = DATEADD(MINUTE, @SAAT * 60 + @DAKIKA, CAST(CAST(@TARIH AS DATE) AS DATETIME))
     SELECT COUNT(*) FROM POS_REZERVASYON
     WHERE POS_MASA = @MASA
+      AND (@REZERVASYONNO = 0 OR ISNULL(REZERVASYONNO, 0) <> @REZERVASYONNO)
       AND DATEADD(MINUTE, SAAT * 60 + DAKIKA, CAST(CAST(TARIH AS DATE) AS DATETIME)) <= @AN
       AND DATEADD(MINUTE, BIT_SAAT * 60 + BIT_DAKIKA, CAST(CAST(ISNULL(BIT_TARIH, TARIH) AS DATE) AS DATETIME)) > @AN
 END

@@ -1095,4 +1095,32 @@ Public Class MasalarTests
             Sabitler.Yetki.MasadaKisiGozuksun = onceki
         End Try
     End Sub
+
+    ''' <summary>An edit replaces the reservation's rows; moved onto a time its table is booked, it keeps them.</summary>
+    <Fact>
+    Public Sub Reservation_EditedOntoABookedTime_KeepsItsRows_AndAPlainEditReplacesThem()
+        OturumAc()
+        Dim no = Numara()
+        Dim bolumAd = "REZ DUZELT " & no
+        Dim masa = Bolum(bolumAd, "D1")(0)
+        Dim secilen = bolumAd & "-->D1~" & masa & "~" & Sabitler.DblLocal.GetLong("SELECT USTID FROM POS_MASA WHERE ID = " & masa)
+        Dim kaydet = Sub(f As rezervasyonFrm, ad As String, saat As Integer)
+                         Goster(f)
+                         If ad IsNot Nothing Then f.AD_TXT.Text = ad
+                         f.SAAT_TXT.Value = saat
+                         f.BIT_SAAT_TXT.Value = saat + 1
+                         MesajlariKapat(Sub() Tikla(f.KAYIT), f)
+                         f.Dispose()
+                     End Sub
+        Dim konuk = Function() Oku("SELECT REZERVASYONNO, AD, SAAT FROM POS_REZERVASYON WHERE POS_MASA = " & masa & " AND AD LIKE 'KONUK%'")
+        kaydet(New rezervasyonFrm(secilen, 18, 0, DateTime.Today), "BASKA " & no, 18)
+        kaydet(New rezervasyonFrm(secilen, 12, 0, DateTime.Today), "KONUK " & no, 12)
+        ' Its own booking does not count against the edit.
+        kaydet(New rezervasyonFrm(CLng(konuk().Rows(0)("REZERVASYONNO"))), "KONUK " & no & " B", 12)
+        Assert.Equal("KONUK " & no & " B", Assert.Single(konuk().Rows.Cast(Of DataRow)())("AD").ToString())
+        ' Moved to 18:00, when the other guest holds the table: the table is dropped and the reservation stays at 12:00.
+        kaydet(New rezervasyonFrm(CLng(konuk().Rows(0)("REZERVASYONNO"))), Nothing, 18)
+        Assert.Equal(12, CInt(Assert.Single(konuk().Rows.Cast(Of DataRow)())("SAAT")))
+        Assert.Equal(2, Oku("SELECT ID FROM POS_REZERVASYON WHERE POS_MASA = " & masa).Rows.Count)
+    End Sub
 End Class
