@@ -185,11 +185,11 @@ Public Class rezervasyonFrm
         End If
         Dim sql As String
         Using db As New LocalDataLayer
-            ' The existing rows are deleted before the clash check, so they cannot clash with
-            ' themselves. The delete runs even if the later save fails.
+            ' The existing rows are deleted in the transaction of db.Save below, so a failed save or
+            ' an emptied list keeps them; the clash check does not count them.
             If _rezervasyNo <> 0 Then
                 sql = "DELETE FROM POS_REZERVASYON WHERE REZERVASYONNO=" & _rezervasyNo
-                db.SaveRow(sql, True)
+                db.AddFirstRunSql(sql)
             End If
 ' RemoveAt shifts the indexes, so the check restarts from the first item after each clash. Every
 ' clashing table is dropped and reported.
@@ -202,15 +202,19 @@ TEKRAR:
                 dic("TARIH") = TARIH_TXT.EditValue
                 dic("SAAT") = SAAT_TXT.Value
                 dic("DAKIKA") = DAKIKA_TXT.Value
+                dic("REZERVASYONNO") = _rezervasyNo
                 If db.GetLong("POS_REZERVASYON_DOLUMU", dic) > 0 Then
                     SECILANLER.Items.RemoveAt(i)
                     Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KISITLI, "SAATE_REZERVASYOIN_VAR", "", False, 2000, veri(0).ToString, "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
                     GoTo TEKRAR
                 End If
             Next
+            ' With every table booked there is nothing to save, and an edited reservation stays.
+            If SECILANLER.Items.Count = 0 Then Exit Sub
 
             ' The number is always MAX+1, even when editing, so a reloaded reservation is saved
             ' under a new number. Example: with a maximum of 41 it becomes 42.
+            Dim eskiNo As Long = _rezervasyNo
             _rezervasyNo = Sabitler.CInt_(db.GetString("SELECT ISNULL(MAX(REZERVASYONNO), 0) AS RN  FROM  POS_REZERVASYON ").ToString, 0) + 1
 
             ' Every selected table gets a row with the same reservation number.
@@ -239,6 +243,8 @@ TEKRAR:
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILDI, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
             Else
                 Sabitler.Msg.ShowMessage(Mesajci.MesajTuru.KAYIT_YAPILA_MADI, "", "", False, 2000, "", "", "", Mesajci.MesajKonumu.USTTE, "", Nothing, Nothing)
+                ' The old rows were kept, so the form keeps their number for the next try.
+                _rezervasyNo = eskiNo
             End If
         End Using
         Err.Clear()
