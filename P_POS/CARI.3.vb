@@ -253,6 +253,10 @@ Public Class Cari
             _vergiDairesi = dt.Rows(0)("VERGI_DAIRESI").ToString.Trim
             _email = dt.Rows(0)("EMAIL").ToString.Trim
             GeciciIskonto = 0
+        Else
+            ' A customer found in neither database falls back to the default customer.
+            Id = Sabitler.VarsayilanCari
+            Exit Sub
         End If
 
         ' Same local-then-server lookup as above. The address id and text change only when a row
