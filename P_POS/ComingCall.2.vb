@@ -110,6 +110,11 @@ Public Class ComingCall
     End Function
 
     Private _cariId As Int64 = 0
+    ''' <summary>
+    ''' Set when the customer form of DUZELET_Click closes with OK, so the Bul that follows keeps the
+    ''' name saved there.
+    ''' </summary>
+    Private _cariAdiDuzeltildi As Boolean
     Private _cariBakiye As String
 
     ''' <summary>
@@ -268,8 +273,9 @@ Public Class ComingCall
 
     Private Sub AdresEnt()
         ' Compares before cariAdi is overwritten below. The saved customer is renamed only when
-        ' the platform sends a different, non-empty name.
-        If _cariId > 0 AndAlso EntOrder.Order.Custemer.CustomerName.ExNotEmpty() AndAlso cariAdi.Text.Trim <> EntOrder.Order.Custemer.CustomerName Then
+        ' the platform sends a different, non-empty name and the name was not just saved in the
+        ' customer form.
+        If _cariId > 0 AndAlso Not _cariAdiDuzeltildi AndAlso EntOrder.Order.Custemer.CustomerName.ExNotEmpty() AndAlso cariAdi.Text.Trim <> EntOrder.Order.Custemer.CustomerName Then
             CariAdiniDegis(EntOrder.Order.Custemer.CustomerName)
         End If
 
@@ -601,6 +607,7 @@ Public Class ComingCall
             frmCari.ShowDialog()
             If frmCari.DialogResult = Windows.Forms.DialogResult.OK Then
                 _cariId = frmCari.Id
+                _cariAdiDuzeltildi = True
                 Dim adres As Int64 = frmCari.Bilgi.Adres
                 ' Reloads the customer, then selects the address returned by the form.
                 Bul()

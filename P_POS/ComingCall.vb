@@ -80,6 +80,11 @@ Partial Public Class ComingCall
     ''' </summary>
     Private _cariId As Long = 0
     ''' <summary>
+    ''' Set when the customer form of DUZELET_Click closes with OK, so the Bul that follows keeps the
+    ''' name saved there instead of writing the platform's name over it.
+    ''' </summary>
+    Private _cariAdiDuzeltildi As Boolean
+    ''' <summary>
     ''' Filled from CariBakiye in KayitliAdresBilgileriniAl. It stays Nothing when no customer is
     ''' found, and VB's &amp; then appends nothing to the header.
     ''' </summary>
@@ -348,9 +353,10 @@ Partial Public Class ComingCall
     End Sub
 
     Private Sub AdresEnt()
-        ' The stored customer is renamed only when it exists, the platform name is not empty, and
-        ' that name differs from the trimmed label.
-        If _cariId > 0 AndAlso EntOrder.Order.Custemer.CustomerName.ExNotEmpty Then
+        ' The stored customer is renamed only when it exists, its name was not just saved in the
+        ' customer form, the platform name is not empty, and that name differs from the trimmed
+        ' label.
+        If _cariId > 0 AndAlso Not _cariAdiDuzeltildi AndAlso EntOrder.Order.Custemer.CustomerName.ExNotEmpty Then
             If Not cariAdi.Text.Trim = EntOrder.Order.Custemer.CustomerName Then
                 CariAdiniDegis(EntOrder.Order.Custemer.CustomerName)
             End If
@@ -738,6 +744,7 @@ Partial Public Class ComingCall
 
             If cariForm.DialogResult = DialogResult.OK Then
                 _cariId = cariForm.Id
+                _cariAdiDuzeltildi = True
                 adresId = cariForm.Bilgi.Adres
             Else
                 TopMost = True

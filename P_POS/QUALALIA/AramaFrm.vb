@@ -15,6 +15,11 @@ Public Class AramaFrm
 
     Private _paketNo As Int64 = 0
     Private _cariId As Int64 = 0
+    ''' <summary>
+    ''' Set when the customer form of DUZELET_Click closes with OK, so the Bul that follows keeps the
+    ''' name saved there instead of writing the online order's name over it.
+    ''' </summary>
+    Private _cariAdiDuzeltildi As Boolean
     Private _dtSiparisle As DataTable
 
     Private Sub Arama_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -250,9 +255,10 @@ Public Class AramaFrm
 
         If Not IsNothing(NorsatiaPaket) Then
 
-            ' The stored customer name is changed only for a known customer (_cariId > 0), a
-            ' non-empty online name and a name that differs after trimming.
-            If (_cariId > 0) AndAlso (NorsatiaPaket.musteri_ad.Length > 0) AndAlso (cariAdi.Text.Trim() <> NorsatiaPaket.musteri_ad.Trim()) Then
+            ' The stored customer name is changed only for a known customer (_cariId > 0) whose
+            ' name was not just saved in the customer form, a non-empty online name and a name that
+            ' differs after trimming.
+            If (_cariId > 0) AndAlso Not _cariAdiDuzeltildi AndAlso (NorsatiaPaket.musteri_ad.Length > 0) AndAlso (cariAdi.Text.Trim() <> NorsatiaPaket.musteri_ad.Trim()) Then
                 CariAdiniYemekNorsatiaDegis(NorsatiaPaket.musteri_ad)
             End If
 
@@ -286,7 +292,7 @@ Public Class AramaFrm
     Private Sub YemekSepetiAdresBilgileri()
         If Not IsNothing(YemekSepeti) Then
 
-            If (_cariId > 0) AndAlso (YemekSepeti.CustomerName.Length > 0) AndAlso (cariAdi.Text.Trim() <> YemekSepeti.CustomerName.Trim()) Then
+            If (_cariId > 0) AndAlso Not _cariAdiDuzeltildi AndAlso (YemekSepeti.CustomerName.Length > 0) AndAlso (cariAdi.Text.Trim() <> YemekSepeti.CustomerName.Trim()) Then
                 CariAdiniYemekNorsatiaDegis(YemekSepeti.CustomerName)
             End If
 
@@ -674,6 +680,7 @@ Public Class AramaFrm
 
                 If cariForm.DialogResult = Windows.Forms.DialogResult.OK Then
                     _cariId = cariForm.Id
+                    _cariAdiDuzeltildi = True
 
                     _adresId = cariForm.Bilgi.Adres
                 Else

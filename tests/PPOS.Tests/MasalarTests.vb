@@ -1123,4 +1123,45 @@ Public Class MasalarTests
         Assert.Equal(12, CInt(Assert.Single(konuk().Rows.Cast(Of DataRow)())("SAAT")))
         Assert.Equal(2, Oku("SELECT ID FROM POS_REZERVASYON WHERE POS_MASA = " & masa).Rows.Count)
     End Sub
+
+    ''' <summary>A platform order's call: the customer's name corrected in the customer form stays, the order's name is
+    ''' not written back over it.</summary>
+    <Fact>
+    Public Sub PlatformOrderCall_TheNameCorrectedInTheCustomerForm_IsKept()
+        OturumAc()
+        Dim no = Numara()
+        Dim cari = Musteri("PLATFORM AD " & no, "Deniz Sok. 9|0544 333 " & no)
+        Dim kart = "M" & (YeniId() Mod 100000000).ToString()
+        Sql("INSERT INTO CARI_PERAKENDE (ID, CARI, KARTNO) VALUES (@p0, @p1, @p2)", YeniId(), cari, kart)
+        Dim grup = YeniId()
+        Sql("INSERT INTO CARI_GRUP (ID, AD, AKTIF, POS_EKRANIDA_GOZUKUR, USTID, RISK) VALUES (@p0, @p1, 1, 1, 0, 0)", grup, "PLATFORM GRUP " & no)
+        Sql("INSERT INTO ILILCE (USTID, AD) VALUES (0, @p0)", "PLATFORM ILCE " & no)
+        Dim ilce = CLng(Sql("SELECT MAX(ID) FROM ILILCE WHERE AD = @p0", "PLATFORM ILCE " & no))
+        Dim siparis As New EntSiparis With {.Id = "P" & no, .Toplam = 50D, .Products = New List(Of EntUrun) From {New EntUrun With {.Ad = "PIDE", .Miktar = 1D, .Fiyat = 50D}},
+                                            .Custemer = New CustemerInfo With {.CustomerName = "PLATFORM AD " & no, .CardNumber = kart, .Adres = "Deniz Sok. 9"}}
+        Dim ent As New ManageMigrosYemek With {.EntInfo = New Entegrasyon.EntFirmaInfo With {.Firma = Entegrasyon.EntFirma.MigrosYemek}}
+        For Each f In AcikFormlar(Of ComingCall)()
+            f.Dispose()
+        Next
+        Try
+            CallerManeger.GetInstance.Open("0544333" & no, False, Nothing, Nothing, 1, New CallerEntInfo(siparis, ent, New Timer()))
+            Dim arama = Assert.Single(AcikFormlar(Of ComingCall)())
+            Application.DoEvents()
+            Yanitlayarak(Sub() Tikla(arama.DUZELET, True),
+                         Function(k)
+                             If TypeOf k IsNot Carifrm Then Return False
+                             Dim c = DirectCast(k, Carifrm)
+                             c.cariAd.Text = "PLATFORM AD " & no & " B"
+                             c.cariGrupTxt.EditValue = grup
+                             c.ilIlce0.EditValue = ilce
+                             c.OK.PerformClick()
+                             Return True
+                         End Function, arama)
+        Finally
+            For Each f In AcikFormlar(Of ComingCall)()
+                f.Dispose()
+            Next
+        End Try
+        Assert.Equal("PLATFORM AD " & no & " B", Sql("SELECT AD FROM CARI WHERE ID = @p0", cari).ToString())
+    End Sub
 End Class
