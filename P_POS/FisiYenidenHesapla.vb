@@ -69,8 +69,8 @@ Public Class FisiYenidenHesapla
                         End Using
                     End If
                     If _urunler.Count > 0 Then
-                        ' AltToplamAl returns False on any exception, so a failed recalculation is
-                        ' never saved as a receipt.
+                        ' AltToplamAl passes any exception on, so a failed recalculation is never
+                        ' saved as a receipt and the caller sees the failure.
                         If AltToplamAl() Then
                             If Not Kaydet() Then
                                 Throw New InvalidOperationException("Receipt header could not be saved.")
@@ -178,9 +178,9 @@ Public Class FisiYenidenHesapla
                 ToplamAl()
             End If
         Catch ex As Exception
-            ' Lines already written with KaydetSatir stay saved even when a later step throws
-            ' here.
-            Return False
+            ' Lines already written with KaydetSatir stay saved when a later step throws, so the
+            ' exception goes on to the caller instead of being dropped.
+            Throw
         End Try
         Return True
     End Function
