@@ -68,8 +68,8 @@ Public Class MacToIp
 
     Public Shared Function FindMacFromIpAddress(ByVal ip As String) As String
         InitializeGetIPsAndMac()
-        ' Throws when no entry, or more than one entry, has this IP.
-        Return (From x In _list Where (x.Ip = ip)).SingleOrDefault.Mac
+        ' Returns Nothing when no entry has this IP. Throws when more than one entry has it.
+        Return (From x In _list Where (x.Ip = ip)).SingleOrDefault?.Mac
     End Function
 
 
