@@ -172,7 +172,11 @@ Public Class OtomatikKaydet
                 str.Urunekleri.Add(u)
             End If
 
-            AddBirlikteSatilan(miktar, birlikteSatilanlar, urunNotu, str)
+            If Not AddBirlikteSatilan(miktar, birlikteSatilanlar, urunNotu, str) Then
+                ' Yeni has saved the line already, so it is listed for Kaydet to delete with the order.
+                _satirlar.Add(str)
+                Return False
+            End If
 
             If str.Ad.StartsWith("~") Then
                 str.Yazildi = True
@@ -187,16 +191,17 @@ Public Class OtomatikKaydet
         Return True
     End Function
 
-    Private Sub AddBirlikteSatilan(miktar As Decimal, birlikteSatilanlar As List(Of EntUrun), urunNotu As String, str As SatirClas)
+    Private Function AddBirlikteSatilan(miktar As Decimal, birlikteSatilanlar As List(Of EntUrun), urunNotu As String, str As SatirClas) As Boolean
         If birlikteSatilanlar.ExNotEmptyList Then
             For Each _item In birlikteSatilanlar
                 If _item.Barkod.ExEmpty Then
                     Dim u As New UrunEki With {.Ind = 0, .Ad = _item.Ad, .Fiyat = _item.Fiyat}
                     str.Urunekleri.Add(u)
                 Else
-                    AddItem(_item.Barkod, miktar, _item.Fiyat, _item.BirlikteSatilanlar, _item.Ad, urunNotu, 0, _item.FiyatSifirOlabilir)
+                    If Not AddItem(_item.Barkod, miktar, _item.Fiyat, _item.BirlikteSatilanlar, _item.Ad, urunNotu, 0, _item.FiyatSifirOlabilir) Then Return False
                 End If
             Next
         End If
-    End Sub
+        Return True
+    End Function
 End Class

@@ -734,6 +734,31 @@ Public Class SatisBirlikteTests
                     Assert.Equal(50D, f.LabelToplam.NumericValue)
                 End Sub)
     End Sub
+
+    <Fact>
+    Public Sub PlatformOrder_WithABundledItemNotInStock_IsNotSaved()
+        OturumAc()
+        Dim b = YeniBarkod(), cari = YeniId()
+        ' Platform orders are sold at the firm's default price list.
+        FiyatEkle(Urun(b, "SATIS MENU", 40D), Sabitler.VarsayilanFiyatId, 40D)
+        Sql("INSERT INTO CARI (ID, AD, AKTIF) VALUES (@p0, @p1, 1)", cari, "PLATFORM " & cari)
+        ' The menu comes with a drink whose barcode is in no stock here.
+        Dim siparis As New EntSiparis With {.Id = "S" & cari, .Custemer = New CustemerInfo, .Products = New List(Of EntUrun) From {
+            New EntUrun With {.Barkod = b, .Ad = "SATIS MENU", .Miktar = 1D, .Fiyat = 40D,
+                              .BirlikteSatilanlar = New List(Of EntUrun) From {New EntUrun With {.Barkod = YeniBarkod(), .Ad = "SATIS KOLA", .Fiyat = 10D}}}}}
+        ' The platform orders' customer account of the firm.
+        Dim eski = Sabitler.EntCariId
+        Sabitler.EntCariId = cari
+        Try
+            Dim id As Long = -1
+            MesajlariKapat(Sub() id = New OtomatikKaydet(siparis, New ManageGetir(New Entegrasyon.EntFirmaInfo With {.Id = -cari, .Firma = Entegrasyon.EntFirma.Getir})).Kaydet())
+            Assert.Equal(0L, id)
+            Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM POS_GECICI WHERE ENT_ID=@p0", siparis.Id)))
+            Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM POS_GECICI_DETAY WHERE BARKOD=@p0", b)))
+        Finally
+            Sabitler.EntCariId = eski
+        End Try
+    End Sub
 End Class
 
 Public Class SatisIadeTests
