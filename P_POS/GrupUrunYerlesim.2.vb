@@ -502,9 +502,9 @@ Public Class GrupUrunYerlesim
         Dim tablo As MyTableLayoutPanel = TryCast(grup.Parent, MyTableLayoutPanel)
         If Not IsNothing(tablo) Then
             Dim pos As TableLayoutPanelCellPosition = tablo.GetPositionFromControl(grup)
-            ' The position is saved as the row digits followed by the column digits, read back as
-            ' one number. Row 2, column 3 gives "23", so 23; row 0, column 5 gives "05", so 5.
-            Dim sira As Int32 = Sabitler.Conv.CInt_(pos.Row & pos.Column, 0)
+            ' The position is saved as the cell's number counted row by row, the order the grid
+            ' is filled in again. With 12 columns, row 2, column 3 gives 27; row 0, column 5 gives 5.
+            Dim sira As Int32 = pos.Row * tablo.ColumnCount + pos.Column
             Sabitler.DblLocal.SaveRow("EXEC POS_GRUP_YERLESIM @SIRA=" & sira & ",@ID=" & grup.GetId & ",@KULLANCI=" & Sabitler.Kullanici & ",@PCID=" & Sabitler.PcId, True)
         End If
     End Sub
@@ -513,8 +513,8 @@ Public Class GrupUrunYerlesim
         If Not IsNothing(panel) Then
             Dim pos As TableLayoutPanelCellPosition
             pos = panel.GetPositionFromControl(urun)
-            ' Same row-then-column encoding as for groups. Row 1, column 4 is saved as 14.
-            Dim sira As Int32 = Sabitler.Conv.CInt_(pos.Row & pos.Column, 0)
+            ' Same cell numbering as for groups. With 12 columns, row 1, column 4 is saved as 16.
+            Dim sira As Int32 = pos.Row * panel.ColumnCount + pos.Column
             Sabitler.DblLocal.SaveRow("EXEC POS_URUN_YERLESIM @SIRA=" & sira & ",@BARKOD='" & Replace(urun.Barkod, "'", "''") & "',@KULLANCI=" & Sabitler.Kullanici & ",@PCID=" & Sabitler.PcId, True)
         End If
     End Sub

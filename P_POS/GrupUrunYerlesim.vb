@@ -552,9 +552,9 @@ Public Class GrupUrunYerlesim
         If IsNothing(tabpanel) Then Exit Sub
 
         Dim pos As TableLayoutPanelCellPosition = tabpanel.GetPositionFromControl(grup)
-        ' The position is the row digits followed by the column digits, read as a number, so row
-        ' 1, column 2 is stored as 12 and row 0, column 3 as 3.
-        Dim s As Integer = Sabitler.Conv.CInt_(pos.Row & pos.Column, 0)
+        ' The position is the cell's number counted row by row, the order the grid is filled in
+        ' again, so with 12 columns row 1, column 2 is stored as 14 and row 0, column 3 as 3.
+        Dim s As Integer = pos.Row * tabpanel.ColumnCount + pos.Column
 
         Sabitler.DblLocal.SaveRow("EXEC POS_GRUP_YERLESIM @SIRA=" & s & ",@ID=" & grup.GetId & ",@KULLANCI=" & Sabitler.Kullanici & ",@PCID=" & Sabitler.PcId, True)
     End Sub
@@ -564,7 +564,7 @@ Public Class GrupUrunYerlesim
         If IsNothing(tabpanel) Then Exit Sub
 
         Dim pos As TableLayoutPanelCellPosition = tabpanel.GetPositionFromControl(urun)
-        Dim s As Integer = Sabitler.Conv.CInt_(pos.Row & pos.Column, 0)
+        Dim s As Integer = pos.Row * tabpanel.ColumnCount + pos.Column
         Sabitler.DblLocal.SaveRow("EXEC POS_URUN_YERLESIM @SIRA=" & s & ",@BARKOD='" & Replace(urun.Barkod, "'", "''") & "',@KULLANCI=" & Sabitler.Kullanici & ",@PCID=" & Sabitler.PcId, True)
     End Sub
 

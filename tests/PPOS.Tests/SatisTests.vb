@@ -522,6 +522,25 @@ Public Class SatisListeTests
                     Assert.Equal(33D, f.LabelToplam.NumericValue)
                 End Sub)
     End Sub
+
+    <Fact>
+    Public Sub GroupPositions_OnAGridOfTwelveColumns_AreSavedInTheGridsOrder()
+        OturumAc()
+        Dim g1 = YeniId(), g2 = YeniId()
+        Sql("INSERT INTO STOK_GRUP (ID, USTID, AD, AKTIF) VALUES (@p0, 0, @p1, 0), (@p2, 0, @p3, 0)", g1, "YER " & g1, g2, "YER " & g2)
+        ' 24 groups on a wide panel: 2 rows of 12. The last cell of the first row, then the first cell of the second.
+        Using tablo As New MyTableLayoutPanel With {.ColumnCount = 12, .RowCount = 2}
+            Dim b1 As New MyGrupButton(New Grup With {.Id = g1, .Ad = "YER"}), b2 As New MyGrupButton(New Grup With {.Id = g2, .Ad = "YER"})
+            tablo.Controls.Add(b1, 11, 0)
+            tablo.Controls.Add(b2, 0, 1)
+            tablo.PerformLayout()
+            Dim kaydet = GetType(GrupUrunYerlesim).GetMethod("SaveGrupPosition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each b In {b1, b2}
+                kaydet.Invoke(GrupUrunYerlesim.GetInstance, {b})
+            Next
+        End Using
+        Assert.True(CInt(Sql("SELECT SIRA FROM STOK_GRUP WHERE ID=@p0", g1)) < CInt(Sql("SELECT SIRA FROM STOK_GRUP WHERE ID=@p0", g2)))
+    End Sub
 End Class
 
 ''' <summary>The jobs on the lines of a receipt: price change, discounts within the cashier's limit, complimentary
