@@ -154,9 +154,8 @@ Public Class BelgeDizayn
             IO.File.Delete(fisDosyasi)
         End If
         fastReport.Export(exp, fisDosyasi)
-        ' Turkish letters are turned into ASCII. Capital İ becomes lowercase i, so "ŞİŞLİ" is sent
-        ' as "SiSLi".
-        Dim satirlar As List(Of String) = Sabitler.StringToListf(Of String)(IO.File.ReadAllText(fisDosyasi).Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "i").Replace("Ğ", "G").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g"))
+        ' Turkish letters are turned into ASCII, so "ŞİŞLİ ÖZ" is sent as "SISLI OZ".
+        Dim satirlar As List(Of String) = Sabitler.StringToListf(Of String)(IO.File.ReadAllText(fisDosyasi).Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "I").Replace("Ğ", "G").Replace("Ö", "O").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g").Replace("ö", "o"))
         ' After item k of n, sayi is n-1-k. For example, with 10 items, a form feed on item 8
         ' (sayi 1) prompts for the next sheet, and one on item 9 (sayi 0) does not.
         Dim sayi = satirlar.Count - 1

@@ -103,9 +103,9 @@ Public Class BelgeDizayn
 
                     Dim sonuc As String = IO.File.ReadAllText(yazmaDosyasi)
 
-                    ' Turkish letters are mapped to ASCII before the raw send. Both "İ" and "ı"
-                    ' become lowercase "i".
-                    sonuc = sonuc.Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "i").Replace("Ğ", "G").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g")
+                    ' Turkish letters are mapped to ASCII before the raw send: "İ" becomes "I"
+                    ' and "ı" becomes "i".
+                    sonuc = sonuc.Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "I").Replace("Ğ", "G").Replace("Ö", "O").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g").Replace("ö", "o")
                     System.IO.File.WriteAllText(yazmaDosyasi, sonuc, System.Text.Encoding.UTF8)
 
                     ' Falls back to the printer named "1" when at most one printer is installed.

@@ -215,8 +215,8 @@ Public Class BelgeDizayn
 
 
         ' Turkish letters are mapped to plain ASCII before raw sending; for example, "Şeker"
-        ' becomes "Seker". Both İ and ı become a lowercase i.
-        fileTextAll = fileTextAll.Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "i").Replace("Ğ", "G").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g")
+        ' becomes "Seker". İ becomes I and ı becomes i.
+        fileTextAll = fileTextAll.Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "I").Replace("Ğ", "G").Replace("Ö", "O").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g").Replace("ö", "o")
         Dim arrayFileText = Sabitler.StringToListf(Of String)(fileTextAll)
         ' totalLen starts at the piece count minus one and drops after each send. With 5 pieces it
         ' is 1 after the third, so a form feed there triggers the paper prompt; after the fourth

@@ -577,7 +577,7 @@ Public Class FastreportClas
                                 FrxReport.Export(textExport, Dosya2)
 
                                 Dim str As String = System.IO.File.ReadAllText(Dosya2)
-                                str = str.Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "I").Replace("Ğ", "G").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g")
+                                str = str.Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "I").Replace("Ğ", "G").Replace("Ö", "O").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g").Replace("ö", "o")
                                 System.IO.File.WriteAllText(Dosya2, str, New System.Text.UTF8Encoding(False))
                                 ' In this path the user picks the printer from a dialog, the
                                 ' chosen Printer id is not used, and one copy is sent. Cancelling

@@ -970,8 +970,8 @@ Public Class FastreportClas
 
 
         ' Turkish letters are folded to plain ASCII for the dot-matrix printer, so "Şiş" goes out
-        ' as "Sis". Both "İ" and "ı" become a lowercase "i".
-        Dim contents As List(Of String) = StringToListf(IO.File.ReadAllText(yaztxt).Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "i").Replace("Ğ", "G").Replace("Ö", "O").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g").Replace("ö", "o"))
+        ' as "Sis". "İ" becomes "I" and "ı" becomes "i".
+        Dim contents As List(Of String) = StringToListf(IO.File.ReadAllText(yaztxt).Replace("Ü", "U").Replace("Ş", "S").Replace("Ç", "C").Replace("İ", "I").Replace("Ğ", "G").Replace("Ö", "O").Replace("ü", "u").Replace("ş", "s").Replace("ç", "c").Replace("ı", "i").Replace("ğ", "g").Replace("ö", "o"))
 
 
         ' The text export ends every page with a form feed line, so the last element is only the

@@ -586,4 +586,21 @@ Public Class CariTests
             Sabitler.DblServer.SaveRow("DELETE FROM CARI WHERE AD = '" & ad & "'")
         End Try
     End Sub
+
+    <Fact>
+    Public Sub DotMatrix_TurkishLetters_AreSentAsPlainLettersOfTheSameCase()
+        OturumAc()
+        Dim id = YeniId("RAPOR_BELGE").ToString()
+        RaporBelgesi(True, id, "<?xml version=""1.0"" encoding=""utf-8""?><Report><Dictionary><MsSqlDataConnection Name=""C"" ConnectionString=""""/></Dictionary>" &
+                     "<ReportPage Name=""Page1""><ReportTitleBand Name=""B""><TextObject Name=""T"" Text=""ÖZEL İŞ öğle""/></ReportTitleBand></ReportPage></Report>")
+        ' The printer of a PC with at most one printer, "1", is a port here: a file in the working folder.
+        Dim port = Path.GetFullPath("1")
+        File.WriteAllBytes(port, {})
+        Try
+            MesajlariKapat(Sub() BelgeDizayn.GetInstance.DizaynAc(id, BelgeDizayn.Aksiyon.DOTMATRIX))
+            Assert.Contains("OZEL IS ogle", System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(port)))
+        Finally
+            File.Delete(port)
+        End Try
+    End Sub
 End Class
