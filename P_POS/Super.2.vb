@@ -328,9 +328,9 @@ Public Class Super
 
     ''' <summary>
     ''' Entries are split by the document type read from their Uid, and entries of any other type
-    ''' are dropped. When archive entries exist, only they are queried in this call and the invoice
-    ''' entries wait for a later call. The return value is the last item's code, or 0 when there is
-    ''' no connection, nothing matched or an exception occurred.
+    ''' are dropped. The archive entries are queried first, then the invoice entries, in the same
+    ''' call. The return value is the last item's code, or 0 when there is no connection, nothing
+    ''' matched or an exception occurred.
     ''' </summary>
     Public Function GetStatus(values As StatusList) As Integer Implements IEfatura.GetStatus
 
@@ -370,7 +370,8 @@ Public Class Super
 
                 If arsiv.Values.Count > 0 Then
                     ltResult = GetStatusArsive(arsiv)
-                ElseIf fatura.Values.Count > 0 Then
+                End If
+                If fatura.Values.Count > 0 Then
                     ltResult = GetStatusInvoice(fatura)
                 End If
             End If

@@ -360,9 +360,9 @@ Public Class Super
                 End Select
             Next
 
-            ' For several entries, archive UUIDs take priority: if any are present, only
-            ' GetStatusArsive runs and invoice UUIDs wait for a later call. For example, two
-            ' archive and one invoice entry query only the two archive UUIDs. A single entry of
+            ' For several entries, the archive UUIDs are queried first and then the invoice
+            ' UUIDs, and the code of the last query is returned. For example, two archive and one
+            ' invoice entry query the two archive UUIDs, then the invoice UUID. A single entry of
             ' unknown type falls through to return 0.
             If values.Values.Count = 1 Then
                 If arsiveList.Values.Count > 0 Then
@@ -373,7 +373,8 @@ Public Class Super
             Else
                 If arsiveList.Values.Count > 0 Then
                     statusCode = GetStatusArsive(arsiveList)
-                ElseIf faturaList.Values.Count > 0 Then
+                End If
+                If faturaList.Values.Count > 0 Then
                     statusCode = GetStatusInvoice(faturaList)
                 End If
                 Return statusCode

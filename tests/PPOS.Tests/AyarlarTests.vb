@@ -889,4 +889,24 @@ Public Class AyarlarTests
             Giris.GirisKontrol()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub EBelgeDurumu_OnePollOfArchiveAndInvoiceUuids_AsksSuperForBoth()
+        OturumAc()
+        ' An e-archive receipt (print type 4) sent under its UUID, and an e-invoice's UUID.
+        Dim arsiv = Guid.NewGuid().ToString(), fatura = Guid.NewGuid().ToString()
+        Assert.True(Sabitler.DblServer.SaveRow("INSERT INTO FIS (ID, FIS_BASIM_TIPI, E_FATURA_GIDIS_KODU) SELECT ISNULL(MAX(ID), 0) + 1, 4, '" & arsiv & "' FROM FIS"))
+        Using super As New SuperEntegrator()
+            SuperGondericisiyle(
+                Sub()
+                    Dim liste As New StatusList()
+                    liste.Add(0, arsiv)
+                    liste.Add(0, fatura)
+                    FactoryFatura.GetInstance.Instance().GetStatus(liste)
+                    Dim sorulan = Function(yol As String) super.Gelenler.Where(Function(g) g.Key = yol).SelectMany(Function(g) g.Value("uuidList").Values(Of String)()).ToList()
+                    Assert.Equal({arsiv}, sorulan("archive/status"))
+                    Assert.Equal({fatura}, sorulan("invoice/status"))
+                End Sub)
+        End Using
+    End Sub
 End Class
