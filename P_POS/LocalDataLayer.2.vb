@@ -397,6 +397,11 @@ Public Class LocalDataLayer
                             Sabitler.GetLog(Me.[GetType]().Name).WriteError(4.ToString, ex2)
                         End Try
                     Finally
+                        ' The queues belong to this save alone, so a later save does not run them
+                        ' again.
+                        _ekSorgularIlkCalisacak.Clear()
+                        _ekSorgular.Clear()
+                        _ekSorgularProcedure.Clear()
                         connection.Close()
                     End Try
                 End Using

@@ -12,9 +12,9 @@ Partial Public Class LocalDataLayer
     ''' <summary>
     ''' Text statements that run after all rows of Save or SaveCari, inside the same transaction. In
     ''' each one, the text FOREGEN_KEY_2 and FOREGEN_KEY is replaced with the saved ids before it
-    ''' runs. SaveCari also appends its own audit inserts to this list and removes them again when
-    ''' it ends. Neither save method empties the entries queued by callers, so those stay queued for
-    ''' every later save made through the same instance.
+    ''' runs. Save empties the list when it ends, so each queued statement runs with one save only.
+    ''' SaveCari also appends its own audit inserts to this list and removes them again when it
+    ''' ends; the entries queued by callers stay for the next save.
     ''' </summary>
     Private _ekSorgular As New ArrayList
     ''' <summary>
@@ -391,8 +391,7 @@ Partial Public Class LocalDataLayer
                                         lSqlCommand.CommandType = CommandType.StoredProcedure
                                         ' kd is a copy of the entry, so assigning Value changes
                                         ' only what is sent as the parameter. The queued hashtable
-                                        ' keeps its marker and is resolved again with new ids if
-                                        ' the procedure runs in a later save.
+                                        ' keeps its marker.
                                         For Each kd As DictionaryEntry In ht
                                             If kd.Value.ToString = "FOREGEN_KEY_2" Then
                                                 kd.Value = lId2
@@ -460,6 +459,11 @@ Partial Public Class LocalDataLayer
                             Sabitler.GetLog(Me.GetType.Name).WriteError(4.ToString, exp)
                         End Try
                     Finally
+                        ' What was queued belongs to this save alone, committed or rolled back,
+                        ' so a later save on this instance does not run it again.
+                        _ekSorgularIlkCalisacak.Clear()
+                        _ekSorgular.Clear()
+                        _ekSorgularProcedure.Clear()
                         lConnection.Close()
                     End Try
                 End Using

@@ -515,6 +515,10 @@ Public Class DataLayer
                         GetLog(GetType(DataLayer).ToString).WriteError(4.ToString, exs)
                     End Try
                 Finally
+                    ' The queues belong to this save alone, so a later save does not run them again.
+                    _ekSorgularIlkCalisacak.Clear()
+                    _ekSorgular.Clear()
+                    _ekSorgularProcedure.Clear()
                     conSql.Close()
                 End Try
             Catch ex As Exception

@@ -38,4 +38,20 @@ Public Class SorguTests
             IO.File.Delete(dosya)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub LocalDataLayer_TwoSavesAfterAddSql_RunTheQueuedStatementOnce()
+        OturumAc()
+        ' A voucher of 0, and a statement queued to add 1 to it with the next save of its row.
+        Dim cek = YeniId()
+        Sql("INSERT INTO POS_HEDIYE_CEKI (ID, ACIKLAMA, TUTAR) VALUES (@p0, N'std-cek', 0)", cek)
+        Using db As New LocalDataLayer()
+            db.AddSql("UPDATE POS_HEDIYE_CEKI SET TUTAR = TUTAR + 1 WHERE ID = " & cek)
+            For Each aciklama In {"std-cek-1", "std-cek-2"}
+                db.Save(New ArrayList From {New Hashtable From {{"ID", cek}, {"ACIKLAMA", aciklama}, {"TABLO", "POS_HEDIYE_CEKI"}, {"IS", "S"}}}, "std", Nothing)
+                Assert.False(db.KayitDurumu.Hatavarmi)
+            Next
+        End Using
+        Assert.Equal("std-cek-2|1", CStr(Sql("SELECT ACIKLAMA + '|' + CAST(CAST(TUTAR AS INT) AS NVARCHAR(10)) FROM POS_HEDIYE_CEKI WHERE ID = @p0", cek)))
+    End Sub
 End Class
