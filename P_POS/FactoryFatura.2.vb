@@ -138,11 +138,11 @@ Public Class FactoryFatura
     End Sub
 
     ''' <summary>
-    ''' Clears the fis credentials and forces the two default receipt types to 0 when they fall
-    ''' outside 0, 1, 2 and 7. Gonderici.EFis itself is left unchanged, and the sequence check is
-    ''' skipped.
+    ''' Turns Gonderici.EFis off, clears the fis credentials and forces the two default receipt
+    ''' types to 0 when they fall outside 0, 1, 2 and 7. The sequence check is skipped.
     ''' </summary>
     Private Sub SetAppConfigNotEfis()
+        Gonderici.EFis = False
         Gonderici.FisFirmaKodu = String.Empty
         Gonderici.FisKullaniciAdi = String.Empty
         Gonderici.FisSifre = String.Empty

@@ -81,10 +81,11 @@ Public Class FactoryFatura
     End Sub
 
     ''' <summary>
-    ''' Clears the e-fis credentials and resets any default slip type outside 0, 1, 2 and 7 to
-    ''' 0, then asks the user to check the e-document settings.
+    ''' Turns e-fis off, clears the e-fis credentials and resets any default slip type outside 0,
+    ''' 1, 2 and 7 to 0, then asks the user to check the e-document settings.
     ''' </summary>
     Private Sub SetAppConfigNotEfis()
+        Gonderici.EFis = False
         Gonderici.FisFirmaKodu = String.Empty
         Gonderici.FisKullaniciAdi = String.Empty
         Gonderici.FisSifre = String.Empty

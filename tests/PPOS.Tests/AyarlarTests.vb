@@ -909,4 +909,28 @@ Public Class AyarlarTests
                 End Sub)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub EfisAyari_Hayir_TurnsTheSendersEReceiptsOff()
+        OturumAc()
+        ' The app setting efis=HAYIR, read as the program's start reads it for a sender with e-receipts. Mono builds
+        ' AppSettings anew from its configuration object at each read, so the setting goes into that object.
+        Dim sistem = GetType(Configuration.ConfigurationManager).GetProperty("ConfigurationSystem", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim ayarlar = DirectCast(sistem.GetType().GetProperty("Configuration", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(sistem), Configuration.Configuration).AppSettings.Settings
+        Dim fabrika = FactoryFatura.GetInstance
+        Dim onceki = fabrika.Gonderici
+        Dim oku = Sub() MesajlariKapat(Sub() GetType(FactoryFatura).GetMethod("SetSetting", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fabrika, Nothing))
+        ayarlar.Add("efis", "HAYIR")
+        Try
+            fabrika.Gonderici = New EFaturaUtil.GondericiInfo With {.EFis = True, .EFatura = True, .FisKullaniciAdi = "ayr", .FisSifre = "sifre"}
+            oku()
+            Assert.Equal("", fabrika.Gonderici.FisKullaniciAdi)
+            Assert.False(fabrika.Gonderici.EFis)
+        Finally
+            ayarlar.Remove("efis")
+            ' The start's sender and its settings again.
+            fabrika.Gonderici = onceki
+            oku()
+        End Try
+    End Sub
 End Class
