@@ -75,10 +75,10 @@ Public Class HediyeCekiFrm
                                     End If
 
                                     If (Not CBool_(dt.Value.Rows(0).Item("YUZDE"), False)) Then
-                                        ' A fixed voucher must be smaller than what is still owed;
-                                        ' with a card id, equal also passes. E.g. owed 100,
-                                        ' voucher 100: refused at the till, accepted for a card.
-                                        If (_kalan > CDec_(dt.Value.Rows(0).Item("TUTAR")) OrElse (_hediyeCekiniKullananKartId <> 0 AndAlso _kalan >= CDec_(dt.Value.Rows(0).Item("TUTAR")))) Then
+                                        ' A fixed voucher must not exceed what is still owed, at
+                                        ' the till and for a card. E.g. owed 100, voucher 100:
+                                        ' accepted.
+                                        If (_kalan >= CDec_(dt.Value.Rows(0).Item("TUTAR")) OrElse (_hediyeCekiniKullananKartId <> 0 AndAlso _kalan >= CDec_(dt.Value.Rows(0).Item("TUTAR")))) Then
                                             HediyeCekiTutari = CDec_(dt.Value.Rows(0).Item("TUTAR"))
                                             KullanilanHediyeCekiId = Clng_(dt.Value.Rows(0).Item("ID"))
                                             If (tahsilatlarIslenecek) Then TahsilatIsle()

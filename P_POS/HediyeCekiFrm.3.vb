@@ -30,9 +30,9 @@ Public Class HediyeCekiFrm
                                 If Not Pos_ekrani.Toplamlar.IsThereHediyeCeki(Clng_(Dt.Rows(0).Item("ID"), 0)) Then
                                     If Not CBool_(Dt.Rows(0).Item("YUZDE"), False) Then
                                         ' Fixed-amount voucher: accepted only when the remaining
-                                        ' total is strictly greater than its amount, so a voucher
-                                        ' equal to the total is rejected.
-                                        If Kalan > CDec_(Dt.Rows(0).Item("TUTAR"), 0) Then
+                                        ' total is at least its amount, so a voucher equal to the
+                                        ' total is accepted.
+                                        If Kalan >= CDec_(Dt.Rows(0).Item("TUTAR"), 0) Then
                                             Dim Item As New Tahsilat With {.Id = 0, .KartId = 0, .Ad = Dil.Cevir("HEDIYE_CEKI", False), .DovizAdAlacak = 1, .KurAlacak = 1, .DovizAdBorc = 1, .KurBorc = 1, .Alacak = 0, .Borc = 0, .Indirim = 0, .HediyeCekiTutar = CDec_(Dt.Rows(0).Item("TUTAR"), 0), .HediyeCekiId = Clng_(Dt.Rows(0).Item("ID"), 0)}
                                             Tahsilatlar.Add(Item)
                                             DialogResult = DialogResult.OK

@@ -111,11 +111,10 @@ Partial Public Class HediyeCekiFrm
 
                                     If Sabitler.CBool_(dt.Value.Rows(0)("YUZDE"), False) = False Then
                                         HediyeCekiTutari = Sabitler.CDec_(dt.Value.Rows(0)("TUTAR"), Decimal.Zero)
-                                        ' Fixed value. For a sale the amount due must be strictly
-                                        ' larger; for a card, equal is also accepted. With 50 due
-                                        ' and a 50 voucher, a sale is refused and a card is
-                                        ' accepted. A 60 voucher is refused in both cases.
-                                        If (_kalan > HediyeCekiTutari) OrElse (_hediyeCekiniKullananKartId <> 0 AndAlso (_kalan >= HediyeCekiTutari) = True) Then ' tahsil edilecek tutardan büyük olması yeterli
+                                        ' Fixed value. The amount due must be at least the
+                                        ' voucher's, for a sale and for a card. With 50 due, a 50
+                                        ' voucher is accepted and a 60 voucher is refused.
+                                        If (_kalan >= HediyeCekiTutari) OrElse (_hediyeCekiniKullananKartId <> 0 AndAlso (_kalan >= HediyeCekiTutari) = True) Then ' tahsil edilecek tutardan büyük olması yeterli
                                             KullanilanHediyeCekiId = Sabitler.CLng_(dt.Value.Rows(0)("ID"), 0L)
                                             If tahsilatlarIslenecek Then ' kart kullandırılırken, tahsilatlar işlenmesin, kart kullandırılsın
                                                 TahsilatIsle()

@@ -897,4 +897,25 @@ Public Class TahsilatTests
             Sorgu("LOCAL", "DELETE FROM POS_TAHSILATLAR WHERE POS_GECICI = @p0", fis)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub HediyeCeki_FisToplaminaEsit_SatisEkranindaKabulEdilir()
+        OturumAc()
+        ' A voucher of 20 for a receipt of 20, given on the sale screen's total.
+        Dim cek = YeniId("POS_HEDIYE_CEKI")
+        Sorgu("LOCAL", "INSERT INTO POS_HEDIYE_CEKI (ID, ACIKLAMA, TUTAR, YUZDE, SON_KULLANMA_TARIHI) VALUES (@p0, @p1, 20, 0, @p2)", cek, "TAHCEK" & cek, Date.Today.AddDays(10))
+        Dim f = Ekran("TAH-HEDIYE-ESIT", 20D, 1D)
+        Dim id = f.Id
+        Dim mesaj As String = Nothing
+        Pencerelerle(Sub() Tikla(f.LabelToplam), Ile(Of HediyeCekiFrm)(Sub(h)
+                                                                          h.CEK_NO.Text = "TAHCEK" & cek
+                                                                          Tikla(h.SEC)
+                                                                          mesaj = h.DRM.Text
+                                                                          ' Refused, it stays open: the cashier leaves it.
+                                                                          If h.Visible Then h.Close()
+                                                                      End Sub))
+        Sorgu("LOCAL", "UPDATE POS_GECICI SET KAPANDI=1 WHERE ID = @p0", id)
+        Assert.Equal("", mesaj)
+        Assert.Equal(0D, f.LabelKalan.NumericValue)
+    End Sub
 End Class
