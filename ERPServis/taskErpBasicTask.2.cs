@@ -54,7 +54,7 @@ namespace ERPServis
                             try
                             {
                                 Basic.threadTaskControl.Abort();
-                                Basic.threadTaskControl = new Thread(new taskManager().taskControlRun);
+                                Basic.threadTaskControl = new Thread(taskManager.taskControlRun);
                                 Basic.threadTaskControl.Start();
                             }
                             catch (Exception ex)

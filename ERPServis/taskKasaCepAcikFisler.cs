@@ -95,7 +95,7 @@ END
                             try
                             {
                                 Basic.threadTaskControl.Abort();
-                                Basic.threadTaskControl = new Thread(new taskManager().taskControlRun);
+                                Basic.threadTaskControl = new Thread(taskManager.taskControlRun);
                                 Basic.threadTaskControl.Start();
                             }
                             catch (Exception ex)

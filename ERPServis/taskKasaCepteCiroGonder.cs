@@ -187,7 +187,7 @@ END";
                             try
                             {
                                 Basic.threadTaskControl.Abort();
-                                Basic.threadTaskControl = new System.Threading.Thread(new taskManager().taskControlRun);
+                                Basic.threadTaskControl = new System.Threading.Thread(taskManager.taskControlRun);
                                 Basic.threadTaskControl.Start();
                             }
                             catch (Exception ex)

@@ -55,7 +55,7 @@ namespace ERPServis
                             try
                             {
                                 Basic.threadTaskControl.Abort();
-                                Basic.threadTaskControl = new System.Threading.Thread(new taskManager().taskControlRun);
+                                Basic.threadTaskControl = new System.Threading.Thread(taskManager.taskControlRun);
                                 Basic.threadTaskControl.Start();
                             }
                             catch (Exception ex)

@@ -50,7 +50,7 @@ namespace ERPServis
         {
             if (Basic.threadTaskControl == null)
             {
-                Basic.threadTaskControl = new System.Threading.Thread(this.taskControlRun);
+                Basic.threadTaskControl = new System.Threading.Thread(taskControlRun);
             }
             Basic.threadTaskControl.Name = "TaskControl";
             Basic.threadTaskControl.Start();
@@ -59,7 +59,7 @@ namespace ERPServis
         /// <summary>
         /// Every 120 seconds it checks each job and restarts those that stopped or were aborted.
         /// </summary>
-        internal void taskControlRun()
+        internal static void taskControlRun()
         {
             while (true)
             {

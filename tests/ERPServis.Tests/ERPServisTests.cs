@@ -102,7 +102,7 @@ namespace ERPServis.Tests
             var ended = task.taskThread;
             Assert.True(ended.Join(10000));
             Basic.taskList = new List<ITask> { task };
-            new Thread(() => Call(new taskManager(), "taskControlRun")) { IsBackground = true }.Start();
+            new Thread(() => Call(typeof(taskManager), "taskControlRun")) { IsBackground = true }.Start();
             // The control drops the ended thread before the task makes and starts its new one.
             for (int i = 0; i < 100 && (task.taskThread == null || ReferenceEquals(task.taskThread, ended) || (task.taskThread.ThreadState & ThreadState.Unstarted) != 0); i++) Thread.Sleep(100);
             Assert.NotSame(ended, task.taskThread);
