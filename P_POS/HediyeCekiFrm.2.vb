@@ -78,7 +78,7 @@ Public Class HediyeCekiFrm
                                         ' A fixed voucher must not exceed what is still owed, at
                                         ' the till and for a card. E.g. owed 100, voucher 100:
                                         ' accepted.
-                                        If (_kalan >= CDec_(dt.Value.Rows(0).Item("TUTAR")) OrElse (_hediyeCekiniKullananKartId <> 0 AndAlso _kalan >= CDec_(dt.Value.Rows(0).Item("TUTAR")))) Then
+                                        If _kalan >= CDec_(dt.Value.Rows(0).Item("TUTAR")) Then
                                             HediyeCekiTutari = CDec_(dt.Value.Rows(0).Item("TUTAR"))
                                             KullanilanHediyeCekiId = Clng_(dt.Value.Rows(0).Item("ID"))
                                             If (tahsilatlarIslenecek) Then TahsilatIsle()

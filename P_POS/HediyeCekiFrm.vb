@@ -114,7 +114,7 @@ Partial Public Class HediyeCekiFrm
                                         ' Fixed value. The amount due must be at least the
                                         ' voucher's, for a sale and for a card. With 50 due, a 50
                                         ' voucher is accepted and a 60 voucher is refused.
-                                        If (_kalan >= HediyeCekiTutari) OrElse (_hediyeCekiniKullananKartId <> 0 AndAlso (_kalan >= HediyeCekiTutari) = True) Then ' tahsil edilecek tutardan büyük olması yeterli
+                                        If _kalan >= HediyeCekiTutari Then ' tahsil edilecek tutardan büyük olması yeterli
                                             KullanilanHediyeCekiId = Sabitler.CLng_(dt.Value.Rows(0)("ID"), 0L)
                                             If tahsilatlarIslenecek Then ' kart kullandırılırken, tahsilatlar işlenmesin, kart kullandırılsın
                                                 TahsilatIsle()
