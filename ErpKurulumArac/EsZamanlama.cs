@@ -420,17 +420,20 @@ namespace ErpKurulumArac
 
                 #region Stok Birim Kontrol
 
-                // A unit counts as missing only when neither its ID nor its name, compared in
-                // upper case, is found on the server.
-                if (DataLayer.SQLInt32("SELECT TOP 1 ID FROM STOK_BIRIM WHERE ID=" + stokBirim, -1, EzServer) == -1
-                    && DataLayer.SQLInt32("SELECT TOP 1 ID FROM STOK_BIRIM WHERE UPPER(AD)='" + BirimAd.ToUpper().Replace("'", "''") + "'", -1, EzServer) == -1)
+                // A unit whose ID is missing on the server takes the server's unit of the same
+                // name, compared in upper case, or else a new one.
+                if (DataLayer.SQLInt32("SELECT TOP 1 ID FROM STOK_BIRIM WHERE ID=" + stokBirim, -1, EzServer) == -1)
                 {
-                    // The new unit takes the server's next sequence ID and is copied locally under
-                    // the same ID so both sides agree.
-                    int birimId = yeniBirimSunucu(BirimAd);
-                    yeniBirimLocal(birimId, BirimAd);
-                    DataLayer.SQLCalistir("UPDATE POS_GECICI_DETAY SET STOK_BIRIM=" + birimId.ToString() + " WHERE STOK_BIRIM=" + stokBirim.ToString(), EzLocal);
-                    stokBirim = birimId;
+                    int birimId = DataLayer.SQLInt32("SELECT TOP 1 ID FROM STOK_BIRIM WHERE UPPER(AD)='" + BirimAd.ToUpper().Replace("'", "''") + "'", -1, EzServer);
+                    // The new unit takes the server's next sequence ID; the unit is copied locally
+                    // under the server's ID so both sides agree. A failed creation changes nothing.
+                    if (birimId == -1) { birimId = yeniBirimSunucu(BirimAd); }
+                    if (birimId != -1)
+                    {
+                        yeniBirimLocal(birimId, BirimAd);
+                        DataLayer.SQLCalistir("UPDATE POS_GECICI_DETAY SET STOK_BIRIM=" + birimId.ToString() + " WHERE STOK_BIRIM=" + stokBirim.ToString(), EzLocal);
+                        stokBirim = birimId;
+                    }
                 }
 
 

@@ -315,5 +315,44 @@ namespace ErpKurulumArac.Tests
             Assert.Contains("TÜM KONTROLLER TAMAMLANDI", sonuc.Text);
             Assert.Equal(new[] { "1403,KASA-YOK" }, Satirlar(local, "SELECT P.ID, P.KOD FROM POS_GECICI G JOIN PC_AD P ON P.ID = G.PC_ID WHERE G.ID = 1483"));
         }
+
+        /// <summary>Lists the problem receipts of the local catalog and fixes them against the server's, closing its message boxes.</summary>
+        static void Duzelt(string local, string server)
+        {
+            var ez = new EsZamanlama(Sema.Katalog(local), Sema.Katalog(server));
+            var grid = new DataGridView();
+            ez.problemliEvrakListe(ref grid);
+            var evraklar = (DataTable)grid.DataSource;
+            var sonuc = new TextBox();
+            Kapat(() => ez.problemliEvrakDuzelt(ref evraklar, ref sonuc));
+            Assert.Contains("TÜM KONTROLLER TAMAMLANDI", sonuc.Text);
+        }
+
+        /// <summary>A closed, unsent receipt of one line in the local catalog.</summary>
+        static void Fis(string local, int id, int stok, string barkod, int birim)
+        {
+            Calistir(local,
+                "INSERT INTO POS_GECICI (ID, PC_ID, LOKASYON, CARI, PERSONEL, MASA, KAPANDI, ANA_DATAYA_ISLENDI, BELGE_NUMARASI) VALUES (" + id + ", 0, 1, 0, 0, 0, 1, 0, N'B-" + id + "')",
+                "INSERT INTO POS_GECICI_DETAY (ID, POS_GECICI, STOK, BARKOD, STOK_BIRIM, CARPAN) VALUES (" + (id + 10) + ", " + id + ", " + stok + ", N'" + barkod + "', " + birim + ", 1)");
+        }
+
+        [Fact]
+        public void ProblemReceipts_AUnitTheServerHasByNameUnderAnotherId_TakesTheServersId()
+        {
+            const string local = "ERPKURULUM_BRLOCAL", server = "ERPKURULUM_BRSERVER";
+            foreach (var k in new[] { local, server }) Sema.Katalog(k);
+            Calistir(server,
+                "INSERT INTO STOK_BIRIM (ID, AD) VALUES (1563, N'TABAK')",
+                "INSERT INTO STOK (ID, AD, KOD, STOK_CINSI) VALUES (1571, N'Şablon Stok', N'S-S', 1)");
+            Calistir(local,
+                "INSERT INTO STOK_BIRIM (ID, AD) VALUES (1562, N'Tabak')",
+                "INSERT INTO STOK (ID, AD, KOD) VALUES (1551, N'Kumpir', N'L-K')");
+            Fis(local, 1581, 1551, "BRK-KUMPIR", 1562);
+
+            Duzelt(local, server);
+
+            Assert.Equal(1563L, Convert.ToInt64(Deger(local, "SELECT STOK_BIRIM FROM POS_GECICI_DETAY WHERE ID = 1591")));
+            Assert.Equal("1551,1563", Satirlar(server, "SELECT SSB.STOK, SSB.STOK_BIRIM FROM STOK_STOK_BIRIM SSB JOIN STOK_BARKOD B ON B.STOK_STOK_BIRIM = SSB.ID WHERE B.BARKOD = N'BRK-KUMPIR'").Single());
+        }
     }
 }
