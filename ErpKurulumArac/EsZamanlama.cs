@@ -520,8 +520,9 @@ namespace ErpKurulumArac
 
                 }
 
-                // The barcode is not linked to this stock-unit pair on the server; receipt lines
-                // are moved to whatever stock and unit the server links the barcode to, if any.
+                // The barcode is not linked to this stock-unit pair on the server; the receipt
+                // lines of this stock, unit and barcode are moved to whatever stock and unit the
+                // server links the barcode to, if any.
                 if (barkodSksb == -1)
                 {
                     DataTable __tb = new DataTable();
@@ -538,7 +539,7 @@ namespace ErpKurulumArac
                         // positive.
                         if (sid > 0 && sb > 0)
                         {
-                            if (!DataLayer.SQLCalistir($"UPDATE POS_GECICI_DETAY SET STOK={sid} , STOK_BIRIM={sb} WHERE STOK={stokId}", EzLocal))
+                            if (!DataLayer.SQLCalistir($"UPDATE POS_GECICI_DETAY SET STOK={sid} , STOK_BIRIM={sb} WHERE STOK={stokId} AND STOK_BIRIM={stokBirim} AND BARKOD='{barkod.Replace("'", "''")}'", EzLocal))
                             {
                                 MessageBox.Show(DataLayer.HataMesaj.ToString());
                             }

@@ -354,5 +354,28 @@ namespace ErpKurulumArac.Tests
             Assert.Equal(1563L, Convert.ToInt64(Deger(local, "SELECT STOK_BIRIM FROM POS_GECICI_DETAY WHERE ID = 1591")));
             Assert.Equal("1551,1563", Satirlar(server, "SELECT SSB.STOK, SSB.STOK_BIRIM FROM STOK_STOK_BIRIM SSB JOIN STOK_BARKOD B ON B.STOK_STOK_BIRIM = SSB.ID WHERE B.BARKOD = N'BRK-KUMPIR'").Single());
         }
+
+        [Fact]
+        public void ProblemReceipts_ABarcodeTheServerGaveAnotherStock_MovesOnlyThatBarcodesLines()
+        {
+            const string local = "ERPKURULUM_BKLOCAL", server = "ERPKURULUM_BKSERVER";
+            foreach (var k in new[] { local, server })
+            {
+                Sema.Katalog(k);
+                Calistir(k,
+                    "INSERT INTO STOK_BIRIM (ID, AD) VALUES (1661, N'Adet')",
+                    "INSERT INTO STOK (ID, AD, KOD) VALUES (1651, N'Ayran', N'K-1651'), (1652, N'Ayran Büyük', N'K-1652')",
+                    "INSERT INTO STOK_STOK_BIRIM (ID, STOK, STOK_BIRIM, CARPAN, VARSAYILAN) VALUES (1671, 1651, 1661, 1, 1), (1672, 1652, 1661, 1, 1)",
+                    "INSERT INTO STOK_BARKOD (ID, STOK_STOK_BIRIM, BARKOD) VALUES (1681, 1671, N'BRK-AYRAN')");
+            }
+            // the server has moved the second barcode to the other stock
+            Calistir(server, "INSERT INTO STOK_BARKOD (ID, STOK_STOK_BIRIM, BARKOD) VALUES (1682, 1672, N'BRK-BUYUK')");
+            Fis(local, 1691, 1651, "BRK-AYRAN", 1661);
+            Fis(local, 1692, 1651, "BRK-BUYUK", 1661);
+
+            Duzelt(local, server);
+
+            Assert.Equal(new[] { "BRK-AYRAN,1651", "BRK-BUYUK,1652" }, Satirlar(local, "SELECT BARKOD, STOK FROM POS_GECICI_DETAY WHERE ID IN (1701, 1702) ORDER BY ID"));
+        }
     }
 }
