@@ -503,15 +503,15 @@ namespace ErpKurulumArac
                         if (stokId != sid)
                         {
                             stokEkle(sid, stokAd, barkod, sb, EzLocal);
-                            if (DataLayer.SQLCalistir($"UPDATE POS_GECICI_DETAY SET STOK={sid}, STOK_BIRIM={sb} WHERE STOK={stokSunucu} AND STOK_BIRIM={stokStokBirimSunucu}", EzLocal))
+                            if (DataLayer.SQLCalistir($"UPDATE POS_GECICI_DETAY SET STOK={sid}, STOK_BIRIM={sb} WHERE STOK={stokSunucu} AND STOK_BIRIM={stokBirim} AND BARKOD='{barkod.Replace("'", "''")}'", EzLocal))
                             {
                             }
                         }
                         else if (stokBirim != sb)
                         {
-                            if (DataLayer.SQLCalistir($"UPDATE STOK_STOK_BIRIM SET STOK_BIRIM={sb},CARPAN={crpn.ToString("#0.#00000").Replace(",", ".")} WHERE STOK={stokSunucu} AND STOK_BIRIM={stokStokBirimSunucu}", EzLocal))
+                            if (DataLayer.SQLCalistir($"UPDATE STOK_STOK_BIRIM SET STOK_BIRIM={sb},CARPAN={crpn.ToString("#0.#00000").Replace(",", ".")} WHERE STOK={stokSunucu} AND STOK_BIRIM={stokBirim}", EzLocal))
                             {
-                                DataLayer.SQLCalistir($"UPDATE POS_GECICI_DETAY SET STOK_BIRIM={sb} WHERE STOK={stokSunucu} AND STOK_BIRIM={stokStokBirimSunucu}", EzLocal);
+                                DataLayer.SQLCalistir($"UPDATE POS_GECICI_DETAY SET STOK_BIRIM={sb} WHERE STOK={stokSunucu} AND STOK_BIRIM={stokBirim}", EzLocal);
                             }
                         }
 
