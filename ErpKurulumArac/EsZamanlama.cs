@@ -38,9 +38,9 @@ namespace ErpKurulumArac
         /// </summary>
         public void TabloGuncelle(string TabloAd, ref ToolStripProgressBar PBar)
         {
-            string[] i64 = new string[] { "Int32", "Int64", "Int16", "Integer" };
+            string[] i64 = new string[] { "Int32", "Int64", "Int16", "Integer", "Byte" };
             string[] cr = new string[] { "Char", "String", "Guid" };
-            string[] fl = new string[] { "Double", "Decimal" };
+            string[] fl = new string[] { "Double", "Decimal", "Single" };
             string[] tm = new string[] { "DateTime", "TimeSpan" };
 
             String GecTablo = TabloAd + "_" + DateTime.Now.ToString("yyMMddHHmm");
@@ -172,6 +172,13 @@ namespace ErpKurulumArac
                                 if (!bool.TryParse(Convert.ToString(DR[SKOL.ColumnName]), out bl4)) { bl4 = false; }
                                 if (!values.EndsWith("(")) { values += ","; }
                                 values += (bl4 ? "1" : "0");
+                            }
+
+                            // Binary values are written as a 0x hex literal.
+                            if (SKOL.DataType.Name == "Byte[]")
+                            {
+                                if (!values.EndsWith("(")) { values += ","; }
+                                values += "0x" + BitConverter.ToString((byte[])DR[SKOL.ColumnName]).Replace("-", "");
                             }
                         }
                     }

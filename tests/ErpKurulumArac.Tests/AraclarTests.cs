@@ -252,6 +252,16 @@ namespace ErpKurulumArac.Tests
         }
 
         [Fact]
+        public void TableUpdate_CopiesABinaryColumn()
+        {
+            Calistir(Server, "INSERT INTO RESIM (ID, AD, RESIM, IKINCI_EKRAN, SIRA) VALUES (1351, N'logo', 0x89504E47, 0, 1)");
+            Sec(2, "Eş Zamanlama / Problemli Evrak");
+            Alan<TextBox>("txTablo").Text = "RESIM";
+            Tikla(Dugme("Tablo Güncelle"));
+            Assert.Equal(new byte[] { 0x89, 0x50, 0x4E, 0x47 }, Deger(Local, "SELECT RESIM FROM RESIM WHERE ID = 1351"));
+        }
+
+        [Fact]
         public void TableUpdate_WithoutTheFormsListBox_ReportsIntoItsOwn()
         {
             var bar = new ToolStripProgressBar();
