@@ -96,6 +96,8 @@ namespace ErpKurulumArac
 
                 StringBuilder SB = new StringBuilder();
                 int i = 0; string kol = "";
+                // Set false by the first batch that fails; later batches are not sent.
+                bool aktarildi = true;
 
                 PBar.Maximum = TB.Rows.Count;
                 PBar.Minimum = 0;
@@ -193,7 +195,7 @@ namespace ErpKurulumArac
                         if (qry.Trim().EndsWith(",")) { qry = qry.Trim().Substring(0, qry.Trim().Length - 1); }
                         // kol holds "(col1,col2" without its closing parenthesis, which is added
                         // here.
-                        DataLayer.SQLCalistir("INSERT INTO " + GecTablo + " " + kol + ") VALUES " + qry, EzLocal);
+                        aktarildi = aktarildi && DataLayer.SQLCalistir("INSERT INTO " + GecTablo + " " + kol + ") VALUES " + qry, EzLocal);
                         SB.Clear();
                         // DoEvents lets the form repaint and the progress bar advance between
                         // batches on the UI thread.
@@ -203,7 +205,17 @@ namespace ErpKurulumArac
 
                 // Sends the last partial batch, fewer than 500 rows, if any remain.
                 if (SB.Length > 0)
-                { string qry = SB.ToString(); if (qry.Trim().EndsWith(",")) { qry = (qry.Trim()).Substring(0, qry.Trim().Length - 1); } DataLayer.SQLCalistir("INSERT INTO " + GecTablo + " " + kol + ") VALUES " + qry, EzLocal); SB.Clear(); }
+                { string qry = SB.ToString(); if (qry.Trim().EndsWith(",")) { qry = (qry.Trim()).Substring(0, qry.Trim().Length - 1); } aktarildi = aktarildi && DataLayer.SQLCalistir("INSERT INTO " + GecTablo + " " + kol + ") VALUES " + qry, EzLocal); SB.Clear(); }
+
+                // A failed batch leaves rows out of the staging table, so nothing is updated or
+                // added from it and the update is not reported as done.
+                if (!aktarildi)
+                {
+                    Ls.Items.Add("Yerel Veritabanında " + GecTablo + " tablosuna kayıtlar aktarılamadı..! " + DataLayer.HataMesaj.Message);
+                    DataLayer.SQLCalistir("DROP TABLE " + GecTablo, EzLocal);
+                    PBar.Value = 0;
+                    return;
+                }
 
                 string qry1 = "UPDATE L SET ";
                 foreach (DataColumn dtc in dummy.Columns)
