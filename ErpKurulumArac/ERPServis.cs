@@ -188,7 +188,8 @@ namespace ErpKurulumArac
             string path = Application.StartupPath + @"\Servis\ERPServis.exe";
             if (servisIndir())
             {
-                zipAc();
+                // A failed extraction is shown and nothing is installed.
+                if (!zipAc()) { MessageBox.Show(Hata.Message); return; }
             }
 
             if (File.Exists(path))
@@ -268,11 +269,25 @@ namespace ErpKurulumArac
         {
             try
             {
-                ZipFile.ExtractToDirectory(@"ERPServis.Zip", "Servis");
+                // The files of a previous install are overwritten; every entry must stay inside
+                // the Servis folder.
+                string klasor = Path.GetFullPath("Servis") + Path.DirectorySeparatorChar;
+                using (ZipArchive arsiv = ZipFile.OpenRead(@"ERPServis.Zip"))
+                {
+                    foreach (ZipArchiveEntry giris in arsiv.Entries)
+                    {
+                        string dosya = Path.GetFullPath(Path.Combine(klasor, giris.FullName));
+                        if (!dosya.StartsWith(klasor, StringComparison.OrdinalIgnoreCase))
+                            throw new IOException(giris.FullName + " Servis klasörünün dışına çıkıyor.");
+                        Directory.CreateDirectory(Path.GetDirectoryName(dosya));
+                        if (giris.Name.Length > 0) giris.ExtractToFile(dosya, true);
+                    }
+                }
                 return true;
             }
-            catch (Exception)
+            catch (Exception ex)
             {
+                Hata = ex;
                 return false;
             }
 

@@ -3,8 +3,11 @@ using System.Collections.Generic;
 using System.Data;
 using System.Data.SqlClient;
 using System.IO;
+using System.IO.Compression;
 using System.Linq;
+using System.Net;
 using System.Reflection;
+using System.Text;
 using System.Windows.Forms;
 using ErpTestSema;
 using Xunit;
@@ -227,6 +230,52 @@ namespace ErpKurulumArac.Tests
             var yedek = Directory.GetFiles(Klasor, Arac + "_*.Bak").Single();
             try { Assert.True(new FileInfo(yedek).Length > 0); }
             finally { File.Delete(yedek); }
+        }
+
+        [Fact]
+        public void ServiceInstall_OverAPreviousInstall_UnpacksTheDownloadedProgram()
+        {
+            string klasor = Path.Combine(Environment.CurrentDirectory, "Servis");
+            Directory.CreateDirectory(klasor);
+            File.WriteAllText(Path.Combine(klasor, "ERPServis.exe"), "eski");
+            byte[] zip;
+            using (var ms = new MemoryStream())
+            {
+                using (var arsiv = new ZipArchive(ms, ZipArchiveMode.Create))
+                using (var w = new StreamWriter(arsiv.CreateEntry("ERPServis.exe").Open())) w.Write("yeni");
+                zip = ms.ToArray();
+            }
+            // the download address the tool asks, then the service's package
+            var web = new HttpListener();
+            web.Prefixes.Add("http://127.0.0.1:18766/");
+            web.Start();
+            new System.Threading.Thread(() =>
+            {
+                try
+                {
+                    while (true)
+                    {
+                        var ctx = web.GetContext();
+                        byte[] cevap = ctx.Request.Url.AbsolutePath == "/link" ? Encoding.UTF8.GetBytes("\"http://127.0.0.1:18766/ERPServis.zip\"") : zip;
+                        ctx.Response.OutputStream.Write(cevap, 0, cevap.Length);
+                        ctx.Response.Close();
+                    }
+                }
+                catch (Exception) { }
+            }) { IsBackground = true }.Start();
+            Properties.Settings.Default["ServisLinkAdres"] = "http://127.0.0.1:18766/link";
+            try
+            {
+                Sec(0, "ERP Servis");
+                Kapat(() => Tikla(Dugme("Servis Kur")));
+                Assert.Equal("yeni", File.ReadAllText(Path.Combine(klasor, "ERPServis.exe")));
+            }
+            finally
+            {
+                web.Close();
+                Directory.Delete(klasor, true);
+                File.Delete("ErpServis.zip");
+            }
         }
 
         [Fact]
