@@ -602,8 +602,8 @@ public class SybenoV2 : ACashRegister, ICashRegister, ICashRegisterPrivate {
     /// set, and marks the status StartDocument.
     /// </summary>
     public Result<string> _StartDocument(ReceiptModel receipt) {
-        // Receipt and Despatch types open a TProcessSale ticket.
-        if (receipt.ReceiptType.In(ReceiptType.Receipt, ReceiptType.Despatch)) {
+        // A Receipt opens a TProcessSale ticket; the despatch types open a delivery note below.
+        if (receipt.ReceiptType.In(ReceiptType.Receipt)) {
             var result = _cashRegister.FisBaslat(TTicketType.TProcessSale);
             if (!result.IsSuccess) {
                 return Result<string>.Fail(result.Message);
