@@ -1731,11 +1731,18 @@ namespace CashRegister.Sybeno
                     else if (!bankaTahsilat)
                     {
                         //İptal et 
+                        // A void or close that fails is returned with its own message.
                         _result = FisIptal(kapatilmamisFisNumarasi);
-                        CloseDocument(kapatilmamisFisNumarasi);
+                        if (_result.IsSuccess)
+                        {
+                            _result = CloseDocument(kapatilmamisFisNumarasi);
+                        }
 
-                        _result.IsSuccess = false;
-                        _result.Message = "FişFarklıBankaTahsilatiYok";
+                        if (_result.IsSuccess)
+                        {
+                            _result.IsSuccess = false;
+                            _result.Message = "FişFarklıBankaTahsilatiYok";
+                        }
                         _result.PayList = null;
                         return _result;
                     }

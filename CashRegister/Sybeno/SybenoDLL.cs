@@ -2979,13 +2979,19 @@ namespace CashRegister.Sybeno
 
 
 					// Some payment but no bank payment, e.g. 600 of 1000 in cash, is also voided
-					// and closed.
+					// and closed; a void or close that fails is returned with its own message.
 					if (tahsilataGonderildimi == false)
 					{
 						_result = FisIptal(kapatilmamisFisNumarasi);
-						CloseDocument(kapatilmamisFisNumarasi);
-						_result.IsSuccess = false;
-						_result.Message = "FişFarklıBankaTahsilatiYok";
+						if (_result.IsSuccess)
+						{
+							_result = CloseDocument(kapatilmamisFisNumarasi);
+						}
+						if (_result.IsSuccess)
+						{
+							_result.IsSuccess = false;
+							_result.Message = "FişFarklıBankaTahsilatiYok";
+						}
 						_result.PayList = null;
 						return _result;
 					}
