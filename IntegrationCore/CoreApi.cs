@@ -1717,9 +1717,10 @@ namespace IntegrationCore
             return fcrError;
         }
 
-        public FcrError GetDeviceLog()
+        public FcrError GetDeviceLog(out String deviceLog)
         {
             FcrError fcrError = FcrError.None;
+            deviceLog = "";
             var clientreq = new FCRRequest
             {
                 Sequence = sequenceNr,
@@ -1737,11 +1738,11 @@ namespace IntegrationCore
 
             int errorCode = 0;
             byte[] rcvdMsg = DllOperations.Instance().SendBulkData(requestBytes.ToArray(), out errorCode, false);
-            // When errorCode is 0, the log is decoded into a local variable and not returned, so
-            // the caller only gets FcrError.None.
+            // When errorCode is 0, the reply bytes are the log itself, decoded with the library's
+            // default encoding into deviceLog.
             if (errorCode == 0)
             {
-                String logMessagge = UtilGMP.DefaultEncoding.GetString(rcvdMsg);
+                deviceLog = UtilGMP.DefaultEncoding.GetString(rcvdMsg);
             }
             else
             {
