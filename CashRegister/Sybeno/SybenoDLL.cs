@@ -3379,14 +3379,15 @@ namespace CashRegister.Sybeno
 
 			uint retcode = 0;
 
-			byte[] info = new byte[1];
+			byte[] info = new byte[4];
 
 			Int16 iLenRecvTlvData = 0;
 
 
 
-			// Reads one byte from the tag; IsSuccess reports only whether the read worked.
-			retcode = GMPSmartDLL.FP3_GetTlvData(_currentInterface, 0x4, info, 1, ref iLenRecvTlvData);
+			// Reads the four bytes that KeyLock and KeyUnLock write to their tag; IsSuccess reports
+			// only whether the read worked.
+			retcode = GMPSmartDLL.FP3_GetTlvData(_currentInterface, 0xDFEE68, info, 4, ref iLenRecvTlvData);
 
 			if (retcode != 0)
 
@@ -3401,7 +3402,9 @@ namespace CashRegister.Sybeno
 
 
 
-			_result.Message = "Ok";
+			// The value read is the lock state: 4 as KeyLock writes it (locked), 0 as KeyUnLock
+			// writes it (open).
+			_result.Message = BitConverter.ToInt32(info, 0).ToString();
 			_result.IsSuccess = true;
 
 			return _result;
