@@ -1589,10 +1589,14 @@ Public Class VerifonMxMain
                                 ' Department ids are sent zero-based: KASA_DEPARTMAN_NO 1 becomes
                                 ' "0".
                                 _tranPrms.ReqMem.DepartmentId = (CInt_(dt.Value(i)("KASA_DEPARTMAN_NO"), 0) - 1).ToString
-                                ' Local retail VAT as two digits, e.g. 8 becomes "08". That key
-                                ' must exist in the table built above, because a missing key
-                                ' returns Nothing and ToString on it throws.
+                                ' Local retail VAT as two digits, e.g. 8 becomes "08". A rate
+                                ' missing from the table built above is reported and its
+                                ' department is skipped.
                                 Dim vvvv As String = Mid(CInt_(dt.Value(i)("KDV_PAREKENDE"), 0).ToString, 1, 2).PadLeft(2, "0"c)
+                                If vatGroup.Contains(vvvv) = False Then
+                                    Msg.ShowMessage(MesajTuru.HATA, "KDV oranı kasada tanımlı değil: " & vvvv & " " & dt.Value(i)("AD").ToString, "", False, 2000, "", "", "", MesajKonumu.USTTE, "", Nothing, Nothing, Nothing)
+                                    Continue For
+                                End If
                                 _tranPrms.ReqMem.VatGroup = vatGroup(vvvv).ToString
                                 _tranPrms.ReqMem.ItemName = dt.Value(i)("AD").ToString
                                 _tranPrms.ReqMem.Amount = "000000000000"
