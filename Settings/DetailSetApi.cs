@@ -146,8 +146,8 @@ namespace Settings
         }
 
         /// <summary>
-        /// Any line number up to 9 is accepted, including zero and negatives. Each call appends a
-        /// line, so saving the same lineNo twice keeps both entries.
+        /// Any line number up to 9 is accepted, including zero and negatives. The line with the
+        /// same lineNo is replaced; a new lineNo is appended.
         /// </summary>
         public int SaveHeadLine(int lineNo, string lineText)
         {
@@ -158,7 +158,11 @@ namespace Settings
 
             if (ret == 0)
             {
-                otherSettings.HeadLines.Add(new LineInfo(lineNo, lineText));
+                int lineIndex = otherSettings.HeadLines.FindIndex(l => l.LineNo == lineNo);
+                if (lineIndex >= 0)
+                    otherSettings.HeadLines[lineIndex] = new LineInfo(lineNo, lineText);
+                else
+                    otherSettings.HeadLines.Add(new LineInfo(lineNo, lineText));
                 ret = Utils.SerializeToXml(SetApi.PATH_OTH, typeof(OtherSettings), otherSettings);
             }
 

@@ -98,6 +98,16 @@ namespace Settings.Tests
         }
 
         [Fact]
+        public void DetailSaveOfAHeadLineReplacesTheLineOfThatNumber()
+        {
+            Assert.Equal(0, SetApi.Instance().GetDetailSetApi().SaveHeadLine(2, "YENI BASLIK"));
+
+            var lines = Reload().GetAllHeadLines();
+            Assert.Equal(4, lines.Count);
+            Assert.Equal("YENI BASLIK", Assert.Single(lines, l => l.LineNo == 2).LineText);
+        }
+
+        [Fact]
         public void ABarcodeFindsItsOwnProductNotALongerOneHoldingIt()
         {
             var api = SetApi.Instance();
