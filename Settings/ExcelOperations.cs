@@ -103,8 +103,8 @@ namespace Settings
             {
                 for (int i = 0; i < data.Rows.Count; i++)
                 {
-                    // A row with a missing column or an unconvertible value is skipped without a
-                    // trace. Only the final count tells the caller about it.
+                    // A row with a missing column or an unconvertible value is skipped, and the
+                    // error code then reports COULD_NOT_LOAD_TABLE with the rows that did load.
                     try
                     {
                         DataRow row = data.Rows[i];
@@ -122,6 +122,7 @@ namespace Settings
                     }
                     catch
                     {
+                        errorCode = XlsDbError.XLS_ERR_COULD_NOT_LOAD_TABLE;
                     }
                 }
 
