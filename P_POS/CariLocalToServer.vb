@@ -245,14 +245,14 @@ Public Class CariLocalToServer
 
     ''' <summary>
     ''' Returns False without saving when the server customer is missing or has Id 0 or less. Both
-    ''' the server and local IDs go to POS_CARI_UPDATE.
+    ''' the server and local IDs go to POS_CARI_UPDATE; an address missing on the server goes as 0.
     ''' </summary>
     Private Function CariIdSetLocalData(serverCari As IdClientId, serverCariAdres As IdClientId) As Boolean
 
         If Not IsNothing(serverCari) AndAlso serverCari.Id > 0 Then
             Return Sabitler.DblLocal.SaveRow("EXEC POS_CARI_UPDATE @POS_CECICI=" & _posGecici & ",
 	                                           @SERVER_CARI_ID=" & serverCari.Id & ",
-						                       @SERVER_ADRES_ID=" & serverCariAdres.Id & " ,
+						                       @SERVER_ADRES_ID=" & If(serverCariAdres?.Id, 0) & " ,
 						                       @LOCAL_CARI_ID=" & _localCari.Cari.Id & ",
 						                       @LOCAL_CARI_ADRES_ID=" & _localCari.CariAdres.Id & ", 
 						                       @LOCAL_CARI_CLIENT='" & SqlMetin(_localCari.Cari.ClientId) & "',

@@ -633,6 +633,22 @@ Public Class AyarlarTests
                 Assert.Equal(oncekiSayi, Merkez("SELECT COUNT(*) FROM CARI").ToString())
             End Sub)
     End Sub
+    <Fact>
+    Public Sub CariLocalToServer_ACustomerTheCentralOfficeHasByItsClientId_ItsReceiptWithoutAnAddressNamesTheCentralOne()
+        OturumAc()
+        Dim yerelCari = YeniId("CARI"), fis = YeniId("POS_GECICI"), istemci = Guid.NewGuid().ToString()
+        Yerel("INSERT INTO CARI (ID, AD, AKTIF, CLIENT_ID) VALUES (" & yerelCari & ", N'AYR Bilinen Müşteri', 1, '" & istemci & "')")
+        Yerel("INSERT INTO POS_GECICI (ID, PC_ID, CARI, CARI_ADRES) VALUES (" & fis & ", " & Sabitler.PcId & ", " & yerelCari & ", 0)")
+        EszamanlamaIle(
+            Sub()
+                ' The central office has the customer under an id of its own, and (as the login's sync has it do) a client
+                ' id on every customer and address.
+                Dim merkezCari = MerkezdeEkle("CARI", "AD, AKTIF, CLIENT_ID", "N'AYR Bilinen Müşteri', 1, '" & istemci & "'")
+                Merkez("EXEC SET_POS_CLIENT")
+                Assert.True(New CariLocalToServer(fis, False).Start())
+                Assert.Equal(merkezCari & "|0", YerelDeger("SELECT CAST(CARI AS NVARCHAR(20)) + '|' + CAST(CARI_ADRES AS NVARCHAR(20)) FROM POS_GECICI WHERE ID = " & fis))
+            End Sub)
+    End Sub
     ''' <summary>
     ''' The Uyumsoft integrator's WCF service at the address of P_POS's config (127.0.0.1:8090/Uyumsoft/Integration):
     ''' answers SendInvoice with the next number under the UUID of the UBL it got, as its SOAP reply. Keeps what it got.
