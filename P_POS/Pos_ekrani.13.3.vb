@@ -395,9 +395,9 @@ Partial Public Class Pos_ekrani
 
     Private Sub HediyeCekiBilgileriniEkle(posGecici As Hashtable, tutar As Decimal)
         ' The number is "1", then the location's first 9 characters right-padded with '0', then
-        ' Id's characters from the 10th on. For example, location 12 and Id 12345678901 give "1" +
-        ' "120000000" + "01" = "112000000001".
-        Dim HediyeCekiNo As String = "1" & Mid(Sabitler.Lokasyon.ToString, 1, 9).PadRight(9, "0"c) & Mid(Id.ToString, 10, 10)
+        ' Id's characters from the 10th on, Id zero-padded to 19 digits. For example, location 12
+        ' and Id 12345678901 give "1" + "120000000" + "2345678901" = "11200000002345678901".
+        Dim HediyeCekiNo As String = "1" & Mid(Sabitler.Lokasyon.ToString, 1, 9).PadRight(9, "0"c) & Mid(Id.ToString.PadLeft(19, "0"c), 10, 10)
         Dim hediyeCekiTutari As Decimal
         If Sabitler.HediyeCekiUretimLimitiKatlariKullanilir Then
             ' Convert.ToInt64 rounds the amount to the nearest whole number, and then the integer

@@ -678,9 +678,9 @@ Partial Public Class Pos_ekrani
         If ExEmpty(lokasyonAdi) Then lokasyonAdi = Lokasyon.ToString
 
         ' Spaces are removed, the first 10 characters kept, and the result padded with '0' to 9
-        ' characters. Characters 10-19 of Id follow. For "Main Hall" and Id 42 this is
-        ' "MainHall0"; for Id 12345678901 it is "MainHall001".
-        Dim hediyeBelgeNo As String = Mid((lokasyonAdi.Replace(" ", "")), 1, 10).PadRight(9, "0"c) & Mid((Id.ToString), 10, 10)
+        ' characters. Characters 10-19 of Id, zero-padded to 19 digits, follow. For "Main Hall"
+        ' and Id 42 this is "MainHall00000000042"; for Id 12345678901 it is "MainHall02345678901".
+        Dim hediyeBelgeNo As String = Mid((lokasyonAdi.Replace(" ", "")), 1, 10).PadRight(9, "0"c) & Mid((Id.ToString.PadLeft(19, "0"c)), 10, 10)
 
         Dim HediyeCekiMiktari As Decimal
 

@@ -767,9 +767,9 @@ Partial Public Class Pos_ekrani
 
         ' The voucher number starts with the location name, spaces removed, cut to ten characters
         ' and right-padded with zeros to nine. For example, "Ana Depo" becomes "AnaDepo00". It
-        ' then appends up to ten characters of Id starting at the tenth digit.
+        ' then appends the ten characters of Id, zero-padded to 19 digits, from the tenth digit on.
         Dim ilkRakamlar As String = Mid(lokasyonAdi.Replace(" ", ""), 1, 10).PadRight(9, "0")
-        Dim kalan As String = Mid(Id.ToString, 10, 10)
+        Dim kalan As String = Mid(Id.ToString.PadLeft(19, "0"c), 10, 10)
         Dim sonucIdPieces As String = ilkRakamlar + kalan
         Dim kontrol = HediyeCekiVer(tutar)
         If kontrol.UretimLimiti > 0 Then
