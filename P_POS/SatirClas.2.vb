@@ -494,10 +494,11 @@ Public Class SatirClas
                 UruneklerininTutari = 0
                 For Each u As UrunEki In value
                     UrunEklerininFiyati += u.Fiyat
-                    ' An add-on without its own quantity follows the line quantity, and it is
+                    ' An add-on without its own quantity follows the line quantity's size (a
+                    ' return line's too, as TutarHesapla negates the total there), and it is
                     ' scaled by FiyatCarpani. Totals are computed only on assignment, so later
                     ' quantity changes need the list reassigned.
-                    UruneklerininTutari += u.Fiyat * If(u.Miktar > 0, u.Miktar, Miktar) * FiyatCarpani
+                    UruneklerininTutari += u.Fiyat * Math.Abs(If(u.Miktar > 0, u.Miktar, Miktar)) * FiyatCarpani
                 Next
             End If
 

@@ -622,12 +622,13 @@ Public Class SatirClas
 					_tutar = _tutar / 100 * (100 + KdvParekende)
 				End If
 			Else
-				' For negative quantities IskontoTutar is negative too. With quantity -2, price 10
-				' and 10%, the discount is -2, so the total is -20 - (-2) = -18.
+				' For negative quantities IskontoTutar and EkfiyatToplami are negative too, so the
+				' extras total is added as it is. With quantity -2, price 10, 10% and extras of 5,
+				' the discount is -3, so the total is -20 - (-3) + (-10) = -27.
 				If KdvDahilmi Then
-					_tutar = Miktar * _fiyat * FiyatCarpani + (IskontoTutar + EkfiyatToplami + EkfiyatToplamiBirlikteSatilanlar) * (-1)
+					_tutar = Miktar * _fiyat * FiyatCarpani + (IskontoTutar + EkfiyatToplamiBirlikteSatilanlar) * (-1) + EkfiyatToplami
 				Else
-					_tutar = Miktar * _fiyat * FiyatCarpani + (IskontoTutar + EkfiyatToplami + EkfiyatToplamiBirlikteSatilanlar) * (-1)
+					_tutar = Miktar * _fiyat * FiyatCarpani + (IskontoTutar + EkfiyatToplamiBirlikteSatilanlar) * (-1) + EkfiyatToplami
 					_tutar = _tutar / 100 * (100 + KdvParekende)
 				End If
 			End If
@@ -688,11 +689,11 @@ Public Class SatirClas
 
 				If KdvDahilmi Then 'KDV DAHİLMİ İSE
 					' The discount is a percentage of quantity times price plus extras, using the
-					' absolute quantity; the sign is restored afterwards. For example, 2 * 50 at
-					' 10% gives 10.
-					IskontoTutar = CDec_(YuvarlaSatir((((Math.Abs(Miktar) * _fiyat * FiyatCarpani) + EkfiyatToplami + EkfiyatToplamiBirlikteSatilanlar) / 100) * ori), 0)
+					' absolute quantity and extras total; the sign is restored afterwards. For
+					' example, 2 * 50 at 10% gives 10.
+					IskontoTutar = CDec_(YuvarlaSatir((((Math.Abs(Miktar) * _fiyat * FiyatCarpani) + Math.Abs(EkfiyatToplami) + EkfiyatToplamiBirlikteSatilanlar) / 100) * ori), 0)
 				Else 'Kdv Dahil değilse
-					IskontoTutar = CDec_(YuvarlaSatir(((((Math.Abs(Miktar) * _fiyat * FiyatCarpani) + EkfiyatToplami + EkfiyatToplamiBirlikteSatilanlar) / 100) / (100 + KdvParekende) * 100) * ori), 0)
+					IskontoTutar = CDec_(YuvarlaSatir(((((Math.Abs(Miktar) * _fiyat * FiyatCarpani) + Math.Abs(EkfiyatToplami) + EkfiyatToplamiBirlikteSatilanlar) / 100) / (100 + KdvParekende) * 100) * ori), 0)
 				End If
 				IskontoTutar = IskontoTutar * isPozitive
 			Else
