@@ -1043,9 +1043,11 @@ lbl:
                         Return _result
                     Else
                         If inviomatPosVarmi = False Then
+                            ' A void or close that fails is returned with its own message.
                             _result = FisIptal(kapatilmamisFisNumarasi)
-                            FisiKapat(kapatilmamisFisNumarasi)
-                            _result.Onay = False : _result.Mesaj = "FişFarklıBankaTahsilatiYok" : _result.Odemeler = ""
+                            If _result.Onay Then _result = FisiKapat(kapatilmamisFisNumarasi)
+                            If _result.Onay Then _result.Onay = False : _result.Mesaj = "FişFarklıBankaTahsilatiYok"
+                            _result.Odemeler = ""
                             Return _result
                         Else
                             _result.Onay = False : _result.Mesaj = "-1|BankaTahsilatı vardı işlem yapılamadı" : _result.Odemeler = Odeme : Return _result

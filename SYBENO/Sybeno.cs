@@ -1259,10 +1259,17 @@ namespace SYBENO
                 // receipt is also voided and closed.
                 if (!bankaPosVarMi)  //fiş boş değil ama banka tahsilatı yok.
                 {
+                    // A void or close that fails is returned with its own message.
                     _result = FisIptal(kapatilmamisFisNumarasi);
-                    FisiKapat(kapatilmamisFisNumarasi);
-                    _result.Onay = false;
-                    _result.Mesaj = "FişFarklıBankaTahsilatiYok";
+                    if (_result.Onay)
+                    {
+                        _result = FisiKapat(kapatilmamisFisNumarasi);
+                    }
+                    if (_result.Onay)
+                    {
+                        _result.Onay = false;
+                        _result.Mesaj = "FişFarklıBankaTahsilatiYok";
+                    }
                     _result.Odemeler = "";
                     return _result;
                 }
