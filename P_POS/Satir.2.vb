@@ -1761,7 +1761,7 @@ Partial Public Class Satir
                     UrunEklerininFiyati = UrunEklerininFiyati + item.Fiyat
                     ' Example: two extras at 5 each, line quantity 3, multiplier 1 give
                     ' EklerininFiyati 10 and Tutari 30.
-                    UruneklerininTutari = UruneklerininTutari + (item.Fiyat * If(item.Miktar > 0, item.Miktar, Miktar) * FiyatCarpani)
+                    UruneklerininTutari = UruneklerininTutari + (item.Fiyat * Math.Abs(If(item.Miktar > 0, item.Miktar, Miktar)) * FiyatCarpani)
                 Next
             End If
             If Secilimi Then Secilimi = False
