@@ -455,13 +455,14 @@ END";
                         List<BurdanbiStokMiktar> eski = JsonConvert.DeserializeObject<List<BurdanbiStokMiktar>>(System.IO.File.ReadAllText(this.laststockListFileName));
                         if (eski != null && eski.Count > 0)
                         {
-                            // The join and the "from d in sonuc" step act as an inner join on
-                            // DisSistemRef and Barkod. Rows that are missing from the file are
-                            // left out, and EticaretSite is taken from the saved entry.
+                            // The join and the "from d in sonuc" step act as a left join on
+                            // DisSistemRef and Barkod. A row that is missing from the file has no
+                            // saved quantity, so it counts as changed; EticaretSite is taken from
+                            // the saved entry where there is one.
                             var query = from lst in lstStock
                                         join old in eski on new { lst.DisSistemRef, lst.Barkod } equals new { old.DisSistemRef, old.Barkod } into sonuc
-                                        from d in sonuc
-                                        select new { d.Barkod, d.EticaretSite, d.Miktar, d.DisSistemRef, MiktarNew = lst.Miktar };
+                                        from d in sonuc.DefaultIfEmpty()
+                                        select new { lst.Barkod, EticaretSite = d?.EticaretSite ?? lst.EticaretSite, Miktar = d?.Miktar, lst.DisSistemRef, MiktarNew = lst.Miktar };
                             List<BurdanbiStokMiktar> lstd = new List<BurdanbiStokMiktar>();
                             foreach (var item in query)
                             {

@@ -189,6 +189,30 @@ namespace ERPServis.Tests
         }
 
         [Fact]
+        public void BurdanbiStock_AnItemNewSinceTheBaselineIsSent()
+        {
+            var conn = ErpTestSema.Sema.Katalog("ERPSERVIS_BBYENI");
+            DatabaseTests.Calistir("ERPSERVIS_BBYENI",
+                "INSERT INTO STOK (ID, AD, WEBDEYAYINLANIRMI) VALUES (1001, N'Bal', 1), (1002, N'Reçel', 1)",
+                "INSERT INTO STOK_STOK_BIRIM (ID, STOK, CARPAN) VALUES (1011, 1001, 1), (1012, 1002, 1)",
+                "INSERT INTO STOK_BARKOD (ID, STOK_STOK_BIRIM, BARKOD) VALUES (1021, 1011, N'BY1'), (1022, 1012, N'BY2')",
+                "INSERT INTO FIS_DETAY (ID, FIS, STOK, MIKTAR_GIRIS, MIKTAR_CIKIS, FATRALANDIRILMIS_IRSALIYEMI) VALUES (1031, 1, 1001, 3, 0, 0), (1032, 1, 1002, 4, 0, 0)");
+            // the last accepted send was made before the second item was published
+            string temel = Basic.ServicePath + "BBLastStockQuantity.Json";
+            File.WriteAllText(temel, new JArray(new JObject { ["Barkod"] = "BY1", ["EticaretSite"] = 0, ["Miktar"] = 3.0, ["DisSistemRef"] = "1001" }).ToString());
+            try
+            {
+                Utility.Start.SetConfig(conn, "", "E");
+                var degisen = (System.Collections.IList)Call(new taskBurdanbiStok(), "GetStockList");
+                Assert.Equal(new[] { "BY2|4" }, degisen.Cast<Utility.BurdanbiStokMiktar>().Select(m => m.Barkod + "|" + m.Miktar).ToArray());
+            }
+            finally
+            {
+                File.Delete(temel);
+            }
+        }
+
+        [Fact]
         public void DatabaseList_ReadFromServisSet()
         {
             File.WriteAllLines(Basic.ServicePath + "Servis.Set", new[] { "A|Data Source=127.0.0.1;Initial Catalog=ERPA|015", "B|Data Source=127.0.0.1;Initial Catalog=ERPB" });
