@@ -54,15 +54,18 @@ namespace ERPServis
         /// <summary>
         /// Runs in order: the SQL objects first, so the loop's EXEC calls find them; then the worker
         /// thread is made, so the task control finds it during the login; it starts after login and
-        /// lives as long as its loop.
+        /// lives as long as its loop. A start after Stop clears the flag: a thread still alive goes
+        /// on, and a finished one, which cannot be started again, is replaced by a new one.
         /// </summary>
         async public void StartAsync()
         {
             StokTriggerSet();
-            if (taskThread == null)
+            taskStop = false;
+            if (taskThread != null && taskThread.IsAlive)
             {
-                taskThread = new Thread(taskBBProductUpdateAsync);
+                return;
             }
+            taskThread = new Thread(taskBBProductUpdateAsync);
             await BurdanBiReConnect();
             // The thread name joins the task name with the database name, for example "Burdan Bi
             // StokGönder[name]".

@@ -151,6 +151,28 @@ namespace ERPServis.Tests
         }
 
         [Fact]
+        public void BurdanbiStock_StartAfterStopRunsTheLoopAgain()
+        {
+            // no pause between passes, so a stopped loop ends at once
+            var task = new taskBurdanbiStok { selectdb = new dbItem { Name = "BBDUR", ConnectionString = ErpTestSema.Sema.Katalog("ERPSERVIS_BBDUR"), taskString = "8" }, Periot = 0 };
+            try
+            {
+                task.StartAsync();
+                Assert.True(SpinWait.SpinUntil(() => task.taskThread.IsAlive, 60000));
+                task.Stop();
+                Assert.True(task.taskThread.Join(60000));
+
+                task.StartAsync();
+                Assert.True(SpinWait.SpinUntil(() => task.taskThread.IsAlive, 60000));
+                Assert.False(task.taskThread.Join(2000));
+            }
+            finally
+            {
+                task.Stop();
+            }
+        }
+
+        [Fact]
         public void BurdanbiStock_AfterMoreThan1000ChangesTheUnchangedItemStaysInTheBaseline()
         {
             var conn = ErpTestSema.Sema.Katalog("ERPSERVIS_BBCOK");
