@@ -412,7 +412,8 @@ namespace ERPServis.Data
 
         /// <summary>
         /// Deletes allocation rows whose issue or receipt line no longer exists, whose issue line
-        /// is flagged invoiced, or whose totals exceed the receipt or issue quantity.
+        /// is flagged invoiced, or whose totals exceed the receipt or issue quantity. A delete that
+        /// fails or times out is passed on, so no allocation runs on the rows it left.
         /// </summary>
         private void silinenleriTemizle(string connectionString)
         {
@@ -487,7 +488,7 @@ namespace ERPServis.Data
                 }
                 catch (Exception)
                 {
-                    return false;
+                    throw;
                 }
             }
         }

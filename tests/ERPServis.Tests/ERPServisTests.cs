@@ -2,6 +2,7 @@ using System;
 using System.Collections.Concurrent;
 using System.Collections.Generic;
 using System.Data;
+using System.Data.SqlClient;
 using System.IO;
 using System.Linq;
 using System.Net;
@@ -408,6 +409,27 @@ namespace ERPServis.Tests
                 if (i == 2) Assert.Equal(201L, batch.Rows[0]["STOK"]);
             }
             Assert.Equal(new[] { 100, 100, 50, 0 }, sizes.ToArray());
+        }
+
+        [Fact]
+        public void StockCosting_ACleanupDeleteThatTimesOutStopsTheRun()
+        {
+            var conn = ErpTestSema.Sema.Katalog("ERPSERVIS_MALIYETKILIT");
+            DatabaseTests.Calistir("ERPSERVIS_MALIYETKILIT",
+                "INSERT INTO FIS_TURU (ID, AD, IADE, GIRIS) VALUES (1, N'Alış', 0, 1), (2, N'Satış', 0, -1)",
+                "INSERT INTO FIS_DETAY (ID, STOK, LOKASYON, FIS_TARIHI, FIS, FIS_TURU, MIKTAR_GIRIS, MIKTAR_CIKIS, FATRALANDIRILMIS_IRSALIYEMI) VALUES (1,7,1,'2024-01-01',1,1,10,0,0), (3,7,1,'2024-01-03',3,2,0,4,0)",
+                // an allocation of a deleted issue line
+                "INSERT INTO FIS_DETAY_MALIYET (STOK,FIS_DETAY_GIRIS,FIS_DETAY_CIKIS,MIKTAR_GIRIS,MIKTAR_CIKIS,MIKTAR,MIKTAR_KALAN) VALUES (7,1,99,10,1,1,9)");
+            // another session holds the allocation table past the cleanup's timeout
+            using (var baska = new SqlConnection(conn))
+            {
+                baska.Open();
+                using (var tr = baska.BeginTransaction())
+                {
+                    new SqlCommand("UPDATE FIS_DETAY_MALIYET SET MIKTAR_KALAN = 9 WHERE FIS_DETAY_CIKIS = 99", baska, tr).ExecuteNonQuery();
+                    Assert.ThrowsAny<SqlException>(() => new ERPServis.Data.StokMaliyetlendir().MaliyetOlustur(conn));
+                }
+            }
         }
 
         [Fact]
