@@ -152,7 +152,7 @@ Public Class Gunceleme
             Dim KORUMA = True
             program_kapat("Erp12")
             program_kapat("P_POS")
-            If ANA_MAKINAMI = True Then
+            If ANA_MAKINAMI = True Or AZURE.Checked = True Then
                 If IO.File.Exists(Application.StartupPath & "/script.txt") = False Then
                     Try
                         My.Computer.Network.DownloadFile(My.Settings.GuncellemeAdresi & "script.txt", Application.StartupPath & "/script.txt", "", "", True, 500, True)

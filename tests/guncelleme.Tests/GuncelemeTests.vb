@@ -105,6 +105,26 @@ Public Class GuncelemeTests
         Assert.Equal(930012L + 930013L + 930014L + 930015L, Sorgu("P_POS", "SELECT SUM(ID) FROM RAPOR_BELGE WHERE ID BETWEEN 930010 AND 930019"))
     End Sub
 
+    <Fact>
+    Public Sub GuncelleYeni_WithTheCloudOption_RunsTheScriptOnADatabaseOfAnotherMachine()
+        Sorgu("P_POS", "DELETE FROM RAPOR_BELGE WHERE ID = 930020")
+        Using f As New Gunceleme()
+            f.Show()
+            ' The P_POS config's LOCAL is on 127.0.0.1, not on this machine by its name.
+            f.GNC_POS.PerformClick()
+            Dim script As String = Path.Combine(Application.StartupPath, "script.txt")
+            File.WriteAllText(script, "INSERT INTO RAPOR_BELGE (ID, DOSYA, RAPOR) VALUES (930020, N'BULUT', 0)")
+            Try
+                f.AZURE.Checked = True
+                f.DATA.EditValue = "LOCAL"
+                MesajlariKapat(Sub() f.DATA_GUNCELLE())
+            Finally
+                File.Delete(script)
+            End Try
+        End Using
+        Assert.Equal("BULUT", Sorgu("P_POS", "SELECT DOSYA FROM RAPOR_BELGE WHERE ID = 930020"))
+    End Sub
+
     ''' <summary>Runs the job, closing each message box it opens.</summary>
     Friend Shared Sub MesajlariKapat(is_ As Action)
         Using t As New Timer With {.Interval = 100}
