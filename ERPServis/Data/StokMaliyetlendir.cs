@@ -473,22 +473,18 @@ namespace ERPServis.Data
             }
         }
 
+        /// <summary>
+        /// Any exception is passed on to the caller, as in GetTable.
+        /// </summary>
         public bool SqlExecute(string komut, string connectionString)
         {
             using (SqlConnection conn = new SqlConnection(connectionString))
             {
-                try
+                conn.Open();
+                using (SqlCommand cmd = new SqlCommand(komut, conn))
                 {
-                    conn.Open();
-                    using (SqlCommand cmd = new SqlCommand(komut, conn))
-                    {
-                        cmd.ExecuteNonQuery();
-                        return true;
-                    }
-                }
-                catch (Exception)
-                {
-                    throw;
+                    cmd.ExecuteNonQuery();
+                    return true;
                 }
             }
         }
