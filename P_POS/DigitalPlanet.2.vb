@@ -63,6 +63,7 @@ Public Class DigitalPlanet
                 Sabitler.DblServer.SaveRow("UPDATE FINANS SET BELGENO='" & Replace(result.BelgeNo, "'", "''") & "' WHERE FIS=" & fis.ToString)
             ElseIf Not IsNothing(response) Then
                 result.Uid = response.ErrorCode & "//" & response.ServiceResultDescription
+                result.ErrorCode = response.ErrorCode
             End If
         End If
 

@@ -109,6 +109,7 @@ Public Class DigitalPlanet
                     UpdateFinans(res, fis)
                 Else
                     res.Uid = resData.ErrorCode & "//" & resData.ServiceResultDescription
+                    res.ErrorCode = resData.ErrorCode
                 End If
             Else
                 Msg.ShowMessage(Mesajci.MesajTuru.HATA, "Xml oluşturulamadı")
